@@ -1,0 +1,4 @@
+Partial Class frmClientesGartevik
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,56 @@
+Partial Class frmCompra
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnImportar As System.Windows.Forms.Button
+    Friend WithEvents btnCancelar As System.Windows.Forms.Button
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents cboBodega As System.Windows.Forms.ComboBox
+    Friend WithEvents btnNuevo As System.Windows.Forms.Button
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents btnProveedor As System.Windows.Forms.Button
+    Friend WithEvents btnImprimir As System.Windows.Forms.Button
+    Friend WithEvents cboDocumento As System.Windows.Forms.ComboBox
+    Friend WithEvents btnHistory As System.Windows.Forms.Button
+    Friend WithEvents btnExportar As System.Windows.Forms.Button
+    Friend WithEvents lblCancelado As System.Windows.Forms.Label
+    Friend WithEvents txtDoctoReferencia As ClassLibrary1.UserControl1
+    Friend WithEvents lblReferencia As System.Windows.Forms.Label
+    Friend WithEvents cboElaboracion As System.Windows.Forms.ComboBox
+    Friend WithEvents btnAceptar As System.Windows.Forms.Button
+    Friend WithEvents lblElaboracion As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents btnCerrar As System.Windows.Forms.Button
+    Friend WithEvents txtReferencia As ClassLibrary1.UserControl1
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents txtSubTotal As ClassLibrary1.UserControl1
+    Friend WithEvents ErrorProvider1 As System.Windows.Forms.ErrorProvider
+    Friend WithEvents txtDescuento As ClassLibrary1.UserControl1
+    Friend WithEvents txtIVA As ClassLibrary1.UserControl1
+    Friend WithEvents txtIEPS As ClassLibrary1.UserControl1
+    Friend WithEvents txtTotal As ClassLibrary1.UserControl1
+    Friend WithEvents txtFechaVencimiento As ClassLibrary1.UserControl1
+    Friend WithEvents lblFechaVenc As System.Windows.Forms.Label
+    Friend WithEvents lblDesctoCabeza As System.Windows.Forms.Label
+    Friend WithEvents lblDiasCredito As System.Windows.Forms.Label
+    Friend WithEvents txtDescuentoGeneral As ClassLibrary1.UserControl1
+    Friend WithEvents txtDiasCredito As ClassLibrary1.UserControl1
+    Friend WithEvents txtObservaciones As System.Windows.Forms.TextBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents txtProveedor As ClassLibrary1.UserControl1
+    Friend WithEvents txtNombreProveedor As ClassLibrary1.UserControl1
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents txtUsuario As ClassLibrary1.UserControl1
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents txtSerie As ClassLibrary1.UserControl1
+    Friend WithEvents txtFolio As ClassLibrary1.UserControl1
+    Friend WithEvents txtFecha As ClassLibrary1.UserControl1
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Grid As System.Windows.Forms.DataGridView
+End Class

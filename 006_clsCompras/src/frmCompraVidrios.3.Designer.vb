@@ -1,0 +1,4 @@
+Partial Class frmCompraVidrios
+    Inherits System.Windows.Forms.Form
+
+End Class

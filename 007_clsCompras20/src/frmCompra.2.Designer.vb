@@ -1,0 +1,56 @@
+Partial Class frmCompra
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents lblNombreVendedor As System.Windows.Forms.Label
+    Friend WithEvents txtDescuentoGeneral As ClassLibrary1.UserControl1
+    Friend WithEvents txtSaldo As ClassLibrary1.UserControl1
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents txtUsuario As ClassLibrary1.UserControl1
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents txtSerie As ClassLibrary1.UserControl1
+    Friend WithEvents txtFolio As ClassLibrary1.UserControl1
+    Friend WithEvents cboDocumento As System.Windows.Forms.ComboBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents btnProveedor As System.Windows.Forms.Button
+    Friend WithEvents txtDoctoReferencia As ClassLibrary1.UserControl1
+    Friend WithEvents lblReferencia As System.Windows.Forms.Label
+    Friend WithEvents cboElaboracion As System.Windows.Forms.ComboBox
+    Friend WithEvents lblElaboracion As System.Windows.Forms.Label
+    Friend WithEvents txtFechaVencimiento As ClassLibrary1.UserControl1
+    Friend WithEvents lblFechaVencimiento As System.Windows.Forms.Label
+    Friend WithEvents lblDiasCredito As System.Windows.Forms.Label
+    Friend WithEvents txtDiasCredito As ClassLibrary1.UserControl1
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents txtProveedor As ClassLibrary1.UserControl1
+    Friend WithEvents txtNombreProveedor As ClassLibrary1.UserControl1
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents txtFecha As ClassLibrary1.UserControl1
+    Friend WithEvents txtlimCredito As ClassLibrary1.UserControl1
+    Friend WithEvents lblExistencia As System.Windows.Forms.Label
+    Friend WithEvents txtPartidas As ClassLibrary1.UserControl1
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents txtArticulos As ClassLibrary1.UserControl1
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents panelCredito As System.Windows.Forms.Panel
+    Friend WithEvents txtMontoMax As ClassLibrary1.UserControl1
+    Friend WithEvents lblLim As System.Windows.Forms.Label
+    Friend WithEvents txtSaldoTotal As ClassLibrary1.UserControl1
+    Friend WithEvents lblSaldoGrupo As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents lblCancelado As System.Windows.Forms.Label
+    Friend WithEvents lblAfectoCxP As System.Windows.Forms.Label
+    Friend WithEvents txtPDescto As ClassLibrary1.UserControl1
+    Friend WithEvents lblPDescto As System.Windows.Forms.Label
+    Friend WithEvents lblMensaje As System.Windows.Forms.Label
+    Friend WithEvents lblAbierta As System.Windows.Forms.Label
+    Friend WithEvents lblDescripcion As System.Windows.Forms.Label
+    Friend WithEvents txtCosto As ClassLibrary1.UserControl1
+    Friend WithEvents txtCantidad As ClassLibrary1.UserControl1
+    Friend WithEvents txtCodigo As ClassLibrary1.UserControl1
+    Friend WithEvents lblCantidad As System.Windows.Forms.Label
+    Friend WithEvents lblCosto As System.Windows.Forms.Label
+End Class

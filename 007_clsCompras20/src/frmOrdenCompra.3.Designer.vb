@@ -1,0 +1,4 @@
+Partial Class frmOrdenCompra
+    Inherits System.Windows.Forms.Form
+
+End Class

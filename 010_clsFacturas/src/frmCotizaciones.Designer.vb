@@ -1,0 +1,872 @@
+Partial Class frmCotizaciones
+    Inherits System.Windows.Forms.Form
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmCotizaciones))
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.btnNuevo = New System.Windows.Forms.Button()
+        Me.Label13 = New System.Windows.Forms.Label()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.cboDocumento = New System.Windows.Forms.ComboBox()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.btnCliente = New System.Windows.Forms.Button()
+        Me.lblVendedor = New System.Windows.Forms.Label()
+        Me.btnCancelar = New System.Windows.Forms.Button()
+        Me.cboPrecio = New System.Windows.Forms.ComboBox()
+        Me.ErrorProvider1 = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.lblPrecio = New System.Windows.Forms.Label()
+        Me.tmrAjusta = New System.Windows.Forms.Timer(Me.components)
+        Me.Grid = New System.Windows.Forms.DataGridView()
+        Me.lblCancelado = New System.Windows.Forms.Label()
+        Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.btnExtras = New System.Windows.Forms.Button()
+        Me.btnExportar = New System.Windows.Forms.Button()
+        Me.btnImportar = New System.Windows.Forms.Button()
+        Me.btnImprimir = New System.Windows.Forms.Button()
+        Me.btnAceptar = New System.Windows.Forms.Button()
+        Me.btnCerrar = New System.Windows.Forms.Button()
+        Me.tmrPosicionar = New System.Windows.Forms.Timer(Me.components)
+        Me.txtObservaciones = New System.Windows.Forms.TextBox()
+        Me.Label11 = New System.Windows.Forms.Label()
+        Me.Label10 = New System.Windows.Forms.Label()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.Label9 = New System.Windows.Forms.Label()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.lblDesctoGeneral = New System.Windows.Forms.Label()
+        Me.panelPrecios = New System.Windows.Forms.Panel()
+        Me.gridPrecios = New System.Windows.Forms.DataGridView()
+        Me.tmrPosicionarPrecios = New System.Windows.Forms.Timer(Me.components)
+        Me.chkIVA = New System.Windows.Forms.CheckBox()
+        Me.txtDescuentoGeneral = New ClassLibrary1.UserControl1()
+        Me.txtUsuario = New ClassLibrary1.UserControl1()
+        Me.txtSerie = New ClassLibrary1.UserControl1()
+        Me.txtFolio = New ClassLibrary1.UserControl1()
+        Me.txtVendedor = New ClassLibrary1.UserControl1()
+        Me.txtSubTotal = New ClassLibrary1.UserControl1()
+        Me.txtDescuento = New ClassLibrary1.UserControl1()
+        Me.txtIVA = New ClassLibrary1.UserControl1()
+        Me.txtIEPS = New ClassLibrary1.UserControl1()
+        Me.txtTotal = New ClassLibrary1.UserControl1()
+        Me.txtCliente = New ClassLibrary1.UserControl1()
+        Me.txtNombreCliente = New ClassLibrary1.UserControl1()
+        Me.txtFecha = New ClassLibrary1.UserControl1()
+        Me.btnExcel = New System.Windows.Forms.Button()
+        Me.btnEditar = New System.Windows.Forms.Button()
+        Me.btnActualizar = New System.Windows.Forms.Button()
+        Me.tmrMostr = New System.Windows.Forms.Timer(Me.components)
+        Me.imgSync = New System.Windows.Forms.PictureBox()
+        Me.PrintNordavio = New System.Drawing.Printing.PrintDocument()
+        Me.txtTC = New ClassLibrary1.UserControl1()
+        Me.lblTC = New System.Windows.Forms.Label()
+        CType(Me.ErrorProvider1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.Grid, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.Panel1.SuspendLayout()
+        Me.panelPrecios.SuspendLayout()
+        CType(Me.gridPrecios, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.imgSync, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'Label4
+        '
+        Me.Label4.AutoSize = True
+        Me.Label4.Location = New System.Drawing.Point(693, 20)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(43, 13)
+        Me.Label4.TabIndex = 112
+        Me.Label4.Text = "Usuario"
+        '
+        'btnNuevo
+        '
+        Me.btnNuevo.Dock = System.Windows.Forms.DockStyle.Right
+        Me.btnNuevo.Enabled = False
+        Me.btnNuevo.Image = My.Resources.Resources._1360700090_plus_blue
+        Me.btnNuevo.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnNuevo.Location = New System.Drawing.Point(588, 0)
+        Me.btnNuevo.Name = "btnNuevo"
+        Me.btnNuevo.Size = New System.Drawing.Size(97, 24)
+        Me.btnNuevo.TabIndex = 55
+        Me.btnNuevo.Text = "&Nuevo"
+        Me.btnNuevo.UseVisualStyleBackColor = True
+        '
+        'Label13
+        '
+        Me.Label13.AutoSize = True
+        Me.Label13.Location = New System.Drawing.Point(816, 21)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(31, 13)
+        Me.Label13.TabIndex = 114
+        Me.Label13.Text = "Serie"
+        '
+        'Label7
+        '
+        Me.Label7.AutoSize = True
+        Me.Label7.Location = New System.Drawing.Point(889, 21)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(29, 13)
+        Me.Label7.TabIndex = 116
+        Me.Label7.Text = "Folio"
+        '
+        'cboDocumento
+        '
+        Me.cboDocumento.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboDocumento.FormattingEnabled = True
+        Me.cboDocumento.Location = New System.Drawing.Point(248, 18)
+        Me.cboDocumento.Name = "cboDocumento"
+        Me.cboDocumento.Size = New System.Drawing.Size(121, 21)
+        Me.cboDocumento.TabIndex = 111
+        '
+        'Label6
+        '
+        Me.Label6.AutoSize = True
+        Me.Label6.Location = New System.Drawing.Point(180, 22)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(62, 13)
+        Me.Label6.TabIndex = 110
+        Me.Label6.Text = "Documento"
+        '
+        'btnCliente
+        '
+        Me.btnCliente.Image = My.Resources.Resources._1368223923_User_Card
+        Me.btnCliente.Location = New System.Drawing.Point(546, 44)
+        Me.btnCliente.Name = "btnCliente"
+        Me.btnCliente.Size = New System.Drawing.Size(29, 23)
+        Me.btnCliente.TabIndex = 108
+        Me.btnCliente.UseVisualStyleBackColor = True
+        '
+        'lblVendedor
+        '
+        Me.lblVendedor.AutoSize = True
+        Me.lblVendedor.Location = New System.Drawing.Point(584, 49)
+        Me.lblVendedor.Name = "lblVendedor"
+        Me.lblVendedor.Size = New System.Drawing.Size(53, 13)
+        Me.lblVendedor.TabIndex = 106
+        Me.lblVendedor.Text = "Vendedor"
+        Me.lblVendedor.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        '
+        'btnCancelar
+        '
+        Me.btnCancelar.Dock = System.Windows.Forms.DockStyle.Right
+        Me.btnCancelar.Image = My.Resources.Resources._1366517953_cancel
+        Me.btnCancelar.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnCancelar.Location = New System.Drawing.Point(491, 0)
+        Me.btnCancelar.Name = "btnCancelar"
+        Me.btnCancelar.Size = New System.Drawing.Size(97, 24)
+        Me.btnCancelar.TabIndex = 59
+        Me.btnCancelar.Text = "Cancelar"
+        Me.btnCancelar.UseVisualStyleBackColor = True
+        Me.btnCancelar.Visible = False
+        '
+        'cboPrecio
+        '
+        Me.cboPrecio.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboPrecio.FormattingEnabled = True
+        Me.cboPrecio.Location = New System.Drawing.Point(427, 18)
+        Me.cboPrecio.Name = "cboPrecio"
+        Me.cboPrecio.Size = New System.Drawing.Size(85, 21)
+        Me.cboPrecio.TabIndex = 96
+        '
+        'ErrorProvider1
+        '
+        Me.ErrorProvider1.ContainerControl = Me
+        '
+        'lblPrecio
+        '
+        Me.lblPrecio.AutoSize = True
+        Me.lblPrecio.Location = New System.Drawing.Point(384, 21)
+        Me.lblPrecio.Name = "lblPrecio"
+        Me.lblPrecio.Size = New System.Drawing.Size(37, 13)
+        Me.lblPrecio.TabIndex = 95
+        Me.lblPrecio.Text = "Precio"
+        '
+        'Grid
+        '
+        Me.Grid.AllowUserToDeleteRows = False
+        Me.Grid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.Grid.Location = New System.Drawing.Point(12, 82)
+        Me.Grid.Name = "Grid"
+        Me.Grid.Size = New System.Drawing.Size(955, 333)
+        Me.Grid.TabIndex = 88
+        '
+        'lblCancelado
+        '
+        Me.lblCancelado.AutoSize = True
+        Me.lblCancelado.BackColor = System.Drawing.Color.Red
+        Me.lblCancelado.ForeColor = System.Drawing.Color.White
+        Me.lblCancelado.Location = New System.Drawing.Point(662, 503)
+        Me.lblCancelado.Name = "lblCancelado"
+        Me.lblCancelado.Size = New System.Drawing.Size(145, 13)
+        Me.lblCancelado.TabIndex = 109
+        Me.lblCancelado.Text = "DOCUMENTO CANCELADO"
+        Me.lblCancelado.Visible = False
+        '
+        'Panel1
+        '
+        Me.Panel1.BackColor = System.Drawing.SystemColors.GradientActiveCaption
+        Me.Panel1.Controls.Add(Me.btnExtras)
+        Me.Panel1.Controls.Add(Me.btnExportar)
+        Me.Panel1.Controls.Add(Me.btnImportar)
+        Me.Panel1.Controls.Add(Me.btnCancelar)
+        Me.Panel1.Controls.Add(Me.btnNuevo)
+        Me.Panel1.Controls.Add(Me.btnImprimir)
+        Me.Panel1.Controls.Add(Me.btnAceptar)
+        Me.Panel1.Controls.Add(Me.btnCerrar)
+        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Panel1.Location = New System.Drawing.Point(0, 531)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(976, 24)
+        Me.Panel1.TabIndex = 105
+        '
+        'btnExtras
+        '
+        Me.btnExtras.Dock = System.Windows.Forms.DockStyle.Right
+        Me.btnExtras.Enabled = False
+        Me.btnExtras.Image = My.Resources.Resources.plus_orange
+        Me.btnExtras.Location = New System.Drawing.Point(449, 0)
+        Me.btnExtras.Name = "btnExtras"
+        Me.btnExtras.Size = New System.Drawing.Size(42, 24)
+        Me.btnExtras.TabIndex = 79
+        Me.btnExtras.UseVisualStyleBackColor = True
+        Me.btnExtras.Visible = False
+        '
+        'btnExportar
+        '
+        Me.btnExportar.Dock = System.Windows.Forms.DockStyle.Left
+        Me.btnExportar.Enabled = False
+        Me.btnExportar.Image = My.Resources.Resources.export
+        Me.btnExportar.Location = New System.Drawing.Point(32, 0)
+        Me.btnExportar.Name = "btnExportar"
+        Me.btnExportar.Size = New System.Drawing.Size(32, 24)
+        Me.btnExportar.TabIndex = 78
+        Me.btnExportar.UseVisualStyleBackColor = True
+        '
+        'btnImportar
+        '
+        Me.btnImportar.Dock = System.Windows.Forms.DockStyle.Left
+        Me.btnImportar.Enabled = False
+        Me.btnImportar.Image = My.Resources.Resources.import
+        Me.btnImportar.Location = New System.Drawing.Point(0, 0)
+        Me.btnImportar.Name = "btnImportar"
+        Me.btnImportar.Size = New System.Drawing.Size(32, 24)
+        Me.btnImportar.TabIndex = 77
+        Me.btnImportar.UseVisualStyleBackColor = True
+        '
+        'btnImprimir
+        '
+        Me.btnImprimir.Dock = System.Windows.Forms.DockStyle.Right
+        Me.btnImprimir.Enabled = False
+        Me.btnImprimir.Image = My.Resources.Resources._1359792774_printer_basic_blue_mini
+        Me.btnImprimir.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnImprimir.Location = New System.Drawing.Point(685, 0)
+        Me.btnImprimir.Name = "btnImprimir"
+        Me.btnImprimir.Size = New System.Drawing.Size(97, 24)
+        Me.btnImprimir.TabIndex = 54
+        Me.btnImprimir.Text = "&Imprimir"
+        Me.btnImprimir.UseVisualStyleBackColor = True
+        '
+        'btnAceptar
+        '
+        Me.btnAceptar.Dock = System.Windows.Forms.DockStyle.Right
+        Me.btnAceptar.Image = My.Resources.Resources._1358293822_accept
+        Me.btnAceptar.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnAceptar.Location = New System.Drawing.Point(782, 0)
+        Me.btnAceptar.Name = "btnAceptar"
+        Me.btnAceptar.Size = New System.Drawing.Size(97, 24)
+        Me.btnAceptar.TabIndex = 52
+        Me.btnAceptar.Text = "&Aceptar"
+        Me.btnAceptar.UseVisualStyleBackColor = True
+        '
+        'btnCerrar
+        '
+        Me.btnCerrar.Dock = System.Windows.Forms.DockStyle.Right
+        Me.btnCerrar.Image = My.Resources.Resources._1358294016_close
+        Me.btnCerrar.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnCerrar.Location = New System.Drawing.Point(879, 0)
+        Me.btnCerrar.Name = "btnCerrar"
+        Me.btnCerrar.Size = New System.Drawing.Size(97, 24)
+        Me.btnCerrar.TabIndex = 51
+        Me.btnCerrar.Text = "&Cerrar"
+        Me.btnCerrar.UseVisualStyleBackColor = True
+        '
+        'tmrPosicionar
+        '
+        Me.tmrPosicionar.Interval = 10
+        '
+        'txtObservaciones
+        '
+        Me.txtObservaciones.Location = New System.Drawing.Point(16, 442)
+        Me.txtObservaciones.Multiline = True
+        Me.txtObservaciones.Name = "txtObservaciones"
+        Me.txtObservaciones.Size = New System.Drawing.Size(584, 22)
+        Me.txtObservaciones.TabIndex = 97
+        '
+        'Label11
+        '
+        Me.Label11.AutoSize = True
+        Me.Label11.Location = New System.Drawing.Point(30, 47)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(39, 13)
+        Me.Label11.TabIndex = 85
+        Me.Label11.Text = "Cliente"
+        Me.Label11.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        '
+        'Label10
+        '
+        Me.Label10.AutoSize = True
+        Me.Label10.Location = New System.Drawing.Point(32, 20)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(37, 13)
+        Me.Label10.TabIndex = 83
+        Me.Label10.Text = "Fecha"
+        '
+        'Label5
+        '
+        Me.Label5.AutoSize = True
+        Me.Label5.Location = New System.Drawing.Point(13, 426)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(78, 13)
+        Me.Label5.TabIndex = 91
+        Me.Label5.Text = "Observaciones"
+        '
+        'Label9
+        '
+        Me.Label9.AutoSize = True
+        Me.Label9.Location = New System.Drawing.Point(131, 484)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(59, 13)
+        Me.Label9.TabIndex = 94
+        Me.Label9.Text = "Descuento"
+        '
+        'Label8
+        '
+        Me.Label8.AutoSize = True
+        Me.Label8.Location = New System.Drawing.Point(16, 484)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(46, 13)
+        Me.Label8.TabIndex = 90
+        Me.Label8.Text = "Subtotal"
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.Location = New System.Drawing.Point(367, 484)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(31, 13)
+        Me.Label2.TabIndex = 92
+        Me.Label2.Text = "IEPS"
+        '
+        'Label3
+        '
+        Me.Label3.AutoSize = True
+        Me.Label3.Location = New System.Drawing.Point(485, 484)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(31, 13)
+        Me.Label3.TabIndex = 93
+        Me.Label3.Text = "Total"
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(249, 484)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(24, 13)
+        Me.Label1.TabIndex = 89
+        Me.Label1.Text = "IVA"
+        '
+        'lblDesctoGeneral
+        '
+        Me.lblDesctoGeneral.AutoSize = True
+        Me.lblDesctoGeneral.Location = New System.Drawing.Point(718, 50)
+        Me.lblDesctoGeneral.Name = "lblDesctoGeneral"
+        Me.lblDesctoGeneral.Size = New System.Drawing.Size(41, 13)
+        Me.lblDesctoGeneral.TabIndex = 173
+        Me.lblDesctoGeneral.Text = "Descto"
+        '
+        'panelPrecios
+        '
+        Me.panelPrecios.Controls.Add(Me.gridPrecios)
+        Me.panelPrecios.Location = New System.Drawing.Point(696, 98)
+        Me.panelPrecios.Name = "panelPrecios"
+        Me.panelPrecios.Size = New System.Drawing.Size(177, 130)
+        Me.panelPrecios.TabIndex = 188
+        Me.panelPrecios.Visible = False
+        '
+        'gridPrecios
+        '
+        Me.gridPrecios.AllowUserToAddRows = False
+        Me.gridPrecios.AllowUserToDeleteRows = False
+        Me.gridPrecios.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.gridPrecios.EditMode = System.Windows.Forms.DataGridViewEditMode.EditProgrammatically
+        Me.gridPrecios.Location = New System.Drawing.Point(7, 4)
+        Me.gridPrecios.Name = "gridPrecios"
+        Me.gridPrecios.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.gridPrecios.Size = New System.Drawing.Size(164, 123)
+        Me.gridPrecios.TabIndex = 0
+        '
+        'tmrPosicionarPrecios
+        '
+        Me.tmrPosicionarPrecios.Interval = 20
+        '
+        'chkIVA
+        '
+        Me.chkIVA.AutoSize = True
+        Me.chkIVA.Checked = True
+        Me.chkIVA.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.chkIVA.Enabled = False
+        Me.chkIVA.ForeColor = System.Drawing.Color.Red
+        Me.chkIVA.Location = New System.Drawing.Point(361, 420)
+        Me.chkIVA.Name = "chkIVA"
+        Me.chkIVA.Size = New System.Drawing.Size(239, 17)
+        Me.chkIVA.TabIndex = 189
+        Me.chkIVA.TabStop = False
+        Me.chkIVA.Text = "Los precios se capturan con IVA Desglozado"
+        Me.chkIVA.UseVisualStyleBackColor = True
+        Me.chkIVA.Visible = False
+        '
+        'txtDescuentoGeneral
+        '
+        Me.txtDescuentoGeneral.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtDescuentoGeneral.Azul = False
+        Me.txtDescuentoGeneral.BackColor = System.Drawing.Color.DarkGray
+        Me.txtDescuentoGeneral.Bloqueado = False
+        Me.txtDescuentoGeneral.ButtonVisible = False
+        Me.txtDescuentoGeneral.Fecha = New Date(CType(0, Long))
+        Me.txtDescuentoGeneral.Hora = Nothing
+        Me.txtDescuentoGeneral.Location = New System.Drawing.Point(761, 47)
+        Me.txtDescuentoGeneral.MaxCaracteres = 0
+        Me.txtDescuentoGeneral.Name = "txtDescuentoGeneral"
+        Me.txtDescuentoGeneral.Oracion = False
+        Me.txtDescuentoGeneral.Password = False
+        Me.txtDescuentoGeneral.PoderEscribir = True
+        Me.txtDescuentoGeneral.Rojo = False
+        Me.txtDescuentoGeneral.Size = New System.Drawing.Size(43, 20)
+        Me.txtDescuentoGeneral.TabIndex = 174
+        Me.txtDescuentoGeneral.Texto = Nothing
+        Me.txtDescuentoGeneral.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Solo_Numerios_con_punto
+        Me.txtDescuentoGeneral.Valor = 0.0R
+        '
+        'txtUsuario
+        '
+        Me.txtUsuario.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtUsuario.Azul = False
+        Me.txtUsuario.BackColor = System.Drawing.SystemColors.Control
+        Me.txtUsuario.Bloqueado = False
+        Me.txtUsuario.ButtonVisible = False
+        Me.txtUsuario.Enabled = False
+        Me.txtUsuario.Fecha = New Date(CType(0, Long))
+        Me.txtUsuario.Hora = Nothing
+        Me.txtUsuario.Location = New System.Drawing.Point(742, 18)
+        Me.txtUsuario.MaxCaracteres = 16
+        Me.txtUsuario.Name = "txtUsuario"
+        Me.txtUsuario.Oracion = False
+        Me.txtUsuario.Password = False
+        Me.txtUsuario.PoderEscribir = True
+        Me.txtUsuario.Rojo = False
+        Me.txtUsuario.Size = New System.Drawing.Size(50, 20)
+        Me.txtUsuario.TabIndex = 113
+        Me.txtUsuario.Texto = Nothing
+        Me.txtUsuario.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Solo_Fechas_
+        Me.txtUsuario.Valor = 0.0R
+        '
+        'txtSerie
+        '
+        Me.txtSerie.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtSerie.Azul = False
+        Me.txtSerie.BackColor = System.Drawing.SystemColors.Control
+        Me.txtSerie.Bloqueado = False
+        Me.txtSerie.ButtonVisible = False
+        Me.txtSerie.Enabled = False
+        Me.txtSerie.Fecha = New Date(CType(0, Long))
+        Me.txtSerie.Hora = Nothing
+        Me.txtSerie.Location = New System.Drawing.Point(853, 18)
+        Me.txtSerie.MaxCaracteres = 16
+        Me.txtSerie.Name = "txtSerie"
+        Me.txtSerie.Oracion = False
+        Me.txtSerie.Password = False
+        Me.txtSerie.PoderEscribir = True
+        Me.txtSerie.Rojo = False
+        Me.txtSerie.Size = New System.Drawing.Size(29, 20)
+        Me.txtSerie.TabIndex = 115
+        Me.txtSerie.Texto = ""
+        Me.txtSerie.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Solo_Numeros
+        Me.txtSerie.Valor = 0.0R
+        '
+        'txtFolio
+        '
+        Me.txtFolio.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtFolio.Azul = False
+        Me.txtFolio.BackColor = System.Drawing.SystemColors.Control
+        Me.txtFolio.Bloqueado = False
+        Me.txtFolio.ButtonVisible = False
+        Me.txtFolio.Enabled = False
+        Me.txtFolio.Fecha = New Date(CType(0, Long))
+        Me.txtFolio.Hora = Nothing
+        Me.txtFolio.Location = New System.Drawing.Point(924, 18)
+        Me.txtFolio.MaxCaracteres = 16
+        Me.txtFolio.Name = "txtFolio"
+        Me.txtFolio.Oracion = False
+        Me.txtFolio.Password = False
+        Me.txtFolio.PoderEscribir = True
+        Me.txtFolio.Rojo = False
+        Me.txtFolio.Size = New System.Drawing.Size(43, 20)
+        Me.txtFolio.TabIndex = 117
+        Me.txtFolio.Texto = ""
+        Me.txtFolio.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Solo_Numeros
+        Me.txtFolio.Valor = 0.0R
+        '
+        'txtVendedor
+        '
+        Me.txtVendedor.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtVendedor.Azul = False
+        Me.txtVendedor.BackColor = System.Drawing.SystemColors.Control
+        Me.txtVendedor.Bloqueado = False
+        Me.txtVendedor.ButtonVisible = True
+        Me.txtVendedor.Fecha = New Date(CType(0, Long))
+        Me.txtVendedor.Hora = Nothing
+        Me.txtVendedor.Location = New System.Drawing.Point(643, 46)
+        Me.txtVendedor.MaxCaracteres = 16
+        Me.txtVendedor.Name = "txtVendedor"
+        Me.txtVendedor.Oracion = False
+        Me.txtVendedor.Password = False
+        Me.txtVendedor.PoderEscribir = True
+        Me.txtVendedor.Rojo = False
+        Me.txtVendedor.Size = New System.Drawing.Size(60, 20)
+        Me.txtVendedor.TabIndex = 107
+        Me.txtVendedor.Texto = ""
+        Me.txtVendedor.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Solo_Numeros
+        Me.txtVendedor.Valor = 0.0R
+        '
+        'txtSubTotal
+        '
+        Me.txtSubTotal.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtSubTotal.Azul = False
+        Me.txtSubTotal.BackColor = System.Drawing.SystemColors.Control
+        Me.txtSubTotal.Bloqueado = False
+        Me.txtSubTotal.ButtonVisible = False
+        Me.txtSubTotal.Enabled = False
+        Me.txtSubTotal.Fecha = New Date(CType(0, Long))
+        Me.txtSubTotal.Hora = Nothing
+        Me.txtSubTotal.Location = New System.Drawing.Point(19, 500)
+        Me.txtSubTotal.MaxCaracteres = 16
+        Me.txtSubTotal.Name = "txtSubTotal"
+        Me.txtSubTotal.Oracion = False
+        Me.txtSubTotal.Password = False
+        Me.txtSubTotal.PoderEscribir = True
+        Me.txtSubTotal.Rojo = False
+        Me.txtSubTotal.Size = New System.Drawing.Size(100, 20)
+        Me.txtSubTotal.TabIndex = 104
+        Me.txtSubTotal.Texto = Nothing
+        Me.txtSubTotal.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Solo_Numerios_con_punto
+        Me.txtSubTotal.Valor = 0.0R
+        '
+        'txtDescuento
+        '
+        Me.txtDescuento.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtDescuento.Azul = False
+        Me.txtDescuento.BackColor = System.Drawing.SystemColors.Control
+        Me.txtDescuento.Bloqueado = False
+        Me.txtDescuento.ButtonVisible = False
+        Me.txtDescuento.Enabled = False
+        Me.txtDescuento.Fecha = New Date(CType(0, Long))
+        Me.txtDescuento.Hora = Nothing
+        Me.txtDescuento.Location = New System.Drawing.Point(134, 500)
+        Me.txtDescuento.MaxCaracteres = 16
+        Me.txtDescuento.Name = "txtDescuento"
+        Me.txtDescuento.Oracion = False
+        Me.txtDescuento.Password = False
+        Me.txtDescuento.PoderEscribir = True
+        Me.txtDescuento.Rojo = False
+        Me.txtDescuento.Size = New System.Drawing.Size(100, 20)
+        Me.txtDescuento.TabIndex = 102
+        Me.txtDescuento.Texto = Nothing
+        Me.txtDescuento.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Solo_Numerios_con_punto
+        Me.txtDescuento.Valor = 0.0R
+        '
+        'txtIVA
+        '
+        Me.txtIVA.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtIVA.Azul = False
+        Me.txtIVA.BackColor = System.Drawing.SystemColors.Control
+        Me.txtIVA.Bloqueado = False
+        Me.txtIVA.ButtonVisible = False
+        Me.txtIVA.Enabled = False
+        Me.txtIVA.Fecha = New Date(CType(0, Long))
+        Me.txtIVA.Hora = Nothing
+        Me.txtIVA.Location = New System.Drawing.Point(252, 500)
+        Me.txtIVA.MaxCaracteres = 16
+        Me.txtIVA.Name = "txtIVA"
+        Me.txtIVA.Oracion = False
+        Me.txtIVA.Password = False
+        Me.txtIVA.PoderEscribir = True
+        Me.txtIVA.Rojo = False
+        Me.txtIVA.Size = New System.Drawing.Size(100, 20)
+        Me.txtIVA.TabIndex = 100
+        Me.txtIVA.Texto = Nothing
+        Me.txtIVA.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Solo_Numerios_con_punto
+        Me.txtIVA.Valor = 0.0R
+        '
+        'txtIEPS
+        '
+        Me.txtIEPS.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtIEPS.Azul = False
+        Me.txtIEPS.BackColor = System.Drawing.SystemColors.Control
+        Me.txtIEPS.Bloqueado = False
+        Me.txtIEPS.ButtonVisible = False
+        Me.txtIEPS.Enabled = False
+        Me.txtIEPS.Fecha = New Date(CType(0, Long))
+        Me.txtIEPS.Hora = Nothing
+        Me.txtIEPS.Location = New System.Drawing.Point(370, 500)
+        Me.txtIEPS.MaxCaracteres = 16
+        Me.txtIEPS.Name = "txtIEPS"
+        Me.txtIEPS.Oracion = False
+        Me.txtIEPS.Password = False
+        Me.txtIEPS.PoderEscribir = True
+        Me.txtIEPS.Rojo = False
+        Me.txtIEPS.Size = New System.Drawing.Size(100, 20)
+        Me.txtIEPS.TabIndex = 101
+        Me.txtIEPS.Texto = Nothing
+        Me.txtIEPS.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Solo_Numerios_con_punto
+        Me.txtIEPS.Valor = 0.0R
+        '
+        'txtTotal
+        '
+        Me.txtTotal.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtTotal.Azul = False
+        Me.txtTotal.BackColor = System.Drawing.SystemColors.Control
+        Me.txtTotal.Bloqueado = False
+        Me.txtTotal.ButtonVisible = False
+        Me.txtTotal.Enabled = False
+        Me.txtTotal.Fecha = New Date(CType(0, Long))
+        Me.txtTotal.Hora = Nothing
+        Me.txtTotal.Location = New System.Drawing.Point(488, 500)
+        Me.txtTotal.MaxCaracteres = 16
+        Me.txtTotal.Name = "txtTotal"
+        Me.txtTotal.Oracion = False
+        Me.txtTotal.Password = False
+        Me.txtTotal.PoderEscribir = True
+        Me.txtTotal.Rojo = False
+        Me.txtTotal.Size = New System.Drawing.Size(100, 20)
+        Me.txtTotal.TabIndex = 103
+        Me.txtTotal.Texto = Nothing
+        Me.txtTotal.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Solo_Numerios_con_punto
+        Me.txtTotal.Valor = 0.0R
+        '
+        'txtCliente
+        '
+        Me.txtCliente.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtCliente.Azul = False
+        Me.txtCliente.BackColor = System.Drawing.SystemColors.Control
+        Me.txtCliente.Bloqueado = False
+        Me.txtCliente.ButtonVisible = True
+        Me.txtCliente.Fecha = New Date(CType(0, Long))
+        Me.txtCliente.Hora = Nothing
+        Me.txtCliente.Location = New System.Drawing.Point(72, 44)
+        Me.txtCliente.MaxCaracteres = 16
+        Me.txtCliente.Name = "txtCliente"
+        Me.txtCliente.Oracion = False
+        Me.txtCliente.Password = False
+        Me.txtCliente.PoderEscribir = True
+        Me.txtCliente.Rojo = False
+        Me.txtCliente.Size = New System.Drawing.Size(95, 20)
+        Me.txtCliente.TabIndex = 86
+        Me.txtCliente.Texto = ""
+        Me.txtCliente.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Solo_Numeros
+        Me.txtCliente.Valor = 0.0R
+        '
+        'txtNombreCliente
+        '
+        Me.txtNombreCliente.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtNombreCliente.Azul = False
+        Me.txtNombreCliente.BackColor = System.Drawing.SystemColors.Control
+        Me.txtNombreCliente.Bloqueado = False
+        Me.txtNombreCliente.ButtonVisible = False
+        Me.txtNombreCliente.Enabled = False
+        Me.txtNombreCliente.Fecha = New Date(CType(0, Long))
+        Me.txtNombreCliente.Hora = Nothing
+        Me.txtNombreCliente.Location = New System.Drawing.Point(173, 44)
+        Me.txtNombreCliente.MaxCaracteres = 16
+        Me.txtNombreCliente.Name = "txtNombreCliente"
+        Me.txtNombreCliente.Oracion = False
+        Me.txtNombreCliente.Password = False
+        Me.txtNombreCliente.PoderEscribir = True
+        Me.txtNombreCliente.Rojo = False
+        Me.txtNombreCliente.Size = New System.Drawing.Size(367, 20)
+        Me.txtNombreCliente.TabIndex = 87
+        Me.txtNombreCliente.Texto = ""
+        Me.txtNombreCliente.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Solo_Numeros
+        Me.txtNombreCliente.Valor = 0.0R
+        '
+        'txtFecha
+        '
+        Me.txtFecha.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtFecha.Azul = False
+        Me.txtFecha.BackColor = System.Drawing.SystemColors.Control
+        Me.txtFecha.Bloqueado = False
+        Me.txtFecha.ButtonVisible = True
+        Me.txtFecha.Fecha = New Date(CType(0, Long))
+        Me.txtFecha.Hora = Nothing
+        Me.txtFecha.Location = New System.Drawing.Point(72, 18)
+        Me.txtFecha.MaxCaracteres = 16
+        Me.txtFecha.Name = "txtFecha"
+        Me.txtFecha.Oracion = False
+        Me.txtFecha.Password = False
+        Me.txtFecha.PoderEscribir = True
+        Me.txtFecha.Rojo = False
+        Me.txtFecha.Size = New System.Drawing.Size(95, 20)
+        Me.txtFecha.TabIndex = 84
+        Me.txtFecha.Texto = Nothing
+        Me.txtFecha.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Solo_Fechas_
+        Me.txtFecha.Valor = 0.0R
+        '
+        'btnExcel
+        '
+        Me.btnExcel.Image = CType(resources.GetObject("btnExcel.Image"), System.Drawing.Image)
+        Me.btnExcel.Location = New System.Drawing.Point(935, 421)
+        Me.btnExcel.Name = "btnExcel"
+        Me.btnExcel.Size = New System.Drawing.Size(32, 24)
+        Me.btnExcel.TabIndex = 190
+        Me.btnExcel.TabStop = False
+        Me.btnExcel.UseVisualStyleBackColor = True
+        '
+        'btnEditar
+        '
+        Me.btnEditar.Image = My.Resources.Resources.gtk_edit
+        Me.btnEditar.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnEditar.Location = New System.Drawing.Point(907, 49)
+        Me.btnEditar.Name = "btnEditar"
+        Me.btnEditar.Size = New System.Drawing.Size(57, 23)
+        Me.btnEditar.TabIndex = 191
+        Me.btnEditar.Text = "Editar"
+        Me.btnEditar.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.btnEditar.UseVisualStyleBackColor = True
+        Me.btnEditar.Visible = False
+        '
+        'btnActualizar
+        '
+        Me.btnActualizar.Image = My.Resources.Resources._1358285155_arrow_refresh
+        Me.btnActualizar.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnActualizar.Location = New System.Drawing.Point(829, 49)
+        Me.btnActualizar.Name = "btnActualizar"
+        Me.btnActualizar.Size = New System.Drawing.Size(74, 23)
+        Me.btnActualizar.TabIndex = 192
+        Me.btnActualizar.Text = "Act Prec"
+        Me.btnActualizar.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.btnActualizar.UseVisualStyleBackColor = True
+        Me.btnActualizar.Visible = False
+        '
+        'tmrMostr
+        '
+        Me.tmrMostr.Interval = 50
+        '
+        'imgSync
+        '
+        Me.imgSync.Image = My.Resources.Resources._1380257557_519840_52_Cloud_Sync
+        Me.imgSync.Location = New System.Drawing.Point(645, 8)
+        Me.imgSync.Name = "imgSync"
+        Me.imgSync.Size = New System.Drawing.Size(32, 32)
+        Me.imgSync.SizeMode = System.Windows.Forms.PictureBoxSizeMode.AutoSize
+        Me.imgSync.TabIndex = 193
+        Me.imgSync.TabStop = False
+        '
+        'txtTC
+        '
+        Me.txtTC.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtTC.Azul = False
+        Me.txtTC.BackColor = System.Drawing.SystemColors.Control
+        Me.txtTC.Bloqueado = False
+        Me.txtTC.ButtonVisible = False
+        Me.txtTC.Fecha = New Date(CType(0, Long))
+        Me.txtTC.Hora = Nothing
+        Me.txtTC.Location = New System.Drawing.Point(568, 18)
+        Me.txtTC.MaxCaracteres = 16
+        Me.txtTC.Name = "txtTC"
+        Me.txtTC.Oracion = False
+        Me.txtTC.Password = False
+        Me.txtTC.PoderEscribir = True
+        Me.txtTC.Rojo = False
+        Me.txtTC.Size = New System.Drawing.Size(52, 20)
+        Me.txtTC.TabIndex = 203
+        Me.txtTC.Texto = Nothing
+        Me.txtTC.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Solo_Numerios_con_punto
+        Me.txtTC.Valor = 0.0R
+        Me.txtTC.Visible = False
+        '
+        'lblTC
+        '
+        Me.lblTC.AutoSize = True
+        Me.lblTC.Location = New System.Drawing.Point(543, 21)
+        Me.lblTC.Name = "lblTC"
+        Me.lblTC.Size = New System.Drawing.Size(21, 13)
+        Me.lblTC.TabIndex = 202
+        Me.lblTC.Text = "TC"
+        '
+        'frmCotizaciones
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(976, 555)
+        Me.ControlBox = False
+        Me.Controls.Add(Me.txtTC)
+        Me.Controls.Add(Me.lblTC)
+        Me.Controls.Add(Me.imgSync)
+        Me.Controls.Add(Me.btnActualizar)
+        Me.Controls.Add(Me.btnEditar)
+        Me.Controls.Add(Me.btnExcel)
+        Me.Controls.Add(Me.chkIVA)
+        Me.Controls.Add(Me.panelPrecios)
+        Me.Controls.Add(Me.txtDescuentoGeneral)
+        Me.Controls.Add(Me.lblDesctoGeneral)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.txtUsuario)
+        Me.Controls.Add(Me.Label13)
+        Me.Controls.Add(Me.Label7)
+        Me.Controls.Add(Me.txtSerie)
+        Me.Controls.Add(Me.txtFolio)
+        Me.Controls.Add(Me.cboDocumento)
+        Me.Controls.Add(Me.Label6)
+        Me.Controls.Add(Me.btnCliente)
+        Me.Controls.Add(Me.lblVendedor)
+        Me.Controls.Add(Me.txtVendedor)
+        Me.Controls.Add(Me.cboPrecio)
+        Me.Controls.Add(Me.lblPrecio)
+        Me.Controls.Add(Me.Grid)
+        Me.Controls.Add(Me.lblCancelado)
+        Me.Controls.Add(Me.Panel1)
+        Me.Controls.Add(Me.txtSubTotal)
+        Me.Controls.Add(Me.txtDescuento)
+        Me.Controls.Add(Me.txtIVA)
+        Me.Controls.Add(Me.txtIEPS)
+        Me.Controls.Add(Me.txtTotal)
+        Me.Controls.Add(Me.txtObservaciones)
+        Me.Controls.Add(Me.Label11)
+        Me.Controls.Add(Me.txtCliente)
+        Me.Controls.Add(Me.txtNombreCliente)
+        Me.Controls.Add(Me.Label10)
+        Me.Controls.Add(Me.txtFecha)
+        Me.Controls.Add(Me.Label5)
+        Me.Controls.Add(Me.Label9)
+        Me.Controls.Add(Me.Label8)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.Label1)
+        Me.Name = "frmCotizaciones"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Cotizaciones"
+        CType(Me.ErrorProvider1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.Grid, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.Panel1.ResumeLayout(False)
+        Me.panelPrecios.ResumeLayout(False)
+        CType(Me.gridPrecios, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.imgSync, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+End Class

@@ -1,0 +1,66 @@
+Partial Class frmDevoluciones
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtAbono As ClassLibrary1.UserControl1
+    Friend WithEvents cboElaboracion As System.Windows.Forms.ComboBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents txtSerie As ClassLibrary1.UserControl1
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Grid As System.Windows.Forms.DataGridView
+    Friend WithEvents lblElaboracion As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents btnCFDI As System.Windows.Forms.Button
+    Friend WithEvents txtDoctoReferencia As ClassLibrary1.UserControl1
+    Friend WithEvents txtCargo As ClassLibrary1.UserControl1
+    Friend WithEvents lblDesctoCabeza As System.Windows.Forms.Label
+    Friend WithEvents txtDescuentoGeneral As ClassLibrary1.UserControl1
+    Friend WithEvents txtSaldo As ClassLibrary1.UserControl1
+    Friend WithEvents lblCFDI As System.Windows.Forms.Label
+    Friend WithEvents btnCliente As System.Windows.Forms.Button
+    Friend WithEvents lblFactura As System.Windows.Forms.LinkLabel
+    Friend WithEvents panelReferencia As System.Windows.Forms.Panel
+    Friend WithEvents lblReferencia As System.Windows.Forms.Label
+    Friend WithEvents cboPrecio As System.Windows.Forms.ComboBox
+    Friend WithEvents btnCancelar As System.Windows.Forms.Button
+    Friend WithEvents lblPrecio As System.Windows.Forms.Label
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents btnNuevo As System.Windows.Forms.Button
+    Friend WithEvents btnImprimir As System.Windows.Forms.Button
+    Friend WithEvents btnAceptar As System.Windows.Forms.Button
+    Friend WithEvents btnCerrar As System.Windows.Forms.Button
+    Friend WithEvents tmrPosicionar As System.Windows.Forms.Timer
+    Friend WithEvents txtObservaciones As System.Windows.Forms.TextBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents txtCliente As ClassLibrary1.UserControl1
+    Friend WithEvents txtNombreCliente As ClassLibrary1.UserControl1
+    Friend WithEvents tmrAjusta As System.Windows.Forms.Timer
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents txtUsuario As ClassLibrary1.UserControl1
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents txtFolio As ClassLibrary1.UserControl1
+    Friend WithEvents txtFecha As ClassLibrary1.UserControl1
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents btnExportar As System.Windows.Forms.Button
+    Friend WithEvents btnImportar As System.Windows.Forms.Button
+    Friend WithEvents cboDocumento As System.Windows.Forms.ComboBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents lblCancelado As System.Windows.Forms.Label
+    Friend WithEvents chkIVA As System.Windows.Forms.CheckBox
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents txtPRetISR As ClassLibrary1.UserControl1
+    Friend WithEvents lblPRetISR As System.Windows.Forms.Label
+    Friend WithEvents txtPRetIVA As ClassLibrary1.UserControl1
+    Friend WithEvents lblPRetIVA As System.Windows.Forms.Label
+    Friend WithEvents lblNombreVendedor As System.Windows.Forms.Label
+    Friend WithEvents txtRetencionISR As ClassLibrary1.UserControl1
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents txtRetencionIVA As ClassLibrary1.UserControl1
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents txtSubTotal As ClassLibrary1.UserControl1
+    Friend WithEvents txtDescuento As ClassLibrary1.UserControl1
+    Friend WithEvents txtIVA As ClassLibrary1.UserControl1
+    Friend WithEvents txtIEPS As ClassLibrary1.UserControl1
+
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmFacturas
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents txtSaldo As ClassLibrary1.UserControl1
+    Friend WithEvents txtFechaFactIni As ClassLibrary1.UserControl1
+    Friend WithEvents btnDia As System.Windows.Forms.Button
+    Friend WithEvents btnShow As System.Windows.Forms.Button
+    Friend WithEvents groupDia As System.Windows.Forms.GroupBox
+    Friend WithEvents btnCloseFactDia As System.Windows.Forms.Button
+    Friend WithEvents txtID As ClassLibrary1.UserControl1
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents btnFactDia As System.Windows.Forms.Button
+    Friend WithEvents ErrorProvider1 As System.Windows.Forms.ErrorProvider
+    Friend WithEvents btnWS As System.Windows.Forms.Button
+    Friend WithEvents btnAnalisisCxC As System.Windows.Forms.Button
+    Friend WithEvents btnBonificacion As System.Windows.Forms.Button
+    Friend WithEvents btnHistory As System.Windows.Forms.Button
+    Friend WithEvents groupNota As System.Windows.Forms.GroupBox
+    Friend WithEvents btnClose As System.Windows.Forms.Button
+    Friend WithEvents cboDocumento As System.Windows.Forms.ComboBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents lblCancelado As System.Windows.Forms.Label
+    Friend WithEvents lblContado As System.Windows.Forms.Label
+    Friend WithEvents lblVendedor As System.Windows.Forms.Label
+    Friend WithEvents txtVendedor As ClassLibrary1.UserControl1
+    Friend WithEvents lblCFDI As System.Windows.Forms.Label
+    Friend WithEvents btnCliente As System.Windows.Forms.Button
+    Friend WithEvents cboPrecio As System.Windows.Forms.ComboBox
+    Friend WithEvents txtDoctoReferencia As ClassLibrary1.UserControl1
+    Friend WithEvents lblReferencia As System.Windows.Forms.Label
+    Friend WithEvents cboElaboracion As System.Windows.Forms.ComboBox
+    Friend WithEvents lblElaboracion As System.Windows.Forms.Label
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents btnAyuda As System.Windows.Forms.Button
+    Friend WithEvents btnExportar As System.Windows.Forms.Button
+    Friend WithEvents btnImportar As System.Windows.Forms.Button
+    Friend WithEvents btnCancelar As System.Windows.Forms.Button
+    Friend WithEvents btnNuevo As System.Windows.Forms.Button
+    Friend WithEvents btnCFDI As System.Windows.Forms.Button
+    Friend WithEvents btnImprimir As System.Windows.Forms.Button
+    Friend WithEvents btnAceptar As System.Windows.Forms.Button
+    Friend WithEvents btnCerrar As System.Windows.Forms.Button
+    Friend WithEvents txtSubTotal As ClassLibrary1.UserControl1
+    Friend WithEvents txtDescuento As ClassLibrary1.UserControl1
+    Friend WithEvents txtIVA As ClassLibrary1.UserControl1
+    Friend WithEvents txtIEPS As ClassLibrary1.UserControl1
+    Friend WithEvents txtTotal As ClassLibrary1.UserControl1
+    Friend WithEvents txtFechaVencimiento As ClassLibrary1.UserControl1
+    Friend WithEvents lblFechaVenc As System.Windows.Forms.Label
+    Friend WithEvents lblDiasCredito As System.Windows.Forms.Label
+    Friend WithEvents txtDiasCredito As ClassLibrary1.UserControl1
+    Friend WithEvents txtObservaciones As System.Windows.Forms.TextBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents txtCliente As ClassLibrary1.UserControl1
+    Friend WithEvents txtNombreCliente As ClassLibrary1.UserControl1
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmFacturasFer
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,56 @@
+Partial Class frmPedidos
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents txtUsuario As ClassLibrary1.UserControl1
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents txtSerie As ClassLibrary1.UserControl1
+    Friend WithEvents txtFolio As ClassLibrary1.UserControl1
+    Friend WithEvents cboDocumento As System.Windows.Forms.ComboBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents btnCliente As System.Windows.Forms.Button
+    Friend WithEvents btnNuevo As System.Windows.Forms.Button
+    Friend WithEvents lblCancelado As System.Windows.Forms.Label
+    Friend WithEvents lblVendedor As System.Windows.Forms.Label
+    Friend WithEvents btnImprimir As System.Windows.Forms.Button
+    Friend WithEvents txtVendedor As ClassLibrary1.UserControl1
+    Friend WithEvents cboPrecio As System.Windows.Forms.ComboBox
+    Friend WithEvents txtDoctoReferencia As ClassLibrary1.UserControl1
+    Friend WithEvents lblReferencia As System.Windows.Forms.Label
+    Friend WithEvents cboElaboracion As System.Windows.Forms.ComboBox
+    Friend WithEvents lblElaboracion As System.Windows.Forms.Label
+    Friend WithEvents btnCancelar As System.Windows.Forms.Button
+    Friend WithEvents ErrorProvider1 As System.Windows.Forms.ErrorProvider
+    Friend WithEvents lblPrecio As System.Windows.Forms.Label
+    Friend WithEvents Grid As System.Windows.Forms.DataGridView
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents btnAceptar As System.Windows.Forms.Button
+    Friend WithEvents btnCerrar As System.Windows.Forms.Button
+    Friend WithEvents txtSubTotal As ClassLibrary1.UserControl1
+    Friend WithEvents txtDescuento As ClassLibrary1.UserControl1
+    Friend WithEvents txtIVA As ClassLibrary1.UserControl1
+    Friend WithEvents txtIEPS As ClassLibrary1.UserControl1
+    Friend WithEvents txtTotal As ClassLibrary1.UserControl1
+    Friend WithEvents txtObservaciones As System.Windows.Forms.TextBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents txtCliente As ClassLibrary1.UserControl1
+    Friend WithEvents txtNombreCliente As ClassLibrary1.UserControl1
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents txtFecha As ClassLibrary1.UserControl1
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents tmrPosicionar As System.Windows.Forms.Timer
+    Friend WithEvents tmrAjusta As System.Windows.Forms.Timer
+    Friend WithEvents btnExportar As System.Windows.Forms.Button
+    Friend WithEvents btnImportar As Button
+    Friend WithEvents txtDescuentoGeneral As ClassLibrary1.UserControl1
+    Friend WithEvents lblDesctoGeneral As Label
+    Friend WithEvents panelPrecios As Panel
+    Friend WithEvents gridPrecios As DataGridView
+    Friend WithEvents tmrPosicionarPrecios As Timer
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmRemisionesVidrios
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,5 @@
+Partial Public Class frmEvento
+
+    Inherits System.Windows.Forms.Form
+
+End Class

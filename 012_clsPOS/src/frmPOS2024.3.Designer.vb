@@ -1,0 +1,59 @@
+Partial Class frmPOS2024
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnAltaInventario As System.Windows.Forms.Button
+    Friend WithEvents btnAltaCliente As System.Windows.Forms.Button
+    Friend WithEvents btnRetiroDetallado As System.Windows.Forms.Button
+    Friend WithEvents btnRetiroSimple As System.Windows.Forms.Button
+    Friend WithEvents btnPedidos As System.Windows.Forms.Button
+    Friend WithEvents picLogo As System.Windows.Forms.PictureBox
+    Friend WithEvents txtIVA As ClassLibrary1.UserControl1
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents txtIEPS As ClassLibrary1.UserControl1
+    Friend WithEvents txtTotal As ClassLibrary1.UserControl1
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents txtSubtotalAntes As ClassLibrary1.UserControl1
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents txtDescuento As ClassLibrary1.UserControl1
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents txtSubtotal As ClassLibrary1.UserControl1
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents lblPrecio As System.Windows.Forms.Label
+    Friend WithEvents lblCodigo As System.Windows.Forms.Label
+    Friend WithEvents SerialPort1 As System.IO.Ports.SerialPort
+    Friend WithEvents tmrPosicionar As System.Windows.Forms.Timer
+    Friend WithEvents tmrMensaje As System.Windows.Forms.Timer
+    Friend WithEvents ShapeContainer1 As Microsoft.VisualBasic.PowerPacks.ShapeContainer
+    Friend WithEvents Borde As Microsoft.VisualBasic.PowerPacks.RectangleShape
+    Friend WithEvents tmrLimpiar As System.Windows.Forms.Timer
+    Friend WithEvents txtCodigo As BigText.UserControl1
+    Friend WithEvents lblDescripcion As System.Windows.Forms.Label
+    Friend WithEvents txtPrecio As BigText.UserControl1
+    Friend WithEvents btnCFDI As System.Windows.Forms.Button
+    Friend WithEvents txtCantidad As BigText.UserControl1
+    Friend WithEvents lblCantidad As System.Windows.Forms.Label
+    Friend WithEvents ErrorProvider1 As System.Windows.Forms.ErrorProvider
+    Friend WithEvents tmrID As System.Windows.Forms.Timer
+    Friend WithEvents panelPrecios As System.Windows.Forms.Panel
+    Friend WithEvents gridPrecios As System.Windows.Forms.DataGridView
+    Friend WithEvents tmrCantidad As System.Windows.Forms.Timer
+    Friend WithEvents tmrPrecio As System.Windows.Forms.Timer
+    Friend WithEvents tmrCodigo As System.Windows.Forms.Timer
+    Friend WithEvents txtPDescto As BigText.UserControl1
+    Friend WithEvents lblPDescto As System.Windows.Forms.Label
+    Friend WithEvents btnCorteZ As System.Windows.Forms.Button
+    Friend WithEvents btnCorteY As System.Windows.Forms.Button
+    Friend WithEvents btnAbonoCxC As System.Windows.Forms.Button
+    Friend WithEvents btnCreditos As System.Windows.Forms.Button
+    Friend WithEvents lblExistencia As System.Windows.Forms.Label
+    Friend WithEvents btnEnlazar As System.Windows.Forms.Button
+    Friend WithEvents btnUltimo As System.Windows.Forms.Button
+    Friend WithEvents btnRapida As System.Windows.Forms.Button
+    Friend WithEvents imgSync As System.Windows.Forms.PictureBox
+    Friend WithEvents panelTags As System.Windows.Forms.Panel
+    Friend WithEvents lblObservaciones As System.Windows.Forms.Label
+    Friend WithEvents lblReferencia As System.Windows.Forms.Label
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmParametrosPOS
+    Inherits System.Windows.Forms.Form
+
+End Class

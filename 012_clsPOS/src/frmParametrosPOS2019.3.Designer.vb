@@ -1,0 +1,4 @@
+Partial Class frmParametrosPOS2019
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,163 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmPendientesCxC
+    Inherits System.Windows.Forms.Form
+
+    'Form reemplaza a Dispose para limpiar la lista de componentes.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Requerido por el Diseñador de Windows Forms
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: el Diseñador de Windows Forms necesita el siguiente procedimiento
+    'Se puede modificar usando el Diseñador de Windows Forms.  
+    'No lo modifique con el editor de código.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.btnCerrar = New System.Windows.Forms.Button()
+        Me.btnRefresh = New System.Windows.Forms.Button()
+        Me.Grid = New System.Windows.Forms.DataGridView()
+        Me.txtFechaFin = New ClassLibrary1.UserControl1()
+        Me.txtFechaIni = New ClassLibrary1.UserControl1()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.Panel1.SuspendLayout()
+        CType(Me.Grid, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'Panel1
+        '
+        Me.Panel1.BackColor = System.Drawing.SystemColors.GradientActiveCaption
+        Me.Panel1.Controls.Add(Me.btnCerrar)
+        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Panel1.Location = New System.Drawing.Point(0, 498)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(683, 24)
+        Me.Panel1.TabIndex = 157
+        '
+        'btnCerrar
+        '
+        Me.btnCerrar.Dock = System.Windows.Forms.DockStyle.Right
+        Me.btnCerrar.Image = My.Resources.Resources._1358294016_close
+        Me.btnCerrar.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnCerrar.Location = New System.Drawing.Point(593, 0)
+        Me.btnCerrar.Name = "btnCerrar"
+        Me.btnCerrar.Size = New System.Drawing.Size(90, 24)
+        Me.btnCerrar.TabIndex = 18
+        Me.btnCerrar.Text = "&Cerrar"
+        Me.btnCerrar.UseVisualStyleBackColor = True
+        '
+        'btnRefresh
+        '
+        Me.btnRefresh.Image = My.Resources.Resources._1358285155_arrow_refresh1
+        Me.btnRefresh.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnRefresh.Location = New System.Drawing.Point(587, 9)
+        Me.btnRefresh.Name = "btnRefresh"
+        Me.btnRefresh.Size = New System.Drawing.Size(80, 23)
+        Me.btnRefresh.TabIndex = 154
+        Me.btnRefresh.Text = "Mostrar"
+        Me.btnRefresh.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.btnRefresh.UseVisualStyleBackColor = True
+        '
+        'Grid
+        '
+        Me.Grid.AllowUserToAddRows = False
+        Me.Grid.AllowUserToDeleteRows = False
+        Me.Grid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.Grid.EditMode = System.Windows.Forms.DataGridViewEditMode.EditProgrammatically
+        Me.Grid.Location = New System.Drawing.Point(22, 44)
+        Me.Grid.Name = "Grid"
+        Me.Grid.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.Grid.Size = New System.Drawing.Size(645, 437)
+        Me.Grid.TabIndex = 153
+        Me.Grid.TabStop = False
+        '
+        'txtFechaFin
+        '
+        Me.txtFechaFin.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtFechaFin.Azul = False
+        Me.txtFechaFin.BackColor = System.Drawing.SystemColors.Control
+        Me.txtFechaFin.Bloqueado = False
+        Me.txtFechaFin.ButtonVisible = True
+        Me.txtFechaFin.Fecha = New Date(CType(0, Long))
+        Me.txtFechaFin.Hora = Nothing
+        Me.txtFechaFin.Location = New System.Drawing.Point(180, 12)
+        Me.txtFechaFin.MaxCaracteres = 16
+        Me.txtFechaFin.Name = "txtFechaFin"
+        Me.txtFechaFin.Oracion = False
+        Me.txtFechaFin.Password = False
+        Me.txtFechaFin.PoderEscribir = True
+        Me.txtFechaFin.Rojo = False
+        Me.txtFechaFin.Size = New System.Drawing.Size(94, 20)
+        Me.txtFechaFin.TabIndex = 152
+        Me.txtFechaFin.Texto = Nothing
+        Me.txtFechaFin.TipoCaja = ClassLibrary1.UserControl1.TipoDato.ALFANUMERICO
+        Me.txtFechaFin.Valor = 0.0R
+        '
+        'txtFechaIni
+        '
+        Me.txtFechaIni.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtFechaIni.Azul = False
+        Me.txtFechaIni.BackColor = System.Drawing.SystemColors.Control
+        Me.txtFechaIni.Bloqueado = False
+        Me.txtFechaIni.ButtonVisible = True
+        Me.txtFechaIni.Fecha = New Date(CType(0, Long))
+        Me.txtFechaIni.Hora = Nothing
+        Me.txtFechaIni.Location = New System.Drawing.Point(69, 12)
+        Me.txtFechaIni.MaxCaracteres = 16
+        Me.txtFechaIni.Name = "txtFechaIni"
+        Me.txtFechaIni.Oracion = False
+        Me.txtFechaIni.Password = False
+        Me.txtFechaIni.PoderEscribir = True
+        Me.txtFechaIni.Rojo = False
+        Me.txtFechaIni.Size = New System.Drawing.Size(94, 20)
+        Me.txtFechaIni.TabIndex = 151
+        Me.txtFechaIni.Texto = Nothing
+        Me.txtFechaIni.TipoCaja = ClassLibrary1.UserControl1.TipoDato.ALFANUMERICO
+        Me.txtFechaIni.Valor = 0.0R
+        '
+        'Label5
+        '
+        Me.Label5.AutoSize = True
+        Me.Label5.Location = New System.Drawing.Point(19, 14)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(43, 13)
+        Me.Label5.TabIndex = 150
+        Me.Label5.Text = "Periodo"
+        '
+        'frmPendientesCxC
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(683, 522)
+        Me.Controls.Add(Me.Panel1)
+        Me.Controls.Add(Me.btnRefresh)
+        Me.Controls.Add(Me.Grid)
+        Me.Controls.Add(Me.txtFechaFin)
+        Me.Controls.Add(Me.txtFechaIni)
+        Me.Controls.Add(Me.Label5)
+        Me.Name = "frmPendientesCxC"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Cobranza pendiente de asignación"
+        Me.Panel1.ResumeLayout(False)
+        CType(Me.Grid, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents btnCerrar As System.Windows.Forms.Button
+    Friend WithEvents btnRefresh As System.Windows.Forms.Button
+    Friend WithEvents Grid As System.Windows.Forms.DataGridView
+    Friend WithEvents txtFechaFin As ClassLibrary1.UserControl1
+    Friend WithEvents txtFechaIni As ClassLibrary1.UserControl1
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+End Class

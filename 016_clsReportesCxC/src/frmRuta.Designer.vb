@@ -1,0 +1,121 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmRuta
+	Inherits System.Windows.Forms.Form
+
+	'Form reemplaza a Dispose para limpiar la lista de componentes.
+	<System.Diagnostics.DebuggerNonUserCode()> _
+	Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+		Try
+			If disposing AndAlso components IsNot Nothing Then
+				components.Dispose()
+			End If
+		Finally
+			MyBase.Dispose(disposing)
+		End Try
+	End Sub
+
+	'Requerido por el Diseñador de Windows Forms
+	Private components As System.ComponentModel.IContainer
+
+	'NOTA: el Diseñador de Windows Forms necesita el siguiente procedimiento
+	'Se puede modificar usando el Diseñador de Windows Forms.  
+	'No lo modifique con el editor de código.
+	<System.Diagnostics.DebuggerStepThrough()> _
+	Private Sub InitializeComponent()
+        Me.Panel2 = New System.Windows.Forms.Panel()
+        Me.btnAceptar = New System.Windows.Forms.Button()
+        Me.btnCerrar = New System.Windows.Forms.Button()
+        Me.txtFormato = New ClassLibrary1.UserControl1()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.Panel2.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'Panel2
+        '
+        Me.Panel2.BackColor = System.Drawing.SystemColors.GradientActiveCaption
+        Me.Panel2.Controls.Add(Me.btnAceptar)
+        Me.Panel2.Controls.Add(Me.btnCerrar)
+        Me.Panel2.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Panel2.Location = New System.Drawing.Point(0, 77)
+        Me.Panel2.Name = "Panel2"
+        Me.Panel2.Size = New System.Drawing.Size(359, 24)
+        Me.Panel2.TabIndex = 105
+        '
+        'btnAceptar
+        '
+        Me.btnAceptar.Dock = System.Windows.Forms.DockStyle.Right
+        Me.btnAceptar.Image = Global.clsReportesCxC.My.Resources.Resources._1358293822_accept
+        Me.btnAceptar.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnAceptar.Location = New System.Drawing.Point(165, 0)
+        Me.btnAceptar.Name = "btnAceptar"
+        Me.btnAceptar.Size = New System.Drawing.Size(97, 24)
+        Me.btnAceptar.TabIndex = 64
+        Me.btnAceptar.Text = "&Aceptar"
+        Me.btnAceptar.UseVisualStyleBackColor = True
+        '
+        'btnCerrar
+        '
+        Me.btnCerrar.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnCerrar.Dock = System.Windows.Forms.DockStyle.Right
+        Me.btnCerrar.Image = Global.clsReportesCxC.My.Resources.Resources._1358294016_close
+        Me.btnCerrar.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnCerrar.Location = New System.Drawing.Point(262, 0)
+        Me.btnCerrar.Name = "btnCerrar"
+        Me.btnCerrar.Size = New System.Drawing.Size(97, 24)
+        Me.btnCerrar.TabIndex = 63
+        Me.btnCerrar.Text = "&Cancelar"
+        Me.btnCerrar.UseVisualStyleBackColor = True
+        '
+        'txtFormato
+        '
+        Me.txtFormato.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtFormato.BackColor = System.Drawing.SystemColors.Control
+        Me.txtFormato.ButtonVisible = True
+        Me.txtFormato.Fecha = New Date(CType(0, Long))
+        Me.txtFormato.Hora = Nothing
+        Me.txtFormato.Location = New System.Drawing.Point(15, 38)
+        Me.txtFormato.MaxCaracteres = 16
+        Me.txtFormato.Name = "txtFormato"
+        Me.txtFormato.Oracion = True
+        Me.txtFormato.Password = False
+        Me.txtFormato.Size = New System.Drawing.Size(332, 20)
+        Me.txtFormato.TabIndex = 104
+        Me.txtFormato.Texto = Nothing
+        Me.txtFormato.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Efectivo
+        Me.txtFormato.Valor = 0
+        '
+        'Label6
+        '
+        Me.Label6.AutoSize = True
+        Me.Label6.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label6.Location = New System.Drawing.Point(12, 22)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(128, 13)
+        Me.Label6.TabIndex = 106
+        Me.Label6.Text = "Formato de Impresión"
+        '
+        'frmRuta
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.btnCerrar
+        Me.ClientSize = New System.Drawing.Size(359, 101)
+        Me.ControlBox = False
+        Me.Controls.Add(Me.Label6)
+        Me.Controls.Add(Me.Panel2)
+        Me.Controls.Add(Me.txtFormato)
+        Me.Name = "frmRuta"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Ruta del formato de impresión"
+        Me.Panel2.ResumeLayout(False)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents txtFormato As ClassLibrary1.UserControl1
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents btnAceptar As System.Windows.Forms.Button
+    Friend WithEvents btnCerrar As System.Windows.Forms.Button
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,467 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmAnalisisDetalleCxP
+    Inherits System.Windows.Forms.Form
+
+    'Form reemplaza a Dispose para limpiar la lista de componentes.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Requerido por el Diseñador de Windows Forms
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: el Diseñador de Windows Forms necesita el siguiente procedimiento
+    'Se puede modificar usando el Diseñador de Windows Forms.  
+    'No lo modifique con el editor de código.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim ChartArea1 As System.Windows.Forms.DataVisualization.Charting.ChartArea = New System.Windows.Forms.DataVisualization.Charting.ChartArea
+        Dim Legend1 As System.Windows.Forms.DataVisualization.Charting.Legend = New System.Windows.Forms.DataVisualization.Charting.Legend
+        Me.Label11 = New System.Windows.Forms.Label
+        Me.txtProveedor = New ClassLibrary1.UserControl1
+        Me.txtNombreProveedor = New ClassLibrary1.UserControl1
+        Me.txtFecha = New ClassLibrary1.UserControl1
+        Me.btnRefresh = New System.Windows.Forms.Button
+        Me.Label17 = New System.Windows.Forms.Label
+        Me.txtIntervalo = New ClassLibrary1.UserControl1
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.Panel3 = New System.Windows.Forms.Panel
+        Me.btnImprimir = New System.Windows.Forms.Button
+        Me.Panel1 = New System.Windows.Forms.Panel
+        Me.btnExpExcel = New System.Windows.Forms.Button
+        Me.btnCerrar = New System.Windows.Forms.Button
+        Me.TabControl1 = New System.Windows.Forms.TabControl
+        Me.TabPage1 = New System.Windows.Forms.TabPage
+        Me.SplitContainer1 = New System.Windows.Forms.SplitContainer
+        Me.grid = New System.Windows.Forms.DataGridView
+        Me.gridTotales = New System.Windows.Forms.DataGridView
+        Me.Panel4 = New System.Windows.Forms.Panel
+        Me.Label5 = New System.Windows.Forms.Label
+        Me.TabPage2 = New System.Windows.Forms.TabPage
+        Me.Chart1 = New System.Windows.Forms.DataVisualization.Charting.Chart
+        Me.Panel2 = New System.Windows.Forms.Panel
+        Me.Button2 = New System.Windows.Forms.Button
+        Me.Button1 = New System.Windows.Forms.Button
+        Me.Label8 = New System.Windows.Forms.Label
+        Me.Label7 = New System.Windows.Forms.Label
+        Me.Panel3.SuspendLayout()
+        Me.Panel1.SuspendLayout()
+        Me.TabControl1.SuspendLayout()
+        Me.TabPage1.SuspendLayout()
+        CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SplitContainer1.Panel1.SuspendLayout()
+        Me.SplitContainer1.Panel2.SuspendLayout()
+        Me.SplitContainer1.SuspendLayout()
+        CType(Me.grid, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.gridTotales, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.Panel4.SuspendLayout()
+        Me.TabPage2.SuspendLayout()
+        CType(Me.Chart1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.Panel2.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'Label11
+        '
+        Me.Label11.AutoSize = True
+        Me.Label11.Location = New System.Drawing.Point(20, 43)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(56, 13)
+        Me.Label11.TabIndex = 122
+        Me.Label11.Text = "Proveedor"
+        Me.Label11.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        '
+        'txtProveedor
+        '
+        Me.txtProveedor.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtProveedor.BackColor = System.Drawing.SystemColors.Control
+        Me.txtProveedor.ButtonVisible = True
+        Me.txtProveedor.Fecha = New Date(CType(0, Long))
+        Me.txtProveedor.Hora = Nothing
+        Me.txtProveedor.Location = New System.Drawing.Point(74, 41)
+        Me.txtProveedor.MaxCaracteres = 16
+        Me.txtProveedor.Name = "txtProveedor"
+        Me.txtProveedor.Oracion = False
+        Me.txtProveedor.Password = False
+        Me.txtProveedor.Size = New System.Drawing.Size(95, 20)
+        Me.txtProveedor.TabIndex = 123
+        Me.txtProveedor.Texto = Nothing
+        Me.txtProveedor.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Entero_Corto
+        Me.txtProveedor.Valor = 0
+        '
+        'txtNombreProveedor
+        '
+        Me.txtNombreProveedor.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtNombreProveedor.BackColor = System.Drawing.SystemColors.Control
+        Me.txtNombreProveedor.ButtonVisible = False
+        Me.txtNombreProveedor.Enabled = False
+        Me.txtNombreProveedor.Fecha = New Date(CType(0, Long))
+        Me.txtNombreProveedor.Hora = Nothing
+        Me.txtNombreProveedor.Location = New System.Drawing.Point(175, 41)
+        Me.txtNombreProveedor.MaxCaracteres = 16
+        Me.txtNombreProveedor.Name = "txtNombreProveedor"
+        Me.txtNombreProveedor.Oracion = False
+        Me.txtNombreProveedor.Password = False
+        Me.txtNombreProveedor.Size = New System.Drawing.Size(367, 20)
+        Me.txtNombreProveedor.TabIndex = 124
+        Me.txtNombreProveedor.Texto = Nothing
+        Me.txtNombreProveedor.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Entero_Corto
+        Me.txtNombreProveedor.Valor = 0
+        '
+        'txtFecha
+        '
+        Me.txtFecha.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtFecha.BackColor = System.Drawing.SystemColors.Control
+        Me.txtFecha.ButtonVisible = True
+        Me.txtFecha.Fecha = New Date(CType(0, Long))
+        Me.txtFecha.Hora = Nothing
+        Me.txtFecha.Location = New System.Drawing.Point(74, 15)
+        Me.txtFecha.MaxCaracteres = 16
+        Me.txtFecha.Name = "txtFecha"
+        Me.txtFecha.Oracion = False
+        Me.txtFecha.Password = False
+        Me.txtFecha.Size = New System.Drawing.Size(95, 20)
+        Me.txtFecha.TabIndex = 6
+        Me.txtFecha.Texto = Nothing
+        Me.txtFecha.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Fecha
+        Me.txtFecha.Valor = 0
+        '
+        'btnRefresh
+        '
+        Me.btnRefresh.Image = My.Resources.Resources._1358285155_arrow_refresh
+        Me.btnRefresh.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnRefresh.Location = New System.Drawing.Point(558, 38)
+        Me.btnRefresh.Name = "btnRefresh"
+        Me.btnRefresh.Size = New System.Drawing.Size(68, 24)
+        Me.btnRefresh.TabIndex = 88
+        Me.btnRefresh.Text = "&Mostrar"
+        Me.btnRefresh.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.btnRefresh.UseVisualStyleBackColor = True
+        '
+        'Label17
+        '
+        Me.Label17.AutoSize = True
+        Me.Label17.Location = New System.Drawing.Point(20, 18)
+        Me.Label17.Name = "Label17"
+        Me.Label17.Size = New System.Drawing.Size(37, 13)
+        Me.Label17.TabIndex = 5
+        Me.Label17.Text = "Fecha"
+        '
+        'txtIntervalo
+        '
+        Me.txtIntervalo.AccessibleDescription = "Caja de Texto Personalizada"
+        Me.txtIntervalo.BackColor = System.Drawing.SystemColors.Control
+        Me.txtIntervalo.ButtonVisible = False
+        Me.txtIntervalo.Fecha = New Date(CType(0, Long))
+        Me.txtIntervalo.Hora = Nothing
+        Me.txtIntervalo.Location = New System.Drawing.Point(240, 15)
+        Me.txtIntervalo.MaxCaracteres = 16
+        Me.txtIntervalo.Name = "txtIntervalo"
+        Me.txtIntervalo.Oracion = False
+        Me.txtIntervalo.Password = False
+        Me.txtIntervalo.Size = New System.Drawing.Size(37, 20)
+        Me.txtIntervalo.TabIndex = 8
+        Me.txtIntervalo.Texto = "15"
+        Me.txtIntervalo.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Entero_Corto
+        Me.txtIntervalo.Valor = 0
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(186, 18)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(48, 13)
+        Me.Label1.TabIndex = 7
+        Me.Label1.Text = "Intervalo"
+        '
+        'Panel3
+        '
+        Me.Panel3.Controls.Add(Me.Label8)
+        Me.Panel3.Controls.Add(Me.Label7)
+        Me.Panel3.Controls.Add(Me.Label11)
+        Me.Panel3.Controls.Add(Me.txtProveedor)
+        Me.Panel3.Controls.Add(Me.txtNombreProveedor)
+        Me.Panel3.Controls.Add(Me.txtFecha)
+        Me.Panel3.Controls.Add(Me.btnRefresh)
+        Me.Panel3.Controls.Add(Me.Label17)
+        Me.Panel3.Controls.Add(Me.txtIntervalo)
+        Me.Panel3.Controls.Add(Me.Label1)
+        Me.Panel3.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Panel3.Location = New System.Drawing.Point(0, 0)
+        Me.Panel3.Name = "Panel3"
+        Me.Panel3.Size = New System.Drawing.Size(974, 73)
+        Me.Panel3.TabIndex = 103
+        '
+        'btnImprimir
+        '
+        Me.btnImprimir.Dock = System.Windows.Forms.DockStyle.Right
+        Me.btnImprimir.Enabled = False
+        Me.btnImprimir.Image = My.Resources.Resources._1359792774_printer_basic_blue_mini
+        Me.btnImprimir.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnImprimir.Location = New System.Drawing.Point(683, 0)
+        Me.btnImprimir.Name = "btnImprimir"
+        Me.btnImprimir.Size = New System.Drawing.Size(97, 24)
+        Me.btnImprimir.TabIndex = 92
+        Me.btnImprimir.Text = "&Imp Reporte"
+        Me.btnImprimir.UseVisualStyleBackColor = True
+        '
+        'Panel1
+        '
+        Me.Panel1.Controls.Add(Me.btnImprimir)
+        Me.Panel1.Controls.Add(Me.btnExpExcel)
+        Me.Panel1.Controls.Add(Me.btnCerrar)
+        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Panel1.Location = New System.Drawing.Point(0, 564)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(974, 24)
+        Me.Panel1.TabIndex = 102
+        '
+        'btnExpExcel
+        '
+        Me.btnExpExcel.Dock = System.Windows.Forms.DockStyle.Right
+        Me.btnExpExcel.Image = My.Resources.Resources._1378088890_export_excel
+        Me.btnExpExcel.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnExpExcel.Location = New System.Drawing.Point(780, 0)
+        Me.btnExpExcel.Name = "btnExpExcel"
+        Me.btnExpExcel.Size = New System.Drawing.Size(97, 24)
+        Me.btnExpExcel.TabIndex = 90
+        Me.btnExpExcel.Text = "&Exp Excel"
+        Me.btnExpExcel.UseVisualStyleBackColor = True
+        '
+        'btnCerrar
+        '
+        Me.btnCerrar.Dock = System.Windows.Forms.DockStyle.Right
+        Me.btnCerrar.Image = My.Resources.Resources._1358294016_close
+        Me.btnCerrar.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnCerrar.Location = New System.Drawing.Point(877, 0)
+        Me.btnCerrar.Name = "btnCerrar"
+        Me.btnCerrar.Size = New System.Drawing.Size(97, 24)
+        Me.btnCerrar.TabIndex = 34
+        Me.btnCerrar.Text = "&Cerrar"
+        Me.btnCerrar.UseVisualStyleBackColor = True
+        '
+        'TabControl1
+        '
+        Me.TabControl1.Controls.Add(Me.TabPage1)
+        Me.TabControl1.Controls.Add(Me.TabPage2)
+        Me.TabControl1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TabControl1.Location = New System.Drawing.Point(0, 73)
+        Me.TabControl1.Name = "TabControl1"
+        Me.TabControl1.SelectedIndex = 0
+        Me.TabControl1.Size = New System.Drawing.Size(974, 491)
+        Me.TabControl1.TabIndex = 104
+        '
+        'TabPage1
+        '
+        Me.TabPage1.Controls.Add(Me.SplitContainer1)
+        Me.TabPage1.Location = New System.Drawing.Point(4, 22)
+        Me.TabPage1.Name = "TabPage1"
+        Me.TabPage1.Padding = New System.Windows.Forms.Padding(3)
+        Me.TabPage1.Size = New System.Drawing.Size(966, 465)
+        Me.TabPage1.TabIndex = 0
+        Me.TabPage1.Text = "Detalle"
+        Me.TabPage1.UseVisualStyleBackColor = True
+        '
+        'SplitContainer1
+        '
+        Me.SplitContainer1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer1.Location = New System.Drawing.Point(3, 3)
+        Me.SplitContainer1.Name = "SplitContainer1"
+        Me.SplitContainer1.Orientation = System.Windows.Forms.Orientation.Horizontal
+        '
+        'SplitContainer1.Panel1
+        '
+        Me.SplitContainer1.Panel1.Controls.Add(Me.grid)
+        '
+        'SplitContainer1.Panel2
+        '
+        Me.SplitContainer1.Panel2.Controls.Add(Me.gridTotales)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.Panel4)
+        Me.SplitContainer1.Size = New System.Drawing.Size(960, 459)
+        Me.SplitContainer1.SplitterDistance = 353
+        Me.SplitContainer1.TabIndex = 1
+        '
+        'grid
+        '
+        Me.grid.AllowUserToAddRows = False
+        Me.grid.AllowUserToDeleteRows = False
+        Me.grid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.grid.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.grid.EditMode = System.Windows.Forms.DataGridViewEditMode.EditProgrammatically
+        Me.grid.Location = New System.Drawing.Point(0, 0)
+        Me.grid.Name = "grid"
+        Me.grid.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.grid.Size = New System.Drawing.Size(960, 353)
+        Me.grid.TabIndex = 22
+        '
+        'gridTotales
+        '
+        Me.gridTotales.AllowUserToAddRows = False
+        Me.gridTotales.AllowUserToDeleteRows = False
+        Me.gridTotales.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.gridTotales.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.gridTotales.EditMode = System.Windows.Forms.DataGridViewEditMode.EditProgrammatically
+        Me.gridTotales.Location = New System.Drawing.Point(0, 33)
+        Me.gridTotales.Name = "gridTotales"
+        Me.gridTotales.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.gridTotales.Size = New System.Drawing.Size(960, 69)
+        Me.gridTotales.TabIndex = 25
+        '
+        'Panel4
+        '
+        Me.Panel4.Controls.Add(Me.Label5)
+        Me.Panel4.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Panel4.Location = New System.Drawing.Point(0, 0)
+        Me.Panel4.Name = "Panel4"
+        Me.Panel4.Size = New System.Drawing.Size(960, 33)
+        Me.Panel4.TabIndex = 2
+        '
+        'Label5
+        '
+        Me.Label5.AutoSize = True
+        Me.Label5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label5.Location = New System.Drawing.Point(5, 17)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(49, 13)
+        Me.Label5.TabIndex = 6
+        Me.Label5.Text = "Totales"
+        '
+        'TabPage2
+        '
+        Me.TabPage2.Controls.Add(Me.Chart1)
+        Me.TabPage2.Controls.Add(Me.Panel2)
+        Me.TabPage2.Location = New System.Drawing.Point(4, 22)
+        Me.TabPage2.Name = "TabPage2"
+        Me.TabPage2.Padding = New System.Windows.Forms.Padding(3)
+        Me.TabPage2.Size = New System.Drawing.Size(966, 465)
+        Me.TabPage2.TabIndex = 1
+        Me.TabPage2.Text = "Grafica"
+        Me.TabPage2.UseVisualStyleBackColor = True
+        '
+        'Chart1
+        '
+        ChartArea1.Name = "ChartArea1"
+        Me.Chart1.ChartAreas.Add(ChartArea1)
+        Me.Chart1.Dock = System.Windows.Forms.DockStyle.Fill
+        Legend1.Name = "Legend1"
+        Me.Chart1.Legends.Add(Legend1)
+        Me.Chart1.Location = New System.Drawing.Point(3, 3)
+        Me.Chart1.Name = "Chart1"
+        Me.Chart1.Size = New System.Drawing.Size(915, 459)
+        Me.Chart1.TabIndex = 1
+        Me.Chart1.Text = "Chart1"
+        '
+        'Panel2
+        '
+        Me.Panel2.Controls.Add(Me.Button2)
+        Me.Panel2.Controls.Add(Me.Button1)
+        Me.Panel2.Dock = System.Windows.Forms.DockStyle.Right
+        Me.Panel2.Location = New System.Drawing.Point(918, 3)
+        Me.Panel2.Name = "Panel2"
+        Me.Panel2.Size = New System.Drawing.Size(45, 459)
+        Me.Panel2.TabIndex = 0
+        '
+        'Button2
+        '
+        Me.Button2.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Button2.Image = My.Resources.Resources._1378089700_pie_chart_diagram
+        Me.Button2.Location = New System.Drawing.Point(0, 33)
+        Me.Button2.Name = "Button2"
+        Me.Button2.Size = New System.Drawing.Size(45, 33)
+        Me.Button2.TabIndex = 1
+        Me.Button2.UseVisualStyleBackColor = True
+        '
+        'Button1
+        '
+        Me.Button1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Button1.Image = My.Resources.Resources._1378089661_pie_chart_graph
+        Me.Button1.Location = New System.Drawing.Point(0, 0)
+        Me.Button1.Name = "Button1"
+        Me.Button1.Size = New System.Drawing.Size(45, 33)
+        Me.Button1.TabIndex = 0
+        Me.Button1.UseVisualStyleBackColor = True
+        '
+        'Label8
+        '
+        Me.Label8.AutoSize = True
+        Me.Label8.ForeColor = System.Drawing.SystemColors.ActiveCaption
+        Me.Label8.Location = New System.Drawing.Point(751, 37)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(135, 13)
+        Me.Label8.TabIndex = 126
+        Me.Label8.Text = "[Prox] Próximos a vencerse"
+        '
+        'Label7
+        '
+        Me.Label7.AutoSize = True
+        Me.Label7.ForeColor = System.Drawing.SystemColors.ActiveCaption
+        Me.Label7.Location = New System.Drawing.Point(751, 22)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(147, 13)
+        Me.Label7.TabIndex = 125
+        Me.Label7.Text = "[Venc] Documentos vencidos"
+        '
+        'frmAnalisisDetalle
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(974, 588)
+        Me.Controls.Add(Me.TabControl1)
+        Me.Controls.Add(Me.Panel3)
+        Me.Controls.Add(Me.Panel1)
+        Me.Name = "frmAnalisisDetalle"
+        Me.Text = "Analisis de Pagos Detallado"
+        Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
+        Me.Panel3.ResumeLayout(False)
+        Me.Panel3.PerformLayout()
+        Me.Panel1.ResumeLayout(False)
+        Me.TabControl1.ResumeLayout(False)
+        Me.TabPage1.ResumeLayout(False)
+        Me.SplitContainer1.Panel1.ResumeLayout(False)
+        Me.SplitContainer1.Panel2.ResumeLayout(False)
+        CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SplitContainer1.ResumeLayout(False)
+        CType(Me.grid, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.gridTotales, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.Panel4.ResumeLayout(False)
+        Me.Panel4.PerformLayout()
+        Me.TabPage2.ResumeLayout(False)
+        CType(Me.Chart1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.Panel2.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents txtProveedor As ClassLibrary1.UserControl1
+    Friend WithEvents txtNombreProveedor As ClassLibrary1.UserControl1
+    Friend WithEvents txtFecha As ClassLibrary1.UserControl1
+    Friend WithEvents btnRefresh As System.Windows.Forms.Button
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents txtIntervalo As ClassLibrary1.UserControl1
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents btnImprimir As System.Windows.Forms.Button
+    Friend WithEvents btnExpExcel As System.Windows.Forms.Button
+    Friend WithEvents btnCerrar As System.Windows.Forms.Button
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents grid As System.Windows.Forms.DataGridView
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Chart1 As System.Windows.Forms.DataVisualization.Charting.Chart
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents gridTotales As System.Windows.Forms.DataGridView
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+End Class

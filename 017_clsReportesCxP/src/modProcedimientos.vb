@@ -1,0 +1,23 @@
+Module modProcedimientos
+
+
+    Public Function ObtenerDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, ByVal ValorDeft As String) As String
+        Dim Ini As New ClsIni
+        Ini.FileName = Archivo
+        ObtenerDatosIni = Ini.GetString(Seccion, Campo, ValorDeft)
+        Ini = Nothing
+    End Function
+    Public Sub EscribirDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, ByVal Valor As String)
+        Dim Ini As New ClsIni
+        Ini.FileName = Archivo
+        Ini.WriteString(Seccion, Campo, Valor)
+        Ini = Nothing
+    End Sub
+    Public Function AppPath() As String
+        Dim Ruta As String = System.Reflection.Assembly.GetExecutingAssembly().Location.ToString()
+        ' Cuts from the last backslash to the end, e.g. "folder\lib.dll" gives "folder", with no
+        ' trailing backslash; callers add "\" themselves.
+        Ruta = Ruta.Remove(Ruta.LastIndexOf("\"), Ruta.Length - Ruta.LastIndexOf("\"))
+        Return Ruta
+    End Function
+End Module

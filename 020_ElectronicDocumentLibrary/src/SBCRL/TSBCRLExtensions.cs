@@ -1,0 +1,5 @@
+namespace SBCRL {
+internal static class TSBCRLExtensions {
+    public static int Value;
+}
+} // SBCRL

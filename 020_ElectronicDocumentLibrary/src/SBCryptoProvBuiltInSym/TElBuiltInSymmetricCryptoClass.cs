@@ -1,0 +1,5 @@
+namespace SBCryptoProvBuiltInSym {
+internal static class TElBuiltInSymmetricCryptoClass {
+    public static TElBuiltInSymmetricCrypto.MetaClass Value;
+}
+} // SBCryptoProvBuiltInSym

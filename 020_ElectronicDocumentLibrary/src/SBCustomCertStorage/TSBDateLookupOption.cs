@@ -1,0 +1,5 @@
+namespace SBCustomCertStorage {
+internal static class TSBDateLookupOption {
+    public static short Value;
+}
+} // SBCustomCertStorage

@@ -1,0 +1,5 @@
+namespace SBCustomCertStorage {
+internal static class TSBDateLookupOptions {
+    public static short Value;
+}
+} // SBCustomCertStorage

@@ -1,0 +1,5 @@
+namespace SBCustomCertStorage {
+internal static class TSBFileCertStorageSaveOptions {
+    public static short Value;
+}
+} // SBCustomCertStorage

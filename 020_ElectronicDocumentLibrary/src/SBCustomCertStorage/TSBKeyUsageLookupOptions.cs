@@ -1,0 +1,5 @@
+namespace SBCustomCertStorage {
+internal static class TSBKeyUsageLookupOptions {
+    public static short Value;
+}
+} // SBCustomCertStorage

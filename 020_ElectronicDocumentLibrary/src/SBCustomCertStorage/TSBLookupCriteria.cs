@@ -1,0 +1,5 @@
+namespace SBCustomCertStorage {
+internal static class TSBLookupCriteria {
+    public static int Value;
+}
+} // SBCustomCertStorage

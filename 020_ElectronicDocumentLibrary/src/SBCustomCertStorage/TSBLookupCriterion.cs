@@ -1,0 +1,5 @@
+namespace SBCustomCertStorage {
+internal static class TSBLookupCriterion {
+    public static int Value;
+}
+} // SBCustomCertStorage

@@ -1,0 +1,5 @@
+namespace SBMessages {
+internal static class TSBEncryptionOptions {
+    public static short Value;
+}
+} // SBMessages

@@ -1,0 +1,5 @@
+namespace SBMessages {
+internal static class TSBSigningOption {
+    public static short Value;
+}
+} // SBMessages

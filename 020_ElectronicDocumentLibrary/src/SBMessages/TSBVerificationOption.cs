@@ -1,0 +1,5 @@
+namespace SBMessages {
+internal static class TSBVerificationOption {
+    public static short Value;
+}
+} // SBMessages

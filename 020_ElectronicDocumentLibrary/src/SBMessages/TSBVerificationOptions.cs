@@ -1,0 +1,5 @@
+namespace SBMessages {
+internal static class TSBVerificationOptions {
+    public static short Value;
+}
+} // SBMessages

@@ -1,0 +1,8 @@
+using SBUtils;
+
+namespace SBMessages {
+[System.Runtime.InteropServices.StructLayout(System.Runtime.InteropServices.LayoutKind.Auto, CharSet = System.Runtime.InteropServices.CharSet.Auto)]
+public class Unit : __Global
+{
+}
+}

@@ -1,0 +1,5 @@
+namespace SBOCSPCommon {
+internal static class TElOCSPCertificateStatus {
+    public static short Value;
+}
+} // SBOCSPCommon

@@ -1,0 +1,5 @@
+namespace SBOCSPCommon {
+internal static class TElOCSPServerError {
+    public static short Value;
+}
+} // SBOCSPCommon

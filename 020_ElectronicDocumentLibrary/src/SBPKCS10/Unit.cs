@@ -1,0 +1,6 @@
+namespace SBPKCS10
+{
+	public class Unit : __Global
+	{
+	}
+}

@@ -1,0 +1,5 @@
+namespace SBPublicKeyCrypto {
+internal static class TElPublicKeyCryptoClass {
+    public static TElPublicKeyCrypto.MetaClass Value;
+}
+} // SBPublicKeyCrypto

@@ -1,0 +1,5 @@
+namespace SBSymmetricCrypto {
+internal static class TElSymmetricCryptoClass {
+    public static TElSymmetricCrypto.MetaClass Value;
+}
+} // SBSymmetricCrypto

@@ -1,0 +1,5 @@
+namespace SBTSPCommon {
+internal static class TSBTSPFailureInfo {
+    public static short Value;
+}
+} // SBTSPCommon

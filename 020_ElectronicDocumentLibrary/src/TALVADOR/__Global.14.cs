@@ -1,0 +1,29 @@
+namespace TALVADOR
+{
+  /// <summary>
+  /// Expand InitializeDecryptionCFB8192
+  /// </summary>
+  public partial class __Global
+  {
+    /// <summary>
+    /// Initialize decryption for AES in CFB mode, block size 16 bytes, key length 192 bits
+    /// </summary>
+    /// <param name="Context">Context with saved ExpandedKey and Vector</param>
+    /// <param name="Key">Key, size is 24 bytes</param>
+    /// <param name="InitVector">IV, size is 16 bytes</param>
+    /// <returns>True if success</returns>
+    public static bool InitializeDecryptionCFB8192(ref TAESContext192 Context, byte[] Key, byte[] InitVector)
+    {
+      // Decryption in this feedback mode also uses the forward cipher, so the encryption setup is
+      // used here.
+      InitializeEncryptionCBC192(ref Context, Key, InitVector);
+
+      // Encrypt initial block
+      Encrypt192(InitVector, Context.ExpandedKey, out Context.Vector);
+      // The vector holds one encrypted block, so 16 bytes can be taken from it before it is
+      // encrypted again.
+      Context.BytesLeft = TAESBufferSize;
+      return true; 
+    }
+  }
+}

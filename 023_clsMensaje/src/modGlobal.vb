@@ -1,0 +1,32 @@
+Imports System.Reflection
+
+Module modGlobal
+
+    Public Function AppPath() As String
+        Dim ruta_exe As String
+        With System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
+            ' Cuts from the last backslash to the end, so "C:\App\x.exe" gives "C:\App" with no
+            ' trailing backslash, and callers add "\".
+            ruta_exe = .Remove(.LastIndexOf("\"), (.Length - .LastIndexOf("\")))
+        End With
+        Return ruta_exe
+
+    End Function
+
+    Function ObtenerDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, ByVal ValorDeft As String) As String
+        Dim objIniFile As New ClsIni
+        Dim strValor As String
+        objIniFile.FileName = Archivo
+        strValor = objIniFile.GetString(Seccion, Campo, ValorDeft)
+        objIniFile = Nothing
+        Return strValor
+    End Function
+
+    Public Sub EscribirDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, ByVal Valor As String)
+        Dim objIniFile As New ClsIni
+        objIniFile.FileName = Archivo
+        objIniFile.WriteString(Seccion, Campo, Valor)
+        objIniFile = Nothing
+    End Sub
+
+End Module

@@ -1,0 +1,6 @@
+''' <summary>
+''' Controls and layout are declared in this class's designer partial file.
+''' </summary>
+Public Class frmEstadisticasFact
+
+End Class

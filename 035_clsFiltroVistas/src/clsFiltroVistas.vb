@@ -1,0 +1,3 @@
+Public Class clsFiltroVistas
+
+End Class

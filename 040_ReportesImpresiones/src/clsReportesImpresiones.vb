@@ -1,0 +1,92 @@
+Imports System.IO
+Imports clsMensaje
+Public Class clsReportesImpresiones
+    Public Enum ModoReporte
+        Formato = 1
+        Reporte = 2
+        CFDI = 3
+    End Enum
+    Public Modo As ModoReporte
+    Public Titulo As String
+    Public Periodo As String
+    Public Serie As String = ""
+    Public Folio As Long
+    Public Monto As Double
+    Public Emisor As String = ""
+    Public Receptor As String = ""
+    Public Fecha As String = ""
+    Public Var1 As String = ""
+    Public Var2 As String = ""
+    Public Var3 As String = ""
+    Public Var4 As String = ""
+    Public Var5 As String = ""
+    Public Var6 As String = ""
+    Public Var7 As String = ""
+    Public Var8 As String = ""
+    Public EmailCliente As String = ""
+    Public Exportar As Boolean = False
+
+    Public Sub Imprimir(ByVal Tipo As String, ByVal Referencia As String)
+        Dim Impresion As New frmImprimir
+
+
+        Impresion.Codigo = Referencia
+        Impresion.strContado = Tipo
+        Impresion.ShowDialog()
+
+    End Sub
+
+    Public Sub SeleccionFormato(ByVal RutaFormato As String, ByVal XMLLeer As String)
+
+        ' If the layout file is missing, the user sees a message and no dialog opens.
+        If File.Exists(RutaFormato) = False Then
+            Mensaje.Mensaje("No se encontró el archivo de formato de impresion.", RutaFormato, True, False, True)
+            Exit Sub
+        End If
+
+
+        Dim frmMenu As New frmContenedor
+        ' The e-mail button is shown only when Exportar is set before this call.
+        frmMenu.btnMail.Visible = Exportar
+        frmMenu.XMLLeer = XMLLeer
+        frmMenu.Serie = Me.Serie
+        frmMenu.Folio = Me.Folio
+        frmMenu.Monto = Me.Monto
+        frmMenu.Emisor = Me.Emisor
+        frmMenu.Receptor = Me.Receptor
+        frmMenu.Fecha = Me.Fecha
+        frmMenu.Var1 = Me.Var1
+        frmMenu.Var2 = Me.Var2
+        frmMenu.Var3 = Me.Var3
+        frmMenu.Var4 = Me.Var4
+        frmMenu.Var5 = Me.Var5
+        frmMenu.Var6 = Me.Var6
+        frmMenu.Var7 = Me.Var7
+        frmMenu.Var8 = Me.Var8
+        ' This goes into a shared variable, not the form, so the last caller's address applies to
+        ' any open dialog.
+        EmailClienteG = Me.EmailCliente
+
+        ' This cast works by number, so both ModoReporte enums must keep the same values (1, 2,
+        ' 3).
+        frmMenu.Modo = CType(Modo, frmContenedor.ModoReporte)
+        frmMenu.Titulo = Titulo
+        frmMenu.Periodo = Periodo
+        frmMenu.Ruta = RutaFormato
+
+        frmMenu.ShowDialog()
+        frmMenu = Nothing
+    End Sub
+
+    Public Sub New()
+        ' The RFC selects the company section, e.g. RFC "ABC" reads RUTAXML from section
+        ' "EMPRESAABC".
+        Dim RFC As String = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "RFC", "")
+
+        ' RutaXML is shared state, so every new instance reloads it from Conf.ini.
+        RutaXML = ObtenerDatosIni(AppPath() & "\Conf.ini", "EMPRESA" + RFC, "RUTAXML", "")
+
+    End Sub
+
+
+End Class
