@@ -45,8 +45,8 @@ Public Class UserControl1
     Public Function AppPath() As String
         Dim aux As String
         aux = System.Reflection.Assembly.GetExecutingAssembly().Location.ToString
-        ' Cuts from the last backslash on, so "C:\App\x.exe" gives "C:\App".
-        Return aux.Remove(aux.LastIndexOf("\"), aux.Length - aux.LastIndexOf("\"))
+        ' The folder that holds this assembly, so "C:\App\x.exe" gives "C:\App".
+        Return System.IO.Path.GetDirectoryName(aux)
     End Function
 
     Private Sub btn_Click(sender As Object, e As EventArgs) Handles btn.Click
