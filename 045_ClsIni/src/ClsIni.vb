@@ -1,0 +1,56 @@
+Imports System.IO
+Imports System.Text
+
+' The callers name the class without a namespace, so it stands in the global one.
+Namespace Global
+
+    ''' <summary>
+    ''' Reads and writes one INI file ([SECCION] and CLAVE=VALOR lines). Sections and keys are found
+    ''' without regard to case; a missing file, section or key gives the default.
+    ''' </summary>
+    Public Class ClsIni
+        Public Property FileName As String
+
+        Public Function GetString(ByVal Seccion As String, ByVal Clave As String, ByVal ValorDeft As String) As String
+            If String.IsNullOrEmpty(FileName) OrElse Not File.Exists(FileName) Then Return ValorDeft
+            Dim enSeccion As Boolean = False
+            For Each linea As String In File.ReadAllLines(FileName, Encoding.Default)
+                Dim l As String = linea.Trim()
+                If l.StartsWith("[") AndAlso l.EndsWith("]") Then
+                    enSeccion = String.Equals(l.Substring(1, l.Length - 2).Trim(), Seccion, StringComparison.OrdinalIgnoreCase)
+                ElseIf enSeccion AndAlso l.Contains("=") Then
+                    Dim p As Integer = l.IndexOf("="c)
+                    If String.Equals(l.Substring(0, p).Trim(), Clave, StringComparison.OrdinalIgnoreCase) Then
+                        Return l.Substring(p + 1).Trim()
+                    End If
+                End If
+            Next
+            Return ValorDeft
+        End Function
+
+        Public Sub WriteString(ByVal Seccion As String, ByVal Clave As String, ByVal Valor As String)
+            Dim lineas As New List(Of String)
+            If File.Exists(FileName) Then lineas.AddRange(File.ReadAllLines(FileName, Encoding.Default))
+            Dim inicio As Integer = -1, fin As Integer = lineas.Count
+            For i As Integer = 0 To lineas.Count - 1
+                Dim l As String = lineas(i).Trim()
+                If l.StartsWith("[") AndAlso l.EndsWith("]") Then
+                    If inicio >= 0 Then fin = i : Exit For
+                    If String.Equals(l.Substring(1, l.Length - 2).Trim(), Seccion, StringComparison.OrdinalIgnoreCase) Then inicio = i
+                ElseIf inicio >= 0 AndAlso l.Contains("=") AndAlso
+                        String.Equals(l.Substring(0, l.IndexOf("="c)).Trim(), Clave, StringComparison.OrdinalIgnoreCase) Then
+                    lineas(i) = Clave & "=" & Valor
+                    File.WriteAllLines(FileName, lineas, Encoding.Default)
+                    Return
+                End If
+            Next
+            If inicio < 0 Then
+                lineas.Add("[" & Seccion & "]")
+                fin = lineas.Count
+            End If
+            lineas.Insert(fin, Clave & "=" & Valor)
+            File.WriteAllLines(FileName, lineas, Encoding.Default)
+        End Sub
+    End Class
+
+End Namespace
