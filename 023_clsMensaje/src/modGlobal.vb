@@ -5,9 +5,8 @@ Module modGlobal
     Public Function AppPath() As String
         Dim ruta_exe As String
         With System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
-            ' Cuts from the last backslash to the end, so "C:\App\x.exe" gives "C:\App" with no
-            ' trailing backslash, and callers add "\".
-            ruta_exe = .Remove(.LastIndexOf("\"), (.Length - .LastIndexOf("\")))
+            ' The assembly's folder with no trailing separator, so callers add "\".
+            ruta_exe = System.IO.Path.GetDirectoryName(.ToString)
         End With
         Return ruta_exe
 

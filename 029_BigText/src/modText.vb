@@ -18,9 +18,8 @@ Module modText
 
     Public Function AppPath() As String
         Dim X As String = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
-        ' Cuts from the last backslash to the end, so the folder comes back without a trailing
-        ' backslash, e.g. "C:\App\tool.exe" gives "C:\App".
-        AppPath = X.Remove(X.LastIndexOf("\"), X.Length - X.LastIndexOf("\"))
+        ' The folder comes back without a trailing separator, e.g. "C:\App\tool.exe" gives "C:\App".
+        AppPath = System.IO.Path.GetDirectoryName(X)
     End Function
 
 End Module

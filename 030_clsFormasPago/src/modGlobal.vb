@@ -6,8 +6,8 @@ Module modGlobal
     Public Function AppPath() As String
         Dim Path As String
         Path = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
-        ' This drops the last backslash and the file name, e.g. C:\Pos\app.dll becomes C:\Pos.
-        Return Path.Remove(Path.LastIndexOf("\"), Path.Length - Path.LastIndexOf("\"))
+        ' This drops the last separator and the file name, e.g. C:\Pos\app.dll becomes C:\Pos.
+        Return System.IO.Path.GetDirectoryName(Path)
     End Function
 
     ''' <summary>

@@ -4466,9 +4466,8 @@ Public Class clsCrearTablas
         ' Location is the file of the assembly that holds this class, not necessarily the running
         ' program's executable. Conf.ini is therefore looked up beside this library.
         Ruta = System.Reflection.Assembly.GetExecutingAssembly.Location().ToString
-        ' Cuts everything from the last backslash on. "folder\sub\lib.dll" becomes "folder\sub",
-        ' with no trailing backslash, which is why callers add "\Conf.ini".
-        AppPath = Ruta.Remove(Ruta.LastIndexOf("\"), Ruta.Length - Ruta.LastIndexOf("\"))
+        ' The folder of that file, with no trailing separator, which is why callers add "\Conf.ini".
+        AppPath = System.IO.Path.GetDirectoryName(Ruta)
 
     End Function
 

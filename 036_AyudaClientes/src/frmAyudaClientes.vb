@@ -142,9 +142,8 @@ Public Class frmAyudaClientes
     Public Function AppPath() As String
         Dim Ruta As String = ""
         Ruta = System.Reflection.Assembly.GetExecutingAssembly().Location.ToString()
-        ' Everything from the last backslash on is dropped, so "...\bin\app.exe" becomes
-        ' "...\bin".
-        AppPath = Ruta.Remove(Ruta.LastIndexOf("\"), Ruta.Length - Ruta.LastIndexOf("\"))
+        ' The file name is dropped, so "...\bin\app.exe" becomes "...\bin".
+        AppPath = System.IO.Path.GetDirectoryName(Ruta)
     End Function
     Public Function ObtenerDatosIni(Archivo As String, Seccion As String, Campo As String, ValorDeft As String) As String
         Dim ini As New ClsIni

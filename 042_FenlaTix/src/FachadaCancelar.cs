@@ -1,6 +1,6 @@
 using System;
 using System.IO;
-using FenlaTix.CfdiSoapService;
+using BrataVan.CfdiSoapService;
 using FenlaTix.Utilerias;
 
 namespace FenlaTix

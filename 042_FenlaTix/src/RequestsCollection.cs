@@ -1,5 +1,5 @@
 using System;
-using FenlaTix.CfdiSoapService;
+using BrataVan.CfdiSoapService;
 
 namespace FenlaTix {
     internal static class  RequestsCollection {

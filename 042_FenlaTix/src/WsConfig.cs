@@ -1,5 +1,5 @@
 using System.ServiceModel;
-using FenlaTix.CfdiSoapService;
+using BrataVan.CfdiSoapService;
 
 namespace FenlaTix {
     /// <summary>
@@ -28,7 +28,7 @@ namespace FenlaTix {
             binding.AllowCookies = true;
 
             // Aqui se selecciona el entorno
-            var endpoint = new EndpointAddress(EnviromentColletion.GetUrl(EnviromentColletion.Enviroment.Production));
+            var endpoint = new EndpointAddress(System.Configuration.ConfigurationManager.AppSettings["CfdiSoapServiceUrl"] ?? EnviromentColletion.GetUrl(EnviromentColletion.Enviroment.Production));
             wsConfig.Binding = binding;
             wsConfig.EndpointAddress = endpoint;
 

@@ -35,10 +35,7 @@ namespace QuasaRo.Utilerias.CadenaOriginal
 
                 XslCompiledTransform xslTransform = new XslCompiledTransform();
 
-                Assembly assembly = Assembly.Load(StreamToBytes(versionCfd == VersionCfd.Cfdv32 ? new MemoryStream(EmbeddedResources.cadenaoriginal_3_2()) : new MemoryStream(EmbeddedResources.cadenaoriginal_3_3())));
-                Type type = versionCfd == VersionCfd.Cfdv32 ? assembly.GetType("cadenaoriginal_3_2.cadenaoriginal_3_2") : assembly.GetType("cadenaoriginal_3_3.cadenaoriginal_3_3");
-
-                xslTransform.Load(type);
+                xslTransform.Load(XmlReader.Create(versionCfd == VersionCfd.Cfdv32 ? new MemoryStream(EmbeddedResources.cadenaoriginal_3_2()) : new MemoryStream(EmbeddedResources.cadenaoriginal_3_3())));
 
                 sw = new StringWriter();
                 xslTransform.Transform(xmlDocumentCfd.CreateNavigator(), null, sw);
@@ -68,10 +65,7 @@ namespace QuasaRo.Utilerias.CadenaOriginal
 
                 XslCompiledTransform xslTransform = new XslCompiledTransform();
 
-                Assembly assembly = Assembly.Load(StreamToBytes(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_auxiliarctas())));
-                Type type = assembly.GetType("cadenaoriginal_contabilidad_auxiliarctas.cadenaoriginal_contabilidad_auxiliarctas");
-
-                xslTransform.Load(type);
+                xslTransform.Load(XmlReader.Create(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_auxiliarctas())));
 
                 sw = new StringWriter();
                 xslTransform.Transform(xmlDocumentAuxCta.CreateNavigator(), null, sw);
@@ -100,10 +94,7 @@ namespace QuasaRo.Utilerias.CadenaOriginal
 
                 XslCompiledTransform xslTransform = new XslCompiledTransform();
 
-                Assembly assembly = Assembly.Load(StreamToBytes(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_auxiliarctas_13())));
-                Type type = assembly.GetType("cadenaoriginal_contabilidad_auxiliarctas_13.cadenaoriginal_contabilidad_auxiliarctas_13");
-
-                xslTransform.Load(type);
+                xslTransform.Load(XmlReader.Create(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_auxiliarctas_13())));
 
                 sw = new StringWriter();
                 xslTransform.Transform(xmlDocumentAuxCta.CreateNavigator(), null, sw);
@@ -132,10 +123,7 @@ namespace QuasaRo.Utilerias.CadenaOriginal
 
                 XslCompiledTransform xslTransform = new XslCompiledTransform();
 
-                Assembly assembly = Assembly.Load(StreamToBytes(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_auxiliarfolios())));
-                Type type = assembly.GetType("cadenaoriginal_contabilidad_auxiliarfolios.cadenaoriginal_contabilidad_auxiliarfolios");
-
-                xslTransform.Load(type);
+                xslTransform.Load(XmlReader.Create(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_auxiliarfolios())));
 
                 sw = new StringWriter();
                 xslTransform.Transform(xmlDocumentAuxCta.CreateNavigator(), null, sw);
@@ -164,10 +152,7 @@ namespace QuasaRo.Utilerias.CadenaOriginal
 
                 XslCompiledTransform xslTransform = new XslCompiledTransform();
 
-                Assembly assembly = Assembly.Load(StreamToBytes(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_auxiliarfolios_13())));
-                Type type = assembly.GetType("cadenaoriginal_contabilidad_auxiliarfolios_13.cadenaoriginal_contabilidad_auxiliarfolios_13");
-
-                xslTransform.Load(type);
+                xslTransform.Load(XmlReader.Create(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_auxiliarfolios_13())));
 
                 sw = new StringWriter();
                 xslTransform.Transform(xmlDocumentAuxCta.CreateNavigator(), null, sw);
@@ -196,10 +181,7 @@ namespace QuasaRo.Utilerias.CadenaOriginal
 
                 XslCompiledTransform xslTransform = new XslCompiledTransform();
 
-                Assembly assembly = Assembly.Load(StreamToBytes(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_balanzadecomprobacion())));
-                Type type = assembly.GetType("cadenaoriginal_contabilidad_balanzadecomprobacion.cadenaoriginal_contabilidad_balanzadecomprobacion");
-
-                xslTransform.Load(type);
+                xslTransform.Load(XmlReader.Create(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_balanzadecomprobacion())));
 
                 sw = new StringWriter();
                 xslTransform.Transform(xmlDocumentAuxCta.CreateNavigator(), null, sw);
@@ -228,10 +210,7 @@ namespace QuasaRo.Utilerias.CadenaOriginal
 
                 XslCompiledTransform xslTransform = new XslCompiledTransform();
 
-                Assembly assembly = Assembly.Load(StreamToBytes(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_balanzadecomprobacion_13())));
-                Type type = assembly.GetType("cadenaoriginal_contabilidad_balanzadecomprobacion_13.cadenaoriginal_contabilidad_balanzadecomprobacion_13");
-
-                xslTransform.Load(type);
+                xslTransform.Load(XmlReader.Create(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_balanzadecomprobacion_13())));
 
                 sw = new StringWriter();
                 xslTransform.Transform(xmlDocumentAuxCta.CreateNavigator(), null, sw);
@@ -260,10 +239,7 @@ namespace QuasaRo.Utilerias.CadenaOriginal
 
                 XslCompiledTransform xslTransform = new XslCompiledTransform();
 
-                Assembly assembly = Assembly.Load(StreamToBytes(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_catalogodecuentas())));
-                Type type = assembly.GetType("cadenaoriginal_contabilidad_catalogodecuentas.cadenaoriginal_contabilidad_catalogodecuentas");
-
-                xslTransform.Load(type);
+                xslTransform.Load(XmlReader.Create(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_catalogodecuentas())));
 
                 sw = new StringWriter();
                 xslTransform.Transform(xmlDocumentAuxCta.CreateNavigator(), null, sw);
@@ -292,10 +268,7 @@ namespace QuasaRo.Utilerias.CadenaOriginal
 
                 XslCompiledTransform xslTransform = new XslCompiledTransform();
 
-                Assembly assembly = Assembly.Load(StreamToBytes(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_catalogodecuentas_13())));
-                Type type = assembly.GetType("cadenaoriginal_contabilidad_catalogodecuentas_13.cadenaoriginal_contabilidad_catalogodecuentas_13");
-
-                xslTransform.Load(type);
+                xslTransform.Load(XmlReader.Create(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_catalogodecuentas_13())));
 
                 sw = new StringWriter();
                 xslTransform.Transform(xmlDocumentAuxCta.CreateNavigator(), null, sw);
@@ -324,10 +297,7 @@ namespace QuasaRo.Utilerias.CadenaOriginal
 
                 XslCompiledTransform xslTransform = new XslCompiledTransform();
 
-                Assembly assembly = Assembly.Load(StreamToBytes(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_polizasperiodo())));
-                Type type = assembly.GetType("cadenaoriginal_contabilidad_polizasperiodo.cadenaoriginal_contabilidad_polizasperiodo");
-
-                xslTransform.Load(type);
+                xslTransform.Load(XmlReader.Create(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_polizasperiodo())));
 
                 sw = new StringWriter();
                 xslTransform.Transform(xmlDocumentAuxCta.CreateNavigator(), null, sw);
@@ -356,10 +326,7 @@ namespace QuasaRo.Utilerias.CadenaOriginal
 
                 XslCompiledTransform xslTransform = new XslCompiledTransform();
 
-                Assembly assembly = Assembly.Load(StreamToBytes(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_polizasperiodo_13())));
-                Type type = assembly.GetType("cadenaoriginal_contabilidad_polizasperiodo_13.cadenaoriginal_contabilidad_polizasperiodo_13");
-
-                xslTransform.Load(type);
+                xslTransform.Load(XmlReader.Create(new MemoryStream(EmbeddedResources.cadenaoriginal_contabilidad_polizasperiodo_13())));
 
                 sw = new StringWriter();
                 xslTransform.Transform(xmlDocumentAuxCta.CreateNavigator(), null, sw);
@@ -388,10 +355,7 @@ namespace QuasaRo.Utilerias.CadenaOriginal
 
                 XslCompiledTransform xslTransform = new XslCompiledTransform();
 
-                Assembly assembly = Assembly.Load(StreamToBytes(new MemoryStream(EmbeddedResources.cadenaoriginal_retenciones())));
-                Type type = assembly.GetType("cadenaoriginal_retenciones.cadenaoriginal_retenciones");
-
-                xslTransform.Load(type);
+                xslTransform.Load(XmlReader.Create(new MemoryStream(EmbeddedResources.cadenaoriginal_retenciones())));
 
                 sw = new StringWriter();
                 xslTransform.Transform(xmlDocumentCfd.CreateNavigator(), null, sw);

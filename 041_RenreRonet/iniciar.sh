@@ -1,0 +1,18 @@
+#!/usr/bin/env bash
+# Starts RenreRo.net on this machine: builds it, starts the stand-in SQL Server (stubs/sqlserver) on 127.0.0.1:1433
+# with the company database of Empresas.ini (made from Esquema.sql the first time), then the program under Mono,
+# on the user's display or, without one, on Xvfb.
+set -euo pipefail
+cd "$(dirname "$0")/.."
+dotnet build 041_RenreRonet/src/RenreRonet.vbproj -nologo -v q -clp:ErrorsOnly
+dotnet build stubs/sqlserver/SqlServerStandIn.csproj -nologo -v q -clp:ErrorsOnly
+app=041_RenreRonet/src/bin/Debug/net48
+datos=$app/Datos
+mkdir -p "$datos"
+dotnet stubs/sqlserver/bin/Debug/net10.0/SqlServerStandIn.dll "$datos" 1433 --load RenreRo "$app/Esquema.sql" > "$datos/sqlserver.log" 2>&1 &
+sql=$!
+trap 'kill $sql 2>/dev/null' EXIT
+for _ in $(seq 100); do (exec 3<>/dev/tcp/127.0.0.1/1433) 2>/dev/null && break; sleep 0.2; done
+cd "$app"
+export MONO_IOMAP=all LANG=es_MX.UTF-8
+if [ -n "${DISPLAY:-}" ]; then mono RenreRo.net.exe; else xvfb-run -a -s "-screen 0 1280x1024x24" mono RenreRo.net.exe; fi

@@ -1,0 +1,213 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmMenuPrincipal
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
+        Me.mnuArchivo = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuCambiarEmpresa = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuCambiarUsuario = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSalir = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuCatalogos = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuVentas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuCompras = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuCuentas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOS = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuReportes = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuConfiguracion = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuParametros = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuConceptosCxC = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuConceptosCxP = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuClasificacion = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPantallas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuHerramientas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuRestaurar = New System.Windows.Forms.ToolStripMenuItem()
+        Me.StatusStrip1 = New System.Windows.Forms.StatusStrip()
+        Me.lblEmpresa = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.lblUsuario = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.MenuStrip1.SuspendLayout()
+        Me.StatusStrip1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'MenuStrip1
+        '
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuArchivo, Me.mnuCatalogos, Me.mnuVentas, Me.mnuCompras, Me.mnuCuentas, Me.mnuPOS, Me.mnuReportes, Me.mnuConfiguracion, Me.mnuHerramientas})
+        Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
+        Me.MenuStrip1.Name = "MenuStrip1"
+        Me.MenuStrip1.Size = New System.Drawing.Size(1008, 24)
+        Me.MenuStrip1.TabIndex = 0
+        Me.MenuStrip1.Text = "MenuStrip1"
+        '
+        'mnuArchivo
+        '
+        Me.mnuArchivo.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCambiarEmpresa, Me.mnuCambiarUsuario, Me.mnuSalir})
+        Me.mnuArchivo.Name = "mnuArchivo"
+        Me.mnuArchivo.Text = "&Archivo"
+        '
+        'mnuCambiarEmpresa
+        '
+        Me.mnuCambiarEmpresa.Name = "mnuCambiarEmpresa"
+        Me.mnuCambiarEmpresa.Text = "Cambiar de &empresa"
+        '
+        'mnuCambiarUsuario
+        '
+        Me.mnuCambiarUsuario.Name = "mnuCambiarUsuario"
+        Me.mnuCambiarUsuario.Text = "Cambiar de &usuario"
+        '
+        'mnuSalir
+        '
+        Me.mnuSalir.Name = "mnuSalir"
+        Me.mnuSalir.Text = "&Salir"
+        '
+        'mnuCatalogos
+        '
+        Me.mnuCatalogos.Name = "mnuCatalogos"
+        Me.mnuCatalogos.Text = "&Catálogos"
+        '
+        'mnuVentas
+        '
+        Me.mnuVentas.Name = "mnuVentas"
+        Me.mnuVentas.Text = "&Ventas"
+        '
+        'mnuCompras
+        '
+        Me.mnuCompras.Name = "mnuCompras"
+        Me.mnuCompras.Text = "C&ompras"
+        '
+        'mnuCuentas
+        '
+        Me.mnuCuentas.Name = "mnuCuentas"
+        Me.mnuCuentas.Text = "C&uentas"
+        '
+        'mnuPOS
+        '
+        Me.mnuPOS.Name = "mnuPOS"
+        Me.mnuPOS.Text = "&Punto de Venta"
+        '
+        'mnuReportes
+        '
+        Me.mnuReportes.Name = "mnuReportes"
+        Me.mnuReportes.Text = "&Reportes"
+        '
+        'mnuConfiguracion
+        '
+        Me.mnuConfiguracion.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuParametros, Me.mnuConceptosCxC, Me.mnuConceptosCxP, Me.mnuClasificacion, Me.mnuPantallas})
+        Me.mnuConfiguracion.Name = "mnuConfiguracion"
+        Me.mnuConfiguracion.Text = "Con&figuración"
+        '
+        'mnuParametros
+        '
+        Me.mnuParametros.Name = "mnuParametros"
+        Me.mnuParametros.Text = "Parámetros generales"
+        '
+        'mnuConceptosCxC
+        '
+        Me.mnuConceptosCxC.Name = "mnuConceptosCxC"
+        Me.mnuConceptosCxC.Text = "Conceptos de CxC"
+        '
+        'mnuConceptosCxP
+        '
+        Me.mnuConceptosCxP.Name = "mnuConceptosCxP"
+        Me.mnuConceptosCxP.Text = "Conceptos de CxP"
+        '
+        'mnuClasificacion
+        '
+        Me.mnuClasificacion.Name = "mnuClasificacion"
+        Me.mnuClasificacion.Text = "Clasificación de precios"
+        '
+        'mnuPantallas
+        '
+        Me.mnuPantallas.Name = "mnuPantallas"
+        Me.mnuPantallas.Text = "Pantallas de consulta"
+        '
+        'mnuHerramientas
+        '
+        Me.mnuHerramientas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuRestaurar})
+        Me.mnuHerramientas.Name = "mnuHerramientas"
+        Me.mnuHerramientas.Text = "&Herramientas"
+        '
+        'mnuRestaurar
+        '
+        Me.mnuRestaurar.Name = "mnuRestaurar"
+        Me.mnuRestaurar.Text = "Restaurar bases de datos"
+        '
+        'StatusStrip1
+        '
+        Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.lblEmpresa, Me.lblUsuario})
+        Me.StatusStrip1.Location = New System.Drawing.Point(0, 708)
+        Me.StatusStrip1.Name = "StatusStrip1"
+        Me.StatusStrip1.Size = New System.Drawing.Size(1008, 22)
+        Me.StatusStrip1.TabIndex = 1
+        '
+        'lblEmpresa
+        '
+        Me.lblEmpresa.Name = "lblEmpresa"
+        Me.lblEmpresa.Spring = True
+        Me.lblEmpresa.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblUsuario
+        '
+        Me.lblUsuario.Name = "lblUsuario"
+        '
+        'frmMenuPrincipal
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(1008, 730)
+        Me.Controls.Add(Me.StatusStrip1)
+        Me.Controls.Add(Me.MenuStrip1)
+        Me.MainMenuStrip = Me.MenuStrip1
+        Me.Name = "frmMenuPrincipal"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "RenreRo.net"
+        Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
+        Me.MenuStrip1.ResumeLayout(False)
+        Me.MenuStrip1.PerformLayout()
+        Me.StatusStrip1.ResumeLayout(False)
+        Me.StatusStrip1.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents mnuArchivo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCambiarEmpresa As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCambiarUsuario As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSalir As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCatalogos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVentas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCompras As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCuentas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuReportes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuConfiguracion As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuParametros As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuConceptosCxC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuConceptosCxP As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuClasificacion As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPantallas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHerramientas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRestaurar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents lblEmpresa As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblUsuario As System.Windows.Forms.ToolStripStatusLabel
+End Class

@@ -1,0 +1,84 @@
+''' <summary>
+''' Main window. Each menu entry asks clsAccesos for its permission number before it opens its
+''' form, as the parts guard their own buttons. The 041 administration entries use 1301-1314.
+''' A part that joins the program adds its item in the Designer under its menu (Catálogos,
+''' Ventas, Compras, Cuentas, Punto de Venta, Reportes) and its handler in the section for
+''' parts below, calling the part's entry point.
+''' </summary>
+Public Class frmMenuPrincipal
+
+    Private Sub frmMenuPrincipal_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        MuestraSesion()
+    End Sub
+
+    Private Sub MuestraSesion()
+        lblEmpresa.Text = Trim(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "NOMBREEMPRESA", ""))
+        lblUsuario.Text = ObtenerDatosIni(AppPath() & "\Sesion.ini", "SESION", "NOMBRE", "")
+        Me.Text = "RenreRo.net - " & lblEmpresa.Text
+    End Sub
+
+    '-------------------------ARCHIVO-------------------------
+    Private Sub mnuCambiarEmpresa_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCambiarEmpresa.Click
+        Dim Empresas As New frmSelecciondeEmpresa
+        Empresas.Finalizar = False
+        Empresas.ShowDialog()
+        mnuCambiarUsuario.PerformClick()
+    End Sub
+
+    Private Sub mnuCambiarUsuario_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCambiarUsuario.Click
+        Dim Usuario As New frmCambioUsuario
+        Usuario.ShowDialog()
+        MuestraSesion()
+    End Sub
+
+    Private Sub mnuSalir_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSalir.Click
+        Me.Close()
+    End Sub
+
+    '-------------------------PARTES-------------------------
+    ' Entries of the parts (each part's entry point) go here, e.g.:
+    '   Private Sub mnuClientes_Click(...) Handles mnuClientes.Click
+    '       If Not Acceso.Acceso(1100, True, "") Then Exit Sub
+    '       Dim Forma As New clsClientes.frmCatalogoClientes
+    '       Forma.Show()
+    '   End Sub
+
+    '-------------------------CONFIGURACION-------------------------
+    Private Sub mnuParametros_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuParametros.Click
+        If Not Acceso.Acceso(1302, True, "") Then Exit Sub
+        Dim Forma As New frmParametros
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuConceptosCxC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuConceptosCxC.Click
+        If Not Acceso.Acceso(1306, True, "") Then Exit Sub
+        Dim Forma As New frmVerConceptosCxC
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuConceptosCxP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuConceptosCxP.Click
+        If Not Acceso.Acceso(1307, True, "") Then Exit Sub
+        Dim Forma As New frmConceptosCxP
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuClasificacion_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuClasificacion.Click
+        If Not Acceso.Acceso(1309, True, "") Then Exit Sub
+        Dim Forma As New frmClasificacion
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuPantallas_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPantallas.Click
+        If Not Acceso.Acceso(1310, True, "") Then Exit Sub
+        Dim Forma As New frmConfiguracionPantallas
+        Forma.Show()
+    End Sub
+
+    '-------------------------HERRAMIENTAS-------------------------
+    Private Sub mnuRestaurar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRestaurar.Click
+        If Not Acceso.Acceso(1314, True, "") Then Exit Sub
+        Dim Forma As New frmRestauraSysalor
+        Forma.Show()
+    End Sub
+
+End Class
