@@ -1,5 +1,5 @@
 #!/usr/bin/env bash
-# Builds the solution and runs every test project under tests/ with xunit.runner.console under Mono.
+# Builds the solution and runs every test project of the solution (under tests/) with xunit.runner.console under Mono.
 # The stand-in SQL Server (stubs/sqlserver) is started on a free port with a fresh data folder for the run;
 # tests find it through STANDIN_SQL_PORT. Ends with the line "N passed, N failed".
 set -euo pipefail
@@ -18,14 +18,13 @@ if [ -f stubs/sqlserver/bin/Debug/net10.0/SqlServerStandIn.dll ]; then
 fi
 trap '[ -n "$server_pid" ] && kill $server_pid 2>/dev/null; rm -rf "$data"' EXIT
 dlls=()
-for p in tests/*.Tests/*.Tests.vbproj tests/*.Tests/*.Tests.csproj; do
-  [ -f "$p" ] || continue
+for p in $(grep -o 'tests/[^"]*\.Tests\.[vc][bs]proj' Partes.slnx); do
   n=$(basename "$p"); n=${n%.*}
   dlls+=("$root/$(dirname "$p")/bin/Debug/net48/$n.dll")
 done
 set +e
 MONO_IOMAP=all LANG=es_MX.UTF-8 xvfb-run -a -s "-screen 0 1280x1024x24" \
-  mono "$runner" "${dlls[@]}" -noshadow -xml "$data/results.xml" 2>&1 | grep -v "Could not set X locale modifiers"
+  timeout 1500 mono "$runner" "${dlls[@]}" -noshadow -xml "$data/results.xml" 2>&1 | grep -v "Could not set X locale modifiers"
 set -e
 python3 - "$data/results.xml" <<'PY'
 import sys, xml.etree.ElementTree as ET

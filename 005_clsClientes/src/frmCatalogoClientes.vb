@@ -116,7 +116,7 @@ Public Class frmCatalogoClientes
 
       Case "CC"
 
-        Dim frm As New clsCrearTablas.frmTipos
+        Dim frm As New frmTipos
         frm.Show()
 
     End Select
@@ -478,6 +478,9 @@ Public Class frmCatalogoClientes
   End Sub
 
   Private Sub frmCatalogoClientes_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    ' The customer cards move through this catalogue's grid; the cloud and CxC switches come from the INI files.
+    frmCatClientes = Me
+    DatosINI()
     Dim EsElEjemplo As Boolean
 
     ' FRESNOS shows the CC button, index 6.

@@ -139,9 +139,9 @@ Public Class frmFiltroReporteVentas
         ds.Tables(0).TableName = "RESUMEN"
 
         Dim Archivo As String = AppPath()
-        ' Only the first two characters of the application path are kept (e.g. "C:"), so the file
+        ' Only the root of the application path is kept (e.g. "C:\" or "/"), so the file
         ' always goes to \XML on that drive. That folder must already exist, or WriteXml throws.
-        Archivo = Mid(AppPath(), 1, 2) & "\XML\ReporteVendedor.xml"
+        Archivo = System.IO.Path.GetPathRoot(AppPath()) & "XML\ReporteVendedor.xml"
 
         ' WriteSchema stores the column types alongside the rows, so the file reads back typed.
         ' Each run overwrites the previous file.

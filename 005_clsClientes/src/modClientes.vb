@@ -38,7 +38,7 @@ Module modClientes
     Public Function AppPath() As String
         Dim s As String
         s = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
-        AppPath = s.Remove(s.LastIndexOf("\"), s.Length - s.LastIndexOf("\"))
+        AppPath = System.IO.Path.GetDirectoryName(s)
     End Function
 
     ''' <summary>

@@ -421,7 +421,7 @@ calcular:
     Private Function HelpInventario(ByVal Buscar As String) As String
         Dim funcValor As String = ""
         If Grid.Columns("CODIGO").Index = Grid.CurrentCell.ColumnIndex Then
-            Dim Ayuda As New clsInventario.clsInventario
+            Dim Ayuda As Object = Tardio("clsInventario.clsInventario")
             Ayuda.Mostrar(Buscar)
             If Ayuda.OK Then
                 funcValor = Ayuda.Codigo

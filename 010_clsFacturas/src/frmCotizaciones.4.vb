@@ -231,7 +231,7 @@ Partial Public Class frmCotizaciones
             End If
         ElseIf e.KeyCode = Keys.F2 Then
             If Grid.Columns("CODIGO").Index = Grid.CurrentCell.ColumnIndex Then
-                Dim mostrar As New clsInventario.clsInventario
+                Dim mostrar As Object = Tardio("clsInventario.clsInventario")
                 mostrar.Mostrar("")
                 If mostrar.OK Then
                     Grid.Item(Grid.Columns("CODIGO").Index, Grid.CurrentRow.Index).Value = mostrar.Codigo
@@ -363,7 +363,7 @@ Partial Public Class frmCotizaciones
         Me.Close()
     End Sub
     Private Sub txtCliente_btnClick() Handles txtCliente.btnClick
-        Dim mostrar As New clsClientes.clsClientes
+        Dim mostrar As Object = Tardio("clsClientes.clsClientes")
         With mostrar
             .Mostrar()
             If .OK Then

@@ -293,9 +293,9 @@ Partial Public Class frmCotizaciones
             Exit Sub
         End If
 
-        Dim frm As clsClientes.clsClientes
+        Dim frm As Object
 
-        frm = New clsClientes.clsClientes
+        frm = Tardio("clsClientes.clsClientes")
 
         frm.EditarCliente(txtCliente.Texto, False)
     End Sub

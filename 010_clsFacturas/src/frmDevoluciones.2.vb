@@ -34,7 +34,7 @@ Partial Public Class frmDevoluciones
         End If
 
         Dim mID_Cargo As Long
-        Dim mMovDb As New clsCxC.clsCxC
+        Dim mMovDb As Object = Tardio("clsCxC.clsCxC")
 
         If AfectaCxC = True Then
             ' This lookup runs before the transaction is opened. The key is serie and folio, e.g.

@@ -889,7 +889,7 @@ Public Class frmFactGlobal
                 Beep()
             End If
         Next
-        Dim CFDI As New clsCFDI.clsTimbrado
+        Dim CFDI As Object = Tardio("clsCFDI.clsTimbrado")
 
         ' Observaciones are passed only when there is text, so an empty box leaves the clsTimbrado
         ' default in place.
@@ -897,7 +897,7 @@ Public Class frmFactGlobal
 
         With CFDI
             .FacturaPeriodo = True
-            .TipoComprobante = clsCFDI.clsTimbrado.tipoTimbrado.Ingreso
+            .TipoComprobante = TardioEnum("clsCFDI.clsTimbrado+tipoTimbrado", "Ingreso")
             .Cliente = "MOSTR"
             .Serie = txtSerie.Texto
             .Folio = txtFolio.Texto

@@ -777,13 +777,13 @@ Public Class frmFactGlobalBridaza
                 Beep()
             End If
         Next
-        Dim F As New clsCFDI.clsTimbrado
+        Dim F As Object = Tardio("clsCFDI.clsTimbrado")
         If Len(txtObservaciones.Text) > 0 Then
             F.Observaciones = txtObservaciones.Text
         End If
         With F
             .FacturaPeriodo = True
-            .TipoComprobante = clsCFDI.clsTimbrado.tipoTimbrado.FFactura
+            .TipoComprobante = TardioEnum("clsCFDI.clsTimbrado+tipoTimbrado", "FFactura")
             .Cliente = "MOSTR"
             .Serie = txtSerie.Texto
             .Folio = txtFolio.Texto

@@ -562,7 +562,7 @@ Public Class frmFacturaPeriodos
     End Sub
 
     Private Sub btnCFDI_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCFDI.Click
-        Dim Timbrar As clsCFDI.clsTimbrado
+        Dim Timbrar As Object
         Dim TotalF As Double
         Dim dtPartidas As New DataTable
         ' Columns are added without a type, so every value in this table is stored as a string.
@@ -602,7 +602,7 @@ Public Class frmFacturaPeriodos
             drPartidas("CLAVEUNIDAD") = "ACT"
             dtPartidas.Rows.Add(drPartidas)
         Next
-        Timbrar = New clsCFDI.clsTimbrado
+        Timbrar = Tardio("clsCFDI.clsTimbrado")
         If Len(txtObservaciones.Text) > 0 Then Timbrar.Observaciones = txtObservaciones.Text
         With Timbrar
 

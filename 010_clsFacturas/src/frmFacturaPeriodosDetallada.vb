@@ -534,13 +534,13 @@ Public Class frmFacturaPeriodosDetallada
             NV.Rows.Add(rowVenta)
         Next
 
-        Dim Timbre As New clsCFDI.clsTimbrado
+        Dim Timbre As Object = Tardio("clsCFDI.clsTimbrado")
         If Len(txtObservaciones.Text) > 0 Then
             Timbre.Observaciones = txtObservaciones.Text
         End If
         With Timbre
             .FacturaPeriodo = True
-            .TipoComprobante = clsCFDI.clsTimbrado.tipoTimbrado.Factura
+            .TipoComprobante = TardioEnum("clsCFDI.clsTimbrado+tipoTimbrado", "Factura")
             .Cliente = "MOSTR"
             .Serie = txtSerie.Texto
             .Folio = txtFolio.Texto

@@ -550,12 +550,12 @@ Public Class frmFacturaRemisiones
             Next
         End If
 
-        Dim Fact As New clsCFDI.clsTimbrado
+        Dim Fact As Object = Tardio("clsCFDI.clsTimbrado")
         ' Observations are only passed when the text box is not empty.
         If Len(txtObservaciones.Text) > 0 Then Fact.Observaciones = txtObservaciones.Text
         With Fact
             .FacturaPeriodo = False
-            .TipoComprobante = clsCFDI.clsTimbrado.tipoTimbrado.tFactura
+            .TipoComprobante = TardioEnum("clsCFDI.clsTimbrado+tipoTimbrado", "tFactura")
             .Cliente = ClaveCliente
             .Serie = txtSerie.Texto
             .Folio = txtFolio.Texto

@@ -239,7 +239,7 @@ Partial Public Class frmFacturas
     End Sub
 
     Private Sub btnHistory_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHistory.Click
-        Dim cls As New clsCxC.clsCxC
+        Dim cls As Object = Tardio("clsCxC.clsCxC")
         cls.DetalleMovimientos(txtSerie.Texto & "-" & txtFolio.Texto)
         cls = Nothing
     End Sub
@@ -252,7 +252,7 @@ Partial Public Class frmFacturas
     End Sub
 
     Private Sub txtVendedor_btnClick() Handles txtVendedor.btnClick
-        Dim cls As New clsClientes.clsVendedores
+        Dim cls As Object = Tardio("clsClientes.clsVendedores")
         cls.AyudaVendedores()
         If cls.Ok Then
             txtVendedor.Texto = cls.Clave
@@ -291,7 +291,7 @@ Partial Public Class frmFacturas
 
 
     Private Sub btnAnalisisCxC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAnalisisCxC.Click
-        Dim cls As New clsReportesCxC.clsReportesCxC
+        Dim cls As Object = Tardio("clsReportesCxC.clsReportesCxC")
         cls.DetalleAnalisis(txtCliente.Texto, txtNombreCliente.Texto)
         cls = Nothing
     End Sub

@@ -25,7 +25,7 @@ Partial Public Class frmFacturas
             End If
         ElseIf e.KeyCode = Keys.F2 Then
             If Grid.Columns.Item("CODIGO").Index = Grid.CurrentCell.ColumnIndex Then
-                Dim dlgArt As New clsInventario.clsInventario
+                Dim dlgArt As Object = Tardio("clsInventario.clsInventario")
                 dlgArt.Mostrar("")
                 If dlgArt.OK Then
                     Grid.Item(Grid.Columns.Item("CODIGO").Index, Grid.CurrentRow.Index).Value = dlgArt.Codigo

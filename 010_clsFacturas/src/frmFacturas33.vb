@@ -181,7 +181,7 @@ Partial Public Class frmFacturas
 
     '*** CODIGO DE INVENTARIO
     If Grid.Columns("CODIGO").Index = Grid.CurrentCell.ColumnIndex Then
-      With New clsInventario.clsInventario()
+      With Tardio("clsInventario.clsInventario")
         .Mostrar(Buscar)
         If .OK Then
           HelpInventario = .Codigo

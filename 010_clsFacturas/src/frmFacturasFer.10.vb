@@ -137,7 +137,7 @@ Partial Public Class frmFacturasFer
             Next
         End If
 
-        Dim CFDI As New clsCFDI.clsTimbrado
+        Dim CFDI As Object = Tardio("clsCFDI.clsTimbrado")
 
         ' Blank observations leave the property at whatever default the stamping class has.
         If Len(txtObservaciones.Text) > 0 Then CFDI.Observaciones = txtObservaciones.Text
@@ -145,7 +145,7 @@ Partial Public Class frmFacturasFer
         With CFDI
             ' A period invoice is flagged only in CFDI33 mode for the client code "MOSTR".
             If CFDI33 = True And txtCliente.Texto = "MOSTR" Then .FacturaPeriodo = True Else .FacturaPeriodo = False
-            .TipoComprobante = clsCFDI.clsTimbrado.tipoTimbrado.Ingreso
+            .TipoComprobante = TardioEnum("clsCFDI.clsTimbrado+tipoTimbrado", "Ingreso")
             .Cliente = txtCliente.Texto
             .Serie = txtSerie.Texto
             .Folio = txtFolio.Texto

@@ -185,7 +185,7 @@ Partial Public Class frmFacturasFer
 
     End Sub
     Private Sub btnCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancelar.Click
-        Dim oCxC As clsCxC.clsCxC
+        Dim oCxC As Object
         Dim IdMovCardex As Long
 
         If MsgBox("¿Deseas cancelar la Factura?", MsgBoxStyle.YesNo + vbQuestion + MsgBoxStyle.DefaultButton2) = MsgBoxResult.No Then
@@ -206,7 +206,7 @@ Partial Public Class frmFacturasFer
 
         ' With receivables disabled, no validation runs and IdMovCardex stays 0.
         If gloAfectarCxC = False Then GoTo Saltar
-        oCxC = New clsCxC.clsCxC
+        oCxC = Tardio("clsCxC.clsCxC")
 
         If AfectaCxC = True Then
             If lblContado.Text <> "CONTADO" Then
@@ -375,7 +375,7 @@ Saltar:
         ' An empty name after lookup means the entered customer code is not registered.
         If Len(txtNombreCliente.Texto) = 0 Then Mensaje.Mensaje("No se encuentra registrado el ciente que deseas consultar.", "", True, False, True) : txtCliente.Enfoca() : Exit Sub
 
-        Dim oCte As New clsClientes.clsClientes
+        Dim oCte As Object = Tardio("clsClientes.clsClientes")
         oCte.EditarCliente(txtCliente.Texto, False)
 
         Exit Sub

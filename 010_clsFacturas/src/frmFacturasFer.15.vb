@@ -485,7 +485,7 @@ Partial Public Class frmFacturasFer
     End Sub
 
     Private Sub btnHistory_Click(sender As Object, e As EventArgs) Handles btnHistory.Click
-        Dim cls As New clsCxC.clsCxC
+        Dim cls As Object = Tardio("clsCxC.clsCxC")
         cls.DetalleMovimientos(txtSerie.Texto & "-" & txtFolio.Texto)
         cls = Nothing
     End Sub
@@ -503,7 +503,7 @@ Partial Public Class frmFacturasFer
     End Sub
 
     Private Sub txtVendedor_btnClick() Handles txtVendedor.btnClick
-        Dim Vend As New clsClientes.clsVendedores
+        Dim Vend As Object = Tardio("clsClientes.clsVendedores")
         Vend.AyudaVendedores()
         If Vend.Ok Then
             txtVendedor.Texto = Vend.Clave

@@ -34,7 +34,7 @@ Partial Public Class frmFacturasFer
     End Sub
 
     Private Sub btnAnalisisCxC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAnalisisCxC.Click
-        Dim clase As New clsReportesCxC.clsReportesCxC
+        Dim clase As Object = Tardio("clsReportesCxC.clsReportesCxC")
         clase.DetalleAnalisis(txtCliente.Texto, txtNombreCliente.Texto)
         clase = Nothing
     End Sub

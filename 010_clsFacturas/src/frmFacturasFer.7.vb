@@ -225,7 +225,7 @@ Partial Public Class frmFacturasFer
         Dim Codigo As String
         Codigo = ""
         If Grid.Columns("CODIGO").Index = Grid.CurrentCell.ColumnIndex Then
-            Dim obj As New clsInventario.clsInventario
+            Dim obj As Object = Tardio("clsInventario.clsInventario")
 
             obj.Mostrar(Buscar)
 
@@ -589,7 +589,7 @@ Partial Public Class frmFacturasFer
         ElseIf e.KeyCode = Keys.F2 Then
             If Grid.Columns("CODIGO").Index = Grid.CurrentCell.ColumnIndex Then
 
-                Dim obj As New clsInventario.clsInventario
+                Dim obj As Object = Tardio("clsInventario.clsInventario")
 
                 obj.Mostrar("")
 

@@ -223,7 +223,7 @@ Partial Public Class frmFacturasVidrios
     End Sub
 
     Private Sub btnHistory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHistory.Click
-        Dim cls As New clsCxC.clsCxC
+        Dim cls As Object = Tardio("clsCxC.clsCxC")
         cls.DetalleMovimientos(txtSerie.Texto & "-" & txtFolio.Texto)
         cls = Nothing
     End Sub
@@ -235,7 +235,7 @@ Partial Public Class frmFacturasVidrios
     End Sub
 
     Private Sub txtVendedor_btnClick() Handles txtVendedor.btnClick
-        Dim cls As New clsClientes.clsVendedores
+        Dim cls As Object = Tardio("clsClientes.clsVendedores")
         cls.AyudaVendedores()
         If cls.Ok = True Then txtVendedor.Texto = cls.Clave
         cls = Nothing
@@ -275,7 +275,7 @@ Partial Public Class frmFacturasVidrios
 
     End Sub
     Private Sub btnAnalisisCxC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnalisisCxC.Click
-        Dim cls As New clsReportesCxC.clsReportesCxC
+        Dim cls As Object = Tardio("clsReportesCxC.clsReportesCxC")
         cls.DetalleAnalisis(txtCliente.Texto, txtNombreCliente.Texto)
         cls = Nothing
     End Sub

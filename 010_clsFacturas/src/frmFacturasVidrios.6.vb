@@ -196,7 +196,7 @@ Partial Public Class frmFacturasVidrios
 
         If Grid.Columns("CODIGO").Index = Grid.CurrentCell.ColumnIndex Then
 
-            Dim Ayuda As New clsInventario.clsInventario
+            Dim Ayuda As Object = Tardio("clsInventario.clsInventario")
             Ayuda.Mostrar(Buscar)
             If Ayuda.OK Then HelpInventario = Ayuda.Codigo
             Ayuda = Nothing

@@ -24,7 +24,7 @@ Partial Public Class frmFacturasVidrios
                 Totales()
             End If
         ElseIf e.KeyCode = Keys.F2 AndAlso Grid.Columns("CODIGO").Index = Grid.CurrentCell.ColumnIndex Then
-            Dim Productos As New clsInventario.clsInventario
+            Dim Productos As Object = Tardio("clsInventario.clsInventario")
             Productos.Mostrar("")
             If Productos.OK Then Grid.Item(Grid.Columns("CODIGO").Index, Grid.CurrentRow.Index).Value = Productos.Codigo
             Productos = Nothing

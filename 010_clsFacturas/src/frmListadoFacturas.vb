@@ -89,7 +89,7 @@ Public Class frmListadoFacturas
                 vistas.Show()
                 vistas = Nothing
             Case "SMART"
-                Dim smartViews1 = New frmSmartView
+                Dim smartViews1 = Tardio("clsProcesosAlmacen.frmSmartView")
                 If tipoDoctos = famVentas.Facturas Then
                     smartViews1.strVista = strVistaFacturas
                 ElseIf tipoDoctos = famVentas.Remisiones Then
@@ -118,7 +118,7 @@ Public Class frmListadoFacturas
             Case "COMP"
 
             Case "PAGOS"
-                Dim REP = New clsCFDI.clsTimbrado
+                Dim REP = Tardio("clsCFDI.clsTimbrado")
                 REP.CreaComplementos()
             Case "FACTURAPERIODO"
                 ' FACTURARA takes priority over BRIDAZA when both are set.
@@ -139,7 +139,7 @@ Public Class frmListadoFacturas
                     End If
                 End If
             Case "LISTADO"
-                Dim REP = New clsCFDI.clsTimbrado
+                Dim REP = Tardio("clsCFDI.clsTimbrado")
                 REP.Listado()
             Case "EDI"
                 Dim visor As frmVisor

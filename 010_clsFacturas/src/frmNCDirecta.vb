@@ -45,7 +45,7 @@ Public Class frmNCDirecta
             Exit Sub
         End If
 
-        Dim CxC As New clsCxC.clsCxC
+        Dim CxC As Object = Tardio("clsCxC.clsCxC")
         Dim Con As New clsConexiones.clsConexiones
         Dim Cn As New SqlConnection
         Dim Tran As SqlTransaction
@@ -224,7 +224,7 @@ Public Class frmNCDirecta
         Dt = Con.LeerSQL("Select CARGO, ABONO FROM CONCEPTOS_CXC WHERE CONCEPTO='" & Replace(cboSerie.Text, "'", "''") & "'", Cn)
         Cn.Close()
 
-        Dim T As New clsCFDI.clsTimbrado
+        Dim T As Object = Tardio("clsCFDI.clsTimbrado")
 
         With T
             .Serie = cboSerie.Text
@@ -232,9 +232,9 @@ Public Class frmNCDirecta
             ' CARGO is checked before ABONO, so a concept flagged with both becomes Ingreso. Dt(0)
             ' needs the selected series to exist in CONCEPTOS_CXC.
             If Dt(0)("CARGO") = True Then
-                .TipoComprobante = clsCFDI.clsTimbrado.tipoTimbrado.Ingreso
+                .TipoComprobante = TardioEnum("clsCFDI.clsTimbrado+tipoTimbrado", "Ingreso")
             ElseIf Dt(0)("ABONO") = True Then
-                .TipoComprobante = clsCFDI.clsTimbrado.tipoTimbrado.Egreso
+                .TipoComprobante = TardioEnum("clsCFDI.clsTimbrado+tipoTimbrado", "Egreso")
             End If
 
             .Cliente = txtCliente.Texto
@@ -314,7 +314,7 @@ Public Class frmNCDirecta
     End Sub
 
     Private Sub txtCliente_btnClick() Handles txtCliente.btnClick
-        Dim C As New clsClientes.clsClientes
+        Dim C As Object = Tardio("clsClientes.clsClientes")
 
         With C
             .Mostrar()
@@ -375,7 +375,7 @@ Public Class frmNCDirecta
             Exit Sub
         End If
 
-        Dim C As New clsClientes.clsClientes
+        Dim C As Object = Tardio("clsClientes.clsClientes")
         C.EditarCliente(txtCliente.Texto, True)
         Exit Sub
     End Sub

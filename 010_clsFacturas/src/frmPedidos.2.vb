@@ -438,7 +438,7 @@ Partial Public Class frmPedidos
             Exit Sub
         End If
 
-        Dim Clase As New clsClientes.clsClientes
+        Dim Clase As Object = Tardio("clsClientes.clsClientes")
         Clase.EditarCliente(txtCliente.Texto, False)
 
     End Sub

@@ -362,7 +362,7 @@ Public Class frmReferencias
         End If
         If e.KeyCode = Keys.F2 Then
             If Grid.Columns("CODIGO").Index = Grid.CurrentCell.ColumnIndex Then
-                Dim Mov As New clsInventario.clsInventario
+                Dim Mov As Object = Tardio("clsInventario.clsInventario")
                 Mov.Mostrar("")
                 If Mov.OK Then
                     Grid(Grid.Columns("CODIGO").Index, Grid.CurrentRow.Index).Value = Mov.Codigo

@@ -161,11 +161,11 @@ Partial Public Class frmRemisiones
             Exit Sub
         End If
 
-        Dim Cxc As clsCxC.clsCxC = Nothing
+        Dim Cxc As Object = Nothing
         Dim lonMovto As Long
         If gloAfectarCxC = False Then
         Else
-            Cxc = New clsCxC.clsCxC
+            Cxc = Tardio("clsCxC.clsCxC")
             If AfectaCxC = True Then
                 If lblContado.Text <> "CONTADO" Then
                     If Abonos <> 0 Then
@@ -324,7 +324,7 @@ Partial Public Class frmRemisiones
             Mensaje.Mensaje("No se encuentra registrado el ciente que deseas consultar.", "", True, False, True)
             txtCliente.Enfoca()
         Else
-            Dim Modal As New clsClientes.clsClientes
+            Dim Modal As Object = Tardio("clsClientes.clsClientes")
             Modal.EditarCliente(txtCliente.Texto, False)
         End If
     End Sub

@@ -234,7 +234,7 @@ Partial Public Class frmRemisiones
     End Function
 
     Private Sub txtCliente_btnClick() Handles txtCliente.btnClick
-        Dim oCte As New clsClientes.clsClientes
+        Dim oCte As Object = Tardio("clsClientes.clsClientes")
 
         With oCte
 
@@ -429,7 +429,7 @@ Partial Public Class frmRemisiones
     End Sub
 
     Private Sub txtVendedor_btnClick() Handles txtVendedor.btnClick
-        Dim ayuda As New clsClientes.clsVendedores
+        Dim ayuda As Object = Tardio("clsClientes.clsVendedores")
 
         ayuda.AyudaVendedores()
 
@@ -486,7 +486,7 @@ Partial Public Class frmRemisiones
 
     Private Sub btnHistory_Click(sender As Object, e As EventArgs) Handles btnHistory.Click
 
-        Dim oCnx As New clsCxC.clsCxC
+        Dim oCnx As Object = Tardio("clsCxC.clsCxC")
 
         oCnx.DetalleMovimientos(txtSerie.Texto & "-" & txtFolio.Texto)
 
@@ -496,7 +496,7 @@ Partial Public Class frmRemisiones
 
     Private Sub btnAnalisisCxC_Click(sender As Object, e As EventArgs) Handles btnAnalisisCxC.Click
 
-        Dim oCnx As New clsReportesCxC.clsReportesCxC
+        Dim oCnx As Object = Tardio("clsReportesCxC.clsReportesCxC")
         oCnx.DetalleAnalisis(txtCliente.Texto, txtNombreCliente.Texto)
         oCnx = Nothing
 
@@ -582,10 +582,10 @@ Partial Public Class frmRemisiones
 
     End Sub
 
-    Private Enum sAlineacion
-        Izquierda
-        Derecha
-    End Enum
+'    Private Enum sAlineacion
+'        Izquierda
+'        Derecha
+'    End Enum
 
     Private Sub PrintNordavio_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintNordavio.PrintPage
         Dim Fuente As New Font("Arial", 8)

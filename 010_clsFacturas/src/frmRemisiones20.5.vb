@@ -609,7 +609,7 @@ Checarfolio:
             Dim cvSerie As String
             Dim cvfolio As String
 
-            Dim clsCargo As New clsCxC.clsCxC
+            Dim clsCargo As Object = Tardio("clsCxC.clsCxC")
             ' With serie A and folio 15 this gives "A-15". The second value pairs the document
             ' concept with the same folio.
             cvSerie = txtSerie.Texto & "-" & txtFolio.Texto

@@ -14,7 +14,7 @@ Imports clsFiltroVistas.clsFiltroVistas
 Partial Public Class frmRemisiones20
     Inherits System.Windows.Forms.Form
 
-    Private Property cellTextBox As DataGridViewTextBoxEditingControl
+'    Private Property cellTextBox As DataGridViewTextBoxEditingControl
 
     Private Sub LLenaGrid(tabla As DataTable, Ref As String)
         Dim i As Integer
@@ -134,9 +134,9 @@ Partial Public Class frmRemisiones20
             Exit Sub
         End If
 
-        Dim Ver As clsClientes.clsClientes
+        Dim Ver As Object
 
-        Ver = New clsClientes.clsClientes
+        Ver = Tardio("clsClientes.clsClientes")
         Ver.EditarCliente(txtCliente.Texto, False)
 
     End Sub
@@ -195,7 +195,7 @@ Partial Public Class frmRemisiones20
 #Region "Barra Menu"
 
     Private Sub btnCancelar_Click(sender As Object, e As EventArgs) Handles btnCancelar.Click
-        Dim CLib As clsCxC.clsCxC
+        Dim CLib As Object
         Dim folio As Long
 
         ' The default button is No, so pressing Enter does not cancel the note.
@@ -205,7 +205,7 @@ Partial Public Class frmRemisiones20
 
         If gloAfectarCxC = False Then
         Else
-            CLib = New clsCxC.clsCxC
+            CLib = Tardio("clsCxC.clsCxC")
 
             If AfectaCxC Then
                 ' A credit note with payments applied cannot be cancelled until those payments are

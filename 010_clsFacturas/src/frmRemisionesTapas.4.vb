@@ -595,7 +595,7 @@ Continua7:
         End If
 
         ' Creamos el Cargo
-        Dim Cobrar1 As New clsCxC.clsCxC
+        Dim Cobrar1 As Object = Tardio("clsCxC.clsCxC")
         ' The charge carries two keys. The document number is series-folio and the reference is
         ' concept-folio, for example "A-120" and "REM-120" for folio 120.
         Dim DFolio As String = txtSerie.Texto + "-" + txtFolio.Texto

@@ -22,7 +22,7 @@ Partial Public Class frmRemisionesTapas
     End Sub
 
     Private Sub txtCliente_btnClick() Handles txtCliente.btnClick
-        Dim Aux As New clsClientes.clsClientes
+        Dim Aux As Object = Tardio("clsClientes.clsClientes")
         With Aux
             .Mostrar()
             If .OK Then

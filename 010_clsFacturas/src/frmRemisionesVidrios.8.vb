@@ -67,7 +67,7 @@ Partial Public Class frmRemisionesVidrios
     End Sub
 
     Private Sub btnCancelar_Click(sender As Object, e As EventArgs) Handles btnCancelar.Click
-        Dim Cuentas As clsCxC.clsCxC
+        Dim Cuentas As Object
         Dim CXCCteID As Long
         Dim dtRenglon As DataRow
         Dim dt As DataTable
@@ -83,7 +83,7 @@ Partial Public Class frmRemisionesVidrios
         ' When receivables are off globally, the payment check and the receivable lookup are
         ' skipped entirely.
         If Not gloAfectarCxC Then GoTo SiguientePaso
-        Cuentas = New clsCxC.clsCxC
+        Cuentas = Tardio("clsCxC.clsCxC")
         If AfectaCxC Then
             If lblContado.Text <> "CONTADO" Then
                 ' A credit note with payments applied cannot be cancelled until those payments are
@@ -237,7 +237,7 @@ SiguientePaso:
     End Sub
 
     Private Sub btnCliente_Click(sender As Object, e As EventArgs) Handles btnCliente.Click
-        Dim objCliente As clsClientes.clsClientes
+        Dim objCliente As Object
         ' Permission 1102 is checked before anything else.
         If Not Acceso.Acceso(1102, True, "") Then Exit Sub
 
@@ -251,7 +251,7 @@ SiguientePaso:
             txtCliente.Enfoca()
             Exit Sub
         Else
-            objCliente = New clsClientes.clsClientes
+            objCliente = Tardio("clsClientes.clsClientes")
             objCliente.EditarCliente(txtCliente.Texto, False)
         End If
     End Sub
@@ -450,8 +450,8 @@ SiguientePaso:
     End Function
 
     Private Sub txtCliente_btnClick() Handles txtCliente.btnClick
-        Dim objAyuda As clsClientes.clsClientes
-        objAyuda = New clsClientes.clsClientes
+        Dim objAyuda As Object
+        objAyuda = Tardio("clsClientes.clsClientes")
 
         With objAyuda
             .Mostrar()

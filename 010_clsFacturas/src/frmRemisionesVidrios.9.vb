@@ -240,7 +240,7 @@ Partial Public Class frmRemisionesVidrios
         DatosVendedor()
     End Sub
     Private Sub txtVendedor_btnClick() Handles txtVendedor.btnClick
-        Dim Clientes As New clsClientes.clsVendedores
+        Dim Clientes As Object = Tardio("clsClientes.clsVendedores")
         Clientes.AyudaVendedores()
         If Clientes.Ok Then txtVendedor.Texto = Clientes.Clave
         Clientes = Nothing
@@ -279,14 +279,14 @@ Partial Public Class frmRemisionesVidrios
         txtFechaVencimiento.Fecha = IncrementaFecha(txtFecha.Fecha, txtDiasCredito.Texto)
     End Sub
     Private Sub btnHistory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHistory.Click
-        Dim CxC As New clsCxC.clsCxC()
+        Dim CxC As Object = Tardio("clsCxC.clsCxC")
 
         ' Movements are looked up by the key "SERIE-FOLIO", for example "A-125".
         CxC.DetalleMovimientos(txtSerie.Texto & "-" & txtFolio.Texto)
         CxC = Nothing
     End Sub
     Private Sub btnAnalisisCxC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnalisisCxC.Click
-        Dim CxC As New clsReportesCxC.clsReportesCxC
+        Dim CxC As Object = Tardio("clsReportesCxC.clsReportesCxC")
         CxC.DetalleAnalisis(txtCliente.Texto, txtNombreCliente.Texto)
         CxC = Nothing
     End Sub

@@ -468,7 +468,7 @@ Public Class frmVisor
             Exit Function
         End If
 
-        Dim CRCA As New clsCxC.clsCxC
+        Dim CRCA As Object = Tardio("clsCxC.clsCxC")
         Dim Referencia As String
         Dim Documento As String
         Referencia = txtSerie.Texto + "-" + txtFolio.Texto

@@ -78,7 +78,7 @@ Module modFacturas
         AppPath = Ruta
     End Function
 
-    Public Function ObtenerDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, ByVal ValorDeft As String) As String
+    Public Function ObtenerDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, Optional ByVal ValorDeft As String = "0") As String
         'Esta funcion nos devuelva un elemnto de nuestro archivo INI
         Dim Ini As New clsIni
         Ini.FileName = Archivo

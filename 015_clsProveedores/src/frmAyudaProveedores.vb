@@ -234,8 +234,8 @@ Public Class frmAyudaProveedores
     Public Function AppPath() As String
         'obtiene la ruta del ejecutable
         Dim tmp As String = Reflection.Assembly.GetExecutingAssembly().Location.ToString
-        ' Cuts the path at its last backslash, so "dir\app.exe" becomes "dir".
-        Return tmp.Remove(tmp.LastIndexOf("\"), tmp.Length - tmp.LastIndexOf("\"))
+        ' The folder of the file, so "dir\app.exe" becomes "dir".
+        Return System.IO.Path.GetDirectoryName(tmp)
     End Function
 
     Function ObtenerDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, ByVal ValorDeft As String) As String
@@ -287,7 +287,7 @@ Public Class frmAyudaProveedores
     End Sub
 
     Private Sub btnNuevo_Click(sender As Object, e As EventArgs) Handles btnNuevo.Click
-        Dim frm As New clsProveedores.frmProveedores
+        Dim frm As New Global.clsProveedores.frmProveedores
         ' Opened non-modally; the grid shows the new supplier only after the next Filtrar.
         frm.Show()
         frm = Nothing

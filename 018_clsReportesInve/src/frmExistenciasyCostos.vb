@@ -39,7 +39,7 @@ Public Class frmExistenciasyCostos
 
 
         Dim Con As New SqlConnection, Cmd As SqlCommand, Sm As String, Rs As SqlDataReader
-        Dim clsCon As New clsConexiones
+        Dim clsCon As New clsConexiones.clsConexiones
 
         If clsCon.Conexion(Con) = False Then
             MsgBox("No se pudo establecer conexión")
@@ -87,7 +87,7 @@ Public Class frmExistenciasyCostos
         Dim Mc As String
         Dim Sm As String
         Dim Rs As SqlDataReader, Cn As New SqlConnection, Cm As SqlCommand
-        Dim clsCon As New clsConexiones
+        Dim clsCon As New clsConexiones.clsConexiones
 
         If clsCon.Conexion(Cn) = False Then
             MsgBox("No se pudo establecer conexión")
@@ -237,7 +237,7 @@ Public Class frmExistenciasyCostos
             Sql = "SELECT CODIGO, DESCRIPCION, P_IVA AS [%IVA], P_IEPS AS [%IEPS], LINEA, MARCA, PROVEEDOR, EXISTENCIA, CTO_PIVOTE AS COSTO, ULT_COSTO FROM INVENTARIO " & strCondiciones
         End If
 
-        Dim clsCon As New clsConexiones
+        Dim clsCon As New clsConexiones.clsConexiones
         Dim mTabla As New DataTable
         Dim Cn As New SqlConnection
         clsCon.Conexion(Cn)
@@ -516,7 +516,7 @@ Public Class frmExistenciasyCostos
         F.ShowDialog()
         If F.Ok = False Then Exit Sub
         Cursor = Cursors.WaitCursor
-        Dim Sql As String, clsCon As clsConexiones
+        Dim Sql As String, clsCon As clsConexiones.clsConexiones
         Dim Cnn As SqlConnection
         Dim DS As DataSet
         Dim Da As SqlDataAdapter
@@ -524,7 +524,7 @@ Public Class frmExistenciasyCostos
         ' computed columns of the grid.
         Sql = "SELECT * FROM INVENTARIO " & strCondiciones
 
-        clsCon = New clsConexiones()
+        clsCon = New clsConexiones.clsConexiones()
         Cnn = New SqlConnection
         clsCon.Conexion(Cnn)
         DS = New DataSet

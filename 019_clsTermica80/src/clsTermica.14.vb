@@ -57,7 +57,7 @@ Partial Public Class clsTermica
         Añade(Texto6, eTipo.Normal, True)
         ' This is the time of printing, not of the sale, so a reprint shows the new time. "hh"
         ' with "tt" gives a 12-hour clock, for example 02:30 PM.
-        Añade("FECHA: " & Format(Date.Now, "dd/MMM/yy") & " " & Format(Date.Now, "hh:mm tt"), eTipo.Normal, True)
+        Añade("FECHA: " & Strings.Format(Date.Now, "dd/MMM/yy") & " " & Strings.Format(Date.Now, "hh:mm tt"), eTipo.Normal, True)
         Añade("FOLIO: " & Cabezas(0).Item("FOLIO") & " USR: " & DameUsuario(Cabezas(0).Item("USUARIO"), Conn, SQLConn), eTipo.Normal)
         Añade("", Pequeña, True)
 
@@ -111,7 +111,7 @@ Partial Public Class clsTermica
         Dim TotalPzs As Boolean = ObtenerDatosIni(AppPath() & "\DatosTicket.ini", "DATOS", "TOTALPIEZAS", False)
         If TotalPzs = True Then
             ' Pieces can be fractional and use two decimals, so 1234.5 prints as 1,234.50.
-            Añade("TOTAL PARTIDAS: " & P.Partidas & ", PIEZAS: " & Format(P.Piezas, "#,##0.00"), Pequeña)
+            Añade("TOTAL PARTIDAS: " & P.Partidas & ", PIEZAS: " & Strings.Format(P.Piezas, "#,##0.00"), Pequeña)
             Añade("", Pequeña, True)
 
         End If

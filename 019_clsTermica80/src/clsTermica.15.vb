@@ -4,7 +4,6 @@ Imports System.Data.SqlClient
 
 Partial Public Class clsTermica
 
-    Private Property DocumentoAImprimir As PrintDocument
 
     ''' <summary>
     ''' FORMATO DE 40 COLUMNAS

@@ -3,7 +3,6 @@ Imports iTextSharp.text.pdf
 Imports iTextSharp.text
 Partial Public Class clsTermica
 
-    Private WithEvents DocumentoAImprimir, Almacen As PrintDocument
 
 #Region "Imprime Almacén"
     ''' <summary>

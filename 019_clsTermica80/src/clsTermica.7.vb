@@ -6,7 +6,6 @@ Imports System.Data.SqlClient
 
 Partial Public Class clsTermica
     'Declaraciones
-    Private Property DocumentoSelrolin As PrintDocument
 
 #Region "ImprimirTicket"
 #Region "Pedido"

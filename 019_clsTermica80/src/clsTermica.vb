@@ -98,7 +98,7 @@ Partial Public Class clsTermica
     ''' Appends an item row. It shares the same buffer and counter as Añade, so lines and rows keep
     ''' their call order.
     ''' </summary>
-    Private Sub AñadePartida(ByVal Codigo As String, ByVal Cantidad As Double, ByVal Descripcion As String, ByVal Precio As Double, ByVal Total As Double, ByVal Tipo As eTipo, Optional ByVal DescripcionBis As String = "", Optional ByVal Observaciones As String = "")
+    Private Sub AñadePartida(ByVal Codigo As String, ByVal Cantidad As Double, ByVal Descripcion As String, Optional ByVal Precio As Double = 0, Optional ByVal Total As Double = 0, Optional ByVal Tipo As eTipo = eTipo.Normal, Optional ByVal DescripcionBis As String = "", Optional ByVal Observaciones As String = "")
         If ContadorR = -1 Then ReDim txt40(0)
         ContadorR += 1
         ReDim Preserve txt40(ContadorR)

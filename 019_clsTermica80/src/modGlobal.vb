@@ -9,14 +9,14 @@ Module modGlobal
     Public Function AppPath() As String
         Dim sPath As String
         sPath = Assembly.GetExecutingAssembly().Location.ToString()
-        Return sPath.Remove(sPath.LastIndexOf("\"), sPath.Length - sPath.LastIndexOf("\"))
+        Return System.IO.Path.GetDirectoryName(sPath)
     End Function
 
     ''' <summary>
     ''' Reads one key through a fresh ClsIni and passes ValorDeft as the fallback. Nothing is kept
     ''' between calls.
     ''' </summary>
-    Public Function ObtenerDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, ByVal ValorDeft As String) As String
+    Public Function ObtenerDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, Optional ByVal ValorDeft As String = "") As String
         Dim IniFile As New ClsIni
         IniFile.FileName = Archivo
         ObtenerDatosIni = IniFile.GetString(Seccion, Campo, ValorDeft)

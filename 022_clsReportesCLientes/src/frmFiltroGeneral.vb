@@ -165,7 +165,7 @@ Public Class frmFiltroGeneral
         Dim strRuta As String
         strRuta = AppPath()
         ' Keeps only the drive of AppPath: "C:\Sistema\Bin" gives "C:\XML\GeneralClientes.xml".
-        strRuta = Mid(AppPath(), 1, 2) & "\XML\GeneralClientes.xml"
+        strRuta = System.IO.Path.GetPathRoot(AppPath()) & "XML\GeneralClientes.xml"
         ' WriteSchema stores the column definitions with the rows, so the file can be read back
         ' with its types.
         Dt.WriteXml(strRuta, XmlWriteMode.WriteSchema)

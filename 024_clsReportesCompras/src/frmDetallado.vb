@@ -158,15 +158,15 @@ Public Class frmDetallado
         Ds.Tables(1).TableName = "DETALLES"
         Cnn = Nothing
         Archivo = AppPath()
-        ' Keeps only the first two characters of the application path, the drive. For example,
+        ' Keeps only the drive of the application path. For example,
         ' "C:\App" gives "C:\XML\DetComp.xml".
-        Archivo = Mid(AppPath(), 1, 2) & "\XML\DetComp.xml"
+        Archivo = System.IO.Path.GetPathRoot(AppPath()) & "XML\DetComp.xml"
         ' The schema is written with the data so the column types travel with the file the report
         ' reads.
         Ds.WriteXml(Archivo, XmlWriteMode.WriteSchema)
 
         Dim Rep As New clsReportesImpresiones
-        Rep.Modo = clsReportesImpresiones.ModoReporte.HORIZONTAL
+        Rep.Modo = clsReportesImpresiones.ModoReporte.Reporte
         Rep.Titulo = txtTitulo.Texto
         Rep.Periodo = "Periodo: " & txtDesde.Fecha & " al " & txtHasta.Fecha
         Rep.SeleccionFormato(txtFormato.Texto, Archivo)

@@ -131,9 +131,9 @@ Public Class frmFiltro
         Cnn = Nothing
         Dim Archivo As String
         Archivo = AppPath()
-        ' The first two characters of AppPath are the drive, so the file goes to a folder such as
-        ' C:\XML on the program's drive.
-        Archivo = Mid(AppPath(), 1, 2) & "\XML\GenComp.xml"
+        ' The root of AppPath is the drive, so the file goes to a folder such as C:\XML on the
+        ' program's drive.
+        Archivo = System.IO.Path.GetPathRoot(AppPath()) & "XML\GenComp.xml"
         Ds.WriteXml(Archivo, XmlWriteMode.WriteSchema)
         With New ReportesImpresiones.clsReportesImpresiones
             .Modo = 2

@@ -30,9 +30,9 @@ Module modSincronizar
 
         iI = vsFile.LastIndexOf("\")
 
-        ' Keeps everything before the last backslash, so "C:\Apps\Sync.exe" gives "C:\Apps" with
-        ' no trailing backslash. Callers add "\Cloud.ini" themselves.
-        AppPath = vsFile.Remove(iI, vsFile.Length - iI)
+        ' Keeps the folder, so "C:\Apps\Sync.exe" gives "C:\Apps" with no trailing separator.
+        ' Callers add "\Cloud.ini" themselves.
+        AppPath = System.IO.Path.GetDirectoryName(vsFile)
 
     End Function
 

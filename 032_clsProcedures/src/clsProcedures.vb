@@ -30,7 +30,7 @@ Public Class clsProcedures
         Dim ruta As String
 
         ruta = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString()
-        AppPath = ruta.Remove(ruta.LastIndexOf("\"), ruta.Length - ruta.LastIndexOf("\"))
+        AppPath = System.IO.Path.GetDirectoryName(ruta)
 
     End Function
 

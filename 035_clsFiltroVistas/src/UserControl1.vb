@@ -10,6 +10,11 @@ Public Class UserControl1
         Numero = 2
         Fecha = 3
         Booleano = 4
+        ' The same types under the names 013 frmSmartView uses.
+        tcCaracter = 1
+        tcNumerico = 2
+        tcFecha = 3
+        tcLogico = 4
     End Enum
 
     Public Property Campo() As String

@@ -188,9 +188,8 @@ Public Class frmFiltroGeneral
 
         Dim Arch As String
         Arch = AppPath()
-        ' Keeps only the first two characters of the application path, the drive. For example,
-        ' "C:\Sistema\Bin" gives "C:\XML\GeneralProveedores.xml".
-        Arch = Mid(AppPath(), 1, 2) & "\XML\GeneralProveedores.xml"
+        ' Keeps only the drive of AppPath: "C:\Sistema\Bin" gives "C:\XML\GeneralProveedores.xml".
+        Arch = System.IO.Path.GetPathRoot(AppPath()) & "XML\GeneralProveedores.xml"
         ' The schema is written into the file so the column types come back when the XML is read.
         Dts.WriteXml(Arch, XmlWriteMode.WriteSchema)
         Me.Cursor = Cursors.Default

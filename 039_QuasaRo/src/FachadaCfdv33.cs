@@ -24,7 +24,7 @@ namespace QuasaRo
 	/// <summary>
 	/// Fachada para la elaboración del Cfdi versión 3.3.
 	/// </summary>
-	public class FachadaCfdv33
+	public partial class FachadaCfdv33
 	{
 		#region [Variables privadas & constructores]
 

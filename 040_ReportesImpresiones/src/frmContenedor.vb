@@ -389,7 +389,7 @@ Public Class frmContenedor
     Public Function AppPath() As String
         AppPath = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
         ' Drops the file name from the assembly location, so "C:\App\Prog.exe" gives "C:\App".
-        AppPath = AppPath.Remove(AppPath.LastIndexOf("\"), AppPath.Length - AppPath.LastIndexOf("\"))
+        AppPath = System.IO.Path.GetDirectoryName(AppPath)
     End Function
 
     Private Sub btnPDFOtros_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -525,9 +525,9 @@ Public Class frmContenedor
 
             Leyenda = vbCrLf & vbCrLf & vbCrLf & " Serie: " & Serie & ", Folio: " & Folio
 
-            smtpClient.Port = 587
-            smtpClient.Host = Smtp_Host
-            smtpClient.EnableSsl = True
+            smtpClient.Port = ObtenerDatosIni(AppPath() & "\Conf.ini", "MAIL", "PUERTO", "587")
+            smtpClient.Host = ObtenerDatosIni(AppPath() & "\Conf.ini", "MAIL", "SERVIDOR", Smtp_Host)
+            smtpClient.EnableSsl = ObtenerDatosIni(AppPath() & "\Conf.ini", "MAIL", "SSL", "True")
             smtpClient.Credentials = New System.Net.NetworkCredential(from_email, from_password)
 
             message = New System.Net.Mail.MailMessage()

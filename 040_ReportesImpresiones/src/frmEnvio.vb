@@ -106,11 +106,11 @@ Public Class frmEnvio
     End Sub
     ''' <summary>
     ''' Folder of the running assembly with no trailing backslash, e.g. C:\App\Facturas.exe gives
-    ''' C:\App. If the path has no backslash, LastIndexOf gives -1 and Remove throws.
+    ''' C:\App.
     ''' </summary>
     Public Function AppPath() As String
         Dim x As String = System.Reflection.Assembly.GetExecutingAssembly().Location.ToString
-        Return x.Remove(x.LastIndexOf("\"), (x.Length - x.LastIndexOf("\")))
+        Return System.IO.Path.GetDirectoryName(x)
     End Function
 
 End Class

@@ -19,17 +19,17 @@ Public Class frmImprimir
             pbCodigos.Image = CType(imageCodigos, Image)
         End If
 
-        If File.Exists("c:\renrero.net\Codigobarras.jpg") Then
-            File.Delete("c:\renrero.net\Codigobarras.jpg")
+        If File.Exists(System.IO.Path.Combine(AppPath(), "Codigobarras.jpg")) Then
+            File.Delete(System.IO.Path.Combine(AppPath(), "Codigobarras.jpg"))
         End If
 
         ' The report layout reads the barcode from this file, so it is written before the report
         ' loads.
-        imageCodigos.Save("c:\renrero.net\Codigobarras.jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+        imageCodigos.Save(System.IO.Path.Combine(AppPath(), "Codigobarras.jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
 
         Dim strRutaInforme As String, strRutaDatos As String
         strRutaInforme = AppPath() & "\Remision.rpt"
-        strRutaDatos = "c:\XML\Factura.xml"
+        strRutaDatos = System.IO.Path.GetPathRoot(AppPath()) & "XML\Factura.xml"
 
 
         ' Replaces the path set above with the RUTAFORMATOCXC entry of Conf.ini, so Remision.rpt

@@ -33,6 +33,9 @@ Partial Class frmMenuPrincipal
         Me.mnuCuentas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPOS = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuReportes = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuRepProveedoresGeneral = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuRepComprasGeneral = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuRepComprasDetallado = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuConfiguracion = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuParametros = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuConceptosCxC = New System.Windows.Forms.ToolStripMenuItem()
@@ -105,8 +108,24 @@ Partial Class frmMenuPrincipal
         '
         'mnuReportes
         '
+        Me.mnuReportes.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuRepComprasGeneral, Me.mnuRepComprasDetallado, Me.mnuRepProveedoresGeneral})
         Me.mnuReportes.Name = "mnuReportes"
         Me.mnuReportes.Text = "&Reportes"
+        '
+        'mnuRepProveedoresGeneral
+        '
+        Me.mnuRepProveedoresGeneral.Name = "mnuRepProveedoresGeneral"
+        Me.mnuRepProveedoresGeneral.Text = "Proveedores: reporte general"
+        '
+        'mnuRepComprasGeneral
+        '
+        Me.mnuRepComprasGeneral.Name = "mnuRepComprasGeneral"
+        Me.mnuRepComprasGeneral.Text = "Compras: reporte general"
+        '
+        'mnuRepComprasDetallado
+        '
+        Me.mnuRepComprasDetallado.Name = "mnuRepComprasDetallado"
+        Me.mnuRepComprasDetallado.Text = "Compras: reporte detallado"
         '
         'mnuConfiguracion
         '
@@ -199,6 +218,9 @@ Partial Class frmMenuPrincipal
     Friend WithEvents mnuCuentas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuPOS As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuReportes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRepProveedoresGeneral As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRepComprasGeneral As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRepComprasDetallado As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuConfiguracion As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuParametros As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuConceptosCxC As System.Windows.Forms.ToolStripMenuItem

@@ -43,6 +43,28 @@ Public Class frmMenuPrincipal
     '       Forma.Show()
     '   End Sub
 
+    ' 024 purchase reports of purchases (family 2), with the permissions of their MENUS leaves (COMP).
+    Private Sub mnuRepComprasGeneral_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRepComprasGeneral.Click
+        If Not Acceso.Acceso(1016, True, "") Then Exit Sub
+        Dim Reporte As New clsReportesCompras.clsReporte
+        Reporte.TipoDocumento = 2
+        Reporte.Reporte("GENERAL")
+    End Sub
+
+    Private Sub mnuRepComprasDetallado_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRepComprasDetallado.Click
+        If Not Acceso.Acceso(1017, True, "") Then Exit Sub
+        Dim Reporte As New clsReportesCompras.clsReporte
+        Reporte.TipoDocumento = 2
+        Reporte.Reporte("DETALLADO")
+    End Sub
+
+    ' 038 general suppliers report, with the permission of its MENUS leaf (PROV); the supplier catalogue's tree opens it too.
+    Private Sub mnuRepProveedoresGeneral_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRepProveedoresGeneral.Click
+        If Not Acceso.Acceso(1219, True, "") Then Exit Sub
+        Dim Reporte As New clsReportesProveedores.clsReportesProveedores
+        Reporte.Reporte("GENERAL")
+    End Sub
+
     '-------------------------CONFIGURACION-------------------------
     Private Sub mnuParametros_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuParametros.Click
         If Not Acceso.Acceso(1302, True, "") Then Exit Sub

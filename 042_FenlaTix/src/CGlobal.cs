@@ -7,7 +7,7 @@ using FenlaTix.Extensions;
 
 namespace FenlaTix
 {
-    public static class CGlobal
+    public static partial class CGlobal
     {
 	
 
@@ -33,7 +33,7 @@ namespace FenlaTix
 	    /// A blank value yields null only when allowNull is set, otherwise false. Text that
 	    /// bool.TryParse rejects yields false.
 	    /// </summary>
-	    public static bool? GetSafeBool(string value, bool allowNull)
+	    public static bool? GetSafeBool(this string value, bool allowNull)
 	    {
 		    if (ComprobarCampo(value))
 		    {
@@ -55,7 +55,7 @@ namespace FenlaTix
         /// Blank input returns null whatever allowNull says. Non-numeric text still throws from
         /// decimal.Parse.
         /// </summary>
-        public static decimal? GetSafeDecimal(string value, bool allowNull)
+        public static decimal? GetSafeDecimal(this string value, bool allowNull)
         {
             if (ComprobarCampo(value))
                 return GetSafeDecimal(value);
@@ -63,7 +63,7 @@ namespace FenlaTix
                 return null;
         }
 
-        public static decimal GetSafeDecimal(string value)
+        public static decimal GetSafeDecimal(this string value)
         {
             if (ComprobarCampo(value))
                 return decimal.Parse(value, System.Globalization.NumberStyles.Any);
@@ -80,7 +80,7 @@ namespace FenlaTix
         /// Returns false for null, DBNull and any value whose ToString is empty or whitespace only,
         /// and true for everything else.
         /// </summary>
-        public static bool ComprobarCampo(object campo)
+        public static bool ComprobarCampo(this object campo)
         {
             bool o = true;
             if (campo != null)
@@ -156,7 +156,7 @@ namespace FenlaTix
 	    /// allowNull is never read. Empty or unparseable text always returns null, and matching
 	    /// ignores case.
 	    /// </summary>
-	    public static T? GetSafeEnumParse<T>(string text, bool allowNull) where T : struct
+	    public static T? GetSafeEnumParse<T>(this string text, bool allowNull) where T : struct
 	    {
             if (string.IsNullOrEmpty(text))
                 return null;
@@ -174,7 +174,7 @@ namespace FenlaTix
 		/// Throws a new Exception that carries only the innermost exception's message, so the
 		/// original type and stack trace are lost.
 		/// </summary>
-		public static T GetSafeEnumParse<T>(string text) where T : struct
+		public static T GetSafeEnumParse<T>(this string text) where T : struct
 	    {
 			try
 			{
@@ -187,7 +187,7 @@ namespace FenlaTix
 	    }
      
 
-        public static DateTime? GetSafeDateTime(string value, bool allowNull)
+        public static DateTime? GetSafeDateTime(this string value, bool allowNull)
         {
 	        if (!ComprobarCampo(value))
 				return null;

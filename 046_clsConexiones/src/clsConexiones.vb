@@ -65,6 +65,8 @@ Public Class clsConexiones
         Return Conectar(Cnl, "CADENACONEXION2")
     End Function
 
+    ' The other store's database of one customer variant; the code names no key for it, so it
+    ' reads CADENACONEXIONPONCHO beside the other two.
     Public Function ConexionPoncho(ByRef Cnl As SqlConnection) As Boolean
         Return Conectar(Cnl, "CADENACONEXIONPONCHO")
     End Function
@@ -283,7 +285,8 @@ Public Class clsConexiones
         Return Folio
     End Function
 
-    ' Cost of the product: COSTO_PROM, or CTO_PIVOTE when Conf.ini USARCOSTO=CAPTURADO.
+    ' Cost of the product: COSTO_PROM, or CTO_PIVOTE when Conf.ini USARCOSTO=CAPTURADO. Every caller
+    ' passes Tipo as 0; it changes nothing.
     Public Function DameCosto(ByVal Codigo As String, ByVal Cnl As SqlConnection, ByVal Trans As SqlTransaction, Optional ByVal Tipo As Integer = 0) As Double
         Dim Campo As String = If(LeeConf("USARCOSTO") = "CAPTURADO", "CTO_PIVOTE", "COSTO_PROM")
         Dim Comando As New SqlCommand("Select " & Campo & " from Inventario where Codigo=@Codigo", Cnl)
@@ -297,6 +300,7 @@ Public Class clsConexiones
         Return DameCosto(Codigo, Cnl, Nothing)
     End Function
 
+    ' Stock of the product in INVENTARIO; the only caller passes Bodega as "" (all warehouses).
     Public Function Existencia(ByVal Codigo As String, ByVal Bodega As String) As Double
         Dim Cnl As New SqlConnection
         If Not Conexion(Cnl) Then Return 0

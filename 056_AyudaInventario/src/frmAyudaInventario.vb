@@ -3,6 +3,7 @@ Imports System.Data.SqlClient
 Public Class frmAyudaInventario
     Public Costos As Boolean
     Public Codigo As String = ""
+    Public Ok As Boolean
 
     Private Sub frmAyudaInventario_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Buscar()
@@ -30,6 +31,7 @@ Public Class frmAyudaInventario
     Private Sub Regresa()
         If Grid.CurrentRow Is Nothing Then Exit Sub
         Codigo = Grid.CurrentRow.Cells("CODIGO").Value.ToString()
+        Ok = True
         DialogResult = DialogResult.OK
     End Sub
 

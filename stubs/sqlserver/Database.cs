@@ -15,7 +15,7 @@ sealed class Col { public string Name; public K Kind; public byte Prec = 18, Sca
 /// <summary>One statement's outcome: a result set (Cols != null) or a row count; Cmd is the DONE curcmd.</summary>
 sealed class Result { public List<Col> Cols; public List<object[]> Rows = new(); public long Count; public ushort Cmd; }
 
-sealed class SqlFail : Exception { public int Number; public SqlFail(string m, int n = 50000) : base(m) { Number = n; } }
+sealed class SqlFail : Exception { public int Number; public string Sql; public SqlFail(string m, int n = 50000) : base(m) { Number = n; } }
 
 sealed class Database
 {
@@ -48,6 +48,11 @@ sealed class Database
         conn = new SqliteConnection($"Data Source={File};Pooling=False");
         conn.Open();
         Scalar("PRAGMA synchronous = OFF");
+        // Case-insensitive text like SQL Server's CI collations, for every letter (SQLite's own NOCASE and LIKE fold ASCII only)
+        var ci = CultureInfo.GetCultureInfo("es-MX").CompareInfo;
+        conn.CreateCollation("NOCASE", (a, b) => ci.Compare(a, b, CompareOptions.IgnoreCase));
+        conn.CreateFunction("like", (string pattern, object value) => Like(pattern, value, null), true);
+        conn.CreateFunction("like", (string pattern, object value, string esc) => Like(pattern, value, esc), true);
         // Bodies of these two server functions are not in the program; read here from CXC (see README).
         // TraerAbonosFecha(cliente, referencia, 'A' abonos (TABONO) | 'C' cargos (TCARGO), fecha): movements of the document up to the date.
         conn.CreateFunction("TraerAbonosFecha", (object cli, object refe, object tipo, object fecha) =>
@@ -60,6 +65,32 @@ sealed class Database
         dateCols = null;
     }
 
+    static readonly Dictionary<string, Regex> Likes = new();
+
+    // T-SQL LIKE: % _ [set] [^set], case-insensitive
+    static bool? Like(string pattern, object value, string esc)
+    {
+        if (pattern == null || value == null) return null;
+        Regex rx;
+        lock (Likes)
+            if (!Likes.TryGetValue(pattern + "\0" + esc, out rx))
+            {
+                var sb = new System.Text.StringBuilder("^");
+                for (int i = 0; i < pattern.Length; i++)
+                {
+                    char c = pattern[i];
+                    if (esc != null && esc.Length == 1 && c == esc[0] && i + 1 < pattern.Length) sb.Append(Regex.Escape(pattern[++i].ToString()));
+                    else if (c == '%') sb.Append(".*");
+                    else if (c == '_') sb.Append('.');
+                    else if (c == '[' && pattern.IndexOf(']', i + 1) is int e && e > i + 1)
+                    { var set = pattern.Substring(i + 1, e - i - 1); sb.Append('[').Append(set[0] == '^' ? "^" + set[1..].Replace("\\", "\\\\") : set.Replace("\\", "\\\\")).Append(']'); i = e; }
+                    else sb.Append(Regex.Escape(c.ToString()));
+                }
+                Likes[pattern + "\0" + esc] = rx = new Regex(sb.Append('$').ToString(), RegexOptions.IgnoreCase | RegexOptions.Singleline | RegexOptions.CultureInvariant);
+            }
+        return rx.IsMatch(System.Convert.ToString(value, CultureInfo.InvariantCulture));
+    }
+
     object Scalar(string sql, params object[] args)
     {
         var db = conn.Handle;
@@ -67,7 +98,9 @@ sealed class Database
         try
         {
             for (int i = 0; i < args.Length; i++) Bind(st, i + 1, args[i]);
-            return raw.sqlite3_step(st) == raw.SQLITE_ROW ? Value(st, 0) : null;
+            int rc = raw.sqlite3_step(st);
+            Check(rc);
+            return rc == raw.SQLITE_ROW ? Value(st, 0) : null;
         }
         finally { st.Dispose(); }
     }
@@ -121,7 +154,8 @@ sealed class Database
                     case "BACKUP": BackupRestore(s.Toks, pars, true); emit(new Result()); continue;
                     case "RESTORE": BackupRestore(s.Toks, pars, false); emit(new Result()); continue;
                 }
-                Exec(s, pars, emit);
+                try { Exec(s, pars, emit); }
+                catch (SqlFail e) { e.Sql = s.Sql; throw; }
                 if (s.Kind is "CREATE" or "ALTER" or "DROP") dateCols = null;
             }
         }

@@ -29,7 +29,7 @@ static class Program
             foreach (var batch in Regex.Split(File.ReadAllText(script), @"^\s*GO\s*$", RegexOptions.Multiline | RegexOptions.IgnoreCase))
             {
                 try { db.Run(batch, null, _ => { }); }
-                catch (SqlFail e) { errors++; Console.Error.WriteLine($"{script}: {e.Message}"); }
+                catch (SqlFail e) { errors++; Console.Error.WriteLine($"{script}: {e.Message} in: {e.Sql}"); }
             }
             if (errors > 0) { File.Delete(db.File); Console.Error.WriteLine($"{script}: {errors} error(s); database {name} not created"); return 1; }
             Console.WriteLine($"loaded {script} into {name}");
@@ -54,7 +54,7 @@ sealed class Session
     int packetSize = 4096; Database db; long txDesc; static long lastTx;
     static readonly bool Trace = Environment.GetEnvironmentVariable("STANDIN_SQL_TRACE") == "1";
 
-    public Session(TcpClient c, int id) { client = c; ns = c.GetStream(); spid = id; }
+    public Session(TcpClient c, int id) { client = c; c.NoDelay = true; ns = c.GetStream(); spid = id; }
 
     public void Serve()
     {
@@ -108,8 +108,10 @@ sealed class Session
         for (int off = 0; ; off += max)
         {
             int n = Math.Min(max, data.Length - off); bool last = off + n >= data.Length;
-            var h = new byte[] { 0x04, (byte)(last ? 1 : 0), (byte)((n + 8) >> 8), (byte)(n + 8), (byte)(spid >> 8), (byte)spid, id++, 0 };
-            ns.Write(h); ns.Write(data, off, n);
+            var p = new byte[n + 8];
+            p[0] = 0x04; p[1] = (byte)(last ? 1 : 0); p[2] = (byte)((n + 8) >> 8); p[3] = (byte)(n + 8); p[4] = (byte)(spid >> 8); p[5] = (byte)spid; p[6] = id++;
+            Array.Copy(data, off, p, 8, n);
+            ns.Write(p);
             if (last) break;
         }
     }

@@ -112,6 +112,7 @@ static class TSql
             if (kind is "BACKUP" or "RESTORE" or "SET" or "USE" or "PRINT") { res.Add(new Stmt { Kind = kind, Toks = st }); continue; }
             var t = Common(st, dbName, databases);
             Top(t);
+            NestedJoins(t);
             var dateParams = Dates(t, isDateCol);
             if (kind == "DELETE") t = DeleteJoin(t);
             if (kind == "CREATE" && t.Count > 1 && t[1].Is("TABLE")) t = CreateTable(t);
@@ -147,7 +148,7 @@ static class TSql
             if (t.Is("ISNULL")) t.Text = "IFNULL";
             else if (t.Is("SCOPE_IDENTITY")) t.Text = "last_insert_rowid";
             else if (t.Is("GETDATE") && Next(1)?.Is("(") == true && Next(2)?.Is(")") == true)
-            { o.Add(new Tok(t.Ws, "strftime('%Y-%m-%d %H:%M:%f','now','localtime')", T.Raw)); i += 2; continue; }
+            { o.Add(new Tok(t.Ws, "(strftime('%Y-%m-%d %H:%M:%f','now','localtime'))", T.Raw)); i += 2; continue; }
             else if (t.Is("+") && ((o.Count > 0 && o[^1].Type == T.Str) || Next(1)?.Type == T.Str)) t.Text = "||";
             o.Add(t);
         }
@@ -176,6 +177,34 @@ static class TSql
             int depth = 0, e = j;
             for (; e < t.Count; e++) { if (t[e].Is("(")) depth++; else if (t[e].Is(")")) { if (depth == 0) break; depth--; } }
             t.Insert(e, new Tok(" ", "LIMIT " + string.Concat(expr).Trim(), T.Raw));
+        }
+    }
+
+    // A JOIN B JOIN C ON c1 ON c2 (a join whose ON comes after a later join's) -> A JOIN (B JOIN C ON c1) ON c2
+    static void NestedJoins(List<Tok> t)
+    {
+        var waiting = new Stack<(int start, bool nested, int depth)>(); int depth = 0;
+        for (int i = 0; i < t.Count; i++)
+        {
+            if (t[i].Is("(")) depth++; else if (t[i].Is(")")) depth--;
+            if (t[i].Is("JOIN") && i + 1 < t.Count)
+            {
+                int k = i + 1, d = 0;
+                for (; k < t.Count; k++)
+                {
+                    if (t[k].Is("(")) d++; else if (t[k].Is(")")) { if (d == 0) break; d--; }
+                    if (d == 0 && (t[k].Is("ON") || t[k].Is("JOIN") || t[k].Is("INNER") || t[k].Is("LEFT") || t[k].Is("RIGHT") || t[k].Is("CROSS") || t[k].Is("WHERE"))) break;
+                }
+                waiting.Push((i + 1, k < t.Count && !t[k].Is("ON") && !t[k].Is("WHERE") && !t[k].Is(")"), depth));
+            }
+            else if (t[i].Is("ON") && waiting.Count > 0 && waiting.Peek().depth == depth)
+            {
+                var w = waiting.Pop();
+                if (!w.nested) continue;
+                t.Insert(i, new Tok(" ", ")", T.Op));
+                t.Insert(w.start, new Tok(" ", "(", T.Op));
+                i += 2;
+            }
         }
     }
 

@@ -11,8 +11,8 @@ namespace FenlaTix.Tests
             this.csd = csd;
         }
 
-        // The cancel request goes through the WCF client to the address in the settings; with no
-        // service there the failure comes back in MensajeError instead of an exception.
+        // The cancel request goes through the WCF client to the stamping service's address; with
+        // no service reachable the failure comes back in MensajeError instead of an exception.
         [Fact]
         public void SinServicioLaCancelacionDevuelveElError()
         {

@@ -61,6 +61,33 @@ namespace FenlaTix.Tests
             Assert.Contains("Niv=\"3VWFE21C04M000001\"", xml);
         }
 
+        // A transfer CFDI (T) with a Carta Porte: two locations, one good, road transport absent,
+        // so CompletarCartaPorte leaves no total distance.
+        [Fact]
+        public void CartaPorteQuedaEnElComplemento()
+        {
+            var cfdi = new FachadaCfdiV4();
+            cfdi.P01DatosGenerales("T", "1", new DateTime(2026, 12, 14, 8, 0, 0), null, null, 0, 0, "XXX", null, 0, "T", "01", null, "26015", null);
+            var carta = new FenlaTix.Complementos.Comprobante.CartaPorte.V2.FachadaCartaPorte20();
+            carta.CartaPorte("No", null, null, null, 0);
+            carta.CartaPorteUbicacionAgregar("Origen", "OR000001", "EKU9003173C9", null, null, null, null, null, null, new DateTime(2026, 12, 14, 8, 0, 0), null, 0);
+            carta.CartaPorteUbicacionAgregar("Destino", "DE000001", "XAXX010101000", null, null, null, null, null, null, new DateTime(2026, 12, 14, 18, 0, 0), null, 120.5m);
+            carta.CartaPorteMercancia(10.5m, "KGM", 0, 1, 0);
+            carta.CartaPorteMercanciaAgregar("50202306", null, "Refresco", 10, "H87", "PZA", null, null, null, null, null, 10.5m, 0, null, null, null);
+            carta.AgregarComplementoCartaPorteCerrar(cfdi.CfdV4);
+
+            string xml = cfdi.CfdV4.Serialize();
+            Assert.Contains("http://www.sat.gob.mx/CartaPorte20 http://www.sat.gob.mx/sitio_internet/cfd/CartaPorte/CartaPorte20.xsd", xml);
+            var doc = new System.Xml.XmlDocument();
+            doc.LoadXml(xml);
+            var ns = new System.Xml.XmlNamespaceManager(doc.NameTable);
+            ns.AddNamespace("cp", "http://www.sat.gob.mx/CartaPorte20");
+            Assert.Equal(2, doc.SelectNodes("//cp:CartaPorte/cp:Ubicaciones/cp:Ubicacion", ns).Count);
+            Assert.Equal("2.0", ((System.Xml.XmlElement)doc.SelectSingleNode("//cp:CartaPorte", ns)).GetAttribute("Version"));
+            Assert.Null(((System.Xml.XmlElement)doc.SelectSingleNode("//cp:CartaPorte", ns)).GetAttributeNode("TotalDistRec"));
+            Assert.Equal("Refresco", ((System.Xml.XmlElement)doc.SelectSingleNode("//cp:Mercancias/cp:Mercancia", ns)).GetAttribute("Descripcion"));
+        }
+
         [Fact]
         public void ZipDeDosXmlSeAbreIgual()
         {

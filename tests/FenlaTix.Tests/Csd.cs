@@ -8,7 +8,7 @@ namespace FenlaTix.Tests
     /// A test CSD made with openssl the way the SAT issues them: DER certificate whose serial is
     /// the certificate number in ASCII digits, PKCS#8 DER key encrypted with a password.
     /// </summary>
-    public sealed class Csd : IDisposable
+    public class Csd : IDisposable
     {
         public const string Password = "12345678a";
         public const string NoCertificado = "30001000000500003416";
@@ -17,12 +17,15 @@ namespace FenlaTix.Tests
         public string Key => Path.Combine(Folder, "csd.key");
         public string PublicPem => Path.Combine(Folder, "pub.pem");
 
-        public Csd()
+        public Csd() : this("/CN=EMPRESA DE PRUEBA/x500UniqueIdentifier=EKU9003173C9/serialNumber=EKU9003173C9")
+        {
+        }
+
+        protected Csd(string subject)
         {
             Directory.CreateDirectory(Folder);
             OpenSsl("req -x509 -newkey rsa:2048 -nodes -keyout key.pem -days 30 -outform DER -out csd.cer " +
-                    "-set_serial 0x3330303031303030303030353030303033343136 " +
-                    "-subj \"/CN=EMPRESA DE PRUEBA/x500UniqueIdentifier=EKU9003173C9/serialNumber=EKU9003173C9\"");
+                    "-set_serial 0x3330303031303030303030353030303033343136 -subj \"" + subject + "\"");
             OpenSsl("pkcs8 -topk8 -v2 des3 -in key.pem -outform DER -out csd.key -passout pass:" + Password);
             OpenSsl("rsa -in key.pem -pubout -out pub.pem");
         }

@@ -7,7 +7,6 @@ using System.Xml;
 using QuasaRo.Utilerias;
 using QuasaRo.Utilerias.CadenaOriginal;
 using QuasaRo.Utilerias.Certificado;
-using QuasaRo.Utilerias.Conversor;
 using QuasaRo.Utilerias.Lector;
 using QuasaRo.Utilerias.SelloDigital;
 using QuasaRo.Utilerias.Validador;

@@ -6,8 +6,6 @@ using System.Threading;
 using System.Xml;
 using QuasaRo.Cfdv33;
 using QuasaRo.Utilerias.Lector;
-using QuasaRo.Utilerias.Renderer;
-using QuasaRo.Utilerias.TablaTipos;
 using QuasaRo.WebServices.TimbradoCfdi.v33;
 
 namespace QuasaRo.Complementos.Comprobante.Nomina {

@@ -1,3 +1,6 @@
+// Classes of the Detallista complement (detallista.xsd, http://www.sat.gob.mx/detallista): only the nodes,
+// attributes and catalogue values the facades of this part use, with the XML serialisation the
+// schema gives them (attributes, elements, list wrappers).
 using System;
 using System.Collections.Generic;
 using System.Xml.Serialization;

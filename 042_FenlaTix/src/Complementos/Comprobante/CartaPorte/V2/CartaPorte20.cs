@@ -1,12 +1,16 @@
+// Classes of the Carta Porte 2.0 complement (CartaPorte20.xsd, http://www.sat.gob.mx/CartaPorte20): only the nodes,
+// attributes and catalogue values the facades of this part use, with the XML serialisation the
+// schema gives them (attributes, elements, list wrappers).
 using System;
 using System.Collections.Generic;
+using System.Xml;
 using System.Xml.Serialization;
 
 namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 {
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteMercanciasMercancia
+    public partial class CartaPorteMercanciasMercancia
     {
         [XmlAttribute]
         public string BienesTransp { get; set; }
@@ -74,7 +78,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteMercanciasTransporteFerroviarioDerechosDePaso
+    public partial class CartaPorteMercanciasTransporteFerroviarioDerechosDePaso
     {
         [XmlAttribute]
         public string TipoDerechoDePaso { get; set; }
@@ -85,7 +89,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteMercanciasTransporteFerroviarioCarro
+    public partial class CartaPorteMercanciasTransporteFerroviarioCarro
     {
         [XmlAttribute]
         public string TipoCarro { get; set; }
@@ -105,7 +109,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteMercanciasAutotransporteSeguros
+    public partial class CartaPorteMercanciasAutotransporteSeguros
     {
         [XmlAttribute]
         public string AseguraRespCivil { get; set; }
@@ -134,7 +138,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteMercanciasTransporteAereo
+    public partial class CartaPorteMercanciasTransporteAereo
     {
         [XmlAttribute]
         public string PermSCT { get; set; }
@@ -176,19 +180,10 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
     [XmlRoot(Namespace = "http://www.sat.gob.mx/CartaPorte20", IsNullable = false)]
-    public class CartaPorte
+    public partial class CartaPorte
     {
-        [XmlElement("Ubicaciones")]
-        public List<CartaPorteUbicacion> Ubicaciones { get; set; }
-
         [XmlAttribute]
         public decimal TotalDistRec { get; set; }
-
-        [XmlElement]
-        public CartaPorteMercancias Mercancias { get; set; }
-
-        [XmlElement("FiguraTransporte")]
-        public List<CartaPorteTiposFigura> FiguraTransporte { get; set; }
 
         [XmlAttribute]
         public string TranspInternac { get; set; }
@@ -204,11 +199,22 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
         [XmlIgnore]
         public bool TotalDistRecSpecified { get; set; }
+
+        [XmlArray("Ubicaciones")]
+        [XmlArrayItem("Ubicacion", IsNullable = false)]
+        public List<CartaPorteUbicacion> Ubicaciones { get; set; }
+
+        [XmlElement]
+        public CartaPorteMercancias Mercancias { get; set; }
+
+        [XmlArray("FiguraTransporte")]
+        [XmlArrayItem("TiposFigura", IsNullable = false)]
+        public List<CartaPorteTiposFigura> FiguraTransporte { get; set; }
     }
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteMercancias
+    public partial class CartaPorteMercancias
     {
         [XmlAttribute]
         public decimal PesoBrutoTotal { get; set; }
@@ -249,7 +255,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteMercanciasTransporteMaritimoContenedor
+    public partial class CartaPorteMercanciasTransporteMaritimoContenedor
     {
         [XmlAttribute]
         public string MatriculaContenedor { get; set; }
@@ -263,7 +269,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteMercanciasTransporteFerroviario
+    public partial class CartaPorteMercanciasTransporteFerroviario
     {
         [XmlAttribute]
         public string TipoDeServicio { get; set; }
@@ -286,7 +292,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteMercanciasTransporteMaritimo
+    public partial class CartaPorteMercanciasTransporteMaritimo
     {
         [XmlAttribute]
         public string PermSCT { get; set; }
@@ -369,7 +375,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteMercanciasMercanciaCantidadTransporta
+    public partial class CartaPorteMercanciasMercanciaCantidadTransporta
     {
         [XmlAttribute]
         public decimal Cantidad { get; set; }
@@ -386,7 +392,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteMercanciasAutotransporte
+    public partial class CartaPorteMercanciasAutotransporte
     {
         [XmlAttribute]
         public string PermSCT { get; set; }
@@ -400,13 +406,14 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
         [XmlElement]
         public CartaPorteMercanciasAutotransporteSeguros Seguros { get; set; }
 
-        [XmlElement("Remolques")]
+        [XmlArray("Remolques")]
+        [XmlArrayItem("Remolque", IsNullable = false)]
         public List<CartaPorteMercanciasAutotransporteRemolque> Remolques { get; set; }
     }
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteUbicacion
+    public partial class CartaPorteUbicacion
     {
         [XmlAttribute]
         public string ResidenciaFiscal { get; set; }
@@ -453,7 +460,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteTiposFigura
+    public partial class CartaPorteTiposFigura
     {
         [XmlAttribute]
         public string TipoFigura { get; set; }
@@ -479,7 +486,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteMercanciasAutotransporteIdentificacionVehicular
+    public partial class CartaPorteMercanciasAutotransporteIdentificacionVehicular
     {
         [XmlAttribute]
         public string ConfigVehicular { get; set; }
@@ -493,7 +500,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteTiposFiguraPartesTransporteDomicilio
+    public partial class CartaPorteTiposFiguraPartesTransporteDomicilio
     {
         [XmlAttribute]
         public string Calle { get; set; }
@@ -528,7 +535,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteMercanciasTransporteFerroviarioCarroContenedor
+    public partial class CartaPorteMercanciasTransporteFerroviarioCarroContenedor
     {
         [XmlAttribute]
         public string TipoContenedor { get; set; }
@@ -542,7 +549,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteMercanciasAutotransporteRemolque
+    public partial class CartaPorteMercanciasAutotransporteRemolque
     {
         [XmlAttribute]
         public string SubTipoRem { get; set; }
@@ -553,7 +560,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteMercanciasMercanciaPedimentos
+    public partial class CartaPorteMercanciasMercanciaPedimentos
     {
         [XmlAttribute]
         public string Pedimento { get; set; }
@@ -561,7 +568,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteUbicacionDomicilio
+    public partial class CartaPorteUbicacionDomicilio
     {
         [XmlAttribute]
         public string Calle { get; set; }
@@ -596,7 +603,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteMercanciasMercanciaDetalleMercancia
+    public partial class CartaPorteMercanciasMercanciaDetalleMercancia
     {
         [XmlAttribute]
         public string UnidadPesoMerc { get; set; }
@@ -619,7 +626,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteMercanciasMercanciaGuiasIdentificacion
+    public partial class CartaPorteMercanciasMercanciaGuiasIdentificacion
     {
         [XmlAttribute]
         public string NumeroGuiaIdentificacion { get; set; }
@@ -633,7 +640,7 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 
     [Serializable]
     [XmlType(AnonymousType = true, Namespace = "http://www.sat.gob.mx/CartaPorte20")]
-    public class CartaPorteTiposFiguraPartesTransporte
+    public partial class CartaPorteTiposFiguraPartesTransporte
     {
         [XmlAttribute]
         public string ParteTransporte { get; set; }

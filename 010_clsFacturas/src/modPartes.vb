@@ -1,0 +1,20 @@
+''' <summary>
+''' Reaches classes of parts that this part cannot reference when it is built (stamping 003, receivables 008,
+''' customers 005, products 011, receivables reports 016, thermal printing 019, smart views 013): the class is
+''' made late-bound from the part's assembly beside the program, the way the 003 and 008 parts reach each other.
+''' </summary>
+Module modPartes
+    ''' <summary>Makes an object of the class named "Ensamblado.Clase" from the assembly "Ensamblado".</summary>
+    Public Function Tardio(ByVal Clase As String) As Object
+        Return Activator.CreateInstance(TipoTardio(Clase))
+    End Function
+
+    ''' <summary>The value named Valor of the enumeration "Ensamblado.Clase+Enumeracion".</summary>
+    Public Function TardioEnum(ByVal Enumeracion As String, ByVal Valor As String) As Object
+        Return [Enum].Parse(TipoTardio(Enumeracion), Valor)
+    End Function
+
+    Private Function TipoTardio(ByVal Nombre As String) As Type
+        Return Reflection.Assembly.Load(Nombre.Substring(0, Nombre.IndexOf("."))).GetType(Nombre, True)
+    End Function
+End Module

@@ -1,0 +1,225 @@
+Imports System.Data.SqlClient
+Imports Xunit
+
+' The customer jobs of 005 and 022 through their forms, on a company database made from Esquema.sql
+' (BaseDePrueba). Message boxes are answered by a timer that records their text.
+Public Class ClientesTests
+    Private ReadOnly Bd As New BaseDePrueba
+    Private ReadOnly Mensajes As New List(Of String)
+
+    Public Sub New()
+        For Each Clave In {"CFDI40", "FACTURARA", "GARTEVIK", "FRESNOS"}
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", Clave, "False")
+        Next
+        Cliente("C001", "FERRETERIA LA LLAVE", "NORTE")
+        Cliente("C002", "ABARROTES EL SOL", "SUR")
+    End Sub
+
+    ' A customer row as the card saves it: every text column filled.
+    Private Sub Cliente(Clave As String, Nombre As String, Zona As String)
+        Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, RFC, ZONA, STATUS, CP, CALLE, COLONIA, NO_EXT, NO_INT, LOCALIDAD, MUNICIPIO, ESTADO, PAIS, REFERENCIA, EMAIL, TELEFONO1, TELEFONO2, TELEFONO3, VENDEDOR, DIA_COBRO, OBSERVACIONES, CLASIFICACION, CC, REGIMEN) " &
+                "VALUES ('" & Clave & "', '" & Nombre & "', 'XAXX010101000', '" & Zona & "', 'A', '64000', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '', '')")
+    End Sub
+
+    Private Sub Ejecuta(ParamArray Sql() As String)
+        For Each s In Sql
+            Bd.Escalar(s)
+        Next
+    End Sub
+
+    Private Shared Function Ctl(Of T As Control)(f As Control, Nombre As String) As T
+        Dim c = f.Controls.Find(Nombre, True)
+        If c.Length = 0 Then Throw New ArgumentException("No hay control " & Nombre & " en " & f.Name)
+        Return DirectCast(c(0), T)
+    End Function
+
+    ' Runs the action while a timer answers each message box (Si when Si is True) and hands open
+    ' dialogs named in Dialogo to Paso.
+    Private Sub Contestando(Si As Boolean, Accion As Action, Optional Dialogo As String = "", Optional Paso As Action(Of Form) = Nothing)
+        Using Reloj As New Timer With {.Interval = 150}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each F In Application.OpenForms.Cast(Of Form).ToList()
+                                           If F.Name = "frmMensaje" Then
+                                               Mensajes.Add(Ctl(Of Label)(F, "lblMensaje").Text)
+                                               Ctl(Of Button)(F, If(Si AndAlso Ctl(Of Button)(F, "btnSi").Visible, "btnSi", "btnCerrar")).PerformClick()
+                                           ElseIf F.GetType().Name = "MessageBoxForm" Then
+                                               Mensajes.Add(F.Controls.Cast(Of Control).Select(Function(c) c.Text).FirstOrDefault(Function(x) x.Length > 3))
+                                               F.Close()
+                                           ElseIf F.Name = Dialogo AndAlso F.Visible AndAlso Paso IsNot Nothing Then
+                                               Dim P = Paso : Paso = Nothing
+                                               P(F)
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Accion()
+            Dim Hasta = Now.AddSeconds(3)
+            While Now < Hasta AndAlso Application.OpenForms.Cast(Of Form).Any(Function(x) x.Name = "frmMensaje")
+                Application.DoEvents()
+            End While
+        End Using
+    End Sub
+
+    Private Function Catalogo() As Global.clsClientes.frmCatalogoClientes
+        Dim f As New Global.clsClientes.frmCatalogoClientes
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    Private Shared Sub Boton(f As Global.clsClientes.frmCatalogoClientes, Tag As String)
+        Dim Barra = Ctl(Of ToolBar)(f, "ToolBar1")
+        Dim b = Barra.Buttons.Cast(Of ToolBarButton).First(Function(x) CStr(x.Tag) = Tag)
+        GetType(Global.clsClientes.frmCatalogoClientes).GetMethod("ToolBar1_ButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {Barra, New ToolBarButtonClickEventArgs(b)})
+    End Sub
+
+    ' 005.1: the catalogue lists VISTA_CLIENTES filtered on the chosen column ("contains").
+    <Fact>
+    Public Sub Catalogo_FiltraPorNombre()
+        Dim f = Catalogo()
+        Ctl(Of ComboBox)(f, "cboFiltrarX").SelectedItem = "NOMBRE"
+        Ctl(Of TextBox)(f, "txtFiltro").Text = "SOL"
+        Ctl(Of Button)(f, "btnMostrar").PerformClick()
+        Dim g = Ctl(Of DataGridView)(f, "Grid")
+        Assert.Equal(1, g.Rows.Count)
+        Assert.Equal("C002", g.Rows(0).Cells("CLAVE").Value)
+        f.Close()
+    End Sub
+
+    ' 005.2: a new customer from the card is saved with its type (FRESNOS lists the CC types).
+    <Fact>
+    Public Sub NuevoCliente_SeGrabaConSuTipo()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FRESNOS", "True")
+        Ejecuta("INSERT INTO CC (CC) VALUES ('MAYORISTA')")
+        Dim f As New Global.clsClientes.frmClientes
+        f.Show()
+        Ctl(Of Button)(f, "btnRefreshClasif").PerformClick()
+        Ctl(Of ClassLibrary1.UserControl1)(f, "txtClave").Texto = "C003"
+        Ctl(Of ClassLibrary1.UserControl1)(f, "txtNombre").Texto = "PAPELERIA LUNA"
+        Ctl(Of ClassLibrary1.UserControl1)(f, "txtCP").Texto = "64000"
+        Contestando(False, Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick())
+        Assert.Equal({"Cliente registrado con éxito"}, Mensajes)
+        Assert.Equal("PAPELERIA LUNA|MAYORISTA|A", Bd.Escalar("SELECT NOMBRE + '|' + CLASIFICACION + '|' + STATUS FROM CLIENTES WHERE CLAVE='C003'"))
+        f.Close()
+    End Sub
+
+    ' The card refuses a customer with no key, and a postal code of 2 to 4 characters.
+    <Fact>
+    Public Sub NuevoCliente_SinClaveOCPCortoNoSeGraba()
+        Dim f As New Global.clsClientes.frmClientes
+        f.Show()
+        Ctl(Of ClassLibrary1.UserControl1)(f, "txtNombre").Texto = "SIN CLAVE"
+        Contestando(False, Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick())
+        Ctl(Of ClassLibrary1.UserControl1)(f, "txtClave").Texto = "C009"
+        Ctl(Of ClassLibrary1.UserControl1)(f, "txtCP").Texto = "640"
+        Contestando(False, Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick())
+        Assert.Equal(2, Mensajes.Count)
+        Assert.Equal(2, Bd.Escalar("SELECT COUNT(*) FROM CLIENTES"))
+        f.Close()
+    End Sub
+
+    ' 005.2 from the other parts: clsClientes.EditarCliente opens the card of the key, and a change
+    ' of name is saved over the same row.
+    <Fact>
+    Public Sub EditarCliente_GuardaElCambio()
+        Dim Abierta As String = ""
+        Contestando(False, Sub() Call New Global.clsClientes.clsClientes().EditarCliente("C001", False), "frmClientes",
+                    Sub(F)
+                        Abierta = Ctl(Of ClassLibrary1.UserControl1)(F, "txtNombre").Texto
+                        Ctl(Of ClassLibrary1.UserControl1)(F, "txtNombre").Texto = "FERRETERIA LA LLAVE 2"
+                        Ctl(Of Button)(F, "btnAceptar").PerformClick()
+                    End Sub)
+        Assert.Equal("FERRETERIA LA LLAVE", Abierta)
+        Assert.Equal("FERRETERIA LA LLAVE 2", Bd.Escalar("SELECT NOMBRE FROM CLIENTES WHERE CLAVE='C001'"))
+        Assert.Equal(2, Bd.Escalar("SELECT COUNT(*) FROM CLIENTES"))
+    End Sub
+
+    ' 005.3: ELIMINAR deletes the selected customer once confirmed.
+    <Fact>
+    Public Sub Eliminar_BorraElClienteSeleccionado()
+        Dim f = Catalogo()
+        Ctl(Of Button)(f, "btnMostrar").PerformClick()
+        Dim g = Ctl(Of DataGridView)(f, "Grid")
+        g.CurrentCell = g.Rows(1).Cells(0)
+        Contestando(True, Sub() Boton(f, "ELIMINAR"))
+        Assert.Equal(0, Bd.Escalar("SELECT COUNT(*) FROM CLIENTES WHERE CLAVE='C002'"))
+        Assert.Equal("Cliente eliminado con éxito.", Mensajes.Last())
+        f.Close()
+    End Sub
+
+    ' A customer named in an invoice is kept.
+    <Fact>
+    Public Sub Eliminar_RehusaClienteConFacturas()
+        Ejecuta("INSERT INTO FACTURAS_CAB (FOLIO, CLIENTE) VALUES (1, 'C001')")
+        Dim f = Catalogo()
+        Ctl(Of Button)(f, "btnMostrar").PerformClick()
+        Dim g = Ctl(Of DataGridView)(f, "Grid")
+        g.CurrentCell = g.Rows(0).Cells(0)
+        Contestando(True, Sub() Boton(f, "ELIMINAR"))
+        Assert.Equal("No puedes eliminar un cliente que tiene Facturas realizadas.", Mensajes.Last())
+        Assert.Equal(1, Bd.Escalar("SELECT COUNT(*) FROM CLIENTES WHERE CLAVE='C001'"))
+        f.Close()
+    End Sub
+
+    ' 005.4: a customer type is added to CC once; empty and repeated types are refused.
+    <Fact>
+    Public Sub DetalleTipo_AgregaUnTipoUnaVez()
+        For Each Tipo In {"", "MAYORISTA", "MAYORISTA"}
+            Dim f As New Global.clsClientes.frmDetalleTipo
+            f.Show()
+            Ctl(Of ClassLibrary1.UserControl1)(f, "txtTipo").Texto = Tipo
+            Contestando(False, Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick())
+            f.Close()
+        Next
+        Assert.Equal({"Debes especificar el tipo.", "Tipo registrado con éxito.", "El tipo ya existe."}, Mensajes)
+        Assert.Equal(1, Bd.Escalar("SELECT COUNT(*) FROM CC"))
+    End Sub
+
+    ' 005.5: the views list offers the customer views; choosing one sets the catalogue's filter
+    ' columns from it.
+    <Fact>
+    Public Sub Vistas_EligeLaVistaDelCatalogo()
+        Dim f = Catalogo()
+        Dim v As New Global.clsClientes.frmVistas With {.Seccion = "CLIENTES", .VistaDefault = f.strVista}
+        v.Show()
+        Dim Lista = Ctl(Of ListView)(v, "lstNotas")
+        Assert.Equal({"VISTA_CLIENTES"}, Lista.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
+        Lista.Items(0).Selected = True
+        GetType(Global.clsClientes.frmVistas).GetMethod("lstNotas_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(v, {Lista, EventArgs.Empty})
+        Assert.Equal("VISTA_CLIENTES", f.strVista)
+        Assert.Contains("ZONA", Ctl(Of ComboBox)(f, "cboFiltrarX").Items.Cast(Of String)())
+        v.Close() : f.Close()
+    End Sub
+
+    ' 005.7 / 022.1: the GENERAL node opens the general report filter; Aceptar writes the customers
+    ' of the key range and zone to \XML\GeneralClientes.xml for the report.
+    <Fact>
+    Public Sub ReporteGeneral_EscribeLosClientesDelFiltro()
+        Dim Formato = IO.Path.GetTempFileName()
+        IO.Directory.CreateDirectory(IO.Path.GetPathRoot(BaseDePrueba.Carpeta) & "XML")
+        Dim Xml = IO.Path.GetPathRoot(BaseDePrueba.Carpeta) & "XML/GeneralClientes.xml"
+        IO.File.Delete(Xml)
+        Call New Global.clsReportesCLientes.clsReportesClientes().Reporte("GENERAL")
+        Dim f = Application.OpenForms.Cast(Of Form).Last(Function(x) x.Name = "frmFiltroGeneral")
+        Assert.Equal("C001", Ctl(Of ClassLibrary1.UserControl1)(f, "txtClienteIni").Texto)
+        Assert.Equal("C002", Ctl(Of ClassLibrary1.UserControl1)(f, "txtClienteFin").Texto)
+        Ctl(Of ClassLibrary1.UserControl1)(f, "txtFormato").Texto = Formato
+        Ctl(Of ComboBox)(f, "cboZona").Text = "SUR"
+        Contestando(False, Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick())
+        Dim ds As New DataSet
+        ds.ReadXml(Xml)
+        Assert.Equal({"C002"}, ds.Tables("CLIENTES").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("CLAVE"))).ToArray())
+        f.Close()
+    End Sub
+
+    ' The report needs a format file that exists; otherwise nothing is written.
+    <Fact>
+    Public Sub ReporteGeneral_SinFormatoNoSeEmite()
+        Call New Global.clsReportesCLientes.clsReportesClientes().Reporte("GENERAL")
+        Dim f = Application.OpenForms.Cast(Of Form).Last(Function(x) x.Name = "frmFiltroGeneral")
+        Ctl(Of ClassLibrary1.UserControl1)(f, "txtFormato").Texto = "/no/existe.rpt"
+        Contestando(False, Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick())
+        Assert.Equal({"No se encontro el archivo especificado en la ruta."}, Mensajes)
+        f.Close()
+    End Sub
+End Class

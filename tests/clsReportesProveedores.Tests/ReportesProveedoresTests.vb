@@ -1,0 +1,58 @@
+Imports Xunit
+Imports ClassLibrary1
+
+Public Class ReportesProveedoresTests
+    Implements IClassFixture(Of BaseDePrueba)
+
+    Private ReadOnly Base As BaseDePrueba
+    ' The report data goes to XML\GeneralProveedores.xml on the program's drive.
+    Private Shared ReadOnly Datos As String = IO.Path.Combine(IO.Path.GetPathRoot(BaseDePrueba.Carpeta), "XML", "GeneralProveedores.xml")
+    Private Shared ReadOnly Formato As String = IO.Path.Combine(BaseDePrueba.Carpeta, "Proveedores.rpt")
+
+    Public Sub New(ByVal Base As BaseDePrueba)
+        Me.Base = Base
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CADENACONEXION", Base.Cadena)
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(Datos))
+        IO.File.WriteAllText(Formato, "")
+        If IO.File.Exists(Datos) Then IO.File.Delete(Datos)
+        If Base.Escalar("SELECT COUNT(*) FROM PROVEEDORES") = 0 Then
+            For Each Clave In {"R1", "R2", "R3"}
+                Base.Escalar("INSERT INTO PROVEEDORES (CLAVE, NOMBRE) VALUES ('" & Clave & "', 'PROVEEDOR " & Clave & "')")
+            Next
+        End If
+    End Sub
+
+    Private Shared Function C(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
+        Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
+    End Function
+
+    Private Shared Function Filtro(ByVal Ini As String, ByVal Fin As String) As Form
+        Call New Global.clsReportesProveedores.clsReportesProveedores().Reporte("GENERAL")
+        Dim F = Application.OpenForms.Cast(Of Form).Last(Function(x) x.Name = "frmFiltroGeneral")
+        C(Of UserControl1)(F, "txtProveedorIni").Texto = Ini
+        C(Of UserControl1)(F, "txtProveedorFin").Texto = Fin
+        C(Of UserControl1)(F, "txtFormato").Texto = Formato
+        Return F
+    End Function
+
+    ' 038.1: the general suppliers report takes the suppliers of the key range to its data file
+    ' and opens the report on it.
+    <Fact>
+    Public Sub General_LlevaLosProveedoresDelRangoAlReporte()
+        Using F = Filtro("R1", "R2")
+            Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick()))
+        End Using
+        Dim Ds As New DataSet
+        Ds.ReadXml(Datos)
+        Assert.Equal({"R1", "R2"}, Ds.Tables("PROVEEDORES").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("CLAVE"))).OrderBy(Function(c) c).ToArray())
+    End Sub
+
+    ' A range with only its first key is refused before anything is read.
+    <Fact>
+    Public Sub General_SinClaveFinalNoCorre()
+        Using F = Filtro("R1", "")
+            Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick()))
+        End Using
+        Assert.False(IO.File.Exists(Datos))
+    End Sub
+End Class
