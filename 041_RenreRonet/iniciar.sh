@@ -7,6 +7,7 @@ cd "$(dirname "$0")/.."
 dotnet build 041_RenreRonet/src/RenreRonet.vbproj -nologo -v q -clp:ErrorsOnly
 dotnet build stubs/sqlserver/SqlServerStandIn.csproj -nologo -v q -clp:ErrorsOnly
 app=041_RenreRonet/src/bin/Debug/net48
+bash stubs/impresora/instalar.sh "$app/Conf.ini"
 datos=$app/Datos
 mkdir -p "$datos"
 dotnet stubs/sqlserver/bin/Debug/net10.0/SqlServerStandIn.dll "$datos" 1433 --load RenreRo "$app/Esquema.sql" > "$datos/sqlserver.log" 2>&1 &

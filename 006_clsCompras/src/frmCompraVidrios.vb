@@ -277,7 +277,7 @@ Partial Public Class frmCompraVidrios
         TallaColor = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "TALLASCOLORES", False)
 
 
-        Dim ConexionN As New clsConexiones
+        Dim ConexionN As New clsConexiones.clsConexiones
         Dim CN As New SqlConnection
         ' If no connection opens, Load stops here, with no warehouses, no grid columns and no
         ' purchase loaded.
@@ -376,7 +376,7 @@ Partial Public Class frmCompraVidrios
             End If
 
             'PROVEEDORES:
-            Dim ProveedoresC As New clsProcedures
+            Dim ProveedoresC As New clsProcedures.clsProcedures
             Dim rowProveedor As DataRow
             rowProveedor = ProveedoresC.BuscaProveedor(txtProveedor.Texto, "NOMBRE", "", "", "", "")
             txtNombreProveedor.Texto = rowProveedor.Item("NOMBRE")

@@ -39,10 +39,10 @@ Module modCompras
     End Enum
 
     '----REFERENCIAS 
-    Public frmOrdenes As New frmOrdenCompra
+    Public frmOrdenes As Object
     Public frmCompras As New frmCompra
     Public frmCompraVidrio As New frmCompraVidrios
-    Public frmDevoluciones As New frmDevolucionesCompra
+    Public frmDevoluciones As Object
 
 
     '-------------------------VARIBLES GLOBALES DE COMPRAS-------------------------
@@ -84,7 +84,7 @@ Module modCompras
         ' "...\Bin\App.exe" gives "...\Bin", so callers append "\File.ini".
         Dim s As String
         s = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
-        Return s.Remove(s.LastIndexOf("\"), s.Length - s.LastIndexOf("\"))
+        Return System.IO.Path.GetDirectoryName(s)
     End Function
     '--------------------------------OBTENER DATOS DEL ARCHIVO INI-----------------------------------------------------
     Public Function ObtenerDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, ByVal ValorDeft As String) As String

@@ -174,7 +174,7 @@ Public Class clsNotas
         Ejecutable = System.Reflection.Assembly.GetExecutingAssembly().Location.ToString
         ' Strips the file name from the assembly path: "X\Y\app.exe" becomes "X\Y", with no
         ' trailing backslash.
-        Return Ejecutable.Remove(Ejecutable.LastIndexOf("\"), Ejecutable.Length - Ejecutable.LastIndexOf("\"))
+        Return System.IO.Path.GetDirectoryName(Ejecutable)
     End Function
 
     Public Function ConexionNotas(ByRef Cnl As SqlConnection) As Boolean

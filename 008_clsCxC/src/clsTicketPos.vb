@@ -1763,7 +1763,7 @@ ErrHandler:
 
         Dim s As String
         s = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString()  ' Determine binary location...
-        Return s.Remove(s.LastIndexOf("\"), s.Length - s.LastIndexOf("\"))       ' ... extract just the path
+        Return System.IO.Path.GetDirectoryName(s)       ' ... extract just the path
 
     End Function
 

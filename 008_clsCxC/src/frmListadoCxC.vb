@@ -405,7 +405,7 @@ Public Class frmListadoCxC
                         ElseIf UCase(TreeView1.SelectedNode.Parent.Text) = "PROCESOS" Then
                             ' The REP process runs the same call as the hidden btnRep.
                             If TreeView1.SelectedNode.Tag = "REP" Then
-                                Dim TF As New clsCFDI.clsTimbrado
+                                Dim TF As Object = Activator.CreateInstance(Reflection.Assembly.Load("clsCFDI").GetType("clsCFDI.clsTimbrado", True))
                                 TF.CreaComplementosCxC()
                             Else
                                 Dim loscxc As New clsCxC
@@ -816,7 +816,7 @@ Public Class frmListadoCxC
     Private Sub btnNC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNC.Click
         Try
 
-            Dim Form As New frmNCDirecta
+            Dim Form As Object = Activator.CreateInstance(Reflection.Assembly.Load("clsFacturas").GetType("clsFacturas.frmNCDirecta", True))
             If gridCliente.CurrentRow.Index < -1 Then Exit Sub
             Dim Referencia As String = gridCliente(gridCliente.Columns("REFERENCIA").Index, gridCliente.CurrentRow.Index).Value
             ' The selected row's SALDO is passed as the amount, and the form opens modeless.
@@ -870,7 +870,7 @@ Public Class frmListadoCxC
     End Sub
 
     Private Sub btnRep_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRep.Click
-        Dim TF As New clsCFDI.clsTimbrado
+        Dim TF As Object = Activator.CreateInstance(Reflection.Assembly.Load("clsCFDI").GetType("clsCFDI.clsTimbrado", True))
         TF.CreaComplementosCxC()
     End Sub
 End Class

@@ -82,7 +82,7 @@ Module modCxC
         Pth = System.Reflection.Assembly.GetExecutingAssembly().Location.ToString()
         ' Drops everything from the last backslash onward. For example, C:\App\clsCxC.dll becomes
         ' C:\App.
-        Return Pth.Remove(Pth.LastIndexOf("\"), Pth.Length - Pth.LastIndexOf("\"))
+        Return System.IO.Path.GetDirectoryName(Pth)
     End Function
 #End Region
 

@@ -101,8 +101,8 @@ Public Class clsFacturas
             ' For invoices, VIDRIOS takes precedence over FER. The TAPATIAS and FACTURARA
             ' flags do not affect invoices.
             If actF Then
-                Dim fac As frmFacturasVidrios
-                fac = New frmFacturasVidrios
+                Dim fac As Object
+                fac = Tardio("clsFacturas.frmFacturasVidrios")
                 fac.Editar = varEditar
                 fac.Cancelar = varCancelar
                 ' Serie and Folio reach the form only when editing or cancelling. In those
@@ -113,8 +113,8 @@ Public Class clsFacturas
                 End If
                 fac.Show()
             ElseIf actFR Then
-                Dim facFR As frmFacturasFer
-                facFR = New frmFacturasFer
+                Dim facFR As Object
+                facFR = Tardio("clsFacturas.frmFacturasFer")
                 facFR.Editar = varEditar
                 facFR.Cancelar = varCancelar
                 If (varEditar Or varCancelar) Then
@@ -136,8 +136,8 @@ Public Class clsFacturas
             ' For delivery notes the order is VIDRIOS, then TAPATIAS, then FACTURARA, then the
             ' standard form. FER does not affect delivery notes.
             If actF Then
-                Dim remisionV As frmRemisionesVidrios
-                remisionV = New frmRemisionesVidrios
+                Dim remisionV As Object
+                remisionV = Tardio("clsFacturas.frmRemisionesVidrios")
                 remisionV.Editar = varEditar
                 remisionV.Cancelar = varCancelar
                 If (varEditar Or varCancelar) Then
@@ -146,8 +146,8 @@ Public Class clsFacturas
                 End If
                 remisionV.Show()
             ElseIf actFT Then
-                Dim remisionT As frmRemisionesTapas
-                remisionT = New frmRemisionesTapas
+                Dim remisionT As Object
+                remisionT = Tardio("clsFacturas.frmRemisionesTapas")
                 remisionT.Editar = varEditar
                 remisionT.Cancelar = varCancelar
                 If (varEditar Or varCancelar) Then
@@ -156,8 +156,8 @@ Public Class clsFacturas
                 End If
                 remisionT.Show()
             ElseIf actR Then
-                Dim remision20 As frmRemisiones20
-                remision20 = New frmRemisiones20
+                Dim remision20 As Object
+                remision20 = Tardio("clsFacturas.frmRemisiones20")
                 remision20.Editar = varEditar
                 remision20.Cancelar = varCancelar
                 If (varEditar Or varCancelar) Then

@@ -40,7 +40,7 @@ Partial Public Class frmCotizaciones
         ' The lookup reports an unknown code through a null first field. Only the description is
         ' cleared, and the rest of the row is left as it was.
         If dr(0) Is DBNull.Value Then
-            Mensaje("Código desconocido", "", True, False, True)
+            Mensaje.Mensaje("Código desconocido", "", True, False, True)
             Grid.Item(Grid.Columns("DESCRIPCION").Index, Renglon).Value = ""
         Else
             Grid.Item(Grid.Columns("DESCRIPCION").Index, Renglon).Value = dr("DESCRIPCION")
@@ -105,7 +105,7 @@ Partial Public Class frmCotizaciones
         Dim Acces As Integer = 706  'ACCESO PARA REALIZAR MOVIMIENTOS
         For Each dr In dt.Rows
             Acces = Acces + 1
-            If Acceso(Acces, False, "") Then
+            If Acceso.Acceso(Acces, False, "") Then
                 cboDocumento.Items.Add(dr(1))
                 ' Doctos is written at the index the item just received in the combo, so Doctos(i)
                 ' describes cboDocumento.Items(i). The array must hold an entry for every
@@ -135,7 +135,7 @@ Partial Public Class frmCotizaciones
         ' An empty default exits here, before the empty-list check. When both are empty, only this
         ' message shows and the other controls stay enabled.
         If Concepto = "" Then
-            Mensaje("No se especifico el documento por default.", "", True, False, True)
+            Mensaje.Mensaje("No se especifico el documento por default.", "", True, False, True)
             btnAceptar.Enabled = False
             Exit Sub
         End If

@@ -88,7 +88,7 @@ Partial Public Class frmCotizaciones
 
         Dim Reporte As New ReportesImpresiones.clsReportesImpresiones
 
-        Reporte.Modo = ReportesImpresiones.clsReportesImpresiones.ModoReporte.ModoVistaPrevia
+        Reporte.Modo = ReportesImpresiones.clsReportesImpresiones.ModoReporte.Formato
         Reporte.Titulo = "Impresión de Cotización"
         Reporte.Periodo = ""
         Reporte.SeleccionFormato(Formato, Archivo)

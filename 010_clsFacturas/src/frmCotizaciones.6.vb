@@ -325,8 +325,8 @@ Partial Public Class frmCotizaciones
         Dim Mysql As String
         Dim Empresa As String = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "EMPRESA", "")
         If Empresa = "" Then Exit Sub
-        Dim ObjFrm As frmBajaPedido
-        ObjFrm = New frmBajaPedido
+        Dim ObjFrm As Object
+        ObjFrm = Tardio("clsPOS.frmBajaPedido")
         ObjFrm.ShowDialog()
 
         If ObjFrm.Ok Then
@@ -339,8 +339,8 @@ Partial Public Class frmCotizaciones
                         & IDP & " ORDER BY ID"
 
 
-            Dim WS As wsPedidosOff.wsPedidosOff
-            WS = New wsPedidosOff.wsPedidosOff
+            Dim WS As Object
+            WS = Tardio("clsPOS.ws.wsPedidosOff")
             Datos = WS.LeerSQL(Mysql)
 
             Dim Ds As DataSet

@@ -328,7 +328,7 @@ Public Class frmFacturaDia
             ' puede cambiar en un futuro para timbrar en linea, pero por el momento
             ' se va a timbrar 
             '--------------------------------
-            Dim FacturasTimbrar As New frmFacturasVidrios
+            Dim FacturasTimbrar As Object = Tardio("clsFacturas.frmFacturasVidrios")
             ' Editar and the new series and folio are set before showing, so the stamping form
             ' opens on this invoice.
             FacturasTimbrar.Editar = True

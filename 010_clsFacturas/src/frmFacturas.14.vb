@@ -505,8 +505,8 @@ Partial Public Class frmFacturas
     End Sub
 
     Private Sub btnExcel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExcel.Click
-        Dim frm As New frmImportarExcel
-        frm.TipoDocto = frmImportarExcel.famCompras.Facturas
+        Dim frm As Object = Tardio("clsProcesosAlmacen.frmImportarExcel")
+        frm.TipoDocto = TardioEnum("clsProcesosAlmacen.frmImportarExcel+famCompras", "Facturas")
         frm.ShowDialog()
         frm = Nothing
     End Sub

@@ -121,7 +121,7 @@ Partial Public Class frmFacturas
                             Arr(X) = Temporal1
                         End If
 
-                    Case Orden.CODIGO_DENTRO_DE_LINEA
+                    Case Orden.LineaCodigo
                         ' LINEA is the main key and the code only breaks ties; two lines in the
                         ' same line group are ordered by code.
                         If Arr(X).Linea > Arr(Y).Linea Or (Arr(X).Linea = Arr(Y).Linea And Arr(X).Codigo > Arr(Y).Codigo) Then
@@ -129,20 +129,20 @@ Partial Public Class frmFacturas
                             Arr(Y) = Arr(X)
                             Arr(X) = Temporal1
                         End If
-                    Case Orden.DESCRIPCION_DENTRO_DE_LINEA
+                    Case Orden.LineaDescripcion
                         If Arr(X).Linea > Arr(Y).Linea Or (Arr(X).Linea = Arr(Y).Linea And Arr(X).Descripcion > Arr(Y).Descripcion) Then
                             Temporal1 = Arr(Y)
                             Arr(Y) = Arr(X)
                             Arr(X) = Temporal1
                         End If
 
-                    Case Orden.CODIGO_DENTRO_DE_UBICACION
+                    Case Orden.UbicacionCodigo
                         If Arr(X).Ubicacion > Arr(Y).Ubicacion Or (Arr(X).Ubicacion = Arr(Y).Ubicacion And Arr(X).Codigo > Arr(Y).Codigo) Then
                             Temporal1 = Arr(Y)
                             Arr(Y) = Arr(X)
                             Arr(X) = Temporal1
                         End If
-                    Case Orden.DESCRIPCION_DENTRO_DE_UBICACION
+                    Case Orden.UbicacionDescripcion
                         If Arr(X).Ubicacion > Arr(Y).Ubicacion Or (Arr(X).Ubicacion = Arr(Y).Ubicacion And Arr(X).Descripcion > Arr(Y).Descripcion) Then
                             Temporal1 = Arr(Y)
                             Arr(Y) = Arr(X)

@@ -280,9 +280,9 @@ Partial Public Class frmFacturasFer
     End Sub
 
     Private Sub btnExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExcel.Click
-        Dim Frm As New frmImportarExcel
+        Dim Frm As Object = Tardio("clsProcesosAlmacen.frmImportarExcel")
 
-        Frm.TipoDocto = frmImportarExcel.famCompras.Facturas
+        Frm.TipoDocto = TardioEnum("clsProcesosAlmacen.frmImportarExcel+famCompras", "Facturas")
 
         Frm.ShowDialog()
 

@@ -38,7 +38,7 @@ Public Class frmListadoCFDI
         sConsulta = "SELECT     TOP (100) PERCENT FECHA, COUNT(ID) AS EMITIDOS FROM CFDI " & _
         " GROUP BY FECHA HAVING FECHA BETWEEN '" & iFechaI & "' AND '" & iFechaF & "' ORDER BY FECHA"
 
-        Dim cnCFDI As New clsConexiones
+        Dim cnCFDI As New clsConexiones.clsConexiones
         Dim cn As New SqlConnection
         Dim dtResultados As DataTable
 

@@ -585,7 +585,7 @@ Partial Public Class frmPedidos
             Exit Sub
         End If
 
-        Dim ofrmBaja As New frmBajaPedido
+        Dim ofrmBaja As Object = Tardio("clsPOS.frmBajaPedido")
         ofrmBaja.ShowDialog()
         If ofrmBaja.Ok = True Then
 
@@ -595,7 +595,7 @@ Partial Public Class frmPedidos
             Dim strWsUrl As String = "SELECT CODIGO, CANTIDAD, PRECIO " &
                 " FROM " & Empresa & "_DETALLE_PEDIDOS WHERE IDPEDIDO= " & IDP & " ORDER BY ID"
 
-            Dim wsDatos As New wsPedidosOff.wsPedidosOff
+            Dim wsDatos As Object = Tardio("clsPOS.ws.wsPedidosOff")
             Dim strDatos As String
 
             strDatos = wsDatos.LeerSQL(strWsUrl)

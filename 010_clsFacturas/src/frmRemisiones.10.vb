@@ -283,13 +283,13 @@ Partial Public Class frmRemisiones
     End Sub
 
     Private Sub imgSync_Click(sender As Object, e As EventArgs) Handles imgSync.Click
-        Dim x As frmBajaPedido
+        Dim x As Object
         Dim Empresa As String
         Dim DatosWS As DataSet
         Dim TablaDatosWS As DataTable
         Dim DatosJson As String
         Dim SQL As String
-        Dim svc As wsPedidosOff.wsPedidosOff
+        Dim svc As Object
 
         If btnAceptar.Enabled = False Then Exit Sub
 
@@ -298,7 +298,7 @@ Partial Public Class frmRemisiones
 
         If Empresa = "" Then Exit Sub
 
-        x = New frmBajaPedido
+        x = Tardio("clsPOS.frmBajaPedido")
         x.ShowDialog()
         If x.Ok Then
             IDP = x.ID
@@ -306,7 +306,7 @@ Partial Public Class frmRemisiones
             SQL = "SELECT CODIGO, CANTIDAD, PRECIO " & _
                   " FROM " & Empresa & "_DETALLE_PEDIDOS WHERE IDPEDIDO= " & IDP & " ORDER BY ID"
 
-            svc = New wsPedidosOff.wsPedidosOff
+            svc = Tardio("clsPOS.ws.wsPedidosOff")
             DatosJson = svc.LeerSQL(SQL)
             DatosWS = JsonConvert.DeserializeObject(Of DataSet)(DatosJson)
             TablaDatosWS = DatosWS.Tables(0)

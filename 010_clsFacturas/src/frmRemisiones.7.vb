@@ -600,7 +600,7 @@ Partial Public Class frmRemisiones
 
             Dim EMP As String = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "EMPRESA", "")
 
-            Dim wsP As New wsPedidosOff.wsPedidosOff
+            Dim wsP As Object = Tardio("clsPOS.ws.wsPedidosOff")
             Dim Rsp As String = wsP.EjecutaSQL("UPDATE " & EMP & "_PEDIDOS SET STATUS='E' WHERE ID=" & IDP)
         End If
     End Sub

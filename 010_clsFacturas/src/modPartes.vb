@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Reaches classes of parts that this part cannot reference when it is built (stamping 003, receivables 008,
-''' customers 005, products 011, receivables reports 016, thermal printing 019, smart views 013): the class is
+''' customers 005, products 011, POS 012, warehouse 013, receivables reports 016, thermal printing 019): the class is
 ''' made late-bound from the part's assembly beside the program, the way the 003 and 008 parts reach each other.
 ''' </summary>
 Module modPartes

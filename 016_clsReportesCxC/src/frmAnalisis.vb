@@ -562,9 +562,9 @@ Public Class frmAnalisis
     Dim Arch As String
 
     Arch = AppPath()
-    ' The first two characters of the application path, normally a drive such as "C:", so the file
-    ' goes to \XML on that drive. The schema is written so the reader gets the column types back.
-    Arch = Mid(AppPath(), 1, 2) & "\XML\AnalisisCxC.xml"
+    ' The root of the application path's drive, such as "C:\", so the file goes to \XML on that
+    ' drive. The schema is written so the reader gets the column types back.
+    Arch = System.IO.Path.GetPathRoot(AppPath()) & "XML\AnalisisCxC.xml"
     Deta.WriteXml(Arch, XmlWriteMode.WriteSchema)
     Me.Cursor = Cursors.Default
 

@@ -26,7 +26,7 @@ Public Class frmAnalisisDetalle
         ' and the date.
         gridTotales.Columns.Clear()
         grid.RowsDefaultCellStyle.BackColor = Color.White
-        grid.AlternatingRowsDefaultCellStyle.BackColor = clsReportesCxC.modCxC.ConvertToRbg("#EBEBE0")
+        grid.AlternatingRowsDefaultCellStyle.BackColor = Global.clsReportesCxC.modCxC.ConvertToRbg("#EBEBE0")
 
         With grid
             .DataSource = Nothing
@@ -175,7 +175,7 @@ Public Class frmAnalisisDetalle
 
                     ' Abonos up to the analysis date are added to MOVIMIENTO to get the open
                     ' balance. The date is passed as yyyyMMdd text.
-                    Saldo += clsReportesCxC.modCxC.DameAbonos(DatosDocumentos, cn, Cliente, ReadDatosDocumentos("REFERENCIA"), FechaStringPosterior)
+                    Saldo += Global.clsReportesCxC.modCxC.DameAbonos(DatosDocumentos, cn, Cliente, ReadDatosDocumentos("REFERENCIA"), FechaStringPosterior)
 
                     ' Documents whose balance nets to exactly zero after abonos are left out. The
                     ' test is an exact Double equality.
@@ -281,7 +281,7 @@ Public Class frmAnalisisDetalle
         txtNombreCliente.Texto = Me.NombreCliente
         txtIntervalo.Texto = Me.Intervalo
 
-        Dim Opc As Boolean = ObtenerDatosIni(clsReportesCxC.modProcedimientos.AppPath() + "\Conf.ini", "DATOS", "BETY", False)
+        Dim Opc As Boolean = ObtenerDatosIni(Global.clsReportesCxC.modProcedimientos.AppPath() + "\Conf.ini", "DATOS", "BETY", False)
         Me.lblEmpresa.Visible = Opc
         Me.cboEmpresa.Visible = Opc
 
@@ -468,10 +468,10 @@ Public Class frmAnalisisDetalle
         datasets.Tables.Add(Tabla_Analisis)
 
 
-        Dim strFileName = clsReportesCxC.modProcedimientos.AppPath()
+        Dim strFileName = Global.clsReportesCxC.modProcedimientos.AppPath()
         ' Only the drive of the application path is kept, e.g. "D:\Apps\CxC" becomes
         ' "D:\XML\AnalisisCxCCliente.xml". The line above is overwritten.
-        strFileName = Mid(clsReportesCxC.modProcedimientos.AppPath(), 1, 2) & "\XML\AnalisisCxCCliente.xml"
+        strFileName = System.IO.Path.GetPathRoot(Global.clsReportesCxC.modProcedimientos.AppPath()) & "XML\AnalisisCxCCliente.xml"
         ' The schema is written with the data so the report gets the column types. The file is
         ' written before the format is chosen, so cancelling still leaves it on disk.
         datasets.WriteXml(strFileName, XmlWriteMode.WriteSchema)

@@ -517,9 +517,9 @@ Public Class frmAntiguedadCxC
         ReportDataSet.Tables.Add(dataTable)
 
         Dim RutaReporte As String = AppPath()
-        ' Only the first two characters of AppPath() are kept, so a path starting with "C:" writes
+        ' Only the root of AppPath()'s drive is kept, so a path starting with "C:" writes
         ' the file to C:\XML\PronosticoCxC.xml.
-        RutaReporte = Mid(AppPath(), 1, 2)
+        RutaReporte = System.IO.Path.GetPathRoot(AppPath())
 
         RutaReporte = RutaReporte & "\XML\PronosticoCxC.xml"
         ' The XML is written before the format is chosen, so it is left on disk even if the user

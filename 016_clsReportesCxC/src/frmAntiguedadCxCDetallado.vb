@@ -421,7 +421,7 @@ Public Class frmAntiguedadCxCDetallado
 
         Dim RutaXML As String
         RutaXML = AppPath()
-        RutaXML = Mid(AppPath, 1, 2) & "\XML\PronosticoCxCCliente.xml"
+        RutaXML = System.IO.Path.GetPathRoot(AppPath) & "XML\PronosticoCxCCliente.xml"
 
         ' The schema is written with the data so that the reader gets the column types.
         dsReporte.WriteXml(RutaXML, XmlWriteMode.WriteSchema)

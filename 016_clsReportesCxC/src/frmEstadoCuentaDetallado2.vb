@@ -127,7 +127,7 @@ Public Class frmEstadoCuentaDetallado2
                 strPath = AppPath()
                 ' The file goes to the XML folder on the application's drive. For example,
                 ' "C:\Programa" gives "C:\XML\Detallado.xml".
-                strPath = Mid(AppPath(), 1, 2) & "\XML\Detallado.xml"
+                strPath = System.IO.Path.GetPathRoot(AppPath()) & "XML\Detallado.xml"
                 ' The schema is written so the report can rebuild the column types from the file.
                 ds.WriteXml(strPath, XmlWriteMode.WriteSchema)
                 Me.Cursor = Cursors.Default

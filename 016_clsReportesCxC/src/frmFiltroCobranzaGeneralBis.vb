@@ -175,9 +175,9 @@ Public Class frmFiltroCobranzaGeneralBis
                 Row += 1
             Next
             Archivo = AppPath()
-            ' The first two characters of AppPath are the drive. For example, "C:\App" gives
+            ' The root of AppPath's drive is kept. For example, "C:\App" gives
             ' "C:\XML\General.xml".
-            Archivo = Mid(AppPath(), 1, 2) & "\XML\General.xml"
+            Archivo = System.IO.Path.GetPathRoot(AppPath()) & "XML\General.xml"
             ' The schema is written too, so column types survive when the file is read back.
             ds.WriteXml(Archivo, XmlWriteMode.WriteSchema)
             Me.Cursor = Cursors.Default

@@ -127,7 +127,7 @@ Public Class frmFiltroDetallado
 
             ' The file goes to the drive of the application path, for example "C:" followed by
             ' \XML\Detallado.xml, and each run overwrites it.
-            ArchivoSalida = Mid(AppPath(), 1, 2) & "\XML\Detallado.xml"
+            ArchivoSalida = System.IO.Path.GetPathRoot(AppPath()) & "XML\Detallado.xml"
 
             ' The schema is written with the data so the column types survive when the report
             ' reads the file.

@@ -106,7 +106,7 @@ Public Class frmFiltroEstadoCuentaCxC
         StrArchivo = AppPath()
         ' The file goes in the XML folder at the root of AppPath's drive, so a drive of "C:" gives
         ' "C:\XML\EdoCta.xml". It is overwritten on each run.
-        StrArchivo = Mid(AppPath, 1, 2) & "\XML\EdoCta.xml"
+        StrArchivo = System.IO.Path.GetPathRoot(AppPath) & "XML\EdoCta.xml"
         Ds.WriteXml(StrArchivo, XmlWriteMode.WriteSchema)
 
         CnExterno.Close()

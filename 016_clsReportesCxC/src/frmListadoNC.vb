@@ -68,7 +68,7 @@ Public Class frmListadoNC
             Status = grid.Item(grid.Columns("STATUS").Index, grid.CurrentRow.Index).Value
             Descargado = grid.Item(grid.Columns("DESCARGADO").Index, grid.CurrentRow.Index).Value
 
-            Dim Verfactura As New frmModificarCXC
+            Dim Verfactura As Object = Activator.CreateInstance(Reflection.Assembly.Load("clsCxC").GetType("clsCxC.frmModificarCxC", True))
             Verfactura.Status = Status
             Verfactura.Sincronizado = Sincronizado
             Verfactura.ID = ID

@@ -468,7 +468,7 @@ MetePartida:
             Ruta = AppPath()
             ' Keeps only the drive of the application path. Example: C:\Prog gives
             ' C:\XML\ProyeccionCxC.xml.
-            Ruta = Mid(AppPath(), 1, 2) & "\XML\ProyeccionCxC.xml"
+            Ruta = System.IO.Path.GetPathRoot(AppPath()) & "XML\ProyeccionCxC.xml"
             Dts.WriteXml(Ruta, XmlWriteMode.WriteSchema)
             Me.Cursor = Cursors.Default
 

@@ -409,9 +409,9 @@ Public Class frmProyeccionCxCDetallado
         DataSet.Tables.Add(dt)
 
         Dim xmlFileName As String = AppPath()
-        ' The path keeps only the first two characters of AppPath, the drive, e.g. "C:\App"
+        ' The path keeps only the root of AppPath's drive, e.g. "C:\App"
         ' becomes "C:\XML\ProyeccionCxCCliente.xml". That folder must exist before WriteXml runs.
-        xmlFileName = Mid(AppPath(), 1, 2) & "\XML\ProyeccionCxCCliente.xml"
+        xmlFileName = System.IO.Path.GetPathRoot(AppPath()) & "XML\ProyeccionCxCCliente.xml"
         ' The schema is written with the data so the column types travel with the file.
         DataSet.WriteXml(xmlFileName, XmlWriteMode.WriteSchema)
 

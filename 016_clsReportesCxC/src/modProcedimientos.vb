@@ -23,6 +23,6 @@ Module modProcedimientos
     ''' </summary>
     Public Function AppPath() As String
         Dim Ruta As String = GetExecutingAssembly.Location.ToString()
-        Return Ruta.Remove(Ruta.LastIndexOf("\"), Ruta.Length() - Ruta.LastIndexOf("\"))
+        Return System.IO.Path.GetDirectoryName(Ruta)
     End Function
 End Module

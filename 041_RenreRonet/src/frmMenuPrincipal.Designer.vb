@@ -29,6 +29,12 @@ Partial Class frmMenuPrincipal
         Me.mnuSalir = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuCatalogos = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuVentas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuVtaFacturas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuVtaRemisiones = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuVtaDevoluciones = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuVtaPedidos = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuVtaCotizaciones = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuVtaNCDirecta = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuCompras = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuCuentas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPOS = New System.Windows.Forms.ToolStripMenuItem()
@@ -88,8 +94,39 @@ Partial Class frmMenuPrincipal
         '
         'mnuVentas
         '
+        Me.mnuVentas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuVtaFacturas, Me.mnuVtaRemisiones, Me.mnuVtaDevoluciones, Me.mnuVtaPedidos, Me.mnuVtaCotizaciones, Me.mnuVtaNCDirecta})
         Me.mnuVentas.Name = "mnuVentas"
         Me.mnuVentas.Text = "&Ventas"
+        '
+        'mnuVtaFacturas
+        '
+        Me.mnuVtaFacturas.Name = "mnuVtaFacturas"
+        Me.mnuVtaFacturas.Text = "Facturas"
+        '
+        'mnuVtaRemisiones
+        '
+        Me.mnuVtaRemisiones.Name = "mnuVtaRemisiones"
+        Me.mnuVtaRemisiones.Text = "Remisiones"
+        '
+        'mnuVtaDevoluciones
+        '
+        Me.mnuVtaDevoluciones.Name = "mnuVtaDevoluciones"
+        Me.mnuVtaDevoluciones.Text = "Devoluciones"
+        '
+        'mnuVtaPedidos
+        '
+        Me.mnuVtaPedidos.Name = "mnuVtaPedidos"
+        Me.mnuVtaPedidos.Text = "Pedidos"
+        '
+        'mnuVtaCotizaciones
+        '
+        Me.mnuVtaCotizaciones.Name = "mnuVtaCotizaciones"
+        Me.mnuVtaCotizaciones.Text = "Cotizaciones"
+        '
+        'mnuVtaNCDirecta
+        '
+        Me.mnuVtaNCDirecta.Name = "mnuVtaNCDirecta"
+        Me.mnuVtaNCDirecta.Text = "Nota de crédito directa"
         '
         'mnuCompras
         '
@@ -214,6 +251,12 @@ Partial Class frmMenuPrincipal
     Friend WithEvents mnuSalir As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCatalogos As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuVentas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVtaFacturas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVtaRemisiones As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVtaDevoluciones As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVtaPedidos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVtaCotizaciones As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVtaNCDirecta As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCompras As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCuentas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuPOS As System.Windows.Forms.ToolStripMenuItem

@@ -65,6 +65,42 @@ Public Class frmMenuPrincipal
         Reporte.Reporte("GENERAL")
     End Sub
 
+    ' 010 sales documents: each Ventas entry opens the list of its family (clsFacturas.VerFacturas), with the
+    ' permission of that list's first button; the list's Nuevo opens the capture form (clsFacturas.Mostrar).
+    Private Sub mnuVtaFacturas_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuVtaFacturas.Click
+        VerVentas(851, clsFacturas.clsFacturas.tipoDocumento.Facturas)
+    End Sub
+
+    Private Sub mnuVtaRemisiones_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuVtaRemisiones.Click
+        VerVentas(801, clsFacturas.clsFacturas.tipoDocumento.Remisiones)
+    End Sub
+
+    Private Sub mnuVtaDevoluciones_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuVtaDevoluciones.Click
+        VerVentas(901, clsFacturas.clsFacturas.tipoDocumento.Devoluciones)
+    End Sub
+
+    Private Sub mnuVtaPedidos_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuVtaPedidos.Click
+        VerVentas(751, clsFacturas.clsFacturas.tipoDocumento.Pedidos)
+    End Sub
+
+    Private Sub mnuVtaCotizaciones_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuVtaCotizaciones.Click
+        VerVentas(701, clsFacturas.clsFacturas.tipoDocumento.Cotizaciones)
+    End Sub
+
+    Private Sub VerVentas(ByVal Permiso As Integer, ByVal Tipo As clsFacturas.clsFacturas.tipoDocumento)
+        If Not Acceso.Acceso(Permiso, True, "") Then Exit Sub
+        Dim Ventas As New clsFacturas.clsFacturas
+        Ventas.TDocto = Tipo
+        Ventas.VerFacturas()
+    End Sub
+
+    ' 010 direct credit note, with the permission its own customer look-up asks for.
+    Private Sub mnuVtaNCDirecta_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuVtaNCDirecta.Click
+        If Not Acceso.Acceso(1102, True, "") Then Exit Sub
+        Dim Ventas As New clsFacturas.clsFacturas
+        Ventas.NCDirecta()
+    End Sub
+
     '-------------------------CONFIGURACION-------------------------
     Private Sub mnuParametros_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuParametros.Click
         If Not Acceso.Acceso(1302, True, "") Then Exit Sub

@@ -3,7 +3,7 @@ Imports System.Text
 ''' <summary>
 ''' Plain-text tickets for the ticket printer (dot-matrix, or thermal in text mode): code page 437 text and
 ''' ESC/POS commands, sent raw (no driver) to the print queue named by impresora, or to the system's default
-''' queue when it is empty, through the CUPS client "lp -o raw".
+''' queue when it is empty, through the CUPS client "lp -s -o raw".
 ''' </summary>
 Public Class Class1
 
@@ -38,7 +38,7 @@ Public Class Class1
         Private Sub Imprime(ByVal Datos() As Byte)
             Dim p As New Process
             p.StartInfo.FileName = "lp"
-            p.StartInfo.Arguments = If(impresora = "", "", "-d """ & impresora & """ ") & "-o raw"
+            p.StartInfo.Arguments = If(impresora = "", "", "-d """ & impresora & """ ") & "-s -o raw"
             p.StartInfo.UseShellExecute = False
             p.StartInfo.RedirectStandardInput = True
             p.Start()

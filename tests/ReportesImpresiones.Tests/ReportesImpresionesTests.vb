@@ -62,7 +62,8 @@ Public Class ReportesImpresionesTests
                                        ElseIf (Now - Inicio).TotalSeconds > 30 Then
                                            Abiertas.ForEach(Sub(x) x.Close())
                                        Else
-                                           Paso(Arriba)
+                                           ' Posted, so that a modal form Paso opens does not hold up this timer.
+                                           Arriba.BeginInvoke(Sub() Paso(Arriba))
                                        End If
                                    End Sub
             Reloj.Start()

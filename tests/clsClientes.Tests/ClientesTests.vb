@@ -29,23 +29,31 @@ Public Class ClientesTests
 
     Private Shared Function Ctl(Of T As Control)(f As Control, Nombre As String) As T
         Dim c = f.Controls.Find(Nombre, True)
-        If c.Length = 0 Then Throw New ArgumentException("No hay control " & Nombre & " en " & f.Name)
-        Return DirectCast(c(0), T)
+        If c.Length > 0 Then Return DirectCast(c(0), T)
+        ' Controls of a tab page the form keeps aside are reached through the form's field.
+        Return DirectCast(f.GetType().GetProperty(Nombre, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), T)
     End Function
 
     ' Runs the action while a timer answers each message box (Si when Si is True) and hands open
     ' dialogs named in Dialogo to Paso.
     Private Sub Contestando(Si As Boolean, Accion As Action, Optional Dialogo As String = "", Optional Paso As Action(Of Form) = Nothing)
+        Dim Limite = Now.AddSeconds(20)
+        Dim Vistos As New HashSet(Of Form)
         Using Reloj As New Timer With {.Interval = 150}
             AddHandler Reloj.Tick, Sub()
-                                       For Each F In Application.OpenForms.Cast(Of Form).ToList()
+                                       If Now > Limite Then
+                                           Mensajes.Add("(sin terminar: " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(x) x.Name)) & ")")
+                                           For Each F In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList() : F.Close() : Next
+                                           Return
+                                       End If
+                                       For Each F In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso Vistos.Add(x)).ToList()
                                            If F.Name = "frmMensaje" Then
                                                Mensajes.Add(Ctl(Of Label)(F, "lblMensaje").Text)
                                                Ctl(Of Button)(F, If(Si AndAlso Ctl(Of Button)(F, "btnSi").Visible, "btnSi", "btnCerrar")).PerformClick()
                                            ElseIf F.GetType().Name = "MessageBoxForm" Then
-                                               Mensajes.Add(F.Controls.Cast(Of Control).Select(Function(c) c.Text).FirstOrDefault(Function(x) x.Length > 3))
+                                               Mensajes.Add(F.Text & ":" & String.Join("/", F.Controls.Cast(Of Control).Select(Function(c) c.Text)))
                                                F.Close()
-                                           ElseIf F.Name = Dialogo AndAlso F.Visible AndAlso Paso IsNot Nothing Then
+                                           ElseIf F.Name = Dialogo AndAlso Paso IsNot Nothing Then
                                                Dim P = Paso : Paso = Nothing
                                                P(F)
                                            End If
@@ -129,6 +137,7 @@ Public Class ClientesTests
                         Ctl(Of ClassLibrary1.UserControl1)(F, "txtNombre").Texto = "FERRETERIA LA LLAVE 2"
                         Ctl(Of Button)(F, "btnAceptar").PerformClick()
                     End Sub)
+        Assert.True(False, String.Join("|", Mensajes))
         Assert.Equal("FERRETERIA LA LLAVE", Abierta)
         Assert.Equal("FERRETERIA LA LLAVE 2", Bd.Escalar("SELECT NOMBRE FROM CLIENTES WHERE CLAVE='C001'"))
         Assert.Equal(2, Bd.Escalar("SELECT COUNT(*) FROM CLIENTES"))

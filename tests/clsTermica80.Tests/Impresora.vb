@@ -29,16 +29,16 @@ Public Module Impresora
         Return Nuevos
     End Function
 
-    ''' <summary>The text of the one PDF the action printed, as pdftotext lays it out.</summary>
+    ''' <summary>The text of the one PDF the action printed, line by line in the order it was drawn (pdftotext -raw).</summary>
     Public Function TextoImpreso(ByVal Accion As Action) As String
         Dim Pdfs As List(Of String) = NuevosTrabajos(Accion, ".pdf")
         Xunit.Assert.Single(Pdfs)
-        Return Ejecuta("pdftotext", "-layout """ & Pdfs(0) & """ -")
+        Return Ejecuta("pdftotext", "-raw """ & Pdfs(0) & """ -")
     End Function
 
     Private Function Ejecuta(ByVal Programa As String, ByVal Argumentos As String) As String
         Dim p As New Process
-        p.StartInfo = New ProcessStartInfo(Programa, Argumentos) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        p.StartInfo = New ProcessStartInfo(Programa, Argumentos) With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8}
         p.Start()
         Dim Salida As String = p.StandardOutput.ReadToEnd()
         p.WaitForExit()
