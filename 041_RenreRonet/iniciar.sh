@@ -12,7 +12,9 @@ datos=$app/Datos
 mkdir -p "$datos"
 dotnet stubs/sqlserver/bin/Debug/net10.0/SqlServerStandIn.dll "$datos" 1433 --load RenreRo "$app/Esquema.sql" > "$datos/sqlserver.log" 2>&1 &
 sql=$!
-trap 'kill $sql 2>/dev/null' EXIT
+/usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:2525 -c aiosmtpd.handlers.Mailbox "$datos/Correo" > "$datos/correo.log" 2>&1 &
+smtp=$!
+trap 'kill $sql $smtp 2>/dev/null' EXIT
 for _ in $(seq 100); do (exec 3<>/dev/tcp/127.0.0.1/1433) 2>/dev/null && break; sleep 0.2; done
 cd "$app"
 export MONO_IOMAP=all LANG=es_MX.UTF-8

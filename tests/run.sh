@@ -16,7 +16,13 @@ if [ -f stubs/sqlserver/bin/Debug/net10.0/SqlServerStandIn.dll ]; then
   export STANDIN_SQL_PORT=$port
   for _ in $(seq 50); do (exec 3<>/dev/tcp/127.0.0.1/$port) 2>/dev/null && break; sleep 0.2; done
 fi
-trap '[ -n "$server_pid" ] && kill $server_pid 2>/dev/null; rm -rf "$data"' EXIT
+# The stand-in mail server (Debian python3-aiosmtpd): takes SMTP on 127.0.0.1 and keeps each message in a maildir.
+smtp_port=$(python3 -c 'import socket; s=socket.socket(); s.bind(("127.0.0.1",0)); print(s.getsockname()[1])')
+/usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:$smtp_port -c aiosmtpd.handlers.Mailbox "$data/correo" > "$data/correo.log" 2>&1 &
+smtp_pid=$!
+export STANDIN_SMTP_PORT=$smtp_port STANDIN_SMTP_DIR=$data/correo
+for _ in $(seq 50); do (exec 3<>/dev/tcp/127.0.0.1/$smtp_port) 2>/dev/null && break; sleep 0.2; done
+trap '[ -n "$server_pid" ] && kill $server_pid 2>/dev/null; kill $smtp_pid 2>/dev/null; rm -rf "$data"' EXIT
 dlls=()
 for p in $(grep -o 'tests/[^"]*\.Tests\.[vc][bs]proj' Partes.slnx); do
   n=$(basename "$p"); n=${n%.*}

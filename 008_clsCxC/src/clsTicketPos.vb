@@ -1368,7 +1368,7 @@ ErrHandler:
             ' line. Example: "A:B" gives "A:" and then "A:B:", stopping after two pieces. An
             ' empty line still makes one call with an empty entry.
             Do
-                x = InStr(Punto, Buffer, ":")
+                x = InStr(CInt(Punto), Buffer, ":")
                 If x = 0 Then
                     Det = Mid(Buffer, Punto)
                 Else

@@ -5,6 +5,14 @@ Public Class clsReportesImpresiones
         Formato = 1
         Reporte = 2
         CFDI = 3
+        ' named by the inventory reports (018)
+        Vista
+        Lista
+        xDatosReporteXML
+        ModoInventario
+        Inventarios
+        NORMAL
+        MULTIPLES
     End Enum
     Public Modo As ModoReporte
     Public Titulo As String

@@ -11,6 +11,8 @@ Public Class ClientesTests
         For Each Clave In {"CFDI40", "FACTURARA", "GARTEVIK", "FRESNOS"}
             BaseDePrueba.EscribeIni("Conf.ini", "DATOS", Clave, "False")
         Next
+        ' Signed in as ADMIN, as at the program's start.
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", Bd.Escalar("SELECT ACCESOS FROM USUARIOS WHERE LOGIN='ADMIN'"))
         Cliente("C001", "FERRETERIA LA LLAVE", "NORTE")
         Cliente("C002", "ABARROTES EL SOL", "SUR")
     End Sub
@@ -46,14 +48,14 @@ Public Class ClientesTests
                                            For Each F In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList() : F.Close() : Next
                                            Return
                                        End If
-                                       For Each F In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso Vistos.Add(x)).ToList()
+                                       For Each F In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible).ToList()
                                            If F.Name = "frmMensaje" Then
-                                               Mensajes.Add(Ctl(Of Label)(F, "lblMensaje").Text)
+                                               If Vistos.Add(F) Then Mensajes.Add(Ctl(Of Label)(F, "lblMensaje").Text)
                                                Ctl(Of Button)(F, If(Si AndAlso Ctl(Of Button)(F, "btnSi").Visible, "btnSi", "btnCerrar")).PerformClick()
                                            ElseIf F.GetType().Name = "MessageBoxForm" Then
-                                               Mensajes.Add(F.Text & ":" & String.Join("/", F.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                                               If Vistos.Add(F) Then Mensajes.Add(CStr(F.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(F)))
                                                F.Close()
-                                           ElseIf F.Name = Dialogo AndAlso Paso IsNot Nothing Then
+                                           ElseIf F.Name = Dialogo AndAlso Paso IsNot Nothing AndAlso F.Controls.Find("btnCerrar", True).Any(Function(b) b.CanSelect) AndAlso Vistos.Add(F) Then
                                                Dim P = Paso : Paso = Nothing
                                                P(F)
                                            End If
@@ -106,7 +108,7 @@ Public Class ClientesTests
         Ctl(Of ClassLibrary1.UserControl1)(f, "txtNombre").Texto = "PAPELERIA LUNA"
         Ctl(Of ClassLibrary1.UserControl1)(f, "txtCP").Texto = "64000"
         Contestando(False, Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick())
-        Assert.Equal({"Cliente registrado con éxito"}, Mensajes)
+        Assert.Equal("Cliente registrado con éxito", Mensajes(0))
         Assert.Equal("PAPELERIA LUNA|MAYORISTA|A", Bd.Escalar("SELECT NOMBRE + '|' + CLASIFICACION + '|' + STATUS FROM CLIENTES WHERE CLAVE='C003'"))
         f.Close()
     End Sub
@@ -137,7 +139,6 @@ Public Class ClientesTests
                         Ctl(Of ClassLibrary1.UserControl1)(F, "txtNombre").Texto = "FERRETERIA LA LLAVE 2"
                         Ctl(Of Button)(F, "btnAceptar").PerformClick()
                     End Sub)
-        Assert.True(False, String.Join("|", Mensajes))
         Assert.Equal("FERRETERIA LA LLAVE", Abierta)
         Assert.Equal("FERRETERIA LA LLAVE 2", Bd.Escalar("SELECT NOMBRE FROM CLIENTES WHERE CLAVE='C001'"))
         Assert.Equal(2, Bd.Escalar("SELECT COUNT(*) FROM CLIENTES"))

@@ -1,0 +1,122 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmTallayColor
+    Inherits System.Windows.Forms.Form
+
+    'Form reemplaza a Dispose para limpiar la lista de componentes.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Requerido por el Diseñador de Windows Forms
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.Panel2 = New System.Windows.Forms.Panel
+        Me.btnAceptar = New System.Windows.Forms.Button
+        Me.grid = New System.Windows.Forms.DataGridView
+        Me.lblCodigo = New System.Windows.Forms.Label
+        Me.lblDescripcion = New System.Windows.Forms.Label
+        Me.lblCantidad = New System.Windows.Forms.Label
+        Me.Panel2.SuspendLayout()
+        CType(Me.grid, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'Panel2
+        '
+        Me.Panel2.BackColor = System.Drawing.SystemColors.GradientActiveCaption
+        Me.Panel2.Controls.Add(Me.btnAceptar)
+        Me.Panel2.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Panel2.Location = New System.Drawing.Point(0, 375)
+        Me.Panel2.Name = "Panel2"
+        Me.Panel2.Size = New System.Drawing.Size(345, 24)
+        Me.Panel2.TabIndex = 106
+        '
+        'btnAceptar
+        '
+        Me.btnAceptar.Dock = System.Windows.Forms.DockStyle.Right
+        Me.btnAceptar.Image = My.Resources.Resources._1358293822_accept
+        Me.btnAceptar.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btnAceptar.Location = New System.Drawing.Point(248, 0)
+        Me.btnAceptar.Name = "btnAceptar"
+        Me.btnAceptar.Size = New System.Drawing.Size(97, 24)
+        Me.btnAceptar.TabIndex = 64
+        Me.btnAceptar.Text = "&Aceptar"
+        Me.btnAceptar.UseVisualStyleBackColor = True
+        '
+        'grid
+        '
+        Me.grid.AllowUserToAddRows = False
+        Me.grid.AllowUserToDeleteRows = False
+        Me.grid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.grid.Location = New System.Drawing.Point(10, 60)
+        Me.grid.Name = "grid"
+        Me.grid.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.CellSelect
+        Me.grid.Size = New System.Drawing.Size(323, 267)
+        Me.grid.TabIndex = 109
+        '
+        'lblCodigo
+        '
+        Me.lblCodigo.AutoSize = True
+        Me.lblCodigo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblCodigo.Location = New System.Drawing.Point(12, 13)
+        Me.lblCodigo.Name = "lblCodigo"
+        Me.lblCodigo.Size = New System.Drawing.Size(46, 13)
+        Me.lblCodigo.TabIndex = 110
+        Me.lblCodigo.Text = "Código"
+        '
+        'lblDescripcion
+        '
+        Me.lblDescripcion.AutoSize = True
+        Me.lblDescripcion.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblDescripcion.Location = New System.Drawing.Point(12, 35)
+        Me.lblDescripcion.Name = "lblDescripcion"
+        Me.lblDescripcion.Size = New System.Drawing.Size(83, 15)
+        Me.lblDescripcion.TabIndex = 111
+        Me.lblDescripcion.Text = "Descripción"
+        '
+        'lblCantidad
+        '
+        Me.lblCantidad.AutoSize = True
+        Me.lblCantidad.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblCantidad.Location = New System.Drawing.Point(12, 333)
+        Me.lblCantidad.Name = "lblCantidad"
+        Me.lblCantidad.Size = New System.Drawing.Size(92, 24)
+        Me.lblCantidad.TabIndex = 112
+        Me.lblCantidad.Text = "Cantidad"
+        '
+        'frmTallayColor
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(345, 399)
+        Me.ControlBox = False
+        Me.Controls.Add(Me.lblCantidad)
+        Me.Controls.Add(Me.lblDescripcion)
+        Me.Controls.Add(Me.lblCodigo)
+        Me.Controls.Add(Me.grid)
+        Me.Controls.Add(Me.Panel2)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
+        Me.Name = "frmTallayColor"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Entrada de Talla y Color"
+        Me.Panel2.ResumeLayout(False)
+        CType(Me.grid, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents btnAceptar As System.Windows.Forms.Button
+    Friend WithEvents grid As System.Windows.Forms.DataGridView
+    Friend WithEvents lblCodigo As System.Windows.Forms.Label
+    Friend WithEvents lblDescripcion As System.Windows.Forms.Label
+    Friend WithEvents lblCantidad As System.Windows.Forms.Label
+End Class
