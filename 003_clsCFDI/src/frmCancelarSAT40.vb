@@ -19,14 +19,14 @@ Public Class frmCancelarSAT40
     Public Serie As String
     Public Folio As String
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancelar.Click
-        If Not Mensaje("¿Realmente deseas cancelar la Factura ante el SAT?", "", True, True, True) Then
+        If Not Mensaje.Mensaje("¿Realmente deseas cancelar la Factura ante el SAT?", "", True, True, True) Then
             Exit Sub
         End If
 
         ' An empty replacement folio passes. Any value of 1 to 35 characters is rejected before
         ' any file or service is touched.
         If Len(txtFolioReemplazo.Text) > 0 And Len(txtFolioReemplazo.Text) < 36 Then
-            Mensaje("La longitud del UUID de reemplazo debe ser de 36 carácteres", "", True, False, True)
+            Mensaje.Mensaje("La longitud del UUID de reemplazo debe ser de 36 carácteres", "", True, False, True)
             txtFolioReemplazo.Focus()
             Exit Sub
         End If
@@ -91,7 +91,7 @@ Public Class frmCancelarSAT40
             lblRes.Text = ""
             txtArea.Text = Resultado.mensaje
             Me.Cursor = Cursors.Default
-            Mensaje("Problema al cancelar", "", True, False, True)
+            Mensaje.Mensaje("Problema al cancelar", "", True, False, True)
             Exit Sub
         End If
 

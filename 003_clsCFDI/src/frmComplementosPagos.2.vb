@@ -230,7 +230,7 @@ Partial Public Class frmComplementosPagos
         Dim IdPago As String
         ImporteIVA = 0D
 
-        Dim factura = New BrataVan.Complementos.Comprobante.Pagos20.FachadaCfdi40Pagos20
+        Dim factura = New FenlaTix.Complementos.Comprobante.Pagos20.FachadaCfdi40Pagos20
         factura.P00Setup(rutaCertificado, rutaKey, passwordKey)
         factura.P01DatosGenerales(Serie, Folio, Fecha, LugarExpedicion, "")
         factura.P02Emisor(EmisorRfc, EmisorNombre, EmisorRegimenFiscal, "")

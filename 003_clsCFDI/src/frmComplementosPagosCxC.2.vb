@@ -88,7 +88,7 @@ Partial Public Class frmComplementosPagosCxC
 
     Private Sub Abonos()
         '---------CTAS POR COBRAR 
-        Dim oConCXC As New clsCxC
+        Dim oConCXC As Object = Activator.CreateInstance("clsCxC", "clsCxC.clsCxC").Unwrap()
         Dim oCon As New clsConexiones.clsConexiones
         Dim cn As New SqlClient.SqlConnection
 

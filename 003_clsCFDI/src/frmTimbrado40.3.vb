@@ -478,23 +478,23 @@ Partial Public Class frmTimbrado40
     ''' Validates the selections first, then saves the last choices to Conf.ini. It refuses to stamp
     ''' again when the XML for this series and folio already exists.
     ''' </summary>
-    Private Sub btnAceptar_Click(sender As Object, e As EventArgs)
+    Private Sub btnAceptar_Click(sender As Object, e As EventArgs) Handles btnAceptar.Click
 
         If cboForma.SelectedIndex = -1 Then
-            Mensaje("Debe seleccionar el método de pago.", , True, , True)
+            Mensaje.Mensaje("Debe seleccionar el método de pago.", , True, , True)
             cboForma.Focus()
             Exit Sub
         End If
 
         If cboUSOCFDI.SelectedIndex = -1 Then
-            Mensaje("No has especificado el uso que se le dará al CFDI", , True, , True)
+            Mensaje.Mensaje("No has especificado el uso que se le dará al CFDI", , True, , True)
             cboUSOCFDI.Focus()
             Exit Sub
         End If
 
         If cboRelacion.Visible Then
             If cboRelacion.Text = "" Then
-                Mensaje("No has especificado el tipo de Relación del egreso", , True, , True)
+                Mensaje.Mensaje("No has especificado el tipo de Relación del egreso", , True, , True)
                 cboRelacion.Focus()
                 Exit Sub
             End If
@@ -504,12 +504,12 @@ Partial Public Class frmTimbrado40
 
             If txtUUIDRelacion.Visible Then
                 If txtUUIDRelacion.Texto = "" Then
-                    Mensaje("No has especificado el UUID", , True, , True)
+                    Mensaje.Mensaje("No has especificado el UUID", , True, , True)
                     txtUUIDRelacion.Enfoca()
                     Exit Sub
                 Else
                     If Len(txtUUIDRelacion.Texto) <> 36 Then
-                        Mensaje("La longitud del UUID relacionado debe ser de 36 digitos", , True, , True)
+                        Mensaje.Mensaje("La longitud del UUID relacionado debe ser de 36 digitos", , True, , True)
                         txtUUIDRelacion.Enfoca()
                         Exit Sub
                     End If
@@ -517,7 +517,7 @@ Partial Public Class frmTimbrado40
 
 
                 If cboRelacion.SelectedIndex = -1 Then
-                    Mensaje("Debes especificar el tipo de relación del comprobante de egreso", , True, , True)
+                    Mensaje.Mensaje("Debes especificar el tipo de relación del comprobante de egreso", , True, , True)
                     cboRelacion.Focus()
                     Exit Sub
                 End If
@@ -526,12 +526,12 @@ Partial Public Class frmTimbrado40
         ElseIf TipoComprobante = tipoTimbrado.ingreso Then
             If txtUUIDRelacion.Visible Then
                 If txtUUIDRelacion.Texto = "" Then
-                    Mensaje("No has especificado el UUID", , True, , True)
+                    Mensaje.Mensaje("No has especificado el UUID", , True, , True)
                     txtUUIDRelacion.Enfoca()
                     Exit Sub
                 Else
                     If Len(txtUUIDRelacion.Texto) <> 36 Then
-                        Mensaje("La longitud del UUID relacionado debe ser de 36 digitos", , True, , True)
+                        Mensaje.Mensaje("La longitud del UUID relacionado debe ser de 36 digitos", , True, , True)
                         txtUUIDRelacion.Enfoca()
                         Exit Sub
                     End If
@@ -556,7 +556,7 @@ Partial Public Class frmTimbrado40
         'si ya existe el achivo no lo sobreescribimos.
 
         If Not System.IO.Directory.Exists(RutaXML) Then
-            Mensaje("No se tiene acceso al directorio. " & RutaXML, "Verifica que exista la carpeta y si es carpeta de red que tengas acceso ella.", True, , True)
+            Mensaje.Mensaje("No se tiene acceso al directorio. " & RutaXML, "Verifica que exista la carpeta y si es carpeta de red que tengas acceso ella.", True, , True)
             Exit Sub
         End If
 
@@ -567,13 +567,13 @@ Partial Public Class frmTimbrado40
         ' An existing file counts as already stamped. Continuing only records the data in the
         ' database and never stamps again.
         If System.IO.File.Exists(Path) = True Then
-            Dim r As Boolean = Mensaje("Ya existe el archivo " & Path & vbCrLf & "No debes sobre escribir un CFDI", "¿Deseas continuar?", True, True, True)
+            Dim r As Boolean = Mensaje.Mensaje("Ya existe el archivo " & Path & vbCrLf & "No debes sobre escribir un CFDI", "¿Deseas continuar?", True, True, True)
             If r = False Then
                 Exit Sub
             Else
-                Mensaje("No se timbrará nuevamente, solo se registrarán los datos del CFDI en la base de datos.", , True, , True)
+                Mensaje.Mensaje("No se timbrará nuevamente, solo se registrarán los datos del CFDI en la base de datos.", , True, , True)
                 GrabaDatosCFDI()
-                Mensaje("Datos de CFDI registrados con éxito.", , True, , True)
+                Mensaje.Mensaje("Datos de CFDI registrados con éxito.", , True, , True)
                 Ok = True
                 Exit Sub
             End If
@@ -590,7 +590,7 @@ Partial Public Class frmTimbrado40
 
         If Timbrado() = False Then
 
-            Mensaje("Error al timbrar, intenta más tarde.", , True, , True)
+            Mensaje.Mensaje("Error al timbrar, intenta más tarde.", , True, , True)
             Me.Cursor = Cursors.Default
             Exit Sub
         End If
@@ -599,7 +599,7 @@ Partial Public Class frmTimbrado40
         ' file that already existed.
         Ok = True
 
-        Mensaje("CFDI Generado con Éxito", , True, , True)
+        Mensaje.Mensaje("CFDI Generado con Éxito", , True, , True)
 
         Me.Cursor = Cursors.Default
 

@@ -453,7 +453,7 @@ Partial Public Class frmTimbrado40
     ''' Asks for a format, builds the QR, writes header and lines to an XML file with schema, then
     ''' hands that file to the report class for export.
     ''' </summary>
-    Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImprimir.Click
         Dim Conn As SqlClient.SqlConnection
         Dim Ruta As String
         Dim Dt As DataTable
@@ -555,16 +555,16 @@ Partial Public Class frmTimbrado40
         ImpCot = Nothing
     End Sub
 
-    Private Sub btnCerrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnCerrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCerrar.Click
         Me.Close()
     End Sub
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
 
         ' Disabled first so the tab switch happens once.
         Me.Timer1.Enabled = False
         tabControl.SelectTab(2)
     End Sub
-    Private Sub optUnaSola_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optUnaSola_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optUnaSola.CheckedChanged
         If optUnaSola.Checked = True Then
             If cboForma.Enabled = True Then
                 ' Only while cboForma is enabled, which means before stamping locks the form.
@@ -575,7 +575,7 @@ Partial Public Class frmTimbrado40
 
     End Sub
 
-    Private Sub optParcialidades_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optParcialidades_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optParcialidades.CheckedChanged
 
         If optParcialidades.Checked = True Then
             If cboForma.Enabled = True Then
@@ -588,12 +588,12 @@ Partial Public Class frmTimbrado40
 
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         MsgBox("RFC: " + RFC + vbCrLf + "RUTA CER: " + rutaCertificado + vbCrLf + _
                "RUTAKEY: " + rutaKey + "RUTAXML: " + RutaXML + "USER: " + USUARIOWS + "PASS: " + CONTRASEÑAWS)
     End Sub
 
-    Private Sub txtUUIDRelacion_btnClick()
+    Private Sub txtUUIDRelacion_btnClick() Handles txtUUIDRelacion.btnClick
         Dim frmAyudaUUUID As New frmAyudaUUID
         frmAyudaUUUID.Cliente = Cliente
         frmAyudaUUUID.NombreCliente = Me.txtNombreCliente.Texto
@@ -603,11 +603,11 @@ Partial Public Class frmTimbrado40
         End If
     End Sub
 
-    Private Sub txtUUIDRelacion_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtUUIDRelacion_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtUUIDRelacion.Load
 
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         AyudaF1("https://renrero.com.mx/cfdi-40/")
     End Sub
 

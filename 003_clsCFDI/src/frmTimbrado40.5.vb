@@ -20,16 +20,16 @@ Partial Public Class frmTimbrado40
     ''' Runs only once. If Refrescar throws, the next line is never reached, so the timer stays
     ''' enabled and fires again.
     ''' </summary>
-    Private Sub Timer2_Tick(sender As Object, e As EventArgs)
+    Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick
         Refrescar()
         Timer2.Enabled = False
     End Sub
 
 
-    Private Sub gridPartidas_CellContentClick_1(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub gridPartidas_CellContentClick_1(sender As Object, e As DataGridViewCellEventArgs) Handles gridPartidas.CellContentClick
     End Sub
 
-    Private Sub gridPartidas_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub gridPartidas_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles gridPartidas.CellDoubleClick
         ' When accepting is disabled, the line descriptions are read-only.
         If btnAceptar.Enabled = False Then
             Exit Sub
@@ -63,12 +63,12 @@ Partial Public Class frmTimbrado40
         End If
     End Sub
 
-    Private Sub chkPrevio_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkPrevio_CheckedChanged(sender As Object, e As EventArgs) Handles chkPrevio.CheckedChanged
         lblUUIDRelacion.Visible = chkPrevio.Checked
         txtUUIDRelacion.Visible = chkPrevio.Checked
     End Sub
 
-    Private Sub cboMoneda_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cboMoneda_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboMoneda.SelectedIndexChanged
         ' The exchange-rate fields show for every item after the first. They are hidden for the
         ' first item and when nothing is selected (-1).
         If cboMoneda.SelectedIndex > 0 Then
@@ -80,7 +80,7 @@ Partial Public Class frmTimbrado40
         End If
     End Sub
 
-    Private Sub lblObservaciones_Click(sender As Object, e As EventArgs)
+    Private Sub lblObservaciones_Click(sender As Object, e As EventArgs) Handles lblObservaciones.Click
         ' InputBox returns "" on Cancel, so an empty entry is treated as cancel. This means an
         ' existing observation can never be cleared from here.
         Dim s As String = InputBox("Observaciones", "Observaciones", Observaciones)
@@ -89,11 +89,11 @@ Partial Public Class frmTimbrado40
         lblObservaciones.Text = s
     End Sub
 
-    Private Sub Panel5_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub Panel5_Paint(sender As Object, e As PaintEventArgs) Handles Panel5.Paint
 
     End Sub
 
-    Private Sub btnCostoProm_Click(sender As Object, e As EventArgs)
+    Private Sub btnCostoProm_Click(sender As Object, e As EventArgs) Handles btnCostoProm.Click
         ' An empty answer is treated as cancel, and nothing is changed.
         Dim s As String = InputBox("RFC Correcto", "RFC Correcto", txtRFCCliente.Texto)
         If s = "" Then Exit Sub
@@ -110,7 +110,7 @@ Partial Public Class frmTimbrado40
         Conn.Close()
     End Sub
 
-    Private Sub Label37_Click(sender As Object, e As EventArgs)
+    Private Sub Label37_Click(sender As Object, e As EventArgs) Handles Label37.Click
         'Permitir Modificar los Datos --- 
         txtSubTotalAntes.Enabled = True
         txtDescuento.Enabled = True
@@ -122,7 +122,7 @@ Partial Public Class frmTimbrado40
     End Sub
 
 
-    Private Sub Label4_Click(sender As Object, e As EventArgs)
+    Private Sub Label4_Click(sender As Object, e As EventArgs) Handles Label4.Click
         ' If the settings file is missing, the method returns silently and keeps the current
         ' issuer data.
         Dim Arch As String = AppPath() + "\" + "Empresa2.ini"

@@ -1,7 +1,7 @@
 Partial Public Class frmTimbrado40
     Inherits System.Windows.Forms.Form
 
-    Private Sub lblVigencia_Click(sender As Object, e As EventArgs)
+    Private Sub lblVigencia_Click(sender As Object, e As EventArgs) Handles lblVigencia.Click
         ' Sets the stamped-file name before calling Adenda, so the addenda step runs against this
         ' sample file.
         nombreDelArchivoXMLTimbrado = "c:\XML\" & "P282.xml"
@@ -287,12 +287,12 @@ Partial Public Class frmTimbrado40
         EnLetras = Resultado
     End Function
 
-    Private Sub Label45_Click(sender As Object, e As EventArgs)
+    Private Sub Label45_Click(sender As Object, e As EventArgs) Handles Label45.Click
         ' Unlocks the payment-form choice for editing.
         cboForma.Enabled = True
     End Sub
 
-    Private Sub Label56_Click(sender As Object, e As EventArgs)
+    Private Sub Label56_Click(sender As Object, e As EventArgs) Handles Label56.Click
         ' Unlocks the payment-method choice, either single payment or instalments.
         optUnaSola.Enabled = True
         optParcialidades.Enabled = True

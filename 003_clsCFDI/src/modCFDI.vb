@@ -119,9 +119,9 @@ Module modCFDI
     Public Function AppPath() As String
         Dim C As String
         C = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
-        Return C.Remove(C.LastIndexOf("\"), C.Length - C.LastIndexOf("\"))
+        Return System.IO.Path.GetDirectoryName(C)
     End Function
-    Public Function ObtenerDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, ByVal ValorDeft As String) As String
+    Public Function ObtenerDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, Optional ByVal ValorDeft As String = "") As String
         Dim Ini As New ClsIni
         Ini.FileName = Archivo
         Dim Valor As String = Ini.GetString(Seccion, Campo, ValorDeft)

@@ -85,7 +85,7 @@ Public Class clsCompras
                 frmCompraVidrio.Show()
             End If
         ElseIf TDocto = tipoDocumento.DevCompra Then
-            frmDevoluciones = Activator.CreateInstance(Type.GetType("clsCompras20.frmDevCompra, clsCompras20", True))
+            frmDevoluciones = Tardio("clsCompras20.frmDevCompra")
             frmDevoluciones.Editar = varEditar
             frmDevoluciones.Cancelar = varCancelar
 
@@ -96,7 +96,7 @@ Public Class clsCompras
 
             frmDevoluciones.Show()
         ElseIf TDocto = tipoDocumento.OrdenesCompra Then
-            frmOrdenes = Activator.CreateInstance(Type.GetType("clsCompras20.frmOrdenCompra, clsCompras20", True))
+            frmOrdenes = Tardio("clsCompras20.frmOrdenCompra")
             frmOrdenes.Editar = varEditar
             frmOrdenes.Cancelar = varCancelar
 

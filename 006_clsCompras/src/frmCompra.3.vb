@@ -210,7 +210,7 @@ Partial Public Class frmCompra
             Exit Sub
         End If
 
-        Dim frmT As New clsProveedores.clsProveedores
+        Dim frmT As Object = Tardio("clsProveedores.clsProveedores")
         frmT.EditarProveedor(txtProveedor.Texto, False)
     End Sub
 
@@ -430,8 +430,8 @@ Partial Public Class frmCompra
     End Sub
 
     Private Sub btnExcek_Click(sender As Object, e As EventArgs) Handles btnExcel.Click
-        Dim f As New frmImportarExcel
-        f.TipoDocto = frmImportarExcel.famCompras.Compras
+        Dim f As Object = Tardio("clsProcesosAlmacen.frmImportarExcel")
+        f.TipoDocto = TardioEnum("clsProcesosAlmacen.frmImportarExcel+famCompras", "Compras")
         f.ShowDialog() : f = Nothing
     End Sub
 
@@ -449,7 +449,7 @@ Partial Public Class frmCompra
     End Sub
 
     Private Sub btnHistory_Click(sender As Object, e As EventArgs) Handles btnHistory.Click
-        Dim f As New clsCxP.clsCxP
+        Dim f As Object = Tardio("clsCxP.clsCxP")
         ' The document key is built as Serie-Folio, the same form used for txtDoctoReferencia.
         f.DetalleMovimientos(txtSerie.Texto & "-" & txtFolio.Texto, txtProveedor.Texto)
         f = Nothing

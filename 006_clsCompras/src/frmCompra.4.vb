@@ -37,7 +37,7 @@ Partial Public Class frmCompra
     ''' The caller commits only on the text "Movimiento creado con éxito".
     ''' </summary>
     Private Function CreaCargo(ByVal cnl As SqlConnection, ByVal Trans As SqlTransaction) As String
-        Dim objCxP As New clsCxP.clsCxP
+        Dim objCxP As Object = Tardio("clsCxP.clsCxP")
         Dim Referencia, Referencia2 As String
         ' The setting swaps which value is the primary reference of the charge.
         If gloREFERENCIACxP Then
@@ -101,14 +101,16 @@ Partial Public Class frmCompra
         Dim Llave As String = "CODIGO = @CODIGO" & If(Talla <> "", " AND TALLA = @TALLA", "") & If(Color <> "", " AND COLOR = @COLOR", "")
         Dim Campos As String = "CODIGO" & If(Talla <> "", ", TALLA", "") & If(Color <> "", ", COLOR", "")
         Dim Valores As String = "@CODIGO" & If(Talla <> "", ", @TALLA", "") & If(Color <> "", ", @COLOR", "")
-        Dim cmd As New SqlCommand("IF NOT EXISTS (SELECT 1 FROM " & Tabla & " WHERE " & Llave & ") INSERT INTO " & Tabla & " (" & Campos & ", EXISTENCIA) VALUES (" & Valores & ", 0)", cn)
+        Dim cmd As New SqlCommand("UPDATE " & Tabla & " SET EXISTENCIA = EXISTENCIA + @CANTIDAD WHERE " & Llave, cn)
         cmd.Parameters.AddWithValue("@CODIGO", Codigo)
         cmd.Parameters.AddWithValue("@TALLA", Talla)
         cmd.Parameters.AddWithValue("@COLOR", Color)
-        cmd.ExecuteNonQuery()
-        cmd.CommandText = "UPDATE " & Tabla & " SET EXISTENCIA = EXISTENCIA + @CANTIDAD WHERE " & Llave
         cmd.Parameters.AddWithValue("@CANTIDAD", Cantidad)
-        cmd.ExecuteNonQuery()
+        ' A size or colour the product had no stock row for yet starts with this quantity.
+        If cmd.ExecuteNonQuery() = 0 Then
+            cmd.CommandText = "INSERT INTO " & Tabla & " (" & Campos & ", EXISTENCIA) VALUES (" & Valores & ", @CANTIDAD)"
+            cmd.ExecuteNonQuery()
+        End If
     End Sub
 
     ''' <summary>
@@ -175,9 +177,10 @@ Partial Public Class frmCompra
     Private Sub btnCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancelar.Click
         If Mensaje.Mensaje("¿Deseas cancelar la compra?", "", True, True, True) = False Then Exit Sub
 
-        Dim cxp As New clsCxP.clsCxP
+        Dim cxp As Object = Nothing
         Dim Movimiento As Long = 0
         If gloAfectarCxP = True And AfectaCxP = True Then
+            cxp = Tardio("clsCxP.clsCxP")
             ' A payable with payments applied must have its payments cancelled first.
             If Abonos <> 0 Then
                 MsgBox("El documento cuenta con Abonos, primero debes cancelar sus abonos.", MsgBoxStyle.Information)
@@ -292,7 +295,7 @@ Partial Public Class frmCompra
     End Sub
 
     Private Sub btnExtras_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExtras.Click
-        Dim FORMA As New frmExtras
+        Dim FORMA As New clsFacturas.frmExtras
         FORMA.Serie = txtSerie.Texto
         FORMA.Folio = txtFolio.Texto
         FORMA.IDDocto = ID

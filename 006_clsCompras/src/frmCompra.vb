@@ -358,8 +358,8 @@ Posicionar:
     Private Function HelpInventario(ByVal Buscar As String) As String
         HelpInventario = ""
         If Grid.Columns("CODIGO").Index = Grid.CurrentCell.ColumnIndex Then
-            Dim Inv As New clsInventario.clsInventario
-            Inv.TD = TipoDocto.Compra
+            Dim Inv As Object = Tardio("clsInventario.clsInventario")
+            Inv.TD = TardioEnum("clsInventario.clsInventario+TipoDocto", "Compra")
             Inv.Mostrar(Buscar)
             If Inv.OK Then
                 Return Inv.Codigo

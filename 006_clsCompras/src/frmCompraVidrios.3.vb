@@ -73,8 +73,8 @@ Partial Public Class frmCompraVidrios
 
         If Me.Grid.Columns("CODIGO").Index = Me.Grid.CurrentCell.ColumnIndex Then
 
-            Dim Certificado As New clsInventario.clsInventario
-            Certificado.TD = TipoDocto.Compras
+            Dim Certificado As Object = Tardio("clsInventario.clsInventario")
+            Certificado.TD = TardioEnum("clsInventario.clsInventario+TipoDocto", "Compras")
             Certificado.Mostrar(Buscar)
 
             If Certificado.OK Then
@@ -404,8 +404,8 @@ Partial Public Class frmCompraVidrios
 
                 If Grid.Columns("CODIGO").Index = Grid.CurrentCell.ColumnIndex Then
 
-                    Dim Certificado As New clsInventario.clsInventario
-                    Certificado.TD = TipoDocto.Compras
+                    Dim Certificado As Object = Tardio("clsInventario.clsInventario")
+                    Certificado.TD = TardioEnum("clsInventario.clsInventario+TipoDocto", "Compras")
                     Certificado.Mostrar(Grid(Grid.Columns("CODIGO").Index, Grid.CurrentRow.Index).Value)
 
                     If Certificado.OK Then
@@ -620,7 +620,7 @@ Partial Public Class frmCompraVidrios
     End Sub
 
     Private Sub txtProveedor_btnClick() Handles txtProveedor.btnClick
-        Dim c As New clsProveedores.clsProveedores
+        Dim c As Object = Tardio("clsProveedores.clsProveedores")
         With c
             .Mostrar()
             If .OK Then

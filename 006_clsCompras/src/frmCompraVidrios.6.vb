@@ -94,7 +94,7 @@ Partial Public Class frmCompraVidrios
     End Sub
 
     Private Sub btnExtras_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExtras.Click
-        Dim FORMA As New frmExtras
+        Dim FORMA As New clsFacturas.frmExtras
         FORMA.Serie = txtSerie.Texto
         FORMA.Folio = txtFolio.Texto
         FORMA.IDDocto = ID

@@ -22,7 +22,7 @@ Partial Public Class frmCompraVidrios
     ''' The caller commits only on the text "Movimiento creado con éxito".
     ''' </summary>
     Private Function CreaCargo(ByVal cnl As SqlConnection, ByVal Trans As SqlTransaction) As String
-        Dim objCxP As New clsCxP.clsCxP
+        Dim objCxP As Object = Tardio("clsCxP.clsCxP")
         Dim Referencia, Referencia2 As String
         ' The setting swaps which value is the primary reference of the charge.
         If gloREFERENCIACxP Then
@@ -86,14 +86,16 @@ Partial Public Class frmCompraVidrios
         Dim Llave As String = "CODIGO = @CODIGO" & If(Talla <> "", " AND TALLA = @TALLA", "") & If(Color <> "", " AND COLOR = @COLOR", "")
         Dim Campos As String = "CODIGO" & If(Talla <> "", ", TALLA", "") & If(Color <> "", ", COLOR", "")
         Dim Valores As String = "@CODIGO" & If(Talla <> "", ", @TALLA", "") & If(Color <> "", ", @COLOR", "")
-        Dim cmd As New SqlCommand("IF NOT EXISTS (SELECT 1 FROM " & Tabla & " WHERE " & Llave & ") INSERT INTO " & Tabla & " (" & Campos & ", EXISTENCIA) VALUES (" & Valores & ", 0)", cn)
+        Dim cmd As New SqlCommand("UPDATE " & Tabla & " SET EXISTENCIA = EXISTENCIA + @CANTIDAD WHERE " & Llave, cn)
         cmd.Parameters.AddWithValue("@CODIGO", Codigo)
         cmd.Parameters.AddWithValue("@TALLA", Talla)
         cmd.Parameters.AddWithValue("@COLOR", Color)
-        cmd.ExecuteNonQuery()
-        cmd.CommandText = "UPDATE " & Tabla & " SET EXISTENCIA = EXISTENCIA + @CANTIDAD WHERE " & Llave
         cmd.Parameters.AddWithValue("@CANTIDAD", Cantidad)
-        cmd.ExecuteNonQuery()
+        ' A size or colour the product had no stock row for yet starts with this quantity.
+        If cmd.ExecuteNonQuery() = 0 Then
+            cmd.CommandText = "INSERT INTO " & Tabla & " (" & Campos & ", EXISTENCIA) VALUES (" & Valores & ", @CANTIDAD)"
+            cmd.ExecuteNonQuery()
+        End If
     End Sub
 
     ''' <summary>
@@ -160,9 +162,10 @@ Partial Public Class frmCompraVidrios
     Private Sub btnCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancelar.Click
         If Mensaje.Mensaje("¿Deseas cancelar la compra?", "", True, True, True) = False Then Exit Sub
 
-        Dim cxp As New clsCxP.clsCxP
+        Dim cxp As Object = Nothing
         Dim Movimiento As Long = 0
         If gloAfectarCxP = True And AfectaCxP = True Then
+            cxp = Tardio("clsCxP.clsCxP")
             ' A payable with payments applied must have its payments cancelled first.
             If Abonos <> 0 Then
                 MsgBox("El documento cuenta con Abonos, primero debes cancelar sus abonos.", MsgBoxStyle.Information)
@@ -307,7 +310,7 @@ Partial Public Class frmCompraVidrios
             txtProveedor.Enfoca()
             Exit Sub
         End If
-        Dim frmT As New clsProveedores.clsProveedores
+        Dim frmT As Object = Tardio("clsProveedores.clsProveedores")
         frmT.EditarProveedor(txtProveedor.Texto, False)
     End Sub
 
@@ -317,13 +320,13 @@ Partial Public Class frmCompraVidrios
     End Sub
 
     Private Sub btnExcel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnExcel.Click
-        Dim f As New frmImportarExcel
-        f.TipoDocto = frmImportarExcel.famCompras.Compras
+        Dim f As Object = Tardio("clsProcesosAlmacen.frmImportarExcel")
+        f.TipoDocto = TardioEnum("clsProcesosAlmacen.frmImportarExcel+famCompras", "Compras")
         f.ShowDialog()
     End Sub
 
     Private Sub btnHistory_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnHistory.Click
-        Dim f As New clsCxP.clsCxP
+        Dim f As Object = Tardio("clsCxP.clsCxP")
         f.DetalleMovimientos(txtSerie.Texto & "-" & txtFolio.Texto, txtProveedor.Texto)
     End Sub
 

@@ -217,8 +217,8 @@ Partial Public Class frmCompra
                 If Grid.Rows.Count > 1 Then Grid.Rows.Remove(Grid.CurrentRow) : Numerar() : Totales()
             ElseIf e.KeyCode = Keys.F2 Then
                 If Grid.Columns("CODIGO").Index = Grid.CurrentCell.ColumnIndex Then
-                    Dim I As New clsInventario.clsInventario
-                    I.TD = clsInventario.clsInventario.TipoDocto.Compra
+                    Dim I As Object = Tardio("clsInventario.clsInventario")
+                    I.TD = TardioEnum("clsInventario.clsInventario+TipoDocto", "Compra")
                     ' The search opens with the code already typed in the cell. The cell changes
                     ' only if the user confirms a product.
                     I.Mostrar(Grid.Item(Grid.Columns("CODIGO").Index, Grid.CurrentRow.Index).Value)
@@ -451,7 +451,7 @@ Partial Public Class frmCompra
     End Sub
 
     Private Sub txtProveedor_btnClick() Handles txtProveedor.btnClick
-        Dim l As New clsProveedores.clsProveedores
+        Dim l As Object = Tardio("clsProveedores.clsProveedores")
 
         With l
             .Mostrar()

@@ -608,7 +608,7 @@ Public Class frmListadoCompras
 
     End Sub
     Private Sub txtProveedor_btnClick() Handles txtProveedor.btnClick
-        Dim Consulta As New clsProveedores.clsProveedores
+        Dim Consulta As Object = Tardio("clsProveedores.clsProveedores")
         With Consulta
             .Mostrar()
             ' The text changes only when the lookup is confirmed.

@@ -125,4 +125,119 @@ Partial Public Class frmFacturas
         Return Msg1
     End Function
 
+    Private Sub txtCliente_txtLostFocus() Handles txtCliente.txtLostFocus
+        DatosCliente()
+    End Sub
+
+    Private Sub txtCliente_btnClick() Handles txtCliente.btnClick
+        Dim mostrar As Object = Tardio("clsClientes.clsClientes")
+        With mostrar
+            .Mostrar()
+            If .OK Then
+                txtCliente.Texto = .Clave
+            End If
+        End With
+        mostrar = Nothing
+        txtCliente.Enfoca()
+    End Sub
+
+    Private Sub btnCliente_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCliente.Click
+        If Acceso.Acceso(1102, True, "") = False Then Exit Sub
+        If Len(txtCliente.Texto) = 0 Then txtCliente.Enfoca() : Exit Sub
+        If Len(txtNombreCliente.Texto) = 0 Then Mensaje.Mensaje("No se encuentra registrado el ciente que deseas consultar.", "", True, False, True) : txtCliente.Enfoca() : Exit Sub
+
+        Dim oCte As Object = Tardio("clsClientes.clsClientes")
+        oCte.EditarCliente(txtCliente.Texto, False)
+    End Sub
+
+    ''' <summary>Loads the customer's name, price list, seller, status and credit terms (as the delivery note form does).</summary>
+    Private Sub DatosCliente()
+        Try
+            If Len(txtCliente.Texto) = 0 Then
+                btnCliente.Enabled = False
+                btnAnalisisCxC.Visible = False
+                btnWS.Visible = False
+                Exit Sub
+            End If
+
+            Dim oData As New clsConexiones.clsConexiones
+            Dim cnSIAC As New SqlConnection
+            oData.Conexion(cnSIAC)
+            Dim Cmd As New SqlCommand("SELECT NOMBRE, CREDITO, DIAS_CREDITO, DESCTO_CREDITO, DESCTO_CONTADO, SALDO, LIM_CREDITO, STATUS, PRECIO, VENDEDOR FROM CLIENTES WHERE CLAVE=@Clave", cnSIAC)
+            Cmd.Parameters.AddWithValue("@Clave", txtCliente.Texto)
+            Dim tbl As New DataTable
+            tbl.Load(Cmd.ExecuteReader())
+            cnSIAC.Close()
+
+            If tbl.Rows.Count = 0 Then
+                modFacturas.Mensaje.Mensaje("El cliente con la clave " & txtCliente.Texto & " no se encontró.", "", True, False, True)
+                ErrorProvider1.SetError(txtCliente, "El cliente con la clave " & txtCliente.Texto & " no se encontró.")
+                btnCliente.Enabled = False
+                lblContado.Visible = False
+                txtNombreCliente.Texto = ""
+                btnAnalisisCxC.Visible = False
+                btnWS.Visible = False
+                txtSaldo.Visible = False
+                Exit Sub
+            End If
+
+            With tbl.Rows(0)
+                txtNombreCliente.Texto = .Item("NOMBRE")
+                btnCliente.Enabled = True
+                txtFechaVencimiento.Fecha = DameFecha()
+
+                If .Item("PRECIO") > 0 Then
+                    cboPrecio.SelectedIndex = .Item("PRECIO") - 1
+                ElseIf LISTA_PRECIOS > 0 Then
+                    cboPrecio.SelectedIndex = CInt(LISTA_PRECIOS) - 1
+                End If
+
+                If txtVendedor.Visible = True Then
+                    txtVendedor.Texto = .Item("VENDEDOR")
+                End If
+
+                If .Item("STATUS") <> "A" Then
+                    If .Item("STATUS") = "S" Then
+                        MsgBox("El Status del cliente es Suspendido, y no se le puede vender.", MsgBoxStyle.Information)
+                    ElseIf .Item("STATUS") = "C" Then
+                        MsgBox("El Status del cliente es Cancelado, y no se le puede vender.", MsgBoxStyle.Information)
+                    End If
+                    btnAceptar.Enabled = False
+                    Exit Sub
+                Else
+                    btnAceptar.Enabled = True
+                End If
+
+                If gloAfectarCxC And AfectaCxC Then
+                    lblContado.Visible = True
+                    Dim CLIENTE_CREDITO As Boolean = .Item("CREDITO")
+                    panelCredito.Visible = CLIENTE_CREDITO
+                    lblDiasCredito.Visible = CLIENTE_CREDITO
+                    txtDiasCredito.Visible = CLIENTE_CREDITO
+                    txtFechaVencimiento.Visible = CLIENTE_CREDITO
+                    If CLIENTE_CREDITO Then
+                        lblContado.Text = "CLIENTE DE CREDITO"
+                        txtDiasCredito.Texto = .Item("DIAS_CREDITO")
+                        btnAnalisisCxC.Visible = True
+                        txtlimCredito.Valor = .Item("LIM_CREDITO")
+                        txtSaldoTotal.Valor = .Item("SALDO")
+                        txtMontoMax.Valor = .Item("LIM_CREDITO") - .Item("SALDO")
+                        If txtMontoMax.Valor < 0 Then txtMontoMax.Valor = 0
+                        txtFechaVencimiento.Fecha = IncrementaFecha(txtFecha.Fecha, txtDiasCredito.Texto)
+                        txtDescuentoGeneral.Valor = .Item("DESCTO_CREDITO")
+                    Else
+                        txtDescuentoGeneral.Valor = .Item("DESCTO_CONTADO")
+                        lblContado.Text = "CLIENTE DE CONTADO"
+                        txtDiasCredito.Texto = 0
+                    End If
+                Else
+                    txtDescuentoGeneral.Valor = .Item("DESCTO_CONTADO")
+                End If
+                ErrorProvider1.Clear()
+            End With
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+
 End Class

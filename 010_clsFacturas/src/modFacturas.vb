@@ -72,9 +72,8 @@ Module modFacturas
 
     Public Function AppPath() As String
         Dim Ruta As String = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
-        ' Removes everything from the last backslash on, leaving the assembly's folder without a
-        ' trailing backslash.
-        Ruta = Ruta.Remove(Ruta.LastIndexOf("\"), Ruta.Length - Ruta.LastIndexOf("\"))
+        ' The assembly's folder, without a trailing separator.
+        Ruta = System.IO.Path.GetDirectoryName(Ruta)
         AppPath = Ruta
     End Function
 

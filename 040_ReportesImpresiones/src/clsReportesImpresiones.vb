@@ -13,6 +13,26 @@ Public Class clsReportesImpresiones
         Inventarios
         NORMAL
         MULTIPLES
+        ' named by the receivables reports (016); they are reports, so they pass TITULO, PERIODO and Var1..Var8
+        ModoVertical = 2
+        porDatasource = 2
+        Adicional = 2
+        Listado = 2
+        Detallado = 2
+        Vistas = 2
+        DATATABLE = 2
+        Querystring = 2
+        Pantalla = 2
+        VariasFuentes = 2
+        ' named by the stamping forms (003): the CFDI's printed representation, and one report
+        ptPreview = 3
+        FormatoPDF = 3
+        ModoCFDI = 3
+        Factura = 3
+        TimbradoCFDI = 3
+        Fijo = 3
+        PDF = 3
+        Reportes = 2
     End Enum
     Public Modo As ModoReporte
     Public Titulo As String

@@ -36,7 +36,13 @@ Partial Class frmMenuPrincipal
         Me.mnuVtaCotizaciones = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuVtaNCDirecta = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuCompras = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuComCompras = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuComOrdenes = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuComDevoluciones = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuCuentas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuCxC = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuMovimientosCxC = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuCuadraCxC = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPOS = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuReportes = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRepProveedoresGeneral = New System.Windows.Forms.ToolStripMenuItem()
@@ -130,11 +136,28 @@ Partial Class frmMenuPrincipal
         '
         'mnuCompras
         '
+        Me.mnuCompras.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuComCompras, Me.mnuComOrdenes, Me.mnuComDevoluciones})
         Me.mnuCompras.Name = "mnuCompras"
         Me.mnuCompras.Text = "C&ompras"
         '
+        'mnuComCompras
+        '
+        Me.mnuComCompras.Name = "mnuComCompras"
+        Me.mnuComCompras.Text = "Compras"
+        '
+        'mnuComOrdenes
+        '
+        Me.mnuComOrdenes.Name = "mnuComOrdenes"
+        Me.mnuComOrdenes.Text = "Órdenes de compra"
+        '
+        'mnuComDevoluciones
+        '
+        Me.mnuComDevoluciones.Name = "mnuComDevoluciones"
+        Me.mnuComDevoluciones.Text = "Devoluciones de compra"
+        '
         'mnuCuentas
         '
+        Me.mnuCuentas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCxC, Me.mnuMovimientosCxC})
         Me.mnuCuentas.Name = "mnuCuentas"
         Me.mnuCuentas.Text = "C&uentas"
         '
@@ -195,9 +218,25 @@ Partial Class frmMenuPrincipal
         Me.mnuPantallas.Name = "mnuPantallas"
         Me.mnuPantallas.Text = "Pantallas de consulta"
         '
+        'mnuCxC
+        '
+        Me.mnuCxC.Name = "mnuCxC"
+        Me.mnuCxC.Text = "Cuentas por cobrar"
+        '
+        'mnuMovimientosCxC
+        '
+        Me.mnuMovimientosCxC.Name = "mnuMovimientosCxC"
+        Me.mnuMovimientosCxC.Text = "Movimientos de cuentas por cobrar"
+        '
+        'mnuCuadraCxC
+        '
+        Me.mnuCuadraCxC.Name = "mnuCuadraCxC"
+        Me.mnuCuadraCxC.Text = "Cuadre de cuentas por cobrar"
+        '
         'mnuHerramientas
         '
         Me.mnuHerramientas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuRestaurar})
+        Me.mnuHerramientas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCuadraCxC})
         Me.mnuHerramientas.Name = "mnuHerramientas"
         Me.mnuHerramientas.Text = "&Herramientas"
         '
@@ -258,7 +297,13 @@ Partial Class frmMenuPrincipal
     Friend WithEvents mnuVtaCotizaciones As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuVtaNCDirecta As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCompras As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuComCompras As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuComOrdenes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuComDevoluciones As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCuentas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCxC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMovimientosCxC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCuadraCxC As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuPOS As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuReportes As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuRepProveedoresGeneral As System.Windows.Forms.ToolStripMenuItem

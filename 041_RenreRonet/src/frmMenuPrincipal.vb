@@ -43,6 +43,27 @@ Public Class frmMenuPrincipal
     '       Forma.Show()
     '   End Sub
 
+    ' 006 purchase documents: each Compras entry opens the list of its family (clsCompras.VerCompras), with the
+    ' permission of that list's first button; the list's Nuevo opens the capture form (clsCompras.Mostrar).
+    Private Sub mnuComCompras_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuComCompras.Click
+        VerCompras(1001, clsCompras.clsCompras.tipoDocumento.Compras)
+    End Sub
+
+    Private Sub mnuComOrdenes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuComOrdenes.Click
+        VerCompras(951, clsCompras.clsCompras.tipoDocumento.OrdenesCompra)
+    End Sub
+
+    Private Sub mnuComDevoluciones_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuComDevoluciones.Click
+        VerCompras(1051, clsCompras.clsCompras.tipoDocumento.DevCompra)
+    End Sub
+
+    Private Sub VerCompras(ByVal Permiso As Integer, ByVal Tipo As clsCompras.clsCompras.tipoDocumento)
+        If Not Acceso.Acceso(Permiso, True, "") Then Exit Sub
+        Dim Compras As New clsCompras.clsCompras
+        Compras.TDocto = Tipo
+        Compras.VerCompras()
+    End Sub
+
     ' 024 purchase reports of purchases (family 2), with the permissions of their MENUS leaves (COMP).
     Private Sub mnuRepComprasGeneral_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRepComprasGeneral.Click
         If Not Acceso.Acceso(1016, True, "") Then Exit Sub
@@ -99,6 +120,26 @@ Public Class frmMenuPrincipal
         If Not Acceso.Acceso(1102, True, "") Then Exit Sub
         Dim Ventas As New clsFacturas.clsFacturas
         Ventas.NCDirecta()
+    End Sub
+
+    ' 008 receivables: the list of customers' balances and movements (its Reportes/Procesos tree opens the 016 reports
+    ' and the 008 processes), the capture of charges and payments, and the 041 balance check from Herramientas.
+    Private Sub mnuCxC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCxC.Click
+        If Not Acceso.Acceso(1150, True, "") Then Exit Sub
+        Dim CxC As New clsCxC.clsCxC
+        CxC.ListadoCxC()
+    End Sub
+
+    Private Sub mnuMovimientosCxC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMovimientosCxC.Click
+        If Not Acceso.Acceso(1152, True, "") Then Exit Sub
+        Dim CxC As New clsCxC.clsCxC
+        CxC.CrearMovimiento()
+    End Sub
+
+    Private Sub mnuCuadraCxC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCuadraCxC.Click
+        If Not Acceso.Acceso(1151, True, "") Then Exit Sub
+        Dim Forma As New frmCuadraCxC
+        Forma.Show()
     End Sub
 
     '-------------------------CONFIGURACION-------------------------

@@ -5,6 +5,8 @@
 // with a key and certificate it creates at start, and answers RespuestaTFD.
 // Usage: PacTimbrado [port [folder]]   (default 8733; http://127.0.0.1:port/WsTimbrado.asmx);
 // with a folder, its certificate is written there as pac.cer so stamps can be checked.
+// It also answers the PAC's WSForcogsaService and WSCancelacion40Service (namespace http://wservicios/)
+// for CFDI 3.3 and 4.0: see Forcogsa.cs.
 using System.Net;
 using System.Security.Cryptography;
 using System.Security.Cryptography.X509Certificates;
@@ -19,16 +21,20 @@ public static class Program
 {
     const string Tempuri = "http://tempuri.org/";
     const string Cfdi = "http://www.sat.gob.mx/cfd/3";
+    const string Cfdi4 = "http://www.sat.gob.mx/cfd/4";
     const string Tfd = "http://www.sat.gob.mx/TimbreFiscalDigital";
     const string RfcPac = "AAA010101AAA";
 
-    static RSA llave;
-    static string noCertificado;
+    internal static RSA llave;
+    internal static string noCertificado;
+    internal static string carpeta;
 
     public static void Main(string[] args)
     {
         int puerto = args.Length > 0 ? int.Parse(args[0]) : 8733;
         var certificado = CrearCertificado();
+        if (args.Length > 1)
+            carpeta = args[1];
         if (args.Length > 1)
             File.WriteAllBytes(Path.Combine(args[1], "pac.cer"), certificado.RawData);
         var listener = new HttpListener();
@@ -66,7 +72,12 @@ public static class Program
     static void Atender(HttpListenerContext contexto)
     {
         var peticion = XDocument.Load(contexto.Request.InputStream);
-        var operacion = peticion.Descendants().First(e => e.Name.NamespaceName == Tempuri);
+        var operacion = peticion.Root.Elements().First(e => e.Name.LocalName == "Body").Elements().First();
+        if (operacion.Name.NamespaceName == Forcogsa.Ns)
+        {
+            Forcogsa.Atender(contexto, operacion);
+            return;
+        }
         string nombre = operacion.Name.LocalName;
         if (nombre != "Timbrar33" && nombre != "Timbrar32")
             throw new InvalidOperationException("Operación no soportada: " + nombre);
@@ -101,16 +112,17 @@ public static class Program
     /// <summary>
     /// Returns the CFDI with its stamp, or throws with the reason the PAC refuses it.
     /// </summary>
-    static byte[] Timbrar(byte[] xml, string clave)
+    internal static byte[] Timbrar(byte[] xml, string clave)
     {
         if (string.IsNullOrWhiteSpace(clave))
             throw new InvalidOperationException("No se especificó la clave de acceso al servicio.");
         var documento = new XmlDocument { PreserveWhitespace = true };
         documento.Load(new MemoryStream(xml));
         var raiz = documento.DocumentElement;
-        if (raiz.LocalName != "Comprobante" || raiz.NamespaceURI != Cfdi)
+        if (raiz.LocalName != "Comprobante" || (raiz.NamespaceURI != Cfdi && raiz.NamespaceURI != Cfdi4))
             throw new InvalidOperationException("El documento no es un CFDI.");
-        bool v33 = raiz.GetAttribute("Version") == "3.3";
+        bool v40 = raiz.NamespaceURI == Cfdi4 && raiz.GetAttribute("Version") == "4.0";
+        bool v33 = v40 || raiz.GetAttribute("Version") == "3.3";
         if (!v33 && raiz.GetAttribute("version") != "3.2")
             throw new InvalidOperationException("Versión de CFDI no soportada.");
         if (raiz.GetElementsByTagName("TimbreFiscalDigital", Tfd).Count > 0)
@@ -118,7 +130,7 @@ public static class Program
 
         string sello = raiz.GetAttribute(v33 ? "Sello" : "sello");
         var certificado = X509CertificateLoader.LoadCertificate(Convert.FromBase64String(raiz.GetAttribute(v33 ? "Certificado" : "certificado")));
-        string cadena = CadenaOriginal(documento, v33 ? "cadenaoriginal_3_3.xslt" : "cadenaoriginal_3_2.xslt");
+        string cadena = CadenaOriginal(documento, v40 ? "cfdi40/cadenaoriginal.xslt" : v33 ? "cadenaoriginal_3_3.xslt" : "cadenaoriginal_3_2.xslt");
         var hash = v33 ? HashAlgorithmName.SHA256 : HashAlgorithmName.SHA1;
         if (!certificado.GetRSAPublicKey().VerifyData(Encoding.UTF8.GetBytes(cadena), Convert.FromBase64String(sello), hash, RSASignaturePadding.Pkcs1))
             throw new InvalidOperationException("El sello del comprobante no corresponde a su cadena original y certificado.");
@@ -152,17 +164,18 @@ public static class Program
             "http://www.sat.gob.mx/TimbreFiscalDigital http://www.sat.gob.mx/sitio_internet/cfd/TimbreFiscalDigital/TimbreFiscalDigital" + (v33 ? "v11" : "") + ".xsd");
 
         // The stamp goes into cfdi:Complemento, created before cfdi:Addenda when missing.
-        var complemento = raiz.GetElementsByTagName("Complemento", Cfdi).Cast<XmlElement>().FirstOrDefault(e => e.ParentNode == raiz);
+        var complemento = raiz.GetElementsByTagName("Complemento", raiz.NamespaceURI).Cast<XmlElement>().FirstOrDefault(e => e.ParentNode == raiz);
         if (complemento == null)
         {
-            complemento = documento.CreateElement(raiz.Prefix, "Complemento", Cfdi);
-            var addenda = raiz.GetElementsByTagName("Addenda", Cfdi).Cast<XmlElement>().FirstOrDefault(e => e.ParentNode == raiz);
+            complemento = documento.CreateElement(raiz.Prefix, "Complemento", raiz.NamespaceURI);
+            var addenda = raiz.GetElementsByTagName("Addenda", raiz.NamespaceURI).Cast<XmlElement>().FirstOrDefault(e => e.ParentNode == raiz);
             if (addenda != null)
                 raiz.InsertBefore(complemento, addenda);
             else
                 raiz.AppendChild(complemento);
         }
         complemento.AppendChild(tfd);
+        Forcogsa.Registrar(uuid, raiz, certificado);
 
         var salida = new MemoryStream();
         using (var escritor = XmlWriter.Create(salida, new XmlWriterSettings { Encoding = new UTF8Encoding(false) }))
@@ -174,9 +187,18 @@ public static class Program
     {
         var xslt = new XslCompiledTransform();
         using (var stream = typeof(Program).Assembly.GetManifestResourceStream(hoja))
-            xslt.Load(XmlReader.Create(stream));
+            xslt.Load(XmlReader.Create(stream, null, "res:///" + hoja), XsltSettings.Default, new Recursos());
         var texto = new StringWriter();
         xslt.Transform(documento.CreateNavigator(), null, texto);
         return texto.ToString();
     }
+}
+
+/// <summary>
+/// Resolves the stylesheets' xsl:include from this program's embedded resources (cfdi40/...).
+/// </summary>
+class Recursos : XmlUrlResolver
+{
+    public override object GetEntity(Uri absoluteUri, string role, Type ofObjectToReturn)
+        => typeof(Program).Assembly.GetManifestResourceStream(absoluteUri.AbsolutePath.TrimStart('/'));
 }

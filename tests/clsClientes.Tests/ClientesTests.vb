@@ -56,8 +56,9 @@ Public Class ClientesTests
                                                If Vistos.Add(F) Then Mensajes.Add(CStr(F.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(F)))
                                                F.Close()
                                            ElseIf F.Name = Dialogo AndAlso Paso IsNot Nothing AndAlso F.Controls.Find("btnCerrar", True).Any(Function(b) b.CanSelect) AndAlso Vistos.Add(F) Then
-                                               Dim P = Paso : Paso = Nothing
-                                               P(F)
+                                               ' Posted, so this tick ends and the timer can answer the dialog's own messages.
+                                               Dim P = Paso, D = F : Paso = Nothing
+                                               F.BeginInvoke(Sub() P(D))
                                            End If
                                        Next
                                    End Sub
@@ -103,7 +104,8 @@ Public Class ClientesTests
         Ejecuta("INSERT INTO CC (CC) VALUES ('MAYORISTA')")
         Dim f As New Global.clsClientes.frmClientes
         f.Show()
-        Ctl(Of Button)(f, "btnRefreshClasif").PerformClick()
+        ' The refresh button beside Clasificación (on the Comerciales page, not the one shown).
+        GetType(Global.clsClientes.frmClientes).GetMethod("btnRefreshClasif_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f, EventArgs.Empty})
         Ctl(Of ClassLibrary1.UserControl1)(f, "txtClave").Texto = "C003"
         Ctl(Of ClassLibrary1.UserControl1)(f, "txtNombre").Texto = "PAPELERIA LUNA"
         Ctl(Of ClassLibrary1.UserControl1)(f, "txtCP").Texto = "64000"

@@ -1,0 +1,64 @@
+Imports System.IO
+Imports System.Xml.Linq
+Imports Xunit
+
+''' <summary>
+''' 003.1: an invoice stamped as CFDI 4.0 through clsTimbrado.Mostrar (the entry 010 and 012 call), the PAC stand-in
+''' and the company's CSD.
+''' </summary>
+<Collection("PAC")>
+Public Class TimbradoTests
+    Implements IClassFixture(Of Empresa)
+
+    Private ReadOnly E As Empresa
+
+    Public Sub New(ByVal E As Empresa)
+        Me.E = E
+    End Sub
+
+    ''' <summary>The invoice 010 hands over: two lines with their prices including 16% VAT.</summary>
+    Public Shared Function Factura(ByVal Folio As String) As clsCFDI.clsTimbrado
+        Dim T As New clsCFDI.clsTimbrado
+        T.TipoComprobante = clsCFDI.clsTimbrado.tipoTimbrado.ingreso
+        T.Serie = "A" : T.Folio = Folio : T.Cliente = "C1"
+        T.Vendedor = "" : T.FechaVenc = "" : T.ListaPrecio = "1"
+        T.Subtotal = "600" : T.Descuento = "0" : T.IVA = "96" : T.IEPS = "0" : T.Total = "696"
+        Dim D As DataTable = T.dtPartidas
+        For Each C As String In {"CODIGO", "DESCRIPCION", "UMEDIDA"}
+            D.Columns.Add(C)
+        Next
+        For Each C As String In {"CANTIDAD", "PRECIONETO", "%DESCTO", "DESCTO", "%IVA", "%IEPS", "PRECIOSINIMP", "PRECIOCONDESC", "SUBTOTAL", "IEPS", "IVA", "TOTAL"}
+            D.Columns.Add(C, GetType(Double))
+        Next
+        D.Rows.Add("P1", "TORNILLO", "PZA", 10, 11.6, 0, 0, 16, 0, 0, 0, 0, 0, 0, 0)
+        D.Rows.Add("P2", "SERVICIO DE INSTALACION", "SERV", 1, 580, 0, 0, 16, 0, 0, 0, 0, 0, 0, 0)
+        Return T
+    End Function
+
+    Private Shared Sub Aceptar(ByVal F As Form, ByVal Forma As Integer)
+        Control(Of ComboBox)(F, "cboForma").SelectedIndex = Forma
+        Control(Of ComboBox)(F, "cboUSOCFDI").SelectedIndex = 2
+        Control(Of Button)(F, "btnAceptar").PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub TimbraLaFacturaYGuardaSuXmlConElUUID()
+        Dim T = Factura("101")
+        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) Aceptar(F, 0))
+
+        Dim Archivo As String = Path.Combine(E.Xml, "A101.xml")
+        Assert.True(File.Exists(Archivo), String.Join(" | ", Mensajes))
+        Dim Tfd = XDocument.Load(Archivo).Descendants(XName.Get("TimbreFiscalDigital", "http://www.sat.gob.mx/TimbreFiscalDigital")).Single()
+        Assert.Equal(Tfd.Attribute("UUID").Value, E.Escalar("SELECT UUID FROM CFDI WHERE SERIE='A' AND FOLIO=101"))
+        Assert.True(CBool(T.Ok))
+    End Sub
+
+    <Fact>
+    Public Sub SinFormaDePagoNoTimbra()
+        Dim T = Factura("102")
+        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) Aceptar(F, -1))
+
+        Assert.Contains(Mensajes, Function(M) M.Contains("Debe seleccionar el método de pago."))
+        Assert.False(File.Exists(Path.Combine(E.Xml, "A102.xml")))
+    End Sub
+End Class

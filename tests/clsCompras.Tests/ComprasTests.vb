@@ -1,0 +1,204 @@
+Imports Xunit
+Imports ClassLibrary1
+
+Public Class ComprasTests
+    Implements IClassFixture(Of BaseDePrueba)
+
+    Private ReadOnly Base As BaseDePrueba
+    Private ReadOnly Mensajes As New List(Of String)
+    Private Const Privado As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+
+    Public Sub New(ByVal Base As BaseDePrueba)
+        Me.Base = Base
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CADENACONEXION", Base.Cadena)
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AFECTARCXP", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TALLASCOLORES", "False")
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "USUARIO", "ADMIN")
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", CStr(Base.Escalar("SELECT ACCESOS FROM USUARIOS WHERE LOGIN = 'ADMIN'")))
+        If Base.Escalar("SELECT COUNT(*) FROM PROVEEDORES") = 0 Then
+            Base.Escalar("INSERT INTO PROVEEDORES (CLAVE, NOMBRE, DIAS_CREDITO, DESCTO_BASE) VALUES ('P1', 'ACEROS DEL NORTE', 30, 0)")
+            Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, EXISTENCIA, ULT_COSTO, COSTO_PROM, P_IVA, P_IEPS, TIPO) VALUES ('T1', 'TORNILLO', 'PZA', 10, 11.6, 10, 16, 0, 'P')")
+            Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, EXISTENCIA, ULT_COSTO, COSTO_PROM, P_IVA, P_IEPS, TIPO) VALUES ('T2', 'TUERCA', 'PZA', 0, 0, 0, 16, 0, 'P')")
+            Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, EXISTENCIA, ULT_COSTO, COSTO_PROM, P_IVA, P_IEPS, TIPO, TALLA, COLOR) VALUES ('C1', 'CAMISA', 'PZA', 0, 0, 0, 16, 0, 'P', 1, 1)")
+            Base.Escalar("INSERT INTO TALLAS (TALLA, DESCRIPCION) VALUES ('CH', 'CHICA')")
+            Base.Escalar("INSERT INTO TALLAS (TALLA, DESCRIPCION) VALUES ('G', 'GRANDE')")
+            Base.Escalar("INSERT INTO COLORES (COLOR, DESCRIPCION) VALUES ('ROJO', 'ROJO')")
+        End If
+    End Sub
+
+    Private Shared Function Ctl(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
+        Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
+    End Function
+
+    Private Shared Sub Llama(ByVal F As Object, ByVal Metodo As String, ParamArray Args() As Object)
+        F.GetType().GetMethod(Metodo, Privado).Invoke(F, Args)
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action answering what it opens: message boxes (Yes where there is one), the payment form
+    ''' (cash or credit) and the size-and-colour split (all of it on the first pair).
+    ''' </summary>
+    Private Sub Contestando(ByVal Credito As Boolean, ByVal Accion As Action)
+        Dim Limite = Now.AddSeconds(20)
+        Using Reloj As New Timer With {.Interval = 150}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each F In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible).ToList()
+                                           If F.Name = "frmMensaje" Then
+                                               Mensajes.Add(Ctl(Of Label)(F, "lblMensaje").Text)
+                                               Ctl(Of Button)(F, If(Ctl(Of Button)(F, "btnSi").Visible, "btnSi", "btnCerrar")).PerformClick()
+                                           ElseIf F.GetType().Name = "MessageBoxForm" Then
+                                               F.Close()
+                                           ElseIf F.Name = "frmFormaPago" Then
+                                               Ctl(Of RadioButton)(F, If(Credito, "optAfectaCxC", "optContado")).Checked = True
+                                               Ctl(Of Button)(F, "btnAceptar").PerformClick()
+                                           ElseIf F.Name = "frmTallayColor" Then
+                                               Dim G = Ctl(Of DataGridView)(F, "grid")
+                                               G.Item("CANT", 0).Value = Ctl(Of Label)(F, "lblCantidad").Text
+                                               Ctl(Of Button)(F, "btnAceptar").PerformClick()
+                                           ElseIf Now > Limite AndAlso F.Modal Then
+                                               F.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Accion()
+        End Using
+    End Sub
+
+    ''' <summary>The form the action opens.</summary>
+    Private Shared Function Abre(ByVal Accion As Action) As Form
+        Dim Antes = Application.OpenForms.Cast(Of Form).ToList()
+        Accion()
+        Return Application.OpenForms.Cast(Of Form).First(Function(x) Not Antes.Contains(x))
+    End Function
+
+    ''' <summary>Opens a new purchase from the entry class, as the list's Nuevo does.</summary>
+    Private Shared Function NuevaCompra() As Form
+        Return Abre(Sub() Call New Global.clsCompras.clsCompras With {.TDocto = Global.clsCompras.clsCompras.tipoDocumento.Compras, .Editar = False, .Cancelar = False}.Mostrar())
+    End Function
+
+    ''' <summary>Types a value in a line's cell and leaves it, as the grid does.</summary>
+    Private Shared Sub Escribe(ByVal F As Form, ByVal Columna As String, ByVal Renglon As Integer, ByVal Valor As Object)
+        Dim G = Ctl(Of DataGridView)(F, "Grid")
+        G.Item(Columna, Renglon).Value = Valor
+        Llama(F, "Grid_CellEndEdit", G, New DataGridViewCellEventArgs(G.Columns(Columna).Index, Renglon))
+    End Sub
+
+    ''' <summary>Captures and saves a purchase from P1 of the lines (code, quantity, cost before tax).</summary>
+    Private Function Compra(ByVal Credito As Boolean, ParamArray Lineas() As Object) As Form
+        Dim F = NuevaCompra()
+        Ctl(Of UserControl1)(F, "txtProveedor").Texto = "P1"
+        Llama(F, "DatosProveedor")
+        Ctl(Of UserControl1)(F, "txtReferencia").Texto = "FAC-77"
+        Dim G = Ctl(Of DataGridView)(F, "Grid")
+        For i As Integer = 0 To Lineas.Length - 1 Step 3
+            Dim R = G.Rows.Count - 1
+            G.Rows.Insert(R, 1)
+            Escribe(F, "CODIGO", R, Lineas(i))
+            Escribe(F, "CANTIDAD", R, Lineas(i + 1))
+            Escribe(F, "COSTO", R, Lineas(i + 2))
+        Next
+        Contestando(Credito, Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
+        Return F
+    End Function
+
+    Private Function Inv(ByVal Codigo As String, ByVal Campo As String) As Double
+        Return CDbl(Base.Escalar("SELECT " & Campo & " FROM INVENTARIO WHERE CODIGO = '" & Codigo & "'"))
+    End Function
+
+    ' 006.2: a cash purchase of two products is saved with its lines, raises the stock and the average
+    ' cost, and, paid in cash, leaves nothing owed.
+    <Fact>
+    Public Sub CompraDeContado_GuardaDocumentoYMueveExistenciaYCosto()
+        Dim Antes1 = Inv("T1", "EXISTENCIA"), Antes2 = Inv("T2", "EXISTENCIA")
+        Dim Folios = CInt(Base.Escalar("SELECT COUNT(*) FROM COMPRAS_CAB"))
+        Using F = Compra(False, "T1", 5, 20, "t2", 3, 4)
+            Assert.Contains("Compra registrada con éxito.", Mensajes)
+        End Using
+        Assert.Equal(Folios + 1, CInt(Base.Escalar("SELECT COUNT(*) FROM COMPRAS_CAB")))
+        Dim Id = Base.Escalar("SELECT MAX(ID) FROM COMPRAS_CAB")
+        Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM COMPRAS_PART WHERE IDDOCTO = " & Id)))
+        Assert.Equal(Math.Round((5 * 20 + 3 * 4) * 1.16, 2), Math.Round(CDbl(Base.Escalar("SELECT TOTAL FROM COMPRAS_CAB WHERE ID = " & Id)), 2))
+        Assert.Equal(0.0, CDbl(Base.Escalar("SELECT SALDO FROM COMPRAS_CAB WHERE ID = " & Id)))
+        Assert.Equal(Antes1 + 5, Inv("T1", "EXISTENCIA"))
+        Assert.Equal(Antes2 + 3, Inv("T2", "EXISTENCIA"))
+        Assert.NotEqual(10.0, Inv("T1", "COSTO_PROM"))
+        Assert.Equal(0, CInt(Base.Escalar("SELECT COUNT(*) FROM CXP WHERE PROVEEDOR = 'P1'")))
+    End Sub
+
+    ' 006.2/006.6: on credit the purchase stays owed in full and its charge goes to the supplier's payables.
+    <Fact(Skip:="the charge is made by 009 clsCxP, reached late-bound; runs once 009 is in the build")>
+    Public Sub CompraACredito_CargaElTotalEnCxP()
+        Using F = Compra(True, "T1", 2, 20)
+        End Using
+        Dim Id = Base.Escalar("SELECT MAX(ID) FROM COMPRAS_CAB")
+        Dim Total = CDbl(Base.Escalar("SELECT TOTAL FROM COMPRAS_CAB WHERE ID = " & Id))
+        Assert.Equal(Total, CDbl(Base.Escalar("SELECT SALDO FROM COMPRAS_CAB WHERE ID = " & Id)))
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM CXP WHERE PROVEEDOR = 'P1'")))
+    End Sub
+
+    ' A purchase without lines is refused before anything is written.
+    <Fact>
+    Public Sub CompraSinPartidas_NoSeGuarda()
+        Dim Folios = CInt(Base.Escalar("SELECT COUNT(*) FROM COMPRAS_CAB"))
+        Using F = Compra(False)
+        End Using
+        Assert.Contains("Debes especificar por lo menos una partida.", Mensajes)
+        Assert.Equal(Folios, CInt(Base.Escalar("SELECT COUNT(*) FROM COMPRAS_CAB")))
+    End Sub
+
+    ' 006.2 cancel: a saved purchase opened to cancel takes its stock out again and is marked C.
+    <Fact>
+    Public Sub CancelarCompra_RegresaExistenciaYMarcaC()
+        Using F = Compra(False, "T2", 4, 5)
+        End Using
+        Dim Antes = Inv("T2", "EXISTENCIA")
+        Dim Folio = Base.Escalar("SELECT MAX(FOLIO) FROM COMPRAS_CAB")
+        Using F = Abre(Sub() Call New Global.clsCompras.clsCompras With {.TDocto = Global.clsCompras.clsCompras.tipoDocumento.Compras, .Editar = True, .Cancelar = True, .Serie = "", .Folio = Folio}.Mostrar())
+            Contestando(False, Sub() Ctl(Of Button)(F, "btnCancelar").PerformClick())
+        End Using
+        Assert.Contains("Compra cancelada con éxito.", Mensajes)
+        Assert.Equal("C", Base.Escalar("SELECT STATUS FROM COMPRAS_CAB WHERE FOLIO = " & Folio))
+        Assert.Equal(Antes - 4, Inv("T2", "EXISTENCIA"))
+    End Sub
+
+    ' 006.1: the purchases list shows the purchases of the period from its view.
+    <Fact>
+    Public Sub ListadoCompras_MuestraLasComprasDelPeriodo()
+        Using F = Compra(False, "T1", 1, 20)
+        End Using
+        Using L = Abre(Sub() Call New Global.clsCompras.clsCompras With {.TDocto = Global.clsCompras.clsCompras.tipoDocumento.Compras}.VerCompras())
+            ' The numeric supplier and user filter boxes open showing 0: cleared, as the user does.
+            Ctl(Of UserControl1)(L, "txtProveedor").Texto = ""
+            Ctl(Of UserControl1)(L, "txtUsuario").Texto = ""
+            Ctl(Of Button)(L, "btnMostrar").PerformClick()
+            Assert.Equal(CInt(Base.Escalar("SELECT COUNT(*) FROM COMPRAS_CAB")), Ctl(Of DataGridView)(L, "Grid").Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+        End Using
+    End Sub
+
+    ' 006.7: with sizes and colours on, a product kept by size and colour asks for the split after saving
+    ' and its stock by size and colour grows by it.
+    <Fact>
+    Public Sub TallaYColor_ElDetalleEntraAlInventarioPorTallaYColor()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TALLASCOLORES", "True")
+        Try
+            Using F = Compra(False, "C1", 6, 50)
+            End Using
+        Finally
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TALLASCOLORES", "False")
+        End Try
+        Assert.Equal(6.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM DETALLE_TALLAS_COLORES WHERE CODIGO = 'C1' AND TALLA = 'CH' AND COLOR = 'ROJO'")))
+    End Sub
+
+    ' 006.11: the layout chosen for purchases is kept in Formatos.ini for the next print.
+    <Fact>
+    Public Sub Ruta_GuardaElFormatoDeCompras()
+        Dim R As New Global.clsCompras.frmRuta With {.TDocto = Global.clsCompras.frmRuta.tipoDocumento.Compras}
+        R.Show()
+        Ctl(Of UserControl1)(R, "txtFormato").Texto = "/formatos/Compra.rpt"
+        Ctl(Of Button)(R, "btnAceptar").PerformClick()
+        Assert.True(R.Ok)
+        Dim Ini As New ClsIni With {.FileName = IO.Path.Combine(BaseDePrueba.Carpeta, "Formatos.ini")}
+        Assert.Equal("/formatos/Compra.rpt", Ini.GetString("FORMATOS", "COMPRAS", ""))
+    End Sub
+End Class

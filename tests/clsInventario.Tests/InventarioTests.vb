@@ -1,0 +1,216 @@
+Imports Xunit
+Imports ClassLibrary1
+Imports clsInventario
+
+Public Class InventarioTests
+    Implements IClassFixture(Of BaseDePrueba)
+
+    Private ReadOnly Base As BaseDePrueba
+
+    Public Sub New(ByVal Base As BaseDePrueba)
+        Me.Base = Base
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CADENACONEXION", Base.Cadena)
+        ' Not the touch screens: the catalogue opens frmInventario.
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TOUCH", "0")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "POSTOUCH", "0")
+        ' The signed-in user holds the catalogue, product card and report permissions.
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", "480,481,482,483,484,485,486,487,488,489,490,491,492,1711,1716")
+    End Sub
+
+    Private Shared Function C(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
+        Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
+    End Function
+
+    Private Function Valor(ByVal Sql As String) As Object
+        Return Base.Escalar(Sql)
+    End Function
+
+    ' Answers the dialogs a step opens, one after another: a Yes/No box gets Yes, an input box gets
+    ' the text given, anything else (a notice) is closed.
+    Private Shared Sub Contestando(ByVal Texto As String, ByVal Accion As Action)
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       Dim F As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Visible AndAlso x.Modal)
+                                       If F Is Nothing Then Exit Sub
+                                       Dim Todos = New List(Of Control)
+                                       Dim Pila As New Stack(Of Control)(F.Controls.Cast(Of Control))
+                                       Do While Pila.Count > 0
+                                           Dim Ctl = Pila.Pop()
+                                           Todos.Add(Ctl)
+                                           For Each Hijo As Control In Ctl.Controls
+                                               Pila.Push(Hijo)
+                                           Next
+                                       Loop
+                                       Dim Si = Todos.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "Sí" OrElse b.Name = "btnSi")
+                                       Dim Caja = Todos.OfType(Of TextBox).FirstOrDefault()
+                                       If Si IsNot Nothing Then
+                                           Si.PerformClick()
+                                       ElseIf Caja IsNot Nothing AndAlso F.GetType().Name.Contains("Input") Then
+                                           Caja.Text = Texto
+                                           Todos.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
+                                       Else
+                                           F.Close()
+                                       End If
+                                   End Sub
+            Reloj.Start()
+            Accion()
+        End Using
+    End Sub
+
+    ' Saves a new product from the card: code, description, two prices, the captured cost.
+    Private Shared Sub Alta(ByVal Codigo As String, ByVal Descripcion As String, ByVal Precio1 As Double, ByVal Precio2 As Double)
+        Using F As New frmInventario
+            F.Show()
+            C(Of UserControl1)(F, "txtCodigo").Texto = Codigo
+            C(Of UserControl1)(F, "txtDescripcion").Texto = Descripcion
+            C(Of UserControl1)(F, "txtPrecio1").Valor = Precio1
+            C(Of UserControl1)(F, "txtPrecio2").Valor = Precio2
+            C(Of UserControl1)(F, "txtCodigo2").Texto = "750" & Codigo
+            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        End Using
+    End Sub
+
+    ' 011.2: a product is added from the card with its prices and bar code, then opened again and
+    ' edited: a price and an alternate code are saved over the same row.
+    <Fact>
+    Public Sub Producto_AltaConPreciosYCodigosYEdicion()
+        Alta("P-100", "PINZA DE CORTE", 150, 140)
+        Assert.Equal(150.0, CDbl(Valor("SELECT PRECIO1 FROM INVENTARIO WHERE CODIGO='P-100'")))
+        Assert.Equal(140.0, CDbl(Valor("SELECT PRECIO2 FROM INVENTARIO WHERE CODIGO='P-100'")))
+        Assert.Equal("750P-100", Valor("SELECT CODIGO2 FROM INVENTARIO WHERE CODIGO='P-100'"))
+
+        Using F As New frmInventario
+            F.Editar = True
+            F.Codigo = "P-100"
+            F.Show()
+            Assert.Equal("PINZA DE CORTE", C(Of UserControl1)(F, "txtDescripcion").Texto)
+            C(Of UserControl1)(F, "txtPrecio1").Valor = 155
+            Dim Alternos = C(Of DataGridView)(F, "gridAlternos")
+            Alternos.Rows.Add("PC-1", 1)
+            Alternos.CurrentCell = Alternos.Rows(0).Cells("CODALTERNO")
+            Alternos.BeginEdit(False)
+            Alternos.EndEdit()
+            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        End Using
+        Assert.Equal(155.0, CDbl(Valor("SELECT PRECIO1 FROM INVENTARIO WHERE CODIGO='P-100'")))
+        Assert.Equal("PC-1", Valor("SELECT CODALTERNO FROM ALTERNOS WHERE CODIGO='P-100'"))
+    End Sub
+
+    ' The card refuses a product without a code and saves nothing.
+    <Fact>
+    Public Sub Producto_SinCodigoNoGraba()
+        Dim Antes = CInt(Valor("SELECT COUNT(*) FROM INVENTARIO"))
+        Using F As New frmInventario
+            F.Show()
+            C(Of UserControl1)(F, "txtDescripcion").Texto = "SIN CODIGO"
+            Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick()))
+        End Using
+        Assert.Equal(Antes, CInt(Valor("SELECT COUNT(*) FROM INVENTARIO")))
+    End Sub
+
+    ' 011.1: the catalogue finds the products whose description holds the text, and builds the
+    ' reports tree from the MENUS rows of section INVE.
+    <Fact>
+    Public Sub Catalogo_FiltraPorDescripcionYArmaElArbolDeReportes()
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO) VALUES ('M-1', 'MARTILLO DE UÑA', 'I')")
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO) VALUES ('S-1', 'SERRUCHO', 'I')")
+        Using F As New frmCatalogoInventario
+            modInventario.frmCatInventario = F
+            F.Show()
+            C(Of ComboBox)(F, "cboFiltrarX").SelectedItem = "DESCRIPCION"
+            C(Of TextBox)(F, "txtFiltro").Text = "MARTILLO"
+            C(Of Button)(F, "btnMostrar").PerformClick()
+            Dim Grid = C(Of DataGridView)(F, "Grid")
+            Assert.Equal(1, Grid.Rows.Count)
+            Assert.Equal("M-1", Grid.Rows(0).Cells("CODIGO").Value)
+            Dim Reportes = C(Of TreeView)(F, "TreeView1").Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Reportes")
+            Assert.Equal(12, Reportes.Nodes.Count)
+        End Using
+    End Sub
+
+    ' Change of code: the product, its alternate codes and its movements take the new code.
+    <Fact>
+    Public Sub CambioCodigo_LlevaAlternosYMovimientosAlNuevoCodigo()
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO) VALUES ('V-1', 'VALVULA', 'I')")
+        Base.Escalar("INSERT INTO ALTERNOS (CODIGO, CODALTERNO, EQUIVALENCIA) VALUES ('V-1', 'VAL', 1)")
+        Base.Escalar("INSERT INTO MINV (TD, CODIGO, CANTIDAD, FECHA) VALUES ('ENT', 'V-1', 5, '2026-01-02')")
+        Using F As New frmInventario
+            F.Editar = True
+            F.Codigo = "V-1"
+            F.Show()
+            Contestando("V-2", Sub() C(Of Button)(F, "btnCambioCodigo").PerformClick())
+            Assert.Equal("V-2", C(Of UserControl1)(F, "txtCodigo").Texto)
+        End Using
+        Assert.Equal("VALVULA", Valor("SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO='V-2'"))
+        Assert.Equal("V-2", Valor("SELECT CODIGO FROM ALTERNOS WHERE CODALTERNO='VAL'"))
+        Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM MINV WHERE CODIGO='V-2'")))
+    End Sub
+
+    ' A code already taken by another product is refused, and nothing changes.
+    <Fact>
+    Public Sub CambioCodigo_AUnCodigoOcupadoNoCambia()
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO) VALUES ('K-1', 'LLAVE', 'I')")
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO) VALUES ('K-2', 'LLAVE 2', 'I')")
+        Using F As New frmInventario
+            F.Editar = True
+            F.Codigo = "K-1"
+            F.Show()
+            Contestando("K-2", Sub() C(Of Button)(F, "btnCambioCodigo").PerformClick())
+        End Using
+        Assert.Equal("LLAVE", Valor("SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO='K-1'"))
+        Assert.Equal("LLAVE 2", Valor("SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO='K-2'"))
+    End Sub
+
+    ' Stock: the card shows the product's stock and lists its movements of the period in the kardex.
+    <Fact>
+    Public Sub Existencia_LaTarjetaMuestraLaExistenciaYElKardex()
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO, EXISTENCIA) VALUES ('T-9', 'TAQUETE', 'I', 70)")
+        Base.Escalar("INSERT INTO MINV (TD, DOCUMENTO, CODIGO, CANTIDAD, FECHA) VALUES ('ENT', 'E-1', 'T-9', 100, '" & Today.ToString("yyyy-MM-dd") & "')")
+        Base.Escalar("INSERT INTO MINV (TD, DOCUMENTO, CODIGO, CANTIDAD, FECHA) VALUES ('SAL', 'S-1', 'T-9', -30, '" & Today.ToString("yyyy-MM-dd") & "')")
+        Using F As New frmInventario
+            F.Editar = True
+            F.Codigo = "T-9"
+            F.Show()
+            Assert.Equal(70.0, Val(C(Of Label)(F, "lblExistencia").Text))
+            Dim Kardex = C(Of DataGridView)(F, "gridKardex")
+            Assert.Equal(2, Kardex.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+        End Using
+    End Sub
+
+    ' 011.5: a product without movements is deleted from the catalogue once the user confirms.
+    <Fact>
+    Public Sub Catalogo_EliminaUnProductoSinMovimientos()
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO) VALUES ('Z-1', 'ZAPAPICO', 'I')")
+        Using F As New frmCatalogoInventario
+            modInventario.frmCatInventario = F
+            F.Show()
+            C(Of ComboBox)(F, "cboFiltrarX").SelectedItem = "CODIGO"
+            C(Of TextBox)(F, "txtFiltro").Text = "Z-1"
+            C(Of Button)(F, "btnMostrar").PerformClick()
+            Dim Barra = C(Of ToolBar)(F, "ToolBar1")
+            Contestando("", Sub() F.GetType().GetMethod("ToolBar1_ButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                                  .Invoke(F, {Barra, New ToolBarButtonClickEventArgs(Barra.Buttons.Cast(Of ToolBarButton).First(Function(b) CStr(b.Tag) = "ELIMINAR"))}))
+        End Using
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM INVENTARIO WHERE CODIGO='Z-1'")))
+    End Sub
+
+    ' The facade other parts call to look a product up: the code chosen in the look-up comes back.
+    <Fact>
+    Public Sub Fachada_MostrarDevuelveElCodigoElegido()
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, PRECIO1, TIPO) VALUES ('B-7', 'BROCA 7MM', 30, 'I')")
+        Dim Inv As New Global.clsInventario.clsInventario
+        Inv.TD = Global.clsInventario.clsInventario.TipoDocto.Compra
+        Using Reloj As New Timer With {.Interval = 300}
+            AddHandler Reloj.Tick, Sub()
+                                       Dim F = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Name = "frmAyudaInventario" AndAlso x.Visible)
+                                       If F Is Nothing Then Exit Sub
+                                       Reloj.Stop()
+                                       C(Of Button)(F, "btnAceptar").PerformClick()
+                                   End Sub
+            Reloj.Start()
+            Inv.Mostrar("BROCA")
+        End Using
+        Assert.True(Inv.OK)
+        Assert.Equal("B-7", Inv.Codigo)
+    End Sub
+End Class
