@@ -6,6 +6,7 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 dotnet build 041_RenreRonet/src/RenreRonet.vbproj -nologo -v q -clp:ErrorsOnly
 dotnet build stubs/sqlserver/SqlServerStandIn.csproj -nologo -v q -clp:ErrorsOnly
+dotnet build stubs/PacTimbrado/PacTimbrado.csproj -nologo -v q -clp:ErrorsOnly
 app=041_RenreRonet/src/bin/Debug/net48
 bash stubs/impresora/instalar.sh "$app/Conf.ini"
 datos=$app/Datos
@@ -14,7 +15,10 @@ dotnet stubs/sqlserver/bin/Debug/net10.0/SqlServerStandIn.dll "$datos" 1433 --lo
 sql=$!
 /usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:2525 -c aiosmtpd.handlers.Mailbox "$datos/Correo" > "$datos/correo.log" 2>&1 &
 smtp=$!
-trap 'kill $sql $smtp 2>/dev/null' EXIT
+mkdir -p "$datos/PAC"
+dotnet stubs/PacTimbrado/bin/Debug/net10.0/PacTimbrado.dll 8733 "$datos/PAC" > "$datos/pac.log" 2>&1 &
+pac=$!
+trap 'kill $sql $smtp $pac 2>/dev/null' EXIT
 for _ in $(seq 100); do (exec 3<>/dev/tcp/127.0.0.1/1433) 2>/dev/null && break; sleep 0.2; done
 cd "$app"
 export MONO_IOMAP=all LANG=es_MX.UTF-8

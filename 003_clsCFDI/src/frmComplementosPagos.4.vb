@@ -384,7 +384,7 @@ Partial Public Class frmComplementosPagos
 
             ' The same file is overwritten on every call. A save failure is reported by the Catch
             ' below.
-            imgQR.Image.Save("C:\RenreRo.net\QR.jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+            imgQR.Image.Save(System.IO.Path.Combine(AppPath(), "QR.jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
         Catch oex As Exception
             MsgBox(oex.Message, MsgBoxStyle.Critical)
         End Try

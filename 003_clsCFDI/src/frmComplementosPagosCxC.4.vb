@@ -65,7 +65,7 @@ Partial Public Class frmComplementosPagosCxC
             End If
             ' The same fixed file is overwritten on each call, so it always holds the QR of the
             ' last receipt generated.
-            imgQR.Image.Save("C:\RenreRo.net\QR.jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+            imgQR.Image.Save(System.IO.Path.Combine(AppPath(), "QR.jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)

@@ -347,7 +347,7 @@ Partial Public Class frmTimbradoFer
             End If
             ' The same file is overwritten on every print. A failed save is caught below, which
             ' also ends the routine.
-            imgQR.Image.Save("C:\RenreRo.net\QR.jpg", ImageFormat.Jpeg)
+            imgQR.Image.Save(System.IO.Path.Combine(AppPath(), "QR.jpg"), ImageFormat.Jpeg)
         Catch Exc As Exception
             MsgBox(Exc.Message, MsgBoxStyle.Critical)
             Exit Sub

@@ -468,7 +468,7 @@ Partial Public Class frmTimbrado33Ret
             End If
 
             ' Guardamos el código QR en formato JPG.
-            imgQR.Image.Save("C:\RenreRo.net\QR.jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+            imgQR.Image.Save(System.IO.Path.Combine(AppPath(), "QR.jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)

@@ -308,7 +308,7 @@ Partial Class frmTimbrado33Vidrios
                 imgQR.Image = qrcode.Encode(txtTextoQR.Text)
             End If
 
-            imgQR.Image.Save("C:\RenreRo.net\QR.jpg", Imaging.ImageFormat.Jpeg)
+            imgQR.Image.Save(System.IO.Path.Combine(AppPath(), "QR.jpg"), Imaging.ImageFormat.Jpeg)
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)

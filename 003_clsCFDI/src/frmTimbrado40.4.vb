@@ -441,7 +441,7 @@ Partial Public Class frmTimbrado40
             End If
             ' The image file is overwritten on every call. Encoding or saving errors only show a
             ' message, and printing still goes on.
-            imgQR.Image.Save("C:\RenreRo.net\QR.jpg", Imaging.ImageFormat.Jpeg)
+            imgQR.Image.Save(System.IO.Path.Combine(AppPath(), "QR.jpg"), Imaging.ImageFormat.Jpeg)
 
         Catch Ex As Exception
             MsgBox(Ex.Message, MsgBoxStyle.Critical)

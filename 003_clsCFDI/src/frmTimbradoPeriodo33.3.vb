@@ -66,7 +66,7 @@ Partial Public Class frmTimbradoPeriodo33
             Else
                 imgQR.Image = encoder.Encode(Me.txtTextoQR.Text)
             End If
-            imgQR.Image.Save("C:\RenreRo.net\QR.jpg", ImageFormat.Jpeg)
+            imgQR.Image.Save(System.IO.Path.Combine(AppPath(), "QR.jpg"), ImageFormat.Jpeg)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try

@@ -243,7 +243,7 @@ Partial Public Class frmTimbradoPeriodo40
     End Function
 
 
-    Private Sub btnAceptar_Click(sender As Object, e As EventArgs)
+    Private Sub btnAceptar_Click(sender As Object, e As EventArgs) Handles btnAceptar.Click
         If cboPeriodicidad.Text = "" Then
             Mensaje.Mensaje("Debes seleccionar la perioricidad", "", True, False, True)
             cboPeriodicidad.Focus()

@@ -417,14 +417,14 @@ Partial Public Class frmTimbradoPeriodo40
                 imgQR.Image = Codificador.Encode(txtTextoQR.Text)
             End If
             ' Overwrites the same image file on every call.
-            imgQR.Image.Save("C:\RenreRo.net\QR.jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+            imgQR.Image.Save(System.IO.Path.Combine(AppPath(), "QR.jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
 
-    Private Sub btnImprimir_Click(sender As Object, e As EventArgs)
+    Private Sub btnImprimir_Click(sender As Object, e As EventArgs) Handles btnImprimir.Click
 
         Dim R As New frmRuta
         R.ShowDialog()
@@ -540,31 +540,31 @@ Partial Public Class frmTimbradoPeriodo40
 
 #End Region
 
-    Private Sub btnCerrar_Click(sender As Object, e As EventArgs)
+    Private Sub btnCerrar_Click(sender As Object, e As EventArgs) Handles btnCerrar.Click
         Me.Close()
     End Sub
     ''' <summary>
     ''' Runs once: the timer disables itself and brings the fourth tab (index 3) forward.
     ''' </summary>
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs)
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
 
         Timer1.Enabled = False
 
         tabControl.SelectTab(3)
 
     End Sub
-    Private Sub optUnaSola_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub optUnaSola_CheckedChanged(sender As Object, e As EventArgs) Handles optUnaSola.CheckedChanged
 
         If optUnaSola.Checked Then txtCondicionesPago.Texto = "CONTADO"
 
     End Sub
 
-    Private Sub optParcialidades_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub optParcialidades_CheckedChanged(sender As Object, e As EventArgs) Handles optParcialidades.CheckedChanged
 
         If optParcialidades.Checked Then txtCondicionesPago.Texto = "CREDITO"
 
     End Sub
-    Private Sub Button2_Click(sender As Object, e As EventArgs)
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
 
         Dim Cadena As String
 
@@ -583,7 +583,7 @@ Partial Public Class frmTimbradoPeriodo40
 
     End Sub
 
-    Private Sub txtUUIDRelacion_btnClick()
+    Private Sub txtUUIDRelacion_btnClick() Handles txtUUIDRelacion.btnClick
         Dim Ayuda As New frmAyudaUUID
         Ayuda.Cliente = Cliente
         Ayuda.NombreCliente = txtNombreCliente.Texto
@@ -593,11 +593,11 @@ Partial Public Class frmTimbradoPeriodo40
 
     End Sub
 
-    Private Sub txtUUIDRelacion_Load(sender As Object, e As EventArgs)
+    Private Sub txtUUIDRelacion_Load(sender As Object, e As EventArgs) Handles txtUUIDRelacion.Load
 
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs)
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         AyudaF1("http://soporte.example/recomendaciones-cfdi-33")
     End Sub
 
@@ -607,11 +607,11 @@ Partial Public Class frmTimbradoPeriodo40
         Process.Start(Ruta)
     End Sub
 
-    Private Sub gridPartidas_CellContentClick_1(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub gridPartidas_CellContentClick_1(sender As Object, e As DataGridViewCellEventArgs) Handles gridPartidas.CellContentClick
 
     End Sub
 
-    Private Sub gridPartidas_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub gridPartidas_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles gridPartidas.CellDoubleClick
 
         ' After saving, descriptions can no longer be edited.
         If Not btnAceptar.Enabled Then Exit Sub
@@ -644,12 +644,12 @@ Partial Public Class frmTimbradoPeriodo40
 
     End Sub
 
-    Private Sub chkPrevio_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkPrevio_CheckedChanged(sender As Object, e As EventArgs) Handles chkPrevio.CheckedChanged
         lblUUIDRelacion.Visible = chkPrevio.Checked
         txtUUIDRelacion.Visible = chkPrevio.Checked
     End Sub
 
-    Private Sub cboMoneda_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cboMoneda_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboMoneda.SelectedIndexChanged
         ' Any selection after the first shows the exchange rate fields.
         If cboMoneda.SelectedIndex > 0 Then
 
@@ -665,7 +665,7 @@ Partial Public Class frmTimbradoPeriodo40
 
     End Sub
 
-    Private Sub lblVigencia_Click(sender As Object, e As EventArgs)
+    Private Sub lblVigencia_Click(sender As Object, e As EventArgs) Handles lblVigencia.Click
         Adenda()
     End Sub
 End Class

@@ -25,7 +25,7 @@ Partial Public Class frmTimbradoPeriodo40
     End Enum
 
 
-    Private Sub Label37_Click(sender As Object, e As EventArgs)
+    Private Sub Label37_Click(sender As Object, e As EventArgs) Handles Label37.Click
         txtSubTotalAntes.Enabled = True
         txtDescuento.Enabled = True
         txtSubtotal.Enabled = True
@@ -33,7 +33,7 @@ Partial Public Class frmTimbradoPeriodo40
         txtIEPS.Enabled = True
         txtTotal.Enabled = True
     End Sub
-    Private Sub cboPeriodicidad_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cboPeriodicidad_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboPeriodicidad.SelectedIndexChanged
         If cboPeriodicidad.SelectedIndex = 5 Then
             lblPeriodo.Visible = True
             cboPeriodo.Visible = True
@@ -42,7 +42,7 @@ Partial Public Class frmTimbradoPeriodo40
             cboPeriodo.Visible = False
         End If
     End Sub
-    Private Sub Label4_Click(sender As Object, e As EventArgs)
+    Private Sub Label4_Click(sender As Object, e As EventArgs) Handles Label4.Click
 
     End Sub
 End Class

@@ -151,22 +151,31 @@ Partial Public Class frmCompra
 
     ''' <summary>
     ''' Runs on the port's thread: it only keeps the weight, for tmrBascula to write into the line.
-    ''' A reading such as " 1.250 KG  ST" gives 1.25.
     ''' </summary>
     Private Sub SerialPort1_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
-        Dim Lectura As String = SerialPort1.ReadExisting()
-        If Val(Trim(Lectura)) > 0 Then ValorRecibido = Val(Trim(Lectura))
+        LeePeso()
     End Sub
 
+    ''' <summary>
+    ''' Keeps the last weight the scale sent: " 1.250 KG  ST" gives 1.25.
+    ''' </summary>
+    Private Sub LeePeso()
+        If Not SerialPort1.IsOpen OrElse SerialPort1.BytesToRead = 0 Then Exit Sub
+        For Each Linea As String In SerialPort1.ReadExisting().Split(ControlChars.Lf)
+            If InStr(Linea, "KG") > 0 Then ValorRecibido = Val(Trim(Linea))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Half a second after "*", the quantity being typed is closed; Grid_CellEndEdit then puts the weight read
+    ''' in its place (Basculin) and goes on as with a typed quantity. Mono raises no DataReceived, so the weight
+    ''' is also read here.
+    ''' </summary>
     Private Sub tmrBascula_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrBascula.Tick
         tmrBascula.Enabled = False
+        LeePeso()
         Basculin = True
-        Renglon = Grid.CurrentCell.RowIndex
-        Columna = Grid.Columns("CODIGO").Index
-        Grid.Item(Grid.Columns("CANTIDAD").Index, Renglon).Value = ValorRecibido
-        Me.Cursor = Cursors.Default
-        Grid.Focus()
-        tmrPosicionar.Enabled = True
+        Grid.EndEdit()
     End Sub
 #End Region
 

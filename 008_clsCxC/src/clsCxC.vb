@@ -1837,7 +1837,7 @@ Mensajes:
                     End If
                     Dim cFechaVenta As String = Format(Fecha, "yyyyMMdd")
                     Dim cFechaVenc As String = Format(Fecha_Venc, "yyyyMMdd")
-                    cSQL = "Update CXC set Abono = " & Monto & ", Movimiento=" & Monto & ", Saldo= Saldo + " & Saldo3 & ",Documento=@Documento, Iva= " & IVA & ", Fecha='" & cFechaVenta & "' , Fecha_venc='" & cFechaVenc & "', Observaciones=@Observaciones, Sincronizado=0 Where ID=" & ID
+                    cSQL = "Update CXC set Abono = " & Monto & ", Movimiento=" & -Monto & ", Saldo= Saldo + " & Saldo3 & ",Documento=@Documento, Iva= " & IVA & ", Fecha='" & cFechaVenta & "' , Fecha_venc='" & cFechaVenc & "', Observaciones=@Observaciones, Sincronizado=0 Where ID=" & ID
 
                     EjecutaSQLParametros(cSQL, cnl, trans, ParametroTexto("@Documento", Documento), ParametroTexto("@Observaciones", Observaciones))
 
@@ -1867,7 +1867,7 @@ Mensajes:
                         End If
                         Dim cFechaVenta As String = Format(Fecha, "yyyyMMdd")
                         Dim cFechaVenc As String = Format(Fecha_Venc, "yyyyMMdd")
-                        cSQL = "Update CXC set Abono = " & Monto & ", Movimiento=" & Monto & ", Documento=@Documento, Iva= " & IVA & ", Fecha='" & cFechaVenta & "' , Fecha_venc='" & cFechaVenc & "', Observaciones=@Observaciones, Sincronizado=0 Where ID=" & ID
+                        cSQL = "Update CXC set Abono = " & Monto & ", Movimiento=" & -Monto & ", Documento=@Documento, Iva= " & IVA & ", Fecha='" & cFechaVenta & "' , Fecha_venc='" & cFechaVenc & "', Observaciones=@Observaciones, Sincronizado=0 Where ID=" & ID
                         EjecutaSQLParametros(cSQL, cnl, trans, ParametroTexto("@Documento", Documento), ParametroTexto("@Observaciones", Observaciones))
                         cSQL = "Update CLIENTES set SALDO=SALDO + " & Saldo3 & " WHERE CLAVE=@Cliente"
                         EjecutaSQLParametros(cSQL, cnl, trans, ParametroTexto("@Cliente", Cliente))

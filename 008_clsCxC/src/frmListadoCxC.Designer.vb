@@ -431,7 +431,7 @@ Partial Class frmListadoCxC
         'ToolBar1
         '
         Me.ToolBar1.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.ToolBarButton1, Me.ToolBarButton2, Me.ToolBarButton3, Me.ToolBarButton15, Me.ToolBarButton18})
-        Me.ToolBar1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ToolBar1.Dock = System.Windows.Forms.DockStyle.Top
         Me.ToolBar1.DropDownArrows = True
         Me.ToolBar1.ImageList = Me.ImageList3
         Me.ToolBar1.Location = New System.Drawing.Point(0, 0)
@@ -530,7 +530,7 @@ Partial Class frmListadoCxC
         'ToolBar2
         '
         Me.ToolBar2.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.ToolBarButton11, Me.ToolBarButton12, Me.ToolBarButton14, Me.ToolBarButton4, Me.ToolBarButton16, Me.ToolBarButton17, Me.ToolBarButton5})
-        Me.ToolBar2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ToolBar2.Dock = System.Windows.Forms.DockStyle.Top
         Me.ToolBar2.DropDownArrows = True
         Me.ToolBar2.ImageList = Me.ImageList4
         Me.ToolBar2.Location = New System.Drawing.Point(0, 0)

@@ -127,9 +127,9 @@ Public Class frmMovimientosCxC
         dtG2.Columns.Clear()
 
         With dtG2
-            .Columns.Add(New DataColumn("FECHA"))
+            .Columns.Add(New DataColumn("FECHA", System.Type.GetType("System.DateTime")))
             .Columns("FECHA").DataType = System.Type.GetType("System.DateTime")
-            .Columns.Add(New DataColumn("FECHA_VENC"))
+            .Columns.Add(New DataColumn("FECHA_VENC", System.Type.GetType("System.DateTime")))
             .Columns("FECHA_VENC").DataType = System.Type.GetType("System.DateTime")
             .Columns.Add("REFERENCIA")
             .Columns.Add("MONTO")
@@ -150,9 +150,9 @@ Public Class frmMovimientosCxC
 
         With dtG
             .Columns.Add("CONCEPTO")
-            .Columns.Add(New DataColumn("FECHA"))
+            .Columns.Add(New DataColumn("FECHA", System.Type.GetType("System.DateTime")))
             .Columns("FECHA").DataType = System.Type.GetType("System.DateTime")
-            .Columns.Add(New DataColumn("FECHA_VENC"))
+            .Columns.Add(New DataColumn("FECHA_VENC", System.Type.GetType("System.DateTime")))
             .Columns("FECHA_VENC").DataType = System.Type.GetType("System.DateTime")
             .Columns.Add("REFERENCIA")
             .Columns.Add("DOCUMENTO")

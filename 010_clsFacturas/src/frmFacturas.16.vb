@@ -240,4 +240,43 @@ Partial Public Class frmFacturas
         End Try
     End Sub
 
+    Private Sub cboDocumento_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDocumento.SelectedIndexChanged
+        ' Doctos holds the document types in the order of the combo items.
+        Concepto = Doctos(cboDocumento.SelectedIndex).Clave
+        CargaComportamiento(Concepto)
+    End Sub
+
+    Private Sub cboPrecio_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboPrecio.SelectedIndexChanged
+        ' Another price list reprices every line.
+        CambiaPrecios()
+    End Sub
+
+    Private Sub cboDocumento_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cboDocumento.KeyPress, cboPrecio.KeyPress
+        ' Enter moves on like Tab.
+        If e.KeyChar = Chr(13) Then
+            e.Handled = True
+            SendKeys.Send("{TAB}")
+        End If
+    End Sub
+
+    Private Sub txtFecha_Avanza() Handles txtFecha.Avanza
+        SendKeys.Send("{TAB}")
+    End Sub
+
+    Private Sub txtDiasCredito_Avanza() Handles txtDiasCredito.Avanza
+        SendKeys.Send("{TAB}")
+    End Sub
+
+    Private Sub txtDiasCredito_txtLostFocus() Handles txtDiasCredito.txtLostFocus
+        ' The due date is the document date plus the credit days.
+        txtFechaVencimiento.Fecha = IncrementaFecha(txtFecha.Fecha, Val(txtDiasCredito.Texto))
+    End Sub
+
+    Private Sub btnNuevo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNuevo.Click
+        ' A new invoice opens in a fresh window, as the purchase form does.
+        Dim Nueva As New frmFacturas
+        Nueva.Show()
+        Me.Close()
+    End Sub
+
 End Class

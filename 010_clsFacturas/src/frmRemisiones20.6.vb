@@ -632,7 +632,7 @@ continua:
 
         ' The receipt printer path prints by Me.ID and skips the screen report entirely.
         If FImp.Tipo = "MINI" Then
-            Dim t As Object = Tardio("clsTermica80.clsTermica")
+            Dim t As New clsTermica80.clsTermica
             t.ImprimeRemision(Me.ID)
             Exit Sub
         End If

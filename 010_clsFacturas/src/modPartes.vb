@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Reaches classes of parts that this part cannot reference when it is built (stamping 003, receivables 008,
-''' customers 005, products 011, POS 012, warehouse 013, receivables reports 016, thermal printing 019): the class is
-''' made late-bound from the part's assembly beside the program, the way the 003 and 008 parts reach each other.
+''' customers 005, products 011, POS 012, warehouse 013, receivables reports 016): the class is made late-bound
+''' from the part's assembly beside the program, as the recipe breaks the 003 <-> 008 cycle.
 ''' </summary>
 Module modPartes
     ''' <summary>Makes an object of the class named "Ensamblado.Clase" from the assembly "Ensamblado".</summary>
@@ -9,9 +9,9 @@ Module modPartes
         Return Activator.CreateInstance(TipoTardio(Clase))
     End Function
 
-    ''' <summary>The value named Valor of the enumeration "Ensamblado.Clase+Enumeracion".</summary>
+    ''' <summary>The value named Valor of the enumeration "Ensamblado.Clase+Enumeracion", in any case, as VB binds names.</summary>
     Public Function TardioEnum(ByVal Enumeracion As String, ByVal Valor As String) As Object
-        Return [Enum].Parse(TipoTardio(Enumeracion), Valor)
+        Return [Enum].Parse(TipoTardio(Enumeracion), Valor, True)
     End Function
 
     Private Function TipoTardio(ByVal Nombre As String) As Type

@@ -405,10 +405,10 @@ Partial Public Class frmConsultas2
     End Sub
 
 
-    Enum sAlineacion
-        Derecha
-        Izquierda
-    End Enum
+'    Enum sAlineacion
+'        Derecha
+'        Izquierda
+'    End Enum
 
     ''' <summary>
     ''' X and Y are the top-left corner for left alignment. For right alignment they are the corner

@@ -367,15 +367,15 @@ Partial Public Class frmConsultasGartevik
 
     End Sub
 
-    Private Structure SDatosTicket
-        Public ID As Long
-        Public Fecha As Date
-        Public Total As Double
-        Public Pago As Double
-        Public Saldo As Double
-        Public FormaPago As String
-        Public CorteZ As Boolean
-    End Structure
+'    Private Structure SDatosTicket
+'        Public ID As Long
+'        Public Fecha As Date
+'        Public Total As Double
+'        Public Pago As Double
+'        Public Saldo As Double
+'        Public FormaPago As String
+'        Public CorteZ As Boolean
+'    End Structure
 
     Private Enum sAlineacion As Integer
         Izquierda = 1

@@ -231,11 +231,11 @@ Partial Public Class frmCorteY2021
         Izquierda = 1
         Derecha = 2
     End Enum
-    Private Structure FormasPago
-        Dim Descripcion As String
-        Dim Concepto As String
-        Dim Monto As Double
-    End Structure
+'    Private Structure FormasPago
+'        Dim Descripcion As String
+'        Dim Concepto As String
+'        Dim Monto As Double
+'    End Structure
     Private Sub txtObservaciones_Avanza()
         btnAplicar.Focus()
     End Sub
@@ -243,11 +243,11 @@ Partial Public Class frmCorteY2021
     Private Sub btnMostrar_Click(sender As Object, e As EventArgs)
         CorteY()
     End Sub
-    Public Structure SConceptos
-        Dim Clave As String
-        Dim Descripcion As String
-        Dim Tipo As String
-    End Structure
+'    Public Structure SConceptos
+'        Dim Clave As String
+'        Dim Descripcion As String
+'        Dim Tipo As String
+'    End Structure
     Private Sub btnAplicar_Click(sender As Object, e As EventArgs)
         If cboConcepto.SelectedIndex = -1 Then
             Mensaje.Mensaje("Debes especificar el concepto del retiro final", "", True, False, True)
@@ -398,23 +398,23 @@ Partial Public Class frmCorteY2021
         EnviarRenreRo()
     End Sub
 
-    Public Structure mailLinea
-        Dim Linea As String
-        Dim Monto As Double
-    End Structure
-    Public Structure mailMovsCaja
-        Dim Titulo As Boolean 'grupo de movs ej. PEDIDOS POR SURTIR
-        Dim Total As Boolean 'mostrar o no el monto al final de un grupo
-        Dim GranTotal As Boolean 'mostrar el gran total del corteY
-        Dim Monto As Double 'monto del grupo
-        Dim Concepto As String
-        Dim Observaciones As String
-        Dim Devolucion As Boolean
-        Dim Concepto1 As String
-        Dim Monto1 As Double
-        Dim Concepto2 As String
-        Dim Monto2 As Double
-    End Structure
+'    Public Structure mailLinea
+'        Dim Linea As String
+'        Dim Monto As Double
+'    End Structure
+'    Public Structure mailMovsCaja
+'        Dim Titulo As Boolean 'grupo de movs ej. PEDIDOS POR SURTIR
+'        Dim Total As Boolean 'mostrar o no el monto al final de un grupo
+'        Dim GranTotal As Boolean 'mostrar el gran total del corteY
+'        Dim Monto As Double 'monto del grupo
+'        Dim Concepto As String
+'        Dim Observaciones As String
+'        Dim Devolucion As Boolean
+'        Dim Concepto1 As String
+'        Dim Monto1 As Double
+'        Dim Concepto2 As String
+'        Dim Monto2 As Double
+'    End Structure
     Private Sub cboConcepto_SelectedIndexChanged(sender As Object, e As EventArgs)
     End Sub
 End Class

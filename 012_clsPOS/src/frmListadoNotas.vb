@@ -131,7 +131,7 @@ Public Class frmListadoNotas
     Private Sub Nuevo()
         If Not Acceso.Acceso(660, True, "") Then Exit Sub
 
-        Dim pos As New frmDevoluciones
+        Dim pos As New clsFacturas.frmDevoluciones
         pos.Show()
 
     End Sub

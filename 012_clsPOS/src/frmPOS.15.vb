@@ -232,7 +232,7 @@ Partial Public Class frmPOS
     End Sub
 
     Private Sub btnDevoluciones_Click(sender As System.Object, e As System.EventArgs) Handles btnDevoluciones.Click
-        Dim D As New frmDevoluciones
+        Dim D As New clsFacturas.frmDevoluciones
         D.Show()
     End Sub
 

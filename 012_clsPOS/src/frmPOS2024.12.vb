@@ -53,7 +53,7 @@ Partial Public Class frmPOS2024
                 If Grid.Item("POLITICA", Grid.CurrentRow.Index).Value = "X" Or Grid.Item("POLITICA", Grid.CurrentRow.Index).Value = "K" Then
                 Else
 
-                    Dim form As New frmCantidad
+                    Dim form As New clsFacturas.frmCantidad
                     form.Descripcion = Grid.Item(Grid.Columns("DESCRIPCION").Index, Grid.CurrentRow.Index).Value
                     form.Cantidad = Grid.Item(Grid.Columns("CANTIDAD").Index, Grid.CurrentRow.Index).Value
                     form.Precio = Grid.Item(Grid.Columns("PRECIO").Index, Grid.CurrentRow.Index).Value
@@ -405,7 +405,7 @@ Partial Public Class frmPOS2024
             End If
 
 
-            Dim form2 As New frmDevoluciones
+            Dim form2 As New clsFacturas.frmDevoluciones
             form2.ShowDialog()
         Else
 

@@ -37,8 +37,6 @@ Partial Class frmMenuPrincipal
         Me.mnuVtaNCDirecta = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuCompras = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuComCompras = New System.Windows.Forms.ToolStripMenuItem()
-        Me.mnuComOrdenes = New System.Windows.Forms.ToolStripMenuItem()
-        Me.mnuComDevoluciones = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuCuentas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuCxC = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuMovimientosCxC = New System.Windows.Forms.ToolStripMenuItem()
@@ -136,7 +134,7 @@ Partial Class frmMenuPrincipal
         '
         'mnuCompras
         '
-        Me.mnuCompras.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuComCompras, Me.mnuComOrdenes, Me.mnuComDevoluciones})
+        Me.mnuCompras.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuComCompras})
         Me.mnuCompras.Name = "mnuCompras"
         Me.mnuCompras.Text = "C&ompras"
         '
@@ -144,16 +142,6 @@ Partial Class frmMenuPrincipal
         '
         Me.mnuComCompras.Name = "mnuComCompras"
         Me.mnuComCompras.Text = "Compras"
-        '
-        'mnuComOrdenes
-        '
-        Me.mnuComOrdenes.Name = "mnuComOrdenes"
-        Me.mnuComOrdenes.Text = "Órdenes de compra"
-        '
-        'mnuComDevoluciones
-        '
-        Me.mnuComDevoluciones.Name = "mnuComDevoluciones"
-        Me.mnuComDevoluciones.Text = "Devoluciones de compra"
         '
         'mnuCuentas
         '
@@ -298,8 +286,6 @@ Partial Class frmMenuPrincipal
     Friend WithEvents mnuVtaNCDirecta As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCompras As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuComCompras As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuComOrdenes As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuComDevoluciones As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCuentas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCxC As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuMovimientosCxC As System.Windows.Forms.ToolStripMenuItem

@@ -44,17 +44,10 @@ Public Class frmMenuPrincipal
     '   End Sub
 
     ' 006 purchase documents: each Compras entry opens the list of its family (clsCompras.VerCompras), with the
-    ' permission of that list's first button; the list's Nuevo opens the capture form (clsCompras.Mostrar).
+    ' permission of that list's first button; the list's Nuevo opens the capture form (clsCompras.Mostrar). The
+    ' orders (951, OrdenesCompra) and returns (1051, DevCompra) entries join when 007 builds: their screens are 007's.
     Private Sub mnuComCompras_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuComCompras.Click
         VerCompras(1001, clsCompras.clsCompras.tipoDocumento.Compras)
-    End Sub
-
-    Private Sub mnuComOrdenes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuComOrdenes.Click
-        VerCompras(951, clsCompras.clsCompras.tipoDocumento.OrdenesCompra)
-    End Sub
-
-    Private Sub mnuComDevoluciones_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuComDevoluciones.Click
-        VerCompras(1051, clsCompras.clsCompras.tipoDocumento.DevCompra)
     End Sub
 
     Private Sub VerCompras(ByVal Permiso As Integer, ByVal Tipo As clsCompras.clsCompras.tipoDocumento)

@@ -5,7 +5,7 @@ Imports System.IO
 ''' <summary>
 ''' The company that stamps: a new database (BaseDePrueba) with its EMPRESA row (PAC account), a customer and two
 ''' products; its CSD made with openssl (FenlaTix.Tests.Csd); Conf.ini naming them; and the PAC stand-in
-''' (stubs/PacTimbrado) on 127.0.0.1:8741 with that account.
+''' (stubs/PacTimbrado) on a free port of 127.0.0.1 with that account.
 ''' </summary>
 Public Class Empresa
     Inherits BaseDePrueba
@@ -20,7 +20,11 @@ Public Class Empresa
         Directory.CreateDirectory(Xml)
         File.WriteAllText(Path.Combine(Csd.Folder, "usuarios.txt"), "PRUEBA clave-pac" & vbLf)
         Dim Raiz As String = Path.GetFullPath(Path.Combine(Carpeta, "../../../../.."))
-        Pac = Process.Start(New ProcessStartInfo("dotnet", """" & Path.Combine(Raiz, "stubs/PacTimbrado/bin/Debug/net10.0/PacTimbrado.dll") & """ 8741 """ & Csd.Folder & """") With {.UseShellExecute = False})
+        Dim Libre As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        Libre.Start()
+        Dim Puerto As Integer = CType(Libre.LocalEndpoint, Net.IPEndPoint).Port
+        Libre.Stop()
+        Pac = Process.Start(New ProcessStartInfo("dotnet", """" & Path.Combine(Raiz, "stubs/PacTimbrado/bin/Debug/net10.0/PacTimbrado.dll") & """ " & Puerto & " """ & Csd.Folder & """") With {.UseShellExecute = False})
         For i As Integer = 1 To 100
             If File.Exists(Path.Combine(Csd.Folder, "pac.cer")) Then Exit For
             Threading.Thread.Sleep(100)
@@ -29,8 +33,8 @@ Public Class Empresa
         ' The service URLs are settings (the exe's config in the program); under the test runner the settings
         ' come from the runner's own config, so they are pointed at the stand-in here, in memory.
         Dim Ajustes As Configuration.SettingsBase = GetType(clsCFDI.clsTimbrado).Assembly.GetType("clsCFDI.My.MySettings").GetProperty("Default").GetValue(Nothing)
-        Ajustes("clsCFDI_mx_facturacfdi_v33_WSForcogsaService") = "http://127.0.0.1:8741/WSForcogsaService"
-        Ajustes("clsCFDI_Cancelacion_WSTimbradoCFDIService") = "http://127.0.0.1:8741/WSCancelacion40Service"
+        Ajustes("clsCFDI_mx_facturacfdi_v33_WSForcogsaService") = "http://127.0.0.1:" & Puerto & "/WSForcogsaService"
+        Ajustes("clsCFDI_Cancelacion_WSTimbradoCFDIService") = "http://127.0.0.1:" & Puerto & "/WSCancelacion40Service"
 
         EscribeIni("Conf.ini", "DATOS", "RFC", Rfc)
         EscribeIni("Conf.ini", "DATOS", "CFDI40", "True")
@@ -41,8 +45,9 @@ Public Class Empresa
         EscribeIni("Conf.ini", "EMPRESA" & Rfc, "RUTAXML", Xml)
         EscribeIni("Conf.ini", "DATOS", "RUTAXML", Xml)
 
-        Ejecuta("INSERT INTO EMPRESA (RFC, EMPRESA, CALLE, NO_EXT, NO_INT, COLONIA, LOCALIDAD, REFERENCIA, MUNICIPIO, ESTADO, CP, EXPEDIDO, REGIMEN, LUGAREXPEDICION, USUARIOWS, [CONTRASEÑAWS], VIGENCIAHASTA, SERIE) " &
-                "VALUES ('" & Rfc & "', 'ESCUELA KEMPER URGATE', 'REFORMA', '10', '', 'CENTRO', 'GUADALAJARA', '', 'GUADALAJARA', 'JALISCO', '44100', 0, '601', '44100', 'PRUEBA', 'clave-pac', '2030-01-01', 'A')")
+        ' the company's one row (the schema seeds it; 041 frmGenerales33 edits it)
+        Ejecuta("UPDATE EMPRESA SET RFC='" & Rfc & "', EMPRESA='ESCUELA KEMPER URGATE', CALLE='REFORMA', NO_EXT='10', COLONIA='CENTRO', LOCALIDAD='GUADALAJARA', " &
+                "MUNICIPIO='GUADALAJARA', ESTADO='JALISCO', CP='44100', REGIMEN='601', LUGAREXPEDICION='44100', USUARIOWS='PRUEBA', [CONTRASEÑAWS]='clave-pac', VIGENCIAHASTA='2030-01-01', SERIE='A'")
         Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, RFC, CP, CALLE, COLONIA, NO_EXT, NO_INT, LOCALIDAD, MUNICIPIO, ESTADO, PAIS, REFERENCIA, EMAIL, REGIMEN) " &
                 "VALUES ('C1', 'UNIVERSIDAD ROBOTICA ESPAÑOLA', 'URE180429TM6', '86991', 'JUAREZ', 'CENTRO', '5', '', 'TABASCO', 'CENTRO', 'TABASCO', 'MEXICO', '', 'ure@example.com', '601')")
         Ejecuta("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, CLAVEPRODSERV, CLAVEUNIDAD) VALUES ('P1', 'TORNILLO', '31161500', 'H87')")
@@ -59,7 +64,7 @@ Public Class Empresa
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Pac.Kill()
+        If Not Pac.HasExited Then Pac.Kill()
         Pac.WaitForExit()
         Csd.Dispose()
     End Sub

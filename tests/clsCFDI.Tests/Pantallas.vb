@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Drives the program's forms the way a user would, on a timer of the UI thread: closes every message box of
-''' clsMensaje (keeping its text), runs the action once on the first form of type T that is shown, and closes that
+''' clsMensaje (answering Si to its questions) and every other dialog (keeping their text), runs the action once on the first form of type T that is shown, and closes that
 ''' form once the action is done and no message box is left.
 ''' </summary>
 Public Module Pantallas
@@ -13,15 +13,22 @@ Public Module Pantallas
                                        For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
                                            If F.GetType().Name = "frmMensaje" Then
                                                Mensajes.Add(CObj(F).Mensaje & " " & CObj(F).Mensaje2)
+                                               If CObj(F).YesNO Then Control(Of Button)(F, "btnSi").PerformClick() Else F.Close()
+                                           ElseIf Not TypeOf F Is T AndAlso F.Modal Then
+                                               Mensajes.Add(F.Text & ": " & String.Join(" ", F.Controls.Cast(Of Control).Select(Function(C) C.Text)))
                                                F.Close()
                                            ElseIf TypeOf F Is T AndAlso Not Empezado AndAlso F.Visible Then
                                                Empezado = True
-                                               Try
-                                                   Accion(CType(F, T))
-                                               Catch ex As Exception
-                                                   Falla = ex
-                                               End Try
-                                               Hecho = True
+                                               ' run from the form's message loop, so the dialogs it opens get closed by the next ticks
+                                               Dim Este As T = CType(F, T)
+                                               F.BeginInvoke(Sub()
+                                                                 Try
+                                                                     Accion(Este)
+                                                                 Catch ex As Exception
+                                                                     Falla = ex
+                                                                 End Try
+                                                                 Hecho = True
+                                                             End Sub)
                                            ElseIf TypeOf F Is T AndAlso Hecho AndAlso Application.OpenForms.Count = 1 Then
                                                F.Close()
                                            End If
@@ -29,6 +36,12 @@ Public Module Pantallas
                                    End Sub
             Reloj.Start()
             Abrir()
+            ' a form shown modeless (Show) is driven here until it closes
+            Dim Limite As Date = Now.AddSeconds(60)
+            While Application.OpenForms.OfType(Of T).Any() AndAlso Now < Limite
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            End While
         End Using
         If Falla IsNot Nothing Then Throw New Exception(String.Join(" | ", Mensajes), Falla)
         Return Mensajes

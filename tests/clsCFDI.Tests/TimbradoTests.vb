@@ -8,7 +8,6 @@ Imports Xunit
 ''' </summary>
 <Collection("PAC")>
 Public Class TimbradoTests
-    Implements IClassFixture(Of Empresa)
 
     Private ReadOnly E As Empresa
 
@@ -35,7 +34,7 @@ Public Class TimbradoTests
         Return T
     End Function
 
-    Private Shared Sub Aceptar(ByVal F As Form, ByVal Forma As Integer)
+    Public Shared Sub Aceptar(ByVal F As Form, ByVal Forma As Integer)
         Control(Of ComboBox)(F, "cboForma").SelectedIndex = Forma
         Control(Of ComboBox)(F, "cboUSOCFDI").SelectedIndex = 2
         Control(Of Button)(F, "btnAceptar").PerformClick()
@@ -61,4 +60,10 @@ Public Class TimbradoTests
         Assert.Contains(Mensajes, Function(M) M.Contains("Debe seleccionar el método de pago."))
         Assert.False(File.Exists(Path.Combine(E.Xml, "A102.xml")))
     End Sub
+End Class
+
+''' <summary>One company, database and PAC stand-in for every test here.</summary>
+<CollectionDefinition("PAC")>
+Public Class ColeccionPAC
+    Implements ICollectionFixture(Of Empresa)
 End Class

@@ -176,6 +176,23 @@ Public Class ComprasTests
         End Using
     End Sub
 
+    ' 006.3: with Conf.ini VIDRIOS the entry opens the glass-trade screen, which saves and moves stock the
+    ' same way.
+    <Fact>
+    Public Sub CompraVidrios_GuardaYMueveExistencia()
+        Dim Antes = Inv("T1", "EXISTENCIA")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "True")
+        Try
+            Using F = Compra(False, "T1", 2, 30)
+                Assert.IsType(Of Global.clsCompras.frmCompraVidrios)(F)
+            End Using
+        Finally
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "False")
+        End Try
+        Assert.Contains("Compra registrada con éxito.", Mensajes)
+        Assert.Equal(Antes + 2, Inv("T1", "EXISTENCIA"))
+    End Sub
+
     ' 006.7: with sizes and colours on, a product kept by size and colour asks for the split after saving
     ' and its stock by size and colour grows by it.
     <Fact>

@@ -30,7 +30,7 @@ Public Class InventarioTests
     Private Shared Sub Contestando(ByVal Texto As String, ByVal Accion As Action)
         Using Reloj As New Timer With {.Interval = 200}
             AddHandler Reloj.Tick, Sub()
-                                       Dim F As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Visible AndAlso x.Modal)
+                                       Dim F As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Visible AndAlso Not TypeOf x Is frmInventario AndAlso Not TypeOf x Is frmCatalogoInventario)
                                        If F Is Nothing Then Exit Sub
                                        Dim Todos = New List(Of Control)
                                        Dim Pila As New Stack(Of Control)(F.Controls.Cast(Of Control))
@@ -45,9 +45,9 @@ Public Class InventarioTests
                                        Dim Caja = Todos.OfType(Of TextBox).FirstOrDefault()
                                        If Si IsNot Nothing Then
                                            Si.PerformClick()
-                                       ElseIf Caja IsNot Nothing AndAlso F.GetType().Name.Contains("Input") Then
+                                       ElseIf Caja IsNot Nothing Then
                                            Caja.Text = Texto
-                                           Todos.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
+                                           F.AcceptButton.PerformClick()
                                        Else
                                            F.Close()
                                        End If
@@ -55,6 +55,17 @@ Public Class InventarioTests
             Reloj.Start()
             Accion()
         End Using
+    End Sub
+
+    ' Clicks a button of the card that sits on a tab page, once its page is the one shown.
+    Private Shared Sub Pulsa(ByVal F As Form, ByVal Nombre As String)
+        Dim Boton = C(Of Button)(F, Nombre)
+        Dim Pagina As Control = Boton.Parent
+        Do Until TypeOf Pagina Is TabPage
+            Pagina = Pagina.Parent
+        Loop
+        DirectCast(Pagina.Parent, TabControl).SelectedTab = DirectCast(Pagina, TabPage)
+        Boton.PerformClick()
     End Sub
 
     ' Saves a new product from the card: code, description, two prices, the captured cost.
@@ -112,8 +123,8 @@ Public Class InventarioTests
     ' reports tree from the MENUS rows of section INVE.
     <Fact>
     Public Sub Catalogo_FiltraPorDescripcionYArmaElArbolDeReportes()
-        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO) VALUES ('M-1', 'MARTILLO DE UÑA', 'I')")
-        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO) VALUES ('S-1', 'SERRUCHO', 'I')")
+        Alta("M-1", "MARTILLO DE UÑA", 0, 0)
+        Alta("S-1", "SERRUCHO", 0, 0)
         Using F As New frmCatalogoInventario
             modInventario.frmCatInventario = F
             F.Show()
@@ -131,14 +142,14 @@ Public Class InventarioTests
     ' Change of code: the product, its alternate codes and its movements take the new code.
     <Fact>
     Public Sub CambioCodigo_LlevaAlternosYMovimientosAlNuevoCodigo()
-        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO) VALUES ('V-1', 'VALVULA', 'I')")
+        Alta("V-1", "VALVULA", 0, 0)
         Base.Escalar("INSERT INTO ALTERNOS (CODIGO, CODALTERNO, EQUIVALENCIA) VALUES ('V-1', 'VAL', 1)")
         Base.Escalar("INSERT INTO MINV (TD, CODIGO, CANTIDAD, FECHA) VALUES ('ENT', 'V-1', 5, '2026-01-02')")
         Using F As New frmInventario
             F.Editar = True
             F.Codigo = "V-1"
             F.Show()
-            Contestando("V-2", Sub() C(Of Button)(F, "btnCambioCodigo").PerformClick())
+            Contestando("V-2", Sub() Pulsa(F, "btnCambioCodigo"))
             Assert.Equal("V-2", C(Of UserControl1)(F, "txtCodigo").Texto)
         End Using
         Assert.Equal("VALVULA", Valor("SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO='V-2'"))
@@ -149,13 +160,13 @@ Public Class InventarioTests
     ' A code already taken by another product is refused, and nothing changes.
     <Fact>
     Public Sub CambioCodigo_AUnCodigoOcupadoNoCambia()
-        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO) VALUES ('K-1', 'LLAVE', 'I')")
-        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO) VALUES ('K-2', 'LLAVE 2', 'I')")
+        Alta("K-1", "LLAVE", 0, 0)
+        Alta("K-2", "LLAVE 2", 0, 0)
         Using F As New frmInventario
             F.Editar = True
             F.Codigo = "K-1"
             F.Show()
-            Contestando("K-2", Sub() C(Of Button)(F, "btnCambioCodigo").PerformClick())
+            Contestando("K-2", Sub() Pulsa(F, "btnCambioCodigo"))
         End Using
         Assert.Equal("LLAVE", Valor("SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO='K-1'"))
         Assert.Equal("LLAVE 2", Valor("SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO='K-2'"))
@@ -164,14 +175,15 @@ Public Class InventarioTests
     ' Stock: the card shows the product's stock and lists its movements of the period in the kardex.
     <Fact>
     Public Sub Existencia_LaTarjetaMuestraLaExistenciaYElKardex()
-        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO, EXISTENCIA) VALUES ('T-9', 'TAQUETE', 'I', 70)")
+        Alta("T-9", "TAQUETE", 0, 0)
+        Base.Escalar("UPDATE INVENTARIO SET EXISTENCIA=70 WHERE CODIGO='T-9'")
         Base.Escalar("INSERT INTO MINV (TD, DOCUMENTO, CODIGO, CANTIDAD, FECHA) VALUES ('ENT', 'E-1', 'T-9', 100, '" & Today.ToString("yyyy-MM-dd") & "')")
         Base.Escalar("INSERT INTO MINV (TD, DOCUMENTO, CODIGO, CANTIDAD, FECHA) VALUES ('SAL', 'S-1', 'T-9', -30, '" & Today.ToString("yyyy-MM-dd") & "')")
         Using F As New frmInventario
             F.Editar = True
             F.Codigo = "T-9"
             F.Show()
-            Assert.Equal(70.0, Val(C(Of Label)(F, "lblExistencia").Text))
+            Assert.Equal(70.0, C(Of UserControl1)(F, "txtExistencia").Valor)
             Dim Kardex = C(Of DataGridView)(F, "gridKardex")
             Assert.Equal(2, Kardex.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
         End Using
@@ -180,7 +192,7 @@ Public Class InventarioTests
     ' 011.5: a product without movements is deleted from the catalogue once the user confirms.
     <Fact>
     Public Sub Catalogo_EliminaUnProductoSinMovimientos()
-        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO) VALUES ('Z-1', 'ZAPAPICO', 'I')")
+        Alta("Z-1", "ZAPAPICO", 0, 0)
         Using F As New frmCatalogoInventario
             modInventario.frmCatInventario = F
             F.Show()
@@ -197,7 +209,7 @@ Public Class InventarioTests
     ' The facade other parts call to look a product up: the code chosen in the look-up comes back.
     <Fact>
     Public Sub Fachada_MostrarDevuelveElCodigoElegido()
-        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, PRECIO1, TIPO) VALUES ('B-7', 'BROCA 7MM', 30, 'I')")
+        Alta("B-7", "BROCA 7MM", 30, 28)
         Dim Inv As New Global.clsInventario.clsInventario
         Inv.TD = Global.clsInventario.clsInventario.TipoDocto.Compra
         Using Reloj As New Timer With {.Interval = 300}

@@ -1,0 +1,22 @@
+' Nested types of frmRapida20: the concept and document entries as frmAbonoTickets and frmPoliticas2015 hold them,
+' and the tax split of frmComanda.
+Partial Class frmRapida20
+
+    Private Structure SConceptos
+        Dim Clave As String
+        Dim Descripcion As String
+        Dim Tipo As String
+    End Structure
+
+    Private Structure Documentos
+        Dim Clave As String
+        Dim Descripcion As String
+    End Structure
+
+    Private Structure DetalleImpuestos
+        Public Precio As Double
+        Public IEPS As Double
+        Public IVA As Double
+    End Structure
+
+End Class

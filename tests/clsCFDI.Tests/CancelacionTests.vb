@@ -1,0 +1,31 @@
+Imports System.IO
+Imports System.Xml.Linq
+Imports Xunit
+
+''' <summary>003.7: a stamped CFDI cancelled at the SAT (stand-in) through clsTimbrado.Cancelar.</summary>
+<Collection("PAC")>
+Public Class CancelacionTests
+    Private ReadOnly E As Empresa
+
+    Public Sub New(ByVal E As Empresa)
+        Me.E = E
+    End Sub
+
+    <Fact>
+    Public Sub CancelaUnCFDITimbradoYLoMarcaCancelado()
+        Dim T = TimbradoTests.Factura("201")
+        Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
+        Dim UUID As String = E.Escalar("SELECT UUID FROM CFDI WHERE SERIE='A' AND FOLIO=201")
+
+        Dim Estatus As String = ""
+        Dim Mensajes = Manejar(Of clsCFDI.frmCancelarSAT40)(Sub() T.Cancelar(UUID),
+            Sub(F)
+                Control(Of ComboBox)(F, "cboMotivoCancelacion").SelectedIndex = 1
+                Control(Of Button)(F, "btnCancelar").PerformClick()
+                Estatus = Control(Of Label)(F, "lblStatus").Text
+            End Sub)
+
+        Assert.True(Estatus = "201", Estatus & " " & String.Join(" | ", Mensajes))
+        Assert.Equal(0, CInt(E.Escalar("SELECT STATUS FROM CFDI WHERE UUID='" & UUID & "'")))
+    End Sub
+End Class

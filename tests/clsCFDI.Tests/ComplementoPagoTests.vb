@@ -1,0 +1,45 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Xml.Linq
+Imports Xunit
+
+''' <summary>003.8: a payment receipt (CFDI 4.0, Pagos 2.0) for part of a stamped invoice, through clsTimbrado.CreaComplementos.</summary>
+<Collection("PAC")>
+Public Class ComplementoPagoTests
+    Private ReadOnly E As Empresa
+
+    Public Sub New(ByVal E As Empresa)
+        Me.E = E
+    End Sub
+
+    <Fact>
+    Public Sub TimbraElPagoDeUnaFacturaYRebajaSuSaldo()
+        Dim T = TimbradoTests.Factura("301")
+        Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
+        Dim Serie As String = E.Escalar("SELECT SERIE FROM DEF_DOCTOS WHERE CLAVE='PAGOS'")
+        Dim Folio As String = E.Escalar("SELECT FOLIO FROM DEF_DOCTOS WHERE CLAVE='PAGOS'").ToString()
+
+        Dim Mensajes = Manejar(Of clsCFDI.frmComplementosPagos)(AddressOf T.CreaComplementos,
+            Sub(F)
+                ' the customer typed in and left, as the user does
+                Control(Of ClassLibrary1.UserControl1)(F, "txtCliente").Texto = "C1"
+                F.GetType().GetMethod("txtCliente_txtLostFocus", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F, Nothing)
+                Dim Grid = Control(Of DataGridView)(F, "Grid")
+                For Each R As DataGridViewRow In Grid.Rows
+                    If CInt(R.Cells("FOLIO").Value) = 301 Then
+                        R.Cells("SEL").Value = True
+                        R.Cells("ABONO").Value = 300
+                    End If
+                Next
+                Control(Of ComboBox)(F, "cboForma").SelectedIndex = 0
+                Control(Of Button)(F, "btnAceptar").PerformClick()
+            End Sub)
+
+        Dim Archivo As String = Path.Combine(E.Xml, Serie & Folio & ".xml")
+        Assert.True(File.Exists(Archivo), String.Join(" | ", Mensajes))
+        Dim Pago = XDocument.Load(Archivo).Descendants(XName.Get("DoctoRelacionado", "http://www.sat.gob.mx/Pagos20")).Single()
+        Assert.Equal(300D, CDec(Pago.Attribute("ImpPagado").Value))
+        Assert.Equal(Today, CDate(Pago.Parent.Attribute("FechaPago").Value).Date)
+        Assert.Equal(396.0, CDbl(E.Escalar("SELECT REMANENTE FROM CFDI WHERE SERIE='A' AND FOLIO=301")))
+    End Sub
+End Class

@@ -1,0 +1,180 @@
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports Xunit
+
+' The sales documents as the main menu reaches them (clsFacturas.VerFacturas / Mostrar), on a new company
+' database; the user is ADMIN with the permissions of the shipped schema, one customer and two products.
+Public Class VentasTests
+    Implements IDisposable
+
+    Private ReadOnly Base As New BaseDePrueba
+
+    Public Sub New()
+        Dim Accesos As String = CStr(Base.Escalar("SELECT ACCESOS FROM USUARIOS WHERE LOGIN='ADMIN'"))
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "USUARIO", "ADMIN")
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", Accesos)
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AFECTA_INV", "True")
+        Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, STATUS, CREDITO, PRECIO, VENDEDOR) VALUES ('1', 'FERRETERIA LA PAZ', 'A', 0, 1, '')")
+        Ejecuta("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, P_IVA, P_IEPS, STATUS, EXISTENCIA, TIPO) VALUES ('TOR-01', 'TORNILLO 1/4', 'PZA', 2.5, 16, 0, 'A', 100, 'P')")
+        Ejecuta("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, P_IVA, P_IEPS, STATUS, EXISTENCIA, TIPO) VALUES ('MAR-02', 'MARTILLO 16 OZ', 'PZA', 150, 16, 0, 'A', 10, 'P')")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+            F.Close()
+        Next
+    End Sub
+
+    Private Sub Ejecuta(ByVal Sql As String, Optional ByVal Fecha As Date = Nothing)
+        Using Cn As New SqlConnection(Base.Cadena)
+            Cn.Open()
+            Dim Cmd As New SqlCommand(Sql, Cn)
+            If Sql.Contains("@Fecha") Then Cmd.Parameters.AddWithValue("@Fecha", Fecha)
+            Cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Function Abierta(Of T As Form)() As T
+        Application.DoEvents()
+        Return Application.OpenForms.OfType(Of T)().Last()
+    End Function
+
+    Private Shared Function Control(Of T As Windows.Forms.Control)(ByVal f As Form, ByVal nombre As String) As T
+        Return DirectCast(f.Controls.Find(nombre, True)(0), T)
+    End Function
+
+    ' Raises a handler of the form as its control would (the events of UserControl1 and of the grid).
+    Private Shared Sub Dispara(ByVal f As Form, ByVal Metodo As String, ParamArray Args() As Object)
+        f.GetType().GetMethod(Metodo, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Args)
+    End Sub
+
+    ' Types a line as the user does: quantity, then the code, whose end of edit looks the product up.
+    Private Shared Sub Partida(ByVal f As Form, ByVal Renglon As Integer, ByVal Cantidad As Double, ByVal Codigo As String)
+        Dim Grid As DataGridView = Control(Of DataGridView)(f, "Grid")
+        If Grid.Rows(Renglon).IsNewRow Then Grid.Rows.Add()
+        Grid("CANTIDAD", Renglon).Value = Cantidad
+        Grid("CODIGO", Renglon).Value = Codigo
+        Dispara(f, "Grid_CellEndEdit", Grid, New DataGridViewCellEventArgs(Grid.Columns("CODIGO").Index, Renglon))
+    End Sub
+
+    ' Accepts the document, answering the payment dialog with its default (cash) and closing the messages.
+    Private Shared Sub Acepta(ByVal f As Form)
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each Otra As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If TypeOf Otra Is Global.clsFacturas.frmFormaPago Then
+                                               Control(Of Button)(Otra, "btnAceptar").PerformClick()
+                                           ElseIf Otra.Modal Then
+                                               Otra.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Control(Of Button)(f, "btnAceptar").PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Factura_DosPartidasDeContado_GrabaDescuentaExistenciaYAvanzaFolio()
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Facturas
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmFacturas = Abierta(Of Global.clsFacturas.frmFacturas)()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        Dispara(f, "txtCliente_txtLostFocus")
+        Partida(f, 0, 3, "TOR-01")
+        Partida(f, 1, 2, "MAR-02")
+
+        Acepta(f)
+
+        Assert.Equal(307.5, CDbl(Base.Escalar("SELECT TOTAL FROM FACTURAS_CAB WHERE SERIE='A' AND CLIENTE='1'")), 2)
+        Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM FACTURAS_PART")))
+        Assert.Equal(97.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='TOR-01'")))
+        Assert.Equal(8.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='MAR-02'")))
+        Assert.Equal(1, CInt(Base.Escalar("SELECT ACTUAL FROM SERIES WHERE SERIE='A'")))
+    End Sub
+
+    <Fact>
+    Public Sub Factura_SinPartidas_NoSeGraba()
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Facturas
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmFacturas = Abierta(Of Global.clsFacturas.frmFacturas)()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        Dispara(f, "txtCliente_txtLostFocus")
+
+        Acepta(f)
+
+        Assert.Equal(0, CInt(Base.Escalar("SELECT COUNT(*) FROM FACTURAS_CAB")))
+        Assert.Equal(0, CInt(Base.Escalar("SELECT ACTUAL FROM SERIES WHERE SERIE='A'")))
+    End Sub
+
+    <Fact>
+    Public Sub Listado_Facturas_MuestraLasGrabadas()
+        Ejecuta("INSERT INTO FACTURAS_CAB (DOCUMENTO, SERIE, FOLIO, CLIENTE, REFERENCIA, FECHA, STATUS, TOTAL) VALUES ('FAC', 'A', 7, '1', 'A-7', @Fecha, 'A', 116)", Date.Today)
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Facturas
+        Ventas.VerFacturas()
+        Dim f As Global.clsFacturas.frmListadoFacturas = Abierta(Of Global.clsFacturas.frmListadoFacturas)()
+
+        Control(Of Button)(f, "btnMostrar").PerformClick()
+
+        Dim Lista As DataGridView = f.Controls.Find("Grid", True).OfType(Of DataGridView)().First()
+        Assert.Equal("A-7", CStr(Lista("REFERENCIA", 0).Value))
+    End Sub
+    <Fact>
+    Public Sub Remision_DosPartidas_GrabaDescuentaExistenciaYAvanzaFolio()
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Remisiones
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmRemisiones = Abierta(Of Global.clsFacturas.frmRemisiones)()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        Dispara(f, "txtCliente_txtLostFocus")
+        Partida(f, 0, 4, "TOR-01")
+        Partida(f, 1, 1, "MAR-02")
+
+        Acepta(f)
+
+        Assert.Equal(160.0, CDbl(Base.Escalar("SELECT TOTAL FROM REMISIONES_CAB WHERE CLIENTE='1'")), 2)
+        Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM REMISIONES_PART")))
+        Assert.Equal(96.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='TOR-01'")))
+        Assert.Equal(9.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='MAR-02'")))
+    End Sub
+    <Fact>
+    Public Sub Pedido_DosPartidas_GrabaYDejaPendientePorSurtir()
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Pedidos
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmPedidos = Abierta(Of Global.clsFacturas.frmPedidos)()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        Dispara(f, "txtCliente_txtLostFocus")
+        Partida(f, 0, 10, "TOR-01")
+        Partida(f, 1, 2, "MAR-02")
+
+        Acepta(f)
+
+        Assert.Equal(377.0, CDbl(Base.Escalar("SELECT TOTAL FROM PEDIDOS_CAB WHERE CLIENTE='1' AND DOCUMENTO='PED'")), 2)
+        Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM PEDIDOS_PART")))
+        Assert.Equal(10.0, CDbl(Base.Escalar("SELECT PENDXSURTIR FROM INVENTARIO WHERE CODIGO='TOR-01'")))
+        Assert.Equal(100.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='TOR-01'")))
+        Assert.Equal(1, CInt(Base.Escalar("SELECT FOLIO FROM DEF_DOCTOS WHERE CLAVE='PED'")))
+    End Sub
+
+    <Fact>
+    Public Sub Cotizacion_DosPartidas_GrabaSinMoverExistencia()
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Cotizaciones
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmCotizaciones = Abierta(Of Global.clsFacturas.frmCotizaciones)()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        Dispara(f, "txtCliente_txtLostFocus")
+        Partida(f, 0, 2, "TOR-01")
+        Partida(f, 1, 3, "MAR-02")
+
+        Acepta(f)
+
+        Assert.Equal(455.0, CDbl(Base.Escalar("SELECT TOTAL FROM COTIZACIONES_CAB WHERE CLIENTE='1' AND DOCUMENTO='COT'")), 2)
+        Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM COTIZACIONES_PART")))
+        Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='MAR-02'")))
+    End Sub
+End Class
