@@ -175,6 +175,7 @@ Partial Public Class frmCompra
         tmrBascula.Enabled = False
         LeePeso()
         Basculin = True
+        If Not Grid.EditingControl Is Nothing Then Grid.EditingControl.Text = ValorRecibido
         Grid.EndEdit()
     End Sub
 #End Region

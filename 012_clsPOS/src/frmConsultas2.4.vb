@@ -28,7 +28,7 @@ Partial Public Class frmConsultas2
             If Not Acceso.Acceso(654, True) Then Exit Sub
         Else
             If Not Acceso.Acceso(654, False) Then
-                Dim f As New frmClaveCancelar
+                Dim f As New frmClaveEliminar
                 f.ShowDialog()
                 If f.Ok = False Then Exit Sub
             End If

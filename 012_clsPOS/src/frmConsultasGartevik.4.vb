@@ -36,7 +36,7 @@ Partial Public Class frmConsultasGartevik
             If Acceso(654, False) Then
 
             Else
-                Dim cve As New frmClaveCancelar
+                Dim cve As New frmClaveEliminar
                 cve.ShowDialog()
                 If Not cve.Ok Then
                     Exit Sub

@@ -194,7 +194,7 @@ Public Class frmConsultasPedidos2
             If Acceso.Acceso(654, True, "") = False Then Exit Sub
         Else
             If Acceso.Acceso(654, False, "") = False Then
-                Dim frm As New frmClaveCancelar
+                Dim frm As New frmClaveEliminar
 
                 frm.ShowDialog()
 

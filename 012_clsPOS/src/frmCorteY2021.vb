@@ -104,6 +104,8 @@ Partial Public Class frmCorteY2021
     Structure SConceptos
         Dim Clave As String
         Dim Descrip As String
+        Dim Descripcion As String
+        Dim Tipo As String
 
     End Structure
 
@@ -137,6 +139,16 @@ Partial Public Class frmCorteY2021
         Dim FormaPago As String
         Dim Total As Double
         Dim Color As Color
+        Dim Titulo As Boolean
+        Dim GranTotal As Boolean
+        Dim Monto As Double
+        Dim Concepto As String
+        Dim Observaciones As String
+        Dim Devolucion As Boolean
+        Dim Concepto1 As String
+        Dim Monto1 As Double
+        Dim Concepto2 As String
+        Dim Monto2 As Double
     End Structure
 
     Private Structure mailLinea
@@ -148,6 +160,8 @@ Partial Public Class frmCorteY2021
         Dim Importe As Double
         Dim Color As Color
         Dim Total As Double
+        Dim Linea As String
+        Dim Monto As Double
     End Structure
 
 
@@ -159,6 +173,9 @@ Partial Public Class frmCorteY2021
         Dim FormaPago As String
         Dim Importe As Double
         Dim Permitido As Boolean
+        Dim Descripcion As String
+        Dim Concepto As String
+        Dim Monto As Double
     End Structure
 
     ''' <summary>

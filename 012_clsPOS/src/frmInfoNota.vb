@@ -382,7 +382,7 @@ Public Class frmInfoNota
             If Acceso.Acceso(654, True, "") = False Then Exit Sub
         Else
             If Acceso.Acceso(654, False, "") = False Then
-                Dim FrmT As New frmClaveCancelar
+                Dim FrmT As New frmClaveEliminar
                 FrmT.ShowDialog()
                 If FrmT.Ok = True Then
                 Else

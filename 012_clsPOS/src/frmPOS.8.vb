@@ -22,7 +22,7 @@ Partial Public Class frmPOS
             ' Nothing.
             RegistroCancelados(Me.Grid.Item(Me.Grid.Columns.Item("CANTIDAD").Index, Me.Grid.CurrentRow.Index).Value, Me.Grid.Item(Me.Grid.Columns.Item("CODIGO").Index, Me.Grid.CurrentRow.Index).Value, Me.Grid.Item(Me.Grid.Columns.Item("DESCRIPCION").Index, Me.Grid.CurrentRow.Index).Value, Me.Grid.Item(Me.Grid.Columns.Item("PRECIO").Index, Me.Grid.CurrentRow.Index).Value)
         Else
-            modPOS.FEl = New clsPOS.frmClaveEliminar
+            modPOS.FEl = New frmClaveEliminar
             modPOS.FEl.ShowDialog()
             Resp = modPOS.FEl.Ok
             If Resp Then
@@ -48,7 +48,7 @@ Partial Public Class frmPOS
         If Ini = "" Then
             Resp = True
         Else
-            modPOS.FEl = New clsPOS.frmClaveEliminar
+            modPOS.FEl = New frmClaveEliminar
             ' This is set before ShowDialog because once the modal dialog is open nothing here
             ' runs until it closes.
             modPOS.FEl.Editar = True

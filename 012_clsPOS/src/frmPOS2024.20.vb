@@ -17,7 +17,7 @@ Partial Public Class frmPOS2024
             End If
         Else
             If Acceso.Acceso(654, False, "") = False Then
-                Dim FCC = New frmClaveCancelar()
+                Dim FCC = New frmClaveEliminar()
                 Dim OKS As Boolean
                 FCC.ShowDialog()
                 OKS = FCC.Ok

@@ -13,6 +13,11 @@ Partial Class frmPOS2024
         Dim Codigo As String
         Dim Descripción As String
         Dim Precio As Double
+        Dim Precio1 As Double
+        Dim Precio2 As Double
+        Dim Precio3 As Double
+        Dim Precio4 As Double
+        Dim Precio5 As Double
         Dim Imagen As String
         Dim SePesa As Boolean
         Dim Preguntar As Boolean
@@ -63,6 +68,9 @@ Partial Class frmPOS2024
         Public CantidadKitts As Double
         Public PrecioOferta As Double
         Public HayPromocion As Boolean
+        Public Descripcion As String
+        Public PrecioReal As Double
+        Public Renglon As Integer
     End Structure
 
     Private Structure PromoKittsDetalle
@@ -72,6 +80,8 @@ Partial Class frmPOS2024
         Public PIEPS As Double
         Public PIVA As Double
         Public Encontrado As Boolean
+        Public Meta As Double
+        Public PrecioSINPromo As Double
     End Structure
 
     Private Structure PromoParts
@@ -93,6 +103,7 @@ Partial Class frmPOS2024
         Public Costo As Double
         Public PIEPS As Double
         Public PIVA As Double
+        Public CuantasPromos As Double
     End Structure
 
     Private Structure PromoPrecios

@@ -8,7 +8,9 @@ Public Class clsReportesInve
         Dim Forma As Form
         Select Case UCase(TAG)
             Case "INVENTARIO"
-                Forma = New frmFiltroInventario
+                Dim General As New frmFiltroInventario
+                General.Tipo = frmFiltroInventario.tipoReporte.Selectivo
+                Forma = General
             Case "EXISTENCIAS"
                 If CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "TORTAVIK", False)) Then
                     Forma = New frmExistenciasyCostosSysalor

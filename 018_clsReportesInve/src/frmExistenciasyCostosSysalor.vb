@@ -351,11 +351,10 @@ Public Class frmExistenciasyCostosSysalor
             ds.Tables(0).Rows.Add(renglon)
         Next
 
-        ' Excel is created from its COM class ID at run time and then used through the interop
-        ' Application type.
+        ' Excel is created through the interop Application type.
         Dim guidApp As New Guid("00024500-0000-0000-C000-000000000046")
         Dim tipoApp As Type = Type.GetTypeFromCLSID(guidApp)
-        Dim excel As Microsoft.Office.Interop.Excel.Application = Activator.CreateInstance(tipoApp)
+        Dim excel As Microsoft.Office.Interop.Excel.Application = New Microsoft.Office.Interop.Excel.Application
 
         Dim libro As Microsoft.Office.Interop.Excel.Workbook
         Dim hoja As Microsoft.Office.Interop.Excel.Worksheet

@@ -439,9 +439,9 @@ Public Class frmFiltroInventario
   'Crea la instancia de Excel
   Dim t As System.Type
   Dim guid As New System.Guid("00024500-0000-0000-C000-000000000046")
-  ' Excel is created from its class id at run time and bound to the interop Application type.
+  ' Excel is created through the interop Application type.
   t = System.Type.GetTypeFromCLSID(guid)
-  ObjXL = System.Activator.CreateInstance(t)
+  ObjXL = New Microsoft.Office.Interop.Excel.Application
 
   ' Se crea un nuevo libro
   ObjWB = ObjXL.Workbooks.Add

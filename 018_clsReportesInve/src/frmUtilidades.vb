@@ -160,7 +160,7 @@ Public Class frmUtilidades
             rs.Tables(0).Rows.Add(dr)
         Next
         Dim idNew As New Guid("00024500-0000-0000-C000-000000000046")
-        Dim App As Excel.Application = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(idNew)), Excel.Application)
+        Dim App As Excel.Application = New Excel.Application
         ' Crear libro
         Dim libro As Excel.Workbook = App.Workbooks.Add
         Dim Hoja As Excel.Worksheet = libro.ActiveSheet

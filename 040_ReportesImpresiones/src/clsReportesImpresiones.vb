@@ -33,6 +33,8 @@ Public Class clsReportesImpresiones
         Fijo = 3
         PDF = 3
         Reportes = 2
+        ' named by the customers report (022 frmFiltroGeneral): a report
+        Rep_Imp = 2
     End Enum
     Public Modo As ModoReporte
     Public Titulo As String

@@ -13,6 +13,8 @@ Public Class clsAyudaInventario
         Ventas
         Venta
         FacturasProveedor
+        Inventario
+        Ajustes
     End Enum
 
     Public TD As TipoDocto = TipoDocto.Ninguno

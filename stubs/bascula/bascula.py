@@ -2,7 +2,7 @@
 # Stand-in for the serial scale (bascula) that 006/007/010/012 read through System.IO.Ports.SerialPort
 # (Conf.ini [DATOS] BASCULA=True, PUERTO=<port>). It opens a pseudo-terminal pair, links its device to the path
 # given (that path goes in PUERTO) and, like a scale left in continuous mode, sends the weight on the plate
-# every half second as " 1.250 KG  ST" + CR LF. The weight is the number in the file given as second argument
+# five times a second as " 1.250 KG  ST" + CR LF. The weight is the number in the file given as second argument
 # (edit it to "put goods on the plate"); without a file it is the third argument, 0 by default.
 # Usage: bascula.py /tmp/bascula [peso.txt] [kilos]
 import os, pty, signal, sys, time, tty
@@ -26,6 +26,6 @@ try:
             except ValueError:
                 pass
         os.write(master, f" {kilos:.3f} KG  ST\r\n".encode())
-        time.sleep(0.5)
+        time.sleep(0.2)
 finally:
     os.remove(link)

@@ -55,7 +55,7 @@ Public Class ClientesTests
                                            ElseIf F.GetType().Name = "MessageBoxForm" Then
                                                If Vistos.Add(F) Then Mensajes.Add(CStr(F.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(F)))
                                                F.Close()
-                                           ElseIf F.Name = Dialogo AndAlso Paso IsNot Nothing AndAlso F.Controls.Find("btnCerrar", True).Any(Function(b) b.CanSelect) AndAlso Vistos.Add(F) Then
+                                           ElseIf F.Name = Dialogo AndAlso Paso IsNot Nothing AndAlso F.Controls.Find("btnCerrar", True).All(Function(b) b.CanSelect) AndAlso Vistos.Add(F) Then
                                                ' Posted, so this tick ends and the timer can answer the dialog's own messages.
                                                Dim P = Paso, D = F : Paso = Nothing
                                                F.BeginInvoke(Sub() P(D))
@@ -204,7 +204,7 @@ Public Class ClientesTests
     End Sub
 
     ' 005.7 / 022.1: the GENERAL node opens the general report filter; Aceptar writes the customers
-    ' of the key range and zone to \XML\GeneralClientes.xml for the report.
+    ' of the key range and zone to \XML\GeneralClientes.xml and shows the report (040's preview).
     <Fact>
     Public Sub ReporteGeneral_EscribeLosClientesDelFiltro()
         Dim Formato = IO.Path.GetTempFileName()
@@ -217,7 +217,13 @@ Public Class ClientesTests
         Assert.Equal("C002", Ctl(Of ClassLibrary1.UserControl1)(f, "txtClienteFin").Texto)
         Ctl(Of ClassLibrary1.UserControl1)(f, "txtFormato").Texto = Formato
         Ctl(Of ComboBox)(f, "cboZona").Text = "SUR"
-        Contestando(False, Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick())
+        Dim Vista As Boolean
+        Contestando(False, Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick(), "frmContenedor",
+                    Sub(P)
+                        Vista = True
+                        P.Close()
+                    End Sub)
+        Assert.True(Vista)
         Dim ds As New DataSet
         ds.ReadXml(Xml)
         Assert.Equal({"C002"}, ds.Tables("CLIENTES").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("CLAVE"))).ToArray())

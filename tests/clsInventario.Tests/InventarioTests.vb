@@ -41,11 +41,11 @@ Public Class InventarioTests
                                                Pila.Push(Hijo)
                                            Next
                                        Loop
-                                       Dim Si = Todos.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "Sí" OrElse b.Name = "btnSi")
+                                       Dim Si = Todos.OfType(Of Button).FirstOrDefault(Function(b) b.Visible AndAlso (b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "Sí" OrElse b.Name = "btnSi"))
                                        Dim Caja = Todos.OfType(Of TextBox).FirstOrDefault()
                                        If Si IsNot Nothing Then
                                            Si.PerformClick()
-                                       ElseIf Caja IsNot Nothing Then
+                                       ElseIf Caja IsNot Nothing AndAlso F.AcceptButton IsNot Nothing Then
                                            Caja.Text = Texto
                                            F.AcceptButton.PerformClick()
                                        Else
@@ -224,5 +224,52 @@ Public Class InventarioTests
         End Using
         Assert.True(Inv.OK)
         Assert.Equal("B-7", Inv.Codigo)
+    End Sub
+    ' 011.3 and 011.4: the restaurant (comanda) and touch variants of the card save a product too.
+    <Fact>
+    Public Sub Variantes_ComandaYTouchDanDeAlta()
+        For Each F As Form In {CType(New frmInventarioComanda, Form), New frmInventarioTouch}
+            Using F
+                F.Show()
+                C(Of UserControl1)(F, "txtCodigo").Texto = F.Name
+                C(Of UserControl1)(F, "txtDescripcion").Texto = "PLATILLO " & F.Name
+                C(Of UserControl1)(F, "txtPrecio1").Valor = 85
+                BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+            End Using
+        Next
+        Assert.Equal(85.0, CDbl(Valor("SELECT PRECIO1 FROM INVENTARIO WHERE CODIGO='frmInventarioComanda'")))
+        Assert.Equal(85.0, CDbl(Valor("SELECT PRECIO1 FROM INVENTARIO WHERE CODIGO='frmInventarioTouch'")))
+    End Sub
+    ' 011.13: a product line is added with its order, and the lines list shows it.
+    <Fact>
+    Public Sub Lineas_AltaYListado()
+        Using F As New frmLinea
+            F.Show()
+            C(Of UserControl1)(F, "txtLinea").Texto = "PLOMERIA"
+            C(Of UserControl1)(F, "txtOrden").Valor = 3
+            C(Of UserControl1)(F, "txtImagen").Texto = "plomeria.png"
+            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        End Using
+        Using L As New frmLineas
+            L.Show()
+            Assert.Contains("PLOMERIA", C(Of DataGridView)(L, "Grid").Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("LINEA").Value)))
+        End Using
+    End Sub
+
+    ' 011.12: a profit-margin scheme is defined with its margins per price, and the schemes list shows it.
+    <Fact>
+    Public Sub Esquemas_AltaYListado()
+        Using F As New frmDefinirEsquemas
+            F.Show()
+            C(Of UserControl1)(F, "txtEsquema").Texto = "MAYOREO"
+            C(Of UserControl1)(F, "txtUtil1").Valor = 30
+            C(Of UserControl1)(F, "txtUtil2").Valor = 20
+            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        End Using
+        Assert.Equal(20.0, CDbl(Valor("SELECT PRECIO2 FROM ESQ_UTILIDADES WHERE ESQUEMA='MAYOREO'")))
+        Using L As New frmVerEsquemas
+            L.Show()
+            Assert.Contains("MAYOREO", C(Of DataGridView)(L, "Grid").Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("ESQUEMA").Value)))
+        End Using
     End Sub
 End Class

@@ -1,0 +1,24 @@
+''' <summary>
+''' Confirms a lay-away of the note Referencia for TotalaPagar.
+''' Aceptar sets Ok; Cancelar leaves it False.
+''' </summary>
+Public Class frmApartado
+
+    Public Ok As Boolean
+    Public TotalaPagar As Double
+    Public Referencia As String
+
+    Private Sub frmApartado_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    End Sub
+
+    Private Sub btnAceptar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
+        Ok = True
+        Me.Close()
+    End Sub
+
+    Private Sub btnCancelar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancelar.Click
+        Ok = False
+        Me.Close()
+    End Sub
+
+End Class

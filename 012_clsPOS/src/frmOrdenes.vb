@@ -1,0 +1,23 @@
+''' <summary>
+''' Orders of sale IDVenta.
+''' Aceptar sets Ok; Cancelar leaves it False.
+''' </summary>
+Public Class frmOrdenes
+
+    Public Ok As Boolean
+    Public IDVenta As Long
+
+    Private Sub frmOrdenes_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    End Sub
+
+    Private Sub btnAceptar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
+        Ok = True
+        Me.Close()
+    End Sub
+
+    Private Sub btnCancelar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancelar.Click
+        Ok = False
+        Me.Close()
+    End Sub
+
+End Class

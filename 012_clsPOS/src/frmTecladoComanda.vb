@@ -1,0 +1,25 @@
+''' <summary>
+''' Screen keyboard of the touch and table screens: edits Texto (a table name, a note).
+''' Aceptar sets Ok; Cancelar leaves it False.
+''' </summary>
+Public Class frmTecladoComanda
+
+    Public Ok As Boolean
+    Public Texto As String
+
+    Private Sub frmTecladoComanda_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        txtTexto.Text = Texto
+    End Sub
+
+    Private Sub btnAceptar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
+        Texto = txtTexto.Text
+        Ok = True
+        Me.Close()
+    End Sub
+
+    Private Sub btnCancelar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancelar.Click
+        Ok = False
+        Me.Close()
+    End Sub
+
+End Class

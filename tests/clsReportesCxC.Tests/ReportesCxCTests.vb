@@ -1,0 +1,119 @@
+Imports System.Data.SqlClient
+Imports Xunit
+Imports ClassLibrary1
+
+' The receivables reports through their own screens, on a company database made from Esquema.sql: each report
+' writes its data file to \XML on the program's drive and hands it to the print container.
+Public Class ReportesCxCTests
+    Implements IClassFixture(Of BaseDePrueba)
+
+    Private ReadOnly Base As BaseDePrueba
+    Private Shared ReadOnly Carpeta As String = IO.Path.Combine(IO.Path.GetPathRoot(BaseDePrueba.Carpeta), "XML")
+    Private Shared ReadOnly Formato As String = IO.Path.Combine(IO.Path.GetPathRoot(BaseDePrueba.Carpeta), "tmp", "cxc.rpt")
+
+    Public Sub New(ByVal Base As BaseDePrueba)
+        Me.Base = Base
+        IO.Directory.CreateDirectory(Carpeta)
+        IO.File.WriteAllText(Formato, "")
+        If Base.Escalar("SELECT COUNT(*) FROM CLIENTES") = 0 Then
+            Base.Escalar("INSERT INTO CLIENTES (CLAVE, NOMBRE, STATUS, SALDO) VALUES ('C1', 'FERRETERIA LUNA', 'A', 0)")
+            Base.Escalar("INSERT INTO CLIENTES (CLAVE, NOMBRE, STATUS, SALDO) VALUES ('C2', 'ABARROTES SOL', 'A', 0)")
+            Crea("CD", "C1", 1500, "R-1")
+            Crea("PAG", "C1", 500, "R-1")
+            Crea("CD", "C2", 800, "R-2")
+        End If
+    End Sub
+
+    Private Sub Crea(ByVal Concepto As String, ByVal Cliente As String, ByVal Monto As Double, ByVal Referencia As String)
+        Using Cn As New SqlConnection(Base.Cadena)
+            Cn.Open()
+            Dim Tr = Cn.BeginTransaction()
+            Call New Global.clsCxC.clsCxC().CreaMovimientoCxCAtomico(Cn, Tr, Concepto, "ADMIN", Cliente, "", Date.Today, Date.Today, False, Monto, Referencia, Concepto & Referencia)
+            Tr.Commit()
+        End Using
+    End Sub
+
+    Private Shared Function C(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
+        Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
+    End Function
+
+    Private Shared Function Datos(ByVal Archivo As String) As DataSet
+        Dim Ds As New DataSet
+        Ds.ReadXml(IO.Path.Combine(Carpeta, Archivo))
+        Return Ds
+    End Function
+
+    ' 016.2: the customer's statement takes its movements of the period and its closing balance.
+    <Fact>
+    Public Sub EstadoDeCuenta_LlevaMovimientosYSaldoFinal()
+        IO.File.Delete(IO.Path.Combine(Carpeta, "EdoCta.xml"))
+        Dim F As New Global.clsReportesCxC.frmFiltroEstadoCuentaCxC With {.Cliente = "C1"}
+        F.Show()
+        ' what leaving the customer box does: look the customer up
+        F.GetType().GetMethod("DatosCliente", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, Nothing)
+        Assert.Equal("FERRETERIA LUNA", C(Of Label)(F, "lblNombre").Text)
+        C(Of UserControl1)(F, "txtDesde").Fecha = Date.Today.AddDays(-1)
+        C(Of UserControl1)(F, "txtHasta").Fecha = Date.Today.AddDays(1)
+        C(Of UserControl1)(F, "txtFormato").Texto = Formato
+        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Dim Ds = Datos("EdoCta.xml")
+        Assert.Equal(2, Ds.Tables("CXC").Rows.Count)
+        Assert.Equal(1000.0, CDbl(Ds.Tables("SALDOFIN").Rows(0)("SALDOFINAL")))
+    End Sub
+
+    ' 016.5: the aging puts a customer's open charge in the first period of days overdue.
+    <Fact>
+    Public Sub Antiguedad_CargoDelDiaEnElPrimerPeriodo()
+        Call New Global.clsReportesCxC.clsReportesCxC().Reporte("ANT")
+        Dim F = Application.OpenForms.Cast(Of Form).Last()
+        C(Of UserControl1)(F, "txtClienteIni").Texto = "C2"
+        C(Of UserControl1)(F, "txtClienteFin").Texto = "C2"
+        C(Of Button)(F, "btnRefresh").PerformClick()
+        Dim Grid = C(Of DataGridView)(F, "grid")
+        Assert.Equal("C2", Grid(0, 0).Value)
+        Assert.Equal(800.0, CDbl(Grid(2, 0).Value))
+        Assert.Equal(800.0, CDbl(Grid(4, 0).Value))
+        F.Close()
+    End Sub
+
+    ' 016.8: the movements summary adds up each concept of the period (charges and payments apart).
+    <Fact>
+    Public Sub Resumen_SumaCadaConcepto()
+        Dim F As New Global.clsReportesCxC.frmFiltroResumenCxC
+        F.Show()
+        C(Of UserControl1)(F, "txtFechaI").Fecha = Date.Today.AddDays(-1)
+        C(Of UserControl1)(F, "txtFechaF").Fecha = Date.Today.AddDays(1)
+        C(Of UserControl1)(F, "txtFormato").Texto = Formato
+        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Dim Resumen = Datos("ResumenMovsCxC.xml").Tables("RESUMEN")
+        Assert.Equal(2300.0, CDbl(Resumen.Select("CONCEPTO='CD'")(0)("SUMA")))
+        Assert.Equal(-500.0, CDbl(Resumen.Select("CONCEPTO='PAG'")(0)("SUMA")))
+    End Sub
+
+    ' 016.8: the movements list takes one row per movement of the customers and period; without a format it
+    ' writes nothing.
+    <Fact>
+    Public Sub Listado_UnRenglonPorMovimiento()
+        IO.File.Delete(IO.Path.Combine(Carpeta, "ListadoMovsCxC.xml"))
+        Dim F As New Global.clsReportesCxC.frmFiltroMovimientosCxP
+        F.Show()
+        C(Of UserControl1)(F, "txtFechaI").Fecha = Date.Today.AddDays(-1)
+        C(Of UserControl1)(F, "txtFechaF").Fecha = Date.Today.AddDays(1)
+        C(Of UserControl1)(F, "txtClienteIni").Texto = "C1"
+        C(Of UserControl1)(F, "txtClienteFin").Texto = "C1"
+        C(Of UserControl1)(F, "txtFormato").Texto = ""
+        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Assert.False(IO.File.Exists(IO.Path.Combine(Carpeta, "ListadoMovsCxC.xml")))
+        F = New Global.clsReportesCxC.frmFiltroMovimientosCxP
+        F.Show()
+        C(Of UserControl1)(F, "txtFechaI").Fecha = Date.Today.AddDays(-1)
+        C(Of UserControl1)(F, "txtFechaF").Fecha = Date.Today.AddDays(1)
+        C(Of UserControl1)(F, "txtClienteIni").Texto = "C1"
+        C(Of UserControl1)(F, "txtClienteFin").Texto = "C1"
+        C(Of UserControl1)(F, "txtFormato").Texto = Formato
+        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Dim Movs = Datos("ListadoMovsCxC.xml").Tables("MOVIMIENTOS")
+        Assert.Equal(2, Movs.Rows.Count)
+        Assert.Equal("FERRETERIA LUNA", Movs.Rows(0)("NOMBRE"))
+    End Sub
+End Class

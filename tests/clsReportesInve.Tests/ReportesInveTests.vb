@@ -1,0 +1,129 @@
+Imports Xunit
+Imports ClassLibrary1
+
+Public Class ReportesInveTests
+    Implements IClassFixture(Of BaseDePrueba)
+
+    Private ReadOnly Base As BaseDePrueba
+
+    Public Sub New(ByVal Base As BaseDePrueba)
+        Me.Base = Base
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CADENACONEXION", Base.Cadena)
+        If CInt(Base.Escalar("SELECT COUNT(*) FROM INVENTARIO")) = 0 Then
+            ' Two products: 2 drills at an average cost of 116 with IVA 16, 10 bits at 11.6, no IVA.
+            Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO, LINEA, MARCA, PROVEEDOR, UMEDIDA, P_IVA, P_IEPS, EXISTENCIA, COSTO_PROM, ULT_COSTO, CTO_PIVOTE, PRECIO1, PRECIO2, STATUS) VALUES ('TAL-1', 'TALADRO', 'I', 'HERR', 'ACME', '', 'PZA', 16, 0, 2, 116, 116, 116, 200, 190, 'A')")
+            Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO, LINEA, MARCA, PROVEEDOR, UMEDIDA, P_IVA, P_IEPS, EXISTENCIA, COSTO_PROM, ULT_COSTO, CTO_PIVOTE, PRECIO1, PRECIO2, STATUS) VALUES ('BRO-1', 'BROCA', 'I', 'HERR', 'ACME', '', 'PZA', 0, 0, 10, 11.6, 11.6, 11.6, 20, 18, 'A')")
+            Base.Escalar("INSERT INTO MINV (TD, DOCUMENTO, FOLIO_DOCTO, CODIGO, CANTIDAD, COSTO, PRECIO, FECHA, AFECTA_INV) VALUES ('ENT', 'ENT', 1, 'TAL-1', 3, 116, 0, '" & Today.ToString("yyyy-MM-dd") & "', 1)")
+            Base.Escalar("INSERT INTO MINV (TD, DOCUMENTO, FOLIO_DOCTO, CODIGO, CANTIDAD, COSTO, PRECIO, FECHA, AFECTA_INV) VALUES ('REM', 'REM', 1, 'TAL-1', -1, 116, 200, '" & Today.ToString("yyyy-MM-dd") & "', 1)")
+        End If
+    End Sub
+
+    Private Shared Function C(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
+        Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
+    End Function
+
+    ' Opens the report of the catalogue tree's node TAG through the facade and gives back its form.
+    Private Shared Function Abre(ByVal TAG As String) As Form
+        Dim Antes = Application.OpenForms.Cast(Of Form).ToList()
+        Call New Global.clsReportesInve.clsReportesInve().Reporte(TAG)
+        Return Application.OpenForms.Cast(Of Form).First(Function(f) Not Antes.Contains(f))
+    End Function
+
+    ' Leaves the code range and supplier boxes empty (no filter), then runs the report.
+    Private Shared Function Corre(ByVal F As Form, ByVal Boton As String) As DataGridView
+        For Each Caja In {"txtCodigoI", "txtCodigoF", "txtProveedor"}
+            Dim Hallado = F.Controls.Find(Caja, True)
+            If Hallado.Length > 0 Then DirectCast(Hallado(0), UserControl1).Texto = ""
+        Next
+        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, Boton).PerformClick())
+        Return F.Controls.Find("grid", True).Concat(F.Controls.Find("Grid", True)).OfType(Of DataGridView).First()
+    End Function
+
+    Private Shared Function Filas(ByVal Grid As DataGridView) As List(Of DataGridViewRow)
+        Return Grid.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList()
+    End Function
+
+    ' 018.2: stock and costs, the cost shown without IVA and the value of the stock with it.
+    <Fact>
+    Public Sub ExistenciasYCostos_CostoSinIvaYValorDelInventario()
+        Using F = Abre("EXISTENCIAS")
+            Dim Grid = Corre(F, "btnRefresh")
+            Dim Taladro = Filas(Grid).First(Function(r) CStr(r.Cells("CODIGO").Value) = "TAL-1")
+            Assert.Equal(100.0, CDbl(Taladro.Cells("COSTO").Value))
+            Assert.Equal(232.0, CDbl(Taladro.Cells("TOTAL").Value))
+            Assert.Equal(2, Filas(Grid).Count)
+        End Using
+    End Sub
+
+    ' 018.6: the kardex of one product, as the catalogue's Kardex button opens it.
+    <Fact>
+    Public Sub Kardex_ListaLosMovimientosDelProducto()
+        Dim Antes = Application.OpenForms.Cast(Of Form).ToList()
+        Call New Global.clsReportesInve.clsReportesInve().Kardex("TAL-1")
+        Using F = Application.OpenForms.Cast(Of Form).First(Function(x) Not Antes.Contains(x))
+            ' The toolbar's first button (Tag "0") lists every kind of movement of the period.
+            Dim Barra = C(Of ToolBar)(F, "ToolBar1")
+            Dim Todos = Barra.Buttons.Cast(Of ToolBarButton).First(Function(b) CStr(b.Tag) = "0")
+            F.GetType().GetMethod("ToolBar1_ButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {Barra, New ToolBarButtonClickEventArgs(Todos)})
+            Assert.Equal(2, Filas(C(Of DataGridView)(F, "gridKardex")).Count)
+        End Using
+    End Sub
+
+    ' 018.3: the price list shows each product's prices.
+    <Fact>
+    Public Sub ListaDePrecios_MuestraLosPrecios()
+        Using F = Abre("LISTAPRECIOS")
+            Dim Broca = Filas(Corre(F, "btnRefresh")).First(Function(r) CStr(r.Cells("CODIGO").Value) = "BRO-1")
+            Assert.Equal(20.0, CDbl(Broca.Cells("PRECIO1").Value))
+        End Using
+    End Sub
+
+    ' 018.9: profit per product between cost and price.
+    <Fact>
+    Public Sub Utilidades_ListaLosProductos()
+        Using F = Abre("UTILIDADES")
+            Assert.Equal(2, Filas(Corre(F, "btnRefresh")).Count)
+        End Using
+    End Sub
+
+    ' 018.7: products with no sale in the days asked.
+    <Fact>
+    Public Sub DiasSinVenta_ListaLosProductosSinVenta()
+        Using F = Abre("SINVENTA")
+            Dim Codigos = Filas(Corre(F, "btnRefresh")).Select(Function(r) CStr(r.Cells("CODIGO").Value)).ToList()
+            Assert.Contains("BRO-1", Codigos)
+        End Using
+    End Sub
+
+    ' 018.5: the suggested order lists the products with their daily sales and stock limits.
+    <Fact>
+    Public Sub PedidoSugerido_ListaLosProductos()
+        Using F = Abre("PROMEDIO")
+            Assert.Equal(2, Filas(Corre(F, "btnRefresh")).Count)
+        End Using
+    End Sub
+
+    ' A node whose TAG names no report only tells the user so.
+    <Fact>
+    Public Sub Reporte_DesconocidoSoloAvisa()
+        Dim Antes = Application.OpenForms.Count
+        Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() Call New Global.clsReportesInve.clsReportesInve().Reporte("NOEXISTE")))
+        Assert.Equal(Antes, Application.OpenForms.Count)
+    End Sub
+    ' 018.1: the general inventory report goes to an Excel book with one row per product.
+    <Fact>
+    Public Sub InventarioGeneral_ExportaAExcel()
+        Dim Carpeta = IO.Path.Combine(IO.Path.GetTempPath(), "inve" & Guid.NewGuid().ToString("N").Substring(0, 6))
+        IO.Directory.CreateDirectory(Carpeta)
+        Environment.SetEnvironmentVariable("EXCEL_STANDIN_DIR", Carpeta)
+        Using F = Abre("INVENTARIO")
+            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnExpExcel").PerformClick())
+        End Using
+        Dim Libro = IO.Directory.GetFiles(Carpeta, "*.xlsx").Single()
+        Using Wb As New ClosedXML.Excel.XLWorkbook(Libro)
+            Dim Codigos = Wb.Worksheet(1).CellsUsed().Select(Function(c) c.GetString()).ToList()
+            Assert.Contains("TAL-1", Codigos)
+            Assert.Contains("BRO-1", Codigos)
+        End Using
+    End Sub
+End Class
