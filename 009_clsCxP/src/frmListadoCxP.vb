@@ -390,9 +390,7 @@ Public Class frmListadoCxP
         Dim oExcel As Microsoft.Office.Interop.Excel.Application
         Dim obook As Microsoft.Office.Interop.Excel.Workbook
         Dim osheet As Microsoft.Office.Interop.Excel.Worksheet
-        ' Excel is created late-bound from the CLSID. CreateInstance throws if that COM class is
-        ' not registered on the machine.
-        oExcel = CType(Activator.CreateInstance(t), Microsoft.Office.Interop.Excel.Application)
+        oExcel = New Microsoft.Office.Interop.Excel.Application
 
         obook = oExcel.Workbooks.Add(System.Reflection.Missing.Value)
         osheet = CType(obook.ActiveSheet, Microsoft.Office.Interop.Excel.Worksheet)

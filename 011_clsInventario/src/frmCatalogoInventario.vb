@@ -154,7 +154,7 @@ Public Class frmCatalogoInventario
             Dim Contador As Integer = Grid.CurrentRow.Index
             Dim Codigo As String = Grid.Item("CODIGO", Grid.CurrentRow.Index).Value
             Dim Descripcion As String = Grid.Item("DESCRIPCION", Grid.CurrentRow.Index).Value
-            Dim objAjuste As New clsProcesosInventario.clsProcesosInventario
+            Dim objAjuste As Object = Tardio("clsProcesosInventario.clsProcesosInventario")
             Dim cls As New clsConexiones.clsConexiones
             Dim con As New SqlConnection
             Dim DatosAjuste As DataTable
@@ -1059,7 +1059,7 @@ seguirtreeview:
                     Exit Sub
                 End If
                 If UCase(TreeView1.SelectedNode.Parent.Text) = "PROCESOS" Then
-                    Dim Procesos As New clsProcesosInventario.clsProcesosInventario()
+                    Dim Procesos As Object = Tardio("clsProcesosInventario.clsProcesosInventario")
                     Procesos.Procesos(TreeView1.SelectedNode.Tag, "")
                     Exit Sub
                 End If

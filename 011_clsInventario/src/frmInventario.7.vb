@@ -109,7 +109,7 @@ Partial Public Class frmInventario
     End Sub
 
     Private Sub txtProveedor_btnClick() Handles txtProveedor.btnClick
-        Dim Obj As New clsProveedores.clsProveedores
+        Dim Obj As Object = Tardio("clsProveedores.clsProveedores")
         With Obj
             .Mostrar()
             If .OK Then
@@ -590,7 +590,7 @@ Partial Public Class frmInventario
     End Sub
 
     Private Sub cmdEntSal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEntSal.Click
-        Dim clasEntradaSalida As New clsProcesosInventario.clsProcesosInventario
+        Dim clasEntradaSalida As Object = Tardio("clsProcesosInventario.clsProcesosInventario")
         Dim pant As Boolean
         ' gloPromedio decides whether the movement is recorded at average cost or at pivot cost.
         If gloPromedio = True Then

@@ -52,7 +52,7 @@ Partial Public Class frmInventario
 
     ' from 018_clsReportesInve/frmInventario.6.vb
     Private Sub cmdAjuste_Click(sender As System.Object, e As System.EventArgs) Handles cmdAjuste.Click
-        Dim conn As New clsProcesosInventario.clsProcesosInventario
+        Dim conn As Object = Tardio("clsProcesosInventario.clsProcesosInventario")
         Dim Ok As Boolean
         ' Uses the same cost choice as entries and exits: average when gloPromedio is set,
         ' otherwise pivot.

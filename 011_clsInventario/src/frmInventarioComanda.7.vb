@@ -33,7 +33,7 @@ Partial Public Class frmInventarioComanda
   End Sub
 
   Private Sub txtProveedor_btnClick() Handles txtProveedor.btnClick
-    Dim lForma As New clsProveedores.clsProveedores
+    Dim lForma As Object = Tardio("clsProveedores.clsProveedores")
 
     With lForma
       .Mostrar()
@@ -591,7 +591,7 @@ Partial Public Class frmInventarioComanda
   End Sub
 
   Private Sub cmdEntSal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEntSal.Click
-    Dim lForma As New clsProcesosInventario.clsProcesosInventario
+    Dim lForma As Object = Tardio("clsProcesosInventario.clsProcesosInventario")
 
     Dim lRes As Boolean
     ' The cost passed to the process follows gloPromedio: the average cost when True, the pivot
@@ -688,7 +688,7 @@ Partial Public Class frmInventarioComanda
   End Sub
 
   Private Sub cmdAjuste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAjuste.Click
-    Dim lForma As New clsProcesosInventario.clsProcesosInventario
+    Dim lForma As Object = Tardio("clsProcesosInventario.clsProcesosInventario")
 
     Dim lRes As Boolean
     ' The same cost choice as for entries and exits applies here, and the reload again happens

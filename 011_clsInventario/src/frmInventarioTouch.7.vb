@@ -17,7 +17,7 @@ Partial Public Class frmInventarioTouch
 
 
     Private Sub txtProveedor_btnClick() Handles txtProveedor.btnClick
-        Dim oProv As New clsProveedores.clsProveedores
+        Dim oProv As Object = Tardio("clsProveedores.clsProveedores")
         With oProv
             .Mostrar()
             ' The supplier code is copied only when the picker returns OK. Focus goes back to the
@@ -613,7 +613,7 @@ Partial Public Class frmInventarioTouch
     Private Sub cmdEntSal_Click(sender As System.Object, e As System.EventArgs) Handles cmdEntSal.Click
         'Genera una nota de Entrada/Salida para ajustar el costo del producto y su existencia
 
-        Dim oProcInv As New clsProcesosInventario.clsProcesosInventario
+        Dim oProcInv As Object = Tardio("clsProcesosInventario.clsProcesosInventario")
         Dim lResultado As Boolean
 
         ' gloPromedio chooses which cost goes with the entry/exit note: the average cost, or the
@@ -715,7 +715,7 @@ Partial Public Class frmInventarioTouch
     End Sub
 
     Private Sub cmdAjuste_Click(sender As System.Object, e As System.EventArgs) Handles cmdAjuste.Click
-        Dim oProcInv As New clsProcesosInventario.clsProcesosInventario
+        Dim oProcInv As Object = Tardio("clsProcesosInventario.clsProcesosInventario")
         Dim lResultado As Boolean
 
         ' This uses the same cost choice as cmdEntSal: the average cost when gloPromedio is set,

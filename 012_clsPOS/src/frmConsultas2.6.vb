@@ -80,7 +80,7 @@ Partial Public Class frmConsultas2
         If Me.DevolucionAUsuario = True Then
             User = Me.UsuarioElaboro
         Else
-            User = clsPOS.GlobalUsuario
+            User = Global.clsPOS.GlobalUsuario
         End If
 
         Dim Tran As SqlClient.SqlTransaction
@@ -113,7 +113,7 @@ Partial Public Class frmConsultas2
 
     Private Sub ImprimirCrystalEltevel()
         Dim Ruta As String
-        Ruta = ObtenerDatosIni(clsPOS.AppPath + "\Conf.ini", "DATOS", "RUTAFORMATOCXC", "")
+        Ruta = ObtenerDatosIni(Global.clsPOS.AppPath + "\Conf.ini", "DATOS", "RUTAFORMATOCXC", "")
 
         If Ruta = "" Then
             Mensaje.Mensaje("No has especificado el formato de impresión de la nota a crédito", "", True, False, True)
@@ -137,7 +137,7 @@ Partial Public Class frmConsultas2
             Dim ORDEN As String
             Dim Complemento As String
             Complemento = ""
-            If clsPOS.TIPOCAJA = "COBROS" Then
+            If Global.clsPOS.TIPOCAJA = "COBROS" Then
 
                 Complemento = "_PAGOS"
 
@@ -155,7 +155,7 @@ Partial Public Class frmConsultas2
                " WHERE dbo.PARTIDAS" & Complemento & ".IDVENTA = " & Me.IDNota
 
 
-            ORDEN = clsPOS.ObtenerDatosIni(clsPOS.AppPath + "\Conf.ini", "DATOS", "ORDEN", "DEFAULT")
+            ORDEN = Global.clsPOS.ObtenerDatosIni(Global.clsPOS.AppPath + "\Conf.ini", "DATOS", "ORDEN", "DEFAULT")
             Select Case ORDEN
                 Case "DEFAULT"
                     ORDEN = " ORDER BY PARTIDAS" & Complemento & ".ID"
@@ -181,8 +181,8 @@ Partial Public Class frmConsultas2
             Cnn.Close()
 
             Dim RutaXml As String
-            RutaXml = clsPOS.AppPath
-            RutaXml = Mid(clsPOS.AppPath(), 1, 2) & "\XML\Factura.xml"
+            RutaXml = Global.clsPOS.AppPath
+            RutaXml = Mid(Global.clsPOS.AppPath(), 1, 2) & "\XML\Factura.xml"
             DS.WriteXml(RutaXml, XmlWriteMode.WriteSchema)
             Me.Cursor = Cursors.Default
 
@@ -208,7 +208,7 @@ Partial Public Class frmConsultas2
         End If
 
         Dim CXC As Boolean
-        CXC = CBool(ObtenerDatosIni(clsPOS.AppPath & "\Conf.ini", "DATOS", "CXCPOS", CBool(False)))
+        CXC = CBool(ObtenerDatosIni(Global.clsPOS.AppPath & "\Conf.ini", "DATOS", "CXCPOS", CBool(False)))
 
         If Me.FP = "CRED" And CXC = True Then
             ImprimirCrystal()
@@ -259,7 +259,7 @@ Partial Public Class frmConsultas2
 
         Try
             Dim Ruta As String
-            Ruta = ObtenerDatosIni(clsPOS.AppPath & "\Ticket.ini", "TICKET", NotaActual, "")
+            Ruta = ObtenerDatosIni(Global.clsPOS.AppPath & "\Ticket.ini", "TICKET", NotaActual, "")
 
             If Len(Ruta) = 0 Then
                 Mensaje.Mensaje("No se ha especificado la ruta del archivo de impresión de ticket para este tipo de nota.", "", True, False, True)
@@ -277,7 +277,7 @@ Partial Public Class frmConsultas2
             Ticket.Cambio = 0
             Ticket.Ruta = Ruta
 
-            Ticket.Imprime(clsPOS.TIPOCAJA)
+            Ticket.Imprime(Global.clsPOS.TIPOCAJA)
             Ticket = Nothing
 
 
@@ -316,7 +316,7 @@ Partial Public Class frmConsultas2
                " WHERE dbo.PARTIDAS" & Complemento & ".IDVENTA = " & Me.IDNota
 
 
-            ORDEN = ObtenerDatosIni(clsPOS.AppPath + "\Conf.ini", "DATOS", "ORDEN", "DEFAULT")
+            ORDEN = ObtenerDatosIni(Global.clsPOS.AppPath + "\Conf.ini", "DATOS", "ORDEN", "DEFAULT")
             Select Case ORDEN
                 Case "DEFAULT"
                     ORDEN = " ORDER BY PARTIDAS" & Complemento & ".ID"
@@ -342,11 +342,11 @@ Partial Public Class frmConsultas2
             Cnn.Close()
 
             Dim Ruta As String
-            Ruta = ObtenerDatosIni(clsPOS.AppPath + "\Conf.ini", "DATOS", "RUTAFORMATOCXC", "")
+            Ruta = ObtenerDatosIni(Global.clsPOS.AppPath + "\Conf.ini", "DATOS", "RUTAFORMATOCXC", "")
 
             Dim RutaXml As String
-            RutaXml = clsPOS.AppPath
-            RutaXml = Mid(clsPOS.AppPath(), 1, 2) & "\XML\Factura.xml"
+            RutaXml = Global.clsPOS.AppPath
+            RutaXml = Mid(Global.clsPOS.AppPath(), 1, 2) & "\XML\Factura.xml"
             DS.WriteXml(RutaXml, XmlWriteMode.WriteSchema)
 
             Me.Cursor = Cursors.Default

@@ -870,7 +870,7 @@ Public Class frmCorteZ2019
         Dim dtsCorteZ As New DataTable
         Dim Creador As clsCrearTablas.clsCrearTablas
         Dim DRCorteZ As DataRow
-        Dim clsNotas As clsPOS.clsNotas
+        Dim clsNotas As Global.clsPOS.clsNotas
         Dim strCorteZ As Long
         Dim strFecha As String
         Dim sql As String
@@ -891,7 +891,7 @@ Public Class frmCorteZ2019
         DRCorteZ("MONTO") = TotalDineroVentaTotal
         dtsCorteZ.Rows.Add(DRCorteZ)
 
-        clsNotas = New clsPOS.clsNotas
+        clsNotas = New Global.clsPOS.clsNotas
         strCorteZ = clsNotas.GrabarCorteZ(dtsCorteZ)
         Añade("", False)
         Añade("************************************", False)

@@ -404,7 +404,7 @@ SigKIt:
                         Dim FecI, FecF, FecH As Date
                         FecI = Fila("FECHAI")
                         FecF = Fila("FECHAF")
-                        FecH = clsPOS.modPOS.DameFechaPOS()
+                        FecH = Global.clsPOS.modPOS.DameFechaPOS()
 
                         ' A row is kept only when VIGENCIA is True and the POS date falls between
                         ' FECHAI and FECHAF, both ends inclusive. Every other row is skipped.

@@ -53,7 +53,7 @@ Partial Public Class frmPOS2024
                 If Grid.Item("POLITICA", Grid.CurrentRow.Index).Value = "X" Or Grid.Item("POLITICA", Grid.CurrentRow.Index).Value = "K" Then
                 Else
 
-                    Dim form As New clsFacturas.frmCantidad
+                    Dim form As New frmCantidad
                     form.Descripcion = Grid.Item(Grid.Columns("DESCRIPCION").Index, Grid.CurrentRow.Index).Value
                     form.Cantidad = Grid.Item(Grid.Columns("CANTIDAD").Index, Grid.CurrentRow.Index).Value
                     form.Precio = Grid.Item(Grid.Columns("PRECIO").Index, Grid.CurrentRow.Index).Value
@@ -310,7 +310,7 @@ Partial Public Class frmPOS2024
                         " dbo.INGRESOS_EGRESOS.FECHA = '" & Fecha & "' " & filtros
 
 
-        Dim Nota As New clsMensaje.clsMensaje.clsNotas
+        Dim Nota As New clsNotas
         Dim dt As New DataTable
 
         dt = Nota.LeerSQL(Cad)

@@ -172,7 +172,7 @@ Partial Public Class frmPOS2024
                 ' The old quantity is kept so that a decrease can be detected afterwards.
                 Cantidad = Grid.Item(Grid.Columns("CANTIDAD").Index, RenglonPromo()).Value
 
-                Dim F As New clsFacturas.frmCantidad
+                Dim F As New frmCantidad
                 F.Descripcion = Grid.Item(Grid.Columns("DESCRIPCION").Index, RenglonPromo()).Value
                 F.Cantidad = Grid.Item(Grid.Columns("CANTIDAD").Index, RenglonPromo()).Value
                 F.Precio = Grid.Item(Grid.Columns("PRECIO").Index, RenglonPromo()).Value
@@ -192,7 +192,7 @@ Partial Public Class frmPOS2024
                 Dim Cantidad As Double
                 Cantidad = Grid.Item(Grid.Columns("CANTIDAD").Index, Grid.CurrentCell.RowIndex).Value
 
-                Dim F As New clsFacturas.frmCantidad
+                Dim F As New frmCantidad
                 F.Descripcion = Grid.Item(Grid.Columns("DESCRIPCION").Index, Grid.CurrentCell.RowIndex).Value
                 F.Cantidad = Grid.Item(Grid.Columns("CANTIDAD").Index, Grid.CurrentCell.RowIndex).Value
                 F.Precio = Grid.Item(Grid.Columns("PRECIO").Index, Grid.CurrentCell.RowIndex).Value

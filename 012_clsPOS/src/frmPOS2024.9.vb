@@ -383,7 +383,7 @@ L2:
                 g = RenglonPromo()
                 Cantidad = Grid(Grid.Columns("CANTIDAD").Index, RenglonPromo()).Value
                 e.Handled = True
-                Dim F2 As New clsFacturas.frmCantidad
+                Dim F2 As New frmCantidad
                 F2.Descripcion = Grid(Grid.Columns("DESCRIPCION").Index, RenglonPromo()).Value
                 F2.Cantidad = Grid(Grid.Columns("CANTIDAD").Index, RenglonPromo()).Value
                 F2.Precio = Grid(Grid.Columns("PRECIO").Index, RenglonPromo()).Value
@@ -401,7 +401,7 @@ L2:
             End If
             Dim Cantidad2 As Double = Grid(Grid.Columns("CANTIDAD").Index, Grid.CurrentCell.RowIndex).Value
 
-            Dim F As New clsFacturas.frmCantidad
+            Dim F As New frmCantidad
             F.Descripcion = Grid(Grid.Columns("DESCRIPCION").Index, Grid.CurrentCell.RowIndex).Value
             F.Cantidad = Grid(Grid.Columns("CANTIDAD").Index, Grid.CurrentCell.RowIndex).Value
             F.Precio = Grid(Grid.Columns("PRECIO").Index, Grid.CurrentCell.RowIndex).Value

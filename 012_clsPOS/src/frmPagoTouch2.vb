@@ -10,6 +10,8 @@ Public Class frmPagoTouch2
     Public Cambio As Double
     Public Direccion As String
     Public Imprimir As Boolean
+    Public Grande As Boolean
+    Public Referencia As String
 
     Private Sub frmPagoTouch2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         txtPago.Text = Pago.ToString()

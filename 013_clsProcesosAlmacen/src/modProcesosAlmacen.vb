@@ -32,7 +32,7 @@ Module modProcesosAlmacen
 
     'Doble Clic para poder Editar
     Public frmlstAlmacen As frmListadoAlmacen
-    Public FormaESAlmacen As frmESAlmacen
+    Public FormaESAlmacen As frmDoctoNeutro
     Public FormaESAlmacen20 As frmESAlmacen20
     Public FormaESVidrios As frmESVidrios
     Public f As frmSeleccionDocumento

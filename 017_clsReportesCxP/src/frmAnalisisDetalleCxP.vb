@@ -421,7 +421,7 @@ Public Class frmAnalisisDetalleCxP
         Dim Archivo As String = AppPath()
         ' The file goes to the root of the application's drive; for example, an AppPath starting
         ' with "C:" gives C:\XML\AnalisisCxPProveedor.xml.
-        Archivo = Mid(AppPath(), 1, 2) & "\XML\AnalisisCxPProveedor.xml"
+        Archivo = System.IO.Path.GetPathRoot(AppPath()) & "XML\AnalisisCxPProveedor.xml"
 
         ' The schema is written with the data so the reader gets the column types and the
         ' PROVEEDOR and ANALISIS table names.

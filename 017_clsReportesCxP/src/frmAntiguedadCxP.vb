@@ -503,9 +503,9 @@ Public Class frmAntiguedadCxP
         AppPath = modProcedimientos.AppPath
         Dim ArchDatos As String
 
-        ' Keeps the first two characters of the application path, so "D:\Sistemas" gives
+        ' Keeps the root of the application path's drive, so "D:\Sistemas" gives
         ' "D:\XML\AntiguedadCXP.xml".
-        AppPath = Mid(modProcedimientos.AppPath, 1, 2)
+        AppPath = System.IO.Path.GetPathRoot(modProcedimientos.AppPath)
         ArchDatos = AppPath & "\XML\AntiguedadCXP.xml"
         ' The schema is written with the data so the report gets the Double column types.
         Datos.WriteXml(ArchDatos, XmlWriteMode.WriteSchema)

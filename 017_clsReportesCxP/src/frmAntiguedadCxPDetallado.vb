@@ -252,9 +252,7 @@ Public Class frmAntiguedadCxPDetallado
         Next
 
         Dim miguid As New Guid("00024500-0000-0000-C000-000000000046")
-        ' Starts Excel through its COM class ID rather than through a project reference to the
-        ' application class.
-        Dim aplicacion As Microsoft.Office.Interop.Excel.Application = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(miguid)), Microsoft.Office.Interop.Excel.Application)
+        Dim aplicacion As Microsoft.Office.Interop.Excel.Application = New Microsoft.Office.Interop.Excel.Application
         Dim libro As Microsoft.Office.Interop.Excel.Workbook
         Dim hoja As Microsoft.Office.Interop.Excel.Worksheet
 
@@ -393,7 +391,7 @@ Public Class frmAntiguedadCxPDetallado
             Archivo = AppPath()
             ' Keeps only the drive part of AppPath. For example, "C:\App\" becomes
             ' "C:\XML\AntiguedadCxPProveedor.xml".
-            Archivo = Mid$(AppPath(), 1, 2) & "\XML\AntiguedadCxPProveedor.xml"
+            Archivo = System.IO.Path.GetPathRoot(AppPath()) & "XML\AntiguedadCxPProveedor.xml"
             ' The schema is written with the data so the report reads DateTime and Double columns
             ' with their types.
             DatosMultiples.WriteXml(Archivo, XmlWriteMode.WriteSchema)

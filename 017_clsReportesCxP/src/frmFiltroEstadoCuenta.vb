@@ -145,7 +145,7 @@ Public Class frmFiltroEstadoCuenta
         Ruta = AppPath()
         ' The file goes on the application's drive, for example "C:\XML\EdoCta.xml". The XML
         ' folder must exist there.
-        Ruta = Mid$(AppPath(), 1, 2) & "\XML\EdoCta.xml"
+        Ruta = System.IO.Path.GetPathRoot(AppPath()) & "XML\EdoCta.xml"
         ' WriteSchema stores column types along with the data.
         DS.WriteXml(Ruta, XmlWriteMode.WriteSchema)
 

@@ -121,7 +121,7 @@ Public Class frmFiltroPagosGeneral
         Dim xmlPath As String = AppPath()
         ' The file goes to \XML on the drive of the application folder. For example, "C:" gives
         ' C:\XML\General.xml, and that folder must exist.
-        xmlPath = Mid(AppPath(), 1, 2) + "\XML\General.xml"
+        xmlPath = System.IO.Path.GetPathRoot(AppPath()) + "XML\General.xml"
 
         ' The schema is written along with the data so the column types are kept.
         ds.WriteXml(xmlPath, XmlWriteMode.WriteSchema)

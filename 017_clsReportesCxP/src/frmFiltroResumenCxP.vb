@@ -181,7 +181,7 @@ Public Class frmFiltroResumenCxP
         dirTemp = AppPath()
         ' The XML goes to a fixed folder on the drive of the application path. With an app path on
         ' "C:" this gives "C:\XML\ResumenMovsCxP.xml". That folder must already exist.
-        dirTemp = Mid(AppPath(), 1, 2) & "\XML\ResumenMovsCxP.xml"
+        dirTemp = System.IO.Path.GetPathRoot(AppPath()) & "XML\ResumenMovsCxP.xml"
 
         ds.WriteXml(dirTemp, XmlWriteMode.WriteSchema)
 

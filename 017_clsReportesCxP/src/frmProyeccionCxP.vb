@@ -423,7 +423,7 @@ SiExiste:
         Ruta = AppPath()
         ' The file goes under \XML on the drive of the application path. For example, an
         ' application path starting with "C:" gives C:\XML\ProyeccionCxP.xml.
-        Ruta = Mid(AppPath(), 1, 2) & "\XML\ProyeccionCxP.xml"
+        Ruta = System.IO.Path.GetPathRoot(AppPath()) & "XML\ProyeccionCxP.xml"
         ' The schema is written with the data so the report reads typed columns.
         Db.WriteXml(Ruta, XmlWriteMode.WriteSchema)
 

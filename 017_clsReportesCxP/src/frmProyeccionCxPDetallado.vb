@@ -412,9 +412,9 @@ Public Class frmProyeccionCxPDetallado
         Dim Archivo As String
 
         Archivo = AppPath()
-        ' Only the first two characters of AppPath are kept, so a path starting with D: writes
+        ' Only the root of AppPath's drive is kept, so a path starting with D: writes
         ' D:\XML\ProyeccionCxPProveedor.xml. WriteXml fails if that folder does not exist.
-        Archivo = Mid(AppPath, 1, 2) & "\XML\ProyeccionCxPProveedor.xml"
+        Archivo = System.IO.Path.GetPathRoot(AppPath) & "XML\ProyeccionCxPProveedor.xml"
         ' The schema is written so the DateTime and Double column types travel with the data.
         ds.WriteXml(Archivo, XmlWriteMode.WriteSchema)
         Me.Cursor = Cursors.Default

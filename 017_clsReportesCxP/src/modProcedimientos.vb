@@ -15,9 +15,9 @@ Module modProcedimientos
     End Sub
     Public Function AppPath() As String
         Dim Ruta As String = System.Reflection.Assembly.GetExecutingAssembly().Location.ToString()
-        ' Cuts from the last backslash to the end, e.g. "folder\lib.dll" gives "folder", with no
-        ' trailing backslash; callers add "\" themselves.
-        Ruta = Ruta.Remove(Ruta.LastIndexOf("\"), Ruta.Length - Ruta.LastIndexOf("\"))
+        ' The folder of the library, e.g. "folder\lib.dll" gives "folder", with no trailing
+        ' separator; callers add "\" themselves.
+        Ruta = System.IO.Path.GetDirectoryName(Ruta)
         Return Ruta
     End Function
 End Module

@@ -353,7 +353,7 @@ Partial Public Class frmInventario
     End Sub
 
     Private Sub cmdEntSal_Click(sender As System.Object, e As System.EventArgs) Handles cmdEntSal.Click
-        Dim conn As New clsProcesosInventario.clsProcesosInventario
+        Dim conn As Object = Tardio("clsProcesosInventario.clsProcesosInventario")
         Dim Ok As Boolean
         ' gloPromedio decides which cost goes with the movement: average cost when set, otherwise
         ' pivot cost. The screen reloads only when the movement reports success.
@@ -441,7 +441,7 @@ Partial Public Class frmInventario
     End Sub
 
     Private Sub cmdAjuste_Click(sender As System.Object, e As System.EventArgs) Handles cmdAjuste.Click
-        Dim conn As New clsProcesosInventario.clsProcesosInventario
+        Dim conn As Object = Tardio("clsProcesosInventario.clsProcesosInventario")
         Dim Ok As Boolean
         ' Uses the same cost choice as entries and exits: average when gloPromedio is set,
         ' otherwise pivot.

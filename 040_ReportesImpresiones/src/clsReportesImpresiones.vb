@@ -35,6 +35,22 @@ Public Class clsReportesImpresiones
         Reportes = 2
         ' named by the customers report (022 frmFiltroGeneral): a report
         Rep_Imp = 2
+        ' named by the payables reports (017): reports
+        Record = 2
+        SobreArchivos = 2
+        Rpt = 2
+        MostrarReporte = 2
+        Horizontal = 2
+        TablaXML = 2
+        _RepSalidas = 2
+        ' named by the POS (012): a note's format (Presentacion), the rest reports
+        Presentacion = 1
+        Rango = 2
+        Preliminar = 2
+        DirectoAImpresora = 2
+        SIMPLE = 2
+        Ruta = 2
+        Previo = 2
     End Enum
     Public Modo As ModoReporte
     Public Titulo As String

@@ -28,6 +28,7 @@ Partial Class frmMenuPrincipal
         Me.mnuCambiarUsuario = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuSalir = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuCatalogos = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuInventario = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuVentas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuVtaFacturas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuVtaRemisiones = New System.Windows.Forms.ToolStripMenuItem()
@@ -41,6 +42,9 @@ Partial Class frmMenuPrincipal
         Me.mnuCxC = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuMovimientosCxC = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuCuadraCxC = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuCxP = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuMovimientosCxP = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuCuadraCxP = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPOS = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuReportes = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRepProveedoresGeneral = New System.Windows.Forms.ToolStripMenuItem()
@@ -54,6 +58,13 @@ Partial Class frmMenuPrincipal
         Me.mnuPantallas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuHerramientas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRestaurar = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuUsuarios = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuDatosFiscales = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuAsistente = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuDocumentos = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuFormasPago = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuHerrGeneral = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuHerr2018 = New System.Windows.Forms.ToolStripMenuItem()
         Me.StatusStrip1 = New System.Windows.Forms.StatusStrip()
         Me.lblEmpresa = New System.Windows.Forms.ToolStripStatusLabel()
         Me.lblUsuario = New System.Windows.Forms.ToolStripStatusLabel()
@@ -93,8 +104,14 @@ Partial Class frmMenuPrincipal
         '
         'mnuCatalogos
         '
+        Me.mnuCatalogos.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuInventario})
         Me.mnuCatalogos.Name = "mnuCatalogos"
         Me.mnuCatalogos.Text = "&Catálogos"
+        '
+        'mnuInventario
+        '
+        Me.mnuInventario.Name = "mnuInventario"
+        Me.mnuInventario.Text = "&Inventario"
         '
         'mnuVentas
         '
@@ -145,7 +162,7 @@ Partial Class frmMenuPrincipal
         '
         'mnuCuentas
         '
-        Me.mnuCuentas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCxC, Me.mnuMovimientosCxC})
+        Me.mnuCuentas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCxC, Me.mnuMovimientosCxC, Me.mnuCxP, Me.mnuMovimientosCxP})
         Me.mnuCuentas.Name = "mnuCuentas"
         Me.mnuCuentas.Text = "C&uentas"
         '
@@ -178,6 +195,7 @@ Partial Class frmMenuPrincipal
         'mnuConfiguracion
         '
         Me.mnuConfiguracion.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuParametros, Me.mnuConceptosCxC, Me.mnuConceptosCxP, Me.mnuClasificacion, Me.mnuPantallas})
+        Me.mnuConfiguracion.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuUsuarios, Me.mnuDatosFiscales, Me.mnuAsistente, Me.mnuDocumentos, Me.mnuFormasPago})
         Me.mnuConfiguracion.Name = "mnuConfiguracion"
         Me.mnuConfiguracion.Text = "Con&figuración"
         '
@@ -221,10 +239,27 @@ Partial Class frmMenuPrincipal
         Me.mnuCuadraCxC.Name = "mnuCuadraCxC"
         Me.mnuCuadraCxC.Text = "Cuadre de cuentas por cobrar"
         '
+        'mnuCxP
+        '
+        Me.mnuCxP.Name = "mnuCxP"
+        Me.mnuCxP.Text = "Cuentas por pagar"
+        '
+        'mnuMovimientosCxP
+        '
+        Me.mnuMovimientosCxP.Name = "mnuMovimientosCxP"
+        Me.mnuMovimientosCxP.Text = "Movimientos de cuentas por pagar"
+        '
+        'mnuCuadraCxP
+        '
+        Me.mnuCuadraCxP.Name = "mnuCuadraCxP"
+        Me.mnuCuadraCxP.Text = "Cuadre de cuentas por pagar"
+        '
         'mnuHerramientas
         '
         Me.mnuHerramientas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuRestaurar})
         Me.mnuHerramientas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCuadraCxC})
+        Me.mnuHerramientas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCuadraCxP})
+        Me.mnuHerramientas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuHerrGeneral, Me.mnuHerr2018})
         Me.mnuHerramientas.Name = "mnuHerramientas"
         Me.mnuHerramientas.Text = "&Herramientas"
         '
@@ -232,6 +267,41 @@ Partial Class frmMenuPrincipal
         '
         Me.mnuRestaurar.Name = "mnuRestaurar"
         Me.mnuRestaurar.Text = "Restaurar bases de datos"
+        '
+        'mnuUsuarios
+        '
+        Me.mnuUsuarios.Name = "mnuUsuarios"
+        Me.mnuUsuarios.Text = "Usuarios"
+        '
+        'mnuDatosFiscales
+        '
+        Me.mnuDatosFiscales.Name = "mnuDatosFiscales"
+        Me.mnuDatosFiscales.Text = "Datos fiscales y CFDI"
+        '
+        'mnuAsistente
+        '
+        Me.mnuAsistente.Name = "mnuAsistente"
+        Me.mnuAsistente.Text = "Asistente de configuración inicial"
+        '
+        'mnuDocumentos
+        '
+        Me.mnuDocumentos.Name = "mnuDocumentos"
+        Me.mnuDocumentos.Text = "Documentos"
+        '
+        'mnuFormasPago
+        '
+        Me.mnuFormasPago.Name = "mnuFormasPago"
+        Me.mnuFormasPago.Text = "Formas de pago"
+        '
+        'mnuHerrGeneral
+        '
+        Me.mnuHerrGeneral.Name = "mnuHerrGeneral"
+        Me.mnuHerrGeneral.Text = "Herramientas"
+        '
+        'mnuHerr2018
+        '
+        Me.mnuHerr2018.Name = "mnuHerr2018"
+        Me.mnuHerr2018.Text = "Herramientas 2018"
         '
         'StatusStrip1
         '
@@ -277,6 +347,7 @@ Partial Class frmMenuPrincipal
     Friend WithEvents mnuCambiarUsuario As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuSalir As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCatalogos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuInventario As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuVentas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuVtaFacturas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuVtaRemisiones As System.Windows.Forms.ToolStripMenuItem
@@ -290,6 +361,9 @@ Partial Class frmMenuPrincipal
     Friend WithEvents mnuCxC As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuMovimientosCxC As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCuadraCxC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCxP As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMovimientosCxP As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCuadraCxP As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuPOS As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuReportes As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuRepProveedoresGeneral As System.Windows.Forms.ToolStripMenuItem
@@ -303,6 +377,13 @@ Partial Class frmMenuPrincipal
     Friend WithEvents mnuPantallas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuHerramientas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuRestaurar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuUsuarios As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDatosFiscales As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAsistente As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDocumentos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFormasPago As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHerrGeneral As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHerr2018 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
     Friend WithEvents lblEmpresa As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents lblUsuario As System.Windows.Forms.ToolStripStatusLabel

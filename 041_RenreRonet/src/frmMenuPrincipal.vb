@@ -135,6 +135,34 @@ Public Class frmMenuPrincipal
         Forma.Show()
     End Sub
 
+    ' 009 payables: the list of suppliers' balances and movements (its Reportes/Procesos tree opens the 017 reports
+    ' and the 009 batch load), the capture of charges and payments, and the 041 balance check from Herramientas.
+    Private Sub mnuCxP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCxP.Click
+        If Not Acceso.Acceso(1250, True, "") Then Exit Sub
+        Dim CxP As New clsCxP.clsCxP
+        CxP.ListadoCxP()
+    End Sub
+
+    Private Sub mnuMovimientosCxP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMovimientosCxP.Click
+        If Not Acceso.Acceso(1252, True, "") Then Exit Sub
+        Dim CxP As New clsCxP.clsCxP
+        CxP.CreaMovimientoCXP()
+    End Sub
+
+    Private Sub mnuCuadraCxP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCuadraCxP.Click
+        If Not Acceso.Acceso(1251, True, "") Then Exit Sub
+        Dim Forma As New frmCuadraCxP
+        Forma.Show()
+    End Sub
+
+    ' 011 product catalogue; the product forms move through its grid (modInventario.frmCatInventario).
+    Private Sub mnuInventario_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuInventario.Click
+        If Not Acceso.Acceso(480, True, "") Then Exit Sub
+        Dim Forma As New clsInventario.frmCatalogoInventario
+        clsInventario.modInventario.frmCatInventario = Forma
+        Forma.Show()
+    End Sub
+
     '-------------------------CONFIGURACION-------------------------
     Private Sub mnuParametros_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuParametros.Click
         If Not Acceso.Acceso(1302, True, "") Then Exit Sub
@@ -166,10 +194,54 @@ Public Class frmMenuPrincipal
         Forma.Show()
     End Sub
 
+    ' 041 administration: users and their permissions, company fiscal data, the first-run wizard (from its first
+    ' identified step, see modFormularios), document types and payment forms.
+    Private Sub mnuUsuarios_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUsuarios.Click
+        If Not Acceso.Acceso(1301, True, "") Then Exit Sub
+        Dim Forma As New frmUsuarios
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuDatosFiscales_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDatosFiscales.Click
+        If Not Acceso.Acceso(1303, True, "") Then Exit Sub
+        Dim Forma As New frmGenerales33
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuAsistente_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAsistente.Click
+        If Not Acceso.Acceso(1304, True, "") Then Exit Sub
+        modFormularios.ConfInve.Show()
+    End Sub
+
+    Private Sub mnuDocumentos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDocumentos.Click
+        If Not Acceso.Acceso(1305, True, "") Then Exit Sub
+        Dim Forma As New frmConfigurarDoctos
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuFormasPago_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFormasPago.Click
+        If Not Acceso.Acceso(1308, True, "") Then Exit Sub
+        Dim Forma As New frmFPago
+        Forma.Show()
+    End Sub
+
     '-------------------------HERRAMIENTAS-------------------------
     Private Sub mnuRestaurar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRestaurar.Click
         If Not Acceso.Acceso(1314, True, "") Then Exit Sub
         Dim Forma As New frmRestauraSysalor
+        Forma.Show()
+    End Sub
+
+    ' 041 tools (recalculations, imports, audit, Zebra labels, backup) and the 2018 tools.
+    Private Sub mnuHerrGeneral_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHerrGeneral.Click
+        If Not Acceso.Acceso(1311, True, "") Then Exit Sub
+        Dim Forma As New frmHerramientas
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuHerr2018_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHerr2018.Click
+        If Not Acceso.Acceso(1312, True, "") Then Exit Sub
+        Dim Forma As New frmTools2018
         Forma.Show()
     End Sub
 

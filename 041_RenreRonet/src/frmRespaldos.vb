@@ -24,7 +24,7 @@ Partial Public Class frmRespaldos
         cmd = New SqlCommand("select *  from sysservers  where srvproduct='SQL Server'", con)
     End Sub
     Sub connection()
-        con = New SqlConnection("Data Source=" & Trim(cmbserver.Text) & ";Database=Master;integrated security=SSPI;")
+        con = New SqlConnection("Data Source=" & Trim(cmbserver.Text) & ";Database=Master;" & If(radIntegrada.Checked, "integrated security=SSPI;", "User ID=" & txtUsuario.Texto & ";Password=" & txtPassword.Texto & ";"))
         con.Open()
     End Sub
     Private Sub cmbserver_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -307,7 +307,7 @@ Partial Public Class frmRespaldos
 
         Reintento = 0
         While 2 > 1
-            cadena = "Data Source=" & servidor & " ;Integrated Security=True;Initial Catalog=master"
+            cadena = "Data Source=" & servidor & " ;" & If(radIntegrada.Checked, "Integrated Security=True;", "User ID=" & txtUsuario.Texto & ";Password=" & txtPassword.Texto & ";") & "Initial Catalog=master"
 
             Try
                 ' Creamos la conexión indicando en el constructor la cadena de conexión definida más arriba.

@@ -240,4 +240,45 @@ Public Class ClientesTests
         Assert.Equal({"No se encontro el archivo especificado en la ruta."}, Mensajes)
         f.Close()
     End Sub
+
+    ' 005.8: the sales report of a seller and period takes his invoices and delivery notes of the
+    ' period that are not cancelled.
+    <Fact>
+    Public Sub ReporteVentas_SoloDelVendedorYNoCanceladas()
+        Dim Hoy = Format(Today, "yyyyMMdd")
+        Ejecuta("INSERT INTO FACTURAS_CAB (FOLIO, CLIENTE, VENDEDOR, FECHA, STATUS) VALUES (1, 'C001', 'V1', '" & Hoy & "', 'A')",
+                "INSERT INTO FACTURAS_CAB (FOLIO, CLIENTE, VENDEDOR, FECHA, STATUS) VALUES (2, 'C001', 'V1', '" & Hoy & "', 'C')",
+                "INSERT INTO FACTURAS_CAB (FOLIO, CLIENTE, VENDEDOR, FECHA, STATUS) VALUES (3, 'C002', 'V2', '" & Hoy & "', 'A')",
+                "INSERT INTO REMISIONES_CAB (FOLIO, CLIENTE, VENDEDOR, FECHA, STATUS) VALUES (7, 'C002', 'V1', '" & Hoy & "', 'A')")
+        IO.Directory.CreateDirectory(IO.Path.GetPathRoot(BaseDePrueba.Carpeta) & "XML")
+        Dim Xml = IO.Path.GetPathRoot(BaseDePrueba.Carpeta) & "XML/ReporteVendedor.xml"
+        IO.File.Delete(Xml)
+        Dim f As New Global.clsClientes.frmFiltroReporteVentas
+        f.Show()
+        Ctl(Of ClassLibrary1.UserControl1)(f, "txtVendedor").Texto = "V1"
+        Ctl(Of ClassLibrary1.UserControl1)(f, "txtFormato").Texto = IO.Path.GetTempFileName()
+        Contestando(False, Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick(), "frmContenedor", Sub(P) P.Close())
+        Dim ds As New DataSet
+        ds.ReadXml(Xml)
+        Assert.Equal({"1", "7"}, ds.Tables("RESUMEN").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("FOLIO"))).ToArray())
+        f.Close()
+    End Sub
+
+    ' The card a new customer gets follows Conf.ini: GARTEVIK first, then CFDI40 with FACTURARA
+    ' (the branch form), then CFDI40 alone.
+    <Theory>
+    <InlineData("GARTEVIK", "frmClientesGartevik")>
+    <InlineData("FACTURARA", "frmClientes40Sucursal")>
+    <InlineData("", "frmClientes40")>
+    Public Sub NuevoCliente_AbreLaFichaQueDiceConfIni(Bandera As String, Ficha As String)
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CFDI40", "True")
+        If Bandera <> "" Then BaseDePrueba.EscribeIni("Conf.ini", "DATOS", Bandera, "True")
+        Dim Abierta As Boolean
+        Contestando(False, Sub() Call New Global.clsClientes.clsClientes().NuevoCliente(), Ficha,
+                    Sub(F)
+                        Abierta = True
+                        F.Close()
+                    End Sub)
+        Assert.True(Abierta)
+    End Sub
 End Class
