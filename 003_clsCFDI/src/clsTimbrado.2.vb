@@ -62,6 +62,9 @@ Partial Public Class clsTimbrado
     Public Enum tipoTimbrado As Integer
         ingreso = 1
         egreso = 2
+        ' named by the POS (012): an income CFDI
+        Normal = 1
+        efactura = 1
     End Enum
 
     ''' <summary>

@@ -192,7 +192,7 @@ Friend Class GeneralVentas
         Return Me.ChartControl
     End Function
     Private Sub GeneralVentas_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-
+        UserControl_Initialize()
     End Sub
 #End Region
 End Class

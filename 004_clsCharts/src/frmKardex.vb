@@ -672,10 +672,9 @@ Public Class frmKardex
         Next
 
 
-        ' Creates the COM object with this class id and casts it to the Excel interop Application.
-        ' Activator throws if the class is not registered on the machine.
+        ' Creates the Excel interop Application.
         Dim t As Type = Type.GetTypeFromCLSID(New Guid("00024500-0000-0000-C000-000000000046"))
-        Dim applicationObject As Microsoft.Office.Interop.Excel.Application = CType(Activator.CreateInstance(t), Microsoft.Office.Interop.Excel.Application)
+        Dim applicationObject As Microsoft.Office.Interop.Excel.Application = New Microsoft.Office.Interop.Excel.Application
         Dim book As Microsoft.Office.Interop.Excel.Workbook = applicationObject.Workbooks.Add(Type.Missing)
         Dim sheet As Microsoft.Office.Interop.Excel.Worksheet = CType(book.ActiveSheet, Microsoft.Office.Interop.Excel.Worksheet)
         sheet.Name = "Catálogo"

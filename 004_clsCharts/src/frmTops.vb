@@ -259,11 +259,11 @@ Public Class frmTops
             ds.Tables(0).Rows.Add(f)
         Next
 
-        ' Excel is created from its COM class ID and cast to the interop Application type.
+        ' Excel is created as the interop Application type.
         Dim t As System.Type = System.Type.GetTypeFromCLSID(New Guid("00024500-0000-0000-C000-000000000046"))
         Dim xlApp As Microsoft.Office.Interop.Excel.Application
 
-        xlApp = CType(System.Activator.CreateInstance(t), Microsoft.Office.Interop.Excel.Application)
+        xlApp = New Microsoft.Office.Interop.Excel.Application
 
         '' Creando el libro
         Dim xlWB As Microsoft.Office.Interop.Excel.Workbook = xlApp.Workbooks.Add()

@@ -1,6 +1,6 @@
 Module modGlobal
     Public MainForm As New frmContenedor
-    Public MenuP As New frmMenuPrincipal
+    Public MenuP As Form = Application.OpenForms("frmMenuPrincipal")
     Public Ventas As New frmVentas
     Public Utilidades As frmUtilidades
     Public Tops As frmTops
@@ -11,9 +11,8 @@ Module modGlobal
     Public Function AppPath() As String
         Dim Ubi As String
         Ubi = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
-        ' Cuts from the last backslash to the end, so the folder comes back without a trailing
-        ' backslash: "C:\App\lib.dll" gives "C:\App".
-        Return Ubi.Remove(Ubi.LastIndexOf("\"), Ubi.Length - (Ubi.LastIndexOf("\")))
+        ' The assembly's folder, without a trailing separator.
+        Return System.IO.Path.GetDirectoryName(Ubi)
     End Function
 
     Public Function ObtenerDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, ByVal ValorDeft As String) As String

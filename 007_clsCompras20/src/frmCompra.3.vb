@@ -560,7 +560,7 @@ Partial Public Class frmCompra
         Dim strArchivo As String
         strArchivo = AppPath()
         ' Keeps only the drive of AppPath. For example, "C:\App" gives "C:\XML\Compra.xml".
-        strArchivo = Mid(AppPath(), 1, 2) + "\XML\Compra.xml"
+        strArchivo = System.IO.Path.GetPathRoot(AppPath()) + "XML\Compra.xml"
 
         ' The schema is written with the data so the report reads column types along with values.
         ds.WriteXml(strArchivo, XmlWriteMode.WriteSchema)

@@ -65,7 +65,7 @@ Partial Public Class frmCompra
     End Sub
 
     Private Sub btnPreciar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPreciar.Click
-        Dim Valuadores As New frmUtilidades2
+        Dim Valuadores As Object = Tardio("clsPOS.frmUtilidades2")
         Valuadores.IDCompra = ID
         Valuadores.ShowDialog()
     End Sub

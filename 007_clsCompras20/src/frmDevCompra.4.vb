@@ -478,7 +478,7 @@ Partial Public Class frmDevCompra
             xmlPath = AppPath()
             ' The XML goes to the root of the application's drive. For example, an application
             ' path of "C:\Prog" gives "C:\XML\Compra.xml".
-            xmlPath = Mid(AppPath(), 1, 2) & "\XML\Compra.xml"
+            xmlPath = System.IO.Path.GetPathRoot(AppPath()) & "XML\Compra.xml"
             ' The schema is written with the data so the report can rebuild the CABEZA and
             ' PARTIDAS tables.
             objDataSet.WriteXml(xmlPath, XmlWriteMode.WriteSchema)

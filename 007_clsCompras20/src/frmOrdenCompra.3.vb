@@ -341,6 +341,7 @@ LimpiaTodo:
             Grid.Item("SUBTOTAL", I).Value = COSTO
             Grid.Item("IEPS", I).Value = IEPS
             Grid.Item("IVA", I).Value = IVA
+            Grid.Item("DESCUENTO", I).Value = descuento
             Grid.Item("TOTAL", I).Value = TOTAL
             '
             TotalDescuento += descuento

@@ -1,5 +1,4 @@
 Imports clsConexiones.clsConexiones
-Imports clsConexiones.clsConexiones.TipoDoctos
 Imports clsDocto.clsDocto
 Imports System.Data.SqlClient
 
@@ -187,8 +186,8 @@ Partial Public Class frmOrdenCompra
                 xPart("IEPS") = Grid(Grid.Columns("IEPS").Index, pRenglon).Value
 
                 If Grid(Grid.Columns("DESCUENTO").Index, pRenglon).Value Is DBNull.Value Then
-                    xPart("DESCUENTO_MONTO") = 0
-                Else : xPart("DESCUENTO_MONTO") = Grid(Grid.Columns("DESCUENTO").Index, pRenglon).Value
+                    xPart("DESCUENTO") = 0
+                Else : xPart("DESCUENTO") = Grid(Grid.Columns("DESCUENTO").Index, pRenglon).Value
                 End If
 
                 xPart("SUBTOTAL_ANTES_DESC") = Grid(Grid.Columns("SUBTOTAL").Index, pRenglon).Value
@@ -634,7 +633,7 @@ Partial Public Class frmOrdenCompra
         ' Uses the drive of the application path. For example, "D:\Sistema" gives
         ' "D:\XML\Compra.xml". The file is overwritten on each print, and the schema is written
         ' with the data.
-        FilePrint = Mid(AppPath(), 1, 2) & "\XML\Compra.xml"
+        FilePrint = System.IO.Path.GetPathRoot(AppPath()) & "XML\Compra.xml"
         ds.WriteXml(FilePrint, XmlWriteMode.WriteSchema)
         Me.Cursor = Cursors.Default
         Dim reporte As New ReportesImpresiones.clsReportesImpresiones

@@ -100,7 +100,8 @@ Public Class clsCxP
     End Sub
 
     ''' <summary>
-    ''' Only "CXPBATCH" opens a screen; any other tag, "EXD" included, does nothing.
+    ''' "CXPBATCH" opens the batch load and "ANALISIS" the analysis of the supplier Proveedor; any
+    ''' other tag, "EXD" included, does nothing.
     ''' </summary>
     Public Sub Procesos(ByVal TAG As String, Optional ByVal Proveedor As String = "")
         Select Case TAG
@@ -109,6 +110,11 @@ Public Class clsCxP
 
                 fBatch.ShowDialog()
                 fBatch = Nothing
+            Case "ANALISIS"
+                Dim fAnalisis As New frmDetalleAnalisis
+                fAnalisis.Proveedor = Proveedor
+                fAnalisis.txtCliente.Texto = Proveedor
+                fAnalisis.Show()
             Case "EXD"
         End Select
     End Sub

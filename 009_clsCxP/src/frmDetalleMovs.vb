@@ -29,7 +29,7 @@ Public Class frmDetalleMovs
         ' Rebinding rebuilds the columns, so this setup runs again on every refresh.
         With grid
             ' ID stays in the grid because the handlers read it by column name.
-            .Columns("ID").Width = 0
+            .Columns("ID").Visible = False
             .Columns("STATUS").Width = 35
             ' CAR and ABO are the query's aliases for TCARGO and TABONO and must match them.
             .Columns("CAR").Width = 60

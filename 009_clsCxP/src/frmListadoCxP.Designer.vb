@@ -153,7 +153,7 @@ Partial Class frmListadoCxP
         'ToolBar3
         '
         Me.ToolBar3.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.ToolBarButton1, Me.ToolBarButton2, Me.ToolBarButton14, Me.ToolBarButton3, Me.ToolBarButton11})
-        Me.ToolBar3.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ToolBar3.Dock = System.Windows.Forms.DockStyle.Top
         Me.ToolBar3.DropDownArrows = True
         Me.ToolBar3.ImageList = Me.ImageList4
         Me.ToolBar3.Location = New System.Drawing.Point(0, 0)
@@ -399,7 +399,7 @@ Partial Class frmListadoCxP
         'ToolBar1
         '
         Me.ToolBar1.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.ToolBarButton5, Me.ToolBarButton6, Me.ToolBarButton4, Me.ToolBarButton12})
-        Me.ToolBar1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ToolBar1.Dock = System.Windows.Forms.DockStyle.None
         Me.ToolBar1.DropDownArrows = True
         Me.ToolBar1.ImageList = Me.ImageList3
         Me.ToolBar1.Location = New System.Drawing.Point(0, 0)

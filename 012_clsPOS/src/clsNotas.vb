@@ -587,7 +587,7 @@ Public Class clsNotas
     Function AppPath() As String
         Dim Cad As String
         Cad = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
-        Return Cad.Remove(Cad.LastIndexOf("\"), Cad.Length - Cad.LastIndexOf("\"))
+        Return System.IO.Path.GetDirectoryName(Cad)
     End Function
     ''' <summary>
     ''' Same as Conexion but ignores Conexion.udl. Return Nothing in a Boolean function yields

@@ -234,5 +234,7 @@ Public Class clsTermica40
         Pequeña
         NormalNegrita
         NormalCursiva
+        SubRayaNormal
+        Doble
     End Enum
 End Class

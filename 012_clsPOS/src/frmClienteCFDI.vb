@@ -45,7 +45,7 @@ Public Class frmClienteCFDI
             ' An unknown key clears the name, which blocks Aceptar and the edit button.
             If Dt.Rows.Count = 0 Then
                 lblRFC.Text = ""
-                Call Mensaje("El cliente con la clave " & txtCliente.Texto & " no se encontró.", "", True, False, True)
+                Call Mensaje.Mensaje("El cliente con la clave " & txtCliente.Texto & " no se encontró.", "", True, False, True)
                 Me.ErrorProvider1.SetError(txtCliente, "El cliente con la clave " & txtCliente.Texto & " no se encontró.")
                 btnCliente.Enabled = False
                 txtNombreCliente.Texto = ""
@@ -73,7 +73,7 @@ Public Class frmClienteCFDI
         ' Accepting requires a loaded name, so a key that was empty or not found cannot be
         ' confirmed.
         If Len(txtNombreCliente.Texto) = 0 Then Exit Sub
-        If Not Mensaje(txtNombreCliente.Texto & "[" & lblRFC.Text & "]", "¿Es correcto el nombre del cliente?", True, True, True) Then Exit Sub
+        If Not Mensaje.Mensaje(txtNombreCliente.Texto & "[" & lblRFC.Text & "]", "¿Es correcto el nombre del cliente?", True, True, True) Then Exit Sub
         ' Ok and Cliente are set only after Mensaje returns True for the shown name and RFC.
         Me.Ok = True
         Me.Cliente = txtCliente.Texto
@@ -88,13 +88,13 @@ Public Class frmClienteCFDI
 
     Private Sub btnCliente_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCliente.Click
         ' The access check runs before the key is validated.
-        If Not Acceso(1102, True, "") Then Exit Sub
+        If Not Acceso.Acceso(1102, True, "") Then Exit Sub
         If Len(txtCliente.Texto) = 0 Then
             txtCliente.Enfoca()
             Exit Sub
         End If
         If Len(txtNombreCliente.Texto) = 0 Then
-            Call Mensaje("No se encuentra registrado el ciente que deseas consultar.", "", True, False, True)
+            Call Mensaje.Mensaje("No se encuentra registrado el ciente que deseas consultar.", "", True, False, True)
             txtCliente.Enfoca()
             Exit Sub
         End If

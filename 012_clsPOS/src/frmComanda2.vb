@@ -796,9 +796,6 @@ Public Class frmComanda2
         Dim Existencia As Double = 0
         Grabar = 0
         x1 = 0
-        Dim sOrigen As ORIGENCOSTO
-        Dim sOrigenPadre As ORIGENCOSTO
-        Dim sOrigenNota As ORIGENCOSTO
         Dim clsC2 As New clsConexiones.clsConexiones
         Dim ConN2 = New SqlClient.SqlConnection
         Dim Tran As SqlClient.SqlTransaction
@@ -824,7 +821,7 @@ Public Class frmComanda2
                     Minv.AddPartida("V", Codigo, Cant, 0, PrecioSiva, DameFechaPOS(), "MOSTR", "", txtUsuario.Texto, "", NotaActual, CLng(txtFolio.Texto), False, True, "MATRIZ")
                 End If
             Next
-            Minv.SalidaAtomica(DameFechaPOS, txtFolio.Texto, ConN, Tran)
+            Minv.SalidaAtomica(DameFechaPOS, txtFolio.Texto, ConN, Tran, False)
         End If
         Crea = New clsCrearTablas.clsCrearTablas
         dt = Crea.Cabeza()
@@ -982,7 +979,6 @@ Public Class frmComanda2
         GrabarAbierta = 0
         Dim Descrip As String
         Dim Cant As Double
-        Dim Partidas() As clsMinv.sPartidas
         If Not clsC.Conexion(ConN) Then Exit Function
         Tran = ConN.BeginTransaction("ABIERTA")
         Fecha = txtFecha.Fecha
@@ -1041,9 +1037,6 @@ Public Class frmComanda2
         Dim ExisActual As Double
         Dim Columna As String = ""
         Dim ContLibres As Integer = 0
-        Dim sOrigen As ORIGENCOSTO
-        Dim sOrigenNota As ORIGENCOSTO
-        Dim sOrigenPadre As ORIGENCOSTO
 
         For x = 0 To grid.Rows.Count - 1
 

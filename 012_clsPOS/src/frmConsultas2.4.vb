@@ -180,7 +180,7 @@ Partial Public Class frmConsultas2
                     Dim Mv As New clsMinv.clsMinv
                     Dim Costo As Double = 0
                     Dim Codigo As String, PrecioPolitica As Double
-                    Mv.Inicializa()
+                    Mv.Inicializa(True, False)
                     ' The re-entry uses average cost, not last cost.
                     Mv.CostoPromedio = True
                     Mv.UltimoCosto = False
@@ -201,7 +201,7 @@ Partial Public Class frmConsultas2
                             PrecioPolitica = GridDetalle.Item(GridDetalle.Columns("PRECIO_POLITICA").Index, t).Value
                             ' The policy price is stored without IEPS and IVA.
                             PrecioPolitica = PrecioSINIVA(PrecioPolitica, GridDetalle.Item(GridDetalle.Columns("%IEPS").Index, t).Value, GridDetalle.Item(GridDetalle.Columns("%IVA").Index, t).Value)
-                            Mv.AddPartida("V", GridDetalle.Item(GridDetalle.Columns("CODIGO").Index, t).Value, GridDetalle.Item(GridDetalle.Columns("CANTIDAD").Index, t).Value, Costo, PrecioPolitica, txtFecha.Fecha, txtCliente.Texto, "", txtUsuario.Texto, "", "C_" & NotaActual, txtFolio.Texto)
+                            Mv.AddPartida("V", GridDetalle.Item(GridDetalle.Columns("CODIGO").Index, t).Value, GridDetalle.Item(GridDetalle.Columns("CANTIDAD").Index, t).Value, Costo, PrecioPolitica, txtFecha.Fecha, txtCliente.Texto, "", txtUsuario.Texto, "", "C_" & NotaActual, txtFolio.Texto, True, False, "MATRIZ")
                         End If
                     Next
                     ErrVal = Mv.EntradaAtomica(txtFecha.Fecha, Me.txtFolio.Texto, cnx, trans)

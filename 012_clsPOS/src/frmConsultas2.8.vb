@@ -43,7 +43,7 @@ Partial Public Class frmConsultas2
         Dim NCliente As String = c.Cliente
 
         ' *** Validar el cliente ***
-        Dim Pr As New clsProcedures
+        Dim Pr As New clsProcedures.clsProcedures
         If Pr.ValidaCliente100(NCliente) = False Then
             Exit Sub
         End If
@@ -53,7 +53,7 @@ Partial Public Class frmConsultas2
         Dim X As Integer
         ' Val turns a non-numeric folio text into 0.
         Dim IDCab As Long = Val(txtFolio.Texto)
-        Dim Cx As New clsConexiones
+        Dim Cx As New clsConexiones.clsConexiones
 
         ' *** Obtiene el folio ***
         Dim Con As New SqlConnection
@@ -68,7 +68,7 @@ Partial Public Class frmConsultas2
 
         Dim Leyenda As String = ""
 
-        Dim I As New clsMinv
+        Dim I As New clsMinv.clsMinv
         Dim Documento As String = "FACT"
 
         Dim DT As New DataTable
@@ -87,7 +87,7 @@ Partial Public Class frmConsultas2
         Folio = FacturaEntrada
 
         Dim dtdoctos As DataTable
-        Dim CT As New clsCrearTablas
+        Dim CT As New clsCrearTablas.clsCrearTablas
         dtdoctos = CT.FacturasCabeza(False)
         Dim drEnc As DataRow
         drEnc = dtdoctos.NewRow
@@ -208,7 +208,7 @@ Partial Public Class frmConsultas2
             End If
         Next
 
-        Dim PD As New clsDocto
+        Dim PD As New clsDocto.clsDocto
         Dim ResAtomico As Integer
 
         ResAtomico = PD.GrabaDoctoAtomico(dtdoctos, dtMov, "FACTURAS", Con, TRAN)
@@ -216,13 +216,13 @@ Partial Public Class frmConsultas2
 
         ' *** Actualizar los datos de las observaciones de BD local ***
         If TIPOCAJA = "COBROS" Then
-            Dim CxLocal As New clsConexiones
+            Dim CxLocal As New clsConexiones.clsConexiones
             Dim ConLocal As New SqlConnection
             CxLocal.Conexion(ConLocal)
             Cx.EjecutaSQL("Update CABEZAS_PAGOS set OBSERVACIONES='" & Serie & "-" & Folio & "' where TIPO='" & Replace(NotaActual, "'", "''") & "' and folio=" & IDCab, ConLocal)
             ConLocal.Close()
         Else
-            Dim CxLocal As New clsConexiones
+            Dim CxLocal As New clsConexiones.clsConexiones
             Dim ConLocal As New SqlConnection
             CxLocal.Conexion(ConLocal)
             Cx.EjecutaSQL("Update CABEZAS set OBSERVACIONES='" & Serie & "-" & Folio & "' where TIPO='" & Replace(NotaActual, "'", "''") & "' and folio=" & IDCab, ConLocal)

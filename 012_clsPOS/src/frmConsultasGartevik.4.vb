@@ -29,11 +29,11 @@ Partial Public Class frmConsultasGartevik
 
             ' With no CANCELAR key configured, permission 654 alone decides. With a key, a user
             ' without that permission can still go on by passing frmClaveCancelar.
-            If Not Acceso(654, True) Then
+            If Not Acceso.Acceso(654, True) Then
                 Exit Sub
             End If
         Else
-            If Acceso(654, False) Then
+            If Acceso.Acceso(654, False) Then
 
             Else
                 Dim cve As New frmClaveEliminar
@@ -45,14 +45,14 @@ Partial Public Class frmConsultasGartevik
         End If
 
 
-        If Not modPOS.Mensaje("¿Deseas cancelar el ticket seleccionado?", "", , True) Then
+        If Not modPOS.Mensaje.Mensaje("¿Deseas cancelar el ticket seleccionado?", "", , True) Then
             Exit Sub
         End If
         ' A note with any returned quantity cannot be cancelled, because reversing the full sale
         ' would undo units already returned.
         For i = 0 To GridDetalle.Rows.Count - 1
             If GridDetalle(GridDetalle.Columns.Item("DEVOLUCIONES").Index, i).Value > 0 Then
-                modPOS.Mensaje("No puedes cancelar una nota que tienes devoluciones.", "Debes hacer devolución total del documento.")
+                modPOS.Mensaje.Mensaje("No puedes cancelar una nota que tienes devoluciones.", "Debes hacer devolución total del documento.")
                 Exit Sub
             End If
         Next
@@ -61,7 +61,7 @@ Partial Public Class frmConsultasGartevik
         ' become customer credit through a full return, not be lost by cancelling.
         If lblSaldo.Visible = True Then
             If txtSaldo.Valor < txtTotal.Valor Then
-                modPOS.Mensaje("La nota ya ha tenido abonos, no es posible cancelarla por esta razón, deberas de hacer una devolución total para que el abono de la nota se considere como saldo a favor del cliente")
+                modPOS.Mensaje.Mensaje("La nota ya ha tenido abonos, no es posible cancelarla por esta razón, deberas de hacer una devolución total para que el abono de la nota se considere como saldo a favor del cliente")
                 Exit Sub
             End If
         End If
@@ -94,11 +94,11 @@ Partial Public Class frmConsultasGartevik
         oRow = dt.Rows(0)
         ' "C" means already cancelled and "P" means already paid. Neither may be cancelled again.
         If oRow.Item("STATUS") = "C" Then
-            modPOS.Mensaje("No puedes cancelar una nota que ya cancelado.")
+            modPOS.Mensaje.Mensaje("No puedes cancelar una nota que ya cancelado.")
             Exit Sub
         End If
         If oRow.Item("STATUS") = "P" Then
-            modPOS.Mensaje("No puedes cancelar una nota que ya fue pagada.")
+            modPOS.Mensaje.Mensaje("No puedes cancelar una nota que ya fue pagada.")
             Exit Sub
         End If
         Dim tipo As String = oRow.Item("FORMA_PAGO")
@@ -247,13 +247,13 @@ Partial Public Class frmConsultasGartevik
                 ' error is the one shown.
                 transaction.Rollback()
                 cn.Close()
-                modPOS.Mensaje("Error al cancelar la nota." & vbCrLf & ex.Message)
+                modPOS.Mensaje.Mensaje("Error al cancelar la nota." & vbCrLf & ex.Message)
                 Exit Sub
             Catch ex2 As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
                 cn.Close()
-                modPOS.Mensaje("Error al cancelar la nota." & vbCrLf & ex.Message)
+                modPOS.Mensaje.Mensaje("Error al cancelar la nota." & vbCrLf & ex.Message)
                 Exit Sub
             End Try
 
@@ -261,7 +261,7 @@ Partial Public Class frmConsultasGartevik
         cn.Close()
         CalculaSaldo(Cliente)
         lblStatus.Text = "DOCUMENTO CANCELADO"
-        modPOS.Mensaje("Nota cancelada con éxito.")
+        modPOS.Mensaje.Mensaje("Nota cancelada con éxito.")
         btnCancelar.Enabled = False
         btnCFDI.Enabled = False
         btnDevolucion.Enabled = False
@@ -364,7 +364,7 @@ Partial Public Class frmConsultasGartevik
                 ' A return larger than the quantity sold is capped at that quantity before the
                 ' totals are recomputed.
                 If Devolucion > Cantidad Then
-                    Mensaje("La cantidad de la devolución no puede ser mayor que la cantidad vendida")
+                    Mensaje.Mensaje("La cantidad de la devolución no puede ser mayor que la cantidad vendida")
                     GridDetalle(GridDetalle.Columns.Item("DEVOLUCION").Index, i).Value = GridDetalle(GridDetalle.Columns.Item("CANTIDAD").Index, i).Value
                 End If
             End If
@@ -426,7 +426,7 @@ Partial Public Class frmConsultasGartevik
         ' A refund above the remaining balance leaves the excess as customer credit, so the user
         ' must confirm it.
         If txtSaldo.Valor < txtMontoDevolucion.Valor Then
-            If Not Mensaje("El saldo de la nota es menor que el total de las devoluciones, por lo tanto en esta nota se tendrá un saldo a favor", "¿Deseas continuar?", , True) Then
+            If Not Mensaje.Mensaje("El saldo de la nota es menor que el total de las devoluciones, por lo tanto en esta nota se tendrá un saldo a favor", "¿Deseas continuar?", , True) Then
                 DameSaldos = False
                 Exit Function
             End If
@@ -444,7 +444,7 @@ Partial Public Class frmConsultasGartevik
         ' A zero refund means no row has a returned quantity.
         If txtMontoDevolucion.Valor = 0 Then
 
-            Mensaje("No se ha especificado la devolución")
+            Mensaje.Mensaje("No se ha especificado la devolución")
             Exit Sub
         End If
 

@@ -13,7 +13,7 @@ Partial Public Class frmCorteY2020
         If Contador = -1 Then ReDim txt40(0)
         Contador += 1
         ReDim Preserve txt40(Contador)
-        txt40(Contador).b = Texto
+        txt40(Contador).Texto = Texto
         If Centro Then
             txt40(Contador).Alineacion = clsTermica40.eAlineacion.Centro
         Else
@@ -21,10 +21,10 @@ Partial Public Class frmCorteY2020
         End If
         txt40(Contador).Tipo = Tipo
         txt40(Contador).Valor = Valor
-        If Len(Leyenda) > 0 Then txt40(Contador).b = Leyenda
+        If Len(Leyenda) > 0 Then txt40(Contador).Texto = Leyenda
         ' Empty lines and "==" or "--" separator lines go to the printer as blank Normal entries,
         ' but the on-screen list still shows the original text.
-        If Texto = "" Or InStr(Texto, "==") > 0 Or InStr(Texto, "--") > 0 Then txt40(Contador).b = "" : txt40(Contador).Tipo = clsTermica40.eTipo.Normal
+        If Texto = "" Or InStr(Texto, "==") > 0 Or InStr(Texto, "--") > 0 Then txt40(Contador).Texto = "" : txt40(Contador).Tipo = clsTermica40.eTipo.Normal
 
         If Centro = False Then
             lstImprimir.Items.Add(Texto)

@@ -20,7 +20,7 @@ Partial Public Class frmCorteY2021
 
         Contador = Contador + 1
         ReDim Preserve txt40(Contador)
-        txt40(Contador).b = Texto
+        txt40(Contador).Texto = Texto
         If Centro Then
             txt40(Contador).Alineacion = clsTermica40.eAlineacion.Centro
         Else
@@ -32,13 +32,13 @@ Partial Public Class frmCorteY2021
         ' The printer line takes the legend in place of the padded text, while the preview below
         ' still shows Texto.
         If Len(Leyenda) > 0 Then
-            txt40(Contador).b = Leyenda
+            txt40(Contador).Texto = Leyenda
         End If
 
         ' Blank or separator lines ("==" / "--") go to the printer as an empty Normal line but
         ' stay visible in the preview.
         If Texto = "" Or InStr(Texto, "==") > 0 Or InStr(Texto, "--") > 0 Then
-            txt40(Contador).b = ""
+            txt40(Contador).Texto = ""
             txt40(Contador).Tipo = clsTermica40.eTipo.Normal
         End If
 

@@ -48,7 +48,7 @@ Public Class frmCreditazo
 
             If tbl.Rows.Count = 0 Then
                 cnn.Close()
-                Mensaje("El cliente con la clave " & txtCliente.Texto & " no se encontró.", "", True, False, True)
+                Mensaje.Mensaje("El cliente con la clave " & txtCliente.Texto & " no se encontró.", "", True, False, True)
                 ErrorProvider1.SetError(txtCliente, "El cliente con la clave " & txtCliente.Texto & " no se encontró.")
                 btnCliente.Enabled = False
                 txtNombreCliente.Texto = ""
@@ -97,13 +97,13 @@ Public Class frmCreditazo
     End Sub
 
     Private Sub btnCliente_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCliente.Click
-        If Not Acceso(1102, True, "") Then Exit Sub
+        If Not Acceso.Acceso(1102, True, "") Then Exit Sub
         If Len(txtCliente.Texto) = 0 Then
             txtCliente.Enfoca()
             Exit Sub
         End If
         If Len(txtNombreCliente.Texto) = 0 Then
-            Mensaje("No se encuentra registrado el ciente que deseas consultar.", "", True, False, True)
+            Mensaje.Mensaje("No se encuentra registrado el ciente que deseas consultar.", "", True, False, True)
             txtCliente.Enfoca()
             Exit Sub
         End If
@@ -119,13 +119,13 @@ Public Class frmCreditazo
 
         ' The counter customer cannot buy on credit.
         If txtCliente.Texto = "MOSTR" Then
-            Mensaje("Al cliente MOSTR [Mostrador] no se le pueden realizar ventas a crédito.", "", True, False, True)
+            Mensaje.Mensaje("Al cliente MOSTR [Mostrador] no se le pueden realizar ventas a crédito.", "", True, False, True)
 
             Exit Sub
         End If
 
         If Len(txtNombreCliente.Texto) = 0 Then
-            Mensaje("No has especificado un cliente valido.", "", True, False, True)
+            Mensaje.Mensaje("No has especificado un cliente valido.", "", True, False, True)
             txtCliente.Enfoca()
             Exit Sub
         End If
@@ -133,7 +133,7 @@ Public Class frmCreditazo
         ' The partial payment is checked against TotalAPagar, which the caller sets before showing
         ' the form, not against the ticket balance. A payment equal to the total is accepted.
         If txtParcial.Valor > TotalAPagar Then
-            Mensaje("El pago parcial no puede ser mayor que el total.", "", True, False, True)
+            Mensaje.Mensaje("El pago parcial no puede ser mayor que el total.", "", True, False, True)
             txtParcial.Enfoca()
             Exit Sub
         End If

@@ -173,7 +173,7 @@ Partial Public Class frmPOS
     ''' </summary>
     Public Function AppPath() As String
         Dim Ruta As String = System.Reflection.Assembly.GetExecutingAssembly().Location.ToString()
-        Return Ruta.Remove(Ruta.LastIndexOf("\"), Ruta.Length - Ruta.LastIndexOf("\"))
+        Return System.IO.Path.GetDirectoryName(Ruta)
     End Function
 
     ''' <summary>

@@ -215,7 +215,7 @@ Partial Public Class frmPOS2024
         dt = CnC.LeerSQL(SQL, CnX)
         CnX.Close()
 
-        For Each renglon In dt.Rows
+        For Each renglon As DataRow In dt.Rows
             Meter(renglon("CODIGO"), renglon("DESCRIPCION"), renglon("UMEDIDA"), renglon("CANTIDAD"), renglon("PRECIO"), renglon("%IEPS"), renglon("%IVA"), 0)
         Next
     End Sub

@@ -37,14 +37,14 @@ Partial Public Class frmPOS2024
     ''' </summary>
     Private Sub CongelaNotas()
 
-        If btnVenta1.Text <> "" Then btnVenta1.Enabled = Acceso(666, False)
-        If btnVenta2.Text <> "" Then btnVenta2.Enabled = Acceso(667, False)
-        If btnVenta3.Text <> "" Then btnVenta3.Enabled = Acceso(668, False)
-        If btnVenta4.Text <> "" Then btnVenta4.Enabled = Acceso(669, False)
-        If btnVenta5.Text <> "" Then btnVenta5.Enabled = Acceso(670, False)
-        If btnVenta6.Text <> "" Then btnVenta6.Enabled = Acceso(671, False)
-        If btnVenta7.Text <> "" Then btnVenta7.Enabled = Acceso(672, False)
-        If btnVenta8.Text <> "" Then btnVenta8.Enabled = Acceso(673, False)
+        If btnVenta1.Text <> "" Then btnVenta1.Enabled = Acceso.Acceso(666, False)
+        If btnVenta2.Text <> "" Then btnVenta2.Enabled = Acceso.Acceso(667, False)
+        If btnVenta3.Text <> "" Then btnVenta3.Enabled = Acceso.Acceso(668, False)
+        If btnVenta4.Text <> "" Then btnVenta4.Enabled = Acceso.Acceso(669, False)
+        If btnVenta5.Text <> "" Then btnVenta5.Enabled = Acceso.Acceso(670, False)
+        If btnVenta6.Text <> "" Then btnVenta6.Enabled = Acceso.Acceso(671, False)
+        If btnVenta7.Text <> "" Then btnVenta7.Enabled = Acceso.Acceso(672, False)
+        If btnVenta8.Text <> "" Then btnVenta8.Enabled = Acceso.Acceso(673, False)
 
         B1 = btnVenta1.Enabled
         B2 = btnVenta2.Enabled
@@ -66,28 +66,28 @@ Partial Public Class frmPOS2024
         f.ShowDialog()
         If f.Ok Then
             If btnVenta1.Text = f.Tipo Then
-                If Not Acceso(666, True) Then Exit Sub
+                If Not Acceso.Acceso(666, True) Then Exit Sub
                 IDentificadorNota = 1 : CambiaNota(1)
             ElseIf btnVenta2.Text = f.Tipo Then
-                If Not Acceso(667, True) Then Exit Sub
+                If Not Acceso.Acceso(667, True) Then Exit Sub
                 IDentificadorNota = 2 : CambiaNota(2)
             ElseIf btnVenta3.Text = f.Tipo Then
-                If Not Acceso(668, True) Then Exit Sub
+                If Not Acceso.Acceso(668, True) Then Exit Sub
                 IDentificadorNota = 3 : CambiaNota(3)
             ElseIf btnVenta4.Text = f.Tipo Then
-                If Not Acceso(669, True) Then Exit Sub
+                If Not Acceso.Acceso(669, True) Then Exit Sub
                 IDentificadorNota = 4 : CambiaNota(4)
             ElseIf btnVenta5.Text = f.Tipo Then
-                If Not Acceso(670, True) Then Exit Sub
+                If Not Acceso.Acceso(670, True) Then Exit Sub
                 IDentificadorNota = 5 : CambiaNota(5)
             ElseIf btnVenta6.Text = f.Tipo Then
-                If Not Acceso(671, True) Then Exit Sub
+                If Not Acceso.Acceso(671, True) Then Exit Sub
                 IDentificadorNota = 6 : CambiaNota(6)
             ElseIf btnVenta7.Text = f.Tipo Then
-                If Not Acceso(672, True) Then Exit Sub
+                If Not Acceso.Acceso(672, True) Then Exit Sub
                 IDentificadorNota = 7 : CambiaNota(7)
             ElseIf btnVenta8.Text = f.Tipo Then
-                If Not Acceso(673, True) Then Exit Sub
+                If Not Acceso.Acceso(673, True) Then Exit Sub
                 IDentificadorNota = 8 : CambiaNota(8)
             End If
         End If
@@ -200,7 +200,7 @@ Partial Public Class frmPOS2024
         ' was opened for cancelling.
         If r("TIPO") = "DEVPOS" And Cancelar Then
             btnCancelar.Enabled = False
-            Mensaje("Una Devolución de Punto de Venta NO se puede cancelar.", , True)
+            Mensaje.Mensaje("Una Devolución de Punto de Venta NO se puede cancelar.", , True)
         End If
         Dim reg As Boolean = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "QUANOLIA")
         If reg Then btnNuevo.Visible = True : btnNuevo.Enabled = True

@@ -679,9 +679,9 @@ Public Class frmPedidos2
                 Precio = Partidas(J).Precio
                 Cant = Partidas(J).Cantidad
                 TotalAntes += Partidas(J).Precio * Cant
-                If Len(Codigo) > 0 Then Minv.AddPartida("V", Codigo, Cant, 0, Precio, DameFechaPOS, "MOSTR", "", txtUsuario.Texto, "", Me.NotaActual, CLng(txtFolio.Texto))
+                If Len(Codigo) > 0 Then Minv.AddPartida("V", Codigo, Cant, 0, Precio, DameFechaPOS, "MOSTR", "", txtUsuario.Texto, "", Me.NotaActual, CLng(txtFolio.Texto), False, True, "MATRIZ")
             Next
-            Minv.SalidaAtomica(DameFechaPOS, CLng(txtFolio.Texto), Conex, Tran, , , True)
+            Minv.SalidaAtomica(DameFechaPOS, CLng(txtFolio.Texto), Conex, Tran, False, , True)
         End If
         Dim dtP As DataTable
         Dim dri As DataRow

@@ -83,7 +83,7 @@ Public Class frmPoliticasOferta2021
             Conexion.Close()
 
             Refrescar()
-            Mensaje("Politicas de Oferta cargadas con éxito.", "", True, False, True)
+            Mensaje.Mensaje("Politicas de Oferta cargadas con éxito.", "", True, False, True)
         End If
 
     End Sub
@@ -125,7 +125,7 @@ Public Class frmPoliticasOferta2021
         ' The inline schema lets ReadXml in Cargar restore the column types along with the data.
         DS.WriteXml(Ruta, XmlWriteMode.WriteSchema)
         DS = Nothing
-        Mensaje("Archivo de politicas de oferta creádo con éxito.", "", True, False, True)
+        Mensaje.Mensaje("Archivo de politicas de oferta creádo con éxito.", "", True, False, True)
     End Sub
 
     Private Sub Refrescar()
@@ -176,7 +176,7 @@ Public Class frmPoliticasOferta2021
             Clave = Me.Grid.Item("ID", Me.Grid.CurrentRow.Index).Value
             Descr = Me.Grid.Item("DESCRIPCION", Me.Grid.CurrentRow.Index).Value
 
-            Procede = Mensaje("¿Deseas eliminar las politica del agrupador " & Descr & "?", "", False, True, True)
+            Procede = Mensaje.Mensaje("¿Deseas eliminar las politica del agrupador " & Descr & "?", "", False, True, True)
 
             If Not Procede Then
                 Exit Sub
@@ -210,7 +210,7 @@ Public Class frmPoliticasOferta2021
 
                 Refrescar()
 
-                Mensaje("Politica eliminada con éxito.", "", True, False, True)
+                Mensaje.Mensaje("Politica eliminada con éxito.", "", True, False, True)
             End If
         Catch ex As Exception
 

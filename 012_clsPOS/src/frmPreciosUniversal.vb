@@ -14,6 +14,7 @@ Public Class frmPreciosUniversal
     Public Precio4 As Double
     Public Precio5 As Double
     Public SePesa As Boolean
+    Public EsPieza As Boolean
     Public Precio As Double
     Public ValorNuero As Double
 

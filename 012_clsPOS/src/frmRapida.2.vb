@@ -298,7 +298,7 @@ Limpiar:
     End Sub
 
     Private Sub txtProveedor_btnClick() Handles txtProveedor.btnClick
-        Dim Pr As New clsProveedores.clsProveedores
+        Dim Pr As Object = Tardio("clsProveedores.clsProveedores")
         With Pr
             .Mostrar()
             If .OK Then

@@ -315,7 +315,7 @@ cont:
     End Sub
 #End Region
     Private Sub txtProveedor_btnClick() Handles txtProveedor.btnClick
-        Dim Ayuda As New clsProveedores.clsProveedores
+        Dim Ayuda As Object = Tardio("clsProveedores.clsProveedores")
         With Ayuda
             .Mostrar()
             If .OK = True Then

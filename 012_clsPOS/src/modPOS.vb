@@ -253,14 +253,12 @@ Module modPOS
 
         ' Location is the full path of the executing assembly file.
         DirApp = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
-        ' Cutting at the last backslash leaves the assembly's folder with no trailing separator.
-        ' Callers therefore prepend "\" to file names.
-        Return DirApp.Remove(DirApp.LastIndexOf("\"), DirApp.Length - DirApp.LastIndexOf("\"))
+        Return System.IO.Path.GetDirectoryName(DirApp)
 
     End Function
 
     'Lee un dato en un archivo.ini
-    Public Function ObtenerDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, ValorDeft As String) As String
+    Public Function ObtenerDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, Optional ValorDeft As String = "") As String
         ' A new ClsIni is created per call, so each read names its own file with no shared state.
         Dim mClsIni As New ClsIni
         With mClsIni

@@ -414,7 +414,7 @@ CodigoSolo:
     Private Function HelpInventario(ByVal Buscar As String) As String
         HelpInventario = ""
         If Grid.Columns("CODIGO").Index = Grid.CurrentCell.ColumnIndex Then
-            Dim HelpInv As New clsInventario.clsInventario
+            Dim HelpInv As Object = Tardio("clsInventario.clsInventario")
             HelpInv.Mostrar(Buscar)
             If HelpInv.OK Then
                 HelpInventario = HelpInv.Codigo
@@ -570,7 +570,7 @@ CodigoSolo:
             End If
         ElseIf e.KeyCode = Keys.F2 Then
             If Grid.Columns("CODIGO").Index = Grid.CurrentCell.ColumnIndex Then
-                Dim HelpInv As New clsInventario.clsInventario
+                Dim HelpInv As Object = Tardio("clsInventario.clsInventario")
                 HelpInv.Mostrar("")
                 If HelpInv.OK Then
                     ' Setting Value in code does not raise CellEndEdit. The description and cost
@@ -1107,7 +1107,7 @@ Inicio:
 
     ''' <summary>
     ''' This writes the header and the lines to \XML\Almacen.xml, with its schema, on the drive the
-    ''' application runs from. Mid(AppPath(), 1, 2) gives the drive, for example "C:". The report is
+    ''' application runs from. GetPathRoot(AppPath()) gives the drive root, for example "C:\". The report is
     ''' then shown and the form closes.
     ''' </summary>
     Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImprimir.Click
@@ -1168,13 +1168,13 @@ Inicio:
         Dim Auxiliar As String
         'Archivo.XML
         Auxiliar = AppPath()
-        Auxiliar = Mid(AppPath(), 1, 2) & "\XML\Almacen.xml"
+        Auxiliar = System.IO.Path.GetPathRoot(AppPath()) & "XML\Almacen.xml"
 
         DtsCpte.WriteXml(Auxiliar, XmlWriteMode.WriteSchema)
 
         Me.Cursor = Cursors.Default
         Dim Reporte As New ReportesImpresiones.clsReportesImpresiones
-        Reporte.Modo = Doctos
+        Reporte.Modo = ReportesImpresiones.clsReportesImpresiones.ModoReporte.Doctos
         Reporte.Titulo = ""
         Reporte.Periodo = ""
         Reporte.SeleccionFormato(Formato, Auxiliar)

@@ -496,9 +496,9 @@ Public Class frmESAlmacen20
     End Sub
     '
     Private Function HelpInventario(ByVal Buscar As String) As String
-        Dim clsInv As clsInventario.clsInventario
+        Dim clsInv As Object
         HelpInventario = ""
-        clsInv = New clsInventario.clsInventario
+        clsInv = Tardio("clsInventario.clsInventario")
         clsInv.Mostrar(Buscar)
         If clsInv.OK Then HelpInventario = clsInv.Codigo
         clsInv = Nothing
@@ -1031,7 +1031,7 @@ Public Class frmESAlmacen20
                 Dr("CODIGO") = Grid.Item(Grid.Columns("CODIGO").Index, numPart).Value
                 Dr("CANTIDAD") = Grid.Item(Grid.Columns("CANTIDAD").Index, numPart).Value
                 Dr("COSTO") = Grid.Item(Grid.Columns("COSTO").Index, numPart).Value
-                Dr("TOTAL") = Grid.Item(Grid.Columns("Total").Index, numPart).Value
+                Dr("TOTAL") = Grid.Item(Grid.Columns("TOTAL").Index, numPart).Value
                 Dt2.Rows.Add(Dr)
 
             Next
@@ -1227,7 +1227,7 @@ Public Class frmESAlmacen20
         D = AppPath()
         ' Report data goes to \XML\Almacen.xml on the application's drive. For example, AppPath
         ' "C:\Apps\Almacen" gives "C:\XML\Almacen.xml".
-        D = Mid(AppPath(), 1, 2) & "\XML\Almacen.xml"
+        D = System.IO.Path.GetPathRoot(AppPath()) & "XML\Almacen.xml"
         ds.WriteXml(D, System.Data.XmlWriteMode.WriteSchema)
 
         Me.Cursor = Cursors.Default

@@ -49,11 +49,11 @@ Public Class frmFinInventarios
         Me.gridFoliosSelectivos.Rows.Clear()
         Me.gridFoliosCodigo.Rows.Clear()
 
-        For f = 0 To Me.GridConFolio.Rows.Count - 1
+        For f As Integer = 0 To Me.GridConFolio.Rows.Count - 1
             AñdirConfolio(Me.gridFoliosSelectivos, Me.GridConFolio.Item("DOCUMENTO", f).Value, Me.GridConFolio.Item("FOLIO", f).Value)
         Next
 
-        For f = 0 To Me.gridSinFolio.Rows.Count - 1
+        For f As Integer = 0 To Me.gridSinFolio.Rows.Count - 1
             AñdirConfolio(Me.gridFoliosCodigo, Me.gridSinFolio.Item("DOCUMENTO", f).Value, Me.gridSinFolio.Item("FOLIO", f).Value)
         Next
 

@@ -19,6 +19,8 @@ Public Class frmSmartView
     ''' Must hold the view name before the form loads; both queries read from it.
     ''' </summary>
     Public strVista As String
+    ' The list that opened the filter (the active form when it is made) gets the rows back.
+    Private Llamador As Object = If(Form.ActiveForm, frmlstAlmacen)
 
     Private Sub frmSmartView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim con As New SqlConnection
@@ -243,9 +245,9 @@ Public Class frmSmartView
             dataAdapter1 = New SqlDataAdapter(SqlCmd)
             dt = New DataTable()
             dataAdapter1.Fill(dt)
-            ' The filtered rows replace the list's table before the grid is redrawn.
-            frmlstAlmacen.dt = dt
-            frmlstAlmacen.RefrescaGrid()
+            ' The filtered rows replace the caller's table before the grid is redrawn.
+            Llamador.dt = dt
+            Llamador.RefrescaGrid()
             Me.Cursor = Cursors.Default
         End If
     End Sub

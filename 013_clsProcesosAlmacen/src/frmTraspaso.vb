@@ -140,7 +140,7 @@ Public Class frmTraspaso
         txtTotal.Valor = total
     End Sub
     Private Sub Grid_KeyDown(sender As Object, e As KeyEventArgs)
-        Dim ver As clsInventario.clsInventario
+        Dim ver As Object
         If e.KeyCode = Keys.F8 Then
             If Grid.Rows.Count > 1 Then
                 Grid.Rows.Remove(Grid.CurrentRow)
@@ -149,7 +149,7 @@ Public Class frmTraspaso
         ElseIf e.KeyCode = Keys.F2 Then
 
             If Grid.Columns("Código").Index = Grid.CurrentCell.ColumnIndex Then
-                ver = New clsInventario.clsInventario
+                ver = Tardio("clsInventario.clsInventario")
                 ver.Mostrar("")
                 If ver.OK Then
                     Grid.Item(Grid.Columns("Código").Index, Grid.CurrentRow.Index).Value = ver.Codigo

@@ -40,9 +40,9 @@ Module modProcesosAlmacen
     Function AppPath() As String
         Dim AppPth As String
         AppPth = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
-        ' Cuts from the last backslash to the end, e.g. C:\App\x.dll becomes C:\App, so callers
+        ' Keeps the folder of the library, e.g. C:\App\x.dll becomes C:\App, so callers
         ' add the "\" themselves.
-        AppPth = AppPth.Remove(AppPth.LastIndexOf("\"), AppPth.Length - AppPth.LastIndexOf("\"))
+        AppPth = System.IO.Path.GetDirectoryName(AppPth)
         Return AppPth
     End Function
     Function ObtenerDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, ByVal ValorDeft As String) As String

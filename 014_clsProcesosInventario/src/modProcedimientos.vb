@@ -34,9 +34,9 @@ Module modProcedimientos
 
     Public Function AppPath() As String
         Dim path As String = System.Reflection.Assembly.GetExecutingAssembly().Location.ToString
-        ' Cuts from the last backslash to the end, leaving the assembly's folder with no trailing
+        ' Keeps the assembly's folder with no trailing
         ' backslash; dir\lib.dll gives dir.
-        Return path.Remove(path.LastIndexOf("\"), path.Length - path.LastIndexOf("\"))
+        Return System.IO.Path.GetDirectoryName(path)
     End Function
 
 End Module

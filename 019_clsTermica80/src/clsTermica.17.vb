@@ -43,7 +43,7 @@ Partial Public Class clsTermica
                     TamanoLetra = 8
                 ElseIf txt40(j).Tipo = eTipo.Pequeña Then
                     NombreLetra = "Lucida Console"
-                    TamanoLetra = 7
+                    TamanoLetra = TamanoDeLaFuente
                 ElseIf txt40(j).Tipo = eTipo.NormalNegrita Then
                     NombreLetra = "Arial Black"
                     TamanoLetra = 8

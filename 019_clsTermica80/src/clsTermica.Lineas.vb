@@ -6,6 +6,9 @@
 ''' </summary>
 Partial Public Class clsTermica
 
+    ''' <summary>Font size of the plain lines (012 clsImpimir reads it from Conf.ini TAMAÑODELAFUENTE).</summary>
+    Public TamanoDeLaFuente As Integer = 7
+
     Public Sub TextoIzquierda(ByVal Texto As String)
         Añade(Texto, eTipo.Pequeña)
     End Sub

@@ -154,9 +154,9 @@ Public Class frmFiltroAlmacen
         cnn = Nothing
 
         Dim Ruta As String = AppPath()
-        ' Keeps only the first two characters of the application path. For "C:\App" the file goes
+        ' Keeps only the root of the application path. For "C:\App" the file goes
         ' to "C:\XML\Almacen.xml".
-        Ruta = Mid(AppPath(), 1, 2) & "\XML\Almacen.xml"
+        Ruta = System.IO.Path.GetPathRoot(AppPath()) & "XML\Almacen.xml"
         ' The schema is written with the data so the column types travel with the XML file.
         ds.WriteXml(Ruta, XmlWriteMode.WriteSchema)
 

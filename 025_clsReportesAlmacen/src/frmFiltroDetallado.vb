@@ -156,7 +156,7 @@ Public Class frmFiltroDetallado
         Conx = Nothing
 
         Dim DirXml As String = AppPath()
-        DirXml = Mid(AppPath, 1, 2) & "\XML\DetAlmacen.xml"
+        DirXml = System.IO.Path.GetPathRoot(AppPath()) & "XML\DetAlmacen.xml"
         ' The XML is written under \XML on the drive of the application path, using its first two
         ' characters such as "C:".
         dr.WriteXml(DirXml, XmlWriteMode.WriteSchema)

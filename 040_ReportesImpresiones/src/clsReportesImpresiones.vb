@@ -51,6 +51,14 @@ Public Class clsReportesImpresiones
         SIMPLE = 2
         Ruta = 2
         Previo = 2
+        ' named by the warehouse documents (013): a document's format; the warehouse detailed report (025)
+        Imprimir = 1
+        Doctos = 1
+        DirectoIniciarConPreview = 2
+        ' named by purchases 2.0 (007): a purchase, return or order document's format
+        Arvhivo = 1
+        Entradas = 1
+        Cadena = 1
     End Enum
     Public Modo As ModoReporte
     Public Titulo As String

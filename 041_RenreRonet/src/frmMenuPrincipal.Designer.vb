@@ -28,7 +28,12 @@ Partial Class frmMenuPrincipal
         Me.mnuCambiarUsuario = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuSalir = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuCatalogos = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuProveedores = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuInventario = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuClientes = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuAlmacen = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuAlmDocumentos = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuAlmInventarioFisico = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuVentas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuVtaFacturas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuVtaRemisiones = New System.Windows.Forms.ToolStripMenuItem()
@@ -38,6 +43,9 @@ Partial Class frmMenuPrincipal
         Me.mnuVtaNCDirecta = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuCompras = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuComCompras = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuComCompras20 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuComOrdenes = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuComDevoluciones = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuCuentas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuCxC = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuMovimientosCxC = New System.Windows.Forms.ToolStripMenuItem()
@@ -46,7 +54,20 @@ Partial Class frmMenuPrincipal
         Me.mnuMovimientosCxP = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuCuadraCxP = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPOS = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSVenta = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOS2024 = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuReportes = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuRepGraficas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuGrafAcumulado = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuGrafKardex = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuGrafRelaciones = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuGrafTops = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuGrafVentas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuGrafEjemplo = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuEstABC = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuEstFacturacion = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuEstTops = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuEstVentas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRepProveedoresGeneral = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRepComprasGeneral = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRepComprasDetallado = New System.Windows.Forms.ToolStripMenuItem()
@@ -65,6 +86,7 @@ Partial Class frmMenuPrincipal
         Me.mnuFormasPago = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuHerrGeneral = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuHerr2018 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuEtiquetasZebra = New System.Windows.Forms.ToolStripMenuItem()
         Me.StatusStrip1 = New System.Windows.Forms.StatusStrip()
         Me.lblEmpresa = New System.Windows.Forms.ToolStripStatusLabel()
         Me.lblUsuario = New System.Windows.Forms.ToolStripStatusLabel()
@@ -74,7 +96,7 @@ Partial Class frmMenuPrincipal
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuArchivo, Me.mnuCatalogos, Me.mnuVentas, Me.mnuCompras, Me.mnuCuentas, Me.mnuPOS, Me.mnuReportes, Me.mnuConfiguracion, Me.mnuHerramientas})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuArchivo, Me.mnuCatalogos, Me.mnuVentas, Me.mnuCompras, Me.mnuAlmacen, Me.mnuCuentas, Me.mnuPOS, Me.mnuReportes, Me.mnuConfiguracion, Me.mnuHerramientas})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(1008, 24)
@@ -104,14 +126,40 @@ Partial Class frmMenuPrincipal
         '
         'mnuCatalogos
         '
-        Me.mnuCatalogos.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuInventario})
+        Me.mnuCatalogos.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuInventario, Me.mnuClientes, Me.mnuProveedores})
         Me.mnuCatalogos.Name = "mnuCatalogos"
         Me.mnuCatalogos.Text = "&Catálogos"
+        '
+        'mnuProveedores
+        '
+        Me.mnuProveedores.Name = "mnuProveedores"
+        Me.mnuProveedores.Text = "Proveedores"
         '
         'mnuInventario
         '
         Me.mnuInventario.Name = "mnuInventario"
         Me.mnuInventario.Text = "&Inventario"
+        '
+        'mnuClientes
+        '
+        Me.mnuClientes.Name = "mnuClientes"
+        Me.mnuClientes.Text = "C&lientes"
+        '
+        'mnuAlmacen
+        '
+        Me.mnuAlmacen.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuAlmDocumentos, Me.mnuAlmInventarioFisico})
+        Me.mnuAlmacen.Name = "mnuAlmacen"
+        Me.mnuAlmacen.Text = "Al&macén"
+        '
+        'mnuAlmDocumentos
+        '
+        Me.mnuAlmDocumentos.Name = "mnuAlmDocumentos"
+        Me.mnuAlmDocumentos.Text = "&Documentos de almacén"
+        '
+        'mnuAlmInventarioFisico
+        '
+        Me.mnuAlmInventarioFisico.Name = "mnuAlmInventarioFisico"
+        Me.mnuAlmInventarioFisico.Text = "Inventario &físico"
         '
         'mnuVentas
         '
@@ -151,7 +199,7 @@ Partial Class frmMenuPrincipal
         '
         'mnuCompras
         '
-        Me.mnuCompras.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuComCompras})
+        Me.mnuCompras.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuComCompras, Me.mnuComCompras20, Me.mnuComOrdenes, Me.mnuComDevoluciones})
         Me.mnuCompras.Name = "mnuCompras"
         Me.mnuCompras.Text = "C&ompras"
         '
@@ -159,6 +207,21 @@ Partial Class frmMenuPrincipal
         '
         Me.mnuComCompras.Name = "mnuComCompras"
         Me.mnuComCompras.Text = "Compras"
+        '
+        'mnuComCompras20
+        '
+        Me.mnuComCompras20.Name = "mnuComCompras20"
+        Me.mnuComCompras20.Text = "Compra 2.0"
+        '
+        'mnuComOrdenes
+        '
+        Me.mnuComOrdenes.Name = "mnuComOrdenes"
+        Me.mnuComOrdenes.Text = "Órdenes de compra"
+        '
+        'mnuComDevoluciones
+        '
+        Me.mnuComDevoluciones.Name = "mnuComDevoluciones"
+        Me.mnuComDevoluciones.Text = "Devoluciones de compra"
         '
         'mnuCuentas
         '
@@ -168,14 +231,81 @@ Partial Class frmMenuPrincipal
         '
         'mnuPOS
         '
+        Me.mnuPOS.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPOSVenta, Me.mnuPOS2024})
         Me.mnuPOS.Name = "mnuPOS"
         Me.mnuPOS.Text = "&Punto de Venta"
         '
+        'mnuPOSVenta
+        '
+        Me.mnuPOSVenta.Name = "mnuPOSVenta"
+        Me.mnuPOSVenta.Text = "&Venta"
+        '
+        'mnuPOS2024
+        '
+        Me.mnuPOS2024.Name = "mnuPOS2024"
+        Me.mnuPOS2024.Text = "Venta &2024"
+        '
         'mnuReportes
         '
-        Me.mnuReportes.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuRepComprasGeneral, Me.mnuRepComprasDetallado, Me.mnuRepProveedoresGeneral})
+        Me.mnuReportes.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuRepComprasGeneral, Me.mnuRepComprasDetallado, Me.mnuRepProveedoresGeneral, Me.mnuRepGraficas})
         Me.mnuReportes.Name = "mnuReportes"
         Me.mnuReportes.Text = "&Reportes"
+        '
+        'mnuRepGraficas
+        '
+        Me.mnuRepGraficas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuGrafAcumulado, Me.mnuGrafKardex, Me.mnuGrafRelaciones, Me.mnuGrafTops, Me.mnuGrafVentas, Me.mnuGrafEjemplo, Me.mnuEstABC, Me.mnuEstFacturacion, Me.mnuEstTops, Me.mnuEstVentas})
+        Me.mnuRepGraficas.Name = "mnuRepGraficas"
+        Me.mnuRepGraficas.Text = "Gráficas y estadísticas"
+        '
+        'mnuGrafAcumulado
+        '
+        Me.mnuGrafAcumulado.Name = "mnuGrafAcumulado"
+        Me.mnuGrafAcumulado.Text = "Gráficas: acumulado de ventas"
+        '
+        'mnuGrafKardex
+        '
+        Me.mnuGrafKardex.Name = "mnuGrafKardex"
+        Me.mnuGrafKardex.Text = "Gráficas: kardex de producto"
+        '
+        'mnuGrafRelaciones
+        '
+        Me.mnuGrafRelaciones.Name = "mnuGrafRelaciones"
+        Me.mnuGrafRelaciones.Text = "Gráficas: compras, ventas y ajustes"
+        '
+        'mnuGrafTops
+        '
+        Me.mnuGrafTops.Name = "mnuGrafTops"
+        Me.mnuGrafTops.Text = "Gráficas: productos más vendidos"
+        '
+        'mnuGrafVentas
+        '
+        Me.mnuGrafVentas.Name = "mnuGrafVentas"
+        Me.mnuGrafVentas.Text = "Gráficas: ventas por usuario"
+        '
+        'mnuGrafEjemplo
+        '
+        Me.mnuGrafEjemplo.Name = "mnuGrafEjemplo"
+        Me.mnuGrafEjemplo.Text = "Gráficas: ejemplo del control"
+        '
+        'mnuEstABC
+        '
+        Me.mnuEstABC.Name = "mnuEstABC"
+        Me.mnuEstABC.Text = "Estadísticas: clasificación ABC"
+        '
+        'mnuEstFacturacion
+        '
+        Me.mnuEstFacturacion.Name = "mnuEstFacturacion"
+        Me.mnuEstFacturacion.Text = "Estadísticas: facturación"
+        '
+        'mnuEstTops
+        '
+        Me.mnuEstTops.Name = "mnuEstTops"
+        Me.mnuEstTops.Text = "Estadísticas: 50 productos más vendidos"
+        '
+        'mnuEstVentas
+        '
+        Me.mnuEstVentas.Name = "mnuEstVentas"
+        Me.mnuEstVentas.Text = "Estadísticas: ventas por día"
         '
         'mnuRepProveedoresGeneral
         '
@@ -259,7 +389,7 @@ Partial Class frmMenuPrincipal
         Me.mnuHerramientas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuRestaurar})
         Me.mnuHerramientas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCuadraCxC})
         Me.mnuHerramientas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCuadraCxP})
-        Me.mnuHerramientas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuHerrGeneral, Me.mnuHerr2018})
+        Me.mnuHerramientas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuHerrGeneral, Me.mnuHerr2018, Me.mnuEtiquetasZebra})
         Me.mnuHerramientas.Name = "mnuHerramientas"
         Me.mnuHerramientas.Text = "&Herramientas"
         '
@@ -302,6 +432,11 @@ Partial Class frmMenuPrincipal
         '
         Me.mnuHerr2018.Name = "mnuHerr2018"
         Me.mnuHerr2018.Text = "Herramientas 2018"
+        '
+        'mnuEtiquetasZebra
+        '
+        Me.mnuEtiquetasZebra.Name = "mnuEtiquetasZebra"
+        Me.mnuEtiquetasZebra.Text = "Etiquetas Zebra"
         '
         'StatusStrip1
         '
@@ -347,7 +482,12 @@ Partial Class frmMenuPrincipal
     Friend WithEvents mnuCambiarUsuario As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuSalir As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCatalogos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuProveedores As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuInventario As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuClientes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAlmacen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAlmDocumentos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAlmInventarioFisico As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuVentas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuVtaFacturas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuVtaRemisiones As System.Windows.Forms.ToolStripMenuItem
@@ -357,6 +497,9 @@ Partial Class frmMenuPrincipal
     Friend WithEvents mnuVtaNCDirecta As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCompras As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuComCompras As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuComCompras20 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuComOrdenes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuComDevoluciones As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCuentas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCxC As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuMovimientosCxC As System.Windows.Forms.ToolStripMenuItem
@@ -365,7 +508,20 @@ Partial Class frmMenuPrincipal
     Friend WithEvents mnuMovimientosCxP As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCuadraCxP As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuPOS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSVenta As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOS2024 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuReportes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRepGraficas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGrafAcumulado As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGrafKardex As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGrafRelaciones As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGrafTops As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGrafVentas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGrafEjemplo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEstABC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEstFacturacion As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEstTops As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEstVentas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuRepProveedoresGeneral As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuRepComprasGeneral As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuRepComprasDetallado As System.Windows.Forms.ToolStripMenuItem
@@ -384,6 +540,7 @@ Partial Class frmMenuPrincipal
     Friend WithEvents mnuFormasPago As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuHerrGeneral As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuHerr2018 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEtiquetasZebra As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
     Friend WithEvents lblEmpresa As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents lblUsuario As System.Windows.Forms.ToolStripStatusLabel

@@ -43,11 +43,39 @@ Public Class frmMenuPrincipal
     '       Forma.Show()
     '   End Sub
 
+    ' 012 point of sale: the keyboard POS (clsPOS.Mostrar, frmPOS) and POS 2024 (clsPOS.Mostrar2018, frmPOS2024).
+    Private Sub mnuPOSVenta_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSVenta.Click
+        If Not Acceso.Acceso(650, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.Mostrar()
+    End Sub
+
+    Private Sub mnuPOS2024_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOS2024.Click
+        If Not Acceso.Acceso(651, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.Mostrar2018()
+    End Sub
+
     ' 006 purchase documents: each Compras entry opens the list of its family (clsCompras.VerCompras), with the
     ' permission of that list's first button; the list's Nuevo opens the capture form (clsCompras.Mostrar). The
-    ' orders (951, OrdenesCompra) and returns (1051, DevCompra) entries join when 007 builds: their screens are 007's.
+    ' orders (951, OrdenesCompra) and returns (1051, DevCompra) open 007's screens from there.
     Private Sub mnuComCompras_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuComCompras.Click
         VerCompras(1001, clsCompras.clsCompras.tipoDocumento.Compras)
+    End Sub
+
+    Private Sub mnuComOrdenes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuComOrdenes.Click
+        VerCompras(951, clsCompras.clsCompras.tipoDocumento.OrdenesCompra)
+    End Sub
+
+    Private Sub mnuComDevoluciones_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuComDevoluciones.Click
+        VerCompras(1051, clsCompras.clsCompras.tipoDocumento.DevCompra)
+    End Sub
+
+    ' 007 purchase 2.0: its capture form, nothing else opens it; the permission of the purchases list.
+    Private Sub mnuComCompras20_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuComCompras20.Click
+        If Not Acceso.Acceso(1001, True, "") Then Exit Sub
+        Dim Compra As New clsCompras20.frmCompra
+        Compra.Show()
     End Sub
 
     Private Sub VerCompras(ByVal Permiso As Integer, ByVal Tipo As clsCompras.clsCompras.tipoDocumento)
@@ -163,6 +191,97 @@ Public Class frmMenuPrincipal
         Forma.Show()
     End Sub
 
+    Private Sub mnuClientes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuClientes.Click
+        If Not Acceso.Acceso(1100, True, "") Then Exit Sub
+        Dim Forma As New clsClientes.frmCatalogoClientes
+        Forma.Show()
+    End Sub
+
+    ' 015 supplier catalogue: list, card, delete, views, smart filter, Excel and the reports tree (038).
+    Private Sub mnuProveedores_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuProveedores.Click
+        If Not Acceso.Acceso(1210, True, "") Then Exit Sub
+        Dim Forma As New clsProveedores.frmCatalogoProveedores
+        Forma.Show()
+    End Sub
+
+    ' 013 warehouse documents list (clsProcesos.VerListado); its Nuevo/Ver open the entry/exit screen, its tree the
+    ' 025 reports and the conversion and transfer processes.
+    Private Sub mnuAlmDocumentos_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuAlmDocumentos.Click
+        If Not Acceso.Acceso(540, True, "") Then Exit Sub
+        Dim Procesos As New clsProcesosAlmacen.clsProcesos
+        Procesos.VerListado()
+    End Sub
+
+    ' 013 physical count sheet by line or brand.
+    Private Sub mnuAlmInventarioFisico_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuAlmInventarioFisico.Click
+        If Not Acceso.Acceso(548, True, "") Then Exit Sub
+        Dim Forma As New clsProcesosAlmacen.frmFiltroInventarioFisico
+        Forma.Show()
+    End Sub
+
+    ' 004 sales charts and 033 statistics (Reportes > Gráficas y estadísticas). The 004 screens are DockContent
+    ' windows shown as ordinary forms; the chart demo (GeneralVentas) is a UserControl, shown in a plain form.
+    Private Sub mnuGrafAcumulado_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuGrafAcumulado.Click
+        If Not Acceso.Acceso(1501, True, "") Then Exit Sub
+        Dim Forma As New clsCharts.frmAcumulado
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuGrafKardex_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuGrafKardex.Click
+        If Not Acceso.Acceso(1502, True, "") Then Exit Sub
+        Dim Forma As New clsCharts.frmKardex
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuGrafRelaciones_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuGrafRelaciones.Click
+        If Not Acceso.Acceso(1503, True, "") Then Exit Sub
+        Dim Forma As New clsCharts.frmRelaciones
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuGrafTops_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuGrafTops.Click
+        If Not Acceso.Acceso(1504, True, "") Then Exit Sub
+        Dim Forma As New clsCharts.frmTops
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuGrafVentas_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuGrafVentas.Click
+        If Not Acceso.Acceso(1505, True, "") Then Exit Sub
+        Dim Forma As New clsCharts.frmVentas
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuGrafEjemplo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuGrafEjemplo.Click
+        If Not Acceso.Acceso(1506, True, "") Then Exit Sub
+        Dim Forma As New Form With {.Text = "Gráficas", .Size = New Size(900, 600)}
+        Forma.Controls.Add(New clsCharts.GeneralVentas With {.Dock = DockStyle.Fill})
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuEstABC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuEstABC.Click
+        If Not Acceso.Acceso(1511, True, "") Then Exit Sub
+        Dim Forma As New clsEstadisticas.frmABC
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuEstFacturacion_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuEstFacturacion.Click
+        If Not Acceso.Acceso(1512, True, "") Then Exit Sub
+        Dim Forma As New clsEstadisticas.frmEstadisticasFact
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuEstTops_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuEstTops.Click
+        If Not Acceso.Acceso(1513, True, "") Then Exit Sub
+        Dim Forma As New clsEstadisticas.frmTops
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuEstVentas_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuEstVentas.Click
+        If Not Acceso.Acceso(1514, True, "") Then Exit Sub
+        Dim Forma As New clsEstadisticas.frmVentas
+        Forma.Show()
+    End Sub
+
     '-------------------------CONFIGURACION-------------------------
     Private Sub mnuParametros_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuParametros.Click
         If Not Acceso.Acceso(1302, True, "") Then Exit Sub
@@ -232,7 +351,7 @@ Public Class frmMenuPrincipal
         Forma.Show()
     End Sub
 
-    ' 041 tools (recalculations, imports, audit, Zebra labels, backup) and the 2018 tools.
+    ' 041 tools (recalculations, imports, audit, backup) and the 2018 tools.
     Private Sub mnuHerrGeneral_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHerrGeneral.Click
         If Not Acceso.Acceso(1311, True, "") Then Exit Sub
         Dim Forma As New frmHerramientas
@@ -242,6 +361,13 @@ Public Class frmMenuPrincipal
     Private Sub mnuHerr2018_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHerr2018.Click
         If Not Acceso.Acceso(1312, True, "") Then Exit Sub
         Dim Forma As New frmTools2018
+        Forma.Show()
+    End Sub
+
+    ' 041 Zebra labels (its button in frmHerramientas is hidden in the given layout).
+    Private Sub mnuEtiquetasZebra_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEtiquetasZebra.Click
+        If Not Acceso.Acceso(1313, True, "") Then Exit Sub
+        Dim Forma As New frmEtiquetasZebra
         Forma.Show()
     End Sub
 

@@ -15,6 +15,7 @@ Public Class clsAyudaInventario
         FacturasProveedor
         Inventario
         Ajustes
+        Factura
     End Enum
 
     Public TD As TipoDocto = TipoDocto.Ninguno

@@ -54,9 +54,10 @@ sealed class Database
         conn.CreateFunction("like", (string pattern, object value) => Like(pattern, value, null), true);
         conn.CreateFunction("like", (string pattern, object value, string esc) => Like(pattern, value, esc), true);
         // Bodies of these two server functions are not in the program; read here from CXC (see README).
-        // TraerAbonosFecha(cliente, referencia, 'A' abonos (TABONO) | 'C' cargos (TCARGO), fecha): movements of the document up to the date.
+        // TraerAbonosFecha(cliente, referencia, 'A' abonos (TABONO) | 'C' cargos (TCARGO), fecha): movements of the document up to
+        // the date that are not detail rows; the aging report (016 frmAntiguedadCxC) adds the detail rows itself (DameAbonos).
         conn.CreateFunction("TraerAbonosFecha", (object cli, object refe, object tipo, object fecha) =>
-            Scalar("SELECT SUM(MOVIMIENTO) FROM CXC WHERE CLIENTE = ?1 AND REFERENCIA = ?2 AND CABEZA = 0 AND STATUS = 'A' AND " +
+            Scalar("SELECT SUM(MOVIMIENTO) FROM CXC WHERE CLIENTE = ?1 AND REFERENCIA = ?2 AND CABEZA = 0 AND DETALLE = 0 AND STATUS = 'A' AND " +
                    ("C".Equals(System.Convert.ToString(tipo)?.Trim(), StringComparison.OrdinalIgnoreCase) ? "TCARGO" : "TABONO") + " = 1 AND FECHA <= ?3",
                    cli, refe, TSql.NormDate(System.Convert.ToString(fecha) ?? "") ?? fecha));
         // TraerDevolucionesPorAplicar(cuenta, referencia): open balance of the abono documents (returns) of that account and reference.

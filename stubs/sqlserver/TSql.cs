@@ -112,6 +112,7 @@ static class TSql
             if (kind is "BACKUP" or "RESTORE" or "SET" or "USE" or "PRINT") { res.Add(new Stmt { Kind = kind, Toks = st }); continue; }
             var t = Common(st, dbName, databases);
             Top(t);
+            OrderByNames(t);
             NestedJoins(t);
             var dateParams = Dates(t, isDateCol);
             if (kind == "DELETE") t = DeleteJoin(t);
@@ -177,6 +178,37 @@ static class TSql
             int depth = 0, e = j;
             for (; e < t.Count; e++) { if (t[e].Is("(")) depth++; else if (t[e].Is(")")) { if (depth == 0) break; depth--; } }
             t.Insert(e, new Tok(" ", "LIMIT " + string.Concat(expr).Trim(), T.Raw));
+        }
+    }
+
+    // ORDER BY NAME where the select list has T.NAME (no alias): SQL Server takes the select-list column, SQLite
+    // resolves NAME over the joined tables ("ambiguous column name"); the name is qualified as in the select list.
+    static void OrderByNames(List<Tok> t)
+    {
+        var selects = new Stack<(int depth, int start)>(); int depth = 0;
+        for (int i = 0; i < t.Count; i++)
+        {
+            if (t[i].Is("(")) depth++; else if (t[i].Is(")")) depth--;
+            if (t[i].Is("SELECT")) { while (selects.Count > 0 && selects.Peek().depth >= depth) selects.Pop(); selects.Push((depth, i + 1)); }
+            if (!t[i].Is("ORDER") || i + 1 >= t.Count || !t[i + 1].Is("BY") || selects.Count == 0) continue;
+            while (selects.Count > 0 && selects.Peek().depth > depth) selects.Pop();
+            if (selects.Count == 0 || selects.Peek().depth != depth) continue;
+            // the select list's items, split at top-level commas, up to FROM
+            var items = new List<List<Tok>> { new() };
+            for (int k = selects.Peek().start, d = 0; k < i && !(d == 0 && t[k].Is("FROM")); k++)
+            {
+                if (t[k].Is("(")) d++; else if (t[k].Is(")")) d--;
+                if (d == 0 && t[k].Is(",")) items.Add(new()); else items[^1].Add(t[k]);
+            }
+            for (int k = i + 2, d = 0; k < t.Count; k++)
+            {
+                if (t[k].Is("(")) d++; else if (t[k].Is(")")) { if (d == 0) break; d--; }
+                if (d != 0 || t[k].Type is not (T.Word or T.Brk) || !(t[k - 1].Is("BY") || t[k - 1].Is(",")) || (k + 1 < t.Count && t[k + 1].Is("."))) continue;
+                var name = t[k].Name;
+                if (items.Any(it => it.Count > 1 && it[^1].Type is T.Word or T.Brk && it[^1].Name.Equals(name, StringComparison.OrdinalIgnoreCase) && !it[^2].Is("."))) continue; // an alias
+                var col = items.FirstOrDefault(it => it.Count > 2 && it[^2].Is(".") && it[^1].Name.Equals(name, StringComparison.OrdinalIgnoreCase) && it.All(x => x.Type is T.Word or T.Brk || x.Is(".")));
+                if (col != null) t[k] = new Tok(t[k].Ws, string.Concat(col).Trim(), T.Raw);
+            }
         }
     }
 

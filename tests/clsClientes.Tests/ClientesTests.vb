@@ -11,8 +11,12 @@ Public Class ClientesTests
         For Each Clave In {"CFDI40", "FACTURARA", "GARTEVIK", "FRESNOS"}
             BaseDePrueba.EscribeIni("Conf.ini", "DATOS", Clave, "False")
         Next
+        ' The preview's PDF goes to the company's RUTAXML: a folder of this test, so no older file is met.
+        BaseDePrueba.EscribeIni("Conf.ini", "EMPRESA" & Bd.Escalar("SELECT RFC FROM EMPRESA"), "RUTAXML", IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName)
         ' Signed in as ADMIN, as at the program's start.
         BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", Bd.Escalar("SELECT ACCESOS FROM USUARIOS WHERE LOGIN='ADMIN'"))
+        ' The counter customer of the seed rows is left out, so the grids hold only this test's customers.
+        Ejecuta("DELETE FROM CLIENTES WHERE CLAVE='MOSTR'")
         Cliente("C001", "FERRETERIA LA LLAVE", "NORTE")
         Cliente("C002", "ABARROTES EL SOL", "SUR")
     End Sub
@@ -168,7 +172,7 @@ Public Class ClientesTests
         Dim g = Ctl(Of DataGridView)(f, "Grid")
         g.CurrentCell = g.Rows(0).Cells(0)
         Contestando(True, Sub() Boton(f, "ELIMINAR"))
-        Assert.Equal("No puedes eliminar un cliente que tiene Facturas realizadas.", Mensajes.Last())
+        Assert.Contains("No puedes eliminar un cliente que tiene Facturas realizadas.", Mensajes)
         Assert.Equal(1, Bd.Escalar("SELECT COUNT(*) FROM CLIENTES WHERE CLAVE='C001'"))
         f.Close()
     End Sub

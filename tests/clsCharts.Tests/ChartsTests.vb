@@ -1,0 +1,76 @@
+Imports Xunit
+Imports ClassLibrary1
+Imports AxXtremeChartControl
+
+' The sales charts through their own screens, on a company database made from Esquema.sql with the sales of
+' VentasDePrueba (1,395.00 over three days).
+Public Class ChartsTests
+    Implements IClassFixture(Of BaseDePrueba)
+
+    Public Sub New(ByVal Base As BaseDePrueba)
+        VentasDePrueba.Carga(Base)
+        ' the point-of-sale setting "active sales" (frmParametrosPOS), which the profit screens filter by
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "True")
+    End Sub
+
+    Private Shared Function Abre(ByVal F As Form) As Form
+        F.Show()
+        C(Of UserControl1)(F, "txtFechaIni").Fecha = Date.Today.AddDays(-3)
+        C(Of UserControl1)(F, "txtFechaFin").Fecha = Date.Today
+        Return F
+    End Function
+
+    ' 004.1: the profit of the period, and its pie of cost against profit.
+    <Fact>
+    Public Sub Acumulado_UtilidadDelPeriodoYSuPastel()
+        Dim F = Abre(New Global.clsCharts.frmAcumulado)
+        C(Of Button)(F, "btnMostrar").PerformClick()
+        Assert.Equal(1395.0, CDbl(C(Of UserControl1)(F, "txtPrecio").Texto))
+        Assert.Equal(470.0, CDbl(C(Of UserControl1)(F, "txtUtilidad").Texto))
+        Assert.Equal(2, C(Of AxChartControl)(F, "ChartControl").Content.Series(0).Points.Count)
+        F.Close()
+    End Sub
+
+    ' 004.2: the kardex adds up the purchases and the sales of each product in the period.
+    <Fact>
+    Public Sub Kardex_ComprasYVentasDelPeriodo()
+        Dim F = Abre(New Global.clsCharts.frmKardex)
+        C(Of Button)(F, "btnMostrar").PerformClick()
+        Assert.Equal(1600.0, CDbl(C(Of UserControl1)(F, "txtCompras").Texto))
+        Assert.Equal(925.0, CDbl(C(Of UserControl1)(F, "txtVentas").Texto))
+        F.Close()
+    End Sub
+
+    ' 004.3: purchases, sales and adjustments of a supplier's products give each one's final stock.
+    <Fact>
+    Public Sub Relaciones_ExistenciaFinalPorProducto()
+        Dim F = Abre(New Global.clsCharts.frmRelaciones)
+        C(Of UserControl1)(F, "txtProveedor").Texto = "1"
+        C(Of Button)(F, "btnMostrar").PerformClick()
+        Dim Filas = C(Of DataGridView)(F, "grid").Rows.Cast(Of DataGridViewRow)().ToDictionary(Function(r) CStr(r.Cells("CODIGO").Value), Function(r) CDbl(r.Cells("FINAL").Value))
+        Assert.Equal(17.0, Filas("AZU01"))
+        Assert.Equal(14.0, Filas("CAF01"))
+        F.Close()
+    End Sub
+
+    ' 004.5: the sales of each day, their sum and the day bars.
+    <Fact>
+    Public Sub Ventas_AcumuladoYBarrasPorDia()
+        Dim F = Abre(New Global.clsCharts.frmVentas)
+        C(Of Button)(F, "btnMostrar").PerformClick()
+        Assert.Equal(1395.0, CDbl(C(Of Label)(F, "lblAcumulado").Text))
+        Assert.Equal(3, C(Of AxChartControl)(F, "ChartControl").Content.Series(0).Points.Count)
+        F.Close()
+    End Sub
+
+    ' 004.6: the chart sample draws the population of four states.
+    <Fact>
+    Public Sub Ejemplo_CuatroSeries()
+        Dim Muestra As New Global.clsCharts.GeneralVentas
+        Dim F As New Form
+        F.Controls.Add(Muestra)
+        F.Show()
+        Assert.Equal(4, C(Of AxChartControl)(F, "ChartControl").Content.Series.Count)
+        F.Close()
+    End Sub
+End Class

@@ -1,0 +1,161 @@
+Imports Xunit
+Imports ClassLibrary1
+
+Public Class Compras20Tests
+    Implements IClassFixture(Of BaseDePrueba)
+
+    Private ReadOnly Base As BaseDePrueba
+    Private ReadOnly Mensajes As New List(Of String)
+    Private Const Privado As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+
+    Public Sub New(ByVal Base As BaseDePrueba)
+        Me.Base = Base
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CADENACONEXION", Base.Cadena)
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "USUARIO", "ADMIN")
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", CStr(Base.Escalar("SELECT ACCESOS FROM USUARIOS WHERE LOGIN = 'ADMIN'")))
+        If Base.Escalar("SELECT COUNT(*) FROM PROVEEDORES") = 0 Then
+            Base.Escalar("INSERT INTO PROVEEDORES (CLAVE, NOMBRE, DIAS_CREDITO, DESCTO_BASE) VALUES ('P1', 'ACEROS DEL NORTE', 30, 0)")
+            Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, EXISTENCIA, ULT_COSTO, COSTO_PROM, P_IVA, P_IEPS, TIPO) VALUES ('T1', 'TORNILLO', 'PZA', 10, 11.6, 10, 16, 0, 'P')")
+            Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, EXISTENCIA, ULT_COSTO, COSTO_PROM, P_IVA, P_IEPS, TIPO) VALUES ('T2', 'TUERCA', 'PZA', 0, 0, 0, 16, 0, 'P')")
+        End If
+    End Sub
+
+    Private Shared Function Ctl(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
+        Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
+    End Function
+
+    Private Shared Sub Llama(ByVal F As Object, ByVal Metodo As String, ParamArray Args() As Object)
+        F.GetType().GetMethod(Metodo, Privado).Invoke(F, Args)
+    End Sub
+
+    ''' <summary>Runs the action answering what it opens: message boxes (Yes where there is one), the payment
+    ''' form (cash), the purchase picker of a return (its first purchase) and the print dialog (mini printer).</summary>
+    Private Sub Contestando(ByVal Accion As Action)
+        Dim Limite = Now.AddSeconds(20)
+        Using Reloj As New Timer With {.Interval = 150}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each F In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible).ToList()
+                                           If F.Name = "frmMensaje" Then
+                                               Mensajes.Add(Ctl(Of Label)(F, "lblMensaje").Text)
+                                               Ctl(Of Button)(F, If(Ctl(Of Button)(F, "btnSi").Visible, "btnSi", "btnCerrar")).PerformClick()
+                                           ElseIf F.GetType().Name = "MessageBoxForm" Then
+                                               F.Close()
+                                           ElseIf F.Name = "frmFormaPago" Then
+                                               Ctl(Of RadioButton)(F, "optContado").Checked = True
+                                               Ctl(Of Button)(F, "btnAceptar").PerformClick()
+                                           ElseIf F.Name = "frmImprimir" Then
+                                               Ctl(Of RadioButton)(F, "radMini").Checked = True
+                                               Ctl(Of Button)(F, "btnAceptar").PerformClick()
+                                           ElseIf F.Name = "frmReferenciasDevsCompra" Then
+                                               Ctl(Of Button)(F, "btnAceptar").PerformClick()
+                                           ElseIf Now > Limite AndAlso F.Modal Then
+                                               F.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Accion()
+        End Using
+    End Sub
+
+    ''' <summary>Supplier P1 and the lines (code, quantity, cost) typed as the capture boxes take them.</summary>
+    Private Sub Captura(ByVal F As Form, ParamArray Lineas() As Object)
+        Ctl(Of UserControl1)(F, "txtProveedor").Texto = "P1"
+        Llama(F, "DatosProveedor")
+        For i As Integer = 0 To Lineas.Length - 1 Step 3
+            Ctl(Of UserControl1)(F, "txtCodigo").Texto = Lineas(i)
+            Llama(F, "txtCodigo_Avanza")
+            Ctl(Of UserControl1)(F, "txtCantidad").Valor = Lineas(i + 1)
+            Ctl(Of UserControl1)(F, "txtCosto").Valor = Lineas(i + 2)
+            Contestando(Sub() Llama(F, If(Ctl(Of UserControl1)(F, "txtPDescto").Visible, "txtPDescto_Avanza", "txtCosto_Avanza")))
+        Next
+    End Sub
+
+    Private Function Inv(ByVal Codigo As String) As Double
+        Return CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO = '" & Codigo & "'"))
+    End Function
+
+    Private Function Compra(ParamArray Lineas() As Object) As Form
+        Dim F As New Global.clsCompras20.frmCompra
+        F.Show()
+        Captura(F, Lineas)
+        Ctl(Of UserControl1)(F, "txtReferencia").Texto = "FAC-88"
+        Contestando(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
+        Return F
+    End Function
+
+    ' 007.1: a purchase 2.0 of two products is saved with both lines and raises their stock.
+    <Fact>
+    Public Sub Compra_GuardaPartidasYSubeExistencia()
+        Dim Antes1 = Inv("T1"), Antes2 = Inv("T2")
+        Dim Folios = CInt(Base.Escalar("SELECT COUNT(*) FROM COMPRAS_CAB"))
+        Using F = Compra("T1", 5, 20, "T2", 3, 4)
+        End Using
+        Assert.Contains("Compra registrada con éxito.", Mensajes)
+        Assert.Equal(Folios + 1, CInt(Base.Escalar("SELECT COUNT(*) FROM COMPRAS_CAB")))
+        Dim Id = Base.Escalar("SELECT MAX(ID) FROM COMPRAS_CAB")
+        Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM COMPRAS_PART WHERE IDDOCTO = " & Id)))
+        Assert.Equal(Math.Round((5 * 20 + 3 * 4) * 1.16, 2), Math.Round(CDbl(Base.Escalar("SELECT TOTAL FROM COMPRAS_CAB WHERE ID = " & Id)), 2))
+        Assert.Equal(Antes1 + 5, Inv("T1"))
+        Assert.Equal(Antes2 + 3, Inv("T2"))
+    End Sub
+
+    ' 007.2: a return against a purchase takes the returned quantity back out of stock and marks the purchase line.
+    <Fact>
+    Public Sub Devolucion_ContraUnaCompra_BajaExistencia()
+        Using C = Compra("T1", 4, 10, "T2", 2, 5)
+        End Using
+        Dim Antes1 = Inv("T1")
+        Dim Devs = CInt(Base.Escalar("SELECT COUNT(*) FROM DEVOLUCIONESCMPA_CAB"))
+        Using F As New Global.clsCompras20.frmDevCompra
+            F.Show()
+            Ctl(Of UserControl1)(F, "txtProveedor").Texto = "P1"
+            Llama(F, "DatosProveedor")
+            Contestando(Sub() Llama(F, "txtDoctoReferencia_btnClick"))
+            Dim G = Ctl(Of DataGridView)(F, "Grid")
+            G.Item("DEVOLUCION", 0).Value = 1
+            Llama(F, "Grid_CellEndEdit", G, New DataGridViewCellEventArgs(G.Columns("DEVOLUCION").Index, 0))
+            Contestando(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
+        End Using
+        Assert.Equal(Devs + 1, CInt(Base.Escalar("SELECT COUNT(*) FROM DEVOLUCIONESCMPA_CAB")))
+        Assert.Equal(Antes1 - 1, Inv("T1"))
+    End Sub
+
+    ' 007.3: a purchase order of two products is saved with its lines and leaves the stock alone.
+    <Fact>
+    Public Sub OrdenDeCompra_GuardaPartidas()
+        Dim Antes1 = Inv("T1")
+        Using F As New Global.clsCompras20.frmOrdenCompra
+            F.Show()
+            Captura(F, "T1", 6, 9, "T2", 10, 2)
+            Contestando(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
+        End Using
+        Assert.Contains("Orden de compra registrada con éxito.", Mensajes)
+        Dim Id = Base.Escalar("SELECT MAX(ID) FROM ORDENES_CAB")
+        Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM ORDENES_PART WHERE IDDOCTO = " & Id)))
+        Assert.Equal(Antes1, Inv("T1"))
+    End Sub
+
+    ' 007.4: the saved purchase prints on the mini printer: supplier, lines and total on the ticket.
+    <Fact>
+    Public Sub Compra_ImprimeTicketEnMiniprinter()
+        Using F = Compra("T1", 2, 15, "T2", 1, 7)
+            Dim Texto = TextoImpreso(Sub() Contestando(Sub() Ctl(Of Button)(F, "btnImprimir").PerformClick()))
+            Assert.Contains("ACEROS DEL NORTE", Texto)
+            Assert.Contains("TORNILLO", Texto)
+            Assert.Contains("TUERCA", Texto)
+        End Using
+    End Sub
+
+    ' A purchase order without a supplier is refused before anything is written.
+    <Fact>
+    Public Sub OrdenSinProveedor_NoSeGuarda()
+        Dim Ordenes = CInt(Base.Escalar("SELECT COUNT(*) FROM ORDENES_CAB"))
+        Using F As New Global.clsCompras20.frmOrdenCompra
+            F.Show()
+            Contestando(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
+        End Using
+        Assert.Contains("Debes especificar un proveedor valido.", Mensajes)
+        Assert.Equal(Ordenes, CInt(Base.Escalar("SELECT COUNT(*) FROM ORDENES_CAB")))
+    End Sub
+End Class

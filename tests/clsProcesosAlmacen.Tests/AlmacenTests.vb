@@ -1,0 +1,162 @@
+Imports Xunit
+
+Public Class AlmacenTests
+    Implements IClassFixture(Of BaseDePrueba)
+
+    Private ReadOnly Base As BaseDePrueba
+    Private ReadOnly Mensajes As New List(Of String)
+
+    Public Sub New(ByVal Base As BaseDePrueba)
+        Me.Base = Base
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CADENACONEXION", Base.Cadena)
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "USUARIO", "ADMIN")
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", CStr(Base.Escalar("SELECT ACCESOS FROM USUARIOS WHERE LOGIN = 'ADMIN'")))
+        If Base.Escalar("SELECT COUNT(*) FROM INVENTARIO WHERE CODIGO = 'T1'") = 0 Then
+            Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, EXISTENCIA, ULT_COSTO, COSTO_PROM, P_IVA, P_IEPS, TIPO) VALUES ('T1', 'TORNILLO', 'PZA', 10, 11.6, 10, 16, 0, 'P')")
+            Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, EXISTENCIA, ULT_COSTO, COSTO_PROM, P_IVA, P_IEPS, TIPO) VALUES ('T2', 'TUERCA', 'PZA', 4, 5, 5, 16, 0, 'P')")
+        End If
+    End Sub
+
+    Private Shared Function Ctl(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
+        Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
+    End Function
+
+    ''' <summary>Runs the action closing the message boxes it opens (Yes where there is one).</summary>
+    Private Sub Contestando(ByVal Accion As Action)
+        Using Reloj As New Timer With {.Interval = 150}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each F In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible).ToList()
+                                           If F.Name = "frmMensaje" Then
+                                               Mensajes.Add(Ctl(Of Label)(F, "lblMensaje").Text)
+                                               Ctl(Of Button)(F, If(Ctl(Of Button)(F, "btnSi").Visible, "btnSi", "btnCerrar")).PerformClick()
+                                           ElseIf F.GetType().Name = "MessageBoxForm" OrElse F.Modal Then
+                                               F.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Accion()
+        End Using
+    End Sub
+
+    ' 013.2: a new entry (ENT) from the documents list's Nuevo, with two lines, raises the stock of both.
+    <Fact>
+    Public Sub Entrada_DosPartidas_SubeExistencias()
+        Dim Antes1 As Double = Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")
+        Dim Antes2 As Double = Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T2'")
+        Dim Antes = Application.OpenForms.Cast(Of Form).ToList()
+        Contestando(Sub() Call New Global.clsProcesosAlmacen.clsProcesos().Proceso("ENT"))
+        Dim f As Global.clsProcesosAlmacen.frmESAlmacen20 = Application.OpenForms.OfType(Of Global.clsProcesosAlmacen.frmESAlmacen20).First(Function(x) Not Antes.Contains(x))
+        Contestando(Sub()
+                        f.LLenaRenglon("T1", 5, 0, 10, False)
+                        f.LLenaRenglon("T2", 3, 1, 5, False)
+                        Ctl(Of Button)(f, "btnAceptar").PerformClick()
+                    End Sub)
+        Assert.Equal(Antes1 + 5, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")))
+        Assert.Equal(Antes2 + 3, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T2'")))
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM DOCTOS_CAB WHERE DOCUMENTO='ENT'")))
+        f.Close()
+    End Sub
+
+    ' 013.2: an exit (SAL) with two lines lowers the stock of both; one for more than the stock is refused whole.
+    <Fact>
+    Public Sub Salida_DosPartidas_BajaExistencias_YRehusaSinExistencia()
+        Dim Antes1 As Double = Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")
+        Dim Antes2 As Double = Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T2'")
+        For Each Cantidad In {2, 1000}
+            Dim Antes = Application.OpenForms.Cast(Of Form).ToList()
+            Contestando(Sub() Call New Global.clsProcesosAlmacen.clsProcesos().Proceso("SAL"))
+            Dim f As Global.clsProcesosAlmacen.frmESAlmacen20 = Application.OpenForms.OfType(Of Global.clsProcesosAlmacen.frmESAlmacen20).First(Function(x) Not Antes.Contains(x))
+            Contestando(Sub()
+                            f.LLenaRenglon("T1", Cantidad, 0, 10, False)
+                            f.LLenaRenglon("T2", 1, 1, 5, False)
+                            Ctl(Of Button)(f, "btnAceptar").PerformClick()
+                        End Sub)
+            f.Close()
+        Next
+        Assert.Equal(Antes1 - 2, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")))
+        Assert.Equal(Antes2 - 1, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T2'")))
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM DOCTOS_CAB WHERE DOCUMENTO='SAL'")))
+    End Sub
+
+    ' 013.5: a transfer of two lines moves their stock from one warehouse to the other and saves a TRASP document.
+    <Fact>
+    Public Sub Traspaso_DosPartidas_MueveEntreBodegas()
+        Base.Escalar("INSERT INTO BODEGAS (BODEGA, PRIORIDAD) VALUES ('SUCURSAL', 2)")
+        Base.Escalar("INSERT INTO EXISTENCIAS (CODIGO, BODEGA, EXISTENCIA) VALUES ('T1', 'GENERAL', 10)")
+        Base.Escalar("INSERT INTO EXISTENCIAS (CODIGO, BODEGA, EXISTENCIA) VALUES ('T2', 'GENERAL', 4)")
+        Dim f As New Global.clsProcesosAlmacen.frmTraspaso
+        f.Show()
+        Dim G = Ctl(Of DataGridView)(f, "Grid")
+        Ctl(Of ComboBox)(f, "cboDestino").SelectedIndex = 1
+        Contestando(Sub()
+                        For Each Linea In {New Object() {"T1", 4}, New Object() {"T2", 1}}
+                            Dim R = G.Rows.Count - 1
+                            G.Rows.Insert(R, 1)
+                            For Each Col In {"CODIGO", "CANTIDAD"}
+                                G.Item(Col, R).Value = Linea(If(Col = "CODIGO", 0, 1))
+                                f.GetType().GetMethod("Grid_CellEndEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {G, New DataGridViewCellEventArgs(G.Columns(Col).Index, R)})
+                            Next
+                        Next
+                        Ctl(Of Button)(f, "btnAceptar").PerformClick()
+                    End Sub)
+        f.Close()
+        Assert.Equal(6.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM EXISTENCIAS WHERE CODIGO='T1' AND BODEGA='GENERAL'")))
+        Assert.Equal(1.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM EXISTENCIAS WHERE CODIGO='T2' AND BODEGA='SUCURSAL'")))
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM DOCTOS_CAB WHERE DOCUMENTO='TRASP'")))
+    End Sub
+
+    ' 013.1: the documents list opens from the entry class with its tree of reports and processes from MENUS (ALM).
+    <Fact>
+    Public Sub Listado_MuestraReportesYProcesos()
+        Dim Antes = Application.OpenForms.Cast(Of Form).ToList()
+        Contestando(Sub() Call New Global.clsProcesosAlmacen.clsProcesos().VerListado())
+        Dim f = Application.OpenForms.OfType(Of Global.clsProcesosAlmacen.frmListadoAlmacen).First(Function(x) Not Antes.Contains(x))
+        Dim Arbol = Ctl(Of TreeView)(f, "TreeView1")
+        Assert.Equal({"Reportes", "Procesos"}, Arbol.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
+        Assert.Equal({"GENERAL", "DETALLADO"}, Arbol.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) CStr(n.Tag)).ToArray())
+        f.Close()
+    End Sub
+
+    ' 013.7: the physical count sheet of one line lists that line's products with their stock.
+    <Fact>
+    Public Sub InventarioFisico_HojaDeUnaLinea()
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, LINEA, EXISTENCIA) VALUES ('P1', 'PINTURA', 'PINTURAS', 3)")
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, LINEA, EXISTENCIA) VALUES ('P2', 'BROCHA', 'PINTURAS', 8)")
+        Dim Hoja As New List(Of String)
+        Dim f As New Global.clsProcesosAlmacen.frmFiltroInventarioFisico
+        f.Show()
+        Ctl(Of ComboBox)(f, "cboLinea").Text = "PINTURAS"
+        Using Reloj As New Timer With {.Interval = 150}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each H In Application.OpenForms.OfType(Of Global.clsProcesosAlmacen.frmInventarioFisico).Where(Function(x) x.Visible).ToList()
+                                           Hoja.AddRange(H.Controls.Find("Grid", True).OfType(Of DataGridView)().First().Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells("CODIGO").Value & "=" & r.Cells("EXISTENCIA").Value)))
+                                           H.Close()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Ctl(Of Button)(f, "btnAcepar").PerformClick()
+        End Using
+        Assert.Equal({"P1=3", "P2=8"}, Hoja.ToArray())
+    End Sub
+
+    ' 013.6: a conversion of 2 packages of T1 holding 12 each takes 2 T1 out and puts 24 T2 in; an empty field is refused.
+    <Fact>
+    Public Sub Conversion_SacaPaquetesYMeteUnidades()
+        Dim Antes1 As Double = Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")
+        Dim Antes2 As Double = Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T2'")
+        For Each Codigo In {"", "T1"}
+            Using f As New Global.clsProcesosAlmacen.frmESConversion
+                f.Show()
+                Ctl(Of TextBox)(f, "txtCodigoSale").Text = Codigo
+                Ctl(Of TextBox)(f, "txtCantidadSale").Text = "2"
+                Ctl(Of TextBox)(f, "txtCodigoEntra").Text = "T2"
+                Ctl(Of TextBox)(f, "txtContenido").Text = "12"
+                Contestando(Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick())
+            End Using
+        Next
+        Assert.Equal("Debes indicar los dos códigos, la cantidad y el contenido.", Mensajes.First())
+        Assert.Equal(Antes1 - 2, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")))
+        Assert.Equal(Antes2 + 24, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T2'")))
+    End Sub
+End Class
