@@ -10,7 +10,7 @@ Public Class CxCTests
 
     Public Sub New(ByVal Base As BaseDePrueba)
         Me.Base = Base
-        If Base.Escalar("SELECT COUNT(*) FROM CLIENTES") = 0 Then
+        If Base.Escalar("SELECT COUNT(*) FROM CLIENTES WHERE CLAVE='C1'") = 0 Then
             Base.Escalar("INSERT INTO CLIENTES (CLAVE, NOMBRE, STATUS, SALDO) VALUES ('C1', 'FERRETERIA LUNA', 'A', 0)")
             Base.Escalar("INSERT INTO CLIENTES (CLAVE, NOMBRE, STATUS, SALDO) VALUES ('C2', 'ABARROTES SOL', 'A', 0)")
             Base.Escalar("INSERT INTO CLIENTES (CLAVE, NOMBRE, STATUS, SALDO) VALUES ('C3', 'TIENDA ROJA', 'A', 0)")

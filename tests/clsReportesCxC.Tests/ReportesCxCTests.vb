@@ -15,7 +15,7 @@ Public Class ReportesCxCTests
         Me.Base = Base
         IO.Directory.CreateDirectory(Carpeta)
         IO.File.WriteAllText(Formato, "")
-        If Base.Escalar("SELECT COUNT(*) FROM CLIENTES") = 0 Then
+        If Base.Escalar("SELECT COUNT(*) FROM CLIENTES WHERE CLAVE='C1'") = 0 Then
             Base.Escalar("INSERT INTO CLIENTES (CLAVE, NOMBRE, STATUS, SALDO) VALUES ('C1', 'FERRETERIA LUNA', 'A', 0)")
             Base.Escalar("INSERT INTO CLIENTES (CLAVE, NOMBRE, STATUS, SALDO) VALUES ('C2', 'ABARROTES SOL', 'A', 0)")
             Crea("CD", "C1", 1500, "R-1")
