@@ -65,6 +65,10 @@ Partial Public Class clsTimbrado
         ' named by the POS (012): an income CFDI
         Normal = 1
         efactura = 1
+        ' named by the sales (010): an income CFDI
+        Factura = 1
+        FFactura = 1
+        tFactura = 1
     End Enum
 
     ''' <summary>

@@ -449,7 +449,7 @@ Partial Public Class frmCompra
     End Sub
 
     Private Sub btnHistory_Click(sender As Object, e As EventArgs) Handles btnHistory.Click
-        Dim f As Object = Tardio("clsCxP.clsCxP")
+        Dim f As New clsCxP.clsCxP
         ' The document key is built as Serie-Folio, the same form used for txtDoctoReferencia.
         f.DetalleMovimientos(txtSerie.Texto & "-" & txtFolio.Texto, txtProveedor.Texto)
         f = Nothing

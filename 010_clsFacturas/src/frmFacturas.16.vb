@@ -279,4 +279,64 @@ Partial Public Class frmFacturas
         Me.Close()
     End Sub
 
+    ''' <summary>
+    ''' Stamps the saved invoice through 003's clsTimbrado with its lines and totals, as frmFacturaRemisiones does;
+    ''' once stamped the button shows the CFDI.
+    ''' </summary>
+    Private Sub btnCFDI_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCFDI.Click
+        Dim Fact As Object = Tardio("clsCFDI.clsTimbrado")
+        Fact.Serie = txtSerie.Texto
+        Fact.Folio = txtFolio.Texto
+        Fact.Cliente = txtCliente.Texto
+        Fact.TipoComprobante = TardioEnum("clsCFDI.clsTimbrado+tipoTimbrado", "Factura")
+        If btnCFDI.Text = "Ver CFDI" Then
+            Fact.Ver = True
+            Fact.Mostrar()
+            Exit Sub
+        End If
+
+        Dim dtPartidas As New DataTable
+        For Each Columna As String In {"CODIGO", "CANTIDAD", "UMEDIDA", "DESCRIPCION", "PRECIONETO", "PRECIOSINIMP", "SUBTOTAL", "DESCTO", "%DESCTO", "IEPS", "IVA", "TOTAL", "%IEPS", "%IVA", "PRECIOCONDESC"}
+            dtPartidas.Columns.Add(Columna)
+        Next
+        For I As Integer = 0 To Grid.Rows.Count - 1
+            If Len(Grid(Grid.Columns("DESCRIPCION").Index, I).Value) = 0 Then Continue For
+            Dim Renglon As Integer = I
+            Dim Valor = Function(Columna As String) Val(If(Grid(Grid.Columns(Columna).Index, Renglon).Value, 0).ToString)
+            dtPartidas.Rows.Add(Grid(Grid.Columns("CODIGO").Index, I).Value, Valor("CANTIDAD"), Grid(Grid.Columns("UMED").Index, I).Value, _
+                                Grid(Grid.Columns("DESCRIPCION").Index, I).Value, Valor("PRECIO"), 0, Valor("SUBTOTAL"), Valor("DESCUENTO"), Valor("%DESCTO"), _
+                                Valor("IEPS"), Valor("IVA"), Valor("TOTAL"), Valor("%IEPS"), Valor("%IVA"), Valor("PREC_DESC"))
+        Next
+
+        If Len(txtObservaciones.Text) > 0 Then Fact.Observaciones = txtObservaciones.Text
+        With Fact
+            .FacturaPeriodo = False
+            .Vendedor = txtVendedor.Texto
+            .FechaVenc = ""
+            .ListaPrecio = cboPrecio.SelectedIndex + 1
+            .Subtotal = txtSubTotal.Valor.ToString
+            .Descuento = txtDescuento.Valor.ToString
+            .IVA = txtIVA.Valor.ToString
+            .IEPS = txtIEPS.Valor.ToString
+            .Total = txtTotal.Valor.ToString
+            .RetencionIVA = txtRetencionIVA.Valor.ToString
+            .RetencionISR = txtRetencionISR.Valor.ToString
+            .PRetencionIVA = txtPRetIVA.Valor.ToString
+            .PRetencionISR = txtPRetISR.Valor.ToString
+            .dtPartidas = dtPartidas
+            .Mostrar()
+            If .Ok Then btnCFDI.Text = "Ver CFDI"
+        End With
+    End Sub
+
+    ''' <summary>Prints the saved invoice on its format (frmRuta) through the print library, or shows its CFDI once stamped.</summary>
+    Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImprimir.Click
+        If btnImprimir.Text = "&Ver CFDI" Then
+            btnCFDI.Text = "Ver CFDI"
+            btnCFDI_Click(sender, e)
+        Else
+            ImprimeDocumento(frmRuta.tipoDocumento.Facturas, "FACTURAS", txtSerie.Texto, txtFolio.Texto, "Impresión de Factura")
+        End If
+    End Sub
+
 End Class

@@ -293,4 +293,9 @@ Partial Public Class frmRemisiones
         Me.Close()
     End Sub
 
+    ''' <summary>Prints the saved delivery note on its format (frmRuta) through the print library.</summary>
+    Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImprimir.Click
+        ImprimeDocumento(frmRuta.tipoDocumento.Remisiones, "REMISIONES", txtSerie.Texto, txtFolio.Texto, "Impresión de Remisión")
+    End Sub
+
 End Class

@@ -89,4 +89,39 @@ Module modDocumentos
         Return Doc.GrabaDoctoAtomico(Cabeza, Partidas, Tabla, Cn, t)
     End Function
 
+    ''' <summary>
+    ''' Prints a saved document as the quotes do (frmCotizaciones.btnImprimir): the format chosen in frmRuta, the
+    ''' header with its customer (CABEZA) and the lines with their products (PARTIDAS) written to XML beside the
+    ''' program and handed to the print library (040).
+    ''' </summary>
+    Public Sub ImprimeDocumento(ByVal TDocto As frmRuta.tipoDocumento, ByVal Tabla As String, ByVal Serie As String, ByVal Folio As String, ByVal Titulo As String)
+        Dim frm As New frmRuta
+        frm.TDocto = TDocto
+        frm.ShowDialog()
+        If frm.Ok = False Then Exit Sub
+
+        Dim op As New clsConexiones.clsConexiones
+        Dim cn As New SqlConnection
+        If op.Conexion(cn) = False Then Exit Sub
+        Dim Datos As New SqlDataAdapter("SELECT " & Tabla & "_CAB.*, CLIENTES.* FROM " & Tabla & "_CAB INNER JOIN CLIENTES ON " & Tabla & "_CAB.CLIENTE = CLIENTES.CLAVE WHERE " & Tabla & "_CAB.SERIE=@Serie AND " & Tabla & "_CAB.FOLIO=@Folio;" & _
+            "SELECT " & Tabla & "_PART.*, INVENTARIO.* FROM " & Tabla & "_PART INNER JOIN INVENTARIO ON " & Tabla & "_PART.CODIGO = INVENTARIO.CODIGO WHERE " & Tabla & "_PART.IDDOCTO = (SELECT ID FROM " & Tabla & "_CAB WHERE SERIE=@Serie AND FOLIO=@Folio)", cn)
+        Datos.SelectCommand.Parameters.AddWithValue("@Serie", Serie)
+        Datos.SelectCommand.Parameters.AddWithValue("@Folio", Val(Folio))
+        Dim dsReporte As New DataSet
+        Datos.Fill(dsReporte)
+        cn.Close()
+        dsReporte.Tables(0).TableName = "CABEZA"
+        dsReporte.Tables(1).TableName = "PARTIDAS"
+
+        IO.Directory.CreateDirectory(AppPath() & "\XML")
+        Dim Archivo As String = AppPath() & "\XML\" & Tabla & ".xml"
+        dsReporte.WriteXml(Archivo, XmlWriteMode.WriteSchema)
+
+        Dim Reporte As New ReportesImpresiones.clsReportesImpresiones
+        Reporte.Modo = ReportesImpresiones.clsReportesImpresiones.ModoReporte.Formato
+        Reporte.Titulo = Titulo
+        Reporte.Periodo = ""
+        Reporte.SeleccionFormato(frm.Formato, Archivo)
+    End Sub
+
 End Module

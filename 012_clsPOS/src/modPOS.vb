@@ -258,7 +258,7 @@ Module modPOS
     End Function
 
     'Lee un dato en un archivo.ini
-    Public Function ObtenerDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, Optional ValorDeft As String = "") As String
+    Public Function ObtenerDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, Optional ValorDeft As String = "0") As String
         ' A new ClsIni is created per call, so each read names its own file with no shared state.
         Dim mClsIni As New ClsIni
         With mClsIni

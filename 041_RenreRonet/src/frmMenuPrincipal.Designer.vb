@@ -77,6 +77,7 @@ Partial Class frmMenuPrincipal
         Me.mnuConceptosCxP = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuClasificacion = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPantallas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSincronizacion = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuHerramientas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRestaurar = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuUsuarios = New System.Windows.Forms.ToolStripMenuItem()
@@ -326,6 +327,7 @@ Partial Class frmMenuPrincipal
         '
         Me.mnuConfiguracion.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuParametros, Me.mnuConceptosCxC, Me.mnuConceptosCxP, Me.mnuClasificacion, Me.mnuPantallas})
         Me.mnuConfiguracion.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuUsuarios, Me.mnuDatosFiscales, Me.mnuAsistente, Me.mnuDocumentos, Me.mnuFormasPago})
+        Me.mnuConfiguracion.DropDownItems.Add(Me.mnuSincronizacion)
         Me.mnuConfiguracion.Name = "mnuConfiguracion"
         Me.mnuConfiguracion.Text = "Con&figuración"
         '
@@ -353,6 +355,8 @@ Partial Class frmMenuPrincipal
         '
         Me.mnuPantallas.Name = "mnuPantallas"
         Me.mnuPantallas.Text = "Pantallas de consulta"
+        Me.mnuSincronizacion.Name = "mnuSincronizacion"
+        Me.mnuSincronizacion.Text = "Sincronización"
         '
         'mnuCxC
         '
@@ -531,6 +535,7 @@ Partial Class frmMenuPrincipal
     Friend WithEvents mnuConceptosCxP As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuClasificacion As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuPantallas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSincronizacion As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuHerramientas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuRestaurar As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuUsuarios As System.Windows.Forms.ToolStripMenuItem

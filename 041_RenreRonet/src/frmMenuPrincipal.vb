@@ -313,6 +313,13 @@ Public Class frmMenuPrincipal
         Forma.Show()
     End Sub
 
+    ' 041 cloud sync centre (031 clsSyncRenreRo): customers, suppliers, inventory, stock, receivables, payables.
+    Private Sub mnuSincronizacion_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSincronizacion.Click
+        If Not Acceso.Acceso(1313, True, "") Then Exit Sub
+        Dim Forma As New frmMenuSincronizacionSAPy
+        Forma.Show()
+    End Sub
+
     ' 041 administration: users and their permissions, company fiscal data, the first-run wizard (from its first
     ' identified step, see modFormularios), document types and payment forms.
     Private Sub mnuUsuarios_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUsuarios.Click

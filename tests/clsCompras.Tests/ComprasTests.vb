@@ -112,6 +112,7 @@ Public Class ComprasTests
     Public Sub CompraDeContado_GuardaDocumentoYMueveExistenciaYCosto()
         Dim Antes1 = Inv("T1", "EXISTENCIA"), Antes2 = Inv("T2", "EXISTENCIA")
         Dim Folios = CInt(Base.Escalar("SELECT COUNT(*) FROM COMPRAS_CAB"))
+        Dim Cargos = CInt(Base.Escalar("SELECT COUNT(*) FROM CXP WHERE PROVEEDOR = 'P1'"))
         Using F = Compra(False, "T1", 5, 20, "t2", 3, 4)
             Assert.Contains("Compra registrada con éxito.", Mensajes)
         End Using
@@ -123,18 +124,20 @@ Public Class ComprasTests
         Assert.Equal(Antes1 + 5, Inv("T1", "EXISTENCIA"))
         Assert.Equal(Antes2 + 3, Inv("T2", "EXISTENCIA"))
         Assert.NotEqual(10.0, Inv("T1", "COSTO_PROM"))
-        Assert.Equal(0, CInt(Base.Escalar("SELECT COUNT(*) FROM CXP WHERE PROVEEDOR = 'P1'")))
+        Assert.Equal(Cargos, CInt(Base.Escalar("SELECT COUNT(*) FROM CXP WHERE PROVEEDOR = 'P1'")))
     End Sub
 
-    ' 006.2/006.6: on credit the purchase stays owed in full and its charge goes to the supplier's payables.
-    <Fact(Skip:="the charge is made by 009 clsCxP, reached late-bound; runs once 009 is in the build")>
+    ' 006.2/006.6: on credit the purchase stays open and its total is charged to the supplier in payables
+    ' (009), under the purchase's serie-folio.
+    <Fact>
     Public Sub CompraACredito_CargaElTotalEnCxP()
         Using F = Compra(True, "T1", 2, 20)
         End Using
         Dim Id = Base.Escalar("SELECT MAX(ID) FROM COMPRAS_CAB")
         Dim Total = CDbl(Base.Escalar("SELECT TOTAL FROM COMPRAS_CAB WHERE ID = " & Id))
-        Assert.Equal(Total, CDbl(Base.Escalar("SELECT SALDO FROM COMPRAS_CAB WHERE ID = " & Id)))
-        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM CXP WHERE PROVEEDOR = 'P1'")))
+        Dim Referencia = CStr(Base.Escalar("SELECT REFERENCIA FROM COMPRAS_CAB WHERE ID = " & Id))
+        Assert.False(CBool(Base.Escalar("SELECT SALDADO FROM COMPRAS_CAB WHERE ID = " & Id)))
+        Assert.Equal(Total, CDbl(Base.Escalar("SELECT SALDO FROM CXP WHERE PROVEEDOR = 'P1' AND CABEZA = 1 AND REFERENCIA = '" & Referencia & "'")))
     End Sub
 
     ' A purchase without lines is refused before anything is written.

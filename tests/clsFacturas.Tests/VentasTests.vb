@@ -34,22 +34,22 @@ Public Class VentasTests
         End Using
     End Sub
 
-    Private Shared Function Abierta(Of T As Form)() As T
+    Friend Shared Function Abierta(Of T As Form)() As T
         Application.DoEvents()
         Return Application.OpenForms.OfType(Of T)().Last()
     End Function
 
-    Private Shared Function Control(Of T As Windows.Forms.Control)(ByVal f As Form, ByVal nombre As String) As T
+    Friend Shared Function Control(Of T As Windows.Forms.Control)(ByVal f As Form, ByVal nombre As String) As T
         Return DirectCast(f.Controls.Find(nombre, True)(0), T)
     End Function
 
     ' Raises a handler of the form as its control would (the events of UserControl1 and of the grid).
-    Private Shared Sub Dispara(ByVal f As Form, ByVal Metodo As String, ParamArray Args() As Object)
+    Friend Shared Sub Dispara(ByVal f As Form, ByVal Metodo As String, ParamArray Args() As Object)
         f.GetType().GetMethod(Metodo, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Args)
     End Sub
 
     ' Types a line as the user does: quantity, then the code, whose end of edit looks the product up.
-    Private Shared Sub Partida(ByVal f As Form, ByVal Renglon As Integer, ByVal Cantidad As Double, ByVal Codigo As String)
+    Friend Shared Sub Partida(ByVal f As Form, ByVal Renglon As Integer, ByVal Cantidad As Double, ByVal Codigo As String)
         Dim Grid As DataGridView = Control(Of DataGridView)(f, "Grid")
         If Grid.Rows(Renglon).IsNewRow Then Grid.Rows.Add()
         Grid("CANTIDAD", Renglon).Value = Cantidad
@@ -58,7 +58,7 @@ Public Class VentasTests
     End Sub
 
     ' Accepts the document, answering the payment dialog with its default (cash) and closing the messages.
-    Private Shared Sub Acepta(ByVal f As Form)
+    Friend Shared Sub Acepta(ByVal f As Form)
         Using Reloj As New Timer With {.Interval = 200}
             AddHandler Reloj.Tick, Sub()
                                        For Each Otra As Form In Application.OpenForms.Cast(Of Form).ToList()

@@ -1,0 +1,64 @@
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports Xunit
+
+' POS 2024 (frmPOS2024) as the main menu opens it (clsPOS.Mostrar2018): codes typed in the code box, paid in cash
+' through its payment screen (frmPantallaCobroNormal).
+Public Class VentaPOS2024Tests
+    Implements IDisposable
+
+    Private ReadOnly Base As New BaseDePrueba
+
+    Public Sub New()
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "USUARIO", "ADMIN")
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", CStr(Base.Escalar("SELECT ACCESOS FROM USUARIOS WHERE LOGIN='ADMIN'")))
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PROMOCIONES", "0")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "IMPRESORAPOS", "TICKETS")
+        Using Cn As New SqlConnection(Base.Cadena)
+            Cn.Open()
+            Call New SqlCommand("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, P_IVA, P_IEPS, STATUS, EXISTENCIA, TIPO) VALUES ('CAFE01', 'CAFE MOLIDO 500G', 'PZA', 116, 16, 0, 'A', 50, 'P')", Cn).ExecuteNonQuery()
+            Call New SqlCommand("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, P_IVA, P_IEPS, STATUS, EXISTENCIA, TIPO) VALUES ('AZUC02', 'AZUCAR ESTANDAR 1KG', 'PZA', 35, 0, 0, 'A', 80, 'P')", Cn).ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+            F.Close()
+        Next
+    End Sub
+
+    Private Shared Function Control(Of T As Windows.Forms.Control)(ByVal f As Form, ByVal nombre As String) As T
+        Return DirectCast(f.Controls.Find(nombre, True)(0), T)
+    End Function
+
+    <Fact>
+    Public Sub VentaDeContado_DosCodigos_GrabaNotaConSusPartidas()
+        Dim POS As New Global.clsPOS.clsPOS
+        BaseDePrueba.CerrandoMensajes(Sub() POS.Mostrar2018())
+        Application.DoEvents()
+        Dim f As Form = Application.OpenForms.OfType(Of Global.clsPOS.frmPOS2024)().Last()
+        Dim Avanza As MethodInfo = f.GetType().GetMethod("txtCodigo_Avanza", BindingFlags.Instance Or BindingFlags.NonPublic)
+        For Each Codigo As String In {"CAFE01", "AZUC02"}
+            Control(Of BigText.UserControl1)(f, "txtCodigo").Texto = Codigo
+            Avanza.Invoke(f, Nothing)
+        Next
+        ' The payment screen takes the total as paid; Aceptar confirms it.
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each Otra As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If TypeOf Otra Is Global.clsPOS.frmPantallaCobroNormal Then
+                                               Control(Of Button)(Otra, "btnAceptar").PerformClick()
+                                           ElseIf Otra.Modal Then
+                                               Otra.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Control(Of Button)(f, "btnPagar").PerformClick()
+        End Using
+
+        Assert.Equal(151.0, CDbl(Base.Escalar("SELECT TOTAL FROM CABEZAS WHERE STATUS='A'")), 2)
+        Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM PARTIDAS")))
+        Assert.Equal(0.0, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor)
+    End Sub
+End Class

@@ -1,0 +1,123 @@
+Imports System.Data.SqlClient
+Imports Xunit
+
+' 041.20 through the program's forms: Configuración › Sincronización opens the sync centre; the customers' screen
+' sends the pending customers of one company to the cloud (the sync stand-in) and a second company gets them.
+Public Class SincronizacionTests
+    Inherits Nube
+
+    Private Shared Function C(Of T As Control)(f As Form, nombre As String) As T
+        Return DirectCast(f.Controls.Find(nombre, True)(0), T)
+    End Function
+
+    ' Runs the action closing the message boxes it shows; gives how many.
+    Private Shared Function Mensajes(accion As Action) As Integer
+        Dim Vistos As Integer = 0
+        Using Reloj As New Timer With {.Interval = 150}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If F.GetType().Name = "MessageBoxForm" OrElse F.Name = "frmMensaje" Then F.Close() : Vistos += 1
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            accion()
+        End Using
+        Return Vistos
+    End Function
+
+    <Fact>
+    Public Sub Clientes_DeUnaEmpresaALaNubeYALaOtra()
+        For Each Cliente In {"NUBE1|Abarrotes Ñuñoa", "NUBE2|Papelería Oaxaca"}
+            Using Cn As New SqlConnection(Cadena)
+                Cn.Open()
+                Using Cmd As New SqlCommand("INSERT INTO CLIENTES (CLAVE, NOMBRE, RFC, SINCRONIZADO) VALUES (@C, @N, 'XAXX010101000', 0)", Cn)
+                    Cmd.Parameters.AddWithValue("@C", Cliente.Split("|"c)(0))
+                    Cmd.Parameters.AddWithValue("@N", Cliente.Split("|"c)(1))
+                    Cmd.ExecuteNonQuery()
+                End Using
+            End Using
+        Next
+        EscribeIni("Sesion.ini", "SESION", "USUARIO", "ADMIN")
+        EscribeIni("Sesion.ini", "SESION", "ACCESO", "1313")
+        ' customers' sync switched on, as Parámetros leaves it
+        GetType(RenreRo.net.frmMenuPrincipal).Assembly.GetType("RenreRo.net.modGlobal").GetField("gloCLOUDClientes").SetValue(Nothing, True)
+        Dim Principal As New RenreRo.net.frmMenuPrincipal
+        Principal.Controls.OfType(Of MenuStrip).First().Items.OfType(Of ToolStripMenuItem).SelectMany(Function(m) m.DropDownItems.Cast(Of ToolStripItem)).First(Function(i) i.Name = "mnuSincronizacion").PerformClick()
+        Dim Centro As Form = Application.OpenForms.Cast(Of Form).Last(Function(f) f.Name = "frmMenuSincronizacionSAPy")
+        Assert.True(C(Of Button)(Centro, "btnClientes").Enabled)
+
+        Dim Envia As New RenreRo.net.frmSincronizaClientesSAPy
+        Envia.Show()
+        C(Of TextBox)(Envia, "txtSucursal").Text = "MATRIZ"
+        C(Of ClassLibrary1.UserControl1)(Envia, "txtMostrar").Texto = "1"
+        C(Of Button)(Envia, "btnMostrarClientes").PerformClick()
+        Assert.Equal(1, Mensajes(Sub() C(Of Button)(Envia, "btnEnviar").PerformClick()))
+        Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM CLIENTES WHERE CLAVE LIKE 'NUBE%' AND SINCRONIZADO=0")))
+
+        Dim Otra As New BaseDePrueba
+        Dim Recibe As New RenreRo.net.frmSincronizaClientesSAPy
+        Recibe.Show()
+        C(Of TextBox)(Recibe, "txtSucursal").Text = "SUCURSAL2"
+        C(Of Button)(Recibe, "btnObtener").PerformClick()
+        Mensajes(Sub() C(Of Button)(Recibe, "btnActualizaClientes").PerformClick())
+        Assert.Equal("Abarrotes Ñuñoa|Papelería Oaxaca", String.Join("|", {"NUBE1", "NUBE2"}.Select(Function(k) Otra.Escalar("SELECT NOMBRE FROM CLIENTES WHERE CLAVE='" & k & "' AND SINCRONIZADO=1"))))
+    End Sub
+
+    <Fact>
+    Public Sub Proveedores_DeUnaEmpresaALaNubeYALaOtra()
+        For Each Prov In {"PNUBE1|Aceros del Bajío", "PNUBE2|Cartón Peñasco"}
+            Using Cn As New SqlConnection(Cadena)
+                Cn.Open()
+                Using Cmd As New SqlCommand("INSERT INTO PROVEEDORES (CLAVE, NOMBRE, RFC, SINCRONIZADO) VALUES (@C, @N, 'XAXX010101000', 0)", Cn)
+                    Cmd.Parameters.AddWithValue("@C", Prov.Split("|"c)(0))
+                    Cmd.Parameters.AddWithValue("@N", Prov.Split("|"c)(1))
+                    Cmd.ExecuteNonQuery()
+                End Using
+            End Using
+        Next
+        Dim Envia As New RenreRo.net.frmSincronizarProveedoresSAPy
+        Envia.Show()
+        C(Of TextBox)(Envia, "txtSucursal").Text = "MATRIZ"
+        C(Of ClassLibrary1.UserControl1)(Envia, "txtMostrar").Texto = "1"
+        C(Of Button)(Envia, "btnMostrarClientes").PerformClick()
+        Mensajes(Sub() C(Of Button)(Envia, "btnEnviar").PerformClick())
+        Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM PROVEEDORES WHERE CLAVE LIKE 'PNUBE%' AND SINCRONIZADO=0")))
+
+        Dim Otra As New BaseDePrueba
+        Dim Recibe As New RenreRo.net.frmSincronizarProveedoresSAPy
+        Recibe.Show()
+        C(Of TextBox)(Recibe, "txtSucursal").Text = "SUCURSAL2"
+        C(Of Button)(Recibe, "btnObtener").PerformClick()
+        Mensajes(Sub() C(Of Button)(Recibe, "btnActualizaProveedores").PerformClick())
+        Assert.Equal("Aceros del Bajío|Cartón Peñasco", String.Join("|", {"PNUBE1", "PNUBE2"}.Select(Function(k) Otra.Escalar("SELECT NOMBRE FROM PROVEEDORES WHERE CLAVE='" & k & "'"))))
+    End Sub
+
+    <Fact>
+    Public Sub Inventario_DeUnaEmpresaALaNubeYALaOtra()
+        For Each Prod In {"INUBE1|Tornillo 1/4 galvanizado", "INUBE2|Pintura vinílica 19 L"}
+            Using Cn As New SqlConnection(Cadena)
+                Cn.Open()
+                Using Cmd As New SqlCommand("INSERT INTO INVENTARIO (TIPO, CODIGO, DESCRIPCION, PRECIO1, SINCRONIZADO) VALUES ('P', @C, @D, 12.5, 0)", Cn)
+                    Cmd.Parameters.AddWithValue("@C", Prod.Split("|"c)(0))
+                    Cmd.Parameters.AddWithValue("@D", Prod.Split("|"c)(1))
+                    Cmd.ExecuteNonQuery()
+                End Using
+            End Using
+        Next
+        Dim Envia As New RenreRo.net.frmSincronizarInveSAPy
+        Envia.Show()
+        C(Of TextBox)(Envia, "txtSucursal").Text = "MATRIZ"
+        C(Of ClassLibrary1.UserControl1)(Envia, "txtMostrar").Texto = "50"
+        C(Of Button)(Envia, "btnMostrarInventario").PerformClick()
+        Mensajes(Sub() C(Of Button)(Envia, "btnEnviar").PerformClick())
+        Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM INVENTARIO WHERE CODIGO LIKE 'INUBE%' AND SINCRONIZADO=0")))
+
+        Dim Otra As New BaseDePrueba
+        Dim Recibe As New RenreRo.net.frmSincronizarInveSAPy
+        Recibe.Show()
+        C(Of TextBox)(Recibe, "txtSucursal").Text = "SUCURSAL2"
+        C(Of Button)(Recibe, "btnObtener").PerformClick()
+        Mensajes(Sub() C(Of Button)(Recibe, "btnActualizarInventario").PerformClick())
+        Assert.Equal("Tornillo 1/4 galvanizado|Pintura vinílica 19 L", String.Join("|", {"INUBE1", "INUBE2"}.Select(Function(k) Otra.Escalar("SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO='" & k & "' AND SINCRONIZADO=1"))))
+    End Sub
+End Class
