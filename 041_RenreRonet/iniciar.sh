@@ -7,6 +7,7 @@ cd "$(dirname "$0")/.."
 dotnet build 041_RenreRonet/src/RenreRonet.vbproj -nologo -v q -clp:ErrorsOnly
 dotnet build stubs/sqlserver/SqlServerStandIn.csproj -nologo -v q -clp:ErrorsOnly
 dotnet build stubs/PacTimbrado/PacTimbrado.csproj -nologo -v q -clp:ErrorsOnly
+dotnet build stubs/SyncNube/SyncNube.csproj -nologo -v q -clp:ErrorsOnly
 app=041_RenreRonet/src/bin/Debug/net48
 bash stubs/impresora/instalar.sh "$app/Conf.ini"
 datos=$app/Datos
@@ -18,7 +19,9 @@ smtp=$!
 mkdir -p "$datos/PAC"
 dotnet stubs/PacTimbrado/bin/Debug/net10.0/PacTimbrado.dll 8733 "$datos/PAC" > "$datos/pac.log" 2>&1 &
 pac=$!
-trap 'kill $sql $smtp $pac 2>/dev/null' EXIT
+dotnet stubs/SyncNube/bin/Debug/net10.0/SyncNube.dll "$datos/Nube" 8734 > "$datos/nube.log" 2>&1 &
+nube=$!
+trap 'kill $sql $smtp $pac $nube 2>/dev/null' EXIT
 for _ in $(seq 100); do (exec 3<>/dev/tcp/127.0.0.1/1433) 2>/dev/null && break; sleep 0.2; done
 cd "$app"
 export MONO_IOMAP=all LANG=es_MX.UTF-8
