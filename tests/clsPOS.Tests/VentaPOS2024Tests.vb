@@ -47,14 +47,14 @@ Public Class VentaPOS2024Tests
             AddHandler Reloj.Tick, Sub()
                                        For Each Otra As Form In Application.OpenForms.Cast(Of Form).ToList()
                                            If TypeOf Otra Is Global.clsPOS.frmPantallaCobroNormal Then
-                                               Control(Of Button)(Otra, "btnAceptar").PerformClick()
+                                               DirectCast(Otra.GetType().GetProperty("btnAceptar", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Otra), Button).PerformClick()
                                            ElseIf Otra.Modal Then
                                                Otra.Close()
                                            End If
                                        Next
                                    End Sub
             Reloj.Start()
-            Control(Of Button)(f, "btnPagar").PerformClick()
+            f.GetType().GetMethod("Pagar", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)
         End Using
 
         Assert.Equal(151.0, CDbl(Base.Escalar("SELECT TOTAL FROM CABEZAS WHERE STATUS='A'")), 2)
