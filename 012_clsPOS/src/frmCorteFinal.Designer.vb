@@ -12,27 +12,67 @@ Partial Class frmCorteFinal
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.Label1.Name = "Label1"
+        Me.Label1.Text = "Fecha"
+        Me.Label1.Location = New System.Drawing.Point(12, 15)
+        Me.Label1.Size = New System.Drawing.Size(40, 20)
+        Me.Controls.Add(Me.Label1)
+        Me.dtpFecha = New System.Windows.Forms.DateTimePicker
+        Me.dtpFecha.Name = "dtpFecha"
+        Me.dtpFecha.Location = New System.Drawing.Point(55, 12)
+        Me.dtpFecha.Size = New System.Drawing.Size(110, 22)
+        Me.dtpFecha.Format = System.Windows.Forms.DateTimePickerFormat.Short
+        Me.Controls.Add(Me.dtpFecha)
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.Label2.Name = "Label2"
+        Me.Label2.Text = "Total"
+        Me.Label2.Location = New System.Drawing.Point(330, 15)
+        Me.Label2.Size = New System.Drawing.Size(60, 20)
+        Me.Controls.Add(Me.Label2)
+        Me.lblTotal = New System.Windows.Forms.Label
+        Me.lblTotal.Name = "lblTotal"
+        Me.lblTotal.Text = "0.00"
+        Me.lblTotal.Location = New System.Drawing.Point(395, 15)
+        Me.lblTotal.Size = New System.Drawing.Size(120, 20)
+        Me.Controls.Add(Me.lblTotal)
+        Me.Grid = New System.Windows.Forms.DataGridView
+        Me.Grid.Name = "Grid"
+        Me.Grid.Location = New System.Drawing.Point(12, 45)
+        Me.Grid.Size = New System.Drawing.Size(596, 305)
+        Me.Grid.ReadOnly = True
+        Me.Grid.AllowUserToAddRows = False
+        Me.Grid.AllowUserToDeleteRows = False
+        Me.Grid.Anchor = CType(15, System.Windows.Forms.AnchorStyles)
+        Me.Controls.Add(Me.Grid)
         Me.btnAceptar = New System.Windows.Forms.Button
+        Me.btnAceptar.Name = "btnAceptar"
         Me.btnAceptar.Text = "Aceptar"
-        Me.btnAceptar.Location = New System.Drawing.Point(110, 18)
+        Me.btnAceptar.Location = New System.Drawing.Point(330, 362)
         Me.btnAceptar.Size = New System.Drawing.Size(85, 28)
         Me.Controls.Add(Me.btnAceptar)
         Me.btnCancelar = New System.Windows.Forms.Button
+        Me.btnCancelar.Name = "btnCancelar"
         Me.btnCancelar.Text = "Cancelar"
-        Me.btnCancelar.Location = New System.Drawing.Point(205, 18)
+        Me.btnCancelar.Location = New System.Drawing.Point(425, 362)
         Me.btnCancelar.Size = New System.Drawing.Size(85, 28)
         Me.Controls.Add(Me.btnCancelar)
         Me.AcceptButton = Me.btnAceptar
         Me.CancelButton = Me.btnCancelar
-        Me.ClientSize = New System.Drawing.Size(310, 58)
-        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.ClientSize = New System.Drawing.Size(620, 400)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Sizable
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.MaximizeBox = False
+        Me.MaximizeBox = True
         Me.MinimizeBox = False
         Me.Name = "frmCorteFinal"
         Me.Text = "Corte final"
     End Sub
 
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents dtpFecha As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents lblTotal As System.Windows.Forms.Label
+    Friend WithEvents Grid As System.Windows.Forms.DataGridView
     Friend WithEvents btnAceptar As System.Windows.Forms.Button
     Friend WithEvents btnCancelar As System.Windows.Forms.Button
 End Class

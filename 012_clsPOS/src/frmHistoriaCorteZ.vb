@@ -1,21 +1,35 @@
+Imports System.Data.SqlClient
+
 ''' <summary>
-''' History of Z cuts.
-''' Aceptar sets Ok; Cancelar leaves it False.
+''' The cuts recorded in CORTEZ between two dates, newest first. Consultar reads them again; Cerrar closes.
 ''' </summary>
 Public Class frmHistoriaCorteZ
 
-    Public Ok As Boolean
+    Private Sub Consultar()
+        Dim Conexiones As New clsConexiones.clsConexiones
+        Dim Cnn As New SqlConnection
+        If Not Conexiones.Conexion(Cnn) Then Exit Sub
+        Dim Da As New SqlDataAdapter("SELECT ID, FECHA, HORA, TIPO, CAJA, USUARIO, FOLIOINI, FOLIOFIN, MONTO FROM CORTEZ " &
+                                     "WHERE FECHA BETWEEN @Desde AND @Hasta ORDER BY ID DESC", Cnn)
+        Da.SelectCommand.Parameters.AddWithValue("@Desde", Format(dtpDesde.Value, "yyyyMMdd"))
+        Da.SelectCommand.Parameters.AddWithValue("@Hasta", Format(dtpHasta.Value, "yyyyMMdd"))
+        Dim Dt As New DataTable
+        Da.Fill(Dt)
+        Cnn.Close()
+        Grid.DataSource = Dt
+    End Sub
 
     Private Sub frmHistoriaCorteZ_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        dtpDesde.Value = Date.Today.AddDays(1 - Date.Today.Day)
+        dtpHasta.Value = Date.Today
+        Consultar()
     End Sub
 
     Private Sub btnAceptar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
-        Ok = True
-        Me.Close()
+        Consultar()
     End Sub
 
     Private Sub btnCancelar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancelar.Click
-        Ok = False
         Me.Close()
     End Sub
 

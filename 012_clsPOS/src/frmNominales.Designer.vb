@@ -12,27 +12,37 @@ Partial Class frmNominales
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.Grid = New System.Windows.Forms.DataGridView
+        Me.Grid.Name = "Grid"
+        Me.Grid.Location = New System.Drawing.Point(12, 12)
+        Me.Grid.Size = New System.Drawing.Size(286, 240)
+        Me.Grid.AllowUserToAddRows = True
+        Me.Grid.AllowUserToDeleteRows = True
+        Me.Controls.Add(Me.Grid)
         Me.btnAceptar = New System.Windows.Forms.Button
+        Me.btnAceptar.Name = "btnAceptar"
         Me.btnAceptar.Text = "Aceptar"
-        Me.btnAceptar.Location = New System.Drawing.Point(110, 18)
+        Me.btnAceptar.Location = New System.Drawing.Point(110, 262)
         Me.btnAceptar.Size = New System.Drawing.Size(85, 28)
         Me.Controls.Add(Me.btnAceptar)
         Me.btnCancelar = New System.Windows.Forms.Button
+        Me.btnCancelar.Name = "btnCancelar"
         Me.btnCancelar.Text = "Cancelar"
-        Me.btnCancelar.Location = New System.Drawing.Point(205, 18)
+        Me.btnCancelar.Location = New System.Drawing.Point(205, 262)
         Me.btnCancelar.Size = New System.Drawing.Size(85, 28)
         Me.Controls.Add(Me.btnCancelar)
         Me.AcceptButton = Me.btnAceptar
         Me.CancelButton = Me.btnCancelar
-        Me.ClientSize = New System.Drawing.Size(310, 58)
-        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.ClientSize = New System.Drawing.Size(310, 300)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Sizable
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.MaximizeBox = False
+        Me.MaximizeBox = True
         Me.MinimizeBox = False
         Me.Name = "frmNominales"
-        Me.Text = "Nominales"
+        Me.Text = "Montos nominales"
     End Sub
 
+    Friend WithEvents Grid As System.Windows.Forms.DataGridView
     Friend WithEvents btnAceptar As System.Windows.Forms.Button
     Friend WithEvents btnCancelar As System.Windows.Forms.Button
 End Class

@@ -26,11 +26,12 @@ Public Class TimbradoFacturaTests
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CFDI40", "False")
     End Sub
 
-    ''' <summary>The stamping form answered as the user does: cash, usage G03, Aceptar.</summary>
+    ''' <summary>The stamping form answered as the user does: cash, usage G03, Aceptar; then closed (the invoice stays open behind it).</summary>
     Private Shared Sub Aceptar(ByVal F As clsCFDI.frmTimbrado40)
         Control(Of ComboBox)(F, "cboForma").SelectedIndex = 0
         Control(Of ComboBox)(F, "cboUSOCFDI").SelectedIndex = 2
         Control(Of Button)(F, "btnAceptar").PerformClick()
+        F.Close()
     End Sub
 
     <Fact>

@@ -177,4 +177,41 @@ Public Class VentasTests
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM COTIZACIONES_PART")))
         Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='MAR-02'")))
     End Sub
+    <Fact>
+    Public Sub Remision_Grabada_SeImprimeEnSuFormato()
+        Dim Formato As String = IO.Path.Combine(BaseDePrueba.Carpeta, "Remision.rpt")
+        IO.File.WriteAllText(Formato, "")
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Remisiones
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmRemisiones = Abierta(Of Global.clsFacturas.frmRemisiones)()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        Dispara(f, "txtCliente_txtLostFocus")
+        Partida(f, 0, 4, "TOR-01")
+        Partida(f, 1, 1, "MAR-02")
+        Acepta(f)
+
+        Dim Vistas As New List(Of String)
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each Otra As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If TypeOf Otra Is Global.clsFacturas.frmRuta Then
+                                               Control(Of ClassLibrary1.UserControl1)(Otra, "txtFormato").Texto = Formato
+                                               Control(Of Button)(Otra, "btnAceptar").PerformClick()
+                                           ElseIf Otra.Modal Then
+                                               Vistas.Add(Otra.GetType().Name)
+                                               Otra.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Control(Of Button)(f, "btnImprimir").PerformClick()
+        End Using
+
+        Assert.Contains("frmContenedor", Vistas)
+        Dim Impreso As New DataSet
+        Impreso.ReadXml(IO.Path.Combine(BaseDePrueba.Carpeta, "XML", "REMISIONES.xml"))
+        Assert.Equal("FERRETERIA LA PAZ", CStr(Impreso.Tables("CABEZA").Rows(0)("NOMBRE")))
+        Assert.Equal(2, Impreso.Tables("PARTIDAS").Rows.Count)
+    End Sub
 End Class
