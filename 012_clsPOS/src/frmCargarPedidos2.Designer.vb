@@ -12,27 +12,50 @@ Partial Class frmCargarPedidos2
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.Grid = New System.Windows.Forms.DataGridView
+        Me.Grid.Name = "Grid"
+        Me.Grid.Location = New System.Drawing.Point(12, 12)
+        Me.Grid.Size = New System.Drawing.Size(596, 180)
+        Me.Grid.ReadOnly = True
+        Me.Grid.AllowUserToAddRows = False
+        Me.Grid.AllowUserToDeleteRows = False
+        Me.Grid.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.Grid.MultiSelect = False
+        Me.Controls.Add(Me.Grid)
+        Me.GridDetalle = New System.Windows.Forms.DataGridView
+        Me.GridDetalle.Name = "GridDetalle"
+        Me.GridDetalle.Location = New System.Drawing.Point(12, 200)
+        Me.GridDetalle.Size = New System.Drawing.Size(596, 170)
+        Me.GridDetalle.ReadOnly = True
+        Me.GridDetalle.AllowUserToAddRows = False
+        Me.GridDetalle.AllowUserToDeleteRows = False
+        Me.GridDetalle.Anchor = CType(15, System.Windows.Forms.AnchorStyles)
+        Me.Controls.Add(Me.GridDetalle)
         Me.btnAceptar = New System.Windows.Forms.Button
+        Me.btnAceptar.Name = "btnAceptar"
         Me.btnAceptar.Text = "Aceptar"
-        Me.btnAceptar.Location = New System.Drawing.Point(110, 18)
+        Me.btnAceptar.Location = New System.Drawing.Point(420, 382)
         Me.btnAceptar.Size = New System.Drawing.Size(85, 28)
         Me.Controls.Add(Me.btnAceptar)
         Me.btnCancelar = New System.Windows.Forms.Button
+        Me.btnCancelar.Name = "btnCancelar"
         Me.btnCancelar.Text = "Cancelar"
-        Me.btnCancelar.Location = New System.Drawing.Point(205, 18)
+        Me.btnCancelar.Location = New System.Drawing.Point(515, 382)
         Me.btnCancelar.Size = New System.Drawing.Size(85, 28)
         Me.Controls.Add(Me.btnCancelar)
         Me.AcceptButton = Me.btnAceptar
         Me.CancelButton = Me.btnCancelar
-        Me.ClientSize = New System.Drawing.Size(310, 58)
-        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.ClientSize = New System.Drawing.Size(620, 420)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Sizable
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.MaximizeBox = False
+        Me.MaximizeBox = True
         Me.MinimizeBox = False
         Me.Name = "frmCargarPedidos2"
-        Me.Text = "Pedidos"
+        Me.Text = "Pedidos pendientes"
     End Sub
 
+    Friend WithEvents Grid As System.Windows.Forms.DataGridView
+    Friend WithEvents GridDetalle As System.Windows.Forms.DataGridView
     Friend WithEvents btnAceptar As System.Windows.Forms.Button
     Friend WithEvents btnCancelar As System.Windows.Forms.Button
 End Class

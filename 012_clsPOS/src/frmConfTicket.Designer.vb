@@ -12,27 +12,38 @@ Partial Class frmConfTicket
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.Grid = New System.Windows.Forms.DataGridView
+        Me.Grid.Name = "Grid"
+        Me.Grid.Location = New System.Drawing.Point(12, 12)
+        Me.Grid.Size = New System.Drawing.Size(596, 240)
+        Me.Grid.AllowUserToAddRows = False
+        Me.Grid.AllowUserToDeleteRows = False
+        Me.Grid.Anchor = CType(15, System.Windows.Forms.AnchorStyles)
+        Me.Controls.Add(Me.Grid)
         Me.btnAceptar = New System.Windows.Forms.Button
+        Me.btnAceptar.Name = "btnAceptar"
         Me.btnAceptar.Text = "Aceptar"
-        Me.btnAceptar.Location = New System.Drawing.Point(110, 18)
+        Me.btnAceptar.Location = New System.Drawing.Point(420, 262)
         Me.btnAceptar.Size = New System.Drawing.Size(85, 28)
         Me.Controls.Add(Me.btnAceptar)
         Me.btnCancelar = New System.Windows.Forms.Button
+        Me.btnCancelar.Name = "btnCancelar"
         Me.btnCancelar.Text = "Cancelar"
-        Me.btnCancelar.Location = New System.Drawing.Point(205, 18)
+        Me.btnCancelar.Location = New System.Drawing.Point(515, 262)
         Me.btnCancelar.Size = New System.Drawing.Size(85, 28)
         Me.Controls.Add(Me.btnCancelar)
         Me.AcceptButton = Me.btnAceptar
         Me.CancelButton = Me.btnCancelar
-        Me.ClientSize = New System.Drawing.Size(310, 58)
-        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.ClientSize = New System.Drawing.Size(620, 300)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Sizable
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.MaximizeBox = False
+        Me.MaximizeBox = True
         Me.MinimizeBox = False
         Me.Name = "frmConfTicket"
-        Me.Text = "Ticket"
+        Me.Text = "Formato de tickets"
     End Sub
 
+    Friend WithEvents Grid As System.Windows.Forms.DataGridView
     Friend WithEvents btnAceptar As System.Windows.Forms.Button
     Friend WithEvents btnCancelar As System.Windows.Forms.Button
 End Class
