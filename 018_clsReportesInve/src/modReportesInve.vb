@@ -45,12 +45,4 @@ Module modReportesInve
         Next
     End Sub
 
-    ''' <summary>
-    ''' A class of a part this one does not reference (clsProcesosInventario of 014, clsProveedores of 015),
-    ''' created by its name "Assembly.Class" when the job calls for it; its members are then called late-bound.
-    ''' </summary>
-    Public Function Tardio(ByVal Clase As String) As Object
-        Return Activator.CreateInstance(Reflection.Assembly.Load(Clase.Substring(0, Clase.IndexOf("."))).GetType(Clase, True))
-    End Function
-
 End Module
