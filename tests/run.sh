@@ -30,7 +30,7 @@ for p in $(grep -o 'tests/[^"]*\.Tests\.[vc][bs]proj' Partes.slnx); do
 done
 set +e
 MONO_IOMAP=all LANG=es_MX.UTF-8 xvfb-run -a -s "-screen 0 1280x1024x24" \
-  timeout 1500 mono "$runner" "${dlls[@]}" -noshadow -parallel none -xml "$data/results.xml" 2>&1 | grep -v "Could not set X locale modifiers"
+  timeout 900 mono "$runner" "${dlls[@]}" -noshadow -parallel none -xml "$data/results.xml" 2>&1 | grep -v "Could not set X locale modifiers"
 set -e
 python3 - "$data/results.xml" <<'PY'
 import sys, xml.etree.ElementTree as ET

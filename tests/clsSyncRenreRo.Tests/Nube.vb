@@ -20,16 +20,9 @@ Public Class Nube
         Dim Puerto As Integer = CType(Libre.LocalEndpoint, Net.IPEndPoint).Port
         Libre.Stop()
         Dim Datos As String = Path.Combine(Path.GetTempPath(), "nube" & Guid.NewGuid().ToString("N"))
-        Servicio = Process.Start(New ProcessStartInfo("dotnet", """" & Path.Combine(Raiz, "stubs/SyncNube/bin/Debug/net10.0/SyncNube.dll") & """ """ & Datos & """ " & Puerto) With {.UseShellExecute = False})
-        For i As Integer = 1 To 100
-            Try
-                Using Prueba As New Net.Sockets.TcpClient("127.0.0.1", Puerto)
-                End Using
-                Exit For
-            Catch ex As Net.Sockets.SocketException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
+        ' Waits for the line it prints once listening: a connection made while HttpListener starts can crash it.
+        Servicio = Process.Start(New ProcessStartInfo("dotnet", """" & Path.Combine(Raiz, "stubs/SyncNube/bin/Debug/net10.0/SyncNube.dll") & """ """ & Datos & """ " & Puerto) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Servicio.StandardOutput.ReadLine()
         Dim Ajustes As Configuration.SettingsBase = GetType(Global.clsSyncRenreRo.clsSyncRenreRo).Assembly.GetType("clsSyncRenreRo.My.MySettings").GetProperty("Default").GetValue(Nothing)
         For Each Ws As String In {"wsClientes", "wsCxC", "wsCxP", "wsInventario", "wsProveedores", "wsAutenticar"}
             Ajustes("clsSyncRenreRo_" & Ws & "_" & Ws) = "http://127.0.0.1:" & Puerto & "/" & Ws & ".asmx"
