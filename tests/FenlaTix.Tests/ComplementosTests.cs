@@ -4,6 +4,7 @@ using System.Linq;
 using System.Text;
 using BrataVan.Complementos.Concepto.VentaVehiculos;
 using FenlaTix.CfdV40;
+using FenlaTix.Complementos.Comprobante.Detallista;
 using FenlaTix.Complementos.Comprobante.Pagos20;
 using FenlaTix.Utilerias;
 using FenlaTix.Utilerias.Compresor;
@@ -86,6 +87,117 @@ namespace FenlaTix.Tests
             Assert.Equal("2.0", ((System.Xml.XmlElement)doc.SelectSingleNode("//cp:CartaPorte", ns)).GetAttribute("Version"));
             Assert.Null(((System.Xml.XmlElement)doc.SelectSingleNode("//cp:CartaPorte", ns)).GetAttributeNode("TotalDistRec"));
             Assert.Equal("Refresco", ((System.Xml.XmlElement)doc.SelectSingleNode("//cp:Mercancias/cp:Mercancia", ns)).GetAttribute("Descripcion"));
+        }
+
+        // A retail complement built through the numbered steps comes out with its leaves as elements
+        // and text, in the order detallista.xsd gives.
+        [Fact]
+        public void DetallistaSigueElOrdenDelEsquema()
+        {
+            var cfdi = new FachadaCfdiV4();
+            var d = new FenlaTix.Complementos.Comprobante.Detallista.FachadaDetallista();
+            d.ComplementoDetallista01_Detallista(detallistaDocumentStatus.ORIGINAL, detallistaRequestForPaymentIdentificationEntityType.INVOICE);
+            Assert.True(d.ComplementoDetallista02_SpecialInstruction(detallistaSpecialInstructionCode.ZZZ, "CIENTO DIECISEIS PESOS"));
+            Assert.True(d.ComplementoDetallista03_OrderIdentification("2026-12-10"));
+            Assert.True(d.ComplementoDetallista04_IdentificacionDeOrden_AgregarIdentificacionReferencia("PO-881", detallistaOrderIdentificationReferenceIdentificationType.ON));
+            Assert.True(d.ComplementoDetallista05_InformacionAdicional("A101", detallistaReferenceIdentificationType.IV));
+            Assert.True(d.ComplementoDetallista06_AgregarNotasDeEntrega_Opcional("2026-12-11"));
+            Assert.True(d.ComplementoDetallista07_NotasDeEntrega_AgregarReferencia("E-7"));
+            d.ComplementoDetallista38_TotalAmount(116m);
+            d.ComplementoDetallista08_AgregarComprador("7504000000001", "Compras");
+            d.ComplementoDetallista10_AgregarEnvioA_Opcional("7504000000002");
+            d.ComplementoDetallista11_EnvioA_AgregarInformacionEnvio("Bodega norte", ItemsChoiceType.name);
+            d.ComplementoDetallista12_InvoiceCreator_Opcional("7504000000003");
+            d.ComplementoDetallista13_InvoiceCreator_NameAndAddress("Hermosillo", "EMPRESA DE PRUEBA", "83000", "Reforma 1");
+            d.ComplementoDetallista16_Currency(detallistaCurrencyCurrencyISOCode.MXN, 1m);
+            d.ComplementoDetallista17_Currency_CurrencyFunction(detallistaCurrencyCurrencyFunction.BILLING_CURRENCY);
+            d.ComplementoDetallista22_LineItem("1", "SimpleInvoiceLineItemType");
+            d.ComplementoDetallista31_LineItem_TotalLineAmount(100m, 100m);
+            d.ComplementoDetallista34_LineItem_TradeItemTaxInformation("", detallistaLineItemTradeItemTaxInformationTaxCategory.TRANSFERIDO, true,
+                detallistaLineItemTradeItemTaxInformationTaxTypeDescription.VAT, 16m, 16m);
+            d.ComplementoDetallista37_LineItem_NetPrice(10m);
+            d.ComplementoDetallista28_LineItem_InvoicedQuantity("10", "PCE");
+            d.ComplementoDetallista33_LineItem_TradeItemIdentification("7501000000017");
+            d.ComplementoDetallista39_Cerrar33(cfdi.CfdV4);
+
+            var doc = new System.Xml.XmlDocument();
+            doc.LoadXml(cfdi.CfdV4.Serialize());
+            var ns = new System.Xml.XmlNamespaceManager(doc.NameTable);
+            ns.AddNamespace("d", "http://www.sat.gob.mx/detallista");
+            var detallista = (System.Xml.XmlElement)doc.SelectSingleNode("//d:detallista", ns);
+            OrdenDelEsquema.Revisar(detallista, new System.Collections.Generic.Dictionary<string, string>
+            {
+                ["detallista"] = "requestForPaymentIdentification specialInstruction orderIdentification AdditionalInformation DeliveryNote buyer seller" +
+                    " shipTo InvoiceCreator Customs currency paymentTerms shipmentDetail allowanceCharge lineItem totalAmount TotalAllowanceCharge",
+                ["detallista/requestForPaymentIdentification"] = "entityType",
+                ["detallista/specialInstruction"] = "text",
+                ["detallista/orderIdentification"] = "referenceIdentification ReferenceDate",
+                ["detallista/AdditionalInformation"] = "referenceIdentification",
+                ["detallista/DeliveryNote"] = "referenceIdentification ReferenceDate",
+                ["detallista/buyer"] = "gln contactInformation",
+                ["detallista/buyer/contactInformation"] = "personOrDepartmentName",
+                ["detallista/buyer/contactInformation/personOrDepartmentName"] = "text",
+                ["detallista/shipTo"] = "gln nameAndAddress",
+                ["detallista/shipTo/nameAndAddress"] = "name streetAddressOne city postalCode",
+                ["detallista/InvoiceCreator"] = "gln alternatePartyIdentification nameAndAddress",
+                ["detallista/InvoiceCreator/nameAndAddress"] = "name streetAddressOne city postalCode",
+                ["detallista/currency"] = "currencyFunction rateOfChange",
+                ["detallista/lineItem"] = "tradeItemIdentification alternateTradeItemIdentification tradeItemDescriptionInformation invoicedQuantity" +
+                    " aditionalQuantity grossPrice netPrice AdditionalInformation Customs LogisticUnits palletInformation extendedAttributes" +
+                    " allowanceCharge tradeItemTaxInformation totalLineAmount",
+                ["detallista/lineItem/tradeItemIdentification"] = "gtin",
+                ["detallista/lineItem/netPrice"] = "Amount",
+                ["detallista/lineItem/tradeItemTaxInformation"] = "taxTypeDescription referenceNumber tradeItemTaxAmount taxCategory",
+                ["detallista/lineItem/tradeItemTaxInformation/tradeItemTaxAmount"] = "taxPercentage taxAmount",
+                ["detallista/lineItem/totalLineAmount"] = "grossAmount netAmount",
+                ["detallista/lineItem/totalLineAmount/grossAmount"] = "Amount",
+                ["detallista/lineItem/totalLineAmount/netAmount"] = "Amount",
+                ["detallista/totalAmount"] = "Amount",
+            });
+            Assert.Equal("INVOICE", detallista.SelectSingleNode("d:requestForPaymentIdentification/d:entityType", ns).InnerText);
+            Assert.Equal("ON", ((System.Xml.XmlElement)detallista.SelectSingleNode("d:orderIdentification/d:referenceIdentification", ns)).GetAttribute("type"));
+            Assert.Equal("PO-881", detallista.SelectSingleNode("d:orderIdentification/d:referenceIdentification", ns).InnerText);
+            Assert.Equal("2026-12-10", detallista.SelectSingleNode("d:orderIdentification/d:ReferenceDate", ns).InnerText);
+            Assert.Equal("10", detallista.SelectSingleNode("d:lineItem/d:invoicedQuantity[@unitOfMeasure='PCE']", ns).InnerText);
+        }
+
+        // A road waybill: goods with their quantity and detail, truck with insurance and trailer,
+        // and a driver. With road transport the destination's distance stays as the total.
+        [Fact]
+        public void CartaPorteSigueElOrdenDelEsquema()
+        {
+            var cfdi = new FachadaCfdiV4();
+            cfdi.P01DatosGenerales("T", "2", new DateTime(2026, 12, 14, 8, 0, 0), null, null, 0, 0, "XXX", null, 0, "T", "01", null, "26015", null);
+            var carta = new FenlaTix.Complementos.Comprobante.CartaPorte.V2.FachadaCartaPorte20();
+            carta.CartaPorte("No", null, null, null, 0);
+            carta.CartaPorteFiguraTransporte("01", "XAXX010101000", "LIC-1", "CHOFER", null, null, "PT01", null, null, null, null, null, null, null, null, null, null);
+            carta.CartaPorteMercanciaAutoTransporte("TPAF01", "PERM-1", "C2", "ABC1234", 2020, "ASEGURADORA", "POL-1", null, null, null, null, 0);
+            carta.CartaPorteMercanciaAutoTransporteRemolques("CTR004", "REM123");
+            carta.CartaPorteUbicacionAgregar("Origen", "OR000001", "EKU9003173C9", null, null, null, null, null, null, new DateTime(2026, 12, 14, 8, 0, 0), null, 0);
+            carta.CartaPorteUbicacionAgregar("Destino", "DE000001", "XAXX010101000", null, null, null, null, null, null, new DateTime(2026, 12, 14, 18, 0, 0), null, 120.5m);
+            carta.CartaPorteMercancia(10.5m, "KGM", 0, 1, 0);
+            string id = carta.CartaPorteMercanciaAgregar("50202306", null, "Refresco", 10, "H87", "PZA", null, null, null, null, null, 10.5m, 0, null, null, null);
+            carta.CartaPorteMercanciaDetalleMercancia(id, "KGM", 10.5m, 10m, 0.5m, 10);
+            carta.CartaPorteMercanciaCantidadTransporta(id, 10, "OR000001", "DE000001", null);
+            carta.AgregarComplementoCartaPorteCerrar(cfdi.CfdV4);
+
+            var doc = new System.Xml.XmlDocument();
+            doc.LoadXml(cfdi.CfdV4.Serialize());
+            var ns = new System.Xml.XmlNamespaceManager(doc.NameTable);
+            ns.AddNamespace("cp", "http://www.sat.gob.mx/CartaPorte20");
+            var cartaPorte = (System.Xml.XmlElement)doc.SelectSingleNode("//cp:CartaPorte", ns);
+            OrdenDelEsquema.Revisar(cartaPorte, new System.Collections.Generic.Dictionary<string, string>
+            {
+                ["CartaPorte"] = "Ubicaciones Mercancias FiguraTransporte",
+                ["CartaPorte/Ubicaciones"] = "Ubicacion",
+                ["CartaPorte/Mercancias"] = "Mercancia Autotransporte TransporteMaritimo TransporteAereo TransporteFerroviario",
+                ["CartaPorte/Mercancias/Mercancia"] = "Pedimentos GuiasIdentificacion CantidadTransporta DetalleMercancia",
+                ["CartaPorte/Mercancias/Autotransporte"] = "IdentificacionVehicular Seguros Remolques",
+                ["CartaPorte/Mercancias/Autotransporte/Remolques"] = "Remolque",
+                ["CartaPorte/FiguraTransporte"] = "TiposFigura",
+                ["CartaPorte/FiguraTransporte/TiposFigura"] = "PartesTransporte Domicilio",
+            });
+            Assert.Equal("120.5", cartaPorte.GetAttribute("TotalDistRec"));
         }
 
         [Fact]

@@ -42,12 +42,12 @@ namespace FenlaTix.Tests
             return salida;
         }
 
-        /// <summary>openssl's verdict on a Base64 RSA-SHA256 seal over the text.</summary>
-        public string Verify(string texto, string selloBase64)
+        /// <summary>openssl's verdict on a Base64 RSA seal (SHA-256 unless told: CFDI 3.2 seals with SHA-1) over the text.</summary>
+        public string Verify(string texto, string selloBase64, string digest = "sha256")
         {
             File.WriteAllText(Path.Combine(Folder, "cadena.txt"), texto);
             File.WriteAllBytes(Path.Combine(Folder, "sello.bin"), Convert.FromBase64String(selloBase64));
-            return OpenSsl("dgst -sha256 -verify pub.pem -signature sello.bin cadena.txt").Trim();
+            return OpenSsl("dgst -" + digest + " -verify pub.pem -signature sello.bin cadena.txt").Trim();
         }
 
         public void Dispose()

@@ -1354,7 +1354,7 @@ namespace QuasaRo.Complementos.Comprobante.Nomina
             var elementNomina = domNomina.DocumentElement;
 
             // Asignar los nuevos namespaces
-            _cfd.AddXsiSchemaLocationNameSpaces("http://www.sat.gob.mx/nomina12", "http://www.sat.gob.mx/nomina12", "http://www.sat.gob.mx/nomina12 http://www.sat.gob.mx/sitio_internet/cfd/nomina/nomina12.xsd");
+            _cfd.AddXsiSchemaLocationNameSpaces("nomina12", "http://www.sat.gob.mx/nomina12", "http://www.sat.gob.mx/nomina12 http://www.sat.gob.mx/sitio_internet/cfd/nomina/nomina12.xsd");
 
             // Definir el complemento
             if (_cfd.Complemento == null)
