@@ -121,13 +121,13 @@ Public Class frmTops
         grid.Refresh()
         mconSQL.Close()
 
-        ' The column is added after the first binding, and the table is bound again so the grid
+        ' The column is added after the first binding, and the table is bound again (its view, a new source) so the grid
         ' creates a "%UTIL" column.
         Dim Col As New DataColumn("%UTIL")
         Col.DataType = System.Type.GetType("System.Double")
         Col.DefaultValue = 0
         dtsDatos.Columns.Add(Col)
-        grid.DataSource = dtsDatos
+        grid.DataSource = dtsDatos.DefaultView
         grid.Refresh()
         grid.Columns.Item("CANTIDAD").DefaultCellStyle.Format = "#,##0.00"
         grid.Columns.Item("CANTIDAD").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight

@@ -53,6 +53,18 @@ Public Class ChartsTests
         F.Close()
     End Sub
 
+    ' 004.4: the two products sold most by pieces, and the profit of those two.
+    <Fact>
+    Public Sub Tops_LosDosDeMasPiezas()
+        Dim F = Abre(New Global.clsCharts.frmTops)
+        C(Of UserControl1)(F, "txtTops").Texto = "2"
+        C(Of Button)(F, "btnMostrar").PerformClick()
+        Dim Grid = C(Of DataGridView)(F, "grid")
+        Assert.Equal({"AZU01", "JAB01"}, Grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells("CODIGO").Value)))
+        Assert.Equal(230.0, CDbl(C(Of UserControl1)(F, "txtUtilidad").Texto))
+        F.Close()
+    End Sub
+
     ' 004.5: the sales of each day, their sum and the day bars.
     <Fact>
     Public Sub Ventas_AcumuladoYBarrasPorDia()
