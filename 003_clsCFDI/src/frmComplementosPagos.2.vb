@@ -116,7 +116,7 @@ Partial Public Class frmComplementosPagos
     ''' IVA 160.00 give a base of 1000.00 and a zero-rated part of 500.00. An Abono of 830.00 then
     ''' gives T16 500.00, T0 250.00 and IVA 80.00, which add back to 830.00.
     ''' </summary>
-    Private Function CalculoIVA(ByVal Serie As String, ByVal Folio As String, ByVal Abono As Double) As sIVAS
+    Friend Shared Function CalculoIVA(ByVal Serie As String, ByVal Folio As String, ByVal Abono As Double) As sIVAS
 
         'Variables Generales
         Dim T0 As Double
@@ -324,9 +324,8 @@ Partial Public Class frmComplementosPagos
 
         factura.P07Totales(0, 0, 0, ImpuestoTrasladado, ImporteIVA, 0, 0, AbonoOtras, 0, 0, Pago)
 
-        ' Timbrado reads "temp.xml" from the same folder. Windows paths ignore case, so both names
-        ' point to one file.
-        Path = RutaXML & "\Temp.xml"
+        ' Timbrado reads "temp.xml" from the same folder.
+        Path = RutaXML & "\temp.xml"
         Dim XmlGenerado As String = factura.P08GenerarCfdi(Path)
 
 

@@ -468,9 +468,9 @@ Partial Public Class frmComplementosPagos
 
         strRutaTemp = AppPath()
 
-        ' The first two characters of the application path are its drive, e.g. "D:" gives
+        ' The root of the application path is its drive, e.g. "D:\" gives
         ' D:\XML\CFDI.xml.
-        strRutaTemp = Mid(AppPath(), 1, 2) & "\XML\CFDI.xml"
+        strRutaTemp = System.IO.Path.GetPathRoot(AppPath()) & "XML\CFDI.xml"
 
         ' Writing the schema lets the report rebuild column types and not just read strings.
         Call ds.WriteXml(strRutaTemp, XmlWriteMode.WriteSchema)

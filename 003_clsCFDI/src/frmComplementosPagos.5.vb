@@ -16,7 +16,7 @@ Partial Public Class frmComplementosPagos
     Private Structure sCuentas
         Dim Cuenta, RFCBanco, NombreBanco As String
     End Structure
-    Private Structure sIVAS
+    Friend Structure sIVAS
         Dim AbonoT0, AbonoT16, AbonoIVA As Double
     End Structure
     Private Structure tComplemento

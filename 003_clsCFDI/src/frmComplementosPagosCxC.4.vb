@@ -136,7 +136,7 @@ Partial Public Class frmComplementosPagosCxC
         RutaPDF = AppPath()
         ' Takes only the drive of AppPath, so "C:\App" gives "C:\XML\CFDI.xml". The file is
         ' overwritten on every print.
-        RutaPDF = Mid(AppPath(), 1, 2) & "\XML\CFDI.xml"
+        RutaPDF = System.IO.Path.GetPathRoot(AppPath()) & "XML\CFDI.xml"
         ' The schema is written with the data, so the report reads column types from the file
         ' itself.
         ds.WriteXml(RutaPDF, XmlWriteMode.WriteSchema)

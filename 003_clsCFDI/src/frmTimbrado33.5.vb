@@ -517,7 +517,7 @@ Partial Public Class frmTimbrado33
 
         Path = AppPath()
         ' Drive of the application path plus a fixed folder, so "C:\App" gives "C:\XML\CFDI.xml".
-        Path = Mid(AppPath(), 1, 2) & "\XML\CFDI.xml"
+        Path = System.IO.Path.GetPathRoot(AppPath()) & "XML\CFDI.xml"
         ' The schema is written along with the data so the column types travel with the file.
         DTDatos.WriteXml(Path, XmlWriteMode.WriteSchema)
         Me.Cursor = Cursors.Default

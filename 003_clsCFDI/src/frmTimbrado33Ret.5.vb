@@ -546,7 +546,7 @@ Partial Public Class frmTimbrado33Ret
         Dim Archivo As String = AppPath()
 
         ' Only the drive is taken from AppPath, e.g. "C:\App" gives "C:\XML\CFDI.xml".
-        Archivo = Mid(AppPath(), 1, 2) & "\XML\CFDI.xml"
+        Archivo = System.IO.Path.GetPathRoot(AppPath()) & "XML\CFDI.xml"
 
         ' WriteSchema keeps column types in the file for the report.
         miDataSet.WriteXml(Archivo, XmlWriteMode.WriteSchema)

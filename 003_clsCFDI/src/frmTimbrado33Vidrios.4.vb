@@ -384,9 +384,9 @@ Partial Class frmTimbrado33Vidrios
         Dim Path As String
 
         Path = AppPath()
-        ' Uses only the drive letter and colon of AppPath. Every print overwrites the same
+        ' Uses only the root of AppPath (the drive on Windows). Every print overwrites the same
         ' CFDI.xml.
-        Path = Mid(AppPath(), 1, 2) & "\XML\" & "CFDI.xml"
+        Path = System.IO.Path.GetPathRoot(AppPath()) & "XML\" & "CFDI.xml"
         ' WriteSchema keeps column types so the data set can be read back with the same structure.
         D.WriteXml(Path, XmlWriteMode.WriteSchema)
         Me.Cursor = Cursors.Default

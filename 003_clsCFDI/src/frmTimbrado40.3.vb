@@ -448,7 +448,7 @@ Partial Public Class frmTimbrado40
                 Beep()
                 Exit Function
             Else
-                Dim GeneratedXmlText = factura.P10GenerarCfdi(RutaXML & "\Temp.xml")
+                Dim GeneratedXmlText = factura.P10GenerarCfdi(RutaXML & "\temp.xml")
                 ComprobanteBasico = True
 
             End If

@@ -525,9 +525,9 @@ Partial Public Class frmTimbrado40
         ds.Tables(1).TableName = "PARTIDAS"
 
         Ruta = AppPath()
-        ' Keeps only the drive part of AppPath, e.g. "D:" becomes "D:\XML\CFDI.xml". The
+        ' Keeps only the root of AppPath, e.g. "D:\" becomes "D:\XML\CFDI.xml". The
         ' assignment above is replaced.
-        Ruta = Mid(AppPath(), 1, 2) & "\XML\CFDI.xml"
+        Ruta = System.IO.Path.GetPathRoot(AppPath()) & "XML\CFDI.xml"
 
 
         ds.WriteXml(Ruta, XmlWriteMode.WriteSchema)

@@ -119,9 +119,9 @@ Partial Public Class frmTimbradoPeriodo33
 
         Ruta = AppPath()
 
-        ' The first two characters of the application path are the drive, e.g. C:\App gives
+        ' The root of the application path is the drive, e.g. C:\App gives
         ' C:\XML\CFDI.xml.
-        Ruta = Mid(AppPath(), 1, 2) & "\XML\CFDI.xml"
+        Ruta = System.IO.Path.GetPathRoot(AppPath()) & "XML\CFDI.xml"
 
         ' The schema is written with the data so the column types can be rebuilt when the file is
         ' read back.

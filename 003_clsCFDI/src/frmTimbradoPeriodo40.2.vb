@@ -231,9 +231,8 @@ Partial Public Class frmTimbradoPeriodo40
             txtArea.BackColor = Color.Black
             Beep()
         Else
-            ' The file is written as Temp.xml and Timbrado reads temp.xml. Windows paths
-            ' ignore case, so both name the same file.
-            Dim xml As String = factura.P10GenerarCfdi(RutaXML + "\Temp.xml")
+            ' The file is written as temp.xml, which Timbrado reads.
+            Dim xml As String = factura.P10GenerarCfdi(RutaXML + "\temp.xml")
             ComprobanteBasico = True
         End If
     End Function

@@ -503,7 +503,7 @@ Partial Public Class frmTimbradoPeriodo40
         Ruta = AppPath()
 
         ' The export goes to an XML folder at the root of the drive the application runs from.
-        Ruta = Mid(AppPath(), 1, 2) & "\XML\CFDI.xml"
+        Ruta = System.IO.Path.GetPathRoot(AppPath()) & "XML\CFDI.xml"
 
         ' WriteSchema keeps the column types in the file, so a reader gets the same two tables
         ' back.

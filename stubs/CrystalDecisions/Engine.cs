@@ -1,13 +1,16 @@
 // Stand-in for Crystal Reports' CrystalDecisions.CrystalReports.Engine: ReportDocument keeps the report path, the
-// DataSet and the parameters it is given, and renders them plainly (a title block with the parameters, then every
-// DataTable as a grid) to a PDF (PDFsharp) or to a printer (System.Drawing.Printing). The .rpt layout itself is not
-// read, so the file need not exist.
+// DataSet and the parameters it is given, and renders them plainly (a title block with the parameters and the
+// pictures, then every DataTable as a grid) to a PDF (PDFsharp) or to a printer (System.Drawing.Printing). Of the .rpt
+// layout only the image files its pictures show are read (their names, e.g. the QR.jpg the CFDI forms write beside
+// the program); the file need not exist.
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
 using System.Data;
 using System.Drawing.Printing;
 using System.IO;
+using System.Text;
+using System.Text.RegularExpressions;
 using CrystalDecisions.Shared;
 
 namespace CrystalDecisions.CrystalReports.Engine
@@ -86,7 +89,27 @@ namespace CrystalDecisions.CrystalReports.Engine
 
         internal List<ReportPage> Render()
         {
-            return ReportLayout.Build(ReportName(), parameters, data);
+            return ReportLayout.Build(ReportName(), parameters, data, Pictures());
+        }
+
+        // A picture object's graphic location is an image file named in the layout (as text or UTF-16): each one named
+        // is read from that path, or by its name from beside the program or the layout, where the program writes it.
+        private IEnumerable<byte[]> Pictures()
+        {
+            if (!File.Exists(path)) yield break;
+            var layout = Encoding.GetEncoding(28591).GetString(File.ReadAllBytes(path)).Replace("\0", "");
+            var names = new HashSet<string>(StringComparer.OrdinalIgnoreCase);
+            foreach (Match m in Regex.Matches(layout, @"[\w\\/:.\-]+\.(jpe?g|png|bmp|gif)\b", RegexOptions.IgnoreCase))
+            {
+                var name = m.Value.Replace('\\', '/');
+                var file = Path.GetFileName(name);
+                foreach (var candidate in new[] { name, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, file), Path.Combine(Path.GetDirectoryName(Path.GetFullPath(path.Replace('\\', '/'))), file) })
+                    if (File.Exists(candidate))
+                    {
+                        if (names.Add(Path.GetFullPath(candidate))) yield return File.ReadAllBytes(candidate);
+                        break;
+                    }
+            }
         }
 
         protected virtual string ReportName()

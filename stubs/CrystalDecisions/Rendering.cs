@@ -19,6 +19,8 @@ namespace CrystalDecisions
         public bool Bold;
         public string Text;
         public float RuleTo; // > 0: a horizontal line from X to RuleTo at Y instead of text
+        public byte[] Picture; // an image file's bytes, drawn Width x Height at X, Y instead of text
+        public float Width, Height;
     }
 
     internal sealed class ReportPage : List<ReportItem>
@@ -30,7 +32,7 @@ namespace CrystalDecisions
         public const float PageWidth = 612, PageHeight = 792, Margin = 36;
         private const float TextSize = 8, Line = 11;
 
-        public static List<ReportPage> Build(string name, ParameterFieldDefinitions parameters, DataSet data)
+        public static List<ReportPage> Build(string name, ParameterFieldDefinitions parameters, DataSet data, IEnumerable<byte[]> pictures)
         {
             var pages = new List<ReportPage> { new ReportPage() };
             float y = Margin;
@@ -58,6 +60,15 @@ namespace CrystalDecisions
                 Text(Margin, p.Name + ": " + Format(p.Value), 9, false);
                 NewLine(Line);
             }
+            // the layout's pictures at their size at 96 dpi, at most 2 inches a side
+            foreach (var picture in pictures)
+                using (var image = Image.FromStream(new MemoryStream(picture)))
+                {
+                    float w = image.Width * 0.75f, h = image.Height * 0.75f, k = Math.Min(1, 144 / Math.Max(w, h));
+                    NewLine(4);
+                    pages[pages.Count - 1].Add(new ReportItem { X = Margin, Y = y, Picture = picture, Width = w * k, Height = h * k });
+                    NewLine(h * k);
+                }
 
             float width = PageWidth - 2 * Margin;
             foreach (DataTable table in data.Tables)
@@ -111,6 +122,9 @@ namespace CrystalDecisions
                         {
                             if (i.RuleTo > 0)
                                 g.DrawLine(XPens.Black, i.X, i.Y, i.RuleTo, i.Y);
+                            else if (i.Picture != null)
+                                using (var image = XImage.FromStream(new MemoryStream(i.Picture)))
+                                    g.DrawImage(image, i.X, i.Y, i.Width, i.Height);
                             else
                                 g.DrawString(i.Text, new XFont("Arial", i.Size, i.Bold ? XFontStyleEx.Bold : XFontStyleEx.Regular),
                                     XBrushes.Black, i.X, i.Y, XStringFormats.TopLeft);
@@ -164,6 +178,12 @@ namespace CrystalDecisions
                 {
                     using (var pen = new Pen(Color.Black, 0.5f))
                         g.DrawLine(pen, dx + i.X, dy + i.Y, dx + i.RuleTo, dy + i.Y);
+                    continue;
+                }
+                if (i.Picture != null)
+                {
+                    using (var image = Image.FromStream(new MemoryStream(i.Picture)))
+                        g.DrawImage(image, dx + i.X, dy + i.Y, i.Width, i.Height);
                     continue;
                 }
                 using (var font = new Font("Arial", i.Size, i.Bold ? FontStyle.Bold : FontStyle.Regular, GraphicsUnit.Pixel))

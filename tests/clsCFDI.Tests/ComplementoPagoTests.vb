@@ -42,4 +42,30 @@ Public Class ComplementoPagoTests
         Assert.Equal(Today, CDate(Pago.Parent.Attribute("FechaPago").Value).Date)
         Assert.Equal(396.0, CDbl(E.Escalar("SELECT REMANENTE FROM CFDI WHERE SERIE='A' AND FOLIO=301")))
     End Sub
+
+    ''' <summary>003.9: the same receipt from the receivables side (clsTimbrado.CreaComplementosCxC): the amount paid
+    ''' is spread over the customer's open invoices and posted to the receivables.</summary>
+    <Fact>
+    Public Sub TimbraElPagoDesdeCuentasPorCobrarYLoAbona()
+        Dim T = TimbradoTests.Factura("401")
+        Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
+        E.Ejecuta("INSERT INTO CXC (FECHA, FECHA_VENC, CONCEPTO, CLIENTE, VENDEDOR, REFERENCIA, CARGO, SALDO, STATUS, CABEZA, TD) VALUES (GETDATE(), GETDATE(), 'FAC', 'C1', '', 'A-401', 696, 696, 'A', 1, 'FAC')")
+        Dim Archivo As String = Path.Combine(E.Xml, E.Escalar("SELECT SERIE FROM DEF_DOCTOS WHERE CLAVE='PAGOS'") & E.Escalar("SELECT FOLIO FROM DEF_DOCTOS WHERE CLAVE='PAGOS'").ToString() & ".xml")
+
+        Dim Mensajes = Manejar(Of clsCFDI.frmComplementosPagosCxC)(AddressOf T.CreaComplementosCxC,
+            Sub(F)
+                Control(Of ClassLibrary1.UserControl1)(F, "txtCliente").Texto = "C1"
+                F.GetType().GetMethod("txtCliente_txtLostFocus", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F, Nothing)
+                Control(Of ClassLibrary1.UserControl1)(F, "txtMonto").Valor = 200
+                F.GetType().GetMethod("txtMonto_txtLostFocus", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F, Nothing)
+                Control(Of ComboBox)(F, "cboConceptoCxC").SelectedIndex = 1
+                Control(Of ComboBox)(F, "cboForma").SelectedIndex = 0
+                Control(Of Button)(F, "btnAceptar").PerformClick()
+            End Sub)
+
+        Assert.True(File.Exists(Archivo), String.Join(" | ", Mensajes))
+        Dim Pago = XDocument.Load(Archivo).Descendants(XName.Get("DoctoRelacionado", "http://www.sat.gob.mx/Pagos20")).Single()
+        Assert.Equal(200D, CDec(Pago.Attribute("ImpPagado").Value))
+        Assert.Equal(496.0, CDbl(E.Escalar("SELECT SALDO FROM CXC WHERE REFERENCIA='A-401' AND CABEZA=1")))
+    End Sub
 End Class

@@ -1,10 +1,10 @@
 ''' <summary>
 ''' Drives the program's forms the way a user would, on a timer of the UI thread: closes every message box of
-''' clsMensaje (answering Si to its questions) and every other dialog (keeping their text), runs the action once on the first form of type T that is shown, and closes that
+''' clsMensaje (answering Si to its questions) and every other dialog (keeping their text) that Dialogo does not take, runs the action once on the first form of type T that is shown, and closes that
 ''' form once the action is done and no message box is left.
 ''' </summary>
 Public Module Pantallas
-    Public Function Manejar(Of T As Form)(ByVal Abrir As Action, ByVal Accion As Action(Of T)) As List(Of String)
+    Public Function Manejar(Of T As Form)(ByVal Abrir As Action, ByVal Accion As Action(Of T), Optional ByVal Dialogo As Func(Of Form, Boolean) = Nothing) As List(Of String)
         Dim Mensajes As New List(Of String)
         Dim Hecho As Boolean = False, Empezado As Boolean = False
         Dim Falla As Exception = Nothing
@@ -14,6 +14,8 @@ Public Module Pantallas
                                            If F.GetType().Name = "frmMensaje" Then
                                                Mensajes.Add(CObj(F).Mensaje & " " & CObj(F).Mensaje2)
                                                If CObj(F).YesNO Then Control(Of Button)(F, "btnSi").PerformClick() Else F.Close()
+                                           ElseIf Not TypeOf F Is T AndAlso F.Modal AndAlso Dialogo IsNot Nothing AndAlso Dialogo(F) Then
+                                               ' the test answers (or waits on) this dialog itself
                                            ElseIf Not TypeOf F Is T AndAlso F.Modal Then
                                                Mensajes.Add(F.Text & ": " & String.Join(" ", F.Controls.Cast(Of Control).Select(Function(C) C.Text)))
                                                F.Close()

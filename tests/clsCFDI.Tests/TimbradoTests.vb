@@ -47,9 +47,40 @@ Public Class TimbradoTests
 
         Dim Archivo As String = Path.Combine(E.Xml, "A101.xml")
         Assert.True(File.Exists(Archivo), String.Join(" | ", Mensajes))
-        Dim Tfd = XDocument.Load(Archivo).Descendants(XName.Get("TimbreFiscalDigital", "http://www.sat.gob.mx/TimbreFiscalDigital")).Single()
+        Dim Xml = XDocument.Load(Archivo)
+        Dim Tfd = Xml.Descendants(XName.Get("TimbreFiscalDigital", "http://www.sat.gob.mx/TimbreFiscalDigital")).Single()
         Assert.Equal(Tfd.Attribute("UUID").Value, E.Escalar("SELECT UUID FROM CFDI WHERE SERIE='A' AND FOLIO=101"))
+        Assert.Equal("UNIVERSIDAD ROBOTICA ESPAÑOLA", Xml.Descendants(XName.Get("Receptor", "http://www.sat.gob.mx/cfd/4")).Single().Attribute("Nombre").Value)
         Assert.True(CBool(T.Ok))
+    End Sub
+
+    <Fact>
+    Public Sub ImprimeLaFacturaTimbradaConSuQR()
+        ' the printed form's layout: its picture shows the QR the form writes beside the program
+        Dim Formato As String = Path.Combine(E.Csd.Folder, "CFDI.rpt")
+        File.WriteAllText(Formato, "Imagen=""QR.jpg""")
+        ' the reports' data folder at the root, as an installer makes it
+        Directory.CreateDirectory(Path.GetPathRoot(BaseDePrueba.Carpeta) & "XML")
+        Dim Pdf As String = Path.Combine(E.Xml, "A103.pdf")
+        Dim Limite As Date = Now.AddSeconds(20)
+        Dim T = Factura("103")
+        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar,
+            Sub(F)
+                Aceptar(F, 0)
+                Control(Of Button)(F, "btnImprimir").PerformClick()
+            End Sub,
+            Function(D)
+                If D.Name = "frmRuta" Then
+                    Control(Of ClassLibrary1.UserControl1)(D, "txtFormato").Texto = Formato
+                    Control(Of Button)(D, "btnAceptar").PerformClick()
+                    Return True
+                End If
+                ' the preview writes the PDF on its timer; it is closed once the PDF is there
+                Return D.Name = "frmContenedor" AndAlso Not File.Exists(Pdf) AndAlso Now < Limite
+            End Function)
+
+        Assert.True(File.Exists(Pdf), String.Join(" | ", Mensajes))
+        Assert.Contains("/Subtype/Image", File.ReadAllText(Pdf, Text.Encoding.GetEncoding(28591)))
     End Sub
 
     <Fact>

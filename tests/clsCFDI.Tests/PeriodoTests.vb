@@ -1,0 +1,41 @@
+Imports System.IO
+Imports System.Xml.Linq
+Imports Xunit
+
+''' <summary>003.6: the period's global invoice (CFDI 4.0 with InformacionGlobal) through clsTimbrado.MostrarPeriodos.</summary>
+<Collection("PAC")>
+Public Class PeriodoTests
+    Private ReadOnly E As Empresa
+
+    Public Sub New(ByVal E As Empresa)
+        Me.E = E
+    End Sub
+
+    <Fact>
+    Public Sub TimbraLaFacturaGlobalDelMes()
+        ' one line per ticket, as 010 frmFactGlobal hands them over
+        Dim D As New DataTable
+        For Each C As String In {"CODIGO", "CANTIDAD", "UMEDIDA", "DESCRIPCION", "T0", "T16", "DESCTOT0", "DESCTOT16", "IEPS", "IVA", "TOTAL", "%IEPS", "%IVA", "CLAVEPRODSERV", "CLAVEUNIDAD", "BASE8", "BASE6", "IEPS8", "IEPS6", "002", "003"}
+            D.Columns.Add(C)
+        Next
+        D.Rows.Add("T-1", 1, "ACT", "TICKET 1", 0, 100, 0, 0, 0, 16, 116, 0, 16, "01010101", "ACT", 0, 0, 0, 0, "", "")
+        D.Rows.Add("T-2", 1, "ACT", "TICKET 2", 50, 0, 0, 0, 0, 0, 50, 0, 0, "01010101", "ACT", 0, 0, 0, 0, "", "")
+        Dim T As New clsCFDI.clsTimbrado With {.FacturaPeriodo = True, .TipoComprobante = clsCFDI.clsTimbrado.tipoTimbrado.ingreso, .Cliente = "MOSTR",
+            .Serie = "G", .Folio = "1", .Vendedor = "", .FechaVenc = "", .ListaPrecio = "1", .Subtotal = "150", .Descuento = "0", .IVA = "16", .IEPS = "0", .Total = "166", .dtPartidas = D}
+
+        Dim Mensajes = Manejar(Of clsCFDI.frmTimbradoPeriodo40)(AddressOf T.MostrarPeriodos,
+            Sub(F)
+                Control(Of ComboBox)(F, "cboPeriodicidad").SelectedIndex = 4
+                Control(Of ComboBox)(F, "cboForma").SelectedIndex = 0
+                Control(Of Button)(F, "btnAceptar").PerformClick()
+            End Sub)
+
+        Dim Archivo As String = Path.Combine(E.Xml, "G1.xml")
+        Assert.True(File.Exists(Archivo), String.Join(" | ", Mensajes))
+        Dim Cfdi As XNamespace = "http://www.sat.gob.mx/cfd/4"
+        Dim Xml = XDocument.Load(Archivo)
+        Assert.Equal("04", Xml.Descendants(Cfdi + "InformacionGlobal").Single().Attribute("Periodicidad").Value)
+        Assert.Equal(166D, CDec(Xml.Root.Attribute("Total").Value))
+        Assert.NotNull(E.Escalar("SELECT UUID FROM CFDI WHERE SERIE='G' AND FOLIO=1"))
+    End Sub
+End Class
