@@ -1049,7 +1049,7 @@ Public Class clsSyncRenreRo
     Public Function IsConnectionAvailable() As Boolean
         'From Microsoft Knowledgebase at http://support.microsoft.com/default.aspx?scid=KB;EN-US;Q242168
         'Returns True if connection is available 
-        Dim objUrl As New System.Uri("http://www.google.com/")
+        Dim objUrl As New System.Uri(My.Settings.clsSyncRenreRo_wsInventario_wsInventario)
         ' Setup WebRequest
 
         Dim objWebReq As System.Net.WebRequest

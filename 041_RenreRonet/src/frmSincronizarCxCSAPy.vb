@@ -83,10 +83,10 @@ Public Class frmSincronizarCxCSAPy
 
         dt = cnn.LeerSQL(strSQL, cnx)
         cnx.Close()
-        grid.DataSource = dt
-        ' MENSAJE is added after binding and holds the per-row result shown in the grid and the
-        ' log.
         dt.Columns.Add("MENSAJE")
+        ' MENSAJE is added before binding and holds the per-row result shown in the grid and the
+        ' log.
+        grid.DataSource = dt
 
         grid.Refresh()
         dt.TableName = "CXC"

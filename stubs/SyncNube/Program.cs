@@ -12,7 +12,7 @@
 //   DameSaldo(Cliente|Proveedor)          CARGO - ABONO of the stored CXC / CXP rows of that CLIENTE / PROVEEDOR
 //   SaldaDetalles*(ds)                    settles the movements of those IDs (pending for no branch); answers how many
 //   Autenticar(Sucursal, Empresa)         1 when that branch has sent anything, else 0
-// Operations it does not keep (EjecutaSQL, LLeerSQL, ...) answer a SOAP fault.
+// Operations it does not keep (EjecutaSQL, LLeerSQL, ...) answer a SOAP fault. A GET gets a plain service page.
 // Usage: SyncNube <folder> [port]   (default port 8734)
 using System.Data;
 using System.Net;
@@ -44,6 +44,13 @@ public static class Program
         {
             var c = listener.GetContext();
             string respuesta; int estado = 200;
+            if (c.Request.HttpMethod == "GET")
+            {   // like an ASMX, a GET gets the service page (the program's connection check asks for it)
+                c.Response.ContentType = "text/html; charset=utf-8";
+                c.Response.OutputStream.Write(Encoding.UTF8.GetBytes("<html><body>SyncNube</body></html>"));
+                c.Response.Close();
+                continue;
+            }
             try
             {
                 var sobre = XDocument.Load(c.Request.InputStream);
@@ -161,6 +168,8 @@ public static class Program
         foreach (DataTable t in entrada.Tables)
         {
             string nombre = tabla ?? t.TableName.ToUpperInvariant();
+            // MENSAJE is the sending screen's result column, not a field of a movement: a download adds its own
+            if (tabla != null && t.Columns.Contains("MENSAJE")) t.Columns.Remove("MENSAJE");
             var destino = nube.Tables[nombre] ?? nube.Tables.Add(nombre);
             foreach (DataColumn c in t.Columns)
                 if (!destino.Columns.Contains(c.ColumnName)) destino.Columns.Add(c.ColumnName, c.DataType);

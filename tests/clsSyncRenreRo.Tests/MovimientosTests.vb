@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports Xunit
 
-''' <summary>031.5 / 031.6: a receivable or payable charge goes up to the cloud and another branch downloads it.</summary>
+''' <summary>031.5 / 031.6: a receivable or payable charge goes up to the cloud and another branch downloads it (payables: into a second company, through the CxP sync screen).</summary>
 Public Class MovimientosTests
     Inherits Nube
 
@@ -28,7 +28,7 @@ Public Class MovimientosTests
     End Sub
 
     <Fact>
-    Public Sub CargoCxP_SubeYLaOtraSucursalLoBajaYLoSalda()
+    Public Sub CargoCxP_SubeYLaOtraEmpresaLoCreaYLoSalda()
         Ejecuta("INSERT INTO PROVEEDORES (CLAVE, NOMBRE, SINCRONIZADO) VALUES ('PCXP', 'Harinas del Norte', 1)")
         Ejecuta("INSERT INTO CXP (FECHA, FECHA_VENC, USUARIO, CONCEPTO, FOLIO_CONCEPTO, PROVEEDOR, REFERENCIA, DOCUMENTO, CARGO, STATUS, TCARGO, SINCRONIZADO, DESCARGADO, SUCURSAL, EMPRESA, MOVIMIENTO) " &
                 "VALUES (@F, @F, 'ADMIN', 'COM', 3, 'PCXP', 'NUBE-88', 'F-88', 90, 'A', 1, 0, 0, 'MATRIZ', 'MI EMPRESA', 90)")
@@ -36,6 +36,8 @@ Public Class MovimientosTests
         Assert.Equal("Movimiento creado con éxito", New Global.clsSyncRenreRo.clsSyncRenreRo().EnviaCargoCxP("NUBE-88").Mensaje)
         Assert.True(CBool(Escalar("SELECT SINCRONIZADO FROM CXP WHERE REFERENCIA='NUBE-88'")))
 
+        Dim Otra As New BaseDePrueba
+        Otra.Escalar("INSERT INTO PROVEEDORES (CLAVE, NOMBRE, SINCRONIZADO) VALUES ('PCXP', 'Harinas del Norte', 1)")
         Dim Recibe As New RenreRo.net.frmSincronizarCxPSAPy
         Recibe.Show()
         Recibe.Controls.Find("txtSucursal", True)(0).Text = "SUCURSAL2"
@@ -43,6 +45,7 @@ Public Class MovimientosTests
         Dim Rejilla = DirectCast(Recibe.Controls.Find("grid", True)(0), DataGridView)
         Assert.Equal("NUBE-88", Rejilla.Rows(0).Cells("REFERENCIA").Value.ToString())
         CerrandoMensajes(Sub() DirectCast(Recibe.Controls.Find("btnProcesar", True)(0), Button).PerformClick())
+        Assert.Equal(90.0, CDbl(Otra.Escalar("SELECT CARGO FROM CXP WHERE REFERENCIA='NUBE-88' AND PROVEEDOR='PCXP'")))
         Assert.Equal(0, New Global.clsSyncRenreRo.clsSyncRenreRo().DescargaMovsCxP("SUCURSAL3").Tables(0).Rows.Count)
     End Sub
 End Class

@@ -120,4 +120,90 @@ Public Class SincronizacionTests
         Mensajes(Sub() C(Of Button)(Recibe, "btnActualizarInventario").PerformClick())
         Assert.Equal("Tornillo 1/4 galvanizado|Pintura vinílica 19 L", String.Join("|", {"INUBE1", "INUBE2"}.Select(Function(k) Otra.Escalar("SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO='" & k & "' AND SINCRONIZADO=1"))))
     End Sub
+
+    <Fact>
+    Public Sub CxC_DeLaPantallaALaNubeYALaOtraEmpresa()
+        For Each Cargo In {"CNUBE1|120", "CNUBE2|80"}
+            Using Cn As New SqlConnection(Cadena)
+                Cn.Open()
+                Using Cmd As New SqlCommand("INSERT INTO CXC (FECHA, FECHA_VENC, USUARIO, VENDEDOR, CONCEPTO, FOLIO_CONCEPTO, CLIENTE, REFERENCIA, DOCUMENTO, CARGO, ABONO, STATUS, TCARGO, TABONO, IVA, SINCRONIZADO, DESCARGADO, SUCURSAL, EMPRESA, MOVIMIENTO) " &
+                                            "VALUES (@F, @F, 'ADMIN', '', 'FAC', 1, 'MOSTR', @R, @R, @M, 0, 'A', 1, 0, 0, 0, 0, 'MATRIZ', 'MI EMPRESA', @M)", Cn)
+                    Cmd.Parameters.AddWithValue("@F", New Date(2026, 3, 4))
+                    Cmd.Parameters.AddWithValue("@R", Cargo.Split("|"c)(0))
+                    Cmd.Parameters.AddWithValue("@M", CDbl(Cargo.Split("|"c)(1)))
+                    Cmd.ExecuteNonQuery()
+                End Using
+            End Using
+        Next
+        EscribeIni("Conf.ini", "DATOS", "SUCURSAL", "MATRIZ")
+        Dim Envia As New RenreRo.net.frmSincronizarCxCSAPy
+        Envia.Show()
+        C(Of Button)(Envia, "btnMostrarCxC").PerformClick()
+        Mensajes(Sub() C(Of Button)(Envia, "btnEnviar").PerformClick())
+        Assert.Equal("[01] Movimiento creado con éxito", C(Of DataGridView)(Envia, "grid").Rows(0).Cells("MENSAJE").Value)
+        Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM CXC WHERE REFERENCIA LIKE 'CNUBE%' AND SINCRONIZADO=0")))
+        Envia.Close()
+
+        Dim Otra As New BaseDePrueba
+        Dim Recibe As New RenreRo.net.frmSincronizarCxCSAPy
+        Recibe.Show()
+        C(Of TextBox)(Recibe, "txtSucursal").Text = "SUCURSAL2"
+        Assert.Equal(0, Mensajes(Sub() C(Of Button)(Recibe, "btnObtener").PerformClick()))
+        Mensajes(Sub() C(Of Button)(Recibe, "btnProcesar").PerformClick())
+        Recibe.Close()
+        Assert.Equal(200.0, CDbl(Otra.Escalar("SELECT SUM(CARGO) FROM CXC WHERE REFERENCIA LIKE 'CNUBE%' AND CLIENTE='MOSTR'")))
+    End Sub
+
+    ' Products whose stock moved (SINCRONIZAREXIST=1, as clsMinv leaves them).
+    Private Sub ExistenciaMovida(ByVal Codigo As String, ByVal Existencia As Double)
+        Using Cn As New SqlConnection(Cadena)
+            Cn.Open()
+            Using Cmd As New SqlCommand("INSERT INTO INVENTARIO (TIPO, CODIGO, DESCRIPCION, EXISTENCIA, SINCRONIZADO, SINCRONIZAREXIST) VALUES ('P', @C, @C, @E, 1, 1)", Cn)
+                Cmd.Parameters.AddWithValue("@C", Codigo)
+                Cmd.Parameters.AddWithValue("@E", Existencia)
+                Cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    ' What another branch sees of a product in the cloud.
+    Private Shared Function EnLaNube(ByVal Codigo As String, ByVal Columna As String) As String
+        Return New Global.clsSyncRenreRo.clsSyncRenreRo().DescargaInventario("", "SUCURSAL9").Tables(0).Select("CODIGO='" & Codigo & "'").Single()(Columna).ToString()
+    End Function
+
+    <Fact>
+    Public Sub Existencias_DeLaPantallaALaNubePaginaAPagina()
+        ExistenciaMovida("ENUBE1", 7)
+        ExistenciaMovida("ENUBE2", 2.5)
+        Dim Envia As New RenreRo.net.frmSincronizarExistSAPy
+        Envia.Show()
+        C(Of TextBox)(Envia, "txtSucursal").Text = "MATRIZ"
+        C(Of ClassLibrary1.UserControl1)(Envia, "txtMostrar").Texto = "1"
+        C(Of Button)(Envia, "btnMostrarInventario").PerformClick()
+        Assert.Equal("2", C(Of TextBox)(Envia, "txtPaginas").Text)
+        Assert.Equal(1, Mensajes(Sub() C(Of Button)(Envia, "btnEnviar").PerformClick()))
+        Envia.Close()
+        Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM INVENTARIO WHERE SINCRONIZAREXIST=1")))
+        Assert.Equal("7|2.5", CDbl(EnLaNube("ENUBE1", "EXISTENCIA")) & "|" & CDbl(EnLaNube("ENUBE2", "EXISTENCIA")))
+    End Sub
+
+    ' 031.8: with "cada existencia" on (Cloud.ini CAMBIOEXIST), the sale screens call EnviarExistenciasCloud, which
+    ' opens frmAfectaInventario; its timer sends the moved stock by itself and closes the window.
+    <Fact>
+    Public Sub Existencias_SeEnvianSolasTrasUnMovimiento()
+        ExistenciaMovida("ENUBE3", 4)
+        EscribeIni("Cloud.ini", "DATOS", "CAMBIOEXIST", "True")
+        EscribeIni("Conf.ini", "DATOS", "SUCURSAL", "MATRIZ")
+        Assert.Equal(0, Mensajes(Sub()
+                                     Call New clsProcedures.clsProcedures().EnviarExistenciasCloud()
+                                     Dim Limite As Date = Now.AddSeconds(20)
+                                     Do While Application.OpenForms.Cast(Of Form).Any(Function(f) f.Name = "frmAfectaInventario") AndAlso Now < Limite
+                                         Application.DoEvents()
+                                         Threading.Thread.Sleep(20)
+                                     Loop
+                                 End Sub))
+        EscribeIni("Cloud.ini", "DATOS", "CAMBIOEXIST", "False")
+        Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM INVENTARIO WHERE SINCRONIZAREXIST=1")))
+        Assert.Equal(4.0, CDbl(EnLaNube("ENUBE3", "EXISTENCIA")))
+    End Sub
 End Class
