@@ -76,9 +76,8 @@ Partial Public Class frmCotizaciones
         Resultado = ""
         Archivo = AppPath()
 
-        ' This keeps only the first two characters of the application path, the drive. "C:\App"
-        ' gives "C:\XML\Cotizacion.xml".
-        Archivo = Mid(AppPath(), 1, 2) & "\XML\Cotizacion.xml"
+        ' The root of the application path, the drive: "C:\App" gives "C:\XML\Cotizacion.xml".
+        Archivo = System.IO.Path.GetPathRoot(AppPath()) & "XML\Cotizacion.xml"
 
         ' The schema is written with the data so that column types survive when the report reads
         ' the file back.

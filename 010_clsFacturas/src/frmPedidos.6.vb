@@ -113,6 +113,8 @@ Partial Public Class frmPedidos
         Mensaje.Mensaje("Pedido registrado con éxito.", "", True, False, True)
         btnAceptar.Enabled = False
         Grid.ReadOnly = True
+        btnImprimir.Enabled = True
+        btnNuevo.Enabled = True
     End Sub
 
     Private Sub btnNuevo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNuevo.Click

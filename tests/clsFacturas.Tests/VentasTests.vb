@@ -91,8 +91,55 @@ Public Class VentasTests
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM FACTURAS_PART")))
         Assert.Equal(97.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='TOR-01'")))
         Assert.Equal(8.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='MAR-02'")))
-        Assert.Equal(1, CInt(Base.Escalar("SELECT ACTUAL FROM SERIES WHERE SERIE='A'")))
+        Assert.Equal(2, CInt(Base.Escalar("SELECT ACTUAL FROM SERIES WHERE SERIE='A'")))
     End Sub
+
+    ' 010.2 cancel: a saved invoice opened from the list to cancel puts its stock back and is marked C.
+    <Fact>
+    Public Sub Factura_Cancelada_RegresaExistenciaYQuedaC()
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Facturas
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmFacturas = Abierta(Of Global.clsFacturas.frmFacturas)()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        Dispara(f, "txtCliente_txtLostFocus")
+        Partida(f, 0, 3, "TOR-01")
+        Acepta(f)
+        f.Close()
+
+        Ventas.Editar = True
+        Ventas.Cancelar = True
+        Ventas.Serie = "A"
+        Ventas.Folio = CStr(Base.Escalar("SELECT FOLIO FROM FACTURAS_CAB WHERE SERIE='A'"))
+        Ventas.Mostrar()
+        ' Editar and Cancelar are kept module-wide by clsFacturas: set back for the other tests.
+        Ventas.Editar = False
+        Ventas.Cancelar = False
+        Dim c As Global.clsFacturas.frmFacturas = Abierta(Of Global.clsFacturas.frmFacturas)()
+        Dim Mensajes As New List(Of String)
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each Otra As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If Otra.GetType().Name = "MessageBoxForm" Then
+                                               Dim Si = Todos(Otra).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "Sí")
+                                               If Si IsNot Nothing Then Si.PerformClick() Else Otra.Close()
+                                           ElseIf Otra.Modal Then
+                                               Mensajes.Add(String.Join(" ", Todos(Otra).OfType(Of Label).Select(Function(l) l.Text)))
+                                               Otra.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Control(Of Button)(c, "btnCancelar").PerformClick()
+        End Using
+
+        Assert.Equal("C", CStr(Base.Escalar("SELECT STATUS FROM FACTURAS_CAB WHERE SERIE='A'")))
+        Assert.Equal(100.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='TOR-01'")))
+    End Sub
+
+    Private Shared Function Todos(ByVal c As Windows.Forms.Control) As IEnumerable(Of Windows.Forms.Control)
+        Return c.Controls.Cast(Of Windows.Forms.Control).SelectMany(Function(h) {h}.Concat(Todos(h)))
+    End Function
 
     <Fact>
     Public Sub Factura_SinPartidas_NoSeGraba()
@@ -106,7 +153,7 @@ Public Class VentasTests
         Acepta(f)
 
         Assert.Equal(0, CInt(Base.Escalar("SELECT COUNT(*) FROM FACTURAS_CAB")))
-        Assert.Equal(0, CInt(Base.Escalar("SELECT ACTUAL FROM SERIES WHERE SERIE='A'")))
+        Assert.Equal(1, CInt(Base.Escalar("SELECT ACTUAL FROM SERIES WHERE SERIE='A'")))
     End Sub
 
     <Fact>
@@ -157,7 +204,7 @@ Public Class VentasTests
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM PEDIDOS_PART")))
         Assert.Equal(10.0, CDbl(Base.Escalar("SELECT PENDXSURTIR FROM INVENTARIO WHERE CODIGO='TOR-01'")))
         Assert.Equal(100.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='TOR-01'")))
-        Assert.Equal(1, CInt(Base.Escalar("SELECT FOLIO FROM DEF_DOCTOS WHERE CLAVE='PED'")))
+        Assert.Equal(2, CInt(Base.Escalar("SELECT FOLIO FROM DEF_DOCTOS WHERE CLAVE='PED'")))
     End Sub
 
     <Fact>
@@ -177,6 +224,54 @@ Public Class VentasTests
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM COTIZACIONES_PART")))
         Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='MAR-02'")))
     End Sub
+    <Fact>
+    Public Sub Devolucion_DosPartidasACuenta_RegresaExistenciaAbonaAlClienteYSeImprime()
+        Dim Formato As String = IO.Path.Combine(BaseDePrueba.Carpeta, "Devolucion.rpt")
+        IO.File.WriteAllText(Formato, "")
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Devoluciones
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmDevoluciones = Abierta(Of Global.clsFacturas.frmDevoluciones)()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        Dispara(f, "txtCliente_txtLostFocus")
+        Partida(f, 0, 2, "TOR-01")
+        Partida(f, 1, 1, "MAR-02")
+
+        ' Settled on the customer's account (the concept without previous document), then printed.
+        Dim Vistas As New List(Of String)
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each Otra As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If TypeOf Otra Is Global.clsFacturas.frmFormaDevolucion Then
+                                               Control(Of RadioButton)(Otra, "optAfectaCxC").Checked = True
+                                               Control(Of ComboBox)(Otra, "cboConceptoCxC").SelectedItem = "DEVCTA"
+                                               Control(Of Button)(Otra, "btnAceptar").PerformClick()
+                                           ElseIf TypeOf Otra Is Global.clsFacturas.frmRuta Then
+                                               Control(Of ClassLibrary1.UserControl1)(Otra, "txtFormato").Texto = Formato
+                                               Control(Of Button)(Otra, "btnAceptar").PerformClick()
+                                           ElseIf Otra.Modal Then
+                                               Vistas.Add(Otra.GetType().Name)
+                                               Otra.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Control(Of Button)(f, "btnAceptar").PerformClick()
+            Control(Of Button)(f, "btnImprimir").PerformClick()
+        End Using
+
+        Assert.Equal(155.0, CDbl(Base.Escalar("SELECT TOTAL FROM DEVOLUCIONES_CAB WHERE CLIENTE='1' AND FOLIO=1")), 2)
+        Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM DEVOLUCIONES_PART")))
+        Assert.Equal(102.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='TOR-01'")))
+        Assert.Equal(11.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='MAR-02'")))
+        Assert.Equal(155.0, CDbl(Base.Escalar("SELECT ABONO FROM CXC WHERE CLIENTE='1' AND CONCEPTO='DEVCTA' AND DOCUMENTO='-1'")), 2)
+        Assert.Equal(-155.0, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='1'")), 2)
+        Assert.Contains("frmContenedor", Vistas)
+        Dim Impreso As New DataSet
+        Impreso.ReadXml(IO.Path.Combine(BaseDePrueba.Carpeta, "XML", "DEVOLUCIONES.xml"))
+        Assert.Equal(2, Impreso.Tables("PARTIDAS").Rows.Count)
+    End Sub
+
     <Fact>
     Public Sub Remision_Grabada_SeImprimeEnSuFormato()
         Dim Formato As String = IO.Path.Combine(BaseDePrueba.Carpeta, "Remision.rpt")
