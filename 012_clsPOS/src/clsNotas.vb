@@ -47,8 +47,8 @@ Public Class clsNotas
     End Function
 
     ''' <summary>
-    ''' Inserts the first row of Cabeza into CORTEZ and returns the number of rows affected. It
-    ''' returns 0 when no connection could be opened. The column list comes from the DataTable, so
+    ''' Inserts the first row of Cabeza into CORTEZ and returns the ID of the new cut (its callers stamp the sales
+    ''' with it). It returns 0 when no connection could be opened. The column list comes from the DataTable, so
     ''' its column names must match CORTEZ.
     ''' </summary>
     Function GrabarCorteZ(Cabeza As DataTable) As Long
@@ -123,7 +123,7 @@ Public Class clsNotas
             Cmd = New SqlCommand("Select Max(id) from CORTEZ", Cnl)
             idCorte = Cmd.ExecuteScalar
         End If
-        Return Ok
+        Return idCorte
     End Function
 
     ''' <summary>

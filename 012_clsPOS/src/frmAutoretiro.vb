@@ -3,7 +3,8 @@ Imports System.Data.SqlClient
 ''' <summary>
 ''' The cashier's own withdrawal. It shows the cash in the drawer as the sales screen counts it (today's EFECT
 ''' rows of this till and user, less the withdrawals: movements other than EFECT with an empty REFERENCIA) and
-''' records the amount taken as an outflow of concept RETIRO (clsIngresos.GrabaIngreso). Aceptar sets Ok.
+''' records the amount taken as an outflow of concept RETIRO, negative as the cuts add the movements up
+''' (clsIngresos.GrabaIngreso). Aceptar sets Ok.
 ''' </summary>
 Public Class frmAutoretiro
 
@@ -32,7 +33,7 @@ Public Class frmAutoretiro
         Dim Cnn As New SqlConnection
         If Not Conexiones.Conexion(Cnn) Then Exit Sub
         Dim Trans As SqlTransaction = Cnn.BeginTransaction()
-        Call New clsIngresos.clsIngresos().GrabaIngreso(0, "RETIRO", Val(txtMonto.Text), txtObservaciones.Text, Date.Today, clsIngresos.clsIngresos.rIngEg.Egreso, False, Cnn, Trans)
+        Call New clsIngresos.clsIngresos().GrabaIngreso(0, "RETIRO", -Val(txtMonto.Text), txtObservaciones.Text, Date.Today, clsIngresos.clsIngresos.rIngEg.Egreso, False, Cnn, Trans)
         Trans.Commit()
         Cnn.Close()
         Ok = True

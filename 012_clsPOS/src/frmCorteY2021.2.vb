@@ -129,7 +129,7 @@ Partial Public Class frmCorteY2021
 
     End Sub
 
-    Private Sub GridMontos_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs)
+    Private Sub GridMontos_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles GridMontos.CellBeginEdit
         Select Case GridMontos.Columns(e.ColumnIndex).Name
             ' Denomination and amount columns are read-only, so only the other columns can be
             ' edited.
@@ -217,7 +217,7 @@ Partial Public Class frmCorteY2021
 
     End Sub
 
-    Private Sub btnRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRetFinal.Click
 
         If cboConcepto.Text = "" Then
             MsgBox("Debes especificar el concepto para el retiro final.")

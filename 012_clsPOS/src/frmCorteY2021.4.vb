@@ -129,10 +129,10 @@ Partial Public Class frmCorteY2021
         End If
         Return strSQL
     End Function
-    Private Sub btnCerrar_Click(sender As Object, e As EventArgs)
+    Private Sub btnCerrar_Click(sender As Object, e As EventArgs) Handles btnCerrar.Click
         Me.Close()
     End Sub
-    Private Sub btnImprimir_Click(sender As Object, e As EventArgs)
+    Private Sub btnImprimir_Click(sender As Object, e As EventArgs) Handles btnImprimir.Click
         Contador = -1
         ImpresionFinal()
     End Sub
@@ -205,13 +205,13 @@ Partial Public Class frmCorteY2021
         Mensaje.Mensaje("Corte realizado con éxito.", "", True, False, True)
         Return IDCorte
     End Function
-    Private Sub txtMorralla_Avanza()
+    Private Sub txtMorralla_Avanza() Handles txtMorralla.Avanza
         txtObservaciones.Enfoca()
     End Sub
-    Private Sub txtMorralla_txtLostFocus()
+    Private Sub txtMorralla_txtLostFocus() Handles txtMorralla.txtLostFocus
         Totales()
     End Sub
-    Private Sub GridMontos_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub GridMontos_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles GridMontos.CellEndEdit
         Try
             If GridMontos.Columns(e.ColumnIndex).Name = "BILLETES" Then
                 ' A count of 0 clears the amount. Any other count is multiplied by the
@@ -236,11 +236,11 @@ Partial Public Class frmCorteY2021
 '        Dim Concepto As String
 '        Dim Monto As Double
 '    End Structure
-    Private Sub txtObservaciones_Avanza()
+    Private Sub txtObservaciones_Avanza() Handles txtObservaciones.Avanza
         btnAplicar.Focus()
     End Sub
 
-    Private Sub btnMostrar_Click(sender As Object, e As EventArgs)
+    Private Sub btnMostrar_Click(sender As Object, e As EventArgs) Handles btnMostrar.Click
         CorteY()
     End Sub
 '    Public Structure SConceptos
@@ -248,7 +248,7 @@ Partial Public Class frmCorteY2021
 '        Dim Descripcion As String
 '        Dim Tipo As String
 '    End Structure
-    Private Sub btnAplicar_Click(sender As Object, e As EventArgs)
+    Private Sub btnAplicar_Click(sender As Object, e As EventArgs) Handles btnAplicar.Click
         If cboConcepto.SelectedIndex = -1 Then
             Mensaje.Mensaje("Debes especificar el concepto del retiro final", "", True, False, True)
             cboConcepto.Focus()
@@ -394,7 +394,7 @@ Partial Public Class frmCorteY2021
         oTicket.ImprimeTicket(strPrinter)
     End Sub
 
-    Private Sub btnMail_Click(sender As Object, e As EventArgs)
+    Private Sub btnMail_Click(sender As Object, e As EventArgs) Handles btnMail.Click
         EnviarRenreRo()
     End Sub
 

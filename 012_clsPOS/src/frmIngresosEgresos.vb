@@ -2,7 +2,8 @@ Imports System.Data.SqlClient
 
 ''' <summary>
 ''' A cash movement of this till: an income (TIPO 'I') or a withdrawal (TIPO 'E') with its concept, amount and
-''' remarks, written to INGRESOS_EGRESOS by clsIngresos.GrabaIngreso for today's date. Aceptar sets Ok.
+''' remarks, written to INGRESOS_EGRESOS by clsIngresos.GrabaIngreso for today's date, a withdrawal as a negative
+''' amount (the cuts add the movements up). Aceptar sets Ok.
 ''' </summary>
 Public Class frmIngresosEgresos
 
@@ -23,7 +24,7 @@ Public Class frmIngresosEgresos
         If Not Conexiones.Conexion(Cnn) Then Exit Sub
         Dim Trans As SqlTransaction = Cnn.BeginTransaction()
         Dim Tipo As clsIngresos.clsIngresos.rIngEg = If(cboTipo.SelectedIndex = 1, clsIngresos.clsIngresos.rIngEg.Egreso, clsIngresos.clsIngresos.rIngEg.Ingreso)
-        Call New clsIngresos.clsIngresos().GrabaIngreso(0, UCase(Trim(txtConcepto.Text)), Val(txtMonto.Text), txtObservaciones.Text, Date.Today, Tipo, False, Cnn, Trans)
+        Call New clsIngresos.clsIngresos().GrabaIngreso(0, UCase(Trim(txtConcepto.Text)), If(Tipo = clsIngresos.clsIngresos.rIngEg.Egreso, -1, 1) * Val(txtMonto.Text), txtObservaciones.Text, Date.Today, Tipo, False, Cnn, Trans)
         Trans.Commit()
         Cnn.Close()
         Ok = True

@@ -56,6 +56,32 @@ Partial Class frmMenuPrincipal
         Me.mnuPOS = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPOSVenta = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPOS2024 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSCortes = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSCorteY = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSCorteY2019 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSCorteY2020 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSCorteZ = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSCorteZ2019 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSCorteFinal = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSHistoriaCortes = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSMovsCaja = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSReportes = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSNotas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSCanceladas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSPorDia = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSEstadisticas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSTiempoAire = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSSelectivos = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSRutas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSRutasAsignar = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSRutasAbiertas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSAsignacion = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSHistorico = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSVendedores = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSConfig = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSParametros = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSPoliticas = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSPoliticas2021 = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuReportes = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRepGraficas = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuGrafAcumulado = New System.Windows.Forms.ToolStripMenuItem()
@@ -232,7 +258,7 @@ Partial Class frmMenuPrincipal
         '
         'mnuPOS
         '
-        Me.mnuPOS.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPOSVenta, Me.mnuPOS2024})
+        Me.mnuPOS.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPOSVenta, Me.mnuPOS2024, Me.mnuPOSCortes, Me.mnuPOSReportes, Me.mnuPOSRutas, Me.mnuPOSConfig})
         Me.mnuPOS.Name = "mnuPOS"
         Me.mnuPOS.Text = "&Punto de Venta"
         '
@@ -245,6 +271,140 @@ Partial Class frmMenuPrincipal
         '
         Me.mnuPOS2024.Name = "mnuPOS2024"
         Me.mnuPOS2024.Text = "Venta &2024"
+        '
+        'mnuPOSCortes
+        '
+        Me.mnuPOSCortes.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPOSCorteY, Me.mnuPOSCorteY2019, Me.mnuPOSCorteY2020, Me.mnuPOSCorteZ, Me.mnuPOSCorteZ2019, Me.mnuPOSCorteFinal, Me.mnuPOSHistoriaCortes, Me.mnuPOSMovsCaja})
+        Me.mnuPOSCortes.Name = "mnuPOSCortes"
+        Me.mnuPOSCortes.Text = "&Cortes y caja"
+        '
+        'mnuPOSCorteY
+        '
+        Me.mnuPOSCorteY.Name = "mnuPOSCorteY"
+        Me.mnuPOSCorteY.Text = "Corte &Y"
+        '
+        'mnuPOSCorteY2019
+        '
+        Me.mnuPOSCorteY2019.Name = "mnuPOSCorteY2019"
+        Me.mnuPOSCorteY2019.Text = "Corte Y 2019"
+        '
+        'mnuPOSCorteY2020
+        '
+        Me.mnuPOSCorteY2020.Name = "mnuPOSCorteY2020"
+        Me.mnuPOSCorteY2020.Text = "Corte Y 2020"
+        '
+        'mnuPOSCorteZ
+        '
+        Me.mnuPOSCorteZ.Name = "mnuPOSCorteZ"
+        Me.mnuPOSCorteZ.Text = "Corte &Z"
+        '
+        'mnuPOSCorteZ2019
+        '
+        Me.mnuPOSCorteZ2019.Name = "mnuPOSCorteZ2019"
+        Me.mnuPOSCorteZ2019.Text = "Corte Z 2019"
+        '
+        'mnuPOSCorteFinal
+        '
+        Me.mnuPOSCorteFinal.Name = "mnuPOSCorteFinal"
+        Me.mnuPOSCorteFinal.Text = "Corte &final"
+        '
+        'mnuPOSHistoriaCortes
+        '
+        Me.mnuPOSHistoriaCortes.Name = "mnuPOSHistoriaCortes"
+        Me.mnuPOSHistoriaCortes.Text = "&Historial de cortes Z"
+        '
+        'mnuPOSMovsCaja
+        '
+        Me.mnuPOSMovsCaja.Name = "mnuPOSMovsCaja"
+        Me.mnuPOSMovsCaja.Text = "&Movimientos de caja"
+        '
+        'mnuPOSReportes
+        '
+        Me.mnuPOSReportes.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPOSNotas, Me.mnuPOSCanceladas, Me.mnuPOSPorDia, Me.mnuPOSEstadisticas, Me.mnuPOSTiempoAire, Me.mnuPOSSelectivos})
+        Me.mnuPOSReportes.Name = "mnuPOSReportes"
+        Me.mnuPOSReportes.Text = "&Reportes"
+        '
+        'mnuPOSNotas
+        '
+        Me.mnuPOSNotas.Name = "mnuPOSNotas"
+        Me.mnuPOSNotas.Text = "&Listado de notas"
+        '
+        'mnuPOSCanceladas
+        '
+        Me.mnuPOSCanceladas.Name = "mnuPOSCanceladas"
+        Me.mnuPOSCanceladas.Text = "Notas &canceladas"
+        '
+        'mnuPOSPorDia
+        '
+        Me.mnuPOSPorDia.Name = "mnuPOSPorDia"
+        Me.mnuPOSPorDia.Text = "Ventas por &día"
+        '
+        'mnuPOSEstadisticas
+        '
+        Me.mnuPOSEstadisticas.Name = "mnuPOSEstadisticas"
+        Me.mnuPOSEstadisticas.Text = "&Estadísticas"
+        '
+        'mnuPOSTiempoAire
+        '
+        Me.mnuPOSTiempoAire.Name = "mnuPOSTiempoAire"
+        Me.mnuPOSTiempoAire.Text = "&Tiempo aire"
+        '
+        'mnuPOSSelectivos
+        '
+        Me.mnuPOSSelectivos.Name = "mnuPOSSelectivos"
+        Me.mnuPOSSelectivos.Text = "&Hojas selectivas"
+        '
+        'mnuPOSRutas
+        '
+        Me.mnuPOSRutas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPOSRutasAsignar, Me.mnuPOSRutasAbiertas, Me.mnuPOSAsignacion, Me.mnuPOSHistorico, Me.mnuPOSVendedores})
+        Me.mnuPOSRutas.Name = "mnuPOSRutas"
+        Me.mnuPOSRutas.Text = "Rutas y c&obranza"
+        '
+        'mnuPOSRutasAsignar
+        '
+        Me.mnuPOSRutasAsignar.Name = "mnuPOSRutasAsignar"
+        Me.mnuPOSRutasAsignar.Text = "&Rutas"
+        '
+        'mnuPOSRutasAbiertas
+        '
+        Me.mnuPOSRutasAbiertas.Name = "mnuPOSRutasAbiertas"
+        Me.mnuPOSRutasAbiertas.Text = "Rutas &abiertas"
+        '
+        'mnuPOSAsignacion
+        '
+        Me.mnuPOSAsignacion.Name = "mnuPOSAsignacion"
+        Me.mnuPOSAsignacion.Text = "&Asignación de cobranza"
+        '
+        'mnuPOSHistorico
+        '
+        Me.mnuPOSHistorico.Name = "mnuPOSHistorico"
+        Me.mnuPOSHistorico.Text = "&Historial de cobranza"
+        '
+        'mnuPOSVendedores
+        '
+        Me.mnuPOSVendedores.Name = "mnuPOSVendedores"
+        Me.mnuPOSVendedores.Text = "&Vendedores"
+        '
+        'mnuPOSConfig
+        '
+        Me.mnuPOSConfig.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPOSParametros, Me.mnuPOSPoliticas, Me.mnuPOSPoliticas2021})
+        Me.mnuPOSConfig.Name = "mnuPOSConfig"
+        Me.mnuPOSConfig.Text = "Con&figuración"
+        '
+        'mnuPOSParametros
+        '
+        Me.mnuPOSParametros.Name = "mnuPOSParametros"
+        Me.mnuPOSParametros.Text = "&Parámetros"
+        '
+        'mnuPOSPoliticas
+        '
+        Me.mnuPOSPoliticas.Name = "mnuPOSPoliticas"
+        Me.mnuPOSPoliticas.Text = "&Políticas de oferta"
+        '
+        'mnuPOSPoliticas2021
+        '
+        Me.mnuPOSPoliticas2021.Name = "mnuPOSPoliticas2021"
+        Me.mnuPOSPoliticas2021.Text = "Políticas de oferta &2021"
         '
         'mnuReportes
         '
@@ -514,6 +674,32 @@ Partial Class frmMenuPrincipal
     Friend WithEvents mnuPOS As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuPOSVenta As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuPOS2024 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSCortes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSCorteY As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSCorteY2019 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSCorteY2020 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSCorteZ As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSCorteZ2019 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSCorteFinal As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSHistoriaCortes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSMovsCaja As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSReportes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSNotas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSCanceladas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSPorDia As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSEstadisticas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSTiempoAire As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSSelectivos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSRutas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSRutasAsignar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSRutasAbiertas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSAsignacion As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSHistorico As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSVendedores As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSConfig As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSParametros As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSPoliticas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSPoliticas2021 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuReportes As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuRepGraficas As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuGrafAcumulado As System.Windows.Forms.ToolStripMenuItem

@@ -56,6 +56,142 @@ Public Class frmMenuPrincipal
         POS.Mostrar2018()
     End Sub
 
+    ' 012 cuts and cash, with the permissions the POS screens ask for the same buttons (662 Y cut, 657 Z cut, 656 cash
+    ' movements); the cut form follows Conf.ini (QUANOLIA, ALTALIX) as in clsPOS. POS reports, routes and setup use
+    ' 674-688; the report leaves of the notes list tree (MENUS, SECCION POS) 676, 678 and 689-691.
+
+    Private Sub mnuPOSCorteY_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSCorteY.Click
+        If Not Acceso.Acceso(662, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.CorteY()
+    End Sub
+
+    Private Sub mnuPOSCorteY2019_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSCorteY2019.Click
+        If Not Acceso.Acceso(662, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.CorteY2019()
+    End Sub
+
+    Private Sub mnuPOSCorteY2020_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSCorteY2020.Click
+        If Not Acceso.Acceso(662, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.CorteY2020()
+    End Sub
+
+    Private Sub mnuPOSCorteZ_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSCorteZ.Click
+        If Not Acceso.Acceso(657, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.CorteZ()
+    End Sub
+
+    Private Sub mnuPOSCorteZ2019_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSCorteZ2019.Click
+        If Not Acceso.Acceso(657, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.CorteZ2019()
+    End Sub
+
+    Private Sub mnuPOSCorteFinal_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSCorteFinal.Click
+        If Not Acceso.Acceso(657, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.CorteFinal()
+    End Sub
+
+    Private Sub mnuPOSHistoriaCortes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSHistoriaCortes.Click
+        If Not Acceso.Acceso(674, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.ReporteCorteZ()
+    End Sub
+
+    Private Sub mnuPOSMovsCaja_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSMovsCaja.Click
+        If Not Acceso.Acceso(656, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.Ingresos()
+    End Sub
+
+    Private Sub mnuPOSNotas_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSNotas.Click
+        If Not Acceso.Acceso(675, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.Listado()
+    End Sub
+
+    Private Sub mnuPOSCanceladas_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSCanceladas.Click
+        If Not Acceso.Acceso(676, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.Eliminadas()
+    End Sub
+
+    Private Sub mnuPOSPorDia_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSPorDia.Click
+        If Not Acceso.Acceso(677, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.Resumen()
+    End Sub
+
+    Private Sub mnuPOSEstadisticas_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSEstadisticas.Click
+        If Not Acceso.Acceso(678, True, "") Then Exit Sub
+        Dim Forma As New clsPOS.frmAnalisisPOS
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuPOSTiempoAire_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSTiempoAire.Click
+        If Not Acceso.Acceso(679, True, "") Then Exit Sub
+        Dim Forma As New clsPOS.frmReporteTA
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuPOSSelectivos_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSSelectivos.Click
+        If Not Acceso.Acceso(680, True, "") Then Exit Sub
+        Dim Forma As New clsPOS.frmSelectivos
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuPOSRutasAsignar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSRutasAsignar.Click
+        If Not Acceso.Acceso(681, True, "") Then Exit Sub
+        Dim Forma As New clsPOS.frmRutas
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuPOSRutasAbiertas_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSRutasAbiertas.Click
+        If Not Acceso.Acceso(682, True, "") Then Exit Sub
+        Dim Forma As New clsPOS.frmRutasAbiertas
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuPOSAsignacion_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSAsignacion.Click
+        If Not Acceso.Acceso(683, True, "") Then Exit Sub
+        Dim Forma As New clsPOS.frmAsignación
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuPOSHistorico_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSHistorico.Click
+        If Not Acceso.Acceso(684, True, "") Then Exit Sub
+        Dim Forma As New clsPOS.frmHistorico
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuPOSVendedores_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSVendedores.Click
+        If Not Acceso.Acceso(685, True, "") Then Exit Sub
+        Dim Forma As New clsPOS.frmCatalogoUsuarios
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuPOSParametros_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSParametros.Click
+        If Not Acceso.Acceso(686, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.Parametros()
+    End Sub
+
+    Private Sub mnuPOSPoliticas_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSPoliticas.Click
+        If Not Acceso.Acceso(687, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.Politicas()
+    End Sub
+
+    Private Sub mnuPOSPoliticas2021_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSPoliticas2021.Click
+        If Not Acceso.Acceso(688, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.Politicas2021()
+    End Sub
+
     ' 006 purchase documents: each Compras entry opens the list of its family (clsCompras.VerCompras), with the
     ' permission of that list's first button; the list's Nuevo opens the capture form (clsCompras.Mostrar). The
     ' orders (951, OrdenesCompra) and returns (1051, DevCompra) open 007's screens from there.

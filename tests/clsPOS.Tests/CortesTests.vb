@@ -31,7 +31,7 @@ Public Class CortesTests
         Base.Escalar("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, IDCORTEZ) VALUES (7, '" & Hoy & "', 1, 'A', 300, 0)")
         Base.Escalar("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, IDCORTEZ) VALUES (8, '" & Hoy & "', 1, 'A', 200, 0)")
         Base.Escalar("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, IDCORTEZ) VALUES (9, '" & Hoy & "', 1, 'C', 999, 0)")
-        Base.Escalar("INSERT INTO INGRESOS_EGRESOS (TIPO, CONCEPTO, IMPORTE, FECHA, CAJA, STATUS, IDCORTEZ) VALUES ('E', 'RETIRO', 120, '" & Hoy & "', 1, 'A', 0)")
+        Base.Escalar("INSERT INTO INGRESOS_EGRESOS (TIPO, CONCEPTO, IMPORTE, FECHA, CAJA, STATUS, IDCORTEZ) VALUES ('E', 'RETIRO', -120, '" & Hoy & "', 1, 'A', 0)")
 
         Call New Global.clsPOS.clsPOS().CorteZ(True)
         Application.DoEvents()
@@ -56,7 +56,151 @@ Public Class CortesTests
         Control(Of Button)(f, "btnAceptar").PerformClick()
 
         Assert.True(f.Ok)
-        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM INGRESOS_EGRESOS WHERE TIPO='E' AND CONCEPTO='PAGO PROVEEDOR' AND IMPORTE=150.5 AND USUARIO='ADMIN' AND CAJA=1 AND IDCORTEZ=0")))
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM INGRESOS_EGRESOS WHERE TIPO='E' AND CONCEPTO='PAGO PROVEEDOR' AND IMPORTE=-150.5 AND USUARIO='ADMIN' AND CAJA=1 AND IDCORTEZ=0")))
+    End Sub
+
+    ' Y cut 2019 (frmPOS2024's Corte Y, main menu Corte Y 2019): Mostrar builds the ticket from today's sales of the
+    ' till and their cash, less a withdrawal; Imprimir, answered Si, records the Y cut and stamps the sales with it.
+    <Fact>
+    Public Sub CorteY2019_TotalizaLasVentasYAlImprimirGrabaElCorte()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "IMPRESORAPOS", "TICKETS")
+        Base.Escalar("INSERT INTO CORTEZ (FECHA, CAJA, TIPO, MONTO) VALUES ('20260101', 1, 'Z', 0)") ' an earlier cut
+        Base.Escalar("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, IDCORTEZ, TIPO, USUARIO) VALUES (7, '" & Hoy & "', 1, 'A', 300, 0, 'POS', 'ADMIN')")
+        Base.Escalar("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, IDCORTEZ, TIPO, USUARIO) VALUES (8, '" & Hoy & "', 1, 'A', 200, 0, 'POS', 'ADMIN')")
+        For Each Mov As String In {"1, 'I', 'EFECT', 300, ''", "2, 'I', 'EFECT', 200, ''", "0, 'E', 'RETIRO', -100, ''"}
+            Base.Escalar("INSERT INTO INGRESOS_EGRESOS (IDVENTA, TIPO, CONCEPTO, IMPORTE, REFERENCIA, FECHA, CAJA, USUARIO, STATUS, IDCORTEZ) VALUES (" & Mov & ", '" & Hoy & "', 1, 'ADMIN', 'A', 0)")
+        Next
+        Dim POS As New Global.clsPOS.clsPOS ' loads Conf.ini (ACTIVOS) into the POS globals
+        Dim f As New Global.clsPOS.frmCorteY2019
+        f.Show()
+        Control(Of Button)(f, "btnMostrar").PerformClick()
+        Dim Lineas As String = String.Join(vbLf, Control(Of ListBox)(f, "lstImprimir").Items.Cast(Of Object)())
+        Assert.Contains("TOTAL DE VENTAS: 500.00", Lineas)
+        Assert.Matches("TOTAL EN CAJA +400.00", Lineas)
+
+        Contestando(Sub() Control(Of Button)(f, "btnImprimir").PerformClick())
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM CORTEZ WHERE TIPO='Y' AND FOLIOINI=7 AND FOLIOFIN=8 AND MONTO=500")))
+        Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM CABEZAS WHERE IDCORTEZ=(SELECT ID FROM CORTEZ WHERE TIPO='Y')")))
+    End Sub
+
+    ' Y cut 2021 (frmPOS2024's Corte Y with Conf.ini CORTE2021): the cut shows as the form loads and its mail button
+    ' sends the lines to [CORREOCORTE] ENVIARA through the SMTP server of [DATOS] SMTP/SMTPPUERTO (the mail stand-in
+    ' tests/run.sh starts).
+    <Fact>
+    Public Sub CorteY2021_EnviaElCortePorCorreo()
+        Dim Puerto As String = Environment.GetEnvironmentVariable("STANDIN_SMTP_PORT")
+        Dim Buzon As String = Environment.GetEnvironmentVariable("STANDIN_SMTP_DIR")
+        If String.IsNullOrEmpty(Puerto) OrElse String.IsNullOrEmpty(Buzon) Then Throw New InvalidOperationException("STANDIN_SMTP_PORT/STANDIN_SMTP_DIR no están definidos: inicie el servidor de correo de prueba")
+        Dim Para As String = "gerente." & Guid.NewGuid().ToString("N").Substring(0, 6) & "@correo.example"
+        BaseDePrueba.EscribeIni("Conf.ini", "CORREOCORTE", "ENVIARA", Para)
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "SMTP", "127.0.0.1")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "SMTPPUERTO", Puerto)
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "True")
+        Base.Escalar("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, IDCORTEZ, TIPO, USUARIO, CLIENTE) VALUES (7, '" & Hoy & "', 1, 'A', 300, 0, 'POS', 'ADMIN', 'MOSTR')")
+        Base.Escalar("INSERT INTO INGRESOS_EGRESOS (IDVENTA, TIPO, CONCEPTO, IMPORTE, REFERENCIA, OBSERVACIONES, FECHA, CAJA, USUARIO, STATUS, IDCORTEZ) VALUES (1, 'I', 'EFECT', 300, '', '', '" & Hoy & "', 1, 'ADMIN', 'A', 0)")
+        Base.Escalar("INSERT INTO INGRESOS_EGRESOS (IDVENTA, TIPO, CONCEPTO, IMPORTE, REFERENCIA, OBSERVACIONES, FECHA, CAJA, USUARIO, STATUS, IDCORTEZ) VALUES (0, 'E', 'RETIRO', -100, '', '', '" & Hoy & "', 1, 'ADMIN', 'A', 0)")
+        Dim POS As New Global.clsPOS.clsPOS ' loads Conf.ini into the POS globals
+        Dim f As New Global.clsPOS.frmCorteY2021
+        f.Show()
+        Contestando(Sub() Control(Of Button)(f, "btnMail").PerformClick())
+
+        Dim Correo As String = IO.Directory.GetFiles(IO.Path.Combine(Buzon, "new")).Select(Function(x) IO.File.ReadAllText(x)).Single(Function(x) x.Contains("To: " & Para))
+        Dim Cuerpo As String = Text.Encoding.UTF8.GetString(Convert.FromBase64String(Correo.Substring(Correo.IndexOf(vbLf & vbLf) + 2).Replace(vbLf, "").Replace(vbCr, "")))
+        Assert.Contains("VENTAS TOTALES: 300.00", Cuerpo)
+        Assert.Matches("RETIRO +-100.00", Cuerpo)
+    End Sub
+
+    ' Z cut 2019 (frmPOS2024's Corte Z, main menu Corte Z 2019): Mostrar lists the day's Y cuts; Imprimir, answered Si,
+    ' records the Z cut with their total.
+    <Fact>
+    Public Sub CorteZ2019_SumaLosCortesYDelDiaYAlImprimirGrabaElCierre()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "IMPRESORAPOS", "TICKETS")
+        For Each Y As String In {"1, 7, 300", "2, 8, 200"}
+            Dim v() As String = Y.Split(","c)
+            Base.Escalar("INSERT INTO CORTEZ (FECHA, HORA, USUARIO, CAJA, FOLIOINI, FOLIOFIN, TIPO, MONTO) VALUES ('" & Hoy & "', '10:00:00', 'ADMIN', 1, " & v(1) & ", " & v(1) & ", 'Y', " & v(2) & ")")
+            Base.Escalar("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, IDCORTEZ, CORTEZ, TIPO, USUARIO) VALUES (" & v(1) & ", '" & Hoy & "', 1, 'A', " & v(2) & ", " & v(0) & ", 1, 'POS', 'ADMIN')")
+        Next
+        Dim POS As New Global.clsPOS.clsPOS ' loads Conf.ini (ACTIVOS) into the POS globals
+        Dim f As New Global.clsPOS.frmCorteZ2019
+        f.Show()
+        Control(Of Button)(f, "btnRefresh").PerformClick()
+        Contestando(Sub() Control(Of Button)(f, "btnImprimir").PerformClick())
+
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM CORTEZ WHERE TIPO='Z' AND FOLIOINI=7 AND FOLIOFIN=8 AND MONTO=500")))
+    End Sub
+
+    <Fact>
+    Public Sub CorteZ2019_ConVentasSinCorteYNoCierra()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "True")
+        Base.Escalar("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, IDCORTEZ, TIPO, USUARIO) VALUES (9, '" & Hoy & "', 1, 'A', 50, 0, 'POS', 'ADMIN')")
+        Dim POS As New Global.clsPOS.clsPOS
+        Dim f As New Global.clsPOS.frmCorteZ2019
+        f.Show()
+        Dim Mensajes As Integer = BaseDePrueba.CerrandoMensajes(Sub() Control(Of Button)(f, "btnRefresh").PerformClick())
+
+        Assert.True(Mensajes > 0)
+        Assert.Equal(0, CInt(Base.Escalar("SELECT COUNT(*) FROM CORTEZ")))
+    End Sub
+
+    ' Cut history (main menu Historial de cortes Z, clsPOS.ReporteCorteZ): this month's cuts, newest first.
+    <Fact>
+    Public Sub HistoriaDeCortes_ListaLosCortesDelMes()
+        Base.Escalar("INSERT INTO CORTEZ (FECHA, CAJA, TIPO, MONTO) VALUES ('" & Hoy & "', 1, 'Y', 120)")
+        Base.Escalar("INSERT INTO CORTEZ (FECHA, CAJA, TIPO, MONTO) VALUES ('" & Hoy & "', 1, 'Z', 120)")
+        Dim f As New Global.clsPOS.frmHistoriaCorteZ
+        f.Show()
+        Dim Grid As DataGridView = Control(Of DataGridView)(f, "Grid")
+        Assert.Equal({"Z", "Y"}, Grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("TIPO").Value)).ToArray())
+    End Sub
+
+    ' Cancelled notes (main menu Notas canceladas, clsPOS.Eliminadas): only the notes of status C.
+    <Fact>
+    Public Sub NotasCanceladas_ListaSoloLasCanceladas()
+        Base.Escalar("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, IDCORTEZ) VALUES (7, '" & Hoy & "', 1, 'A', 300, 0)")
+        Base.Escalar("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, IDCORTEZ) VALUES (8, '" & Hoy & "', 1, 'C', 200, 0)")
+        Dim f As New Global.clsPOS.frmListadoCancelados
+        f.Show()
+        Dim Grid As DataGridView = Control(Of DataGridView)(f, "Grid")
+        Assert.Equal({8}, Grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("FOLIO").Value)).ToArray())
+    End Sub
+
+    ' POS parameters (main menu Parametros, clsPOS.Parametros): Aceptar writes the switches to Conf.ini once the ticket
+    ' format file of each POS document exists (Formatos\Ticket.fid by default).
+    <Fact>
+    Public Sub ParametrosPOS_GrabaLosTicketsDelCorteEnConfIni()
+        Dim Formato As String = IO.Path.Combine(BaseDePrueba.Carpeta, "Formatos", "Ticket.fid")
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(Formato))
+        IO.File.WriteAllText(Formato, "")
+        Dim f As New Global.clsPOS.frmParametrosPOS
+        f.Show()
+        Control(Of RadioButton)(f, "optPagados").Checked = True
+        Contestando(Sub() Control(Of Button)(f, "btnAceptar").PerformClick())
+
+        Dim Conf As New ClsIni With {.FileName = IO.Path.Combine(BaseDePrueba.Carpeta, "Conf.ini")}
+        Assert.Equal("True", Conf.GetString("DATOS", "PAGADOS", ""))
+        Assert.Equal("False", Conf.GetString("DATOS", "ACTIVOS", ""))
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PAGADOS", "False")
+    End Sub
+
+    ' Answers Si to every question the action asks (clsMensaje's frmMensaje) and closes any other dialog.
+    Private Shared Sub Contestando(ByVal Accion As Action)
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If F.Name = "frmMensaje" Then
+                                               DirectCast(F.Controls.Find("btnSi", True)(0), Button).PerformClick()
+                                               If F.Visible Then F.Close()
+                                           ElseIf F.Modal Then
+                                               F.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Accion()
+        End Using
     End Sub
 
 End Class
