@@ -8,6 +8,7 @@ dotnet build 041_RenreRonet/src/RenreRonet.vbproj -nologo -v q -clp:ErrorsOnly
 dotnet build stubs/sqlserver/SqlServerStandIn.csproj -nologo -v q -clp:ErrorsOnly
 dotnet build stubs/PacTimbrado/PacTimbrado.csproj -nologo -v q -clp:ErrorsOnly
 dotnet build stubs/SyncNube/SyncNube.csproj -nologo -v q -clp:ErrorsOnly
+dotnet build stubs/PedidosOff/PedidosOff.csproj -nologo -v q -clp:ErrorsOnly
 app=041_RenreRonet/src/bin/Debug/net48
 bash stubs/impresora/instalar.sh "$app/Conf.ini"
 datos=$app/Datos
@@ -21,7 +22,9 @@ dotnet stubs/PacTimbrado/bin/Debug/net10.0/PacTimbrado.dll 8733 "$datos/PAC" > "
 pac=$!
 dotnet stubs/SyncNube/bin/Debug/net10.0/SyncNube.dll "$datos/Nube" 8734 > "$datos/nube.log" 2>&1 &
 nube=$!
-trap 'kill $sql $smtp $pac $nube 2>/dev/null' EXIT
+dotnet stubs/PedidosOff/bin/Debug/net10.0/PedidosOff.dll "$datos/Pedidos" 8735 > "$datos/pedidos.log" 2>&1 &
+pedidos=$!
+trap 'kill $sql $smtp $pac $nube $pedidos 2>/dev/null' EXIT
 for _ in $(seq 100); do (exec 3<>/dev/tcp/127.0.0.1/1433) 2>/dev/null && break; sleep 0.2; done
 cd "$app"
 export MONO_IOMAP=all LANG=es_MX.UTF-8

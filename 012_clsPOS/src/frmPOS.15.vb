@@ -551,7 +551,7 @@ Partial Public Class frmPOS
             ' aliases (UMED, PRECIO, %DESCTO, %IVA, %IEPS, SUBTOTAL). These match the column names
             ' the rest of the form looks up.
             With Grid
-                .Columns.Clear()
+                .CancelEdit() : .Columns.Clear() ' Mono throws clearing the columns of a cell still being edited
                 .DataSource = dt
                 .Refresh()
                 ' The bound grid is read-only: rows cannot be added or deleted, and cells change

@@ -21,7 +21,7 @@ Partial Public Class frmPOS
     Inherits System.Windows.Forms.Form
 
     Private Sub CargarNota(ByVal ID As Long)
-        Grid.Columns.Clear()
+        Grid.CancelEdit() : Grid.Columns.Clear() ' Mono throws clearing the columns of a cell still being edited
 
         Dim Cons As New clsConexiones.clsConexiones
 

@@ -297,6 +297,8 @@ Partial Public Class frmPOS
         Dim ColumnaD As Integer
         Dim Codigo As String
         Dim m As LibPrintTicketMatriz.Class1.CreaTicket
+        ' Mono gives the form no KeyPreview of the edit box's keys: its shifted and F11/F12 shortcuts are passed on here.
+        If e.Shift Or e.KeyCode = Keys.F11 Or e.KeyCode = Keys.F12 Then frmPOS_KeyDown(Me, e) : Exit Sub
         If e.KeyCode = Keys.F2 Then
             ColumnaD = Grid.CurrentCell.ColumnIndex
             If ColumnaD = Grid.Columns.Item("CODIGO").Index Then

@@ -2,7 +2,8 @@
 ''' The controls of the keyboard POS that nothing joined: Grabar starts the payment (as F9), Usuarios switches
 ''' the cashier, Imprimir reprints the ticket on screen, the ID box and its button load a ticket, the customer
 ''' box looks the customer up, the general discount recalculates the lines, column widths and the splitter are
-''' kept in POS.ini / Tema.ini, Esc in the payment box gives the note back, and tmrTA waits for the air-time sale.
+''' kept in POS.ini / Tema.ini, Esc in the payment box gives the note back, tmrTA waits for the air-time sale and the
+''' F4 price list gives the line the chosen price.
 ''' </summary>
 Partial Public Class frmPOS
     Inherits System.Windows.Forms.Form
@@ -104,6 +105,35 @@ Partial Public Class frmPOS
         tmrTA.Enabled = False
         Me.Cursor = Cursors.Default
         DescongelaXpago()
+    End Sub
+
+    ''' <summary>The F4 price list: Enter or a double click puts the chosen level's price on the line; Esc or leaving it closes it.</summary>
+    Private Sub gridPrecios_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles gridPrecios.DoubleClick
+        PrecioElegido()
+    End Sub
+
+    Private Sub gridPrecios_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles gridPrecios.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            e.Handled = True
+            PrecioElegido()
+        ElseIf e.KeyCode = Keys.Escape Then
+            e.Handled = True
+            gridPrecios_LostFocus(gridPrecios, EventArgs.Empty)
+        End If
+    End Sub
+
+    Private Sub gridPrecios_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles gridPrecios.LostFocus
+        panelPrecios.Visible = False
+        Grid.Enabled = True
+        Grid.Focus()
+    End Sub
+
+    Private Sub PrecioElegido()
+        If gridPrecios.CurrentRow Is Nothing Then Exit Sub
+        Grid(Grid.Columns("PRECIO").Index, RengloPrecios).Value = gridPrecios(0, gridPrecios.CurrentRow.Index).Value
+        Calculos(RengloPrecios)
+        Totales()
+        gridPrecios_LostFocus(gridPrecios, EventArgs.Empty)
     End Sub
 
 End Class

@@ -266,4 +266,10 @@ Partial Public Class frmPOS2024
         btnPagar.Enabled = False
     End Sub
 
+    ''' <summary>Credit customers (frmCreditos), as the touch POS opens them.</summary>
+    Private Sub btnCreditos_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCreditos.Click
+        Dim f As New frmCreditos
+        f.Show()
+    End Sub
+
 End Class

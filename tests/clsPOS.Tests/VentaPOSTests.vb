@@ -39,8 +39,15 @@ Public Class VentaPOSTests
         f.GetType().GetMethod(Metodo, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Args)
     End Sub
 
-    ' Opens the POS from clsPOS.Mostrar and types the lines: quantity, then the code, whose end of edit looks it up.
+    ' Opens the POS from clsPOS.Mostrar, types the lines and starts the payment (F9).
     Private Shared Function VentaAbierta(ParamArray Lineas() As Object) As Global.clsPOS.frmPOS
+        Dim f As Global.clsPOS.frmPOS = NotaConLineas(Lineas)
+        Dispara(f, "TerminaNota")
+        Return f
+    End Function
+
+    ' Opens the POS from clsPOS.Mostrar and types the lines: quantity, then the code, whose end of edit looks it up.
+    Private Shared Function NotaConLineas(ParamArray Lineas() As Object) As Global.clsPOS.frmPOS
         Dim POS As New Global.clsPOS.clsPOS
         BaseDePrueba.CerrandoMensajes(Sub() POS.Mostrar())
         Application.DoEvents()
@@ -53,7 +60,6 @@ Public Class VentaPOSTests
             Grid("CODIGO", R).Value = Lineas(i + 1)
             Dispara(f, "Grid_CellEndEdit", Grid, New DataGridViewCellEventArgs(Grid.Columns("CODIGO").Index, R))
         Next
-        Dispara(f, "TerminaNota")
         Return f
     End Function
 
@@ -78,5 +84,118 @@ Public Class VentaPOSTests
         ' The message is closed together with the POS itself.
         Assert.True(BaseDePrueba.CerrandoMensajes(Sub() Dispara(f, "txtPago_Avanza")) >= 1)
         Assert.Equal(0, CInt(Base.Escalar("SELECT COUNT(*) FROM CABEZAS")))
+    End Sub
+    ' Runs the action while a timer answers the dialog of type T once (Responde returns True when it has answered)
+    ' and closes the messages and anything modal left afterwards.
+    Private Shared Sub Atendiendo(Of T As Form)(ByVal Accion As Action, ByVal Responde As Func(Of T, Boolean))
+        Dim Respondido As Boolean = False
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each Otra As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If TypeOf Otra Is T AndAlso Not Respondido Then
+                                               Respondido = Responde(DirectCast(Otra, T))
+                                           ElseIf Otra.Modal Then
+                                               Otra.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Accion()
+        End Using
+    End Sub
+
+    ' Clicks the dialog's button once the timer's tick is over, so the messages it opens are closed by later ticks.
+    Private Shared Sub Pulsa(ByVal d As Form, ByVal Boton As String)
+        Dim b As Button = Control(Of Button)(d, Boton)
+        d.BeginInvoke(New Action(AddressOf b.PerformClick))
+    End Sub
+
+    ' Shift+F9: frmCreditazo takes the credit customer and a down payment; the note is saved on credit, the unpaid
+    ' part goes to the customer's balance and to the CREDITO income row.
+    <Fact>
+    Public Sub VentaACredito_ConAnticipo_CargaElRestoAlSaldoDelCliente()
+        Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, CREDITO, SALDO, LIM_CREDITO) VALUES ('C001', 'ABARROTES LUPITA', 1, 0, 5000)")
+        Dim f = NotaConLineas(2, "CAFE01", 3, "AZUC02")
+        Dispara(f, "NotaACredito")
+        Dim Cred As Global.clsPOS.frmCreditazo = Application.OpenForms.OfType(Of Global.clsPOS.frmCreditazo)().Single()
+        Control(Of ClassLibrary1.UserControl1)(Cred, "txtCliente").Texto = "C001"
+        Dispara(Cred, "txtCliente_txtLostFocus")
+        Control(Of ClassLibrary1.UserControl1)(Cred, "txtParcial").Valor = 100
+        Control(Of Button)(Cred, "btnAceptar").PerformClick()
+        BaseDePrueba.CerrandoMensajes(Sub() Dispara(f, "tmrRevisaPagoCredito_Tick", Nothing, EventArgs.Empty))
+
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM CABEZAS WHERE CLIENTE='C001' AND FORMA_PAGO='CRED' AND PAGO=100 AND TOTAL=337")))
+        Assert.Equal(237.0, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='C001'")), 2)
+        Assert.Equal(237.0, CDbl(Base.Escalar("SELECT SUM(IMPORTE) FROM INGRESOS_EGRESOS WHERE CONCEPTO='CREDITO'")), 2)
+        Assert.Equal(100.0, CDbl(Base.Escalar("SELECT SUM(IMPORTE) FROM INGRESOS_EGRESOS WHERE CONCEPTO='EFECT'")), 2)
+    End Sub
+
+    ' F11 parks the note under a reference (status M); F12 lists the parked notes and resumes one, which is then paid
+    ' and replaces the parked note.
+    <Fact>
+    Public Sub NotaAbierta_SeEstacionaYSeRetomaParaCobrarla()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ABIERTAS", "True")
+        Dim f = NotaConLineas(2, "CAFE01", 3, "AZUC02")
+        Atendiendo(Of Global.clsPOS.frmAbierta)(Sub() Dispara(f, "GrabarAbierta"),
+                                                Function(d)
+                                                    Control(Of ClassLibrary1.UserControl1)(d, "txtReferencia").Texto = "MESA 4"
+                                                    Pulsa(d, "btnAceptar")
+                                                    Return True
+                                                End Function)
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM CABEZAS WHERE STATUS='M' AND OBSERVACIONES='MESA 4' AND TOTAL=337")))
+        Assert.Equal(0.0, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor)
+
+        Atendiendo(Of Global.clsPOS.frmAbiertas)(Sub() Dispara(f, "MostrarAbiertas"),
+                                                 Function(d)
+                                                     If Control(Of DataGridView)(d, "grid").Rows.Count = 0 Then Return False
+                                                     Pulsa(d, "btnAceptar")
+                                                     Return True
+                                                 End Function)
+        Assert.Equal(337.0, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor, 2)
+        Dispara(f, "TerminaNota")
+        Control(Of ClassLibrary1.UserControl1)(f, "txtPago").Valor = 400
+        BaseDePrueba.CerrandoMensajes(Sub() Dispara(f, "txtPago_Avanza"))
+
+        Assert.Equal("A", CStr(Base.Escalar("SELECT STATUS FROM CABEZAS")))
+        Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM PARTIDAS")))
+    End Sub
+
+    ' Consultar ticket (frmConsultaTicket: note type, date, folio and till) loads a paid ticket back with its lines,
+    ' and Imprimir prints it again.
+    <Fact>
+    Public Sub TicketConsultadoPorSuFolio_SeCargaYSeReimprime()
+        Dim f = VentaAbierta(2, "CAFE01", 3, "AZUC02")
+        Control(Of ClassLibrary1.UserControl1)(f, "txtPago").Valor = 500
+        NuevosTrabajos(Sub() BaseDePrueba.CerrandoMensajes(Sub() Dispara(f, "txtPago_Avanza")), ".pdf")
+        Dim Folio As String = CStr(Base.Escalar("SELECT FOLIO FROM CABEZAS"))
+
+        Atendiendo(Of Global.clsPOS.frmConsultaTicket)(Sub() Dispara(f, "btnConsultaTicket_Click", Nothing, EventArgs.Empty),
+                                                       Function(d)
+                                                           Control(Of ClassLibrary1.UserControl1)(d, "txtFolio").Texto = Folio
+                                                           Pulsa(d, "btnAceptar")
+                                                           Return True
+                                                       End Function)
+        Assert.Equal(337.0, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor, 2)
+        Assert.Equal(2, Control(Of DataGridView)(f, "Grid").Rows.Count)
+        Dim Texto As String = TextoImpreso(Sub() Dispara(f, "btnImprimir_Click", Nothing, EventArgs.Empty))
+        Assert.Contains("CAFE MOLIDO 500G", Texto)
+        Assert.Contains("337.00", Texto)
+    End Sub
+    ' F4 on a line's price opens the product's eight price levels; Enter on one puts it on the line and closes the list.
+    <Fact>
+    Public Sub ListaDePrecios_ElNivelElegidoQuedaEnLaPartida()
+        Ejecuta("UPDATE INVENTARIO SET PRECIO2=105 WHERE CODIGO='CAFE01'")
+        Dim f = NotaConLineas(2, "CAFE01")
+        Dim Grid As DataGridView = Control(Of DataGridView)(f, "Grid")
+        Grid.CurrentCell = Grid("PRECIO", 0)
+        f.GetType().GetField("strCodigoPrecios", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(f, "CAFE01")
+        Dispara(f, "tmrPosicionarPrecios_Tick", Nothing, EventArgs.Empty)
+        Dim Precios As DataGridView = Control(Of DataGridView)(f, "gridPrecios")
+        Precios.CurrentCell = Precios(0, 1)
+        Dispara(f, "gridPrecios_KeyDown", Precios, New KeyEventArgs(Keys.Enter))
+
+        Assert.Equal(105.0, CDbl(Grid("PRECIO", 0).Value))
+        Assert.Equal(210.0, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor, 2)
+        Assert.False(Control(Of Panel)(f, "panelPrecios").Visible)
     End Sub
 End Class
