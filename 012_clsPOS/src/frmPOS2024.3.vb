@@ -152,7 +152,7 @@ Partial Public Class frmPOS2024
         oBotonInv(intIndice).Text = Catalogo(intIndice).Descripción
         ' EventoInv reads this tag back to find the product in Catalogo.
         oBotonInv(intIndice).Tag = intIndice
-        oBotonInv(intIndice).Image = Bitmap.FromFile(Imagen)
+        oBotonInv(intIndice).Image = Bitmap.FromFile(Imagen.Replace("\", IO.Path.DirectorySeparatorChar))
         oBotonInv(intIndice).ImageAlign = ContentAlignment.TopCenter
         oBotonInv(intIndice).TextAlign = ContentAlignment.BottomCenter
         oBotonInv(intIndice).Visible = True

@@ -71,6 +71,8 @@ static class TSql
             }
             string text = s.Substring(st, i - st);
             if (type == T.Brk && text.StartsWith('"')) text = "[" + text.Trim('"') + "]";
+            // SQL Server reads "1ORDER" as 1 ORDER; SQLite needs the space.
+            if (ws.Length == 0 && type == T.Word && list.Count > 0 && list[^1].Type == T.Num) ws.Append(' ');
             list.Add(new Tok(ws.ToString(), text, type)); ws.Clear();
         }
         return list;
