@@ -181,9 +181,9 @@ SiguientePaso:
             ' referenced by serie-folio.
             If lblContado.Text = "CONTADO" And FormaPago Then
                 'hace movimiento de egreso a la caja
-                Ingres = New clsIngresos
+                Ingres = New clsFormasPago.clsIngresos
 
-                Ingres.GrabaIngreso(0, "EFECT", -txtTotal.Valor, txtSerie.Texto & "-" & txtFolio.Texto, txtObservaciones.Text, txtFecha.Fecha, clsIngresos.rIngEg.Egreso, False, cn, POSTrans)
+                Ingres.GrabaIngreso(0, "EFECT", -txtTotal.Valor, txtSerie.Texto & "-" & txtFolio.Texto, txtObservaciones.Text, txtFecha.Fecha, clsFormasPago.clsIngresos.rIngEg.Egreso, False, cn, POSTrans)
 
                 Ingres = Nothing
             End If

@@ -1,0 +1,79 @@
+Imports System.Data.SqlClient
+Imports Xunit
+
+' The customer variants of the sales documents, each opened by clsFacturas.Mostrar when its Conf.ini flag is on.
+Public Class VariantesTests
+    Implements IDisposable
+
+    Private ReadOnly Base As New BaseDePrueba
+
+    Public Sub New()
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "USUARIO", "ADMIN")
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", CStr(Base.Escalar("SELECT ACCESOS FROM USUARIOS WHERE LOGIN='ADMIN'")))
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AFECTA_INV", "True")
+        Using Cn As New SqlConnection(Base.Cadena)
+            Cn.Open()
+            Call New SqlCommand("INSERT INTO CLIENTES (CLAVE, NOMBRE, STATUS, CREDITO, PRECIO, VENDEDOR) VALUES ('1', 'VIDRIERA DEL CENTRO', 'A', 0, 1, '');" &
+                                "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, P_IVA, P_IEPS, STATUS, EXISTENCIA, TIPO) VALUES ('VID-6', 'VIDRIO 6 MM', 'M2', 58, 16, 0, 'A', 40, 'V');" &
+                                "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, P_IVA, P_IEPS, STATUS, EXISTENCIA, TIPO) VALUES ('SIL-1', 'SILICON TRANSPARENTE', 'PZA', 85, 16, 0, 'A', 12, 'P')", Cn).ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+            F.Close()
+        Next
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "False")
+    End Sub
+
+    ' 010.8: with VIDRIOS on, a delivery note opens in the glass-trade form and saves its lines and stock.
+    <Fact>
+    Public Sub RemisionVidrios_VidrioPorAreaYPieza_GrabaYDescuentaExistencia()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "True")
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Remisiones
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmRemisionesVidrios = VentasTests.Abierta(Of Global.clsFacturas.frmRemisionesVidrios)()
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        VentasTests.Dispara(f, "txtCliente_txtLostFocus")
+        ' A glass line is charged by area: 3 pieces of 1.2 x 0.8 m are 2.88 m2.
+        VentasTests.Partida(f, 0, 3, "VID-6")
+        Dim Grid As DataGridView = VentasTests.Control(Of DataGridView)(f, "Grid")
+        Grid("ALTO", 0).Value = 1.2
+        Grid("ANCHO", 0).Value = 0.8
+        VentasTests.Dispara(f, "Grid_CellEndEdit", Grid, New DataGridViewCellEventArgs(Grid.Columns("ANCHO").Index, 0))
+        VentasTests.Partida(f, 1, 2, "SIL-1")
+
+        VentasTests.Acepta(f)
+
+        Assert.Equal(337.04, CDbl(Base.Escalar("SELECT TOTAL FROM REMISIONES_CAB WHERE CLIENTE='1'")), 2)
+        Assert.Equal(0.96, CDbl(Base.Escalar("SELECT NUMLIBRE3 FROM REMISIONES_PART WHERE CODIGO='VID-6'")), 2)
+        Assert.Equal(37.12, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='VID-6'")), 4)
+        Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
+    End Sub
+
+    ' 010.3: with VIDRIOS on, an invoice opens in the glass-trade form and saves its lines and stock the same way.
+    <Fact>
+    Public Sub FacturaVidrios_VidrioPorAreaYPieza_GrabaYDescuentaExistencia()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "True")
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Facturas
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmFacturasVidrios = VentasTests.Abierta(Of Global.clsFacturas.frmFacturasVidrios)()
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        VentasTests.Dispara(f, "txtCliente_txtLostFocus")
+        VentasTests.Partida(f, 0, 3, "VID-6")
+        Dim Grid As DataGridView = VentasTests.Control(Of DataGridView)(f, "Grid")
+        Grid("ALTO", 0).Value = 1.2
+        Grid("ANCHO", 0).Value = 0.8
+        VentasTests.Dispara(f, "Grid_CellEndEdit", Grid, New DataGridViewCellEventArgs(Grid.Columns("ANCHO").Index, 0))
+        VentasTests.Partida(f, 1, 2, "SIL-1")
+
+        VentasTests.Acepta(f)
+
+        Assert.Equal(337.04, CDbl(Base.Escalar("SELECT TOTAL FROM FACTURAS_CAB WHERE CLIENTE='1'")), 2)
+        Assert.Equal(37.12, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='VID-6'")), 4)
+        Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
+    End Sub
+
+End Class
