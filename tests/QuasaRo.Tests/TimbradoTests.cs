@@ -25,20 +25,9 @@ namespace QuasaRo.Tests
             {
                 UseShellExecute = false, RedirectStandardOutput = true, RedirectStandardError = true
             });
-            for (int i = 0; i < 100; i++)
-            {
-                if (proceso.HasExited)
-                    throw new InvalidOperationException("El PAC de prueba terminó: " + proceso.StandardError.ReadToEnd() + proceso.StandardOutput.ReadToEnd());
-                try
-                {
-                    using (new TcpClient("127.0.0.1", 8733))
-                        return;
-                }
-                catch (SocketException)
-                {
-                    Thread.Sleep(100);
-                }
-            }
+            // Waits for the line it prints once listening: a connection made while HttpListener starts can crash it.
+            if (proceso.StandardOutput.ReadLine() == null)
+                throw new InvalidOperationException("El PAC de prueba terminó: " + proceso.StandardError.ReadToEnd());
         }
 
         public void Dispose()
