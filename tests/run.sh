@@ -28,18 +28,29 @@ for p in $(grep -o 'tests/[^"]*\.Tests\.[vc][bs]proj' Partes.slnx); do
   n=$(basename "$p"); n=${n%.*}
   dlls+=("$root/$(dirname "$p")/bin/Debug/net48/$n.dll")
 done
-set +e
-MONO_IOMAP=all LANG=es_MX.UTF-8 xvfb-run -a -s "-screen 0 1280x1024x24" \
-  timeout 900 mono "$runner" "${dlls[@]}" -noshadow -parallel none -xml "$data/results.xml" 2>&1 | grep -v "Could not set X locale modifiers"
-set -e
-python3 - "$data/results.xml" <<'PY'
-import sys, xml.etree.ElementTree as ET
-try:
-    r = ET.parse(sys.argv[1]).getroot()
-    asm = r.findall('assembly')
-    p = sum(int(a.get('passed', 0)) for a in asm); f = sum(int(a.get('failed', 0)) + int(a.get('errors', 0) or 0) for a in asm)
-except Exception:
-    p, f = 0, 1
-print(f"{p} passed, {f} failed")
-sys.exit(1 if f or not p else 0)
-PY
+# One Xvfb for the run; each test assembly in its own Mono process (-verbose marks every test [FINISHED], failures
+# [FAIL]). Mono can hang for good unloading a test AppDomain after its tests have finished (a timer thread aborted
+# mid-sort): 30 s after "Finished:" the process is stopped and its results counted; 600 s without it is a failure.
+Xvfb -displayfd 3 -screen 0 1280x1024x24 -nolisten tcp 3> "$data/display" 2>/dev/null &
+xvfb_pid=$!
+for _ in $(seq 50); do [ -s "$data/display" ] && break; sleep 0.2; done
+trap '[ -n "$server_pid" ] && kill $server_pid 2>/dev/null; kill $smtp_pid $xvfb_pid 2>/dev/null; rm -rf "$data"' EXIT
+export DISPLAY=:$(cat "$data/display") MONO_IOMAP=all LANG=es_MX.UTF-8
+passed=0; failed=0
+for dll in "${dlls[@]}"; do
+  out="$data/$(basename "$dll").log"
+  mono "$runner" "$dll" -noshadow -parallel none -verbose > "$out" 2>&1 &
+  pid=$!; t=0; fin=-1
+  while kill -0 $pid 2>/dev/null; do
+    sleep 1; t=$((t + 1))
+    [ $fin -lt 0 ] && grep -q "^  Finished: " "$out" && fin=$t
+    if { [ $fin -ge 0 ] && [ $((t - fin)) -ge 30 ]; } || [ $t -ge 600 ]; then kill -9 $pid 2>/dev/null; fi
+  done
+  wait $pid 2>/dev/null || true
+  grep -v -e "\[STARTING\]" -e "\[FINISHED\]" -e "Could not set X locale modifiers" "$out" || true
+  f=$(grep -c -e "\[FAIL\]$" -e "Cleanup Failure (" "$out" || true); p=$(( $(grep -c "\[FINISHED\]" "$out" || true) - f ))
+  grep -q "^  Finished: " "$out" || { echo "$(basename "$dll"): did not finish in 600 s"; f=$((f + 1)); }
+  passed=$((passed + p)); failed=$((failed + f))
+done
+echo "$passed passed, $failed failed"
+[ $failed -eq 0 ] && [ $passed -gt 0 ]
