@@ -8,7 +8,7 @@ Partial Public Class frmFacturasFer
     Private Sub CargaNotasXDia()
         EsFacturaMostrCFDI33 = True
         FactDiaAccess = True
-        Dim I%, J%, A As New clsConexiones.clsConexiones, cn As New SqlConnection
+        Dim I%, J% : Dim A As New clsConexiones.clsConexiones, cn As New SqlConnection
         Dim SqlSTR$, StatusNOTA$, ffi$, ffF$, FF$
         FactDiaAccess = True
         Dim FecFactu As Date, Linea As Integer = 0
@@ -50,7 +50,7 @@ Partial Public Class frmFacturasFer
             ' Rows are pre-created in one call so each loop pass can address its row by index;
             ' Linea is that index and follows the query's folio order.
             Grid.Rows.Add(DatosNOTA.Rows.Count)
-            For Each Tabla In DatosNOTA.Rows
+            For Each Tabla As DataRow In DatosNOTA.Rows
                 Grid.Item("UMED", Linea).Value = "NA"
                 ' Line numbers shown to the user start at 1, one above the grid row index.
                 Grid.Item("RENGLON", Linea).Value = Linea + 1
@@ -110,7 +110,7 @@ Partial Public Class frmFacturasFer
     Private Sub CargaRemisionesXDia()
         EsFacturaMostrCFDI33 = True
         FactDiaAccess = True
-        Dim I%, J%, A As New clsConexiones.clsConexiones, cn As New SqlConnection
+        Dim I%, J% : Dim A As New clsConexiones.clsConexiones, cn As New SqlConnection
         Dim SqlSTR$, ffi$, ffF$, FF$
         Dim FecFactu As Date, Linea As Integer = 0, EsConDescudento As Boolean
 
@@ -139,7 +139,7 @@ Partial Public Class frmFacturasFer
         If DatosNOTA.Rows.Count <> 0 Then
             Grid.Rows.Add(DatosNOTA.Rows.Count)
             If EsConDescudento = True Then
-                For Each Tabla In DatosNOTA.Rows
+                For Each Tabla As DataRow In DatosNOTA.Rows
                     Grid.Item("UMED", Linea).Value = "NA"
                     Grid.Item("RENGLON", Linea).Value = Linea + 1
                     Grid.Item("CANTIDAD", Linea).Value = 1
@@ -165,7 +165,7 @@ Partial Public Class frmFacturasFer
                     Linea = Linea + 1
                 Next Tabla
             Else
-                For Each Tabla In DatosNOTA.Rows
+                For Each Tabla As DataRow In DatosNOTA.Rows
                     Grid.Item("UMED", Linea).Value = "NA"
                     Grid.Item("RENGLON", Linea).Value = Linea + 1
                     Grid.Item("CANTIDAD", Linea).Value = 1

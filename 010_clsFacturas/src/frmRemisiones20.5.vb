@@ -52,8 +52,8 @@ Partial Public Class frmRemisiones20
             clsCorte.StatusCorte = ""
             clsCorte.AfectaCorte = False
             Dim Corte As New clsCorte
-            ' Only the first 10 characters of the date are parsed to find the cut.
-            If Corte.ValidaStatusCorte(CDate(txtFecha.Fecha.Substring(0, 10))) = False Then
+            ' Only the date part is used to find the cut.
+            If Corte.ValidaStatusCorte(txtFecha.Fecha.Date) = False Then
                 If MsgBox("La fecha elegida corresponde a un corte ya cerrado" & vbCrLf &
                           "¿Deseas continuar?", vbQuestion + vbYesNo + vbDefaultButton2) = vbNo Then Exit Sub
             End If
@@ -440,7 +440,7 @@ Checarfolio:
             IDFactura = FacturasLocal.GrabaDoctoAtomico(EncabezadoDocto, Detalle, "REMISIONES", cnl, Trans)
 
             'Actualizar inventarios
-            clsMinv.SalidaAtomica(txtFecha.Fecha, CLng(txtFolio.Texto), cnl, Trans, False, False, True)
+            If gloAfectarInventario Then clsMinv.SalidaAtomica(txtFecha.Fecha, CLng(txtFolio.Texto), cnl, Trans, False, False, True)
 
             clsMinv = Nothing
             'Grabar el Ingreso

@@ -416,7 +416,7 @@ continua:
 
             ' The outflow runs after the document is saved, using the assigned folio now in
             ' txtFolio.
-            InvMinv.SalidaAtomica(txtFecha.Fecha, txtFolio.Texto, myConn, sqlTran, False, False, True)
+            If gloAfectarInventario Then InvMinv.SalidaAtomica(txtFecha.Fecha, txtFolio.Texto, myConn, sqlTran, False, False, True)
             InvMinv = Nothing
 
 

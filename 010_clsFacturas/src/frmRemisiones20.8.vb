@@ -89,14 +89,14 @@ Partial Public Class frmRemisiones20
     Private Sub txtPrecio_Avanza() Handles txtPrecio.Avanza
         ' Prices above 999999 need confirmation, and prices of zero or less are always rejected.
         If txtPrecio.Valor > 999999 Then
-            If Not Mensaje("El monto del precio es mayor a 999999", "¿Deseas continuar?", False, True, True) Then
+            If Not Mensaje.Mensaje("El monto del precio es mayor a 999999", "¿Deseas continuar?", False, True, True) Then
                 txtPrecio.Enfoca()
                 Exit Sub
             End If
         End If
 
         If txtPrecio.Valor <= 0 Then
-            Mensaje("No puedes capturar un precio igual o menor a 0", "", True, False, True)
+            Mensaje.Mensaje("No puedes capturar un precio igual o menor a 0", "", True, False, True)
             txtPrecio.Enfoca()
             Exit Sub
         End If
@@ -104,7 +104,7 @@ Partial Public Class frmRemisiones20
         ' moves on to the discount.
         If Not txtPDescto.Visible Then
             If txtCantidad.Texto = "0" Then
-                Mensaje("La cantidad no puede ser 0", "", True, False, True)
+                Mensaje.Mensaje("La cantidad no puede ser 0", "", True, False, True)
                 txtCantidad.Enfoca()
                 Exit Sub
             End If
@@ -117,7 +117,7 @@ Partial Public Class frmRemisiones20
 
     End Sub
     Private Sub btnCliente_Click(sender As Object, e As EventArgs) Handles btnCliente.Click
-        If Not Acceso(1102, True, "") Then
+        If Not Acceso.Acceso(1102, True, "") Then
             Exit Sub
         End If
 
@@ -129,7 +129,7 @@ Partial Public Class frmRemisiones20
         End If
 
         If Len(txtNombreCliente.Texto) = 0 Then
-            Mensaje("No se encuentra registrado el ciente que deseas consultar.", "", True, False, True)
+            Mensaje.Mensaje("No se encuentra registrado el ciente que deseas consultar.", "", True, False, True)
             txtCliente.Enfoca()
             Exit Sub
         End If
@@ -303,7 +303,7 @@ Partial Public Class frmRemisiones20
                 Dim RegistraIngreso As New clsFormasPago.clsIngresos
                 ' A negative total records the reversal of the cash income taken when the note was
                 ' paid.
-                RegistraIngreso.GrabaIngreso(0, "REM", -txtTotal.Valor, "", txtObservaciones.Text, DameFecha(), clsIngresos.rIngEg.Ingreso, False, Conn, Trans)
+                RegistraIngreso.GrabaIngreso(0, "REM", -txtTotal.Valor, "", txtObservaciones.Text, DameFecha(), clsFormasPago.clsIngresos.rIngEg.Ingreso, False, Conn, Trans)
                 RegistraIngreso = Nothing
             End If
             ' Nothing is kept unless every step above succeeds, because the Catch rolls back and
@@ -315,7 +315,7 @@ Partial Public Class frmRemisiones20
             Try
                 Trans.Rollback()
                 Conn.Close()
-                Mensaje("Error al registrar el documento." & vbCrLf & Ex.Message, "", True, False, True)
+                Mensaje.Mensaje("Error al registrar el documento." & vbCrLf & Ex.Message, "", True, False, True)
                 Exit Sub
             Catch ex2 As Exception
 
@@ -330,7 +330,7 @@ Partial Public Class frmRemisiones20
         btnCancelar.Enabled = False
         btnDevoluciones.Enabled = False
 
-        Mensaje("Remisión cancelada con éxito.", "", True, False, True)
+        Mensaje.Mensaje("Remisión cancelada con éxito.", "", True, False, True)
 
     End Sub
 

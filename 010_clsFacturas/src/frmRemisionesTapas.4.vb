@@ -423,7 +423,7 @@ Continua5:
 
             ' Posts the inventory output with the folio assigned above. It must run after the
             ' folio increment so the kardex matches the saved note.
-            Kardex.SalidaAtomica(txtFecha.Fecha, Val(txtFolio.Texto), Cnn1, Trans, False, False, True)
+            If gloAfectarInventario Then Kardex.SalidaAtomica(txtFecha.Fecha, Val(txtFolio.Texto), Cnn1, Trans, False, False, True)
 
 
             Kardex = Nothing

@@ -396,15 +396,15 @@ Grabar:
             fID = aDoc.GrabaDoctoAtomico(dtCab, dtParti, "REMISIONES", Cnn, Transa)
 
             ' Called after the document is stored, using the final folio in txtFolio.
-            Minv.SalidaAtomica(txtFecha.Fecha, txtFolio.Texto, Cnn, Transa, False, False, True)
+            If gloAfectarInventario Then Minv.SalidaAtomica(txtFecha.Fecha, txtFolio.Texto, Cnn, Transa, False, False, True)
 
             Minv = Nothing
 
             ' A single income entry for the total, written only for cash sales when FormaPago is
             ' on.
             If strForma = "CONTADO" And Me.FormaPago = True Then
-                Dim ingreso As New clsIngresos
-                ingreso.GrabaIngreso(0, "REM", txtTotal.Valor, "", txtObservaciones.Text, txtFecha.Fecha, clsIngresos.rIngEg.Ingresos, False, Cnn, Transa)
+                Dim ingreso As New clsFormasPago.clsIngresos
+                ingreso.GrabaIngreso(0, "REM", txtTotal.Valor, "", txtObservaciones.Text, txtFecha.Fecha, clsFormasPago.clsIngresos.rIngEg.Ingreso, False, Cnn, Transa)
                 ingreso = Nothing
             End If
 
@@ -673,7 +673,7 @@ Grabar:
         Dim reportes As New clsReportesImpresiones
 
 
-        reportes.Modo = clsReportesImpresiones.ModoReporte.IMPRESION
+        reportes.Modo = clsReportesImpresiones.ModoReporte.Formato
 
         reportes.Titulo = "Impresión de Remisión"
         reportes.Periodo = ""

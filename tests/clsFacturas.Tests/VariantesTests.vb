@@ -24,6 +24,9 @@ Public Class VariantesTests
             F.Close()
         Next
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FER", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FACTURARA", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TAPATIAS", "False")
     End Sub
 
     ' 010.8: with VIDRIOS on, a delivery note opens in the glass-trade form and saves its lines and stock.
@@ -74,6 +77,75 @@ Public Class VariantesTests
         Assert.Equal(337.04, CDbl(Base.Escalar("SELECT TOTAL FROM FACTURAS_CAB WHERE CLIENTE='1'")), 2)
         Assert.Equal(37.12, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='VID-6'")), 4)
         Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
+    End Sub
+
+    ' 010.4: with FER on, an invoice opens in the "Fer" form and saves its lines and stock.
+    <Fact>
+    Public Sub FacturaFer_DosPartidas_GrabaYDescuentaExistencia()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FER", "True")
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Facturas
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmFacturasFer = VentasTests.Abierta(Of Global.clsFacturas.frmFacturasFer)()
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        VentasTests.Dispara(f, "txtCliente_txtLostFocus")
+        VentasTests.Partida(f, 0, 3, "VID-6")
+        VentasTests.Partida(f, 1, 2, "SIL-1")
+
+        VentasTests.Acepta(f)
+
+        Assert.Equal(344.0, CDbl(Base.Escalar("SELECT TOTAL FROM FACTURAS_CAB WHERE CLIENTE='1'")), 2)
+        Assert.Equal(37.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='VID-6'")))
+        Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
+    End Sub
+
+    ' 010.8: with FACTURARA on, a delivery note opens in frmRemisiones20: code, quantity and price are typed per line.
+    <Fact>
+    Public Sub Remision20_CodigoCantidadYPrecio_GrabaYDescuentaExistencia()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FACTURARA", "True")
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Remisiones
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmRemisiones20 = VentasTests.Abierta(Of Global.clsFacturas.frmRemisiones20)()
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        VentasTests.Dispara(f, "txtCliente_txtLostFocus")
+        For Each Linea In {("VID-6", "3"), ("SIL-1", "2")}
+            VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCodigo").Texto = Linea.Item1
+            VentasTests.Dispara(f, "txtCodigo_Avanza")
+            VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCantidad").Texto = Linea.Item2
+            VentasTests.Dispara(f, "txtCantidad_Avanza")
+            VentasTests.Dispara(f, "txtPrecio_Avanza")
+        Next
+
+        VentasTests.Acepta(f)
+
+        Assert.Equal(344.0, CDbl(Base.Escalar("SELECT TOTAL FROM REMISIONES_CAB WHERE CLIENTE='1'")), 2)
+        Assert.Equal(37.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='VID-6'")))
+        Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
+    End Sub
+
+    ' 010.8: with TAPATIAS on, a delivery note opens in frmRemisionesTapas; a code typed as "qty*code" takes its quantity.
+    <Fact>
+    Public Sub RemisionTapas_CantidadPorCodigo_GrabaYDescuentaExistencia()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TAPATIAS", "True")
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Remisiones
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmRemisionesTapas = VentasTests.Abierta(Of Global.clsFacturas.frmRemisionesTapas)()
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        VentasTests.Dispara(f, "txtCliente_txtLostFocus")
+        For Each Codigo In {"4*SIL-1", "VID-6"}
+            VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCodigo").Texto = Codigo
+            VentasTests.Dispara(f, "txtCodigo_Avanza")
+            VentasTests.Dispara(f, "txtCantidad_Avanza")
+            VentasTests.Dispara(f, "txtPrecio_Avanza")
+        Next
+
+        VentasTests.Acepta(f)
+
+        Assert.Equal(398.0, CDbl(Base.Escalar("SELECT TOTAL FROM REMISIONES_CAB WHERE CLIENTE='1'")), 2)
+        Assert.Equal(8.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
+        Assert.Equal(39.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='VID-6'")))
     End Sub
 
 End Class
