@@ -1050,8 +1050,8 @@ Public Class frmListadoFacturas
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCedula.Click
-        Dim Cedula As Object
-        Cedula = Tardio("clsFacturas.frmCedulaFiscal")
+        Dim Cedula As frmCedulaFiscal
+        Cedula = New frmCedulaFiscal
         Cedula.Show()
     End Sub
 

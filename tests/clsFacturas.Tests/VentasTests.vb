@@ -169,6 +169,35 @@ Public Class VentasTests
         Dim Lista As DataGridView = f.Controls.Find("Grid", True).OfType(Of DataGridView)().First()
         Assert.Equal("A-7", CStr(Lista("REFERENCIA", 0).Value))
     End Sub
+    ' 010.1 sales tax ledger: a saved invoice shows on its day with its 16% base and VAT.
+    <Fact>
+    Public Sub CedulaFiscal_FacturaGrabada_MuestraSuBaseEIva()
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Facturas
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmFacturas = Abierta(Of Global.clsFacturas.frmFacturas)()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        Dispara(f, "txtCliente_txtLostFocus")
+        Partida(f, 0, 3, "TOR-01")
+        Partida(f, 1, 2, "MAR-02")
+        Acepta(f)
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "BRIDAZA", "True")
+        Try
+            Ventas.VerFacturas()
+            Control(Of Button)(Abierta(Of Global.clsFacturas.frmListadoFacturas)(), "btnCedula").PerformClick()
+        Finally
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "BRIDAZA", "False")
+        End Try
+        Dim Cedula As Global.clsFacturas.frmCedulaFiscal = Abierta(Of Global.clsFacturas.frmCedulaFiscal)()
+
+        Control(Of Button)(Cedula, "btnDia").PerformClick()
+
+        Dim Grid As DataGridView = Control(Of DataGridView)(Cedula, "Grid")
+        Assert.Equal(1, Grid.Rows.Count)
+        Assert.Equal(Date.Today.ToString("dd"), CStr(Grid("DIA", 0).Value))
+        Assert.Equal(265.09, CDbl(Grid("BASET16", 0).Value), 2)
+        Assert.Equal(42.41, CDbl(Grid("IVA16", 0).Value), 2)
+    End Sub
     <Fact>
     Public Sub Remision_DosPartidas_GrabaDescuentaExistenciaYAvanzaFolio()
         Dim Ventas As New Global.clsFacturas.clsFacturas
