@@ -9,7 +9,7 @@ Public Class frmFinalizarReparto
         If GridContenido.Rows.Count = 0 Then
             Exit Sub
         End If
-        Dim detalles As Object = Tardio("clsFacturas.frmDetalleReparto")
+        Dim detalles As New frmDetalleReparto
         detalles.Factura = True
         detalles.Codigos = QueCodigos()
         ' The "TRANSITO-" prefix plus the folio links the recorded document to this dispatch.
@@ -25,7 +25,7 @@ Public Class frmFinalizarReparto
         If GridContenido.Rows.Count = 0 Then
             Exit Sub
         End If
-        Dim detalles As Object = Tardio("clsFacturas.frmDetalleReparto")
+        Dim detalles As New frmDetalleReparto
         detalles.Remision = True
         detalles.Observaciones = "TRANSITO-" & txtSalida.Texto
         detalles.Codigos = QueCodigos()
@@ -39,7 +39,7 @@ Public Class frmFinalizarReparto
         If GridContenido.Rows.Count = 0 Then
             Exit Sub
         End If
-        Dim detalles As Object = Tardio("clsFacturas.frmDetalleReparto")
+        Dim detalles As New frmDetalleReparto
         detalles.Merma = True
         detalles.Codigos = QueCodigos()
         detalles.Observaciones = "TRANSITO-" & txtSalida.Texto
