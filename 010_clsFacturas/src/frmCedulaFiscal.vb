@@ -23,18 +23,6 @@ Public Class frmCedulaFiscal
     Private Sub btnCerrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCerrar.Click
         Me.Close()
     End Sub
-    Private Function LeerSQLParametros(ByVal SQL As String, ByVal ParamArray Valores() As Object) As DataTable
-        Dim dt As New DataTable
-        Using cmd As New SqlCommand(SQL, cnx)
-            For I As Integer = 0 To Valores.Length - 1
-                cmd.Parameters.AddWithValue("@P" & I, Valores(I))
-            Next
-            Using da As New SqlDataAdapter(cmd)
-                da.Fill(dt)
-            End Using
-        End Using
-        Return dt
-    End Function
     Private Sub ColumnasGrid()
         With Grid
             .Columns.Clear()
@@ -64,8 +52,8 @@ Public Class frmCedulaFiscal
     ''' </summary>
     Private Function DameBaseIEPS2(ByVal ID As Long) As sBaseIEPS
         Dim dTable As DataTable
-        dTable = LeerSQLParametros("SELECT SUM(SUBTOTAL_DESP_DESC) AS SUBTOTAL, IEPS_PORC, IVA_PORC, SUM(IEPS) AS IEPS, SUM(IVA) AS IVA " & _
-                    " FROM FACTURAS_PART WHERE IDDOCTO = @P0 GROUP BY IVA_PORC, IEPS_PORC", ID)
+        dTable = frmFacturaRemisiones.LeerSQLParametros("SELECT SUM(SUBTOTAL_DESP_DESC) AS SUBTOTAL, IEPS_PORC, IVA_PORC, SUM(IEPS) AS IEPS, SUM(IVA) AS IVA " & _
+                    " FROM FACTURAS_PART WHERE IDDOCTO = @P0 GROUP BY IVA_PORC, IEPS_PORC", cnx, ID)
         For Each dRow As DataRow In dTable.Rows
             If dRow("IEPS_PORC") = 6 And dRow("IVA_PORC") = 16 Then
                 DameBaseIEPS2.BaseT6 += dRow("SUBTOTAL")
@@ -106,7 +94,7 @@ Public Class frmCedulaFiscal
         End If
         ' Status 'C' marks cancelled invoices, which are left out; the end day is taken whole.
         Dim dTable As DataTable
-        dTable = LeerSQLParametros("SELECT FECHA, ID FROM FACTURAS_CAB WHERE FECHA >= @P0 AND FECHA < @P1 AND STATUS <> 'C' ORDER BY FECHA, ID", _
+        dTable = frmFacturaRemisiones.LeerSQLParametros("SELECT FECHA, ID FROM FACTURAS_CAB WHERE FECHA >= @P0 AND FECHA < @P1 AND STATUS <> 'C' ORDER BY FECHA, ID", cnx, _
                                    txtFechaFactIni.Fecha.Date, txtFechaFactFin.Fecha.Date.AddDays(1))
         Dim Actual As Date
         Dim Suma As sBaseIEPS

@@ -7,19 +7,6 @@
 ''' </summary>
 Partial Public Class frmDevoluciones
 
-    Private Function LeerSQLParametros(ByVal SQL As String, ByVal Conexion As SqlClient.SqlConnection, ByVal ParamArray Valores() As Object) As DataTable
-        Dim dt As New DataTable
-        Using cmd As New SqlClient.SqlCommand(SQL, Conexion)
-            For I As Integer = 0 To Valores.Length - 1
-                cmd.Parameters.AddWithValue("@P" & I, If(Valores(I), DBNull.Value))
-            Next
-            Using da As New SqlClient.SqlDataAdapter(cmd)
-                da.Fill(dt)
-            End Using
-        End Using
-        Return dt
-    End Function
-
     Private Sub ColumnasGrid()
         With Grid
             .Columns.Clear()
@@ -104,7 +91,7 @@ Partial Public Class frmDevoluciones
         Dim Conex As New clsConexiones.clsConexiones
         Dim Cn As New SqlClient.SqlConnection
         If Conex.Conexion(Cn) = False Then Exit Sub
-        Dim Cab As DataTable = LeerSQLParametros("SELECT DEVOLUCIONES_CAB.*, DEF_DOCTOS.CONCEPTO AS NOMBREDOCTO FROM DEVOLUCIONES_CAB LEFT JOIN DEF_DOCTOS ON DEVOLUCIONES_CAB.DOCUMENTO = DEF_DOCTOS.CLAVE WHERE DEVOLUCIONES_CAB.SERIE=@P0 AND DEVOLUCIONES_CAB.FOLIO=@P1", Cn, If(Serie, ""), Folio)
+        Dim Cab As DataTable = frmFacturaRemisiones.LeerSQLParametros("SELECT DEVOLUCIONES_CAB.*, DEF_DOCTOS.CONCEPTO AS NOMBREDOCTO FROM DEVOLUCIONES_CAB LEFT JOIN DEF_DOCTOS ON DEVOLUCIONES_CAB.DOCUMENTO = DEF_DOCTOS.CLAVE WHERE DEVOLUCIONES_CAB.SERIE=@P0 AND DEVOLUCIONES_CAB.FOLIO=@P1", Cn, If(Serie, ""), Folio)
         If Cab.Rows.Count = 0 Then
             Cn.Close()
             Exit Sub
@@ -125,7 +112,7 @@ Partial Public Class frmDevoluciones
         txtObservaciones.Text = R("OBSERVACIONES").ToString
         AfectaCxC = R("AFECTA_CXC")
         cboPrecio.SelectedIndex = Math.Max(CInt(R("LISTA_PRECIOS")) - 1, 0)
-        Dim Partidas As DataTable = LeerSQLParametros("SELECT DEVOLUCIONES_PART.*, INVENTARIO.DESCRIPCION AS NOMBRE FROM DEVOLUCIONES_PART LEFT JOIN INVENTARIO ON DEVOLUCIONES_PART.CODIGO = INVENTARIO.CODIGO WHERE IDDOCTO=@P0 ORDER BY NUM_PARTIDA", Cn, ID)
+        Dim Partidas As DataTable = frmFacturaRemisiones.LeerSQLParametros("SELECT DEVOLUCIONES_PART.*, INVENTARIO.DESCRIPCION AS NOMBRE FROM DEVOLUCIONES_PART LEFT JOIN INVENTARIO ON DEVOLUCIONES_PART.CODIGO = INVENTARIO.CODIGO WHERE IDDOCTO=@P0 ORDER BY NUM_PARTIDA", Cn, ID)
         Cn.Close()
         For Each P As DataRow In Partidas.Rows
             Dim n As Integer = Grid.Rows.Add()
@@ -174,7 +161,7 @@ Partial Public Class frmDevoluciones
         Dim Conex As New clsConexiones.clsConexiones
         Dim Cn As New SqlClient.SqlConnection
         If Conex.Conexion(Cn) = False Then Exit Sub
-        Dim Tabla As DataTable = LeerSQLParametros("SELECT NOMBRE, PRECIO, STATUS FROM CLIENTES WHERE CLAVE=@P0", Cn, txtCliente.Texto)
+        Dim Tabla As DataTable = frmFacturaRemisiones.LeerSQLParametros("SELECT NOMBRE, PRECIO, STATUS FROM CLIENTES WHERE CLAVE=@P0", Cn, txtCliente.Texto)
         Cn.Close()
         If Tabla.Rows.Count = 0 Then
             Mensaje.Mensaje("El cliente con la clave " & txtCliente.Texto & " no se encontró.", "", True, False, True)
@@ -363,8 +350,8 @@ Partial Public Class frmDevoluciones
         Dim Conex As New clsConexiones.clsConexiones
         Dim Cn As New SqlClient.SqlConnection
         If Conex.Conexion(Cn) = False Then Exit Sub
-        Dim Cab As DataTable = LeerSQLParametros("SELECT ID, CARGOS, ABONOS, SALDO, SALDADO FROM " & strTabla & "_CAB WHERE DOCUMENTO=@P0 AND SERIE=@P1 AND FOLIO=@P2", Cn, meDocumento, meSerie, Val(meFolio))
-        Dim Partidas As DataTable = LeerSQLParametros("SELECT P.ID, P.CODIGO, I.DESCRIPCION, P.UMEDIDA, P.CANTIDAD - P.DEVOLUCIONES AS RESTA, P.PRECIO_LISTA, P.DESCUENTO_PORC, P.IVA_PORC, P.IEPS_PORC, P.TIPO_PROCTO FROM " & strTabla & "_PART P INNER JOIN INVENTARIO I ON P.CODIGO = I.CODIGO WHERE P.IDDOCTO=@P0 AND P.CANTIDAD > P.DEVOLUCIONES ORDER BY P.NUM_PARTIDA", Cn, Cab(0)("ID"))
+        Dim Cab As DataTable = frmFacturaRemisiones.LeerSQLParametros("SELECT ID, CARGOS, ABONOS, SALDO, SALDADO FROM " & strTabla & "_CAB WHERE DOCUMENTO=@P0 AND SERIE=@P1 AND FOLIO=@P2", Cn, meDocumento, meSerie, Val(meFolio))
+        Dim Partidas As DataTable = frmFacturaRemisiones.LeerSQLParametros("SELECT P.ID, P.CODIGO, I.DESCRIPCION, P.UMEDIDA, P.CANTIDAD - P.DEVOLUCIONES AS RESTA, P.PRECIO_LISTA, P.DESCUENTO_PORC, P.IVA_PORC, P.IEPS_PORC, P.TIPO_PROCTO FROM " & strTabla & "_PART P INNER JOIN INVENTARIO I ON P.CODIGO = I.CODIGO WHERE P.IDDOCTO=@P0 AND P.CANTIDAD > P.DEVOLUCIONES ORDER BY P.NUM_PARTIDA", Cn, Cab(0)("ID"))
         Cn.Close()
         txtCargo.Valor = Cab(0)("CARGOS")
         txtAbono.Valor = Cab(0)("ABONOS")

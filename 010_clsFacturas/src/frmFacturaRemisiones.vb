@@ -30,7 +30,7 @@ Public Class frmFacturaRemisiones
         Next
     End Sub
 
-    Private Function LeerSQLParametros(ByVal SQL As String, ByVal Conexion As SqlClient.SqlConnection, ByVal ParamArray Valores() As Object) As DataTable
+    Friend Shared Function LeerSQLParametros(ByVal SQL As String, ByVal Conexion As SqlClient.SqlConnection, ByVal ParamArray Valores() As Object) As DataTable
         Dim dt As New DataTable
         Using cmd As New SqlClient.SqlCommand(SQL, Conexion)
             For I As Integer = 0 To Valores.Length - 1
