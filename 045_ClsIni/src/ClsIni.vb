@@ -40,7 +40,7 @@ Namespace Global
                 ElseIf inicio >= 0 AndAlso l.Contains("=") AndAlso
                         String.Equals(l.Substring(0, l.IndexOf("="c)).Trim(), Clave, StringComparison.OrdinalIgnoreCase) Then
                     lineas(i) = Clave & "=" & Valor
-                    File.WriteAllLines(FileName, lineas, Encoding.Default)
+                    File.WriteAllLines(FileName, lineas, SinBOM())
                     Return
                 End If
             Next
@@ -49,8 +49,14 @@ Namespace Global
                 fin = lineas.Count
             End If
             lineas.Insert(fin, Clave & "=" & Valor)
-            File.WriteAllLines(FileName, lineas, Encoding.Default)
+            File.WriteAllLines(FileName, lineas, SinBOM())
         End Sub
+
+        ' Encoding.Default without the byte-order mark that Mono's UTF-8 default writes.
+        Private Shared Function SinBOM() As Encoding
+            If TypeOf Encoding.Default Is UTF8Encoding Then Return New UTF8Encoding(False)
+            Return Encoding.Default
+        End Function
     End Class
 
 End Namespace
