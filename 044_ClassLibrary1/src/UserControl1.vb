@@ -160,14 +160,15 @@ Public Class UserControl1
 
     ''' <summary>
     ''' El numero escrito en la caja ("$1,234.50" vale 1234.5; texto sin numero vale 0). Asignarlo
-    ''' solo cambia lo que muestra una caja numerica.
+    ''' solo cambia lo que muestra una caja numerica ya puesta en un formulario: mientras el disenador
+    ''' la arma, el texto que le dio se queda.
     ''' </summary>
     Property Valor() As Double
         Get
-            Return Val(Replace(Replace(Replace(txt.Text, "$", ""), ",", ""), " ", ""))
+            Return Val(Limpio())
         End Get
         Set(ByVal value As Double)
-            If auxTipo = TipoDato.Numero Then txt.Text = FormatoNumero(value)
+            If auxTipo = TipoDato.Numero AndAlso FindForm() IsNot Nothing Then txt.Text = FormatoNumero(value)
         End Set
     End Property
 
@@ -315,7 +316,7 @@ Public Class UserControl1
     Public Sub ActualizaDato()
         Select Case auxTipo
             Case TipoDato.Numero
-                If txt.Text <> "" Then txt.Text = FormatoNumero(Valor)
+                If EsNumero() Then txt.Text = FormatoNumero(Valor)
             Case TipoDato.Fecha
                 Dim f As Date
                 If LeerFecha(txt.Text, f) Then
@@ -337,6 +338,16 @@ Public Class UserControl1
         txt.ForeColor = If(auxRojo, Color.Red, If(auxAzul, Color.Blue, SystemColors.WindowText))
     End Sub
 
+    Private Function Limpio() As String
+        Return Replace(Replace(Replace(txt.Text, "$", ""), ",", ""), " ", "")
+    End Function
+
+    ' Una caja numerica tambien guarda claves y nombres; solo un numero toma la forma de numero.
+    Private Function EsNumero() As Boolean
+        Dim n As Double
+        Return Double.TryParse(Limpio(), NumberStyles.Float, CultureInfo.InvariantCulture, n)
+    End Function
+
     Private Shared Function FormatoNumero(ByVal n As Double) As String
         If n = Math.Truncate(n) Then Return n.ToString("0", CultureInfo.InvariantCulture)
         Return n.ToString("0.00####", CultureInfo.InvariantCulture)
@@ -351,15 +362,15 @@ Public Class UserControl1
     End Function
 
     ''' <summary>
-    ''' Teclas que acepta cada tipo: numero cifras, un punto y el signo al principio; fecha cifras,
-    ''' "/" y "-"; hora cifras y ":"; texto todas.
+    ''' Teclas que acepta cada tipo: numero cifras, un punto y el signo al principio, y con una letra
+    ''' (una clave o un nombre) todas; fecha cifras, "/" y "-"; hora cifras y ":"; texto todas.
     ''' </summary>
     Private Function Acepta(ByVal c As Char) As Boolean
         If Char.IsControl(c) Then Return True
         Dim resto As String = txt.Text.Remove(txt.SelectionStart, txt.SelectionLength)
         Select Case auxTipo
             Case TipoDato.Numero
-                If Char.IsDigit(c) Then Return True
+                If Char.IsDigit(c) OrElse Char.IsLetter(c) OrElse resto.Any(AddressOf Char.IsLetter) Then Return True
                 If c = "."c Then Return Not resto.Contains(".")
                 Return c = "-"c AndAlso txt.SelectionStart = 0 AndAlso Not resto.Contains("-")
             Case TipoDato.Fecha

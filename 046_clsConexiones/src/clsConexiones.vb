@@ -94,7 +94,7 @@ Public Class clsConexiones
         Return Comando.ExecuteNonQuery()
     End Function
 
-    ' INSERT of one row: strings as text, Boolean as 1/0, a DateTime column the row leaves empty as the current time.
+    ' INSERT of one row: strings as text, Boolean as 1/0, a DateTime column the row leaves empty (or at Date.MinValue, an unfilled date box) as the current time.
     Private Function ComandoInsertar(ByVal Tabla As String, ByVal dt As DataTable, ByVal Dr As DataRow, ByVal Cnl As SqlConnection, ByVal Trans As SqlTransaction) As SqlCommand
         Dim Comando As New SqlCommand("", Cnl)
         Comando.Transaction = Trans
@@ -112,7 +112,7 @@ Public Class clsConexiones
 
     Private Function Valor(ByVal Columna As DataColumn, ByVal Dato As Object) As Object
         If Columna.DataType Is GetType(String) Then Return Dato.ToString
-        If Columna.DataType Is GetType(DateTime) Then Return If(IsDBNull(Dato) OrElse Dato Is Nothing, CObj(Date.Now), Dato)
+        If Columna.DataType Is GetType(DateTime) Then Return If(IsDBNull(Dato) OrElse Dato Is Nothing OrElse CDate(Dato) = Date.MinValue, CObj(Date.Now), Dato)
         If Columna.DataType Is GetType(Boolean) Then Return If(Not IsDBNull(Dato) AndAlso CBool(Dato), 1, 0)
         Return Dato
     End Function

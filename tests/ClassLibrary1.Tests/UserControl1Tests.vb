@@ -25,10 +25,15 @@ Public Class UserControl1Tests
     Public Sub Numero_AceptaCifrasYUnPunto_YMuestraElValorAlSalir()
         Dim c = Nueva(Caja.TipoDato.Moneda)
         c.Texto = ""
-        Teclea(c, "1a2.5.x-")
+        Teclea(c, "12.5.-")
         Assert.Equal("12.5", c.Texto)
         c.ActualizaDato()
         Assert.Equal("12.50", c.Texto)
+        ' a key or a name typed in a number box stays as typed
+        c.Texto = ""
+        Teclea(c, "C-01")
+        c.ActualizaDato()
+        Assert.Equal("C-01", c.Texto)
         c.Texto = "$1,234.5"
         Assert.Equal(1234.5, c.Valor)
         c.Valor = 7

@@ -63,6 +63,10 @@ Public Class InicioTests
         Assert.True(Entra("ADMIN", "ADMIN").Ok)
         Assert.Equal("ADMIN", Ini("Sesion.ini", "SESION", "USUARIO"))
         Assert.Equal("ADMINISTRADOR", Ini("Sesion.ini", "SESION", "NOMBRE"))
+        ' no byte-order mark: the next start reads Conf.ini's first section as [DATOS]
+        For Each Archivo In {"Conf.ini", "Sesion.ini"}
+            Assert.Equal(AscW("["c), CInt(IO.File.ReadAllBytes(IO.Path.Combine(Carpeta, Archivo))(0)))
+        Next
     End Sub
 
     <Fact>

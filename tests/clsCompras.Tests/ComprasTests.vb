@@ -171,9 +171,7 @@ Public Class ComprasTests
         Using F = Compra(False, "T1", 1, 20)
         End Using
         Using L = Abre(Sub() Call New Global.clsCompras.clsCompras With {.TDocto = Global.clsCompras.clsCompras.tipoDocumento.Compras}.VerCompras())
-            ' The numeric supplier and user filter boxes open showing 0: cleared, as the user does.
-            Ctl(Of UserControl1)(L, "txtProveedor").Texto = ""
-            Ctl(Of UserControl1)(L, "txtUsuario").Texto = ""
+            ' The numeric supplier and user filter boxes open empty, as their Designer leaves them.
             Ctl(Of Button)(L, "btnMostrar").PerformClick()
             Assert.Equal(CInt(Base.Escalar("SELECT COUNT(*) FROM COMPRAS_CAB")), Ctl(Of DataGridView)(L, "Grid").Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
         End Using

@@ -63,6 +63,9 @@ Public Class CxCTests
         Assert.Equal("Movimiento creado con éxito", Crea("CD", "C1", 1500, "R-1"))
         Assert.Equal("Movimiento creado con éxito", Crea("PAG", "C1", 500, "R-1"))
         Assert.Equal(1000.0, CDbl(Base.Escalar("SELECT SALDO FROM CXC WHERE REFERENCIA='R-1' AND CABEZA=1")))
+        ' the charge keeps the dates the caller gave, not the time it was saved
+        Assert.Equal(Date.Today.AddDays(30), CDate(Base.Escalar("SELECT FECHA_VENC FROM CXC WHERE REFERENCIA='R-1' AND CABEZA=1")))
+        Assert.Equal(Date.Today, CDate(Base.Escalar("SELECT FECHA FROM CXC WHERE REFERENCIA='R-1' AND CABEZA=1")))
         Assert.Equal("El CLIENTE que se especifico en el abono no es el mismo que del cargo", Crea("PAG", "C2", 100, "R-1"))
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM CXC WHERE REFERENCIA='R-1'")))
     End Sub

@@ -94,6 +94,29 @@ Public Class VentasTests
         Assert.Equal(2, CInt(Base.Escalar("SELECT ACTUAL FROM SERIES WHERE SERIE='A'")))
     End Sub
 
+    ' 010.1: a customer key with letters typed in the invoice's (number-typed) customer box is kept on leaving
+    ' the box and found.
+    <Fact>
+    Public Sub Factura_ClienteConLetrasTecleado_SeEncuentra()
+        Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, STATUS, CREDITO, PRECIO, VENDEDOR) VALUES ('C001', 'TLAPALERIA NORTE', 'A', 0, 1, '')")
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Facturas
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmFacturas = Abierta(Of Global.clsFacturas.frmFacturas)()
+        Dim Caja = Control(Of ClassLibrary1.UserControl1)(f, "txtCliente")
+        Dim Tb = DirectCast(Caja.Controls("txt"), TextBox)
+        Tb.Text = ""
+        For Each ch As Char In "C001"
+            Dim e As New KeyPressEventArgs(ch)
+            GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Tb, {e})
+            If Not e.Handled Then Tb.SelectedText = ch
+        Next
+        Caja.ActualizaDato()
+        Dispara(f, "txtCliente_txtLostFocus")
+        Assert.Equal("C001", Caja.Texto)
+        Assert.Equal("TLAPALERIA NORTE", Control(Of ClassLibrary1.UserControl1)(f, "txtNombreCliente").Texto)
+    End Sub
+
     ' 010.2 cancel: a saved invoice opened from the list to cancel puts its stock back and is marked C.
     <Fact>
     Public Sub Factura_Cancelada_RegresaExistenciaYQuedaC()
