@@ -51,7 +51,59 @@ Module modGlobal
         Usuario.ShowDialog()
         If Not Usuario.Ok Then Exit Sub
 
+        CargarParametros()
         Application.Run(MenuP)
+    End Sub
+
+    '-------------------------PARAMETROS AL INICIO-------------------------
+    ' The globals Parámetros (PARAMETROS, Conf.ini) and the sync options (Cloud.ini) set, read back once at the start
+    ' with the keys those screens write, so each screen has them after a restart. A Cloud.ini key, where written,
+    ' stands over PARAMETROS' flag of the same area.
+    Public Sub CargarParametros()
+        GlobalPruebasCFDI = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "PRUEBACFDI", False)
+        GloRegistros = Val(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "REGISTROS", "500"))
+        If GloRegistros <= 0 Then GloRegistros = 500
+
+        Dim clsConexion As New clsConexiones.clsConexiones
+        Dim cnRenreRo As New SqlClient.SqlConnection
+        If clsConexion.Conexion(cnRenreRo) Then
+            Dim dtParametros As DataTable = clsConexion.LeerSQL("SELECT * FROM PARAMETROS", cnRenreRo)
+            cnRenreRo.Close()
+            If dtParametros.Rows.Count > 0 Then
+                Dim drParametros As DataRow = dtParametros.Rows(0)
+                EMPRESA = drParametros("EMPRESA").ToString
+                SUCURSAL = drParametros("SUCURSAL").ToString
+                gloAfectarInventario = drParametros("AFECTA_INV")
+                gloPermitirNegativos = drParametros("PERMITIR_NEGATIVOS")
+                gloCadaVenta = drParametros("CADAVENTA")
+                gloCFD = drParametros("CFD")
+                gloCFDI = drParametros("CFDI")
+                gloAfectarCxC = drParametros("CXC")
+                gloAfectarCxP = drParametros("CXP")
+                gloPromedio = drParametros("PROMEDIO")
+                gloCLOUDExist = drParametros("SINCRONIZARINVE")
+                gloCLOUDCxC = drParametros("SINCRONIZARCXC")
+                gloCLOUDCxP = drParametros("SINCRONIZARCXP")
+                gloCLOUDClientes = drParametros("SINCRONIZARCLIE")
+                gloCLOUDProveedores = drParametros("SINCRONIZARPROV")
+            End If
+        End If
+
+        Dim Cloud As String = AppPath() & "\Cloud.ini"
+        gloCLOUDClientes = ObtenerDatosIni(Cloud, "DATOS", "SINCRONIZARCLIE", gloCLOUDClientes)
+        gloCLOUDCambioClientes = ObtenerDatosIni(Cloud, "DATOS", "CAMBIOCLIENTE", False)
+        gloCLOUDProveedores = ObtenerDatosIni(Cloud, "DATOS", "SINCRONIZARPROV", gloCLOUDProveedores)
+        gloCLOUDCambioProveedores = ObtenerDatosIni(Cloud, "DATOS", "CAMBIOPROVEEDOR", False)
+        gloCLOUDInventario = ObtenerDatosIni(Cloud, "DATOS", "SINCRONIZARINVE", False)
+        gloCLOUDCambioInventario = ObtenerDatosIni(Cloud, "DATOS", "CAMBIOINVENTARIO", False)
+        gloCLOUDExist = ObtenerDatosIni(Cloud, "DATOS", "SINCRONIZAREXIST", gloCLOUDExist)
+        gloCLOUDCambioExist = ObtenerDatosIni(Cloud, "DATOS", "CAMBIOEXIST", False)
+        gloCLOUDCxC = ObtenerDatosIni(Cloud, "DATOS", "SINCRONIZARCXC", gloCLOUDCxC)
+        gloCLOUDRegistroCXC = ObtenerDatosIni(Cloud, "DATOS", "REGISTROCXC", False)
+        gloCLOUDCxP = ObtenerDatosIni(Cloud, "DATOS", "SINCRONIZARCXP", gloCLOUDCxP)
+        gloCLOUDRegistroCxP = ObtenerDatosIni(Cloud, "DATOS", "REGISTROCXP", False)
+        gloCLOUDCortes = ObtenerDatosIni(Cloud, "DATOS", "CORTESZ", False)
+        gloCLOUDMomentoCortes = ObtenerDatosIni(Cloud, "DATOS", "CADACORTEZ", False)
     End Sub
 
     '-------------------------RUTA DE LA APLICACION--------------------
