@@ -19,6 +19,8 @@ Public Class frmTools2018
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnAuditor.Click
+        Dim Forma As New frmAuditor
+        Forma.ShowDialog()
     End Sub
 
     Private Sub btnProveedores_Click(sender As Object, e As EventArgs) Handles btnProveedores.Click
