@@ -509,7 +509,7 @@ Public Class frmMenuPrincipal
 
     ' 041 Zebra labels (its button in frmHerramientas is hidden in the given layout).
     Private Sub mnuEtiquetasZebra_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEtiquetasZebra.Click
-        If Not Acceso.Acceso(1313, True, "") Then Exit Sub
+        If Not Acceso.Acceso(1315, True, "") Then Exit Sub
         Dim Forma As New frmEtiquetasZebra
         Forma.Show()
     End Sub
