@@ -6,6 +6,8 @@ Public Class clsCompras
         OrdenesCompra = 1
         Compras = 2
         DevCompra = 3
+        ' Purchases on credit (041 frmAux lists them through VerCompras); the listing has no tab of its own for them.
+        Credito = 4
     End Enum
     ''' <summary>
     ''' TDocto defaults to 0 unless set, and 0 matches no branch in Mostrar, so no screen opens.
