@@ -57,5 +57,21 @@ Public Class frmMenuSincronizacionSAPy
 
         btnProveedores.Enabled = gloCLOUDProveedores
         btnSincronizarCxP.Enabled = gloCLOUDCxP
+
+        ' The branch signs in at the sync service (031 Autenticar, with the company and branch Parámetros keeps in
+        ' Conf.ini); a branch the service refuses or can't reach syncs nothing from here.
+        Dim Motivo As String = "La sucursal no fue autenticada en el servicio de sincronización. Revisa la empresa y la sucursal en Parámetros."
+        Try
+            Dim Sync As New clsSyncRenreRo.clsSyncRenreRo
+            If Sync.Autenticar() <> 0 Then Motivo = ""
+        Catch ex As Exception
+            Motivo = ex.Message
+        End Try
+        If Motivo <> "" Then
+            Mensaje.Mensaje(Motivo, "", True, False, True)
+            For Each Boton As Button In {btnInventario, btnExistencias, btnClientes, btnSincronizarCxC, btnProveedores, btnSincronizarCxP}
+                Boton.Enabled = False
+            Next
+        End If
     End Sub
 End Class

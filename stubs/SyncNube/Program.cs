@@ -11,7 +11,9 @@
 //                                         (CxC: "[01] ..." new, "[03] ..." already there; CxP: the plain texts)
 //   DameSaldo(Cliente|Proveedor)          CARGO - ABONO of the stored CXC / CXP rows of that CLIENTE / PROVEEDOR
 //   SaldaDetalles*(ds)                    settles the movements of those IDs (pending for no branch); answers how many
-//   Autenticar(Sucursal, Empresa)         1 when that branch has sent anything, else 0
+//   Autenticar(Sucursal, Empresa)         1 when the branch is registered under that company (the first sign-in
+//                                         registers it, in table SUCURSALES), 0 for another company or an empty name
+//   Descarga* of a table never sent        no rows, with the columns of the movements (a table keeps its columns)
 // Operations it does not keep (EjecutaSQL, LLeerSQL, ...) answer a SOAP fault. A GET gets a plain service page.
 // Usage: SyncNube <folder> [port]   (default port 8734)
 using System.Data;
@@ -133,7 +135,18 @@ public static class Program
             return t.Rows.Cast<DataRow>().Where(r => r[col].ToString() == clave).Sum(r => Numero(r, "CARGO") - Numero(r, "ABONO"));
         }
         if (nombre == "Autenticar")
-            return nube.Tables.Cast<DataTable>().Any(t => t.Rows.Cast<DataRow>().Any(r => r["_ORIGEN"].ToString() == sucursal)) ? 1 : 0;
+        {   // the branch signs in under its company: the first sign-in registers it (table SUCURSALES), a branch
+            // registered under another company, or one without a name or company, is refused
+            string empresa = Arg("Empresa") ?? "";
+            if (sucursal.Trim() == "" || empresa.Trim() == "") return 0;
+            var s = nube.Tables["SUCURSALES"] ?? nube.Tables.Add("SUCURSALES");
+            if (s.Columns.Count == 0) { s.Columns.Add("SUCURSAL"); s.Columns.Add("EMPRESA"); }
+            var fila = s.Rows.Cast<DataRow>().FirstOrDefault(r => r["SUCURSAL"].ToString() == sucursal);
+            if (fila != null) return fila["EMPRESA"].ToString() == empresa ? 1 : 0;
+            s.Rows.Add(sucursal, empresa);
+            nube.WriteXml(archivo, XmlWriteMode.WriteSchema);
+            return 1;
+        }
         throw new NotSupportedException("Operación no atendida por el sustituto: " + nombre);
     }
 
@@ -199,7 +212,12 @@ public static class Program
     {
         var t = nube.Tables[tabla];
         var res = new DataTable(tabla);
-        if (t == null) return res;
+        if (t == null)
+        {   // like a service's table, one nothing was sent to yet still has the columns of the movements it takes
+            foreach (var c in Columnas.GetValueOrDefault(tabla, []))
+                res.Columns.Add(c, c.StartsWith("FECHA") ? typeof(DateTime) : typeof(string));
+            return res;
+        }
         foreach (DataColumn c in t.Columns)
             if (!c.ColumnName.StartsWith("_")) res.Columns.Add(c.ColumnName, c.DataType);
         if (!res.Columns.Contains("SINCRONIZADO")) res.Columns.Add("SINCRONIZADO");
@@ -213,6 +231,17 @@ public static class Program
         }
         return res;
     }
+
+    // The columns of the receivable / payable movements the branches send (031 EnviaCargoCxC / EnviaCargoCxP).
+    static readonly Dictionary<string, string[]> Columnas = new()
+    {
+        ["CXC"] = ["ID", "CLIENTE", "NOMBRE", "SUCURSAL", "EMPRESA", "FECHA", "FECHA_VENC", "CONCEPTO", "REFERENCIA", "DOCUMENTO",
+            "FOLIO_CONCEPTO", "CARGO", "ABONO", "MOVIMIENTO", "USUARIO", "VENDEDOR", "OBSERVACIONES", "TCARGO", "TABONO", "STATUS",
+            "REQUIERE_PREVIO", "IVA", "SINCRONIZADO"],
+        ["CXP"] = ["ID", "PROVEEDOR", "NOMBRE", "SUCURSAL", "EMPRESA", "FECHA", "FECHA_VENC", "CONCEPTO", "REFERENCIA", "DOCUMENTO",
+            "FOLIO_CONCEPTO", "CARGO", "ABONO", "MOVIMIENTO", "USUARIO", "OBSERVACIONES", "TCARGO", "TABONO", "STATUS",
+            "REQUIERE_PREVIO", "SINCRONIZADO"],
+    };
 
     static DataSet LeerJson(string json)
     {
