@@ -13,7 +13,11 @@ app=041_RenreRonet/src/bin/Debug/net48
 bash stubs/impresora/instalar.sh "$app/Conf.ini"
 datos=$app/Datos
 mkdir -p "$datos"
-dotnet stubs/sqlserver/bin/Debug/net10.0/SqlServerStandIn.dll "$datos" 1433 --load RenreRo "$app/Esquema.sql" > "$datos/sqlserver.log" 2>&1 &
+# each company database that Empresas.ini names (the company list's Nuevo adds them) is made from Esquema.sql once
+cargas=(--load RenreRo "$app/Esquema.sql")
+while IFS= read -r bd; do [ -n "$bd" ] && cargas+=(--load "$bd" "$app/Esquema.sql"); done \
+  < <(tr -d '\r' < "$app/Empresas.ini" | sed -n 's/^[Bb][Dd][Ss]=\(.*\)$/\1/p')
+dotnet stubs/sqlserver/bin/Debug/net10.0/SqlServerStandIn.dll "$datos" 1433 "${cargas[@]}" > "$datos/sqlserver.log" 2>&1 &
 sql=$!
 /usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:2525 -c aiosmtpd.handlers.Mailbox "$datos/Correo" > "$datos/correo.log" 2>&1 &
 smtp=$!
