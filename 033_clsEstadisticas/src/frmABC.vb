@@ -130,6 +130,14 @@ Public Class frmABC
         txtFechaFin.Fecha = DameFecha()
     End Sub
 
+    Private Sub btnExpExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExpExcel.Click
+        ExportarExcel(grid, "ABC")
+    End Sub
+
+    Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImprimir.Click
+        ImprimirGrid(grid, "ANALISIS ABC", "Del " & Format(txtFechaIni.Fecha, "dd/MM/yyyy") & " al " & Format(txtFechaFin.Fecha, "dd/MM/yyyy"))
+    End Sub
+
     Private Sub btnCerrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCerrar.Click
         Me.Close()
     End Sub
