@@ -249,4 +249,36 @@ Public Class AdminTests
         Mensajes(Sub() C(Of Button)(f, "btnAceptar").PerformClick())
         Assert.Equal("FACTURAS", Base.Escalar("SELECT FAMILIA FROM DEF_DOCTOS WHERE CLAVE='FM'"))
     End Sub
+    ' The start (modGlobal.Main, after sign-in) loads the globals Parámetros keeps in PARAMETROS; a sync switch written in
+    ' Cloud.ini (the sync options) stands over PARAMETROS' one, and one not written there keeps it.
+    <Fact>
+    Public Sub Inicio_CargaParametrosYOpcionesDeSincronizacion()
+        Dim Base As New BaseDePrueba
+        Base.Escalar("UPDATE PARAMETROS SET SINCRONIZARCXC=0, SINCRONIZARCXP=1")
+        Dim Cloud As String = Path.Combine(BaseDePrueba.Carpeta, "Cloud.ini")
+        File.Delete(Cloud)
+        BaseDePrueba.EscribeIni("Cloud.ini", "DATOS", "SINCRONIZARINVE", "True")
+        BaseDePrueba.EscribeIni("Cloud.ini", "DATOS", "SINCRONIZARCXC", "True")
+        Try
+            Dim Modulo As Type = GetType(RenreRo.net.frmMenuPrincipal).Assembly.GetType("RenreRo.net.modGlobal")
+            Modulo.GetMethod("CargarParametros").Invoke(Nothing, Nothing)
+            Dim Valor = Function(n As String) Modulo.GetField(n).GetValue(Nothing)
+            Assert.Equal("MI EMPRESA|MATRIZ", Valor("EMPRESA") & "|" & Valor("SUCURSAL"))
+            Assert.Equal("True|True|True|True", String.Join("|", {"gloAfectarCxC", "gloCLOUDInventario", "gloCLOUDCxC", "gloCLOUDCxP"}.Select(Function(n) Valor(n))))
+        Finally
+            File.Delete(Cloud)
+        End Try
+    End Sub
+
+    ' Etiquetas Zebra and Sincronización ask permissions of their own: a user holding only the sync's opens it and
+    ' is refused the labels.
+    <Fact>
+    Public Sub Menu_ZebraYSincronizacionSeConcedenAparte()
+        Dim Base As New BaseDePrueba
+        Sesion("1315")
+        Assert.Empty(Mensajes(Sub() Menu("mnuEtiquetasZebra")))
+        Abierta("frmEtiquetasZebra").Close()
+        Sesion("1313")
+        Assert.Single(Mensajes(Sub() Menu("mnuEtiquetasZebra")))
+    End Sub
 End Class

@@ -60,4 +60,24 @@ Public Class EstadisticasTests
         Assert.Contains("value='400'", Xml)
         F.Close()
     End Sub
+    ' 033.2: the invoiced lines of the period, grouped by line with each group's profit and share of the sales; the
+    ' salesperson filter keeps only that salesperson's invoices.
+    <Fact>
+    Public Sub EstadisticasFact_PorLineaYPorVendedor()
+        Dim Base As New BaseDePrueba
+        VentasDePrueba.Carga(Base)
+        Base.Escalar("INSERT INTO MINV (TD, FECHA, CODIGO, CANTIDAD, COSTO, PRECIO, CLIENTE, VENDEDOR) VALUES ('F', '20200115', 'CAF01', -2, 80, 120, 'C1', 'V1')")
+        Base.Escalar("INSERT INTO MINV (TD, FECHA, CODIGO, CANTIDAD, COSTO, PRECIO, CLIENTE, VENDEDOR) VALUES ('F', '20200116', 'JAB01', -4, 12, 22, 'C2', 'V2')")
+        Dim F As New Global.clsEstadisticas.frmEstadisticasFact
+        F.Show()
+        C(Of UserControl1)(F, "txtFecha").Fecha = New Date(2020, 1, 1)
+        C(Of UserControl1)(F, "UserControl11").Fecha = New Date(2020, 1, 16)
+        C(Of Button)(F, "btnRefresh").PerformClick()
+        Dim Grid = C(Of DataGridView)(F, "grid")
+        Assert.Equal("ABARROTES|240|80|73.17;LIMPIEZA|88|40|26.83", String.Join(";", Grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("LINEA").Value & "|" & r.Cells("VENTAS").Value & "|" & r.Cells("UTILIDAD").Value & "|" & Format(r.Cells("%VENTAS").Value, "0.00"))))
+        C(Of UserControl1)(F, "txtVendedor").Texto = "V2"
+        C(Of Button)(F, "btnRefresh").PerformClick()
+        Assert.Equal("LIMPIEZA", String.Join(";", Grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("LINEA").Value)))
+        F.Close()
+    End Sub
 End Class

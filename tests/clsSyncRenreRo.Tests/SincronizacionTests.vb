@@ -39,6 +39,8 @@ Public Class SincronizacionTests
         Next
         EscribeIni("Sesion.ini", "SESION", "USUARIO", "ADMIN")
         EscribeIni("Sesion.ini", "SESION", "ACCESO", "1313")
+        EscribeIni("Conf.ini", "DATOS", "EMPRESA", "MI EMPRESA")
+        EscribeIni("Conf.ini", "DATOS", "SUCURSAL", "MATRIZ")
         ' customers' sync switched on, as Parámetros leaves it
         GetType(RenreRo.net.frmMenuPrincipal).Assembly.GetType("RenreRo.net.modGlobal").GetField("gloCLOUDClientes").SetValue(Nothing, True)
         Dim Principal As New RenreRo.net.frmMenuPrincipal
@@ -61,6 +63,39 @@ Public Class SincronizacionTests
         C(Of Button)(Recibe, "btnObtener").PerformClick()
         Mensajes(Sub() C(Of Button)(Recibe, "btnActualizaClientes").PerformClick())
         Assert.Equal("Abarrotes Ñuñoa|Papelería Oaxaca", String.Join("|", {"NUBE1", "NUBE2"}.Select(Function(k) Otra.Escalar("SELECT NOMBRE FROM CLIENTES WHERE CLAVE='" & k & "' AND SINCRONIZADO=1"))))
+    End Sub
+
+    ' 031.1: the sync centre signs the branch in; the branch, once registered under its company, is refused under
+    ' another one, and then the centre says so and leaves every sync button off.
+    <Fact>
+    Public Sub Centro_LaSucursalSeAutenticaSoloConSuEmpresa()
+        EscribeIni("Sesion.ini", "SESION", "ACCESO", "1313")
+        EscribeIni("Conf.ini", "DATOS", "SUCURSAL", "MATRIZ")
+        GetType(RenreRo.net.frmMenuPrincipal).Assembly.GetType("RenreRo.net.modGlobal").GetField("gloCLOUDClientes").SetValue(Nothing, True)
+        Dim Abre = Function(Empresa As String) As Form
+                       EscribeIni("Conf.ini", "DATOS", "EMPRESA", Empresa)
+                       Dim Principal As New RenreRo.net.frmMenuPrincipal
+                       Assert.Equal(If(Empresa = "MI EMPRESA", 0, 1), Mensajes(Sub() Principal.Controls.OfType(Of MenuStrip).First().Items.OfType(Of ToolStripMenuItem).SelectMany(Function(m) m.DropDownItems.Cast(Of ToolStripItem)).First(Function(i) i.Name = "mnuSincronizacion").PerformClick()))
+                       Return Application.OpenForms.Cast(Of Form).Last(Function(f) f.Name = "frmMenuSincronizacionSAPy")
+                   End Function
+        Dim Centro As Form = Abre("MI EMPRESA")
+        Assert.True(C(Of Button)(Centro, "btnClientes").Enabled)
+        Centro.Close()
+        Centro = Abre("OTRA EMPRESA")
+        Assert.False(C(Of Button)(Centro, "btnClientes").Enabled)
+        Centro.Close()
+    End Sub
+
+    ' 041.20: receivables downloaded from a cloud nothing was sent to: an empty list, no error.
+    <Fact>
+    Public Sub CxC_ObtenerDeUnaNubeVaciaMuestraLaListaVacia()
+        Dim Recibe As New RenreRo.net.frmSincronizarCxCSAPy
+        Recibe.Show()
+        C(Of TextBox)(Recibe, "txtSucursal").Text = "SUCURSAL2"
+        Assert.Equal(0, Mensajes(Sub() C(Of Button)(Recibe, "btnObtener").PerformClick()))
+        Assert.Equal(0, C(Of DataGridView)(Recibe, "grid").Rows.Count)
+        Assert.False(C(Of Button)(Recibe, "btnProcesar").Enabled)
+        Recibe.Close()
     End Sub
 
     <Fact>
