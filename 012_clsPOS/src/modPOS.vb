@@ -105,7 +105,7 @@ Module modPOS
         GlobalCaja = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "CAJA", CStr(1))
         ' The False and True defaults are passed as the strings "False" and "True". Each stored
         ' value must be a boolean word or a number for CBool to convert it.
-        GloActivos = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "ACTIVOS", False))
+        GloActivos = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "ACTIVOS", True))
 
         GloPagados = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "PAGADOS", False))
 
