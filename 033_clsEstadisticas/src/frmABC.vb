@@ -122,6 +122,9 @@ Public Class frmABC
             grid(grid.Columns("%COSTO").Index, I).Value = Math.Abs(ImporteF) * 100
             grid(grid.Columns("%VENTAS").Index, I).Value = Math.Abs(ventas) * 100
         Next
+        ' The designer leaves the export and print buttons off until there is a classification to send.
+        btnExpExcel.Enabled = grid.Rows.Count > 0
+        btnImprimir.Enabled = grid.Rows.Count > 0
         Cursor = Cursors.Default
     End Sub
 

@@ -24,6 +24,7 @@ Public Class EstadisticasTests
         Dim Grid = C(Of DataGridView)(F, "grid")
         Assert.Equal(3, Grid.Rows.Count)
         Assert.Equal(100.0, CDbl(Grid.Rows(2).Cells("%CANTIDAD").Value), 6)
+        Assert.True(C(Of Button)(F, "btnExpExcel").Enabled And C(Of Button)(F, "btnImprimir").Enabled)
         F.Close()
     End Sub
 
@@ -35,6 +36,7 @@ Public Class EstadisticasTests
         ' the closer shuts the message and then the screen itself
         Assert.Equal(2, BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnRefresh").PerformClick()))
         Assert.Equal(0, C(Of DataGridView)(F, "grid").Rows.Count)
+        Assert.False(C(Of Button)(F, "btnExpExcel").Enabled)
     End Sub
 
     ' 033.3: the top products by quantity go to the doughnut's data.
