@@ -84,6 +84,18 @@ Public Class CortesTests
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM CABEZAS WHERE IDCORTEZ=(SELECT ID FROM CORTEZ WHERE TIPO='Y')")))
     End Sub
 
+    ' With no ACTIVOS key in Conf.ini (the POS parameters never saved), the POS globals take the default every cut
+    ' reads (active sales), so Corte Y 2019 stamps the same sales it totals.
+    <Fact>
+    Public Sub CorteY2019_SinParametrosPOSTomaLasVentasActivas()
+        Dim Conf As String = IO.Path.Combine(BaseDePrueba.Carpeta, "Conf.ini")
+        IO.File.WriteAllLines(Conf, IO.File.ReadAllLines(Conf).Where(Function(l) Not l.StartsWith("ACTIVOS=")))
+        Dim POS As New Global.clsPOS.clsPOS
+        Dim f As New Global.clsPOS.frmCorteY2019
+        f.Show()
+        Assert.True(Control(Of CheckBox)(f, "chkActivos").Checked)
+    End Sub
+
     ' Y cut 2021 (frmPOS2024's Corte Y with Conf.ini CORTE2021): the cut shows as the form loads and its mail button
     ' sends the lines to [CORREOCORTE] ENVIARA through the SMTP server of [DATOS] SMTP/SMTPPUERTO (the mail stand-in
     ' tests/run.sh starts).
