@@ -122,12 +122,23 @@ Public Class frmABC
             grid(grid.Columns("%COSTO").Index, I).Value = Math.Abs(ImporteF) * 100
             grid(grid.Columns("%VENTAS").Index, I).Value = Math.Abs(ventas) * 100
         Next
+        ' The designer leaves the export and print buttons off until there is a classification to send.
+        btnExpExcel.Enabled = grid.Rows.Count > 0
+        btnImprimir.Enabled = grid.Rows.Count > 0
         Cursor = Cursors.Default
     End Sub
 
     Private Sub frmABC_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         txtFechaIni.Fecha = DameFecha()
         txtFechaFin.Fecha = DameFecha()
+    End Sub
+
+    Private Sub btnExpExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExpExcel.Click
+        ExportarExcel(grid, "ABC")
+    End Sub
+
+    Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImprimir.Click
+        ImprimirGrid(grid, "ANALISIS ABC", "Del " & Format(txtFechaIni.Fecha, "dd/MM/yyyy") & " al " & Format(txtFechaFin.Fecha, "dd/MM/yyyy"))
     End Sub
 
     Private Sub btnCerrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCerrar.Click

@@ -24,6 +24,7 @@ Public Class EstadisticasTests
         Dim Grid = C(Of DataGridView)(F, "grid")
         Assert.Equal(3, Grid.Rows.Count)
         Assert.Equal(100.0, CDbl(Grid.Rows(2).Cells("%CANTIDAD").Value), 6)
+        Assert.True(C(Of Button)(F, "btnExpExcel").Enabled And C(Of Button)(F, "btnImprimir").Enabled)
         F.Close()
     End Sub
 
@@ -35,6 +36,7 @@ Public Class EstadisticasTests
         ' the closer shuts the message and then the screen itself
         Assert.Equal(2, BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnRefresh").PerformClick()))
         Assert.Equal(0, C(Of DataGridView)(F, "grid").Rows.Count)
+        Assert.False(C(Of Button)(F, "btnExpExcel").Enabled)
     End Sub
 
     ' 033.3: the top products by quantity go to the doughnut's data.
@@ -58,6 +60,26 @@ Public Class EstadisticasTests
         Dim Xml = IO.File.ReadAllText(Datos)
         Assert.Equal(3, Text.RegularExpressions.Regex.Matches(Xml, "<set ").Count)
         Assert.Contains("value='400'", Xml)
+        F.Close()
+    End Sub
+    ' 033.2: the invoiced lines of the period, grouped by line with each group's profit and share of the sales; the
+    ' salesperson filter keeps only that salesperson's invoices.
+    <Fact>
+    Public Sub EstadisticasFact_PorLineaYPorVendedor()
+        Dim Base As New BaseDePrueba
+        VentasDePrueba.Carga(Base)
+        Base.Escalar("INSERT INTO MINV (TD, FECHA, CODIGO, CANTIDAD, COSTO, PRECIO, CLIENTE, VENDEDOR) VALUES ('F', '20200115', 'CAF01', -2, 80, 120, 'C1', 'V1')")
+        Base.Escalar("INSERT INTO MINV (TD, FECHA, CODIGO, CANTIDAD, COSTO, PRECIO, CLIENTE, VENDEDOR) VALUES ('F', '20200116', 'JAB01', -4, 12, 22, 'C2', 'V2')")
+        Dim F As New Global.clsEstadisticas.frmEstadisticasFact
+        F.Show()
+        C(Of UserControl1)(F, "txtFecha").Fecha = New Date(2020, 1, 1)
+        C(Of UserControl1)(F, "UserControl11").Fecha = New Date(2020, 1, 16)
+        C(Of Button)(F, "btnRefresh").PerformClick()
+        Dim Grid = C(Of DataGridView)(F, "grid")
+        Assert.Equal("ABARROTES|240|80|73.17;LIMPIEZA|88|40|26.83", String.Join(";", Grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("LINEA").Value & "|" & r.Cells("VENTAS").Value & "|" & r.Cells("UTILIDAD").Value & "|" & Format(r.Cells("%VENTAS").Value, "0.00"))))
+        C(Of UserControl1)(F, "txtVendedor").Texto = "V2"
+        C(Of Button)(F, "btnRefresh").PerformClick()
+        Assert.Equal("LIMPIEZA", String.Join(";", Grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("LINEA").Value)))
         F.Close()
     End Sub
 End Class
