@@ -427,7 +427,7 @@ Partial Public Class frmTimbradoFer
         Ruta = AppPath()
         ' This overwrites the previous value. Only the drive letter of the application path is
         ' kept: "C:" gives "C:\XML\CFDI.xml".
-        Ruta = Mid(AppPath, 1, 2) & "\XML\CFDI.xml"
+        Ruta = System.IO.Path.GetPathRoot(AppPath) & "XML\CFDI.xml"
         ' WriteSchema keeps column types, so the file reloads with the same structure.
         myDS.WriteXml(Ruta, XmlWriteMode.WriteSchema)
         Cursor = Cursors.Default

@@ -689,7 +689,7 @@ continua:
         Dim sNomReporte As String = AppPath()
         ' This uses only the drive of the application path, e.g. "C:\App" gives
         ' "C:\XML\Remision.xml".
-        sNomReporte = Mid(AppPath(), 1, 2) + "\XML\Remision.xml"
+        sNomReporte = System.IO.Path.GetPathRoot(AppPath()) + "XML\Remision.xml"
 
         ' The schema is written too, so column types are kept for the report.
         ds.WriteXml(sNomReporte, XmlWriteMode.WriteSchema)

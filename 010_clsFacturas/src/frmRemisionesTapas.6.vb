@@ -662,7 +662,7 @@ Grabar:
 
         ' Keeps only the drive of the application path. For example, "C:\App" gives
         ' "C:\XML\Remision.xml".
-        nPath = Mid(AppPath(), 1, 2) & "\XML\Remision.xml"
+        nPath = System.IO.Path.GetPathRoot(AppPath()) & "XML\Remision.xml"
 
         ' The schema is written with the data so column types survive reading it back for the
         ' report.

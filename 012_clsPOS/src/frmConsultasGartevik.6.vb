@@ -82,7 +82,7 @@ Partial Public Class frmConsultasGartevik
 
         ' Mid keeps the drive of the application path, such as "C:". Every print overwrites the
         ' same file.
-        arch = Mid(AppPath, 1, 2) & "\XML\Factura.xml"
+        arch = System.IO.Path.GetPathRoot(AppPath) & "XML\Factura.xml"
 
         ' WriteSchema embeds the column types so the report can read the file.
         DSCXC.WriteXml(arch, XmlWriteMode.WriteSchema)
@@ -173,7 +173,7 @@ Partial Public Class frmConsultasGartevik
         rutaformato = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "RUTAFORMATOCXC", "")
         arch = AppPath()
 
-        arch = Mid(AppPath, 1, 2) & "\XML\Factura.xml"
+        arch = System.IO.Path.GetPathRoot(AppPath) & "XML\Factura.xml"
 
         DSCXC.WriteXml(arch, XmlWriteMode.WriteSchema)
 

@@ -635,7 +635,7 @@ Public Class frmConsultasPedidos2
         Dim Path As String = AppPath()
         ' The first two characters of AppPath are the drive. The XML folder must already exist on
         ' that drive, and WriteSchema keeps the column types for the report.
-        Path = Mid(AppPath(), 1, 2) & "\XML\Factura.xml"
+        Path = System.IO.Path.GetPathRoot(AppPath()) & "XML\Factura.xml"
         Ds.WriteXml(Path, XmlWriteMode.WriteSchema)
 
         Me.Cursor = Cursors.Default
@@ -792,7 +792,7 @@ Public Class frmConsultasPedidos2
 
         Formato = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "RUTAFORMATOCXC", "")
         Dim Path As String = AppPath()
-        Path = Mid(AppPath(), 1, 2) & "\XML\Factura.xml"
+        Path = System.IO.Path.GetPathRoot(AppPath()) & "XML\Factura.xml"
         Ds.WriteXml(Path, XmlWriteMode.WriteSchema)
 
         Me.Cursor = Cursors.Default

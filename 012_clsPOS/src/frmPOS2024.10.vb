@@ -80,7 +80,7 @@ Partial Public Class frmPOS2024
         Archivo = AppPath()
         ' Keeps only the drive from the application path, e.g. "C:" gives "C:\XML\Factura.xml".
         ' Each print overwrites this file.
-        Archivo = Mid(AppPath(), 1, 2) & "\XML\Factura.xml"
+        Archivo = System.IO.Path.GetPathRoot(AppPath()) & "XML\Factura.xml"
 
         DS.WriteXml(Archivo, XmlWriteMode.WriteSchema)
 

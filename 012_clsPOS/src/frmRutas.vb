@@ -438,7 +438,7 @@ Public Class frmRutas
         Archivo = AppPath()
         ' Keeps only the first two characters of AppPath (the drive), e.g. "C:" gives
         ' "C:\XML\Rutas.xml".
-        Archivo = Mid(AppPath, 1, 2) & "\XML\Rutas.xml"
+        Archivo = System.IO.Path.GetPathRoot(AppPath) & "XML\Rutas.xml"
         ' The schema is written with the data so the report reads typed columns.
         DsDatos.WriteXml(Archivo, XmlWriteMode.WriteSchema)
 

@@ -441,7 +441,7 @@ Public Class frmRutasSoldelin
         RutaArchivoXML = AppPath()
         ' Only the drive of the application path is kept. With an application path of C:\POS the
         ' file is C:\XML\Rutas.xml, and it is overwritten on each print.
-        RutaArchivoXML = Mid(AppPath(), 1, 2) & "\XML\" & "Rutas" & ".xml"
+        RutaArchivoXML = System.IO.Path.GetPathRoot(AppPath()) & "XML\" & "Rutas" & ".xml"
         dsDatos.WriteXml(RutaArchivoXML, XmlWriteMode.WriteSchema)
 
         Cursor = Cursors.Default

@@ -360,7 +360,7 @@ SiguienteRuta:
 
         Dim Archivo As String
         Archivo = AppPath()
-        Archivo = Mid(AppPath(), 1, 2) & "\XML\Rutas.xml"
+        Archivo = System.IO.Path.GetPathRoot(AppPath()) & "XML\Rutas.xml"
         MyDataSet.WriteXml(Archivo, XmlWriteMode.WriteSchema)
         Cursor = Cursors.Default
         Dim Reporte As New ReportesImpresiones.clsReportesImpresiones
@@ -439,7 +439,7 @@ SiguienteRuta:
 
         Dim Archivo As String
         Archivo = AppPath()
-        Archivo = Mid(AppPath(), 1, 2) & "\XML\Rutas.xml"
+        Archivo = System.IO.Path.GetPathRoot(AppPath()) & "XML\Rutas.xml"
         MyDataSet.WriteXml(Archivo, XmlWriteMode.WriteSchema)
 
         Cursor = Cursors.Default

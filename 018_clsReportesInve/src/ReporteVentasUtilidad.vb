@@ -489,7 +489,7 @@ Public Class ReporteVentasUtilidad
         ' Keeps only the first two characters of AppPath. For example, "C:\App" gives
         ' "C:\XML\VtaUtilidad.xml". The schema is written with the data so the report receives
         ' typed columns.
-        XmlSchema = Mid(AppPath(), 1, 2) & "\XML\VtaUtilidad.xml"
+        XmlSchema = System.IO.Path.GetPathRoot(AppPath()) & "XML\VtaUtilidad.xml"
         dsX.WriteXml(XmlSchema, XmlWriteMode.WriteSchema)
         Me.Cursor = Cursors.Default
 

@@ -538,7 +538,7 @@ Public Class frmExistenciasyCostos
 
         ' The file goes to an XML folder on the drive of the application path. Example: an
         ' application path on C: gives "C:\XML\REPINVENTARIO.xml".
-        A = Mid(AppPath(), 1, 2) & "\XML\REPINVENTARIO.xml"
+        A = System.IO.Path.GetPathRoot(AppPath()) & "XML\REPINVENTARIO.xml"
         DS.WriteXml(A, XmlWriteMode.WriteSchema)
 
         Cursor = Cursors.Default

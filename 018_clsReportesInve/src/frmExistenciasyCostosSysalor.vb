@@ -499,7 +499,7 @@ Public Class frmExistenciasyCostosSysalor
         Ruta = AppPath()
         ' Puts the file in an XML folder at the root of the application's drive. For an
         ' application on C: the path is C:\XML\REPINVENTARIO.xml.
-        Ruta = Mid(AppPath(), 1, 2) & "\XML\REPINVENTARIO.xml"
+        Ruta = System.IO.Path.GetPathRoot(AppPath()) & "XML\REPINVENTARIO.xml"
         ' The schema is written along with the data so whoever reads the XML gets the column
         ' types.
         ds.WriteXml(Ruta, XmlWriteMode.WriteSchema)

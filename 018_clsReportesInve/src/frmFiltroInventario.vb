@@ -208,7 +208,7 @@ Public Class frmFiltroInventario
     FileXML = AppPath()
     ' Takes the first two characters of the application path as the drive, e.g.
     ' "C:\XML\Inventario.xml", so that folder must exist on that drive.
-    FileXML = Mid(AppPath, 1, 2) & "\XML\Inventario.xml"
+    FileXML = System.IO.Path.GetPathRoot(AppPath) & "XML\Inventario.xml"
 
     ' The schema is written with the data so the report gets the column types as well as the
     ' values.

@@ -174,7 +174,7 @@ Public Class frmKardex
         Archivo = AppPath()
         ' Keeps only the drive from AppPath, e.g. "C:\App\" gives "C:\XML\DevCompra.xml". The file
         ' is overwritten on every print.
-        Archivo = Mid(AppPath(), 1, 2) & "\XML\DevCompra.xml"
+        Archivo = System.IO.Path.GetPathRoot(AppPath()) & "XML\DevCompra.xml"
         ' WriteSchema stores column types alongside the data.
         Ds.WriteXml(Archivo, XmlWriteMode.WriteSchema)
 

@@ -338,7 +338,7 @@ Public Class frmListaPrecios
         Conn = Nothing
         Dim Archivo As String
         Archivo = AppPath()
-        Archivo = Mid(AppPath, 1, 2) & "\XML\REPINVENTARIO.xml"
+        Archivo = System.IO.Path.GetPathRoot(AppPath) & "XML\REPINVENTARIO.xml"
         ' The schema is written with the data so column types are kept when the file is read back.
         Ds.WriteXml(Archivo, XmlWriteMode.WriteSchema)
 

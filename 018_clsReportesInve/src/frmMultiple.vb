@@ -405,7 +405,7 @@ Public Class frmMultiple
         Ruta = AppPath()
         ' Keeps only the drive of the application path, e.g. "C:" gives
         ' "C:\XML\REPINVENTARIO.xml".
-        Ruta = Mid(AppPath(), 1, 2) & "\XML\REPINVENTARIO.xml"
+        Ruta = System.IO.Path.GetPathRoot(AppPath()) & "XML\REPINVENTARIO.xml"
         dsLista.WriteXml(Ruta, XmlWriteMode.WriteSchema)
 
         Cursor = Cursors.Default
