@@ -1149,7 +1149,7 @@ Public Class frmFactGlobal
         Dim guidDesdeClave As New Guid("00024500-0000-0000-C000-000000000046")
         ' The instance is created from a class id and cast to the Excel Application interface, so
         ' the cast fails when Excel is not registered on the machine.
-        Dim excel As Microsoft.Office.Interop.Excel.Application = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(guidDesdeClave)), Microsoft.Office.Interop.Excel.Application)
+        Dim excel As Microsoft.Office.Interop.Excel.Application = CreateObject("Excel.Application")
         Dim libro As Microsoft.Office.Interop.Excel.Workbook = excel.Workbooks.Add
         Dim hoja As Microsoft.Office.Interop.Excel.Worksheet = libro.ActiveSheet
         hoja.Name = "Prefactura"

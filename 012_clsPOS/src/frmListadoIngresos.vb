@@ -54,7 +54,7 @@ Public Class frmListadoIngresos
         Dim a_app As Microsoft.Office.Interop.Excel.Application
         Dim a_book As Microsoft.Office.Interop.Excel.Workbook
         Dim a_sheet As Microsoft.Office.Interop.Excel.Worksheet
-        a_app = CType(System.Activator.CreateInstance(t), Microsoft.Office.Interop.Excel.Application)
+        a_app = CreateObject("Excel.Application")
         a_book = a_app.Workbooks.Add
         a_sheet = a_book.ActiveSheet
         a_sheet.Name = "Listado"

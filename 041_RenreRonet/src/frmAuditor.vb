@@ -50,7 +50,7 @@ Public Class frmAuditor
         Dim g As System.Guid
         g = New System.Guid("00024500-0000-0000-C000-000000000046")
         Dim xlApp As Microsoft.Office.Interop.Excel.Application
-        xlApp = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(g)), Microsoft.Office.Interop.Excel.Application)
+        xlApp = CreateObject("Excel.Application")
 
         Dim xlBook As Microsoft.Office.Interop.Excel.Workbook
         xlBook = xlApp.Workbooks.Add()
