@@ -76,27 +76,49 @@ namespace CrystalDecisions
                 NewLine(Line);
                 Text(Margin, table.TableName, 10, true);
                 NewLine(14);
-                int cols = Math.Max(table.Columns.Count, 1);
-                float colWidth = width / cols;
-                int chars = Math.Max((int)(colWidth / (TextSize * 0.5f)) - 1, 1);
-                for (int c = 0; c < table.Columns.Count; c++)
-                    Text(Margin + c * colWidth, Cut(table.Columns[c].ColumnName, chars), TextSize, true);
-                NewLine(Line);
-                pages[pages.Count - 1].Add(new ReportItem { X = Margin, Y = y - 1, RuleTo = Margin + width });
-                foreach (DataRow row in table.Rows)
+                // each column as wide as its widest value (at most the page); the columns that don't fit across
+                // go below in further bands of the same rows, so every value prints whole
+                var widths = new float[table.Columns.Count];
+                for (int c = 0; c < widths.Length; c++)
                 {
-                    for (int c = 0; c < table.Columns.Count; c++)
-                        Text(Margin + c * colWidth, Cut(Format(row[c]), chars), TextSize, false);
-                    NewLine(Line);
+                    widths[c] = TextWidth(table.Columns[c].ColumnName);
+                    foreach (DataRow row in table.Rows) widths[c] = Math.Max(widths[c], TextWidth(Format(row[c])));
+                    widths[c] = Math.Min(widths[c] * 1.15f + 6, width); // room for the screen font, wider than the PDF one
+                }
+                for (int first = 0, last; first < widths.Length; first = last + 1)
+                {
+                    float used = widths[first];
+                    for (last = first; last + 1 < widths.Length && used + widths[last + 1] <= width; ) used += widths[++last];
+                    if (first > 0) NewLine(Line);
+                    void Cells(Func<int, string> value, bool bold)
+                    {
+                        float x = Margin;
+                        for (int c = first; c <= last; x += widths[c++])
+                            Text(x, widths[c] < width ? value(c) : Cut(value(c), width), TextSize, bold);
+                        NewLine(Line);
+                    }
+                    Cells(c => table.Columns[c].ColumnName, true);
+                    pages[pages.Count - 1].Add(new ReportItem { X = Margin, Y = y - 1, RuleTo = Margin + used });
+                    foreach (DataRow row in table.Rows) Cells(c => Format(row[c]), false);
                 }
             }
             return pages;
         }
 
+        private static readonly XGraphics Measure = PdfWriter.MeasureContext();
+        private static readonly XFont MeasureFont = new XFont("Arial", TextSize, XFontStyleEx.Bold);
+
+        private static float TextWidth(string text) => (float)Measure.MeasureString(text, MeasureFont).Width;
+
         private static string Format(object value) =>
             value == null || value is DBNull ? "" : Convert.ToString(value, CultureInfo.CurrentCulture);
 
-        private static string Cut(string text, int chars) => text.Length <= chars ? text : text.Substring(0, chars);
+        // only a value wider than the whole page is cut
+        private static string Cut(string text, float width)
+        {
+            while (text.Length > 1 && TextWidth(text) > width) text = text.Substring(0, text.Length - 1);
+            return text;
+        }
     }
 
     internal static class PdfWriter
@@ -106,6 +128,9 @@ namespace CrystalDecisions
             if (GlobalFontSettings.FontResolver == null && GlobalFontSettings.FallbackFontResolver == null)
                 GlobalFontSettings.FallbackFontResolver = new BundledFontResolver();
         }
+
+        public static XGraphics MeasureContext() =>
+            XGraphics.CreateMeasureContext(new XSize(ReportLayout.PageWidth, ReportLayout.PageHeight), XGraphicsUnit.Point, XPageDirection.Downwards);
 
         public static void Write(List<ReportPage> pages, Stream stream)
         {
