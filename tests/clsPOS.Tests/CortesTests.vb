@@ -26,6 +26,26 @@ Public Class CortesTests
         Return DirectCast(f.Controls.Find(nombre, True)(0), T)
     End Function
 
+    ' Movimientos de caja (clsPOS.Ingresos): Mostrar lists the till's movements and the toolbar's Excel button puts them
+    ' in a book through CreateObject("Excel.Application") (the Excel stand-in, saved in EXCEL_STANDIN_DIR).
+    <Fact>
+    Public Sub MovimientosDeCaja_ExportaAExcel()
+        Dim Carpeta = IO.Path.Combine(IO.Path.GetTempPath(), "caja" & Guid.NewGuid().ToString("N").Substring(0, 6))
+        IO.Directory.CreateDirectory(Carpeta)
+        Environment.SetEnvironmentVariable("EXCEL_STANDIN_DIR", Carpeta)
+        Base.Escalar("INSERT INTO INGRESOS_EGRESOS (TIPO, CONCEPTO, IMPORTE, OBSERVACIONES, FECHA, CAJA, USUARIO, STATUS, IDCORTEZ) VALUES ('E', 'PAGO LUZ', -150.5, 'recibo', '" & Hoy & "', 1, 'ADMIN', 'A', 0)")
+        Call New Global.clsPOS.clsPOS().Ingresos()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmListadoIngresos)().Last()
+        Control(Of Button)(f, "btnMostrar").PerformClick()
+        Dim Barra = Control(Of ToolBar)(f, "ToolBar1")
+        Dim Excel = Barra.Buttons.Cast(Of ToolBarButton)().Single(Function(b) CStr(b.Tag) = "EXCEL")
+        f.GetType().GetMethod("ToolBar1_ButtonClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {Barra, New ToolBarButtonClickEventArgs(Excel)})
+
+        Using Wb As New ClosedXML.Excel.XLWorkbook(IO.Directory.GetFiles(Carpeta, "*.xlsx").Single())
+            Assert.Contains("PAGO LUZ", Wb.Worksheet(1).CellsUsed().Select(Function(c) c.GetString()))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub CorteZ_GrabaCorteConVentasYRetirosYMarcaLasNotas()
         Base.Escalar("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, IDCORTEZ) VALUES (7, '" & Hoy & "', 1, 'A', 300, 0)")
