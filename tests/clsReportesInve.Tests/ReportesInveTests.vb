@@ -110,6 +110,21 @@ Public Class ReportesInveTests
         Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() Call New Global.clsReportesInve.clsReportesInve().Reporte("NOEXISTE")))
         Assert.Equal(Antes, Application.OpenForms.Count)
     End Sub
+    ' 018.1: Aceptar writes the products to <root>\XML\Inventario.xml (the root of the program's drive) for the preview.
+    <Fact>
+    Public Sub InventarioGeneral_EscribeElXmlEnLaRaiz()
+        Dim Raiz = IO.Path.Combine(IO.Path.GetPathRoot(BaseDePrueba.Carpeta), "XML")
+        IO.Directory.CreateDirectory(Raiz)
+        Dim Xml = IO.Path.Combine(Raiz, "Inventario.xml")
+        IO.File.Delete(Xml)
+        Using F = Abre("INVENTARIO")
+            C(Of UserControl1)(F, "txtFormato").Texto = IO.Path.GetTempFileName()
+            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAcepar").PerformClick())
+        End Using
+        Dim ds As New DataSet
+        ds.ReadXml(Xml)
+        Assert.Equal({"BRO-1", "TAL-1"}, ds.Tables("INVENTARIO").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("CODIGO"))).OrderBy(Function(x) x).ToArray())
+    End Sub
     ' 018.1: the general inventory report goes to an Excel book with one row per product.
     <Fact>
     Public Sub InventarioGeneral_ExportaAExcel()
