@@ -465,6 +465,26 @@ Partial Public Class frmCompra
 
     End Sub
 
+    Private Sub txtDoctoReferencia_Load(sender As Object, e As EventArgs) Handles txtDoctoReferencia.Load
+
+    End Sub
+
+    Private Sub txtFechaVencimiento_Load(sender As Object, e As EventArgs) Handles txtFechaVencimiento.Load
+
+    End Sub
+
+    Private Sub txtProveedor_Load(sender As Object, e As EventArgs) Handles txtProveedor.Load
+
+    End Sub
+
+    Private Sub Grid_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles Grid.CellContentClick
+
+    End Sub
+
+    Private Sub lblAfectoCxP_Click(sender As Object, e As EventArgs) Handles lblAfectoCxP.Click
+
+    End Sub
+
     Private Sub txtReferencia_Avanza() Handles txtReferencia.Avanza
         ' Target is row 0, column CANTIDAD. Moving to that cell and starting the edit are left to
         ' tmrPosicionar rather than done right after Grid.Focus.

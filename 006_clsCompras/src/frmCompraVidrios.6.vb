@@ -112,5 +112,99 @@ Partial Public Class frmCompraVidrios
     End Sub
 
 
+    Private Sub txtDiasCredito_Load(sender As Object, e As EventArgs) Handles txtDiasCredito.Load
+
+    End Sub
+
+    Private Sub txtDoctoReferencia_Load(sender As Object, e As EventArgs) Handles txtDoctoReferencia.Load
+
+    End Sub
+
+    ''' <summary>
+    ''' Brings the pending lines of a supplier's purchase order, as frmCompra does; each line keeps
+    ''' the order line's ID so the save adds its quantity to ENLAZADOS.
+    ''' </summary>
+    Private Sub txtDoctoReferencia_btnClick() Handles txtDoctoReferencia.btnClick
+        If Len(txtNombreProveedor.Texto) = 0 Then
+            Mensaje.Mensaje("Debes especificar un Proveedor valido.", "", True, False, True)
+            txtProveedor.Focus()
+            Exit Sub
+        End If
+
+        Dim frmT As New frmReferenciasCompras
+        Dim cFunciones As New clsConexiones.clsConexiones
+        frmT.Proveedor = txtProveedor.Texto
+        frmT.txtNombreProveedor.Texto = txtNombreProveedor.Texto
+        frmT.ShowDialog()
+        If frmT.Ok = False Then Exit Sub
+
+        Dim cnn2 As New SqlClient.SqlConnection
+        If cFunciones.Conexion(cnn2) = False Then Exit Sub
+        txtDoctoReferencia.Texto = frmT.Serie & "-" & frmT.Folio
+        strTipo = "O"
+        strEnlace = frmT.strEnlace
+        Dim dtDatos As DataTable = cFunciones.LeerSQL("SELECT ORDENES_PART.ID, ORDENES_PART.CODIGO, ORDENES_PART.CANTIDAD - ORDENES_PART.ENLAZADOS AS CANTIDAD, ORDENES_PART.COSTO, ORDENES_PART.DESCUENTO_PORC, ORDENES_PART.IVA_PORC, ORDENES_PART.IEPS_PORC, INVENTARIO.UMEDIDA, INVENTARIO.DESCRIPCION FROM ORDENES_CAB INNER JOIN ORDENES_PART ON ORDENES_CAB.ID = ORDENES_PART.IDDOCTO INNER JOIN INVENTARIO ON ORDENES_PART.CODIGO = INVENTARIO.CODIGO WHERE ORDENES_CAB.DOCUMENTO='" & Replace(frmT.Documento, "'", "''") & "' AND ORDENES_CAB.FOLIO=" & Val(frmT.Folio) & " AND ORDENES_CAB.SERIE='" & Replace(frmT.Serie, "'", "''") & "' AND ORDENES_PART.ENLAZADOS<ORDENES_PART.CANTIDAD", cnn2)
+        cnn2.Close()
+
+        If Grid.Columns("ID") Is Nothing Then Grid.Columns.Add("ID", "ID")
+        For Each Rn As DataRow In dtDatos.Rows
+            Dim r As Integer = NuevoRenglon()
+            Grid(Grid.Columns("TIPO").Index, r).Value = "P"
+            Grid(Grid.Columns("CODIGO").Index, r).Value = Rn("CODIGO")
+            Grid(Grid.Columns("CANTIDAD").Index, r).Value = Rn("CANTIDAD")
+            Grid(Grid.Columns("UMED").Index, r).Value = Rn("UMEDIDA")
+            Grid(Grid.Columns("DESCRIPCION").Index, r).Value = Rn("DESCRIPCION")
+            Grid(Grid.Columns("COSTO").Index, r).Value = Rn("COSTO")
+            Grid(Grid.Columns("%DESCTO").Index, r).Value = Rn("DESCUENTO_PORC")
+            Grid(Grid.Columns("%IVA").Index, r).Value = Rn("IVA_PORC")
+            Grid(Grid.Columns("%IEPS").Index, r).Value = Rn("IEPS_PORC")
+            Grid(Grid.Columns("ID").Index, r).Value = Rn("ID")
+            Calculos(r)
+        Next
+        Totales()
+    End Sub
+
+    ''' <summary>
+    ''' Loads a model file (*.modcv: CODIGO, CANTIDAD and COSTO_PRECIO, the price with IVA) as
+    ''' frmCompra's import does: codes not in INVENTARIO are skipped, the cost is the price less IVA.
+    ''' </summary>
+    Private Sub btnImportar_Click(sender As Object, e As EventArgs) Handles btnImportar.Click
+        Dim Dlg_Abrir As New OpenFileDialog
+        Dlg_Abrir.Filter = "Archivos Modelo (*.modcv)|*.modcv"
+        Dlg_Abrir.CheckFileExists = False
+        Dlg_Abrir.Title = "Selección del archivo a importar"
+        Dlg_Abrir.ShowDialog()
+        If Dlg_Abrir.FileName = "" Then Exit Sub
+
+        Dim dts As New DataSet
+        dts.ReadXml(Dlg_Abrir.FileName)
+        For Each dRow As DataRow In dts.Tables(0).Rows
+            Dim Datos As DataRow = BuscaDatos(dRow("CODIGO") & "", 0)
+            If Datos Is Nothing OrElse Datos("DESCRIPCION") Is DBNull.Value Then Continue For
+            Dim r As Integer = NuevoRenglon()
+            Grid(Grid.Columns("TIPO").Index, r).Value = "P"
+            Grid(Grid.Columns("CODIGO").Index, r).Value = dRow("CODIGO")
+            Grid(Grid.Columns("CANTIDAD").Index, r).Value = dRow("CANTIDAD")
+            Grid(Grid.Columns("UMED").Index, r).Value = Datos("UMEDIDA")
+            Grid(Grid.Columns("DESCRIPCION").Index, r).Value = Datos("DESCRIPCION")
+            Grid(Grid.Columns("COSTO").Index, r).Value = Val(dRow("COSTO_PRECIO")) / (1 + Val(Datos("P_IVA")) / 100)
+            Grid(Grid.Columns("%DESCTO").Index, r).Value = 0
+            Grid(Grid.Columns("%IVA").Index, r).Value = Datos("P_IVA")
+            Grid(Grid.Columns("%IEPS").Index, r).Value = Datos("P_IEPS")
+            Calculos(r)
+        Next
+        Totales()
+    End Sub
+
+    ''' <summary>
+    ''' The first row with no code, or a new one before the grid's empty last row.
+    ''' </summary>
+    Private Function NuevoRenglon() As Integer
+        For i As Integer = 0 To Grid.Rows.Count - 1
+            If Not Grid.Rows(i).IsNewRow AndAlso Len(Grid(Grid.Columns("CODIGO").Index, i).Value & "") = 0 Then Return i
+        Next
+        Return Grid.Rows.Add()
+    End Function
+
 #End Region
 End Class
