@@ -212,8 +212,13 @@ Partial Public Class frmPOS
     End Sub
 
     Private Sub lblAbierta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblAbierta.Click
+        DesbloqueoFecha(lblAbierta.Text)
+    End Sub
 
-        If lblAbierta.Text = "NO PUEDES VENDER CON UNA FECHA INFERIOR A LA ULTIMA VENTA" Then
+    ''' <summary>The date lock's unlock, shared with POS 2024's label of the same lock.</summary>
+    Friend Shared Sub DesbloqueoFecha(ByVal Leyenda As String)
+
+        If Leyenda = "NO PUEDES VENDER CON UNA FECHA INFERIOR A LA ULTIMA VENTA" Then
             Dim clave As String, CLAVESEC As String
 
             clave = InputBox("¿Clave de desbloqueo por fecha?", "¿Clave de desbloqueo por fecha?")

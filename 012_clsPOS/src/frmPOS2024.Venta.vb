@@ -118,6 +118,12 @@ Partial Public Class frmPOS2024
             End If
             ID = VR.GrabaDoctoAtomico(tblCabeza, tblPartidas, Conn, Trans, False, False)
             If dtIng IsNot Nothing Then VR.GrabaIngresoAtomico(dtIng, txtFecha.Fecha, Conn, Trans, ID)
+            If Len(Direccion) > 0 Then
+                Dim cmdDir As New SqlCommand("UPDATE CABEZAS SET DIRECCION=@DIRECCION WHERE ID=@ID", Conn, Trans)
+                cmdDir.Parameters.AddWithValue("@DIRECCION", Direccion)
+                cmdDir.Parameters.AddWithValue("@ID", ID)
+                cmdDir.ExecuteNonQuery()
+            End If
             Trans.Commit()
             Conn.Close()
             Return ID
