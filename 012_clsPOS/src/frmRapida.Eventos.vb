@@ -22,7 +22,7 @@ Partial Class frmRapida
     End Sub
 
     ' The payment concepts of a purchase (cash out, as the cash cuts list them); the one saved by btnAceptar
-    ' (Conf.in CONCEPTOCOMPRA) selected.
+    ' (Conf.in CONCEPTOCOMPRA, or CONCEPTODEVOLUCION for a return) selected.
     Private Sub CargarConceptos()
         cboConcepto.Items.Clear()
         Dim Clase As New clsNotas
@@ -35,7 +35,7 @@ Partial Class frmRapida
             cboConcepto.Items.Add(dr("DESCRIPCION"))
             r += 1
         Next
-        Dim i As Integer = CInt(ObtenerDatosIni(AppPath() & "\Conf.in", "DATOS", "CONCEPTOCOMPRA", 0))
+        Dim i As Integer = CInt(ObtenerDatosIni(AppPath() & "\Conf.in", "DATOS", If(EsCompra, "CONCEPTOCOMPRA", "CONCEPTODEVOLUCION"), 0))
         If cboConcepto.Items.Count > 0 Then cboConcepto.SelectedIndex = If(i >= 0 And i < cboConcepto.Items.Count, i, 0)
     End Sub
 

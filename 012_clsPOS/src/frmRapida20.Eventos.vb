@@ -22,7 +22,7 @@ Partial Class frmRapida20
     End Sub
 
     ' The payment concepts of a purchase (cash out, as the cash cuts list them); the one saved by btnAceptar
-    ' (Conf.in CONCEPTOCOMPRA) selected.
+    ' (Conf.in CONCEPTOCOMPRA, or CONCEPTODEVOLUCION for a return) selected.
     Private Sub CargarConceptos()
         cboConcepto.Items.Clear()
         Dim Clase As New clsNotas
@@ -35,7 +35,7 @@ Partial Class frmRapida20
             cboConcepto.Items.Add(dr("DESCRIPCION"))
             r += 1
         Next
-        Dim i As Integer = CInt(ObtenerDatosIni(AppPath() & "\Conf.in", "DATOS", "CONCEPTOCOMPRA", 0))
+        Dim i As Integer = CInt(ObtenerDatosIni(AppPath() & "\Conf.in", "DATOS", If(EsCompra, "CONCEPTOCOMPRA", "CONCEPTODEVOLUCION"), 0))
         If cboConcepto.Items.Count > 0 Then cboConcepto.SelectedIndex = If(i >= 0 And i < cboConcepto.Items.Count, i, 0)
     End Sub
 
@@ -91,13 +91,13 @@ Partial Class frmRapida20
             Mensaje.Mensaje("Debes especificar por lo menos una partida.", "", True, False, True)
             Exit Sub
         End If
-        EscribirDatosIni(AppPath() + "\Conf.in", "DATOS", "CONCEPTOCOMPRA", cboConcepto.SelectedIndex.ToString)
+        EscribirDatosIni(AppPath() + "\Conf.in", "DATOS", If(EsCompra, "CONCEPTOCOMPRA", "CONCEPTODEVOLUCION"), cboConcepto.SelectedIndex.ToString)
         If cboConcepto.SelectedIndex = -1 Then
             Mensaje.Mensaje("Debes especificar el concepto del pago", "", True, False, True)
             Exit Sub
         End If
-        ' A cash payment and a payable are exclusive.
-        Dim AfectarCXP As Boolean = CBool(ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "AFECTARCXP", False)) And Not chkAfectar.Checked
+        ' A cash payment and a payable are exclusive; a return to the supplier makes no payable.
+        Dim AfectarCXP As Boolean = CBool(ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "AFECTARCXP", False)) And Not chkAfectar.Checked And EsCompra
         If AfectarCXP = True And txtRefProv.Texto = "" Then
             Mensaje.Mensaje("Debes especificar la referencia del proveedor", "", True, False, True)
             txtRefProv.Enfoca()
@@ -116,14 +116,14 @@ Partial Class frmRapida20
             Movimiento.CostoPromedio = True
             Movimiento.UltimoCosto = True
             Dim Tablas As New clsCrearTablas.clsCrearTablas
-            Dim Cabeza As DataTable = Tablas.ComprasCabeza(False)
-            Dim Partidas As DataTable = Tablas.ComprasPart(False)
+            Dim Cabeza As DataTable = If(EsCompra, Tablas.ComprasCabeza(False), Tablas.DevolucionesCompraCabeza())
+            Dim Partidas As DataTable = If(EsCompra, Tablas.ComprasPart(False), Tablas.DevolucionesComprasPart())
             Dim Fila As DataRow
             For Line As Integer = 0 To Grid.Rows.Count - 1
                 Dim Cantidad As Double = Val(Grid.Item("CANTIDAD", Line).Value)
                 Dim Impuestos As DetalleImpuestos = PrecioSINImp(Grid.Item("COSTO", Line).Value, Grid.Item("%IEPS", Line).Value, Grid.Item("%IVA", Line).Value)
                 Movimiento.AddPartida("CM", Grid.Item("CODIGO", Line).Value, Cantidad, Impuestos.Precio, 0, txtFecha.Fecha.ToString, "", txtProveedor.Texto, _
-                                      txtUsuario.Texto, "", Concepto, txtFolio.Texto, True, False, "MATRIZ", "", False, "", 0)
+                                      txtUsuario.Texto, "", Concepto, txtFolio.Texto, EsCompra, Not EsCompra, "MATRIZ", "", False, "", 0)
                 Fila = Partidas.NewRow()
                 Fila("IDDOCTO") = 0
                 Fila("NUM_PARTIDA") = Line + 1
@@ -140,16 +140,18 @@ Partial Class frmRapida20
                 Fila("SUBTOTAL_ANTES_DESC") = Impuestos.Precio * Cantidad
                 Fila("SUBTOTAL_DESP_DESC") = Impuestos.Precio * Cantidad
                 Fila("TOTAL") = Grid.Item("TOTAL", Line).Value
-                Fila("DEVOLUCIONES") = 0
+                If EsCompra Then Fila("DEVOLUCIONES") = 0
                 Partidas.Rows.Add(Fila)
             Next
             Fila = Cabeza.NewRow
-            Fila("REFERENCIA_PROV") = txtRefProv.Texto
-            Fila("FECHAV") = txtFecha.Fecha.ToString
-            Fila("CARGOS") = 0
-            Fila("ABONOS") = 0
-            Fila("SALDO") = 0
-            Fila("SALDADO") = True
+            If EsCompra Then
+                Fila("REFERENCIA_PROV") = txtRefProv.Texto
+                Fila("FECHAV") = txtFecha.Fecha.ToString
+                Fila("CARGOS") = 0
+                Fila("ABONOS") = 0
+                Fila("SALDO") = 0
+                Fila("SALDADO") = True
+            End If
             Fila("TIPO") = "D"
             Fila("FECHA") = txtFecha.Fecha.ToString
             Fila("DOCUMENTO") = Concepto
@@ -170,11 +172,16 @@ Partial Class frmRapida20
             Fila("OBSERVACIONES") = ""
             Cabeza.Rows.Add(Fila)
             Dim Docto As New clsDocto.clsDocto
-            ID = Docto.GrabaDoctoAtomico(Cabeza, Partidas, "COMPRAS", eConexion, Trans)
-            Movimiento.EntradaAtomica(txtFecha.Fecha.ToString, txtFolio.Texto, eConexion, Trans, True, False)
+            If EsCompra Then
+                ID = Docto.GrabaDoctoAtomico(Cabeza, Partidas, "COMPRAS", eConexion, Trans)
+                Movimiento.EntradaAtomica(txtFecha.Fecha.ToString, txtFolio.Texto, eConexion, Trans, True, False)
+            Else
+                ID = Docto.GrabaDoctoAtomico(Cabeza, Partidas, "DEVOLUCIONESCMPA", eConexion, Trans)
+                Movimiento.SalidaAtomica(txtFecha.Fecha.ToString, txtFolio.Texto, eConexion, Trans, True, False, False)
+            End If
 
             If chkAfectar.Checked = True Then
-                ' The purchase pays cash out: an E movement, negative.
+                ' The purchase pays cash out: an E movement, negative; a return brings it in: I, positive.
                 Dim Egreso As New DataTable("INGRESOS")
                 Egreso.Columns.Add("CAJA", System.Type.GetType("System.Int32"))
                 Egreso.Columns.Add("TIPO")
@@ -184,7 +191,8 @@ Partial Class frmRapida20
                 Egreso.Columns.Add("CANTIDAD", System.Type.GetType("System.Double"))
                 Egreso.Columns.Add("IMPORTE", System.Type.GetType("System.Double"))
                 Egreso.Columns.Add("STATUS")
-                Egreso.Rows.Add(GlobalCaja, "E", Conceptos(cboConcepto.SelectedIndex).Clave, "", txtObservaciones.Texto, Int(-txtTotal.Valor), Int(-txtTotal.Valor), "A")
+                Dim Signo As Integer = If(EsCompra, -1, 1)
+                Egreso.Rows.Add(GlobalCaja, If(EsCompra, "E", "I"), Conceptos(cboConcepto.SelectedIndex).Clave, "", txtObservaciones.Texto, Int(Signo * txtTotal.Valor), Int(Signo * txtTotal.Valor), "A")
                 Docto.GrabaIngresoEgresoAtomico(Egreso, txtFecha.Fecha, eConexion, Trans, GlobalUsuario, GlobalCaja, 0, False)
             ElseIf AfectarCXP = True Then
                 Dim CxP As New clsCxP.clsCxP()
@@ -223,6 +231,7 @@ Partial Class frmRapida20
         txtObservaciones.Enabled = False
         btnInvertir.Enabled = False
         cboConcepto.Enabled = False
+        btnPreciar.Enabled = True
         Grid.ReadOnly = True
     End Sub
 
@@ -246,6 +255,7 @@ Partial Class frmRapida20
         btnAceptar.Enabled = True
         btnNuevo.Enabled = False
         btnImprimir.Enabled = False
+        btnPreciar.Enabled = False
         cboDocumento_SelectedIndexChanged(cboDocumento, EventArgs.Empty)
         txtProveedor.Enfoca()
     End Sub
