@@ -18,6 +18,8 @@ Partial Class frmRapida
     End Sub
 
     Private Sub ImprimirCompra()
+        ' The slip reads COMPRAS; a return to the supplier has none (only the cash receipt above).
+        If Not EsCompra Then Exit Sub
         Dim t As New clsTermica80.clsTermica()
         t.ImprimeCompra(ID)
     End Sub
