@@ -197,13 +197,19 @@ Partial Public Class frmCompraVidrios
     End Sub
 
     ''' <summary>
-    ''' The first row with no code, or a new one before the grid's empty last row.
+    ''' The first row with no code, or a new one before the grid's empty last row; a piece line, without glass
+    ''' measures (the save stores ALTO, ANCHO and MTS as they are).
     ''' </summary>
     Private Function NuevoRenglon() As Integer
+        Dim r As Integer = -1
         For i As Integer = 0 To Grid.Rows.Count - 1
-            If Not Grid.Rows(i).IsNewRow AndAlso Len(Grid(Grid.Columns("CODIGO").Index, i).Value & "") = 0 Then Return i
+            If Not Grid.Rows(i).IsNewRow AndAlso Len(Grid(Grid.Columns("CODIGO").Index, i).Value & "") = 0 Then r = i : Exit For
         Next
-        Return Grid.Rows.Add()
+        If r < 0 Then r = Grid.Rows.Add()
+        Grid(Grid.Columns("ALTO").Index, r).Value = 0
+        Grid(Grid.Columns("ANCHO").Index, r).Value = 0
+        Grid(Grid.Columns("MTS").Index, r).Value = 0
+        Return r
     End Function
 
 #End Region

@@ -36,11 +36,14 @@ Partial Class frmRapida
 
     Private Sub Grid_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles Grid.CellDoubleClick
         If e.RowIndex < 0 Or Not btnAceptar.Enabled Then Exit Sub
+        ' Mono puts the clicked cell in edit on a double click whatever EditMode says: the line is changed here only.
+        Grid.CancelEdit() : Grid.EndEdit()
         Dim F As New frmCantidadPrecio
         F.Codigo = Grid("CODIGO", e.RowIndex).Value & ""
         F.Cantidad = Val(Grid("CANTIDAD", e.RowIndex).Value & "")
         F.Precio = Val(Grid("COSTO", e.RowIndex).Value & "")
         F.ShowDialog()
+        Grid.CancelEdit() : Grid.EndEdit()
         If Not F.Ok Then Exit Sub
         If F.Cantidad <= 0 Then
             Mensaje.Mensaje("La cantidad no puede ser 0", "", True, False, True)
