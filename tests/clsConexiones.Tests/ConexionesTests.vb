@@ -76,8 +76,8 @@ Public Class ConexionesTests
         Dim Id As Long = Conexiones.GrabarID("ASIGNACIONES", Tabla, Cn)
         Cn.Close()
         Assert.Equal(7, CInt(Base.Escalar("SELECT COBRADOR FROM ASIGNACIONES WHERE ID=" & Id)))
-        ' A DateTime column is written as the current time, not as the row's value.
-        Assert.Equal(Date.Today, CDate(Base.Escalar("SELECT FECHA FROM ASIGNACIONES WHERE ID=" & Id)).Date)
+        ' A DateTime column keeps the row's value.
+        Assert.Equal(#1/1/2020#, CDate(Base.Escalar("SELECT FECHA FROM ASIGNACIONES WHERE ID=" & Id)))
     End Sub
 
     <Fact>
