@@ -1147,8 +1147,8 @@ Public Class frmFactGlobal
         Next
 
         Dim guidDesdeClave As New Guid("00024500-0000-0000-C000-000000000046")
-        ' The instance is created from a class id and cast to the Excel Application interface, so
-        ' the cast fails when Excel is not registered on the machine.
+        ' The instance comes from CreateObject("Excel.Application"), so it fails when Excel is not
+        ' registered on the machine.
         Dim excel As Microsoft.Office.Interop.Excel.Application = CreateObject("Excel.Application")
         Dim libro As Microsoft.Office.Interop.Excel.Workbook = excel.Workbooks.Add
         Dim hoja As Microsoft.Office.Interop.Excel.Worksheet = libro.ActiveSheet

@@ -80,7 +80,7 @@ Partial Public Class frmConsultasGartevik
 
         arch = AppPath()
 
-        ' Mid keeps the drive of the application path, such as "C:". Every print overwrites the
+        ' GetPathRoot keeps the drive of the application path, such as "C:\". Every print overwrites the
         ' same file.
         arch = System.IO.Path.GetPathRoot(AppPath) & "XML\Factura.xml"
 

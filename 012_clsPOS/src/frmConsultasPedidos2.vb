@@ -633,7 +633,7 @@ Public Class frmConsultasPedidos2
         cnn.Close()
 
         Dim Path As String = AppPath()
-        ' The first two characters of AppPath are the drive. The XML folder must already exist on
+        ' The root of AppPath is the drive. The XML folder must already exist on
         ' that drive, and WriteSchema keeps the column types for the report.
         Path = System.IO.Path.GetPathRoot(AppPath()) & "XML\Factura.xml"
         Ds.WriteXml(Path, XmlWriteMode.WriteSchema)

@@ -436,7 +436,7 @@ Public Class frmRutas
         DsDatos.Tables(0).TableName = "RUTAS"
 
         Archivo = AppPath()
-        ' Keeps only the first two characters of AppPath (the drive), e.g. "C:" gives
+        ' Keeps only the root of AppPath (the drive), e.g. "C:\" gives
         ' "C:\XML\Rutas.xml".
         Archivo = System.IO.Path.GetPathRoot(AppPath) & "XML\Rutas.xml"
         ' The schema is written with the data so the report reads typed columns.

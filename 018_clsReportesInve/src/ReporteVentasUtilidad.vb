@@ -486,7 +486,7 @@ Public Class ReporteVentasUtilidad
         dsX.Tables.Add(dt)
         Dim XmlSchema As String = AppPath()
 
-        ' Keeps only the first two characters of AppPath. For example, "C:\App" gives
+        ' Keeps only the root of AppPath (the drive). For example, "C:\App" gives
         ' "C:\XML\VtaUtilidad.xml". The schema is written with the data so the report receives
         ' typed columns.
         XmlSchema = System.IO.Path.GetPathRoot(AppPath()) & "XML\VtaUtilidad.xml"

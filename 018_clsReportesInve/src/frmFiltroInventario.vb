@@ -206,7 +206,7 @@ Public Class frmFiltroInventario
     Cnt = Nothing
 
     FileXML = AppPath()
-    ' Takes the first two characters of the application path as the drive, e.g.
+    ' Takes the root of the application path (its drive), e.g.
     ' "C:\XML\Inventario.xml", so that folder must exist on that drive.
     FileXML = System.IO.Path.GetPathRoot(AppPath) & "XML\Inventario.xml"
 
