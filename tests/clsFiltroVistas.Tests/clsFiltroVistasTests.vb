@@ -11,7 +11,7 @@ Public Class clsFiltroVistasTests
         Dim cbo = DirectCast(u.Controls.Find("cboFiltro", True)(0), ComboBox)
         Dim ini = DirectCast(u.Controls.Find("txtInicial", True)(0), ClassLibrary1.UserControl1)
         Dim fin = DirectCast(u.Controls.Find("txtFinal", True)(0), ClassLibrary1.UserControl1)
-        ini.Valor = 10 : fin.Valor = 20
+        ini.Texto = "10" : fin.Texto = "20"
         cbo.SelectedIndex = 6
         Assert.True(fin.Visible)
         Assert.Equal("En el rango de", u.Criterio)
