@@ -59,11 +59,7 @@ Partial Public Class frmInventario
     Friend WithEvents imgNot As System.Windows.Forms.PictureBox
     Friend WithEvents btnLote As System.Windows.Forms.Button
 
-    ''' <summary>
-    ''' This stays Nothing until assigned, and any member call on it before that throws
-    ''' NullReferenceException.
-    ''' </summary>
-    Private Acceso As clsAccesos.clsAcceso
+    Private Acceso As New clsAccesos.clsAcceso
     ''' <summary>
     ''' dtAlternos starts as Nothing, so code that reads its rows or columns must assign a table
     ''' first. CodAlternoEditado starts False.
