@@ -136,7 +136,7 @@ Public Class frmCedulaCompras
     Private Function DTK(ByVal ID As Long) As TicK
         Dim dTable As New DataTable
         Dim selectSql As String
-        selectSql = "SELECT        TOP (100) PERCENT dbo.CABEZAS.ID, dbo.PARTIDAS.IVA_PORC, dbo.PARTIDAS.IEPS_PORC, SUM(dbo.PARTIDAS.SUBTOTAL_ANTES_DESC) AS SUBTOTAL, SUM(dbo.PARTIDAS.DESCUENTO) AS DESCUENTO, SUM(dbo.PARTIDAS.SUBTOTAL_DESP_DESC) AS SUB_DESCTO, SUM(dbo.PARTIDAS.IEPS) AS IEPS, SUM(dbo.PARTIDAS.IVA) AS IVA, SUM(dbo.PARTIDAS.TOTAL) AS TOTAL  FROM  dbo.CABEZAS INNER JOIN dbo.PARTIDAS ON dbo.CABEZAS.ID = dbo.PARTIDAS.IDVENTA  WHERE dbo.CABEZAS.ID = " & ID & " GROUP BY dbo.PARTIDAS.IVA_PORC, dbo.PARTIDAS.IEPS_PORC, dbo.CABEZAS.ID ORDER BY dbo.CABEZAS.ID"
+        selectSql = "SELECT        TOP (100) PERCENT dbo.COMPRAS_CAB.ID, dbo.COMPRAS_PART.IVA_PORC, dbo.COMPRAS_PART.IEPS_PORC, SUM(dbo.COMPRAS_PART.SUBTOTAL_ANTES_DESC) AS SUBTOTAL, SUM(dbo.COMPRAS_PART.DESCUENTO) AS DESCUENTO, SUM(dbo.COMPRAS_PART.SUBTOTAL_DESP_DESC) AS SUB_DESCTO, SUM(dbo.COMPRAS_PART.IEPS) AS IEPS, SUM(dbo.COMPRAS_PART.IVA) AS IVA, SUM(dbo.COMPRAS_PART.TOTAL) AS TOTAL  FROM  dbo.COMPRAS_CAB INNER JOIN dbo.COMPRAS_PART ON dbo.COMPRAS_CAB.ID = dbo.COMPRAS_PART.IDDOCTO  WHERE dbo.COMPRAS_CAB.ID = " & ID & " GROUP BY dbo.COMPRAS_PART.IVA_PORC, dbo.COMPRAS_PART.IEPS_PORC, dbo.COMPRAS_CAB.ID ORDER BY dbo.COMPRAS_CAB.ID"
         dTable = cls.LeerSQL(selectSql, cnx)
         For Each dRow As DataRow In dTable.Rows
             ' Rate pairs other than these four are skipped and add to no total. 0/8 rows count in
@@ -172,7 +172,7 @@ Public Class frmCedulaCompras
         DTK.IEPS = Math.Round(DTK.IEPS, 2)
     End Function
     ''' <summary>
-    ''' Bases after discount and IEPS amounts as stored in PARTIDAS, for one purchase ID, each
+    ''' Bases after discount and IEPS amounts as stored in COMPRAS_PART, for one purchase ID, each
     ''' rounded to cents before return.
     ''' </summary>
     Private Function DameBaseIEPS2(ByVal ID As Long) As sBaseIEPS
@@ -183,7 +183,7 @@ Public Class frmCedulaCompras
         Dim dTable As New DataTable
         Dim selectSql As String
         selectSql = ("SELECT SUM(SUBTOTAL_DESP_DESC) AS SUBTOTAL, IEPS_PORC, IVA_PORC, SUM(IEPS) AS IEPS " & _
-                    " FROM PARTIDAS WHERE  IDVENTA =" & ID & " GROUP BY IVA_PORC, IEPS_PORC")
+                    " FROM COMPRAS_PART WHERE  IDDOCTO =" & ID & " GROUP BY IVA_PORC, IEPS_PORC")
         dTable = cls.LeerSQL(selectSql, cnx)
         For Each dRow As DataRow In dTable.Rows
             If dRow("IEPS_PORC") = 6 And dRow("IVA_PORC") = 16 Then

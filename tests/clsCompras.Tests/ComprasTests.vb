@@ -179,6 +179,21 @@ Public Class ComprasTests
         End Using
     End Sub
 
+    ' 006.9: the purchases tax ledger of the day shows the 16% base and VAT of the day's purchase lines.
+    <Fact>
+    Public Sub CedulaCompras_MuestraBaseEIvaDeLasComprasDelDia()
+        Using F = Compra(False, "T1", 2, 20)
+        End Using
+        Dim Base16 = CDbl(Base.Escalar("SELECT SUM(P.SUBTOTAL_DESP_DESC) FROM COMPRAS_PART P INNER JOIN COMPRAS_CAB C ON C.ID = P.IDDOCTO WHERE C.STATUS <> 'C' AND P.IVA_PORC = 16"))
+        Using Cedula As New Global.clsCompras.frmCedulaCompras
+            Cedula.Show()
+            Ctl(Of Button)(Cedula, "btnDia").PerformClick()
+            Dim Filas = Ctl(Of DataGridView)(Cedula, "Grid").Rows.Cast(Of DataGridViewRow)
+            Assert.Equal(Base16, Filas.Sum(Function(r) CDbl(r.Cells("BASET16").Value)), 2)
+            Assert.Equal(Base16 * 0.16, Filas.Sum(Function(r) CDbl(r.Cells("IVA16").Value)), 2)
+        End Using
+    End Sub
+
     ' 006.3: with Conf.ini VIDRIOS the entry opens the glass-trade screen, which saves and moves stock the
     ' same way.
     <Fact>
