@@ -147,7 +147,7 @@ Partial Public Class frmCompra
             R_Cabeza("FOLIO") = Me.txtFolio.Texto
             R_Cabeza("USUARIO") = Me.txtUsuario.Texto
             R_Cabeza("STATUS") = "A"
-            R_Cabeza("REFERENCIA") = Concepto & "-" & Me.txtFolio.Texto
+            R_Cabeza("REFERENCIA") = Me.txtSerie.Texto & "-" & Me.txtFolio.Texto
             R_Cabeza("AFECTA_CXP") = Me.AfectaCxP
             R_Cabeza("PROVEEDOR") = Me.txtProveedor.Texto
             R_Cabeza("SUBTOTAL_ANTES_DESC") = txtSubTotal.Valor

@@ -6,12 +6,14 @@ Public Class Compras20Tests
 
     Private ReadOnly Base As BaseDePrueba
     Private ReadOnly Mensajes As New List(Of String)
+    Private ACredito As Boolean
     Private Const Privado As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
     Public Sub New(ByVal Base As BaseDePrueba)
         Me.Base = Base
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CADENACONEXION", Base.Cadena)
         BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "USUARIO", "ADMIN")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AFECTARCXP", "True")
         BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", CStr(Base.Escalar("SELECT ACCESOS FROM USUARIOS WHERE LOGIN = 'ADMIN'")))
         If Base.Escalar("SELECT COUNT(*) FROM PROVEEDORES") = 0 Then
             Base.Escalar("INSERT INTO PROVEEDORES (CLAVE, NOMBRE, DIAS_CREDITO, DESCTO_BASE) VALUES ('P1', 'ACEROS DEL NORTE', 30, 0)")
@@ -41,7 +43,7 @@ Public Class Compras20Tests
                                            ElseIf F.GetType().Name = "MessageBoxForm" Then
                                                F.Close()
                                            ElseIf F.Name = "frmFormaPago" Then
-                                               Ctl(Of RadioButton)(F, "optContado").Checked = True
+                                               Ctl(Of RadioButton)(F, If(ACredito, "optAfectaCxC", "optContado")).Checked = True
                                                Ctl(Of Button)(F, "btnAceptar").PerformClick()
                                            ElseIf F.Name = "frmImprimir" Then
                                                Ctl(Of RadioButton)(F, "radMini").Checked = True
@@ -98,6 +100,18 @@ Public Class Compras20Tests
         Assert.Equal(Math.Round((5 * 20 + 3 * 4) * 1.16, 2), Math.Round(CDbl(Base.Escalar("SELECT TOTAL FROM COMPRAS_CAB WHERE ID = " & Id)), 2))
         Assert.Equal(Antes1 + 5, Inv("T1"))
         Assert.Equal(Antes2 + 3, Inv("T2"))
+    End Sub
+
+    ' 007.1 on credit: the payable is charged under the purchase's own reference, the one its payments update.
+    <Fact>
+    Public Sub CompraACredito_CargaBajoLaReferenciaDeLaCompra()
+        ACredito = True
+        Using F = Compra("T1", 2, 20)
+        End Using
+        Dim Id = Base.Escalar("SELECT MAX(ID) FROM COMPRAS_CAB")
+        Dim Total = CDbl(Base.Escalar("SELECT TOTAL FROM COMPRAS_CAB WHERE ID = " & Id))
+        Dim Referencia = CStr(Base.Escalar("SELECT REFERENCIA FROM COMPRAS_CAB WHERE ID = " & Id))
+        Assert.Equal(Total, CDbl(Base.Escalar("SELECT SALDO FROM CXP WHERE PROVEEDOR = 'P1' AND CABEZA = 1 AND REFERENCIA = '" & Referencia & "'")))
     End Sub
 
     ' 007.2: a return against a purchase takes the returned quantity back out of stock and marks the purchase line.
