@@ -65,13 +65,16 @@ Public Class clsProcesosInventario
         If Not con.Conexion(cn) Then Return False
         Dim Trans As SqlTransaction = cn.BeginTransaction
         Try
+            ' The concept's next folio (DEF_DOCTOS) is taken first, so the movement carries it.
+            Dim Siguiente As New SqlCommand("SELECT FOLIO FROM DEF_DOCTOS WHERE CLAVE=@Clave", cn, Trans)
+            Siguiente.Parameters.AddWithValue("@Clave", Documento)
+            Dim Folio As Long = con.IncrementaFolioAtomico(clsConexiones.clsConexiones.TipoDoctos.ALM, Documento, Val(Siguiente.ExecuteScalar() & ""), cn, Trans)
             Dim Mvto As New clsMinv.clsMinv
             Mvto.Inicializa(Suma, Not Suma)
-            Mvto.AddPartida("ES", Codigo, Cantidad, Costo, 0, DameFecha(), "", "", Usuario, "", Documento, 0, Suma, Not Suma, "GENERAL")
+            Mvto.AddPartida("ES", Codigo, Cantidad, Costo, 0, DameFecha(), "", "", Usuario, "", Documento, Folio, Suma, Not Suma, "GENERAL")
             If Not Suma And Not PermitirNegativos Then
                 If Not Mvto.ValidaInventarioAtomica(cn, Trans) Then Trans.Rollback() : cn.Close() : Return False
             End If
-            Dim Folio As Long = con.IncrementaFolioAtomico(clsConexiones.clsConexiones.TipoDoctos.ALM, Documento, 0, cn, Trans)
 
             Dim Crea As New clsCrearTablas.clsCrearTablas
             Dim Cab As DataTable = Crea.DoctosCabeza()

@@ -50,6 +50,10 @@ Public Class InventarioTests
         Assert.Equal(7.0, Nueva)
         Assert.Equal(7.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")))
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM DOCTOS_CAB WHERE DOCUMENTO='SAL'")))
+        ' The document, its MINV row and the counter agree: SAL 1, and the next is 2.
+        Assert.Equal(1, CInt(Base.Escalar("SELECT FOLIO FROM DOCTOS_CAB WHERE DOCUMENTO='SAL'")))
+        Assert.Equal(1, CInt(Base.Escalar("SELECT FOLIO_DOCTO FROM MINV WHERE DOCUMENTO='SAL-1'")))
+        Assert.Equal(2, CInt(Base.Escalar("SELECT FOLIO FROM DEF_DOCTOS WHERE CLAVE='SAL'")))
     End Sub
 
     ' 014.1: the load template with data is an Excel book with the chosen columns and the products.
