@@ -3,6 +3,10 @@
 ''' type (Proceso) or for a saved one to see or cancel (Mostrar).
 ''' </summary>
 Public Class clsProcesos
+    Public Sub New()
+        DatosINI()
+    End Sub
+
     Public Property Editar() As Boolean
         Get
             Return varEditar

@@ -55,6 +55,8 @@ Public Class AlmacenTests
         Assert.Equal(Antes1 + 5, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")))
         Assert.Equal(Antes2 + 3, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T2'")))
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM DOCTOS_CAB WHERE DOCUMENTO='ENT'")))
+        ' The document carries the signed-in user (Sesion.ini), read when the part starts.
+        Assert.Equal("ADMIN", CStr(Base.Escalar("SELECT USUARIO FROM DOCTOS_CAB WHERE DOCUMENTO='ENT'")))
         f.Close()
     End Sub
 
