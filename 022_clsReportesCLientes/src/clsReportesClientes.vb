@@ -7,7 +7,7 @@ Public Class clsReportesClientes
         Select Case UCase(TAG)
             Case "GENERAL"
                 Dim frm As New frmFiltroGeneral
-                frm.Show()
+                frm.ShowDialog()
         End Select
     End Sub
 End Class
