@@ -117,6 +117,7 @@ Public Class frmImprimeTallaColor
             Renglon = Renglon + 1
             ID = Me.Codigo & "/" & Me.grid.Item(grid.Columns(Tabla).Index, Renglon).Value
             Cuantas = Me.grid.Item(grid.Columns("EXISTENCIA").Index, Renglon).Value
+            CreaBarraCodigos()
             e.Graphics.DrawImage(Me.pbCodigos.Image, 200, 170)
             e.Graphics.DrawString(ID, MyFont1, Brushes.Black, 400, 170)
             e.Graphics.DrawString(Descripcion, MyFont8, Brushes.Black, 400, 190)
@@ -133,6 +134,7 @@ Public Class frmImprimeTallaColor
             Renglon = Renglon + 1
             ID = Me.Codigo & "/" & Me.grid.Item(grid.Columns(Tabla).Index, Renglon).Value
             Cuantas = Me.grid.Item(grid.Columns("EXISTENCIA").Index, Renglon).Value
+            CreaBarraCodigos()
             e.Graphics.DrawImage(Me.pbCodigos.Image, 200, 320)
             e.Graphics.DrawString(ID, MyFont1, Brushes.Black, 400, 320)
             e.Graphics.DrawString(Descripcion, MyFont8, Brushes.Black, 400, 340)
@@ -151,6 +153,7 @@ Public Class frmImprimeTallaColor
             Renglon = Renglon + 1
             ID = Me.Codigo & "/" & Me.grid.Item(grid.Columns(Tabla).Index, Renglon).Value
             Cuantas = Me.grid.Item(grid.Columns("EXISTENCIA").Index, Renglon).Value
+            CreaBarraCodigos()
             e.Graphics.DrawImage(Me.pbCodigos.Image, 200, 470)
             e.Graphics.DrawString(ID, MyFont1, Brushes.Black, 400, 470)
             e.Graphics.DrawString(Descripcion, MyFont8, Brushes.Black, 400, 490)
