@@ -139,6 +139,7 @@ Public Class frmCatalogoClientes
   Private Sub SmartFiltro()
     Dim frm As New frmSmartView
     frm.strVista = strVista
+    frm.Llamador = Me
     frm.ShowDialog()
     frm = Nothing
   End Sub

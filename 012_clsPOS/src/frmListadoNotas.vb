@@ -53,6 +53,7 @@ Public Class frmListadoNotas
     Private Sub SmartFiltro()
         Dim pos As New frmSmartView
         pos.strVista = strVista
+        pos.Llamador = Me
         pos.Show()
         pos = Nothing
     End Sub

@@ -69,6 +69,7 @@ Public Class frmListadoAlmacen
     Private Sub SmartFiltro()
         Dim f As New frmSmartView
         f.strVista = strVista
+        f.Llamador = Me
         f.Show()
 
         f = Nothing

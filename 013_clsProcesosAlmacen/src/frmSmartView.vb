@@ -19,8 +19,8 @@ Public Class frmSmartView
     ''' Must hold the view name before the form loads; both queries read from it.
     ''' </summary>
     Public strVista As String
-    ' The list that opened the filter (the active form when it is made) gets the rows back.
-    Private Llamador As Object = If(Form.ActiveForm, frmlstAlmacen)
+    ' The list that opened the filter gets the rows back; each list sets it to itself.
+    Public Llamador As Object
 
     Private Sub frmSmartView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim con As New SqlConnection
