@@ -187,6 +187,7 @@ Partial Public Class frmRemisiones
         NoCortar = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "NOCORTAR", False))
         VenderAbajo = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "ABAJO", False))
         Paper = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "PAPER", False))
+        FormaPago = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "FORMAPAGOFACT", False))
         txtUsuario.Texto = GlobalUsuario
 
         With cboPrecio.Items

@@ -477,7 +477,7 @@ Partial Public Class frmRemisiones
             ' ID is the key of the stored header, as returned by GrabaDoctoAtomico.
             ID = Doc.GrabaDoctoAtomico(dtCMovs, dtDMovs, "REMISIONES", Cn, t)
 
-            mini.SalidaAtomica(txtFecha.Fecha, CLng(txtFolio.Texto), Cn, t, False, False, True)
+            If gloAfectarInventario Then mini.SalidaAtomica(txtFecha.Fecha, CLng(txtFolio.Texto), Cn, t, False, False, True)
             mini = Nothing
 
             If Contado = "CONTADO" And FormaPago = True Then
