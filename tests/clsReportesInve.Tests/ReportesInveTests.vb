@@ -55,6 +55,20 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
+    ' 018.12: a double-click on a row of the stock report opens that product's card.
+    <Fact>
+    Public Sub ExistenciasYCostos_DobleClicAbreLaFichaDelProducto()
+        Using F = Abre("EXISTENCIAS")
+            Dim Grid = Corre(F, "btnRefresh")
+            Grid.CurrentCell = Filas(Grid).First(Function(r) CStr(r.Cells("CODIGO").Value) = "BRO-1").Cells("CODIGO")
+            GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Grid, {New DataGridViewCellEventArgs(Grid.CurrentCell.ColumnIndex, Grid.CurrentCell.RowIndex)})
+            Using Ficha = Application.OpenForms.OfType(Of Global.clsReportesInve.frmInventario).Single()
+                Assert.Equal("BRO-1", C(Of UserControl1)(Ficha, "txtCodigo").Texto)
+                Assert.Equal("BROCA", C(Of UserControl1)(Ficha, "txtDescripcion").Texto)
+            End Using
+        End Using
+    End Sub
+
     ' 018.6: the kardex of one product, as the catalogue's Kardex button opens it.
     <Fact>
     Public Sub Kardex_ListaLosMovimientosDelProducto()
