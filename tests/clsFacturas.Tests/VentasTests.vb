@@ -198,6 +198,30 @@ Public Class VentasTests
         Assert.Equal(265.09, CDbl(Grid("BASET16", 0).Value), 2)
         Assert.Equal(42.41, CDbl(Grid("IVA16", 0).Value), 2)
     End Sub
+    ' 010.2 with stock posting off (the shipped default): the delivery note is saved, the stock stays, and with
+    ' FORMAPAGOFACT on its cash is written to the till.
+    <Fact>
+    Public Sub Remision_SinAfectarInventario_GrabaYRegistraElIngreso()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AFECTA_INV", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FORMAPAGOFACT", "True")
+        Try
+            Dim Ventas As New Global.clsFacturas.clsFacturas
+            Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Remisiones
+            Ventas.Mostrar()
+            Dim f As Global.clsFacturas.frmRemisiones = Abierta(Of Global.clsFacturas.frmRemisiones)()
+            Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+            Dispara(f, "txtCliente_txtLostFocus")
+            Partida(f, 0, 4, "TOR-01")
+            Acepta(f)
+        Finally
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AFECTA_INV", "True")
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FORMAPAGOFACT", "False")
+        End Try
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM REMISIONES_CAB WHERE CLIENTE='1'")))
+        Dim Total As Double = CDbl(Base.Escalar("SELECT TOTAL FROM REMISIONES_CAB WHERE CLIENTE='1'"))
+        Assert.Equal(100.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='TOR-01'")))
+        Assert.Equal(Total, CDbl(Base.Escalar("SELECT IMPORTE FROM INGRESOS_EGRESOS WHERE CONCEPTO='REM' AND TIPO='I'")), 2)
+    End Sub
     <Fact>
     Public Sub Remision_DosPartidas_GrabaDescuentaExistenciaYAvanzaFolio()
         Dim Ventas As New Global.clsFacturas.clsFacturas
