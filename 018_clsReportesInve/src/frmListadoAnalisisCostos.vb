@@ -7,7 +7,40 @@ Public Class frmListadoAnalisisCostos
 
     End Sub
 
+    ' Mostrar: each product's cost (average, last or pivot, as chosen) against the chosen price
+    ' (PRECIO1 when none is chosen) and the margin over cost, the way frmUtilidades figures it.
     Private Sub btnRefresh_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefresh.Click
-
+        Dim Campo_Costo As String = If(radUltimo.Checked, "ULT_COSTO", If(radPivote.Checked, "CTO_PIVOTE", "COSTO_PROM"))
+        Dim Campo_Precio As String = If(ComboBox1.Text = "", "PRECIO1", ComboBox1.Text)
+        Dim Cmd As New SqlClient.SqlCommand
+        Dim Condicion As String = " WHERE 1=1"
+        If Len(txtProveedor.Texto) > 0 Then Condicion &= " AND PROVEEDOR=@Proveedor" : Cmd.Parameters.AddWithValue("@Proveedor", txtProveedor.Texto)
+        If Len(cboMarca.Text) > 0 Then Condicion &= " AND MARCA=@Marca" : Cmd.Parameters.AddWithValue("@Marca", cboMarca.Text)
+        If lstLineas.SelectedItems.Count > 0 Then
+            Dim Lineas As New List(Of String)
+            For Each Linea As Object In lstLineas.SelectedItems
+                Lineas.Add("@L" & Lineas.Count)
+                Cmd.Parameters.AddWithValue(Lineas.Last, Linea.ToString)
+            Next
+            Condicion &= " AND LINEA IN(" & String.Join(",", Lineas) & ")"
+        End If
+        If chkExistencias.Checked Then Condicion &= " AND EXISTENCIA>0"
+        Cmd.CommandText = "SELECT CODIGO, DESCRIPCION, LINEA, MARCA, PROVEEDOR, EXISTENCIA, " & Campo_Costo & " AS COSTO, " & Campo_Precio & " AS PRECIO FROM INVENTARIO" & Condicion & " ORDER BY " & If(cboOrdenado.Text = "", "CODIGO", cboOrdenado.Text)
+        Dim Conexion As New clsConexiones.clsConexiones
+        Dim Cn As New SqlClient.SqlConnection
+        If Not Conexion.Conexion(Cn) Then Exit Sub
+        Cmd.Connection = Cn
+        Dim Tabla As New DataTable
+        Call New SqlClient.SqlDataAdapter(Cmd).Fill(Tabla)
+        Cn.Close()
+        Tabla.Columns.Add("%UTIL", GetType(Double))
+        For Each Renglon As DataRow In Tabla.Rows
+            ' With cost 100 and price 150 the margin is 50; a cost of zero is shown as 100.
+            Dim Costo As Double = If(IsDBNull(Renglon("COSTO")), 0, CDbl(Renglon("COSTO")))
+            Renglon("%UTIL") = If(Costo > 0, Math.Round((If(IsDBNull(Renglon("PRECIO")), 0, CDbl(Renglon("PRECIO"))) - Costo) / Costo * 100, 2), 100)
+        Next
+        grid.DataSource = Tabla
+        btnExpExcel.Enabled = True
+        btnImprimir.Enabled = True
     End Sub
 End Class

@@ -69,6 +69,19 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
+    ' 018.10: the cost analysis lists the average cost against price 1 and the margin over cost.
+    <Fact>
+    Public Sub AnalisisDeCostos_CostoPrecioYMargen()
+        Using F = Abre("ANALISISCOSTOS")
+            Dim Grid = Corre(F, "btnRefresh")
+            Assert.Equal(2, Filas(Grid).Count)
+            Dim Taladro = Filas(Grid).First(Function(r) CStr(r.Cells("CODIGO").Value) = "TAL-1")
+            Assert.Equal(116.0, CDbl(Taladro.Cells("COSTO").Value))
+            Assert.Equal(200.0, CDbl(Taladro.Cells("PRECIO").Value))
+            Assert.Equal(72.41, CDbl(Taladro.Cells("%UTIL").Value))
+        End Using
+    End Sub
+
     ' 018.6: the kardex of one product, as the catalogue's Kardex button opens it.
     <Fact>
     Public Sub Kardex_ListaLosMovimientosDelProducto()
@@ -98,6 +111,30 @@ Public Class ReportesInveTests
         Using F = Abre("UTILIDADES")
             Assert.Equal(2, Filas(Corre(F, "btnRefresh")).Count)
         End Using
+    End Sub
+
+    ' 018.9: Imp Reporte hands the listed products, with their margin, to the layout chosen.
+    <Fact>
+    Public Sub Utilidades_ImprimeLosProductosListados()
+        BaseDePrueba.EscribeIni("Formatos.ini", "FORMATOS", "UTILIDADES", IO.Path.GetTempFileName())
+        IO.Directory.CreateDirectory(IO.Path.GetPathRoot(BaseDePrueba.Carpeta) & "XML")
+        Dim Xml = IO.Path.GetPathRoot(BaseDePrueba.Carpeta) & "XML/REPUTILIDADES.xml"
+        IO.File.Delete(Xml)
+        Using F = Abre("UTILIDADES"), Reloj As New Timer With {.Interval = 150}
+            Corre(F, "btnRefresh")
+            AddHandler Reloj.Tick, Sub()
+                                       For Each Otra In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
+                                           If Otra.Name = "frmRuta" Then C(Of Button)(Otra, "btnAceptar").PerformClick() Else Otra.Close()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            C(Of Button)(F, "btnImprimir").PerformClick()
+        End Using
+        Dim Ds As New DataSet
+        Ds.ReadXml(Xml)
+        Dim Taladro = Ds.Tables("INVENTARIO").Rows.Cast(Of DataRow).Single(Function(r) CStr(r("CODIGO")) = "TAL-1")
+        Assert.Equal(2, Ds.Tables("INVENTARIO").Rows.Count)
+        Assert.Equal(72.41, CDbl(Taladro("%UTIL")))
     End Sub
 
     ' 018.7: products with no sale in the days asked.
