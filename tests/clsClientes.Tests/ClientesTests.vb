@@ -101,6 +101,30 @@ Public Class ClientesTests
         f.Close()
     End Sub
 
+    ' 005.6: the smart filter (NOMBRE contains SOL) hands its rows back to the catalogue that opened it.
+    <Fact>
+    Public Sub FiltroRapido_RegresaLosClientesAlCatalogo()
+        Dim f = Catalogo()
+        Using Reloj As New Timer With {.Interval = 150}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each Filtro In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.Name = "frmSmartView").ToList()
+                                           Reloj.Stop()
+                                           Dim Caja As Object = Filtro.Controls.Cast(Of Control).First(Function(x) x.GetType().FullName = "clsFiltroVistas.UserControl1" AndAlso CStr(CObj(x).Campo) = "NOMBRE")
+                                           Caja.Criterio = "Que contenga"
+                                           Caja.Valor = "SOL"
+                                           Ctl(Of Button)(Filtro, "btnAceptar").PerformClick()
+                                           If Filtro.Visible Then Filtro.Close()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Boton(f, "SMART")
+        End Using
+        Dim g = Ctl(Of DataGridView)(f, "Grid")
+        Assert.Equal(1, g.Rows.Count)
+        Assert.Equal("C002", g.Rows(0).Cells("CLAVE").Value)
+        f.Close()
+    End Sub
+
     ' 005.2: a new customer from the card is saved with its type (FRESNOS lists the CC types).
     <Fact>
     Public Sub NuevoCliente_SeGrabaConSuTipo()
@@ -215,34 +239,53 @@ Public Class ClientesTests
         IO.Directory.CreateDirectory(IO.Path.GetPathRoot(BaseDePrueba.Carpeta) & "XML")
         Dim Xml = IO.Path.GetPathRoot(BaseDePrueba.Carpeta) & "XML/GeneralClientes.xml"
         IO.File.Delete(Xml)
-        Call New Global.clsReportesCLientes.clsReportesClientes().Reporte("GENERAL")
-        Dim f = Application.OpenForms.Cast(Of Form).Last(Function(x) x.Name = "frmFiltroGeneral")
-        Assert.Equal("C001", Ctl(Of ClassLibrary1.UserControl1)(f, "txtClienteIni").Texto)
-        Assert.Equal("C002", Ctl(Of ClassLibrary1.UserControl1)(f, "txtClienteFin").Texto)
-        Ctl(Of ClassLibrary1.UserControl1)(f, "txtFormato").Texto = Formato
-        Ctl(Of ComboBox)(f, "cboZona").Text = "SUR"
         Dim Vista As Boolean
-        Contestando(False, Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick(), "frmContenedor",
-                    Sub(P)
-                        Vista = True
-                        P.Close()
-                    End Sub)
+        EnElFiltroGeneral(Sub(f)
+                              Assert.Equal("C001", Ctl(Of ClassLibrary1.UserControl1)(f, "txtClienteIni").Texto)
+                              Assert.Equal("C002", Ctl(Of ClassLibrary1.UserControl1)(f, "txtClienteFin").Texto)
+                              Ctl(Of ClassLibrary1.UserControl1)(f, "txtFormato").Texto = Formato
+                              Ctl(Of ComboBox)(f, "cboZona").Text = "SUR"
+                              Contestando(False, Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick(), "frmContenedor",
+                                          Sub(P)
+                                              Vista = True
+                                              P.Close()
+                                          End Sub)
+                          End Sub)
         Assert.True(Vista)
         Dim ds As New DataSet
         ds.ReadXml(Xml)
         Assert.Equal({"C002"}, ds.Tables("CLIENTES").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("CLAVE"))).ToArray())
-        f.Close()
+    End Sub
+
+    ' Opens the general report filter as the catalogue tree does (022, modal), runs Accion on it and closes it.
+    Private Shared Sub EnElFiltroGeneral(ByVal Accion As Action(Of Form))
+        Dim Fallo As Runtime.ExceptionServices.ExceptionDispatchInfo = Nothing
+        Using Reloj As New Timer With {.Interval = 150}
+            AddHandler Reloj.Tick, Sub()
+                                       Dim f = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Name = "frmFiltroGeneral" AndAlso x.Visible)
+                                       If f Is Nothing Then Exit Sub
+                                       Reloj.Stop()
+                                       Try
+                                           Accion(f)
+                                       Catch ex As Exception
+                                           Fallo = Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex)
+                                       End Try
+                                       f.Close()
+                                   End Sub
+            Reloj.Start()
+            Call New Global.clsReportesCLientes.clsReportesClientes().Reporte("GENERAL")
+        End Using
+        If Fallo IsNot Nothing Then Fallo.Throw()
     End Sub
 
     ' The report needs a format file that exists; otherwise nothing is written.
     <Fact>
     Public Sub ReporteGeneral_SinFormatoNoSeEmite()
-        Call New Global.clsReportesCLientes.clsReportesClientes().Reporte("GENERAL")
-        Dim f = Application.OpenForms.Cast(Of Form).Last(Function(x) x.Name = "frmFiltroGeneral")
-        Ctl(Of ClassLibrary1.UserControl1)(f, "txtFormato").Texto = "/no/existe.rpt"
-        Contestando(False, Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick())
+        EnElFiltroGeneral(Sub(f)
+                              Ctl(Of ClassLibrary1.UserControl1)(f, "txtFormato").Texto = "/no/existe.rpt"
+                              Contestando(False, Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick())
+                          End Sub)
         Assert.Equal({"No se encontro el archivo especificado en la ruta."}, Mensajes)
-        f.Close()
     End Sub
 
     ' 005.8: the sales report of a seller and period takes his invoices and delivery notes of the

@@ -26,22 +26,36 @@ Public Class ReportesProveedoresTests
         Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
     End Function
 
-    Private Shared Function Filtro(ByVal Ini As String, ByVal Fin As String) As Form
-        Call New Global.clsReportesProveedores.clsReportesProveedores().Reporte("GENERAL")
-        Dim F = Application.OpenForms.Cast(Of Form).Last(Function(x) x.Name = "frmFiltroGeneral")
-        C(Of UserControl1)(F, "txtProveedorIni").Texto = Ini
-        C(Of UserControl1)(F, "txtProveedorFin").Texto = Fin
-        C(Of UserControl1)(F, "txtFormato").Texto = Formato
-        Return F
-    End Function
+    ' Opens the filter as the catalogue does (modal), types the key range and the layout, runs Accion on it
+    ' and closes it.
+    Private Shared Sub Filtro(ByVal Ini As String, ByVal Fin As String, ByVal Accion As Action(Of Form))
+        Dim Fallo As Runtime.ExceptionServices.ExceptionDispatchInfo = Nothing
+        Using Reloj As New Timer With {.Interval = 150}
+            AddHandler Reloj.Tick, Sub()
+                                       Dim F = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Name = "frmFiltroGeneral" AndAlso x.Visible)
+                                       If F Is Nothing Then Exit Sub
+                                       Reloj.Stop()
+                                       Try
+                                           C(Of UserControl1)(F, "txtProveedorIni").Texto = Ini
+                                           C(Of UserControl1)(F, "txtProveedorFin").Texto = Fin
+                                           C(Of UserControl1)(F, "txtFormato").Texto = Formato
+                                           Accion(F)
+                                       Catch ex As Exception
+                                           Fallo = Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex)
+                                       End Try
+                                       F.Close()
+                                   End Sub
+            Reloj.Start()
+            Call New Global.clsReportesProveedores.clsReportesProveedores().Reporte("GENERAL")
+        End Using
+        If Fallo IsNot Nothing Then Fallo.Throw()
+    End Sub
 
     ' 038.1: the general suppliers report takes the suppliers of the key range to its data file
     ' and opens the report on it.
     <Fact>
     Public Sub General_LlevaLosProveedoresDelRangoAlReporte()
-        Using F = Filtro("R1", "R2")
-            Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick()))
-        End Using
+        Filtro("R1", "R2", Sub(F) Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())))
         Dim Ds As New DataSet
         Ds.ReadXml(Datos)
         Assert.Equal({"R1", "R2"}, Ds.Tables("PROVEEDORES").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("CLAVE"))).OrderBy(Function(c) c).ToArray())
@@ -50,9 +64,7 @@ Public Class ReportesProveedoresTests
     ' A range with only its first key is refused before anything is read.
     <Fact>
     Public Sub General_SinClaveFinalNoCorre()
-        Using F = Filtro("R1", "")
-            Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick()))
-        End Using
+        Filtro("R1", "", Sub(F) Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())))
         Assert.False(IO.File.Exists(Datos))
     End Sub
 End Class
