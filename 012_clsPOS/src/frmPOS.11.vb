@@ -328,7 +328,7 @@ Encontro:
                 tmrPosicionar.Enabled = True
             End If
 
-            Dim Retiros As Boolean = CBool(modPOS.ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "AUTORETIRO", False))
+            Retiros = CBool(modPOS.ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "AUTORETIRO", False))
             If Retiros Then
                 ' MontoRetiro is set only when AUTORETIRO is on, and its default is 0.
                 MontoRetiro = CDbl(modPOS.ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "MONTOAUTORETIRO", 0))
