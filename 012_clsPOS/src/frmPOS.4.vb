@@ -14,7 +14,7 @@ Partial Public Class frmPOS
 
         ' Nothing runs unless the PROMOCIONES entry of the DATOS section in Conf.ini reads as
         ' enabled.
-        If Not ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "PROMOCIONES", False) Then Exit Sub
+        If Not CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "PROMOCIONES", False)) Then Exit Sub
 
         ' A register whose TIPOCAJA is COBROS never applies kits.
         If TIPOCAJA = "COBROS" Then Exit Sub
@@ -368,7 +368,7 @@ SigKIt:
 
     Private Sub CargaPoliticasCabeza()
 
-        If Not ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "PROMOCIONES", False) Then Exit Sub
+        If Not CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "PROMOCIONES", False)) Then Exit Sub
 
         Dim clsLeer As New clsConexiones.clsConexiones
         Dim cnn As New SqlClient.SqlConnection
