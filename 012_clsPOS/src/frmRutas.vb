@@ -130,7 +130,7 @@ Public Class frmRutas
         gridTotal.Columns("TOTAL").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
         gridTotal.Columns("RENGLON").Width = gridTotal.Columns("RENGLON").Width * 0.5
 
-        gridTotal.Columns("ID").Width = 0
+        gridTotal.Columns("ID").Visible = False
 
         ' The POS date drives every ticket query. The route record itself takes its date from the
         ' clock.
