@@ -28,4 +28,5 @@ trap 'kill $sql $smtp $pac $nube $pedidos 2>/dev/null' EXIT
 for _ in $(seq 100); do (exec 3<>/dev/tcp/127.0.0.1/1433) 2>/dev/null && break; sleep 0.2; done
 cd "$app"
 export MONO_IOMAP=all LANG=es_MX.UTF-8
+export EASENDMAIL_SERVIDOR=127.0.0.1:2525  # the EASendMail stand-in mails through the mail stand-in above
 if [ -n "${DISPLAY:-}" ]; then mono RenreRo.net.exe; else xvfb-run -a -s "-screen 0 1280x1024x24" mono RenreRo.net.exe; fi

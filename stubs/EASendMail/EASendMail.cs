@@ -1,6 +1,9 @@
 // Stand-in for the commercial EASendMail library (SmtpMail, SmtpServer, SmtpConnectType, SmtpClient) as 012
 // frmCorteY2020 uses it: SendMail hands the message to System.Net.Mail on the server's host and port, with TLS
 // when the connect type asks for it and the server's user and password as credentials.
+// Setting: the environment variable EASENDMAIL_SERVIDOR ("host:port", set by 041 iniciar.sh) sends every message
+// to that server instead of the host and port the code names, in plain SMTP without login (this machine's mail
+// stand-in), so no run reaches an outside server.
 using System.Net;
 using System.Net.Mail;
 
@@ -40,10 +43,12 @@ namespace EASendMail
                 m.Subject = mail.Subject;
                 m.IsBodyHtml = !string.IsNullOrEmpty(mail.HtmlBody);
                 m.Body = m.IsBodyHtml ? mail.HtmlBody : mail.TextBody;
-                using (var c = new System.Net.Mail.SmtpClient(server.Server, server.Port))
+                var local = System.Environment.GetEnvironmentVariable("EASENDMAIL_SERVIDOR");
+                var hp = string.IsNullOrEmpty(local) ? null : local.Split(':');
+                using (var c = hp == null ? new System.Net.Mail.SmtpClient(server.Server, server.Port) : new System.Net.Mail.SmtpClient(hp[0], hp.Length > 1 ? int.Parse(hp[1]) : 25))
                 {
-                    c.EnableSsl = server.ConnectType != SmtpConnectType.ConnectNormal;
-                    if (!string.IsNullOrEmpty(server.User)) c.Credentials = new NetworkCredential(server.User, server.Password);
+                    c.EnableSsl = hp == null && server.ConnectType != SmtpConnectType.ConnectNormal;
+                    if (hp == null && !string.IsNullOrEmpty(server.User)) c.Credentials = new NetworkCredential(server.User, server.Password);
                     c.Send(m);
                 }
             }
