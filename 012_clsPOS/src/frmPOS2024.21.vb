@@ -349,6 +349,7 @@ Partial Public Class frmPOS2024
         txtPago.Valor = FP.Pagado
         txtCambio.Valor = FP.Cambio
         Dim dtIng As DataTable = FP.dtIng
+        dtIng.Rows(0)("REFERENCIA") = NotaActual & "-" & txtFolio.Texto
         Dim TOTALNOTA As Double = txtTotal.Valor
 
         lblCambio.Text = Format(Cambio, "#,##.00")
