@@ -108,6 +108,8 @@ Partial Public Class frmPOS2024
                 rng("COSTO") = oData.DameCosto(Grid.Item(Grid.Columns("CODIGO").Index, n).Value, Conn, Trans, 0)
                 rng("APLICO_POLITICA") = False
                 rng("PRECIO_POLITICA") = rng("PRECIO_SIVA")
+                ' The service line keeps the description frmPagoServicios captured, the others their line note.
+                rng("OBSERVACIONES") = If(rng("CODIGO") = "SERV", Grid.Item(Grid.Columns("DESCRIPCION").Index, n).Value, Grid.Item(Grid.Columns("OBSERVACIONES").Index, n).Value) & ""
                 tblPartidas.Rows.Add(rng)
             Next
 
@@ -120,13 +122,22 @@ Partial Public Class frmPOS2024
             If dtIng IsNot Nothing Then VR.GrabaIngresoAtomico(dtIng, txtFecha.Fecha, Conn, Trans, ID)
             Trans.Commit()
             Conn.Close()
-            Return ID
         Catch ex As Exception
             Trans.Rollback()
             Conn.Close()
             Mensaje.Mensaje("No fue posible registrar la venta.", ex.Message, True, False, True)
             Return 0
         End Try
+        If Estado = "A" Then
+            ' The stock the sale took goes to the cloud when Cloud.ini CAMBIOEXIST asks for it.
+            Call New clsProcedures.clsProcedures().EnviarExistenciasCloud()
+            ' A sold order of the order app is marked delivered (STATUS E), as 010 does with its orders.
+            If IDP > 0 Then
+                Call New ws.wsPedidosOff().EjecutaSQL("UPDATE " & ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "EMPRESA", "") & "_PEDIDOS SET STATUS='E' WHERE ID=" & IDP)
+                IDP = 0
+            End If
+        End If
+        Return ID
     End Function
 
     ''' <summary>Keeps the note open (status M) under the reference typed in frmAbierta, when Conf.ini ABIERTAS allows it.</summary>
