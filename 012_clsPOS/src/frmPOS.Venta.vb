@@ -120,13 +120,15 @@ Partial Public Class frmPOS
             If dtFPago IsNot Nothing Then VR.GrabaIngresoAtomico(dtFPago, txtFecha.Fecha, Conn, Trans, ID)
             Trans.Commit()
             Conn.Close()
-            Return ID
         Catch ex As Exception
             Trans.Rollback()
             Conn.Close()
             Mensaje.Mensaje("No fue posible registrar la venta.", ex.Message, True, False, True)
             Return 0
         End Try
+        ' The stock the sale took goes to the cloud when Cloud.ini CAMBIOEXIST asks for it.
+        Call New clsProcedures.clsProcedures().EnviarExistenciasCloud()
+        Return ID
     End Function
 
     ''' <summary>The ticket of the saved note on the ticket printer (Conf.ini IMPRESORAPOS).</summary>
