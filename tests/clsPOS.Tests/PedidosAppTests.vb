@@ -84,5 +84,21 @@ Public Class PedidosAppTests
         Assert.Equal("AZUC02", CStr(Grid("CODIGO", 1).Value))
         Assert.Equal(305.5, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor, 2)
         Assert.Equal("APP-7", Control(Of Label)(f, "lblReferencia").Text)
+
+        ' Sold, the order is marked delivered (STATUS E) with the service and leaves the open orders.
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If TypeOf d Is Global.clsPOS.frmPantallaCobroNormal Then
+                                               DirectCast(d.GetType().GetProperty("btnAceptar", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(d), Button).PerformClick()
+                                           ElseIf d.Modal Then
+                                               d.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            f.GetType().GetMethod("Pagar", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)
+        End Using
+        Assert.Contains("""E""", App.LeerSQL("SELECT STATUS FROM E1_PEDIDOS WHERE ID=1"))
     End Sub
 End Class

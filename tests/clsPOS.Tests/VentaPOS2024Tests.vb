@@ -61,4 +61,36 @@ Public Class VentaPOS2024Tests
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM PARTIDAS")))
         Assert.Equal(0.0, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor)
     End Sub
+
+    ' A service payment (code SERV, frmPagoServicios) keeps the description typed for it on its line, which the
+    ' ticket and the notes reach through the SERV item the schema ships; the cash row carries the sale's reference.
+    <Fact>
+    Public Sub PagoDeServicio_GuardaSuDescripcionYElEfectivoConReferencia()
+        Dim POS As New Global.clsPOS.clsPOS
+        BaseDePrueba.CerrandoMensajes(Sub() POS.Mostrar2018())
+        Application.DoEvents()
+        Dim f As Form = Application.OpenForms.OfType(Of Global.clsPOS.frmPOS2024)().Last()
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each Otra As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If TypeOf Otra Is Global.clsPOS.frmPagoServicios Then
+                                               Control(Of BigText.UserControl1)(Otra, "txtDescripcion").Texto = "LUZ CFE 4455"
+                                               Control(Of BigText.UserControl1)(Otra, "txtPrecio").Valor = 350
+                                               Control(Of Button)(Otra, "btnAceptar").PerformClick()
+                                           ElseIf TypeOf Otra Is Global.clsPOS.frmPantallaCobroNormal Then
+                                               DirectCast(Otra.GetType().GetProperty("btnAceptar", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Otra), Button).PerformClick()
+                                           ElseIf Otra.Modal Then
+                                               Otra.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Control(Of BigText.UserControl1)(f, "txtCodigo").Texto = "SERV"
+            f.GetType().GetMethod("txtCodigo_Avanza", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)
+            f.GetType().GetMethod("Pagar", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)
+        End Using
+
+        Assert.Equal("LUZ CFE 4455", CStr(Base.Escalar("SELECT PARTIDAS.OBSERVACIONES FROM PARTIDAS INNER JOIN INVENTARIO ON INVENTARIO.CODIGO = PARTIDAS.CODIGO WHERE PARTIDAS.CODIGO='SERV'")))
+        Assert.Equal("POS-" & CStr(Base.Escalar("SELECT FOLIO FROM CABEZAS")), CStr(Base.Escalar("SELECT REFERENCIA FROM INGRESOS_EGRESOS WHERE CONCEPTO='EFECT'")))
+    End Sub
 End Class

@@ -198,4 +198,17 @@ Public Class VentaPOSTests
         Assert.Equal(210.0, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor, 2)
         Assert.False(Control(Of Panel)(f, "panelPrecios").Visible)
     End Sub
+
+    ' With Conf.ini as Parámetros saves it (PROMOCIONES=False, AUTORETIRO=True) the POS opens and Shift+F12 opens the
+    ' cashier's withdrawal.
+    <Fact>
+    Public Sub ConParametrosGrabados_AbreYShiftF12AbreElRetiro()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PROMOCIONES", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AUTORETIRO", "True")
+        Dim f As Global.clsPOS.frmPOS = NotaConLineas()
+        Dispara(f, "frmPOS_KeyDown", f, New KeyEventArgs(Keys.F12 Or Keys.Shift))
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PROMOCIONES", "0")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AUTORETIRO", "False")
+        Assert.Single(Application.OpenForms.OfType(Of Global.clsPOS.frmAutoretiro)())
+    End Sub
 End Class

@@ -28,12 +28,13 @@ Public Class clsTermicaTests
         Return ID
     End Function
 
-    ' 019.1: the 80 mm sale ticket lists both items, the cashier, the total in words, payment and change.
+    ' 019.1: the 80 mm sale ticket lists the time, both items, the cashier, the total in words, payment and change.
     <Fact>
     Public Sub Imprime_TicketDeVenta()
         Dim ID As Long = Venta(15)
         Dim Texto As String = TextoImpreso(Sub() Call New Global.clsTermica80.clsTermica().Imprime(ID))
         Assert.Contains("FOLIO: 15 USR: MARIA LOPEZ", Texto)
+        Assert.Contains("10:30", Texto)
         Assert.Contains("MARTILLO DE UNA", Texto)
         Assert.Contains("CLAVOS 1 KG", Texto)
         Assert.Contains("350.00", Texto)

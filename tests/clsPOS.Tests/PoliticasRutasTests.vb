@@ -1,0 +1,62 @@
+Imports System.Reflection
+Imports Xunit
+
+' Punto de Venta › Rutas y cobranza › Rutas (frmRutas) and Configuración › Políticas de oferta 2021
+' (clsPOS.Politicas2021) on a new company database.
+Public Class PoliticasRutasTests
+    Implements IDisposable
+
+    Private ReadOnly Base As New BaseDePrueba
+
+    Public Sub New()
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "USUARIO", "ADMIN")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+            F.Close()
+        Next
+    End Sub
+
+    ' The routes screen opens with the route total's ID column hidden.
+    <Fact>
+    Public Sub Rutas_AbreConElIDOculto()
+        Dim f As New Global.clsPOS.frmRutas
+        BaseDePrueba.CerrandoMensajes(Sub() f.Show())
+        Dim Total As DataGridView = DirectCast(f.Controls.Find("gridTotal", True)(0), DataGridView)
+        Assert.False(Total.Columns("ID").Visible)
+    End Sub
+
+    ' Nuevo of the 2021 list opens the capture, which saves the group (PROMOS) the list shows; an empty key is refused.
+    <Fact>
+    Public Sub Politicas2021_NuevoGrabaLaPoliticaQueListaElListado()
+        Call New Global.clsPOS.clsPOS().Politicas2021()
+        Dim Lista As Form = Application.OpenForms.OfType(Of Global.clsPOS.frmPoliticasOferta2021)().Last()
+        Dim Vacia As Boolean = True
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If TypeOf d Is Global.clsPOS.frmPoliticas2021 Then
+                                               Dim Clave As TextBox = DirectCast(d.Controls.Find("txtClaveP", True)(0), TextBox)
+                                               If Vacia Then
+                                                   Vacia = False
+                                               Else
+                                                   Clave.Text = "P2021"
+                                                   DirectCast(d.Controls.Find("txtPromo", True)(0), TextBox).Text = "2X1 EN CAFE"
+                                               End If
+                                               Dim b As Button = DirectCast(d.GetType().GetProperty("btnAceptar", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(d), Button)
+                                               d.BeginInvoke(New Action(AddressOf b.PerformClick))
+                                           ElseIf d.Modal Then
+                                               d.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Lista.GetType().GetMethod("ToolBar1_ButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Lista, {Nothing, New ToolBarButtonClickEventArgs(New ToolBarButton With {.Tag = "1"})})
+        End Using
+        Assert.Equal("2X1 EN CAFE", CStr(Base.Escalar("SELECT PROMO FROM PROMOS WHERE CLAVE='P2021'")))
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM PROMOS")))
+        Dim Grid As DataGridView = DirectCast(Lista.Controls.Find("Grid", True)(0), DataGridView)
+        Assert.Equal("P2021", CStr(Grid("CLAVE", 0).Value))
+    End Sub
+End Class
