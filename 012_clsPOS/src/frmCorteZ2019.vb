@@ -484,10 +484,10 @@ Public Class frmCorteZ2019
             Añade("", False)
 
             If FolioIni = 0 Then
-                FolioIni = dtsIngresos(0)(0)
+                FolioIni = Val(dtsIngresos(0)(0) & "")
             End If
 
-            FolioFin = dtsIngresos(0)(1)
+            FolioFin = Val(dtsIngresos(0)(1) & "")
 
 
             'ESTE EL FOLIO CORTEZ

@@ -131,6 +131,21 @@ Public Class CortesTests
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM CORTEZ WHERE TIPO='Z' AND FOLIOINI=7 AND FOLIOFIN=8 AND MONTO=500")))
     End Sub
 
+    ' A Y cut that took no ticket (only a return, or one whose update failed) is listed with the others: Mostrar ends.
+    <Fact>
+    Public Sub CorteZ2019_CorteYSinTicketsSeListaConLosDemas()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "True")
+        Base.Escalar("INSERT INTO CORTEZ (FECHA, HORA, USUARIO, CAJA, FOLIOINI, FOLIOFIN, TIPO, MONTO) VALUES ('" & Hoy & "', '10:00:00', 'ADMIN', 1, 7, 7, 'Y', 300)")
+        Base.Escalar("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, IDCORTEZ, CORTEZ, TIPO, USUARIO) VALUES (7, '" & Hoy & "', 1, 'A', 300, 1, 1, 'POS', 'ADMIN')")
+        Base.Escalar("INSERT INTO CORTEZ (FECHA, HORA, USUARIO, CAJA, FOLIOINI, FOLIOFIN, TIPO, MONTO) VALUES ('" & Hoy & "', '11:00:00', 'ADMIN', 1, 0, 0, 'Y', 0)")
+        Dim POS As New Global.clsPOS.clsPOS
+        Dim f As New Global.clsPOS.frmCorteZ2019
+        f.Show()
+        BaseDePrueba.CerrandoMensajes(Sub() Control(Of Button)(f, "btnRefresh").PerformClick())
+
+        Assert.Equal(2, Control(Of ListBox)(f, "lstImprimir").Items.Cast(Of Object).Count(Function(x) CStr(x).StartsWith("IDCORTE")))
+    End Sub
+
     <Fact>
     Public Sub CorteZ2019_ConVentasSinCorteYNoCierra()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "True")
