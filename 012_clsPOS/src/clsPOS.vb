@@ -80,7 +80,7 @@ Public Class clsPOS
         formSelrolin.Show()
     End Sub
     Sub Bridaza()
-        form19Hnos = New frmPosTouch
+        form19Hnos = New frm19Hnos
         form19Hnos.Show()
     End Sub
 

@@ -35,6 +35,8 @@ Public Class frmConsultarAbonar
     ''' ID of the ABONOS header row saved by the last posting; printed in the report headers.
     ''' </summary>
     Dim strID As String
+    Dim patron_busqueda As String
+    Dim Patron_encripta As String
 
     Private Sub btnMostrar_Click(sender As System.Object, e As System.EventArgs) Handles btnMostrar.Click
 
@@ -80,22 +82,22 @@ Public Class frmConsultarAbonar
             ' on every charge row.
             If NVendedor = "" Then
                 NVendedor = dr!NOMBRE
-                Grid!CLAVE(Fila).Value = dr!CLAVE
-                Grid!CLIENTE(Fila).Value = dr!NOMBRE
+                Grid.Item("CLAVE", Fila).Value = dr!CLAVE
+                Grid.Item("CLIENTE", Fila).Value = dr!NOMBRE
             Else
                 If NVendedor <> dr!NOMBRE Then
                     NVendedor = dr!NOMBRE
-                    Grid!CLAVE(Fila).Value = dr!CLAVE
-                    Grid!CLIENTE(Fila).Value = dr!NOMBRE
+                    Grid.Item("CLAVE", Fila).Value = dr!CLAVE
+                    Grid.Item("CLIENTE", Fila).Value = dr!NOMBRE
                 End If
             End If
-            Grid!CLAVE(Fila).Value = dr!CLAVE
+            Grid.Item("CLAVE", Fila).Value = dr!CLAVE
 
-            Grid!ID(Fila).Value = dr!ID
-            Grid!FECHA(Fila).Value = dr!FECHA
-            Grid!CARGO(Fila).Value = dr!CARGO
+            Grid.Item("ID", Fila).Value = dr!ID
+            Grid.Item("FECHA", Fila).Value = dr!FECHA
+            Grid.Item("CARGO", Fila).Value = dr!CARGO
 
-            Grid!REF(Fila).Value = dr!REFERENCIA
+            Grid.Item("REF", Fila).Value = dr!REFERENCIA
 
             ' One query per charge, matched by REFERENCIA, returning only payment rows (TABONO=1).
             dtAbonos = DameAbono(dr!REFERENCIA, cnx, cls)
@@ -116,25 +118,25 @@ Evaluar:
                     Case 1
                         ' Payments with concept MERMA are marked with a red cell.
                         If drAbonos!CONCEPTO = "MERMA" Then
-                            Grid!ABONO1(Fila).Style.BackColor = Color.Red
+                            Grid.Item("ABONO1", Fila).Style.BackColor = Color.Red
                         End If
-                        Grid!ABONO1(Fila).Value = Math.Abs(drAbonos!MOVIMIENTO)
+                        Grid.Item("ABONO1", Fila).Value = Math.Abs(drAbonos!MOVIMIENTO)
                         ' Filling slot 1 also zeroes slots 2 and 3, so a row with one payment
                         ' shows zeros rather than empty cells.
-                        Grid!ABONO2(Fila).Value = 0
-                        Grid!ABONO3(Fila).Value = 0
+                        Grid.Item("ABONO2", Fila).Value = 0
+                        Grid.Item("ABONO3", Fila).Value = 0
                         Exit Select
                     Case 2
                         If drAbonos!CONCEPTO = "MERMA" Then
-                            Grid!ABONO2(Fila).Style.BackColor = Color.Red
+                            Grid.Item("ABONO2", Fila).Style.BackColor = Color.Red
                         End If
-                        Grid!ABONO2(Fila).Value = Math.Abs(drAbonos!MOVIMIENTO)
+                        Grid.Item("ABONO2", Fila).Value = Math.Abs(drAbonos!MOVIMIENTO)
                         Exit Select
                     Case 3
                         If drAbonos!CONCEPTO = "MERMA" Then
-                            Grid!ABONO3(Fila).Style.BackColor = Color.Red
+                            Grid.Item("ABONO3", Fila).Style.BackColor = Color.Red
                         End If
-                        Grid!ABONO3(Fila).Value = Math.Abs(drAbonos!MOVIMIENTO)
+                        Grid.Item("ABONO3", Fila).Value = Math.Abs(drAbonos!MOVIMIENTO)
                         Exit Select
                     ' A fourth payment opens a continuation row with ID 0, resets to slot 1 and
                     ' re-evaluates the same payment. Example: 5 payments fill slots 1-3 on the
@@ -144,13 +146,13 @@ Evaluar:
                         Grid.Rows.Add()
                         Fila = Grid.Rows.Count - 1
 
-                        Grid!ID(Fila).Value = 0
-                        Grid!CLAVE(Fila).Value = ""
-                        Grid!CLIENTE(Fila).Value = ""
-                        Grid!REF(Fila).Value = ""
-                        Grid!ABONO1(Fila).Value = 0
-                        Grid!ABONO2(Fila).Value = 0
-                        Grid!ABONO3(Fila).Value = 0
+                        Grid.Item("ID", Fila).Value = 0
+                        Grid.Item("CLAVE", Fila).Value = ""
+                        Grid.Item("CLIENTE", Fila).Value = ""
+                        Grid.Item("REF", Fila).Value = ""
+                        Grid.Item("ABONO1", Fila).Value = 0
+                        Grid.Item("ABONO2", Fila).Value = 0
+                        Grid.Item("ABONO3", Fila).Value = 0
 
                         Abono = 1
                         GoTo Evaluar
@@ -160,7 +162,7 @@ Evaluar:
             Next
             ' SALDO goes on the charge's first row (FilaCargo), not on its continuation rows,
             ' rounded to 2 decimals. TCargo below accumulates the unrounded value.
-            Grid!SALDO(FilaCargo).Value = Math.Round(dr!CARGO - Abonos, 2)
+            Grid.Item("SALDO", FilaCargo).Value = Math.Round(dr!CARGO - Abonos, 2)
             TCargo = TCargo + dr!CARGO - Abonos
         Next
         txtSaldo.Valor = TCargo
@@ -351,7 +353,7 @@ Evaluar:
 
         ' Only the ABONO and FORMA cells of charge rows (ID > 0) can be edited. Val of an empty ID
         ' gives 0, so the edit is cancelled.
-        If (Columna = "ABONO" Or Columna = "FORMA") And Val(Grid!ID(e.RowIndex).Value) > 0 Then e.Cancel = False Else e.Cancel = True
+        If (Columna = "ABONO" Or Columna = "FORMA") And Val(Grid.Item("ID", e.RowIndex).Value) > 0 Then e.Cancel = False Else e.Cancel = True
 
         If Columna = "FORMA" Then Entrar = False Else Entrar = True
 
@@ -366,8 +368,8 @@ Evaluar:
 
         ' A payment larger than the row's SALDO is reset to 0, and the method returns before the
         ' total is recalculated.
-        If Val(Grid!ABONO(e.RowIndex).Value) > Val(Grid!SALDO(e.RowIndex).Value) Then
-            Grid!ABONO(e.RowIndex).Value = 0
+        If Val(Grid.Item("ABONO", e.RowIndex).Value) > Val(Grid.Item("SALDO", e.RowIndex).Value) Then
+            Grid.Item("ABONO", e.RowIndex).Value = 0
             Mensaje.Mensaje("El abono no puede ser mayor que el saldo", "", True, False, True)
             Return
         End If
@@ -376,7 +378,7 @@ Evaluar:
 
         For i = 0 To x
             ' Empty ABONO cells are set to 0 so the sum below adds numbers.
-            If Val(Grid!ABONO(i).Value) = 0 Then Grid!ABONO(i).Value = 0
+            If Val(Grid.Item("ABONO", i).Value) = 0 Then Grid.Item("ABONO", i).Value = 0
             suma = suma + Grid.Item("ABONO", i).Value
         Next
         txtAbonos.Valor = suma
@@ -560,16 +562,16 @@ Evaluar:
             drMovimientos = dtMovimientos.NewRow()
 
             drMovimientos("IDABONO") = Abono
-            drMovimientos("IDCXC") = Grid!ID(i).Value
-            drMovimientos("CLAVE") = Grid!CLAVE(i).Value
-            drMovimientos("CLIENTE") = Grid!CLIENTE(i).Value
+            drMovimientos("IDCXC") = Grid.Item("ID", i).Value
+            drMovimientos("CLAVE") = Grid.Item("CLAVE", i).Value
+            drMovimientos("CLIENTE") = Grid.Item("CLIENTE", i).Value
 
 
             ' Rows without a customer name get today's date and zero CARGO and SALDO.
-            If Grid!CLIENTE(i).Value <> "" Then
-                drMovimientos("FECHA") = Grid!FECHA(i).Value
-                drMovimientos("CARGO") = Grid!CARGO(i).Value
-                drMovimientos("SALDO") = Grid!SALDO(i).Value
+            If Grid.Item("CLIENTE", i).Value <> "" Then
+                drMovimientos("FECHA") = Grid.Item("FECHA", i).Value
+                drMovimientos("CARGO") = Grid.Item("CARGO", i).Value
+                drMovimientos("SALDO") = Grid.Item("SALDO", i).Value
             Else
                 drMovimientos("FECHA") = DateTime.Now.ToString("dd/MMM/yy")
                 drMovimientos("CARGO") = 0
@@ -577,31 +579,31 @@ Evaluar:
             End If
 
 
-            drMovimientos("REF") = Grid!REF(i).Value
+            drMovimientos("REF") = Grid.Item("REF", i).Value
 
             ' Cells never assigned hold Nothing, not the displayed "0", so they are stored as 0.
-            If Grid!ABONO2(i).Value Is Nothing Then
+            If Grid.Item("ABONO2", i).Value Is Nothing Then
                 drMovimientos("ABONO2") = 0
             Else
-                drMovimientos("ABONO2") = Grid!ABONO2(i).Value
+                drMovimientos("ABONO2") = Grid.Item("ABONO2", i).Value
             End If
 
-            If Grid!ABONO1(i).Value Is Nothing Then
+            If Grid.Item("ABONO1", i).Value Is Nothing Then
                 drMovimientos("ABONO1") = 0
             Else
-                drMovimientos("ABONO1") = Grid!ABONO1(i).Value
+                drMovimientos("ABONO1") = Grid.Item("ABONO1", i).Value
             End If
 
-            If Grid!ABONO3(i).Value Is Nothing Then
+            If Grid.Item("ABONO3", i).Value Is Nothing Then
                 drMovimientos("ABONO3") = 0
             Else
-                drMovimientos("ABONO3") = Grid!ABONO3(i).Value
+                drMovimientos("ABONO3") = Grid.Item("ABONO3", i).Value
             End If
 
-            If Grid!ABONO(i).Value Is Nothing Then
+            If Grid.Item("ABONO", i).Value Is Nothing Then
                 drMovimientos("ABONO") = 0
             Else
-                drMovimientos("ABONO") = Grid!ABONO(i).Value
+                drMovimientos("ABONO") = Grid.Item("ABONO", i).Value
             End If
 
             ' COBRADOR gets the route's display text, while VENDEDOR above holds the zone ID.
@@ -629,8 +631,8 @@ Evaluar:
 
             ' Only charge rows with a positive payment are posted to receivables and income, using
             ' the method chosen in FORMA.
-            If Val(Grid!ID(i).Value) > 0 And Val(Grid!ABONO(i).Value) > 0 Then
-                FormaPago = Grid!FORMA(i).Value
+            If Val(Grid.Item("ID", i).Value) > 0 And Val(Grid.Item("ABONO", i).Value) > 0 Then
+                FormaPago = Grid.Item("FORMA", i).Value
 
                 ' The text returned for each movement is collected and shown in frmResultados
                 ' after the commit.
@@ -638,13 +640,13 @@ Evaluar:
                                                                            cTran,
                                                                            FormaPago,
                                                                            GlobalUsuario,
-                                                                           Grid!CLAVE(i).Value,
+                                                                           Grid.Item("CLAVE", i).Value,
                                                                            Zona(cboRuta.SelectedIndex),
                                                                            DateTime.Now.ToString("dd/MMM/yy"),
                                                                            DateTime.Now.ToString("dd/MMM/yy"),
                                                                            True,
-                                                                           Val(Grid!ABONO(i).Value),
-                                                                           Grid!REF(i).Value,
+                                                                           Val(Grid.Item("ABONO", i).Value),
+                                                                           Grid.Item("REF", i).Value,
                                                                            "",
                                                                            "",
                                                                            0,
@@ -658,7 +660,7 @@ Evaluar:
                                                                            False,
                                                                            "") & vbCrLf
 
-                cls_Ingresos.GrabaIngreso(0, FormaPago, Val(Grid!ABONO(i).Value), "", DateTime.Now.ToString("dd/MMM/yy"), 0, False, cnx, cTran)
+                cls_Ingresos.GrabaIngreso(0, FormaPago, Val(Grid.Item("ABONO", i).Value), "", DateTime.Now.ToString("dd/MMM/yy"), 0, False, cnx, cTran)
 
             End If
 
@@ -749,24 +751,24 @@ Evaluar:
 
             ' Carries the last non-empty customer name forward, so every entry has a name; the
             ' print handlers print it only when it changes.
-            If Not IsNothing(Grid!CLIENTE(i).Value) Then
-                Nombre = Grid!CLIENTE(i).Value
+            If Not IsNothing(Grid.Item("CLIENTE", i).Value) Then
+                Nombre = Grid.Item("CLIENTE", i).Value
             End If
 
             Imp(i).Nombre = Nombre
-            Imp(i).Fecha = Grid!FECHA(i).Value
-            Imp(i).Ref = Grid!REF(i).Value
-            Imp(i).Cargo = Grid!CARGO(i).Value
-            Imp(i).Abono1 = Grid!ABONO1(i).Value
-            Imp(i).Abono2 = Grid!ABONO2(i).Value
-            Imp(i).ABono3 = Grid!ABONO3(i).Value
-            Imp(i).Saldo = Grid!SALDO(i).Value
+            Imp(i).Fecha = Grid.Item("FECHA", i).Value
+            Imp(i).Ref = Grid.Item("REF", i).Value
+            Imp(i).Cargo = Grid.Item("CARGO", i).Value
+            Imp(i).Abono1 = Grid.Item("ABONO1", i).Value
+            Imp(i).Abono2 = Grid.Item("ABONO2", i).Value
+            Imp(i).ABono3 = Grid.Item("ABONO3", i).Value
+            Imp(i).Saldo = Grid.Item("SALDO", i).Value
 
 
             ' The ABONO column exists only after Abonar was clicked, and OpcionImpresion is
             ' nonzero only after posting.
             If OpcionImpresion <> 0 Then
-                Imp(i).Abono = Grid!ABONO(i).Value
+                Imp(i).Abono = Grid.Item("ABONO", i).Value
             End If
         Next
 

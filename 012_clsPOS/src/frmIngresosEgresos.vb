@@ -3,7 +3,7 @@ Imports System.Data.SqlClient
 ''' <summary>
 ''' A cash movement of this till: an income (TIPO 'I') or a withdrawal (TIPO 'E') with its concept, amount and
 ''' remarks, written to INGRESOS_EGRESOS by clsIngresos.GrabaIngreso for today's date, a withdrawal as a negative
-''' amount (the cuts add the movements up). Aceptar sets Ok.
+''' amount (the cuts add the movements up). Aceptar prints its slip (019 ImprimeMovCaja) and sets Ok.
 ''' </summary>
 Public Class frmIngresosEgresos
 
@@ -25,8 +25,11 @@ Public Class frmIngresosEgresos
         Dim Trans As SqlTransaction = Cnn.BeginTransaction()
         Dim Tipo As clsIngresos.clsIngresos.rIngEg = If(cboTipo.SelectedIndex = 1, clsIngresos.clsIngresos.rIngEg.Egreso, clsIngresos.clsIngresos.rIngEg.Ingreso)
         Call New clsIngresos.clsIngresos().GrabaIngreso(0, UCase(Trim(txtConcepto.Text)), If(Tipo = clsIngresos.clsIngresos.rIngEg.Egreso, -1, 1) * Val(txtMonto.Text), txtObservaciones.Text, Date.Today, Tipo, False, Cnn, Trans)
+        Dim IDMov As Long = CLng(Conexiones.LeerSQLAtomico("SELECT MAX(ID) FROM INGRESOS_EGRESOS", Cnn, Trans).Rows(0)(0))
         Trans.Commit()
         Cnn.Close()
+        ' The movement's slip on the ticket printer.
+        Call New clsTermica80.clsTermica().ImprimeMovCaja(IDMov)
         Ok = True
         Me.Close()
     End Sub

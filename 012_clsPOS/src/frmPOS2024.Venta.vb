@@ -118,6 +118,8 @@ Partial Public Class frmPOS2024
             End If
             ID = VR.GrabaDoctoAtomico(tblCabeza, tblPartidas, Conn, Trans, False, False)
             If dtIng IsNot Nothing Then VR.GrabaIngresoAtomico(dtIng, txtFecha.Fecha, Conn, Trans, ID)
+            ' A customer's sale (not MOSTR) earns its loyalty points with Conf.ini ACUMULA, the points the cancel paths take back.
+            If ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "ACUMULA", False) Then AcumulaPuntosAtomicoAbonos(rngCabeza("CLIENTE").ToString, ID, 1, 0, Conn, Trans)
             Trans.Commit()
             Conn.Close()
             Return ID

@@ -11,6 +11,9 @@ Public Class frmReporteVendedor
     Private OpcionImpresion As Integer = 0
     Private TCargo As Double
     Private TAbono As Double
+    ' The two patterns GeneraVentaCredito sets before calling EncriptarCadena (modEncriptar).
+    Private patron_busqueda As String
+    Private Patron_encripta As String
 
     ''' <summary>
     ''' Entry 0 is never filled, so Clave(i) matches cboCobrador item i. This only holds while the

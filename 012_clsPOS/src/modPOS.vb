@@ -68,7 +68,7 @@ Module modPOS
     Public formEvento As frmEvento
     Public formSelrolin As frmPOSSelrolin
     Public formPedidos As frmPedidos2
-    Public form19Hnos As frmPosTouch
+    Public form19Hnos As frm19Hnos
     Public formZalnovik As frmZalnovik
     Public Acceso As New clsAccesos.clsAcceso
 

@@ -98,7 +98,7 @@ Partial Public Class clsTermica
     Private Sub ImpIngresoEgreso(ByVal ID As Long)
         Dim strSQL As String
         Añade("MOV DE CAJA", eTipo.Extra, True)
-        Añade("INVENTARIO FISICO", eTipo.Grande, True)
+        Añade("No. " & ID, eTipo.Grande, True)
         Dim Con As New clsConexiones.clsConexiones
         Dim cn As New SqlClient.SqlConnection
         Con.Conexion(cn)
@@ -110,10 +110,11 @@ Partial Public Class clsTermica
         dtCab = New DataTable
         dtPart = New DataTable
 
-        dtCab = Con.LeerSQL(strSQL, cn)
+        ' The movement's concept and amount, in the two columns the lines below print.
+        dtCab = Con.Leer("INGRESOS_EGRESOS", "ID", ID, cn, "IMPORTE AS EXISTENCIA", "CONCEPTO AS DESCRIPCION")
         cn.Close()
         Añade("-", eTipo.Extra, True)
-        Añade("          PRODUCTO                      EXIST CONT", eTipo.NormalNegrita, False)
+        Añade("          CONCEPTO                      IMPORTE", eTipo.NormalNegrita, False)
         For Each drx In dtCab.Rows
             AñadePartida("", Math.Round(drx("EXISTENCIA"), 1), Mid(drx("DESCRIPCION"), 1, 70), 0, 0, eTipo.Normal)
         Next

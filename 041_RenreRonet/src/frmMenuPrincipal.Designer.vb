@@ -56,6 +56,12 @@ Partial Class frmMenuPrincipal
         Me.mnuPOS = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPOSVenta = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPOS2024 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSTouch = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSBridaza = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSSelrolin = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSZalnovik = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSPedidos = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSGartevik = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPOSCortes = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPOSCorteY = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPOSCorteY2019 = New System.Windows.Forms.ToolStripMenuItem()
@@ -78,6 +84,8 @@ Partial Class frmMenuPrincipal
         Me.mnuPOSAsignacion = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPOSHistorico = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPOSVendedores = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSSoldelin = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPOSReporteVendedor = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPOSConfig = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPOSParametros = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPOSPoliticas = New System.Windows.Forms.ToolStripMenuItem()
@@ -258,7 +266,7 @@ Partial Class frmMenuPrincipal
         '
         'mnuPOS
         '
-        Me.mnuPOS.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPOSVenta, Me.mnuPOS2024, Me.mnuPOSCortes, Me.mnuPOSReportes, Me.mnuPOSRutas, Me.mnuPOSConfig})
+        Me.mnuPOS.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPOSVenta, Me.mnuPOS2024, Me.mnuPOSTouch, Me.mnuPOSBridaza, Me.mnuPOSSelrolin, Me.mnuPOSZalnovik, Me.mnuPOSPedidos, Me.mnuPOSGartevik, Me.mnuPOSCortes, Me.mnuPOSReportes, Me.mnuPOSRutas, Me.mnuPOSConfig})
         Me.mnuPOS.Name = "mnuPOS"
         Me.mnuPOS.Text = "&Punto de Venta"
         '
@@ -271,6 +279,36 @@ Partial Class frmMenuPrincipal
         '
         Me.mnuPOS2024.Name = "mnuPOS2024"
         Me.mnuPOS2024.Text = "Venta &2024"
+        '
+        'mnuPOSTouch
+        '
+        Me.mnuPOSTouch.Name = "mnuPOSTouch"
+        Me.mnuPOSTouch.Text = "Venta &táctil"
+        '
+        'mnuPOSBridaza
+        '
+        Me.mnuPOSBridaza.Name = "mnuPOSBridaza"
+        Me.mnuPOSBridaza.Text = "Venta 19 &Hnos"
+        '
+        'mnuPOSSelrolin
+        '
+        Me.mnuPOSSelrolin.Name = "mnuPOSSelrolin"
+        Me.mnuPOSSelrolin.Text = "Venta &Selrolin"
+        '
+        'mnuPOSZalnovik
+        '
+        Me.mnuPOSZalnovik.Name = "mnuPOSZalnovik"
+        Me.mnuPOSZalnovik.Text = "Venta &Zalnovik"
+        '
+        'mnuPOSPedidos
+        '
+        Me.mnuPOSPedidos.Name = "mnuPOSPedidos"
+        Me.mnuPOSPedidos.Text = "&Pedidos"
+        '
+        'mnuPOSGartevik
+        '
+        Me.mnuPOSGartevik.Name = "mnuPOSGartevik"
+        Me.mnuPOSGartevik.Text = "&Gartevik (entrega de material)"
         '
         'mnuPOSCortes
         '
@@ -356,7 +394,7 @@ Partial Class frmMenuPrincipal
         '
         'mnuPOSRutas
         '
-        Me.mnuPOSRutas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPOSRutasAsignar, Me.mnuPOSRutasAbiertas, Me.mnuPOSAsignacion, Me.mnuPOSHistorico, Me.mnuPOSVendedores})
+        Me.mnuPOSRutas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPOSRutasAsignar, Me.mnuPOSRutasAbiertas, Me.mnuPOSAsignacion, Me.mnuPOSHistorico, Me.mnuPOSVendedores, Me.mnuPOSSoldelin, Me.mnuPOSReporteVendedor})
         Me.mnuPOSRutas.Name = "mnuPOSRutas"
         Me.mnuPOSRutas.Text = "Rutas y c&obranza"
         '
@@ -384,6 +422,16 @@ Partial Class frmMenuPrincipal
         '
         Me.mnuPOSVendedores.Name = "mnuPOSVendedores"
         Me.mnuPOSVendedores.Text = "&Vendedores"
+        '
+        'mnuPOSSoldelin
+        '
+        Me.mnuPOSSoldelin.Name = "mnuPOSSoldelin"
+        Me.mnuPOSSoldelin.Text = "Rutas y cobranza Soldelin"
+        '
+        'mnuPOSReporteVendedor
+        '
+        Me.mnuPOSReporteVendedor.Name = "mnuPOSReporteVendedor"
+        Me.mnuPOSReporteVendedor.Text = "Cobranza por vendedor"
         '
         'mnuPOSConfig
         '
@@ -674,6 +722,14 @@ Partial Class frmMenuPrincipal
     Friend WithEvents mnuPOS As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuPOSVenta As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuPOS2024 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSTouch As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSBridaza As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSSelrolin As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSZalnovik As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSPedidos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSGartevik As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSSoldelin As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPOSReporteVendedor As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuPOSCortes As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuPOSCorteY As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuPOSCorteY2019 As System.Windows.Forms.ToolStripMenuItem

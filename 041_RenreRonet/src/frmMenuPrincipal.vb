@@ -56,6 +56,46 @@ Public Class frmMenuPrincipal
         POS.Mostrar2018()
     End Sub
 
+    ' The other sale screens of 012 (692-697): the touch POS, whose screen Conf.ini [DATOS] picks (COMANDA/COMANDA2
+    ' tables, SYSALOR2, TOUCH1366, TOUCH2018, else frmPosTouch), the 19 Hnos POS (Bridaza), Selrolin, Zalnovik, the
+    ' orders POS and Gartevik's hand-out of material.
+
+    Private Sub mnuPOSTouch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSTouch.Click
+        If Not Acceso.Acceso(692, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.PosTouch()
+    End Sub
+
+    Private Sub mnuPOSBridaza_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSBridaza.Click
+        If Not Acceso.Acceso(693, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.Bridaza()
+    End Sub
+
+    Private Sub mnuPOSSelrolin_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSSelrolin.Click
+        If Not Acceso.Acceso(694, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.Selrolin()
+    End Sub
+
+    Private Sub mnuPOSZalnovik_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSZalnovik.Click
+        If Not Acceso.Acceso(695, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.Zalnovik()
+    End Sub
+
+    Private Sub mnuPOSPedidos_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSPedidos.Click
+        If Not Acceso.Acceso(696, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.Pedidos()
+    End Sub
+
+    Private Sub mnuPOSGartevik_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSGartevik.Click
+        If Not Acceso.Acceso(697, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS
+        POS.Gartevik()
+    End Sub
+
     ' 012 cuts and cash, with the permissions the POS screens ask for the same buttons (662 Y cut, 657 Z cut, 656 cash
     ' movements); the cut form follows Conf.ini (QUANOLIA, ALTALIX) as in clsPOS. POS reports, routes and setup use
     ' 674-688; the report leaves of the notes list tree (MENUS, SECCION POS) 676, 678 and 689-691.
@@ -171,6 +211,20 @@ Public Class frmMenuPrincipal
     Private Sub mnuPOSVendedores_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSVendedores.Click
         If Not Acceso.Acceso(685, True, "") Then Exit Sub
         Dim Forma As New clsPOS.frmCatalogoUsuarios
+        Forma.Show()
+    End Sub
+
+    ' Soldelin's routes and collections menu (698) and the collections by seller (699).
+
+    Private Sub mnuPOSSoldelin_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSSoldelin.Click
+        If Not Acceso.Acceso(698, True, "") Then Exit Sub
+        Dim Forma As New clsPOS.frmMenuSoldelin
+        Forma.Show()
+    End Sub
+
+    Private Sub mnuPOSReporteVendedor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSReporteVendedor.Click
+        If Not Acceso.Acceso(699, True, "") Then Exit Sub
+        Dim Forma As New clsPOS.frmReporteVendedor
         Forma.Show()
     End Sub
 
