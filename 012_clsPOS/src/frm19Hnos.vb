@@ -331,7 +331,7 @@ Public Class frm19Hnos
         ' The catalog index is stored in Tag so the click handler can find the product in
         ' Catalogo.
         oBotonInv(intIndice).Tag = intIndice
-        oBotonInv(intIndice).Image = Image.FromFile(Imagen)
+        oBotonInv(intIndice).Image = Image.FromFile(Imagen.Replace("\", IO.Path.DirectorySeparatorChar))
         oBotonInv(intIndice).ImageAlign = ContentAlignment.TopCenter
         oBotonInv(intIndice).TextAlign = ContentAlignment.BottomCenter
         oBotonInv(intIndice).Visible = True

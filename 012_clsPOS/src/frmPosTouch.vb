@@ -458,7 +458,7 @@ Public Class frmPosTouch
         oBotonInv(intIndice).Text = Catalogo(intIndice).Descripción
         ' The Tag holds the catalog index that EventoInv reads back.
         oBotonInv(intIndice).Tag = intIndice
-        oBotonInv(intIndice).Image = Image.FromFile(RutaImagen)
+        oBotonInv(intIndice).Image = Image.FromFile(RutaImagen.Replace("\", IO.Path.DirectorySeparatorChar))
         oBotonInv(intIndice).ImageAlign = ContentAlignment.TopCenter
         oBotonInv(intIndice).TextAlign = ContentAlignment.BottomCenter
         oBotonInv(intIndice).Visible = True

@@ -396,7 +396,7 @@ Public Class frmSysalor2
         ' The tag is the Catalogo index that EventoInv reads back. Catalogo must not be reloaded
         ' without rebuilding these buttons.
         oBotonInv(intIndice).Tag = intIndice
-        oBotonInv(intIndice).Image = Image.FromFile(Imagen)
+        oBotonInv(intIndice).Image = Image.FromFile(Imagen.Replace("\", IO.Path.DirectorySeparatorChar))
         oBotonInv(intIndice).ImageAlign = ContentAlignment.TopCenter
         oBotonInv(intIndice).TextAlign = ContentAlignment.BottomCenter
         oBotonInv(intIndice).Visible = True

@@ -372,7 +372,7 @@ Public Class frmZalnovik
         oBotonInv(intIndice).Text = Catalogo(intIndice).Descripción
         ' The Tag is the Catalogo index that EventoInv reads back.
         oBotonInv(intIndice).Tag = intIndice
-        oBotonInv(intIndice).Image = Image.FromFile(File)
+        oBotonInv(intIndice).Image = Image.FromFile(File.Replace("\", IO.Path.DirectorySeparatorChar))
         oBotonInv(intIndice).ImageAlign = ContentAlignment.TopCenter
         oBotonInv(intIndice).TextAlign = ContentAlignment.BottomCenter
         oBotonInv(intIndice).Visible = True
