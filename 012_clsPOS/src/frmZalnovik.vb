@@ -194,7 +194,7 @@ Public Class frmZalnovik
         oBoton(intIndice).Text = strCaption(intIndice)
         ' Each line has two images in \Imagen: "<name>bn.png" when not selected and "<name>.png"
         ' when selected.
-        oBoton(intIndice).Image = Image.FromFile(AppPath() & "\Imagen\" + ImagenLinea(intIndice) & "bn.png")
+        oBoton(intIndice).Image = Image.FromFile((AppPath() & "\Imagen\" + ImagenLinea(intIndice) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
         oBoton(intIndice).TextAlign = ContentAlignment.TopCenter
         oBoton(intIndice).BackColor = Color.White
         panelTop.Controls.Add(oBoton(intIndice))
@@ -209,7 +209,7 @@ Public Class frmZalnovik
     ''' </summary>
     Private Sub TodosBN()
         For I = 0 To UBound(ImagenLinea)
-            oBoton(I).Image = Image.FromFile(AppPath() & "\Imagen\" + ImagenLinea(I) & "bn.png")
+            oBoton(I).Image = Image.FromFile((AppPath() & "\Imagen\" + ImagenLinea(I) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Next
     End Sub
 
@@ -218,7 +218,7 @@ Public Class frmZalnovik
     ''' </summary>
     Private Sub CargaVerdura(ByVal Linea As String, ByVal Imagen As String)
         IconoLinea = "1a"
-        oBoton(0).Image = Image.FromFile(AppPath() & "\Imagen\" + Imagen & ".png")
+        oBoton(0).Image = Image.FromFile((AppPath() & "\Imagen\" + Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
 
         grid.Rows.Clear()
 
@@ -281,7 +281,7 @@ Public Class frmZalnovik
         Linea = sender.tag
 
         For I = 0 To UBound(ImagenLinea)
-            If Linea = strTag(I) Then Imagen = ImagenLinea(I) : oBoton(I).Image = Image.FromFile(AppPath() & "\Imagen\" + Imagen & ".png") : Exit For
+            If Linea = strTag(I) Then Imagen = ImagenLinea(I) : oBoton(I).Image = Image.FromFile((AppPath() & "\Imagen\" + Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar)) : Exit For
         Next
 
         intLeft = Inc

@@ -13,7 +13,7 @@ Public Class UserControl1
             auxImagen = value
             ' auxImagen is set before loading, so if FromFile throws, Imagen still returns the new
             ' path.
-            btn.Image = Image.FromFile(auxImagen)
+            btn.Image = Image.FromFile(auxImagen.Replace("\", IO.Path.DirectorySeparatorChar))
         End Set
     End Property
 
