@@ -61,4 +61,43 @@ Public Class VentaPOS2024Tests
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM PARTIDAS")))
         Assert.Equal(0.0, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor)
     End Sub
+    ' 012.46: a customer's sale earns the points of its lines (INVENTARIO.NUMLIBRE1 per cent of the price) with
+    ' Conf.ini ACUMULA, on the customer and on the note; a walk-in sale (MOSTR) earns none.
+    <Fact>
+    Public Sub VentaAClienteConAcumula_SumaPuntosAlClienteYALaNota()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACUMULA", "True")
+        Using Cn As New SqlConnection(Base.Cadena)
+            Cn.Open()
+            Call New SqlCommand("UPDATE INVENTARIO SET NUMLIBRE1=10", Cn).ExecuteNonQuery()
+            Call New SqlCommand("INSERT INTO CLIENTES (CLAVE, NOMBRE, CREDITO, PUNTOS, PRECIO) VALUES ('C001', 'JUAN PEREZ', 1, 5, 1)", Cn).ExecuteNonQuery()
+        End Using
+        Dim POS As New Global.clsPOS.clsPOS
+        BaseDePrueba.CerrandoMensajes(Sub() POS.Mostrar2018())
+        Application.DoEvents()
+        Dim f As Form = Application.OpenForms.OfType(Of Global.clsPOS.frmPOS2024)().Last()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "C001"
+        Dim Avanza As MethodInfo = f.GetType().GetMethod("txtCodigo_Avanza", BindingFlags.Instance Or BindingFlags.NonPublic)
+        For Each Codigo As String In {"CAFE01", "AZUC02"}
+            Control(Of BigText.UserControl1)(f, "txtCodigo").Texto = Codigo
+            Avanza.Invoke(f, Nothing)
+        Next
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each Otra As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If TypeOf Otra Is Global.clsPOS.frmPantallaCobroNormal Then
+                                               DirectCast(Otra.GetType().GetProperty("btnAceptar", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Otra), Button).PerformClick()
+                                           ElseIf Otra.Modal Then
+                                               Otra.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            f.GetType().GetMethod("Pagar", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)
+        End Using
+
+        ' 10% of 116 and of 35 on top of the 5 the customer had.
+        Assert.Equal("C001", CStr(Base.Escalar("SELECT CLIENTE FROM CABEZAS WHERE STATUS='A'")))
+        Assert.Equal(15.1, CDbl(Base.Escalar("SELECT PUNTOS FROM CABEZAS WHERE STATUS='A'")), 2)
+        Assert.Equal(20.1, CDbl(Base.Escalar("SELECT PUNTOS FROM CLIENTES WHERE CLAVE='C001'")), 2)
+    End Sub
 End Class

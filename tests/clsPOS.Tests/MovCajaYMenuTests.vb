@@ -1,0 +1,60 @@
+Imports Xunit
+
+' The cash movement capture (frmIngresosEgresos, from the POS "Movs caja" buttons and the income list) and the sale
+' screens the main menu opens through clsPOS.
+Public Class MovCajaYMenuTests
+    Implements IDisposable
+
+    Private ReadOnly Base As New BaseDePrueba
+
+    Public Sub New()
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "USUARIO", "ADMIN")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "IMPRESORAPOS", "TICKETS")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+            F.Close()
+        Next
+    End Sub
+
+    Private Shared Function Control(Of T As Windows.Forms.Control)(ByVal f As Form, ByVal nombre As String) As T
+        Return DirectCast(f.Controls.Find(nombre, True)(0), T)
+    End Function
+
+    ' 019.4: a withdrawal is saved negative and its slip (ImprimeMovCaja) prints its concept and amount.
+    <Fact>
+    Public Sub Retiro_GrabaElMovimientoEImprimeSuComprobante()
+        Dim f As New Global.clsPOS.frmIngresosEgresos
+        f.Show()
+        Control(Of TextBox)(f, "txtConcepto").Text = "pago de luz"
+        Control(Of TextBox)(f, "txtMonto").Text = "150"
+        Dim Texto As String = TextoImpreso(Sub() Control(Of Button)(f, "btnAceptar").PerformClick())
+        Assert.Equal(-150.0, CDbl(Base.Escalar("SELECT IMPORTE FROM INGRESOS_EGRESOS WHERE CONCEPTO='PAGO DE LUZ'")), 2)
+        Assert.Contains("CONCEPTO", Texto)
+        Assert.Contains("PAGO DE LUZ", Texto)
+        Assert.Contains("-150", Texto)
+    End Sub
+
+    ' With no concept the capture says so and saves nothing.
+    <Fact>
+    Public Sub SinConcepto_NoGrabaNada()
+        Dim f As New Global.clsPOS.frmIngresosEgresos
+        f.Show()
+        Control(Of TextBox)(f, "txtMonto").Text = "150"
+        Assert.True(BaseDePrueba.CerrandoMensajes(Sub() Control(Of Button)(f, "btnAceptar").PerformClick()) > 0)
+        Assert.Equal(0, CInt(Base.Escalar("SELECT COUNT(*) FROM INGRESOS_EGRESOS")))
+    End Sub
+
+    ' The 19 Hnos touch POS (Punto de Venta › Venta 19 Hnos, clsPOS.Bridaza) is frm19Hnos, whose Pedidos button shows
+    ' its orders browser.
+    <Fact>
+    Public Sub Bridaza_AbreElPOS19Hnos()
+        Using Cn As New SqlClient.SqlConnection(Base.Cadena)
+            Cn.Open()
+            Call New SqlClient.SqlCommand("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('ABARROTES', 1, '', 'ABARROTES')", Cn).ExecuteNonQuery()
+        End Using
+        Call New Global.clsPOS.clsPOS().Bridaza()
+        Assert.Single(Application.OpenForms.OfType(Of Global.clsPOS.frm19Hnos)())
+    End Sub
+End Class
