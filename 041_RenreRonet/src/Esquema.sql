@@ -1679,6 +1679,9 @@ FROM CLIENTES;
 -- The suppliers under the name 009 frmDetalleAnalisis (supplier analysis) reads them by.
 CREATE VIEW PROVEDORES AS
 SELECT CLAVE, NOMBRE, SALDO FROM PROVEEDORES;
+-- The notes' loyalty points under the name 019's tickets read them by (Conf.ini [DatosTicket] ACUMULA).
+CREATE VIEW CABEZA AS
+SELECT ID, PUNTOS FROM CABEZAS;
 -- Supplier catalogue grid (015 frmCatalogoProveedores, frmAyudaProveedores; key CLAVE)
 CREATE VIEW VISTA_PROVEEDORES AS
 SELECT CLAVE, NOMBRE, RFC, CALLE, NO_EXT, COLONIA, MUNICIPIO, ESTADO, CP, TELEFONO1, EMAIL, LIM_CREDITO, DIAS_CREDITO, SALDO
