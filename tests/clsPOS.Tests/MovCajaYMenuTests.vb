@@ -57,4 +57,26 @@ Public Class MovCajaYMenuTests
         Call New Global.clsPOS.clsPOS().Bridaza()
         Assert.Single(Application.OpenForms.OfType(Of Global.clsPOS.frm19Hnos)())
     End Sub
+    ' 012.38: Soldelin's Consultas/Abonar (frmConsultarAbonar) lists a route's open charges with up to three payments
+    ' beside each and the balance left.
+    <Fact>
+    Public Sub ConsultarAbonar_MuestraCargosYAbonosDeLaRuta()
+        Using Cn As New SqlClient.SqlConnection(Base.Cadena)
+            Cn.Open()
+            For Each Sql As String In {"INSERT INTO ZONA (ZONA) VALUES ('RUTA NORTE')",
+                                       "INSERT INTO CLIENTES (CLAVE, NOMBRE) VALUES ('C001', 'JUAN PEREZ')",
+                                       "INSERT INTO CXC (FECHA, VENDEDOR, CONCEPTO, CLIENTE, REFERENCIA, CARGO, MOVIMIENTO, TCARGO, SALDADO) VALUES ('20260301', '1', 'VENTA', 'C001', 'T-7', 500, 500, 1, 0)",
+                                       "INSERT INTO CXC (FECHA, VENDEDOR, CONCEPTO, CLIENTE, REFERENCIA, ABONO, MOVIMIENTO, TABONO) VALUES ('20260305', '1', 'ABONO', 'C001', 'T-7', 200, -200, 1)"}
+                Call New SqlClient.SqlCommand(Sql, Cn).ExecuteNonQuery()
+            Next
+        End Using
+        Dim f As New Global.clsPOS.frmConsultarAbonar
+        f.Show()
+        Control(Of ComboBox)(f, "cboRuta").SelectedIndex = 1
+        Control(Of Button)(f, "btnMostrar").PerformClick()
+        Dim Grid As DataGridView = Control(Of DataGridView)(f, "Grid")
+        Assert.Equal("JUAN PEREZ", CStr(Grid.Item("CLIENTE", 0).Value))
+        Assert.Equal(200.0, CDbl(Grid.Item("ABONO1", 0).Value), 2)
+        Assert.Equal(300.0, CDbl(Grid.Item("SALDO", 0).Value), 2)
+    End Sub
 End Class
