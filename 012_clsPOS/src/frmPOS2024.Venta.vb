@@ -126,6 +126,8 @@ Partial Public Class frmPOS2024
                 cmdDir.Parameters.AddWithValue("@ID", ID)
                 cmdDir.ExecuteNonQuery()
             End If
+            ' A customer's sale (not MOSTR) earns its loyalty points with Conf.ini ACUMULA, the points the cancel paths take back.
+            If ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "ACUMULA", False) Then AcumulaPuntosAtomicoAbonos(rngCabeza("CLIENTE").ToString, ID, 1, 0, Conn, Trans)
             Trans.Commit()
             Conn.Close()
         Catch ex As Exception

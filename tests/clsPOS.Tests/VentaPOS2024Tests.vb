@@ -94,4 +94,35 @@ Public Class VentaPOS2024Tests
         Assert.Equal("LUZ CFE 4455", CStr(Base.Escalar("SELECT PARTIDAS.OBSERVACIONES FROM PARTIDAS INNER JOIN INVENTARIO ON INVENTARIO.CODIGO = PARTIDAS.CODIGO WHERE PARTIDAS.CODIGO='SERV'")))
         Assert.Equal("POS-" & CStr(Base.Escalar("SELECT FOLIO FROM CABEZAS")), CStr(Base.Escalar("SELECT REFERENCIA FROM INGRESOS_EGRESOS WHERE CONCEPTO='EFECT'")))
     End Sub
+
+    ' 012.46: a customer's sale earns the points of its lines (INVENTARIO.NUMLIBRE1 per cent of the price) with
+    ' Conf.ini ACUMULA, on the customer and on the note; a walk-in sale (MOSTR) earns none.
+    <Fact>
+    Public Sub VentaAClienteConAcumula_SumaPuntosAlClienteYALaNota()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACUMULA", "True")
+        Using Cn As New SqlConnection(Base.Cadena)
+            Cn.Open()
+            Call New SqlCommand("UPDATE INVENTARIO SET NUMLIBRE1=10", Cn).ExecuteNonQuery()
+            Call New SqlCommand("INSERT INTO CLIENTES (CLAVE, NOMBRE, CREDITO, PUNTOS, PRECIO) VALUES ('C001', 'JUAN PEREZ', 1, 5, 1)", Cn).ExecuteNonQuery()
+        End Using
+        Dim POS As New Global.clsPOS.clsPOS
+        BaseDePrueba.CerrandoMensajes(Sub() POS.Mostrar2018())
+        Application.DoEvents()
+        Dim f As Form = Application.OpenForms.OfType(Of Global.clsPOS.frmPOS2024)().Last()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "C001"
+        Dim Avanza As MethodInfo = f.GetType().GetMethod("txtCodigo_Avanza", BindingFlags.Instance Or BindingFlags.NonPublic)
+        For Each Codigo As String In {"CAFE01", "AZUC02"}
+            Control(Of BigText.UserControl1)(f, "txtCodigo").Texto = Codigo
+            Avanza.Invoke(f, Nothing)
+        Next
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each Otra As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If TypeOf Otra Is Global.clsPOS.frmPantallaCobroNormal Then
+                                               DirectCast(Otra.GetType().GetProperty("btnAceptar", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Otra), Button).PerformClick()
+                                           ElseIf Otra.Modal Then
+                                               Otra.Close()
+                                           End If
+                                       Next
+                                   End Sub
 End Class
