@@ -125,4 +125,13 @@ Public Class VentaPOS2024Tests
                                            End If
                                        Next
                                    End Sub
+            Reloj.Start()
+            f.GetType().GetMethod("Pagar", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)
+        End Using
+
+        ' 10% of 116 and of 35 on top of the 5 the customer had.
+        Assert.Equal("C001", CStr(Base.Escalar("SELECT CLIENTE FROM CABEZAS WHERE STATUS='A'")))
+        Assert.Equal(15.1, CDbl(Base.Escalar("SELECT PUNTOS FROM CABEZAS WHERE STATUS='A'")), 2)
+        Assert.Equal(20.1, CDbl(Base.Escalar("SELECT PUNTOS FROM CLIENTES WHERE CLAVE='C001'")), 2)
+    End Sub
 End Class
