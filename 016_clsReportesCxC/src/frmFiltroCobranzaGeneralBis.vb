@@ -265,7 +265,8 @@ Public Class frmFiltroCobranzaGeneralBis
 
     Private Sub tmrClose_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrClose.Tick
         Me.tmrClose.Enabled = False
-        Me.Close()
+        ' Mono ends the modal loop of a hidden form only when it is closed while shown: shown again, then closed.
+        Me.Show() : Me.Close()
     End Sub
 
     Private Sub txtClienteIni_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtClienteIni.Load

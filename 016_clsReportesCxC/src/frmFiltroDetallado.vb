@@ -219,7 +219,8 @@ Public Class frmFiltroDetallado
     ''' </summary>
     Private Sub tmrClose_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrClose.Tick
         tmrClose.Enabled = False
-        Me.Close()
+        ' Mono ends the modal loop of a hidden form only when it is closed while shown: shown again, then closed.
+        Me.Show() : Me.Close()
     End Sub
 
     Private Sub txtCliente_txtLostFocus() Handles txtCliente.txtLostFocus

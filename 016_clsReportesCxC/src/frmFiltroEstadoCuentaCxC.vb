@@ -201,7 +201,8 @@ Public Class frmFiltroEstadoCuentaCxC
 
     Private Sub tmrClose_Tick(sender As System.Object, e As System.EventArgs) Handles tmrClose.Tick
         tmrClose.Enabled = False
-        Me.Close()
+        ' Mono ends the modal loop of a hidden form only when it is closed while shown: shown again, then closed.
+        Me.Show() : Me.Close()
     End Sub
 
     Private Sub frmFiltroEstadoCuentaBis_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress

@@ -244,6 +244,7 @@ Public Class frmFiltroEstadoCuenta
     Private Sub tmrClose_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrClose.Tick
         ' Disabled first so Close runs only once.
         tmrClose.Enabled = False
-        Me.Close()
+        ' Mono ends the modal loop of a hidden form only when it is closed while shown: shown again, then closed.
+        Me.Show() : Me.Close()
     End Sub
 End Class

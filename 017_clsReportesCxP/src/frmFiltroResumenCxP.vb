@@ -271,6 +271,7 @@ Public Class frmFiltroResumenCxP
     Private Sub tmrClose_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrClose.Tick
         ' The timer is turned off first so the tick closes the form only once.
         tmrClose.Enabled = False
-        Me.Close()
+        ' Mono ends the modal loop of a hidden form only when it is closed while shown: shown again, then closed.
+        Me.Show() : Me.Close()
     End Sub
 End Class
