@@ -96,7 +96,7 @@ Partial Public Class frmPedidos
         Else
             Calcular.IEPS = Val(Grid.Item(Grid.Columns("%IEPS").Index, Renglon).Value)
         End If
-        Resultados = Calcular.Calculos
+        Resultados = Calcular.CalculosPOS
         Grid.Item(Grid.Columns("PREC_DESC").Index, Renglon).Value = Resultados.PrecioConDesc
         Grid.Item(Grid.Columns("SUBTOTAL").Index, Renglon).Value = Resultados.Subtotal
         Grid.Item(Grid.Columns("DESCUENTO").Index, Renglon).Value = Resultados.Descuentos
