@@ -227,6 +227,8 @@ Partial Public Class frmFacturas
         Contador = Grid.Rows.Count - 1
         ' Rows.Add(count) throws for a count below 1, so the query must return at least one line
         ' before this call.
+        ' Mono gives the rows no cell of a column added after them: the linked lines' ID and REF columns come first.
+        If Grid.Columns("ID") Is Nothing Then Grid.Columns.Add("ID", "ID") : Grid.Columns.Add("REF", "REF")
         Grid.Rows.Add(tabla.Rows.Count)
         Dim Forma_pago As String = ""
         For i As Integer = 0 To tabla.Rows.Count - 1

@@ -140,6 +140,8 @@ Partial Public Class frmFacturasVidrios
         ' Colocamos la longitud del Datagrid
         UltimaFila = Grid.Rows.Count - 1
 
+        ' Mono gives the rows no cell of a column added after them: the linked lines' ID and REF columns come first.
+        If Grid.Columns("ID") Is Nothing Then Grid.Columns.Add("ID", "ID") : Grid.Columns.Add("REF", "REF")
         Grid.Rows.Add(tabla.Rows.Count)
 
 

@@ -101,6 +101,8 @@ Partial Public Class frmRemisiones
         Dim LastRow As Integer = Grid.Rows.Count - 1
         Dim i As Integer
 
+        ' Mono gives the rows no cell of a column added after them: the linked lines' ID and REF columns come first.
+        If Grid.Columns("ID") Is Nothing Then Grid.Columns.Add("ID", "ID") : Grid.Columns.Add("REF", "REF")
         Grid.Rows.Add(tabla.Rows.Count)
 
         For i = 0 To tabla.Rows.Count - 1

@@ -35,6 +35,8 @@ Partial Public Class frmRemisiones20
         ' so every index used below exists. For example, a grid with 3 rows and a table of 2 gets
         ' rows 2 and 3 filled, leaving 5 rows.
         Renglon = Grid.Rows.Count - 1
+        ' Mono gives the rows no cell of a column added after them: the linked lines' ID and REF columns come first.
+        If Grid.Columns("ID") Is Nothing Then Grid.Columns.Add("ID", "ID") : Grid.Columns.Add("REF", "REF")
         Grid.Rows.Add(tabla.Rows.Count)
 
         For i = 0 To tabla.Rows.Count - 1

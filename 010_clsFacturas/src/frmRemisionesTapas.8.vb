@@ -14,6 +14,8 @@ Partial Public Class frmRemisionesTapas
             ' table lines, lines go to rows 4, 5 and 6.
             Dim iRow As Integer = Grid.Rows.Count - 1
             Dim Umed As String
+            ' Mono gives the rows no cell of a column added after them: the linked lines' ID and REF columns come first.
+            If Grid.Columns("ID") Is Nothing Then Grid.Columns.Add("ID", "ID") : Grid.Columns.Add("REF", "REF")
             Grid.Rows.Add(tabla.Rows.Count)
 
             For I = 0 To tabla.Rows.Count - 1
