@@ -11,6 +11,40 @@ Public Class frmNCDirecta
     Dim IVAReal As Double
     Dim TotalReal As Double
 
+    ''' <summary>
+    ''' The document the note is applied to (008 frmListadoCxC passes the selected row's REFERENCIA): the invoice
+    ''' or delivery note of that reference fills the amount boxes the percentage works on.
+    ''' </summary>
+    Public Property Referencia() As String
+        Get
+            Return txtReferencia.Texto
+        End Get
+        Set(ByVal value As String)
+            txtReferencia.Texto = value
+            Dim Con As New clsConexiones.clsConexiones
+            Dim Cn As New SqlConnection
+            If Not Con.Conexion(Cn) Then Exit Property
+            Dim Dt As DataTable = frmFacturaRemisiones.LeerSQLParametros("SELECT SUBTOTAL_DESP_DESC, DESCUENTO_MONTO, IVA, IEPS, TOTAL FROM FACTURAS_CAB WHERE REFERENCIA=@P0 AND STATUS<>'C' UNION ALL SELECT SUBTOTAL_DESP_DESC, DESCUENTO_MONTO, IVA, IEPS, TOTAL FROM REMISIONES_CAB WHERE REFERENCIA=@P0 AND STATUS<>'C'", Cn, value)
+            Cn.Close()
+            If Dt.Rows.Count = 0 Then Exit Property
+            txtSubTotal.Valor = Dt(0)("SUBTOTAL_DESP_DESC")
+            txtDescuento.Valor = Dt(0)("DESCUENTO_MONTO")
+            txtIVA.Valor = Dt(0)("IVA")
+            txtIEPS.Valor = Dt(0)("IEPS")
+            txtTotal.Valor = Dt(0)("TOTAL")
+        End Set
+    End Property
+
+    ''' <summary>The amount to credit (008 frmListadoCxC passes the reference's balance).</summary>
+    Public Property Monto() As Double
+        Get
+            Return txtMonto.Valor
+        End Get
+        Set(ByVal value As Double)
+            txtMonto.Valor = value
+        End Set
+    End Property
+
     Private Sub btnAceptar_Click(sender As System.Object, e As System.EventArgs) Handles btnAceptar.Click
         If cboSerie.SelectedIndex = -1 Then
             MsgBox("Debes seleccionar la serie de la Nota de crédito.", MsgBoxStyle.Information)
