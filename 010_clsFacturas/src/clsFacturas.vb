@@ -216,7 +216,8 @@ Public Class clsFacturas
     End Sub
 
     Public Sub FacturaDia()
-
+        Dim frmFactDia As New frmFacturaDia
+        frmFactDia.Show()
     End Sub
 
     Sub New()

@@ -87,6 +87,7 @@ Partial Class frmListadoFacturas
         Me.btnCedula = New System.Windows.Forms.Button()
         Me.btnResumen = New System.Windows.Forms.Button()
         Me.ToolBarButton12 = New System.Windows.Forms.ToolBarButton()
+        Me.ToolBarButton13 = New System.Windows.Forms.ToolBarButton()
         Me.Panel4.SuspendLayout()
         CType(Me.gridAux, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -731,7 +732,7 @@ Partial Class frmListadoFacturas
         '
         'ToolBar1
         '
-        Me.ToolBar1.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.ToolBarButton1, Me.ToolBarButton2, Me.ToolBarButton3, Me.ToolBarButton4, Me.ToolBarButton7, Me.ToolBarButton8, Me.ToolBarButton6, Me.ToolBarButton10, Me.ToolBarButton5, Me.ToolBarButton9, Me.FACTURAPERIODO, Me.ToolBarButton11, Me.ToolBarButton12})
+        Me.ToolBar1.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.ToolBarButton1, Me.ToolBarButton2, Me.ToolBarButton3, Me.ToolBarButton4, Me.ToolBarButton7, Me.ToolBarButton8, Me.ToolBarButton6, Me.ToolBarButton10, Me.ToolBarButton5, Me.ToolBarButton9, Me.FACTURAPERIODO, Me.ToolBarButton11, Me.ToolBarButton12, Me.ToolBarButton13})
         Me.ToolBar1.DropDownArrows = True
         Me.ToolBar1.ImageList = Me.ImageList1
         Me.ToolBar1.Location = New System.Drawing.Point(0, 0)
@@ -875,6 +876,13 @@ Partial Class frmListadoFacturas
         Me.ToolBarButton12.Name = "ToolBarButton12"
         Me.ToolBarButton12.Tag = "PEDIDO"
         '
+        'ToolBarButton13
+        '
+        Me.ToolBarButton13.ImageIndex = 15
+        Me.ToolBarButton13.Name = "ToolBarButton13"
+        Me.ToolBarButton13.Tag = "CFDI"
+        Me.ToolBarButton13.ToolTipText = "Listado de CFDI"
+        '
         'frmListadoFacturas
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -986,4 +994,5 @@ Partial Class frmListadoFacturas
     Friend WithEvents btnResumen As System.Windows.Forms.Button
     Friend WithEvents ToolBarButton11 As System.Windows.Forms.ToolBarButton
     Friend WithEvents ToolBarButton12 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton13 As System.Windows.Forms.ToolBarButton
 End Class

@@ -116,7 +116,13 @@ Public Class frmListadoFacturas
                 CFDI.ShowDialog()
                 CFDI = Nothing
             Case "COMP"
-
+                ' Look up the issued payment receipts, or create one from a receivable payment.
+                Dim Comp As New frmConsultaCompPago
+                Comp.ShowDialog()
+                If Comp.Ok Then
+                    Dim REP = Tardio("clsCFDI.clsTimbrado")
+                    If Comp.Nuevo Then REP.CreaComplementosCxC() Else REP.Listado()
+                End If
             Case "PAGOS"
                 Dim REP = Tardio("clsCFDI.clsTimbrado")
                 REP.CreaComplementos()

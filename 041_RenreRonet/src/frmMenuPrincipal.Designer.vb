@@ -41,6 +41,7 @@ Partial Class frmMenuPrincipal
         Me.mnuVtaPedidos = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuVtaCotizaciones = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuVtaNCDirecta = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuVtaFacturaDia = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuCompras = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuComCompras = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuComCompras20 = New System.Windows.Forms.ToolStripMenuItem()
@@ -190,7 +191,7 @@ Partial Class frmMenuPrincipal
         '
         'mnuVentas
         '
-        Me.mnuVentas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuVtaFacturas, Me.mnuVtaRemisiones, Me.mnuVtaDevoluciones, Me.mnuVtaPedidos, Me.mnuVtaCotizaciones, Me.mnuVtaNCDirecta})
+        Me.mnuVentas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuVtaFacturas, Me.mnuVtaRemisiones, Me.mnuVtaDevoluciones, Me.mnuVtaPedidos, Me.mnuVtaCotizaciones, Me.mnuVtaNCDirecta, Me.mnuVtaFacturaDia})
         Me.mnuVentas.Name = "mnuVentas"
         Me.mnuVentas.Text = "&Ventas"
         '
@@ -223,6 +224,11 @@ Partial Class frmMenuPrincipal
         '
         Me.mnuVtaNCDirecta.Name = "mnuVtaNCDirecta"
         Me.mnuVtaNCDirecta.Text = "Nota de crédito directa"
+        '
+        'mnuVtaFacturaDia
+        '
+        Me.mnuVtaFacturaDia.Name = "mnuVtaFacturaDia"
+        Me.mnuVtaFacturaDia.Text = "Factura del día"
         '
         'mnuCompras
         '
@@ -659,6 +665,7 @@ Partial Class frmMenuPrincipal
     Friend WithEvents mnuVtaPedidos As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuVtaCotizaciones As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuVtaNCDirecta As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuVtaFacturaDia As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCompras As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuComCompras As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuComCompras20 As System.Windows.Forms.ToolStripMenuItem

@@ -279,6 +279,13 @@ Public Class frmMenuPrincipal
         Ventas.NCDirecta()
     End Sub
 
+    ' 010 invoice of the day's delivery notes, with the permission of a new invoice.
+    Private Sub mnuVtaFacturaDia_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuVtaFacturaDia.Click
+        If Not Acceso.Acceso(851, True, "") Then Exit Sub
+        Dim Ventas As New clsFacturas.clsFacturas
+        Ventas.FacturaDia()
+    End Sub
+
     ' 008 receivables: the list of customers' balances and movements (its Reportes/Procesos tree opens the 016 reports
     ' and the 008 processes), the capture of charges and payments, and the 041 balance check from Herramientas.
     Private Sub mnuCxC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCxC.Click
