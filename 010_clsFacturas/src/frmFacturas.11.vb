@@ -227,8 +227,6 @@ Partial Public Class frmFacturas
         Contador = Grid.Rows.Count - 1
         ' Rows.Add(count) throws for a count below 1, so the query must return at least one line
         ' before this call.
-        ' Mono gives the rows no cell of a column added after them: the linked lines' ID and REF columns come first.
-        If Grid.Columns("ID") Is Nothing Then Grid.Columns.Add("ID", "ID") : Grid.Columns.Add("REF", "REF")
         Grid.Rows.Add(tabla.Rows.Count)
         Dim Forma_pago As String = ""
         For i As Integer = 0 To tabla.Rows.Count - 1
@@ -275,6 +273,7 @@ Partial Public Class frmFacturas
         ' PRECIO, %IEPS, %IVA and TIPO must already exist. Columns(name) returns Nothing for a
         ' missing column, and .Index then throws.
         If Grid.Columns("ID") Is Nothing Then
+            Grid.CancelEdit() ' Mono gives the new row still being edited no cell of a column added now
             Grid.Columns.Add("ID", "ID")
             Grid.Columns.Add("REF", "REF")
         End If

@@ -26,8 +26,6 @@ Partial Public Class frmFacturasFer
         ' Partidas is counted before the blank rows are added, so referenced lines start at the
         ' old Rows.Count - 1. With 3 rows and 2 source rows, the grid grows to 5 and rows 2 and 3
         ' are written.
-        ' Mono gives the rows no cell of a column added after them: the linked lines' ID and REF columns come first.
-        If Grid.Columns("ID") Is Nothing Then Grid.Columns.Add("ID", "ID") : Grid.Columns.Add("REF", "REF")
         Grid.Rows.Add(tabla.Rows.Count)
 
         Dim FormaPago As String = ""
@@ -76,6 +74,7 @@ Partial Public Class frmFacturasFer
         ' The ID and REF columns are created on the first referenced fill only. Later fills reuse
         ' them.
         If Grid.Columns("ID") Is Nothing Then
+            Grid.CancelEdit() ' Mono gives the new row still being edited no cell of a column added now
             Grid.Columns.Add("ID", "ID")
             Grid.Columns.Add("REF", "REF")
         End If

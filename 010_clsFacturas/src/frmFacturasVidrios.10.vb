@@ -140,8 +140,6 @@ Partial Public Class frmFacturasVidrios
         ' Colocamos la longitud del Datagrid
         UltimaFila = Grid.Rows.Count - 1
 
-        ' Mono gives the rows no cell of a column added after them: the linked lines' ID and REF columns come first.
-        If Grid.Columns("ID") Is Nothing Then Grid.Columns.Add("ID", "ID") : Grid.Columns.Add("REF", "REF")
         Grid.Rows.Add(tabla.Rows.Count)
 
 
@@ -208,6 +206,7 @@ Partial Public Class frmFacturasVidrios
 
 
         If Grid.Columns("ID") Is Nothing Then    'para que la columna id sólo se agreg una vez
+            Grid.CancelEdit() ' Mono gives the new row still being edited no cell of a column added now
             Grid.Columns.Add("ID", "ID")
             Grid.Columns.Add("REF", "REF") 'aqui paraque guarde la referencia en el datagrid 
         End If

@@ -172,8 +172,6 @@ Partial Public Class frmPedidos
         ' With user row adding on, Rows.Add inserts before the new-row placeholder. The first
         ' added row then takes the placeholder's old index, Rows.Count - 1.
         Dim CantRenglones As Integer = Grid.Rows.Count - 1
-        ' Mono gives the rows no cell of a column added after them: the linked lines' ID and REF columns come first.
-        If Grid.Columns("ID") Is Nothing Then Grid.Columns.Add("ID", "ID") : Grid.Columns.Add("REF", "REF")
         Grid.Rows.Add(tabla.Rows.Count)
         For ren As Integer = 0 To tabla.Rows.Count - 1
             Dim ID As Long = tabla(ren)("ID")
@@ -203,6 +201,7 @@ Partial Public Class frmPedidos
         ' The ID and REF columns are added together the first time, so the presence of ID stands
         ' for both.
         If Grid.Columns("ID") Is Nothing Then
+            Grid.CancelEdit() ' Mono gives the new row still being edited no cell of a column added now
             Grid.Columns.Add("ID", "ID")
             Grid.Columns.Add("REF", "REF")
         End If

@@ -101,8 +101,6 @@ Partial Public Class frmRemisiones
         Dim LastRow As Integer = Grid.Rows.Count - 1
         Dim i As Integer
 
-        ' Mono gives the rows no cell of a column added after them: the linked lines' ID and REF columns come first.
-        If Grid.Columns("ID") Is Nothing Then Grid.Columns.Add("ID", "ID") : Grid.Columns.Add("REF", "REF")
         Grid.Rows.Add(tabla.Rows.Count)
 
         For i = 0 To tabla.Rows.Count - 1
@@ -139,6 +137,7 @@ Partial Public Class frmRemisiones
         ' the source line ID and REF keeps the type, which later ties the line back to its quote
         ' or order.
         If Grid.Columns("ID") Is Nothing = True Then
+            Grid.CancelEdit() ' Mono gives the new row still being edited no cell of a column added now
             Grid.Columns.Add("ID", "ID")
             Grid.Columns.Add("REF", "REF")
         End If

@@ -35,8 +35,6 @@ Partial Public Class frmRemisiones20
         ' so every index used below exists. For example, a grid with 3 rows and a table of 2 gets
         ' rows 2 and 3 filled, leaving 5 rows.
         Renglon = Grid.Rows.Count - 1
-        ' Mono gives the rows no cell of a column added after them: the linked lines' ID and REF columns come first.
-        If Grid.Columns("ID") Is Nothing Then Grid.Columns.Add("ID", "ID") : Grid.Columns.Add("REF", "REF")
         Grid.Rows.Add(tabla.Rows.Count)
 
         For i = 0 To tabla.Rows.Count - 1
@@ -69,6 +67,7 @@ Partial Public Class frmRemisiones20
     Public Sub LLenaRenglonReferenciado(Ref As String, ID As Long, Renglon As Integer, Cantidad As Double, Codigo As String, Descripcion As String, Umed As String, Precio As Double, PrecioLista As Double, PDesc As Double, PIEPS As Double, PIVA As Double, Tipo As String)
         ' Si no existe la columna, la genera
         If Grid.Columns("ID") Is Nothing Then
+            Grid.CancelEdit() ' Mono gives the new row still being edited no cell of a column added now
             Grid.Columns.Add("ID", "ID")
             Grid.Columns.Add("REF", "REF")
         End If

@@ -14,8 +14,6 @@ Partial Public Class frmRemisionesTapas
             ' table lines, lines go to rows 4, 5 and 6.
             Dim iRow As Integer = Grid.Rows.Count - 1
             Dim Umed As String
-            ' Mono gives the rows no cell of a column added after them: the linked lines' ID and REF columns come first.
-            If Grid.Columns("ID") Is Nothing Then Grid.Columns.Add("ID", "ID") : Grid.Columns.Add("REF", "REF")
             Grid.Rows.Add(tabla.Rows.Count)
 
             For I = 0 To tabla.Rows.Count - 1
@@ -53,6 +51,7 @@ Partial Public Class frmRemisionesTapas
     Public Sub LLenaRenglonReferenciado(ByVal Ref As String, ByVal ID As Long, ByVal Renglon As Integer, ByVal Cantidad As Double, ByVal Codigo As String, ByVal Descripcion As String, ByVal Umed As String, ByVal Precio As Double, ByVal PrecioLista As Double, ByVal PDesc As Double, ByVal PIEPS As Double, ByVal PIVA As Double, ByVal Tipo As String)
         ' ID and REF are created together on first use, so checking ID alone stands for both.
         If Grid.Columns("ID") Is Nothing Then
+            Grid.CancelEdit() ' Mono gives the new row still being edited no cell of a column added now
             Grid.Columns.Add("ID", "ID")
             Grid.Columns.Add("REF", "REF")
         End If

@@ -14,8 +14,6 @@ Partial Public Class frmRemisionesVidrios
         ' Writing starts at the grid's last existing row and continues into the rows just added,
         ' one per source row.
         R = Grid.Rows.Count - 1
-        ' Mono gives the rows no cell of a column added after them: the linked lines' ID and REF columns come first.
-        If Grid.Columns("ID") Is Nothing Then Grid.Columns.Add("ID", "ID") : Grid.Columns.Add("REF", "REF")
         Grid.Rows.Add(tabla.Rows.Count)
 
         For fila = 0 To tabla.Rows.Count - 1
@@ -48,6 +46,7 @@ Partial Public Class frmRemisionesVidrios
         ' ID and REF are created together on the first linked fill, so checking ID alone tells
         ' whether REF exists too.
         If Grid.Columns("ID") Is Nothing Then
+            Grid.CancelEdit() ' Mono gives the new row still being edited no cell of a column added now
             Grid.Columns.Add("ID", "ID")
             Grid.Columns.Add("REF", "REF")
         End If
