@@ -229,7 +229,8 @@ Public Class VentasTests
 
         Acepta(f)
 
-        Assert.Equal(377.0, CDbl(Base.Escalar("SELECT TOTAL FROM PEDIDOS_CAB WHERE CLIENTE='1' AND DOCUMENTO='PED'")), 2)
+        ' Prices include VAT, as on an invoice: 10 x 2.5 + 2 x 150.
+        Assert.Equal(325.0, CDbl(Base.Escalar("SELECT TOTAL FROM PEDIDOS_CAB WHERE CLIENTE='1' AND DOCUMENTO='PED'")), 2)
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM PEDIDOS_PART")))
         Assert.Equal(10.0, CDbl(Base.Escalar("SELECT PENDXSURTIR FROM INVENTARIO WHERE CODIGO='TOR-01'")))
         Assert.Equal(100.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='TOR-01'")))
@@ -337,5 +338,80 @@ Public Class VentasTests
         Impreso.ReadXml(IO.Path.Combine(BaseDePrueba.Carpeta, "XML", "REMISIONES.xml"))
         Assert.Equal("FERRETERIA LA PAZ", CStr(Impreso.Tables("CABEZA").Rows(0)("NOMBRE")))
         Assert.Equal(2, Impreso.Tables("PARTIDAS").Rows.Count)
+    End Sub
+
+    ' 010.13 direct credit note, as 008's NC Directa opens it (Referencia, Monto): it gets the invoice's totals,
+    ' takes folio 1 of its concept and lowers the customer's balance.
+    <Fact>
+    Public Sub NCDirecta_SobreFactura_FolioUnoYBajaElSaldo()
+        Ejecuta("INSERT INTO FACTURAS_CAB (DOCUMENTO, SERIE, FOLIO, CLIENTE, REFERENCIA, FECHA, STATUS, SUBTOTAL_DESP_DESC, IVA, TOTAL) VALUES ('FAC', 'A', 1, '1', 'A-1', @Fecha, 'A', 1000, 160, 1160)", Date.Today)
+        Using Cn As New SqlConnection(Base.Cadena)
+            Cn.Open()
+            Dim Tr = Cn.BeginTransaction()
+            Call New Global.clsCxC.clsCxC().CreaMovimientoCxCAtomico(Cn, Tr, "FAC", "ADMIN", "1", "", Date.Today, Date.Today, True, 1160, "A-1", "FAC-1")
+            Tr.Commit()
+        End Using
+        Dim f As Object = New Global.clsFacturas.frmNCDirecta
+        f.Show()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        f.Referencia = "A-1"
+        f.Monto = 116
+        Assert.Equal(1160.0, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor)
+        Control(Of ComboBox)(f, "cboSerie").SelectedItem = "NC"
+        Control(Of RadioButton)(f, "optMonto").Checked = True
+        Control(Of ClassLibrary1.UserControl1)(f, "txtMontoIVA").Valor = 16
+        Control(Of ClassLibrary1.UserControl1)(f, "txtObservaciones").Texto = "BONIFICACION"
+
+        BaseDePrueba.CerrandoMensajes(Sub() Control(Of Button)(f, "btnAceptar").PerformClick())
+
+        Assert.Equal(1, CInt(Base.Escalar("SELECT FOLIO_CONCEPTO FROM CXC WHERE CONCEPTO='NC'")))
+        Assert.Equal(1044.0, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='1'")), 2)
+        Assert.Equal(2, CInt(Base.Escalar("SELECT FOLIO FROM CONCEPTOS_CXC WHERE CONCEPTO='NC'")))
+    End Sub
+
+    ' 010.21 linking an order into an invoice while the grid's new row is being edited: every row, the new
+    ' one too, gets a cell of the ID and REF columns the link adds (Mono paints the grid from those cells).
+    <Fact>
+    Public Sub Factura_EnlazaPedidoConRenglonEnEdicion_CadaRenglonTieneSusCeldas()
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Facturas
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmFacturas = Abierta(Of Global.clsFacturas.frmFacturas)()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        Dispara(f, "txtCliente_txtLostFocus")
+        Dim Grid As DataGridView = Control(Of DataGridView)(f, "Grid")
+        Grid.CurrentCell = Grid("CANTIDAD", 0)
+        Grid.BeginEdit(True)
+        Dim Lineas As New DataTable
+        For Each Columna In {"ID", "CANTIDAD", "PRECIO", "%DESCTO", "%IEPS", "%IVA"}
+            Lineas.Columns.Add(Columna, GetType(Double))
+        Next
+        For Each Columna In {"CODIGO", "DESCRIPCION", "UMED", "TIPO_PROCTO"}
+            Lineas.Columns.Add(Columna)
+        Next
+        Lineas.Rows.Add(7, 3, 2.5, 0, 0, 16, "TOR-01", "TORNILLO 1/4", "PZA", "P")
+
+        Dispara(f, "LLenaGrid", Lineas, "P")
+
+        For Each Renglon As DataGridViewRow In Grid.Rows
+            Assert.Equal(Grid.Columns.Count, Renglon.Cells.Count)
+        Next
+        Assert.Equal("P", CStr(Grid("REF", 0).Value))
+        Assert.Equal(7L, CLng(Grid("ID", 0).Value))
+    End Sub
+
+    ' Seed rows the forms ask for by key: 010.15 billing of delivery notes (FACT), 010.18 EDI viewer (FP) and
+    ' 008.3 excess application (a charge concept requiring a previous document).
+    <Fact>
+    Public Sub DocumentosYConceptosSembrados_LosEncuentranSusPantallas()
+        Dim r As New Global.clsFacturas.frmFacturaRemisiones
+        r.Show()
+        Assert.True(Control(Of Button)(r, "btnAceptar").Enabled)
+        Dim v As New Global.clsFacturas.frmVisor
+        v.Show()
+        Assert.True(Control(Of Button)(v, "btnAceptar").Enabled)
+        Dim x As New Global.clsCxC.frmAplicacionExcedentes
+        x.Show()
+        Assert.Contains("CEX", Control(Of ComboBox)(x, "cboCargo").Items.Cast(Of Object).Select(Function(i) CStr(i)))
     End Sub
 End Class

@@ -116,4 +116,36 @@ Public Class ReportesCxCTests
         Assert.Equal(2, Movs.Rows.Count)
         Assert.Equal("FERRETERIA LUNA", Movs.Rows(0)("NOMBRE"))
     End Sub
+
+    ' 016.1: the general collection filter, shown modally, hides itself for the preview and closes from its
+    ' timer; once the preview is closed the windows behind it are usable again.
+    <Fact>
+    Public Sub CobranzaGeneral_AlCerrarLaVista_LiberaLasDemasVentanas()
+        Dim Principal As New Form
+        Principal.Show()
+        Dim Aceptado As Boolean = False
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each Otra As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If TypeOf Otra Is Global.clsReportesCxC.frmFiltroCobranzaGeneralBis AndAlso Not Aceptado Then
+                                               Aceptado = True
+                                               C(Of UserControl1)(Otra, "txtFormato").Texto = Formato
+                                               ' clicked from the filter's own loop, so this timer goes on ticking under the preview
+                                               Otra.BeginInvoke(New MethodInvoker(AddressOf C(Of Button)(Otra, "btnAceptar").PerformClick))
+                                           ElseIf Otra.GetType().Name = "frmContenedor" Then
+                                               Otra.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Call New Global.clsReportesCxC.clsReportesCxC().Reporte("GEN")
+        End Using
+        Dim Hasta As Date = Date.Now.AddSeconds(1)
+        Do While Date.Now < Hasta
+            Application.DoEvents()
+        Loop
+        Assert.True(Aceptado)
+        Assert.True(Principal.Enabled)
+        Principal.Close()
+    End Sub
 End Class
