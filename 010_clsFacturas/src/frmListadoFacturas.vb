@@ -116,12 +116,23 @@ Public Class frmListadoFacturas
                 CFDI.ShowDialog()
                 CFDI = Nothing
             Case "COMP"
-                ' Look up the issued payment receipts, or create one from a receivable payment.
+                ' The selected invoice's payment receipt (1/1): without one a new one is made; with one, the user
+                ' picks between looking it up and making another.
+                Dim REP = Tardio("clsCFDI.clsTimbrado")
+                Dim IDPago As Long = 0
+                Dim c As New clsConexiones.clsConexiones, cn As New SqlClient.SqlConnection
+                If Grid.CurrentRow IsNot Nothing AndAlso c.Conexion(cn) Then
+                    REP.Serie = CStr(Grid("SERIE", Grid.CurrentRow.Index).Value)
+                    REP.Folio = CStr(Grid("FOLIO", Grid.CurrentRow.Index).Value)
+                    Dim dt As DataTable = frmFacturaRemisiones.LeerSQLParametros("SELECT IDCFDI FROM DETALLE_PAGOS WHERE SERIE=@P0 AND FOLIO=@P1", cn, REP.Serie, Val(REP.Folio))
+                    cn.Close()
+                    If dt.Rows.Count > 0 Then IDPago = dt(0)(0)
+                End If
+                If IDPago = 0 Then REP.CreaComplementos() : Exit Select
                 Dim Comp As New frmConsultaCompPago
                 Comp.ShowDialog()
                 If Comp.Ok Then
-                    Dim REP = Tardio("clsCFDI.clsTimbrado")
-                    If Comp.Nuevo Then REP.CreaComplementosCxC() Else REP.Listado()
+                    If Comp.Nuevo Then REP.CreaComplementos() Else REP.ConsultarComplemento1aMuchos(IDPago)
                 End If
             Case "PAGOS"
                 Dim REP = Tardio("clsCFDI.clsTimbrado")
