@@ -273,6 +273,7 @@ Partial Public Class frmFacturas
         ' PRECIO, %IEPS, %IVA and TIPO must already exist. Columns(name) returns Nothing for a
         ' missing column, and .Index then throws.
         If Grid.Columns("ID") Is Nothing Then
+            Grid.CancelEdit() ' Mono gives the new row still being edited no cell of a column added now
             Grid.Columns.Add("ID", "ID")
             Grid.Columns.Add("REF", "REF")
         End If

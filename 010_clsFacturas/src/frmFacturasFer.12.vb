@@ -74,6 +74,7 @@ Partial Public Class frmFacturasFer
         ' The ID and REF columns are created on the first referenced fill only. Later fills reuse
         ' them.
         If Grid.Columns("ID") Is Nothing Then
+            Grid.CancelEdit() ' Mono gives the new row still being edited no cell of a column added now
             Grid.Columns.Add("ID", "ID")
             Grid.Columns.Add("REF", "REF")
         End If

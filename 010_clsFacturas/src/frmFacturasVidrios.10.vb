@@ -206,6 +206,7 @@ Partial Public Class frmFacturasVidrios
 
 
         If Grid.Columns("ID") Is Nothing Then    'para que la columna id sólo se agreg una vez
+            Grid.CancelEdit() ' Mono gives the new row still being edited no cell of a column added now
             Grid.Columns.Add("ID", "ID")
             Grid.Columns.Add("REF", "REF") 'aqui paraque guarde la referencia en el datagrid 
         End If

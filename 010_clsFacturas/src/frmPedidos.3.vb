@@ -201,6 +201,7 @@ Partial Public Class frmPedidos
         ' The ID and REF columns are added together the first time, so the presence of ID stands
         ' for both.
         If Grid.Columns("ID") Is Nothing Then
+            Grid.CancelEdit() ' Mono gives the new row still being edited no cell of a column added now
             Grid.Columns.Add("ID", "ID")
             Grid.Columns.Add("REF", "REF")
         End If

@@ -137,6 +137,7 @@ Partial Public Class frmRemisiones
         ' the source line ID and REF keeps the type, which later ties the line back to its quote
         ' or order.
         If Grid.Columns("ID") Is Nothing = True Then
+            Grid.CancelEdit() ' Mono gives the new row still being edited no cell of a column added now
             Grid.Columns.Add("ID", "ID")
             Grid.Columns.Add("REF", "REF")
         End If

@@ -67,6 +67,7 @@ Partial Public Class frmRemisiones20
     Public Sub LLenaRenglonReferenciado(Ref As String, ID As Long, Renglon As Integer, Cantidad As Double, Codigo As String, Descripcion As String, Umed As String, Precio As Double, PrecioLista As Double, PDesc As Double, PIEPS As Double, PIVA As Double, Tipo As String)
         ' Si no existe la columna, la genera
         If Grid.Columns("ID") Is Nothing Then
+            Grid.CancelEdit() ' Mono gives the new row still being edited no cell of a column added now
             Grid.Columns.Add("ID", "ID")
             Grid.Columns.Add("REF", "REF")
         End If

@@ -46,6 +46,7 @@ Partial Public Class frmRemisionesVidrios
         ' ID and REF are created together on the first linked fill, so checking ID alone tells
         ' whether REF exists too.
         If Grid.Columns("ID") Is Nothing Then
+            Grid.CancelEdit() ' Mono gives the new row still being edited no cell of a column added now
             Grid.Columns.Add("ID", "ID")
             Grid.Columns.Add("REF", "REF")
         End If
