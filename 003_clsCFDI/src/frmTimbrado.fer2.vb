@@ -355,7 +355,7 @@ Partial Public Class frmTimbradoFer
 
     End Sub
 
-    Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImprimir.Click
         Dim Formatos As New frmRuta
         Dim Formato As String
         Dim IdcFDI As Long
@@ -457,7 +457,7 @@ Partial Public Class frmTimbradoFer
 
     End Sub
 
-    Private Sub btnCerrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnCerrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCerrar.Click
         Me.Close()
     End Sub
 
@@ -467,13 +467,13 @@ Partial Public Class frmTimbradoFer
         tabControl.SelectTab(3)
     End Sub
 
-    Private Sub optUnaSola_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optUnaSola_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optUnaSola.CheckedChanged
         If optUnaSola.Checked Then
             txtCondicionesPago.Texto = "CONTADO"
         End If
     End Sub
 
-    Private Sub optParcialidades_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optParcialidades_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optParcialidades.CheckedChanged
         If optParcialidades.Checked Then
             txtCondicionesPago.Texto = "CREDITO"
             If cboForma.Enabled Then
@@ -484,7 +484,7 @@ Partial Public Class frmTimbradoFer
         End If
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         MsgBox("RFC: " & RFC & vbNewLine & _
                "RUTA CER: " & rutaCertificado & vbNewLine & _
                "RUTAKEY: " & rutaKey & _
@@ -507,7 +507,7 @@ Partial Public Class frmTimbradoFer
         egreso = 2
     End Enum
 
-    Private Sub txtUUIDRelacion_btnClick()
+    Private Sub txtUUIDRelacion_btnClick() Handles txtUUIDRelacion.btnClick
         Dim frmAyudaCFDI As New frmAyudaUUID
         frmAyudaCFDI.Cliente = Cliente
         frmAyudaCFDI.NombreCliente = txtNombreCliente.Texto
@@ -520,11 +520,11 @@ Partial Public Class frmTimbradoFer
     End Sub
 
 
-    Private Sub txtUUIDRelacion_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtUUIDRelacion_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtUUIDRelacion.Load
 
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         AyudaF1("http://soporte.example/recomendaciones-cfdi-33")
     End Sub
 
@@ -535,17 +535,17 @@ Partial Public Class frmTimbradoFer
 
     End Sub
 
-    Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
         ' Runs Refrescar once, then the timer stays off.
         Refrescar()
         Timer2.Enabled = False
     End Sub
 
-    Private Sub gridPartidas_CellContentClick_1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub gridPartidas_CellContentClick_1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gridPartidas.CellContentClick
 
     End Sub
 
-    Private Sub gridPartidas_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub gridPartidas_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gridPartidas.CellDoubleClick
         Dim frmDatos As New frmDatosRenglon
         Dim intR As Integer
         ' No edits once the invoice has been saved.
@@ -567,7 +567,7 @@ Partial Public Class frmTimbradoFer
 
     End Sub
 
-    Private Sub chkPrevio_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkPrevio_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkPrevio.CheckedChanged
         If chkPrevio.Checked Then
             lblUUIDRelacion.Visible = True
             txtUUIDRelacion.Visible = True
@@ -577,7 +577,7 @@ Partial Public Class frmTimbradoFer
         End If
     End Sub
 
-    Private Sub cboMoneda_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cboMoneda_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboMoneda.SelectedIndexChanged
         ' Index 0 hides the exchange rate. Any other index shows it.
         If cboMoneda.SelectedIndex > 0 Then
             lblTipoCambio.Visible = True
@@ -588,7 +588,7 @@ Partial Public Class frmTimbradoFer
         End If
     End Sub
 
-    Private Sub lblObservaciones_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lblObservaciones_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblObservaciones.Click
         Dim Cadena As String
         Cadena = InputBox("Observaciones", "Observaciones", Observaciones)
         ' An empty entry, which Cancel also returns, keeps the previous observations, so they
@@ -600,11 +600,11 @@ Partial Public Class frmTimbradoFer
         lblObservaciones.Text = Cadena
     End Sub
 
-    Private Sub Panel5_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Panel5_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel5.Paint
 
     End Sub
 
-    Private Sub btnCostoProm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnCostoProm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCostoProm.Click
         Dim Valor As String
         Dim ContCostoProm As clsConexiones.clsConexiones
         Dim ConSql As SqlClient.SqlConnection
@@ -626,7 +626,7 @@ Partial Public Class frmTimbradoFer
 
     End Sub
 
-    Private Sub Label37_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Label37_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label37.Click
         ' Unlocks the totals for manual editing. GrabaDatosCFDI stores these fields as typed,
         ' without recomputing them.
         txtSubTotalAntes.Enabled = True

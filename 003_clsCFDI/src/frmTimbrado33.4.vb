@@ -384,7 +384,7 @@ Partial Public Class frmTimbrado33
         End Try
 
     End Function
-    Private Sub btnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
         'Procedemos a timbrar CFDIS de Factura y Notas de Crédito
 
         If cboForma.SelectedIndex = -1 Then

@@ -439,7 +439,7 @@ Partial Public Class frmTimbrado33
     ''' Asks for the output format and regenerates the QR. Then it writes header and lines from the
     ''' database to CFDI.xml and hands that file to the report.
     ''' </summary>
-    Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImprimir.Click
         'clase usada
         Dim Ok As Boolean
         Dim frm As New frmRuta
@@ -549,7 +549,7 @@ Partial Public Class frmTimbrado33
 
     End Sub
 
-    Private Sub btnCerrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnCerrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCerrar.Click
         'clase usada
         Me.Close()
     End Sub
@@ -557,19 +557,19 @@ Partial Public Class frmTimbrado33
     ''' <summary>
     ''' One-shot timer. It turns itself off and then selects the fourth tab.
     ''' </summary>
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         'clase usada
         Timer1.Enabled = False
         Me.tabControl.SelectTab(3)
     End Sub
 
-    Private Sub optUnaSola_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optUnaSola_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optUnaSola.CheckedChanged
         If optUnaSola.Checked Then
             txtCondicionesPago.Texto = "CONTADO"
         End If
     End Sub
 
-    Private Sub optParcialidades_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optParcialidades_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optParcialidades.CheckedChanged
         If optParcialidades.Checked Then
             txtCondicionesPago.Texto = "CREDITO"
             ' The last payment form is picked only while the combo is still editable, so this has
@@ -580,14 +580,14 @@ Partial Public Class frmTimbrado33
         End If
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         'clase usada
         MsgBox("RFC: " & RFC & vbCrLf & "RUTA CER: " & rutaCertificado & vbCrLf & "RUTAKEY: " & rutaKey & "RUTAXML: " & RutaXML & "USER: " & USUARIOWS & "PASS: " & CONTRASEÑAWS)
 
 
     End Sub
 
-    Private Sub txtUUIDRelacion_btnClick()
+    Private Sub txtUUIDRelacion_btnClick() Handles txtUUIDRelacion.btnClick
         Dim frm As New frmAyudaUUID
         frm.Cliente = Cliente
         frm.NombreCliente = txtNombreCliente.Texto
@@ -598,11 +598,11 @@ Partial Public Class frmTimbrado33
 
     End Sub
 
-    Private Sub txtUUIDRelacion_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtUUIDRelacion_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtUUIDRelacion.Load
         'clase usada
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         'clase usada
         AyudaF1("http://ayuda.example/recomendaciones-cfdi-33")
     End Sub

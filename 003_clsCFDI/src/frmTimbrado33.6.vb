@@ -81,7 +81,7 @@ Partial Public Class frmTimbrado33
         lblObservaciones.Text = strObservaciones
     End Sub
 
-    Private Sub Panel5_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Panel5_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel5.Paint
 
     End Sub
 
@@ -104,7 +104,7 @@ Partial Public Class frmTimbrado33
         cnn.Close()
     End Sub
 
-    Private Sub Label37_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Label37_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label37.Click
         ' Unlocks the subtotal, discount, tax and total boxes for manual editing.
         txtSubTotalAntes.Enabled = True
         txtDescuento.Enabled = True
@@ -114,7 +114,7 @@ Partial Public Class frmTimbrado33
         txtTotal.Enabled = True
     End Sub
 
-    Private Sub Label4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Label4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label4.Click
         Dim RUTAiNI As String = modCFDI.AppPath() & "\Empresa2.ini"
         ' If the settings file is missing, nothing is reset and the current issuer fields keep
         ' their values.

@@ -395,7 +395,7 @@ Partial Public Class frmTimbrado33Ret
 
     End Function
 
-    Private Sub btnAceptar_Click(ByVal sender As System.Object, ByVal e As EventArgs)
+    Private Sub btnAceptar_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles btnAceptar.Click
 
         ' Checks run in order. The first that fails shows its message, moves focus there and
         ' stops.

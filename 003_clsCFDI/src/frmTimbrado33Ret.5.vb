@@ -481,7 +481,7 @@ Partial Public Class frmTimbrado33Ret
     ''' Asks for the output format, rebuilds the QR, and loads the header and lines for this
     ''' Serie/Folio into an XML file with schema. It then hands that file to the report class.
     ''' </summary>
-    Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImprimir.Click
         Dim fr As frmRuta
 
         fr = New frmRuta
@@ -576,7 +576,7 @@ Partial Public Class frmTimbrado33Ret
         cReportes = Nothing
     End Sub
 #Region "BOTONES EXTRAS"
-    Private Sub btnCerrar_Click(sender As Object, e As EventArgs)
+    Private Sub btnCerrar_Click(sender As Object, e As EventArgs) Handles btnCerrar.Click
         Me.Close()
     End Sub
 
@@ -592,13 +592,13 @@ Partial Public Class frmTimbrado33Ret
 #Region "CAMBIOS DE ESTILO"
 
 
-    Private Sub optUnaSola_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub optUnaSola_CheckedChanged(sender As Object, e As EventArgs) Handles optUnaSola.CheckedChanged
         If optUnaSola.Checked Then
             txtCondicionesPago.Texto = "CONTADO"
         End If
     End Sub
 
-    Private Sub optParcialidades_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub optParcialidades_CheckedChanged(sender As Object, e As EventArgs) Handles optParcialidades.CheckedChanged
         If optParcialidades.Checked Then
             txtCondicionesPago.Texto = "CREDITO"
             If cboForma.Enabled Then
@@ -611,7 +611,7 @@ Partial Public Class frmTimbrado33Ret
 
 #End Region
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs)
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         MsgBox("RFC: " & RFC & vbCrLf &
                "RUTA CER: " & rutaCertificado & vbCrLf &
                "RUTAKEY: " & rutaKey &
@@ -620,7 +620,7 @@ Partial Public Class frmTimbrado33Ret
                "PASS: " & CONTRASEÑAWS)
     End Sub
 
-    Private Sub txtUUIDRelacion_btnClick()
+    Private Sub txtUUIDRelacion_btnClick() Handles txtUUIDRelacion.btnClick
         Dim f As frmAyudaUUID
 
         f = New frmAyudaUUID
@@ -632,10 +632,10 @@ Partial Public Class frmTimbrado33Ret
         End If
     End Sub
 
-    Private Sub txtUUIDRelacion_Load(sender As Object, e As EventArgs)
+    Private Sub txtUUIDRelacion_Load(sender As Object, e As EventArgs) Handles txtUUIDRelacion.Load
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs)
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         AyudaF1("http://ayuda.example/recomendaciones-cfdi-33")
     End Sub
 
@@ -646,13 +646,13 @@ Partial Public Class frmTimbrado33Ret
     End Sub
 
 
-    Private Sub Timer2_Tick(sender As System.Object, e As System.EventArgs)
+    Private Sub Timer2_Tick(sender As System.Object, e As System.EventArgs) Handles Timer2.Tick
         Refrescar()
         ' One-shot: the refresh runs once and the timer stops.
         Timer2.Enabled = False
     End Sub
 
-    Private Sub gridPartidas_CellContentClick_1(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub gridPartidas_CellContentClick_1(sender As Object, e As DataGridViewCellEventArgs) Handles gridPartidas.CellContentClick
 
     End Sub
 End Class

@@ -13,7 +13,7 @@ Partial Public Class frmTimbrado33Ret
         egreso = 2
     End Enum
 
-    Private Sub gridPartidas_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub gridPartidas_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles gridPartidas.CellDoubleClick
         ' Rows can be edited only while Aceptar is enabled.
         If Not btnAceptar.Enabled Then Exit Sub
 
@@ -43,13 +43,13 @@ Partial Public Class frmTimbrado33Ret
         End If
     End Sub
 
-    Private Sub chkPrevio_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkPrevio_CheckedChanged(sender As Object, e As EventArgs) Handles chkPrevio.CheckedChanged
         lblUUIDRelacion.Visible = chkPrevio.Checked
         txtUUIDRelacion.Visible = chkPrevio.Checked
 
     End Sub
 
-    Private Sub cboMoneda_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cboMoneda_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboMoneda.SelectedIndexChanged
         ' Index 0 is the only currency that hides the exchange-rate field. Every other index shows
         ' it.
         If cboMoneda.SelectedIndex > 0 Then
@@ -62,7 +62,7 @@ Partial Public Class frmTimbrado33Ret
 
     End Sub
 
-    Private Sub lblObservaciones_Click(sender As Object, e As EventArgs)
+    Private Sub lblObservaciones_Click(sender As Object, e As EventArgs) Handles lblObservaciones.Click
         Dim S As String
 
         S = InputBox("Observaciones", "Observaciones", Observaciones)
@@ -75,11 +75,11 @@ Partial Public Class frmTimbrado33Ret
 
     End Sub
 
-    Private Sub Panel5_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub Panel5_Paint(sender As Object, e As PaintEventArgs) Handles Panel5.Paint
 
     End Sub
 
-    Private Sub btnCostoProm_Click(sender As Object, e As EventArgs)
+    Private Sub btnCostoProm_Click(sender As Object, e As EventArgs) Handles btnCostoProm.Click
         Dim S As String
         Dim cn As New clsConexiones.clsConexiones
         Dim c1 As New SqlConnection
@@ -101,7 +101,7 @@ Partial Public Class frmTimbrado33Ret
     ''' <summary>
     ''' Unlocks all totals for manual editing. Nothing in this method locks them again.
     ''' </summary>
-    Private Sub Label37_Click(sender As Object, e As EventArgs)
+    Private Sub Label37_Click(sender As Object, e As EventArgs) Handles Label37.Click
         txtSubTotalAntes.Enabled = True
         txtDescuento.Enabled = True
         txtSubtotal.Enabled = True
@@ -110,7 +110,7 @@ Partial Public Class frmTimbrado33Ret
         txtTotal.Enabled = True
     End Sub
 
-    Private Sub Label4_Click(sender As Object, e As EventArgs)
+    Private Sub Label4_Click(sender As Object, e As EventArgs) Handles Label4.Click
         Dim S As String
 
         S = AppPath() + "\Empresa2.ini"

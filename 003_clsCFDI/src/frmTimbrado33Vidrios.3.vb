@@ -156,7 +156,7 @@ Partial Public Class frmTimbrado33Vidrios
         End Try ' ComprobanteBasico
     End Function
 
-    Private Sub btnAceptar_Click(sender As Object, e As EventArgs)
+    Private Sub btnAceptar_Click(sender As Object, e As EventArgs) Handles btnAceptar.Click
         If cboForma.SelectedIndex = -1 Then
             modCFDI.Mensaje.Mensaje("Debe seleccionar el método de pago.", "", True, False, True)
             cboForma.Focus()

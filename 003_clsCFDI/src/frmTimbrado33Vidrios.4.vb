@@ -315,7 +315,7 @@ Partial Class frmTimbrado33Vidrios
         End Try
 
     End Sub
-    Private Sub btnImprimir_Click(sender As Object, e As EventArgs)
+    Private Sub btnImprimir_Click(sender As Object, e As EventArgs) Handles btnImprimir.Click
 
         Dim FRuta As New frmRuta
         Dim Formato As String
@@ -416,11 +416,11 @@ Partial Class frmTimbrado33Vidrios
         R_P = Nothing
 
     End Sub
-    Private Sub btnCerrar_Click(sender As Object, e As EventArgs)
+    Private Sub btnCerrar_Click(sender As Object, e As EventArgs) Handles btnCerrar.Click
         Me.Close()
     End Sub
 
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs)
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         ' One-shot: the timer turns itself off and then shows the fourth tab (index 3).
         Timer1.Enabled = False
         tabControl.SelectTab(3)
@@ -440,14 +440,14 @@ Partial Class frmTimbrado33Vidrios
         End If
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs)
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
 
 
         MsgBox("RFC: " & RFC & vbCrLf & "RUTA CER: " & rutaCertificado & vbCrLf & "RUTAKEY: " & rutaKey & "RUTAXML: " & RutaXML & "USER: " & USUARIOWS & "PASS: " & CONTRASEÑAWS)
 
     End Sub
 
-    Private Sub txtUUIDRelacion_btnClick()
+    Private Sub txtUUIDRelacion_btnClick() Handles txtUUIDRelacion.btnClick
 
         Dim Ayuda As New frmAyudaUUID
 
@@ -464,11 +464,11 @@ Partial Class frmTimbrado33Vidrios
     End Sub
 
 
-    Private Sub txtUUIDRelacion_Load(sender As Object, e As EventArgs)
+    Private Sub txtUUIDRelacion_Load(sender As Object, e As EventArgs) Handles txtUUIDRelacion.Load
 
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs)
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         AyudaF1("http://ayuda.example/recomendaciones-cfdi-33")
 
     End Sub
@@ -480,17 +480,17 @@ Partial Class frmTimbrado33Vidrios
         System.Diagnostics.Process.Start(Ruta)
     End Sub
 
-    Private Sub Timer2_Tick(sender As Object, e As EventArgs)
+    Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick
         Refrescar()
         ' One-shot refresh; the timer is switched off after the first tick.
         Timer2.Enabled = False
     End Sub
 
-    Private Sub gridPartidas_CellContentClick_1(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub gridPartidas_CellContentClick_1(sender As Object, e As DataGridViewCellEventArgs) Handles gridPartidas.CellContentClick
 
     End Sub
 
-    Private Sub gridPartidas_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub gridPartidas_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles gridPartidas.CellDoubleClick
         ' Once the invoice is saved, btnAceptar is disabled and descriptions can no longer change.
         If btnAceptar.Enabled = False Then Exit Sub
         If e.RowIndex < 0 Then Exit Sub
@@ -515,7 +515,7 @@ Partial Class frmTimbrado33Vidrios
 
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs)
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles btnCancelar.Click
 
         Dim F As New frmCancelarSAT40
 
@@ -528,12 +528,12 @@ Partial Class frmTimbrado33Vidrios
 
     End Sub
 
-    Private Sub chkPrevio_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkPrevio_CheckedChanged(sender As Object, e As EventArgs) Handles chkPrevio.CheckedChanged
         lblUUIDRelacion.Visible = chkPrevio.Checked
         txtUUIDRelacion.Visible = chkPrevio.Checked
     End Sub
 
-    Private Sub cboMoneda_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cboMoneda_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboMoneda.SelectedIndexChanged
 
         ' Index 0 hides the exchange rate. LIBRENUM1 stores txtTipoCambio whatever its visibility.
         If cboMoneda.SelectedIndex > 0 Then

@@ -50,7 +50,7 @@ Partial Public Class frmTimbrado40
         frm = Nothing
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs)
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles btnCancelarsat.Click
         Dim f As New frmCancelarSAT40
         f.UUID = txtUUID.Text
         f.Serie = txtSerie.Texto

@@ -292,7 +292,7 @@ Partial Public Class frmTimbradoFer
 
     End Function
 
-    Private Sub btnAceptar_Click(sender As Object, e As EventArgs)
+    Private Sub btnAceptar_Click(sender As Object, e As EventArgs) Handles btnAceptar.Click
 
         If cboForma.SelectedIndex = -1 Then
             Mensaje.Mensaje("Debe seleccionar el método de pago.", "", True, False, True)

@@ -628,7 +628,7 @@ Partial Public Class frmTimbradoPeriodo40
 
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs)
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles btnCancelar.Click
         Dim F As New frmCancelarSAT40
         F.UUID = txtUUID.Text
         F.Serie = txtSerie.Texto
