@@ -259,6 +259,42 @@ Partial Public Class clsTimbrado
     End Sub
 
     ''' <summary>
+    ''' The stamping screen of the Fer invoice (010 frmFacturasFer), a CFDI 3.3 screen opened as
+    ''' MostrarVidrios opens the glass-trade one.
+    ''' </summary>
+    Public Sub MostrarFer()
+        Dim f As New frmTimbradoFer
+
+        With f
+            .UUID = UUID
+            .FacturaPeriodo = varFacturaPeriodo
+            .Observaciones = Observaciones
+            .TipoComprobante = TipoComprobante
+            .Cliente = Cliente
+            .Serie = Serie
+            .Folio = Folio
+            .ListaPrecio = ListaPrecio
+
+            If Ver = False Then
+                .Vendedor = Vendedor
+                .FechaVenc = FechaVenc
+                .Subtotal = Subtotal.ToString
+                .Descuento = Descuento.ToString
+                .IVA = IVA.ToString
+                .IEPS = IEPS.ToString
+                .Total = Total.ToString
+                .dtPartidas = dtPartidas
+            Else
+                .Ver = Ver
+            End If
+
+            f.ShowDialog()
+
+            varOk = .Ok
+        End With
+    End Sub
+
+    ''' <summary>
     ''' Period invoices have no retention variant: RETENCION is not read and retention fields are
     ''' never passed.
     ''' </summary>

@@ -174,7 +174,7 @@ Partial Public Class frmFacturasFer
             .PDescto2 = txtDescto2.Valor
             .PDescto3 = txtDescto3.Valor
 
-            .Mostrar()
+            .MostrarFer()
             ' The form state and the database flag change only when the stamping dialog reports
             ' success.
             If .Ok Then

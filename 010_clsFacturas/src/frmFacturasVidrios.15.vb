@@ -294,7 +294,7 @@ Partial Public Class frmFacturasVidrios
         Fact.TipoComprobante = TardioEnum("clsCFDI.clsTimbrado+tipoTimbrado", "Factura")
         If btnCFDI.Text = "Ver CFDI" Then
             Fact.Ver = True
-            Fact.Mostrar()
+            Fact.MostrarVidrios()
             Exit Sub
         End If
 
@@ -323,7 +323,7 @@ Partial Public Class frmFacturasVidrios
             .IEPS = txtIEPS.Valor.ToString
             .Total = txtTotal.Valor.ToString
             .dtPartidas = dtPartidas
-            .Mostrar()
+            .MostrarVidrios()
             If .Ok Then btnCFDI.Text = "Ver CFDI"
         End With
     End Sub
