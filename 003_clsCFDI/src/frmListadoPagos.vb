@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 
 ''' <summary>
-''' List of the payment receipts issued (CFDI of type P) with their payments; Aceptar opens the
+''' List of the payment receipts issued (CFDI of type "pagos") with their payments; Aceptar opens the
 ''' chosen one in the payments form.
 ''' </summary>
 Public Class frmListadoPagos
@@ -10,7 +10,7 @@ Public Class frmListadoPagos
         Dim Conn As New clsConexiones.clsConexiones
         Dim Cnn As New SqlConnection
         If Not Conn.Conexion(Cnn) Then Exit Sub
-        Grid.DataSource = Conn.LeerSQL("SELECT C.ID, C.SERIE, C.FOLIO, C.FECHAHORA, C.RECEPNOMBRE, P.FECHAPAGO, P.MONTO, C.UUID FROM CFDI C INNER JOIN PAGOS P ON P.IDCFDI = C.ID WHERE C.TIPOCOMPROBANTE = 'P' ORDER BY C.ID DESC", Cnn)
+        Grid.DataSource = Conn.LeerSQL("SELECT C.ID, C.SERIE, C.FOLIO, C.FECHAHORA, C.RECEPNOMBRE, P.FECHAPAGO, P.MONTO, C.UUID FROM CFDI C INNER JOIN PAGOS P ON P.IDCFDI = C.ID WHERE C.TIPOCOMPROBANTE = 'pagos' ORDER BY C.ID DESC", Cnn)
         Cnn.Close()
     End Sub
 
