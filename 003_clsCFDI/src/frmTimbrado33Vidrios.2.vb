@@ -23,7 +23,7 @@ Partial Public Class frmTimbrado33Vidrios
             .AlternatingRowsDefaultCellStyle.BackColor = Color.AliceBlue
         End With
 
-        RFC = obtenerDatosIni(AppPath + "\Conf.ini", "EMPRESA", "RFC")
+        RFC = obtenerDatosIni(AppPath + "\Conf.ini", "DATOS", "RFC")
 
         txtSerie.Texto = Serie
         txtFolio.Texto = Folio

@@ -299,7 +299,7 @@ Partial Public Class frmFacturasVidrios
         End If
 
         Dim dtPartidas As New DataTable
-        For Each Columna As String In {"CODIGO", "CANTIDAD", "UMEDIDA", "DESCRIPCION", "PRECIONETO", "PRECIOSINIMP", "SUBTOTAL", "DESCTO", "%DESCTO", "IEPS", "IVA", "TOTAL", "%IEPS", "%IVA", "PRECIOCONDESC"}
+        For Each Columna As String In {"CODIGO", "CANTIDAD", "UMEDIDA", "DESCRIPCION", "PRECIONETO", "PRECIOSINIMP", "SUBTOTAL", "DESCTO", "%DESCTO", "IEPS", "IVA", "TOTAL", "%IEPS", "%IVA", "PRECIOCONDESC", "TIPO", "ALTO", "ANCHO", "MTS"}
             dtPartidas.Columns.Add(Columna)
         Next
         For I As Integer = 0 To Grid.Rows.Count - 1
@@ -308,7 +308,8 @@ Partial Public Class frmFacturasVidrios
             Dim Valor = Function(Columna As String) Val(If(Grid(Grid.Columns(Columna).Index, Renglon).Value, 0).ToString)
             dtPartidas.Rows.Add(Grid(Grid.Columns("CODIGO").Index, I).Value, Valor("CANTIDAD"), Grid(Grid.Columns("UMED").Index, I).Value, _
                                 Grid(Grid.Columns("DESCRIPCION").Index, I).Value, Valor("PRECIO"), 0, Valor("SUBTOTAL"), Valor("DESCUENTO"), Valor("%DESCTO"), _
-                                Valor("IEPS"), Valor("IVA"), Valor("TOTAL"), Valor("%IEPS"), Valor("%IVA"), Valor("PREC_DESC"))
+                                Valor("IEPS"), Valor("IVA"), Valor("TOTAL"), Valor("%IEPS"), Valor("%IVA"), Valor("PREC_DESC"), _
+                                If(Grid(Grid.Columns("TIPO").Index, I).Value, "").ToString, Valor("ALTO"), Valor("ANCHO"), Valor("MTS"))
         Next
 
         If Len(txtObservaciones.Text) > 0 Then Fact.Observaciones = txtObservaciones.Text

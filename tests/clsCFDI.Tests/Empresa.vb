@@ -12,7 +12,7 @@ Public Class Empresa
     Implements IDisposable
 
     Public Const Rfc As String = "EKU9003173C9"
-    Public ReadOnly Csd As New FenlaTix.Tests.Csd()
+    Public ReadOnly Csd As New CsdConCorreo()
     Public ReadOnly Xml As String = Path.Combine(Csd.Folder, "xml")
     Private ReadOnly Pac As Process
 
@@ -47,7 +47,7 @@ Public Class Empresa
 
         ' the company's one row (the schema seeds it; 041 frmGenerales33 edits it)
         Ejecuta("UPDATE EMPRESA SET RFC='" & Rfc & "', EMPRESA='ESCUELA KEMPER URGATE', CALLE='REFORMA', NO_EXT='10', COLONIA='CENTRO', LOCALIDAD='GUADALAJARA', " &
-                "MUNICIPIO='GUADALAJARA', ESTADO='JALISCO', CP='44100', REGIMEN='601', LUGAREXPEDICION='44100', USUARIOWS='PRUEBA', [CONTRASEÑAWS]='clave-pac', VIGENCIAHASTA='2030-01-01', SERIE='A'")
+                "MUNICIPIO='GUADALAJARA', ESTADO='JALISCO', CP='44100', REGIMEN='[601] General de Ley Personas Morales', LUGAREXPEDICION='44100', USUARIOWS='PRUEBA', [CONTRASEÑAWS]='clave-pac', VIGENCIAHASTA='2030-01-01', SERIE='A'")
         Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, RFC, CP, CALLE, COLONIA, NO_EXT, NO_INT, LOCALIDAD, MUNICIPIO, ESTADO, PAIS, REFERENCIA, EMAIL, REGIMEN) " &
                 "VALUES ('C1', 'UNIVERSIDAD ROBOTICA ESPAÑOLA', 'URE180429TM6', '86991', 'JUAREZ', 'CENTRO', '5', '', 'TABASCO', 'CENTRO', 'TABASCO', 'MEXICO', '', 'ure@example.com', '601')")
         Ejecuta("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, CLAVEPRODSERV, CLAVEUNIDAD) VALUES ('P1', 'TORNILLO', '31161500', 'H87')")
@@ -67,5 +67,15 @@ Public Class Empresa
         If Not Pac.HasExited Then Pac.Kill()
         Pac.WaitForExit()
         Csd.Dispose()
+    End Sub
+End Class
+
+''' <summary>The company CSD with the e-mail the SAT puts last in a seal certificate's subject (QuasaRo tells a CSD from
+''' an e.firma by it, for the CFDI 3.3 screens).</summary>
+Public Class CsdConCorreo
+    Inherits FenlaTix.Tests.Csd
+
+    Public Sub New()
+        MyBase.New("/CN=EMPRESA DE PRUEBA/x500UniqueIdentifier=EKU9003173C9/serialNumber=EKU9003173C9/emailAddress=csd@empresa.example")
     End Sub
 End Class
