@@ -20,8 +20,6 @@ Partial Public Class frmTimbradoPeriodo40
         txtNoExterior.Texto = gloNO_EXT : txtNoInterior.Texto = gloNO_INT : txtColonia.Texto = gloCOLONIA
         txtLocalidad.Texto = gloLOCALIDAD : txtReferencia.Texto = gloREFERENCIA : txtMunicipio.Texto = gloMUNICIPIO
         txtEstado.Texto = gloESTADO : txtCP.Texto = gloLUGAREXPEDICION
-        ' ComprobanteBasico takes the regime code from characters 2 to 4
-        cboRegimen.Items.Add("[" & gloREGIMEN & "]") : cboRegimen.SelectedIndex = 0
 
         cboTipoDocto.Items.AddRange({"ingreso", "egreso"})
         cboTipoDocto.SelectedIndex = If(TipoComprobante = tipoTimbrado.egreso, 1, 0)
@@ -46,6 +44,12 @@ Partial Public Class frmTimbradoPeriodo40
             FormaPago(I) = Fila("CLAVE")
             I += 1
         Next
+        ' "[601] General de Ley..." items, as frmTimbrado40 and Datos fiscales (041 frmGenerales33) list them; the
+        ' company's regime is stored as the item chosen there, and ComprobanteBasico takes characters 2 to 4
+        For Each Fila As DataRow In Con.LeerSQL("SELECT REGIMEN, DESCRIPCION FROM REGIMEN ORDER BY REGIMEN", Cn).Rows
+            cboRegimen.Items.Add("[" & Fila("REGIMEN") & "] " & Fila("DESCRIPCION"))
+        Next
+        cboRegimen.SelectedIndex = cboRegimen.Items.IndexOf(gloREGIMEN)
         Dim Receptor As New DataTable
         Using Cmd As New SqlCommand("SELECT * FROM CLIENTES WHERE CLAVE=@CLAVE", Cn)
             Cmd.Parameters.AddWithValue("@CLAVE", Cliente)

@@ -36,6 +36,8 @@ Public Class PeriodoTests
         Dim Xml = XDocument.Load(Archivo)
         Assert.Equal("04", Xml.Descendants(Cfdi + "InformacionGlobal").Single().Attribute("Periodicidad").Value)
         Assert.Equal(166D, CDec(Xml.Root.Attribute("Total").Value))
+        ' the company's regime as Datos fiscales stores it ("[601] General de Ley...")
+        Assert.Equal("601", Xml.Descendants(Cfdi + "Emisor").Single().Attribute("RegimenFiscal").Value)
         Assert.NotNull(E.Escalar("SELECT UUID FROM CFDI WHERE SERIE='G' AND FOLIO=1"))
     End Sub
 End Class
