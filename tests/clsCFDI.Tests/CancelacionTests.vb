@@ -28,4 +28,27 @@ Public Class CancelacionTests
         Assert.True(Estatus = "201", Estatus & " " & String.Join(" | ", Mensajes))
         Assert.Equal(0, CInt(E.Escalar("SELECT STATUS FROM CFDI WHERE UUID='" & UUID & "'")))
     End Sub
+
+    ''' <summary>The same from the stamped invoice's own screen (viewed again): its "Cancelar SAT" button.</summary>
+    <Fact>
+    Public Sub CancelaDesdeLaPantallaDeLaFacturaTimbrada()
+        Dim T = TimbradoTests.Factura("202")
+        Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
+        Dim UUID As String = E.Escalar("SELECT UUID FROM CFDI WHERE SERIE='A' AND FOLIO=202")
+        Dim Ver As New clsCFDI.clsTimbrado With {.TipoComprobante = clsCFDI.clsTimbrado.tipoTimbrado.ingreso, .Serie = "A", .Folio = "202", .Cliente = "C1", .Ver = True}
+
+        Dim Estatus As String = ""
+        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf Ver.Mostrar,
+            Sub(F)
+                Control(Of Button)(F, "btnCancelarsat").PerformClick()
+                Dim C = Application.OpenForms.OfType(Of clsCFDI.frmCancelarSAT40)().Single()
+                Control(Of ComboBox)(C, "cboMotivoCancelacion").SelectedIndex = 1
+                Control(Of Button)(C, "btnCancelar").PerformClick()
+                Estatus = Control(Of Label)(C, "lblStatus").Text
+                C.Close()
+            End Sub)
+
+        Assert.True(Estatus = "201", Estatus & " " & String.Join(" | ", Mensajes))
+        Assert.Equal(0, CInt(E.Escalar("SELECT STATUS FROM CFDI WHERE UUID='" & UUID & "'")))
+    End Sub
 End Class

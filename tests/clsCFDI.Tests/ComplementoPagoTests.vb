@@ -68,4 +68,54 @@ Public Class ComplementoPagoTests
         Assert.Equal(200D, CDec(Pago.Attribute("ImpPagado").Value))
         Assert.Equal(496.0, CDbl(E.Escalar("SELECT SALDO FROM CXC WHERE REFERENCIA='A-401' AND CABEZA=1")))
     End Sub
+
+    ''' <summary>003.11: the issued receipts list (clsTimbrado.Listado) shows a receipt made from receivables, and the
+    ''' receipt reopened from it is cancelled at the SAT (stand-in).</summary>
+    <Fact>
+    Public Sub ElListadoMuestraElReciboYLoCancela()
+        Dim T = TimbradoTests.Factura("402")
+        Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
+        E.Ejecuta("INSERT INTO CXC (FECHA, FECHA_VENC, CONCEPTO, CLIENTE, VENDEDOR, REFERENCIA, CARGO, SALDO, STATUS, CABEZA, TD) VALUES (GETDATE(), GETDATE(), 'FAC', 'C1', '', 'A-402', 696, 696, 'A', 1, 'FAC')")
+        Dim Folio As String = E.Escalar("SELECT FOLIO FROM DEF_DOCTOS WHERE CLAVE='PAGOS'").ToString()
+        Manejar(Of clsCFDI.frmComplementosPagosCxC)(AddressOf T.CreaComplementosCxC,
+            Sub(F)
+                Control(Of ClassLibrary1.UserControl1)(F, "txtCliente").Texto = "C1"
+                F.GetType().GetMethod("txtCliente_txtLostFocus", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F, Nothing)
+                Control(Of ClassLibrary1.UserControl1)(F, "txtMonto").Valor = 100
+                F.GetType().GetMethod("txtMonto_txtLostFocus", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F, Nothing)
+                Control(Of ComboBox)(F, "cboConceptoCxC").SelectedIndex = 1
+                Control(Of ComboBox)(F, "cboForma").SelectedIndex = 0
+                Control(Of Button)(F, "btnAceptar").PerformClick()
+            End Sub)
+        Dim UUID As String = E.Escalar("SELECT UUID FROM CFDI WHERE FOLIO=" & Folio & " AND TIPOCOMPROBANTE='pagos'")
+
+        Dim Listados As Integer = 0, Estatus As String = ""
+        Dim Mensajes = Manejar(Of clsCFDI.frmListadoPagos)(AddressOf T.Listado,
+            Sub(F)
+                Dim Grid = Control(Of DataGridView)(F, "Grid")
+                Listados = Grid.Rows.Count
+                        Grid.CurrentCell = Grid.Rows.Cast(Of DataGridViewRow).First(Function(R) R.Cells("UUID").Value.ToString() = UUID).Cells("FOLIO")
+                Control(Of Button)(F, "btnAceptar").PerformClick()
+                        Dim Recibo = Application.OpenForms.OfType(Of clsCFDI.frmComplementosPagos)().Single()
+                        Control(Of Button)(Recibo, "btnCancelarsat").PerformClick()
+                Recibo.Close()
+            End Sub,
+            Function(D)
+                If Not TypeOf D Is clsCFDI.frmCancelarSAT40 Then Return False
+                ' the cancellation screen (modal over the receipt) is driven from its own message loop, once
+                If D.Tag Is Nothing Then
+                    D.Tag = "cancelando"
+                    D.BeginInvoke(Sub()
+                                      Control(Of ComboBox)(D, "cboMotivoCancelacion").SelectedIndex = 1
+                                      Control(Of Button)(D, "btnCancelar").PerformClick()
+                                      Estatus = Control(Of Label)(D, "lblStatus").Text
+                                      D.Close()
+                                  End Sub)
+                End If
+                Return True
+            End Function)
+
+        Assert.True(Listados > 0 AndAlso Estatus = "201", Listados & " " & Estatus & " " & String.Join(" | ", Mensajes))
+        Assert.Equal(0, CInt(E.Escalar("SELECT STATUS FROM CFDI WHERE UUID='" & UUID & "'")))
+    End Sub
 End Class
