@@ -101,6 +101,19 @@ Public Class CxCTests
         F.Close()
     End Sub
 
+    ' 003.9 from receivables: the Procesos branch of the list's tree offers the payment receipt (the REP node the
+    ' tree's handler opens 003's receipt screen for).
+    <Fact>
+    Public Sub Arbol_ProcesosOfreceElReciboElectronicoDePago()
+        Dim CxC As New Global.clsCxC.clsCxC
+        CxC.ListadoCxC()
+        Dim F = Application.OpenForms.Cast(Of Form).Last()
+        Dim Arbol = C(Of TreeView)(F, "TreeView1")
+        Dim Procesos = Arbol.Nodes.Cast(Of TreeNode).Single(Function(N) N.Text = "Procesos")
+        Assert.Contains(Procesos.Nodes.Cast(Of TreeNode), Function(N) CStr(N.Tag) = "REP")
+        F.Close()
+    End Sub
+
     ' 008.4: the batch load records each line of the file and reports a line whose reference already exists.
     <Fact>
     Public Sub CargaBatch_GrabaCadaLineaYMarcaLaRepetida()
