@@ -316,7 +316,7 @@ Public Class UserControl1
     Public Sub ActualizaDato()
         Select Case auxTipo
             Case TipoDato.Numero
-                If EsNumero() Then txt.Text = FormatoNumero(Valor)
+                If EsNumero() AndAlso Not txt.Text.All(AddressOf Char.IsDigit) Then txt.Text = FormatoNumero(Valor)
             Case TipoDato.Fecha
                 Dim f As Date
                 If LeerFecha(txt.Text, f) Then
@@ -342,7 +342,8 @@ Public Class UserControl1
         Return Replace(Replace(Replace(txt.Text, "$", ""), ",", ""), " ", "")
     End Function
 
-    ' Una caja numerica tambien guarda claves y nombres; solo un numero toma la forma de numero.
+    ' Una caja numerica tambien guarda claves y nombres; solo un numero toma la forma de numero (las
+    ' cifras solas se quedan como se escribieron: un codigo postal "06000" conserva su cero).
     Private Function EsNumero() As Boolean
         Dim n As Double
         Return Double.TryParse(Limpio(), NumberStyles.Float, CultureInfo.InvariantCulture, n)

@@ -34,6 +34,11 @@ Public Class UserControl1Tests
         Teclea(c, "C-01")
         c.ActualizaDato()
         Assert.Equal("C-01", c.Texto)
+        ' digits alone stay as typed (a postal code keeps its leading zero)
+        c.Texto = ""
+        Teclea(c, "06000")
+        c.ActualizaDato()
+        Assert.Equal("06000", c.Texto)
         c.Texto = "$1,234.5"
         Assert.Equal(1234.5, c.Valor)
         c.Valor = 7
