@@ -41,15 +41,4 @@ namespace SBCryptoProvBuiltInPKI
         rsaOAEP,
         rsaPSS
     }
-
-    /// <summary>
-    /// Adds SSL3 to the PKCS1, OAEP and PSS RSA schemes.
-    /// </summary>
-    public enum TSBBuiltInRSAPublicKeyCryptoType
-    {
-        rsapktPKCS1,
-        rsapktOAEP,
-        rsapktPSS,
-        rsapktSSL3
-    }
 }

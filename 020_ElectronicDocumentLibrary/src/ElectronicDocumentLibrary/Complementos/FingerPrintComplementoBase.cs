@@ -6,7 +6,7 @@ namespace ElectronicDocumentLibrary.Complementos
     /// Add-on variant of the original string. Values are joined with a trailing "|" and there is no
     /// "||" wrapper. For example, A and B give "A|B|", and no values give an empty string.
     /// </summary>
-    public abstract class FingerPrintComplementoBase : Base.FingerPrintBase
+    public abstract class FingerPrintComplementoBase : ElectronicDocumentLibrary.Base.FingerPrintBase
     {
         protected FingerPrintComplementoBase() : base()
         {

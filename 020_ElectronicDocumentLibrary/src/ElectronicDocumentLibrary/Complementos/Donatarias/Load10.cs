@@ -2,11 +2,11 @@ using System;
 using System.Xml.XPath;
 
 namespace ElectronicDocumentLibrary.Complementos.Donatarias {
-  using Base;
+  using ElectronicDocumentLibrary.Base;
   /// <summary>
   /// Clase para cargar la información 
   /// </summary>
-  public class Load10: Base.LoadBase {
+  public class Load10: ElectronicDocumentLibrary.Base.LoadBase {
     /// <summary>
     /// Guardar la información del documento
     /// </summary>

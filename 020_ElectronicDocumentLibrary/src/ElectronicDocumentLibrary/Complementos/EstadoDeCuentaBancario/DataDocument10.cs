@@ -9,7 +9,7 @@ namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario
         /// Clears the caller's list and refills it in a fixed order. Any fingerprint built from
         /// this list depends on that order, so keep it.
         /// </summary>
-        public static void EstadoDeCuentaBancario(List<Base.FieldBase> fieldList, ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario.Data data)
+        public static void EstadoDeCuentaBancario(List<ElectronicDocumentLibrary.Base.FieldBase> fieldList, ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario.Data data)
         {
             fieldList.Clear();
             fieldList.Add(data.Version);
@@ -19,7 +19,7 @@ namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario
             fieldList.Add(data.Sucursal);
         }
 
-        public static void MovimientoNormal(List<Base.FieldBase> fieldList, ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario.MovimientoNormal movimiento)
+        public static void MovimientoNormal(List<ElectronicDocumentLibrary.Base.FieldBase> fieldList, ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario.MovimientoNormal movimiento)
         {
             fieldList.Clear();
             fieldList.Add(movimiento.Fecha);
@@ -35,7 +35,7 @@ namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario
         /// Same as MovimientoNormal, but with RFCEnajenante inserted between Descripcion and
         /// Importe, for eight fields in all.
         /// </summary>
-        public static void MovimientoFiscal(List<Base.FieldBase> fieldList, ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario.MovimientoFiscal movimiento)
+        public static void MovimientoFiscal(List<ElectronicDocumentLibrary.Base.FieldBase> fieldList, ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario.MovimientoFiscal movimiento)
         {
             fieldList.Clear();
             fieldList.Add(movimiento.Fecha);

@@ -6,7 +6,7 @@ namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario {
     /// <summary>
     /// Campo para el rfc del emisor de cheque
     /// </summary>
-    public Base.FieldString RFCEnajenante {
+    public ElectronicDocumentLibrary.Base.FieldString RFCEnajenante {
       get;
       private set;
     }
@@ -25,7 +25,7 @@ namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario {
     private MovimientoFiscal() {
       // The field is created here so that it exists before NewEntity calls AddToCleanList; created
       // later, a null would be registered.
-      this.RFCEnajenante = Base.FieldString.NewEntity("RFCenajenante");
+      this.RFCEnajenante = ElectronicDocumentLibrary.Base.FieldString.NewEntity("RFCenajenante");
     }
     /// <summary>
     /// Crear una nueva instancia de la clase
@@ -46,7 +46,7 @@ namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario {
   /// <summary>
   /// Lista base para la clase MovimientoFiscal
   /// </summary>
-  public class MovimientoFiscalList: Base.ListBase<MovimientoFiscal> {
+  public class MovimientoFiscalList: ElectronicDocumentLibrary.Base.ListBase<MovimientoFiscal> {
     /// <summary>
     /// Crear un nuevo objeto del tipo de la lista
     /// </summary>

@@ -2,7 +2,7 @@ namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario {
   /// <summary>
   /// Agrupar los movimientos normales y fiscales
   /// </summary>
-  public class Movimientos: Base.ObjectBase {
+  public class Movimientos: ElectronicDocumentLibrary.Base.ObjectBase {
     /// <summary>
     /// Campo para los movimientos normales
     /// </summary>

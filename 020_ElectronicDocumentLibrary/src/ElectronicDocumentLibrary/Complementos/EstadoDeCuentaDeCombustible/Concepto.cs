@@ -3,17 +3,17 @@ using Document = ElectronicDocumentLibrary.Document;
 
 namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaDeCombustible
 {
-    public class Concepto : Base.ObjectBase
+    public class Concepto : ElectronicDocumentLibrary.Base.ObjectBase
     {
-        public Base.FieldString Identificador { get; private set; }
-        public Base.FieldDateTime Fecha { get; private set; }
-        public Base.FieldString RFC { get; private set; }
-        public Base.FieldString ClaveEstacion { get; private set; }
-        public Base.FieldDouble Cantidad { get; private set; }
-        public Base.FieldString NombreCombustible { get; private set; }
-        public Base.FieldString FolioOperacion { get; private set; }
-        public Base.FieldDouble ValorUnitario { get; private set; }
-        public Base.FieldDouble Importe { get; private set; }
+        public ElectronicDocumentLibrary.Base.FieldString Identificador { get; private set; }
+        public ElectronicDocumentLibrary.Base.FieldDateTime Fecha { get; private set; }
+        public ElectronicDocumentLibrary.Base.FieldString RFC { get; private set; }
+        public ElectronicDocumentLibrary.Base.FieldString ClaveEstacion { get; private set; }
+        public ElectronicDocumentLibrary.Base.FieldDouble Cantidad { get; private set; }
+        public ElectronicDocumentLibrary.Base.FieldString NombreCombustible { get; private set; }
+        public ElectronicDocumentLibrary.Base.FieldString FolioOperacion { get; private set; }
+        public ElectronicDocumentLibrary.Base.FieldDouble ValorUnitario { get; private set; }
+        public ElectronicDocumentLibrary.Base.FieldDouble Importe { get; private set; }
         public Document.Traslados Traslados { get; private set; }
 
         /// <summary>
@@ -35,15 +35,15 @@ namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaDeCombustible
 
         private Concepto() : base()
         {
-            Identificador = ElectronicDocumentLibrary.Base.FieldString.NewEntity("identificador");
-            Fecha = ElectronicDocumentLibrary.Base.FieldDateTime.NewEntity("fecha");
-            RFC = ElectronicDocumentLibrary.Base.FieldString.NewEntity("rfc");
-            ClaveEstacion = ElectronicDocumentLibrary.Base.FieldString.NewEntity("claveEstacion");
-            Cantidad = ElectronicDocumentLibrary.Base.FieldDouble.NewEntity("cantidad");
-            NombreCombustible = ElectronicDocumentLibrary.Base.FieldString.NewEntity("nombreCombustible");
-            FolioOperacion = ElectronicDocumentLibrary.Base.FieldString.NewEntity("folioOperacion");
-            ValorUnitario = ElectronicDocumentLibrary.Base.FieldDouble.NewEntity("valorUnitario");
-            Importe = ElectronicDocumentLibrary.Base.FieldDouble.NewEntity("importe");
+            Identificador = ElectronicDocumentLibrary.ElectronicDocumentLibrary.Base.FieldString.NewEntity("identificador");
+            Fecha = ElectronicDocumentLibrary.ElectronicDocumentLibrary.Base.FieldDateTime.NewEntity("fecha");
+            RFC = ElectronicDocumentLibrary.ElectronicDocumentLibrary.Base.FieldString.NewEntity("rfc");
+            ClaveEstacion = ElectronicDocumentLibrary.ElectronicDocumentLibrary.Base.FieldString.NewEntity("claveEstacion");
+            Cantidad = ElectronicDocumentLibrary.ElectronicDocumentLibrary.Base.FieldDouble.NewEntity("cantidad");
+            NombreCombustible = ElectronicDocumentLibrary.ElectronicDocumentLibrary.Base.FieldString.NewEntity("nombreCombustible");
+            FolioOperacion = ElectronicDocumentLibrary.ElectronicDocumentLibrary.Base.FieldString.NewEntity("folioOperacion");
+            ValorUnitario = ElectronicDocumentLibrary.ElectronicDocumentLibrary.Base.FieldDouble.NewEntity("valorUnitario");
+            Importe = ElectronicDocumentLibrary.ElectronicDocumentLibrary.Base.FieldDouble.NewEntity("importe");
 
             // Traslados gets the fixed "ecc:" prefix instead of the nameSpace passed to NewEntity.
             // SetNameSpace later may or may not override it.

@@ -1,5 +1,5 @@
 namespace ElectronicDocumentLibrary.Complementos.ImpuestosLocales {
-  using Base;
+  using ElectronicDocumentLibrary.Base;
   /// <summary>
   /// Lista base para la clase Retencion
   /// </summary>

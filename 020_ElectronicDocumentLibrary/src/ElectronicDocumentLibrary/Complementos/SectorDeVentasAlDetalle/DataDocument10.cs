@@ -30,7 +30,7 @@ namespace ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle
             fieldList.Clear();
         }
 
-        public static void ReferenceIdentification(List<FieldBase> fieldList, ReferenceIdentification referenceIdentification)
+        public static void ReferenceIdentification(List<FieldBase> fieldList, Header.ReferenceIdentification referenceIdentification)
         {
             fieldList.Clear();
         }
@@ -65,7 +65,7 @@ namespace ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle
             fieldList.Clear();
         }
 
-        public static void AllowanceCharge(List<FieldBase> fieldList, AllowanceCharge allowanceCharge)
+        public static void AllowanceCharge(List<FieldBase> fieldList, Header.AllowanceCharge allowanceCharge)
         {
             fieldList.Clear();
         }
@@ -101,7 +101,7 @@ namespace ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle
             fieldList.Clear();
         }
 
-        public static void ReferenceIdentificationLine(List<FieldBase> fieldList, ReferenceIdentification referenceIdentification)
+        public static void ReferenceIdentificationLine(List<FieldBase> fieldList, Lines.ReferenceIdentification referenceIdentification)
         {
             fieldList.Clear();
         }
@@ -121,7 +121,7 @@ namespace ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle
             fieldList.Clear();
         }
 
-        public static void AllowanceChargeLine(List<FieldBase> fieldList, AllowanceCharge allowanceCharge)
+        public static void AllowanceChargeLine(List<FieldBase> fieldList, Lines.AllowanceCharge allowanceCharge)
         {
             fieldList.Clear();
         }

@@ -1,0 +1,53 @@
+// Stand-in for the SBBase64 unit of the crypto toolkit that 020 embeds (a commercial library whose units are not in
+// the repository and that no registry serves). Only the types and members that 020's files name, with the
+// signatures they use; members that the document jobs reach before the toolkit's licence check do the work,
+// the rest refuse as the unlicensed toolkit does.
+
+using System;
+using System.IO;
+using System.Runtime.InteropServices;
+using static SecureToolkit.Licencia;
+
+namespace SBBase64
+{
+    public partial class TElAlternativeNameExtension
+    {
+        public TElAlternativeNameExtension() { }
+    }
+    public partial class TElBasicConstraintsExtension
+    {
+        public TElBasicConstraintsExtension() { }
+    }
+    public partial class TElCRLDistributionPointsExtension
+    {
+        public TElCRLDistributionPointsExtension() { }
+    }
+    public partial class TElCommonName
+    {
+        public TElCommonName() { }
+    }
+    public partial class TElExtendedKeyUsageExtension
+    {
+        public TElExtendedKeyUsageExtension() { }
+    }
+    public partial class TElNameConstraintsExtension
+    {
+        public TElNameConstraintsExtension() { }
+    }
+    public partial class TElNetscapeBaseURL
+    {
+        public TElNetscapeBaseURL() { }
+    }
+    public partial class TElNetscapeCARevokeURL
+    {
+        public TElNetscapeCARevokeURL() { }
+    }
+    public partial class TElNetscapeComment
+    {
+        public TElNetscapeComment() { }
+    }
+    public partial class TElSubjectKeyIdentifierExtension
+    {
+        public TElSubjectKeyIdentifierExtension() { }
+    }
+}

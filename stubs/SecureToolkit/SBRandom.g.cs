@@ -1,0 +1,105 @@
+// Stand-in for the SBRandom unit of the crypto toolkit that 020 embeds (a commercial library whose units are not in
+// the repository and that no registry serves). Only the types and members that 020's files name, with the
+// signatures they use; members that the document jobs reach before the toolkit's licence check do the work,
+// the rest refuse as the unlicensed toolkit does.
+
+using System;
+using System.IO;
+using System.Runtime.InteropServices;
+using static SecureToolkit.Licencia;
+
+namespace SBRandom
+{
+    using global::ElectronicDocumentLibrary.Complementos.Conceptos.EmisionPorCuentaDeTerceros;
+    using global::ElectronicDocumentLibrary.Complementos.Divisas;
+    using global::ElectronicDocumentLibrary.Complementos.Donatarias;
+    using global::ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario;
+    using global::ElectronicDocumentLibrary.Complementos.EstadoDeCuentaDeCombustible;
+    using global::ElectronicDocumentLibrary.Complementos.ImpuestosLocales;
+    using global::ElectronicDocumentLibrary.Complementos.PrestadoresDeServiciosDeCFD;
+    using global::ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle;
+    using global::ElectronicDocumentLibrary.Complementos.TimbreFiscalDigital;
+    using global::ElectronicDocumentLibrary.Document;
+    using global::ElectronicDocumentLibrary.ReporteMensual;
+    using global::SBCryptoProv;
+    using global::SBCryptoProvBuiltIn;
+    using global::SBCryptoProvBuiltInPKI;
+    using global::SBCryptoProvBuiltInSym;
+    using global::SBCryptoProvPKCS11;
+    using global::SBCryptoProvWin32;
+    using global::SBCustomCertStorage;
+    using global::SBMessages;
+    using global::SBPKCS11CertStorage;
+    using global::SBPublicKeyCrypto;
+    using global::SBRDN;
+    using global::SBSymmetricCrypto;
+    using global::SBTSPClient;
+    using global::SBUtils;
+    using global::SBX509;
+    public partial class TElBlackboxCryptoProvider
+    {
+        public TElBlackboxCryptoProvider() { }
+        public virtual TElCustomCryptoContext DecryptInit(byte[] AlgOID, byte[] AlgParams, int Mode, TElCustomCryptoKey Key, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { throw Rechazo(); }
+        public virtual TElCustomCryptoContext DecryptInit(int Algorithm, int Mode, TElCustomCryptoKey Key, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { throw Rechazo(); }
+        public virtual TElCustomCryptoContext EncryptInit(byte[] AlgOID, byte[] AlgParams, int Mode, TElCustomCryptoKey Key, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { throw Rechazo(); }
+        public virtual TElCustomCryptoContext EncryptInit(int Algorithm, int Mode, TElCustomCryptoKey Key, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { throw Rechazo(); }
+        public virtual TElCustomCryptoContext HashInit(byte[] AlgOID, byte[] AlgParams, TElCustomCryptoKey Key, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { throw Rechazo(); }
+        public virtual TElCustomCryptoContext HashInit(int Algorithm, TElCustomCryptoKey Key, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { throw Rechazo(); }
+        public virtual TElCustomCryptoContext SignInit(byte[] AlgOID, byte[] AlgParams, TElCustomCryptoKey Key, bool Detached, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { throw Rechazo(); }
+        public virtual TElCustomCryptoContext SignInit(int Algorithm, TElCustomCryptoKey Key, bool Detached, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { throw Rechazo(); }
+        public virtual TElCustomCryptoContext VerifyInit(byte[] AlgOID, byte[] AlgParams, TElCustomCryptoKey Key, byte[] SigBuffer, int SigStartIndex, int SigSize, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { throw Rechazo(); }
+        public virtual TElCustomCryptoContext VerifyInit(int Algorithm, TElCustomCryptoKey Key, byte[] SigBuffer, int SigStartIndex, int SigSize, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { throw Rechazo(); }
+        public virtual TElCustomCryptoKey DecryptKey(byte[] EncKey, int EncKeyStartIndex, int EncKeySize, byte[] EncKeyAlgOID, byte[] EncKeyAlgParams, TElCustomCryptoKey Key, byte[] KeyAlgOID, byte[] KeyAlgParams, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { throw Rechazo(); }
+        public virtual byte[] HashFinal(TElCustomCryptoContext Context, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { throw Rechazo(); }
+        public virtual int VerifyFinal(TElCustomCryptoContext Context, ref byte[] Buffer, int StartIndex, ref int Size, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { throw Rechazo(); }
+        public virtual void DecryptFinal(TElCustomCryptoContext Context, ref byte[] Buffer, int StartIndex, ref int Size, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { }
+        public virtual void DecryptUpdate(TElCustomCryptoContext Context, byte[] InBuffer, int InStartIndex, int InSize, ref byte[] OutBuffer, int OutStartIndex, ref int OutSize, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { }
+        public virtual void EncryptFinal(TElCustomCryptoContext Context, ref byte[] Buffer, int StartIndex, ref int Size, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { }
+        public virtual void EncryptUpdate(TElCustomCryptoContext Context, byte[] InBuffer, int InStartIndex, int InSize, ref byte[] OutBuffer, int OutStartIndex, ref int OutSize, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { }
+        public virtual void HashUpdate(TElCustomCryptoContext Context, byte[] Buffer, int StartIndex, int Size, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { }
+        public virtual void SignFinal(TElCustomCryptoContext Context, ref byte[] Buffer, int StartIndex, ref int Size, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { }
+        public virtual void SignUpdate(TElCustomCryptoContext Context, byte[] InBuffer, int InStartIndex, int InSize, ref byte[] OutBuffer, int OutStartIndex, ref int OutSize, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { }
+        public virtual void VerifyUpdate(TElCustomCryptoContext Context, byte[] InBuffer, int InStartIndex, int InSize, ref byte[] OutBuffer, int OutStartIndex, ref int OutSize, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { }
+        public virtual TElCustomCryptoKey CreateKey(byte[] AlgOID, byte[] AlgParams, TElRelativeDistinguishedName Params = null) { throw Rechazo(); }
+        public virtual TElCustomCryptoKey CreateKey(int Algorithm, int Mode, TElRelativeDistinguishedName Params = null) { throw Rechazo(); }
+        public virtual TElCustomCryptoKeyStorage CreateKeyStorage(bool Persistent, TElRelativeDistinguishedName Params = null) { throw Rechazo(); }
+        public virtual void RandomInit(byte[] BaseData, int BaseStartIndex, int BaseDataSize, TElRelativeDistinguishedName Params = null) { }
+        public virtual TElCustomCryptoKey CloneKey(TElCustomCryptoKey Key) { throw Rechazo(); }
+        public virtual TElCustomCryptoProvider.MetaClass GetMetaClass() { throw Rechazo(); }
+        public virtual bool IsAlgorithmSupported(byte[] AlgOID, byte[] AlgParams, int Mode) { throw Rechazo(); }
+        public virtual bool IsAlgorithmSupported(int Algorithm, int Mode) { throw Rechazo(); }
+        public virtual byte[] GetAlgorithmProperty(byte[] AlgOID, byte[] AlgParams, int Mode, byte[] PropID) { throw Rechazo(); }
+        public virtual byte[] GetAlgorithmProperty(int Algorithm, int Mode, byte[] PropID) { throw Rechazo(); }
+        public virtual int GetAlgorithmClass(byte[] AlgOID, byte[] AlgParams) { throw Rechazo(); }
+        public virtual int GetAlgorithmClass(int Algorithm) { throw Rechazo(); }
+        public virtual int RandomGenerate(int MaxValue) { throw Rechazo(); }
+        public virtual void Deinit() { }
+        public virtual void DeleteKey(ref TElCustomCryptoKey Key) { }
+        public virtual void DeleteKeyStorage(ref TElCustomCryptoKeyStorage KeyStorage) { }
+        public virtual void Init() { }
+        public virtual void RandomGenerate(ref byte[] Buffer, int StartIndex, int Size) { }
+        public virtual void RandomSeed(byte[] Data, int DataStartIndex, int DataSize) { }
+        public virtual void ReleaseCryptoContext(ref TElCustomCryptoContext Context) { }
+        public virtual void ReleaseKey(ref TElCustomCryptoKey Key) { }
+        public virtual void ReleaseKeyStorage(ref TElCustomCryptoKeyStorage KeyStorage) { }
+        public partial class MetaClass
+        {
+            public MetaClass() { }
+            public virtual Type ActualType { get { throw Rechazo(); } set { } }
+            public virtual object @new() { throw Rechazo(); }
+            public virtual void SetAsDefault() { }
+        }
+    }
+    public partial class TElPKCS7EnvelopedData
+    {
+        public TElPKCS7EnvelopedData() { }
+    }
+    public partial class TElRandom
+    {
+        public TElRandom() { }
+    }
+    public partial class TSBLongwordPair
+    {
+        public TSBLongwordPair() { }
+    }
+}
