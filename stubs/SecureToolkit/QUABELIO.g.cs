@@ -14,16 +14,19 @@ namespace QUABELIO
     using global::SBASN1Tree;
     using global::SBCMS;
     using global::SBCRL;
+    using global::SBCamellia;
     using global::SBConstants;
     using global::SBCryptoProv;
     using global::SBCryptoProvBuiltIn;
     using global::SBCryptoProvBuiltInPKI;
     using global::SBCryptoProvDefault;
+    using global::SBCryptoProvPKCS11;
     using global::SBCryptoProvUtils;
     using global::SBCryptoProvWin32;
     using global::SBCustomCertStorage;
     using global::SBDES;
     using global::SBDSA;
+    using global::SBElgamal;
     using global::SBJKS;
     using global::SBMD;
     using global::SBMSKeyBlob;
@@ -34,20 +37,27 @@ namespace QUABELIO
     using global::SBOCSPServer;
     using global::SBPEM;
     using global::SBPKCS10;
+    using global::SBPKCS11;
     using global::SBPKCS11Base;
     using global::SBPKCS11CertStorage;
+    using global::SBPKCS12;
     using global::SBPKCS5;
     using global::SBPKCS7;
     using global::SBPKCS7Utils;
+    using global::SBPKCS8;
     using global::SBPKIAsync;
     using global::SBPKICommon;
     using global::SBPublicKeyCrypto;
+    using global::SBRC2;
     using global::SBRC4;
+    using global::SBRIPEMD;
     using global::SBRSA;
     using global::SBRabbit;
     using global::SBRevokedKeys;
     using global::SBSHA;
+    using global::SBSHA2;
     using global::SBSMIMESignatures;
+    using global::SBSRP;
     using global::SBSocket;
     using global::SBTSPCommon;
     using global::SBUtils;
@@ -55,7 +65,66 @@ namespace QUABELIO
     using global::SBWinCrypt;
     using global::SBX509;
     using global::TALVADOR;
+    public partial class Const
+    {
+        public Const() { }
+        public static dynamic SB_ASN1_OBJECT;
+        public static dynamic SB_ASN1_OCTETSTRING;
+        public static dynamic SB_ASN1_SEQUENCE;
+    }
     public partial class __Global
     {
+        public static dynamic ASN1_BIT_STRING;
+        public static dynamic ASN1_BMPSTRING;
+        public static dynamic ASN1_CONSTRUCTED;
+        public static dynamic ASN1_IA5STRING;
+        public static dynamic ASN1_INTEGER;
+        public static dynamic ASN1_OBJECT_IDENTIFIER;
+        public static dynamic ASN1_UTF8STRING;
+        public static dynamic SB_ASN1_BITSTRING;
+        public static dynamic SB_ASN1_BIT_STRING;
+        public static dynamic SB_ASN1_BOOLEAN;
+        public static dynamic SB_ASN1_ENUMERATED;
+        public static dynamic SB_ASN1_GENERALIZEDTIME;
+        public static dynamic SB_ASN1_INTEGER;
+        public static dynamic SB_ASN1_OBJECT;
+        public static dynamic SB_ASN1_OCTETSTRING;
+        public static dynamic SB_ASN1_SEQUENCE;
+        public static dynamic SB_ASN1_UTF8STRING;
+        public static dynamic SB_OCSP_OID_BASIC_RESPONSE;
+        public static dynamic SB_OCSP_OID_NONCE;
+        public static dynamic SB_OID_CERT_EXTENSIONS;
+        public static dynamic SB_OID_CERT_EXTENSIONS_MS;
+        public static dynamic SB_OID_CONTENT_TYPE;
+        public static dynamic SB_OID_DH;
+        public static dynamic SB_OID_DSA;
+        public static dynamic SB_OID_PKCS7_DATA;
+        public static dynamic SB_OID_RSAENCRYPTION;
+        public static dynamic SB_OID_RSAOAEP;
+        public static dynamic SB_OID_RSAPSS;
+        public static dynamic SB_OID_RSASIGNATURE_RIPEMD160;
+        public static dynamic SB_OID_SIGNING_TIME;
+        public static dynamic SB_OID_TSTINFO;
+        public static dynamic EnumToReasonFlag(dynamic a0) { throw Rechazo(); }
+        public static dynamic GetBufferLen(dynamic a0) { throw Rechazo(); }
+        public static dynamic WriteA0(dynamic a0) { throw Rechazo(); }
+        public static dynamic WriteBitString(dynamic a0) { throw Rechazo(); }
+        public static dynamic WriteExplicit(dynamic a0) { throw Rechazo(); }
+        public static dynamic WriteGeneralizedTime(dynamic a0) { throw Rechazo(); }
+        public static dynamic WriteIA5String(dynamic a0) { throw Rechazo(); }
+        public static dynamic WriteInteger(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic WriteNULL() { throw Rechazo(); }
+        public static dynamic WriteOID(dynamic a0) { throw Rechazo(); }
+        public static dynamic WriteOctetString(dynamic a0) { throw Rechazo(); }
+        public static dynamic WritePrimitive(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic WritePrimitiveSeq(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic WritePrintableString(dynamic a0) { throw Rechazo(); }
+        public static dynamic WriteSequence(dynamic a0) { throw Rechazo(); }
+        public static dynamic WriteSet(dynamic a0) { throw Rechazo(); }
+        public static dynamic WriteSize(dynamic a0) { throw Rechazo(); }
+        public static dynamic WriteStringPrimitive(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic WriteUTCTime(dynamic a0) { throw Rechazo(); }
+        public static dynamic WriteUTF8String(dynamic a0) { throw Rechazo(); }
+        public static dynamic WriteVisibleString(dynamic a0) { throw Rechazo(); }
     }
 }

@@ -10,58 +10,105 @@ using static SecureToolkit.Licencia;
 
 namespace SBASN1Tree
 {
+    using global::SBOCSPClient;
+    using global::SBX509;
+    public partial class EElOCSPError : Exception
+    {
+        public EElOCSPError() { }
+        public EElOCSPError(dynamic a0) : base(Convert.ToString(a0)) { }
+    }
+    public partial class SB_ASN1_OBJECT
+    {
+        public SB_ASN1_OBJECT() { }
+    }
+    public partial class SB_ASN1_SEQUENCE
+    {
+        public SB_ASN1_SEQUENCE() { }
+    }
+    public partial class SB_ASN1_SET
+    {
+        public SB_ASN1_SET() { }
+    }
     public partial class TElASN1ConstrainedTag
     {
         public TElASN1ConstrainedTag() { }
+        public dynamic Count;
+        public dynamic IsConstrained;
+        public dynamic TagId;
+        public dynamic TagOffset;
+        public dynamic TagSize;
+        public dynamic WriteHeader;
+        public dynamic AddField(dynamic a0) { throw Rechazo(); }
+        public dynamic CheckType(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public dynamic GetField(dynamic a0) { throw Rechazo(); }
+        public dynamic LoadFromBuffer(dynamic a0) { throw Rechazo(); }
+        public dynamic LoadFromBuffer(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public dynamic SaveToBuffer<T0,T1>(ref T0 a0, ref T1 a1) { throw Rechazo(); }
     }
     public partial class TElASN1DataSource
     {
         public TElASN1DataSource() { }
+        public dynamic Size;
+        public dynamic Clone(dynamic a0) { throw Rechazo(); }
+        public dynamic Init(dynamic a0) { throw Rechazo(); }
+        public dynamic Init(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public dynamic Read(dynamic a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
+        public dynamic ToBuffer() { throw Rechazo(); }
     }
     public partial class TElASN1SimpleTag
     {
         public TElASN1SimpleTag() { }
+        public dynamic Content;
+        public dynamic IsConstrained;
+        public dynamic TagId;
+        public dynamic WriteHeader;
+        public dynamic SaveToBuffer<T0,T1>(ref T0 a0, ref T1 a1) { throw Rechazo(); }
     }
     public partial class TElAccessDescription
     {
         public TElAccessDescription() { }
-    }
-    public partial class TElEncryptionParameters
-    {
-        public TElEncryptionParameters() { }
-    }
-    public partial class TElMessageSigner
-    {
-        public TElMessageSigner() { }
-        public virtual int Sign(byte[] InBuffer, ref byte[] OutBuffer, ref int OutSize, bool Detached) { throw Rechazo(); }
+        public dynamic FAccessMethod;
+        public dynamic FGeneralName;
     }
     public partial class TElOCSPSingleResponse
     {
         public TElOCSPSingleResponse() { }
-    }
-    public partial class TElPKCS7Message
-    {
-        public TElPKCS7Message() { }
+        public dynamic CertMatches(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public dynamic LoadFromTag(dynamic a0) { throw Rechazo(); }
+        public dynamic SignerMatches(dynamic a0, dynamic a1) { throw Rechazo(); }
     }
     public partial class TElPolicyMapping
     {
         public TElPolicyMapping() { }
+        public dynamic IssuerDomainPolicy;
+        public dynamic SubjectDomainPolicy;
     }
     public partial class TElRSAOAEPEncryptionParameters
     {
         public TElRSAOAEPEncryptionParameters() { }
-    }
-    public partial class TElRSAPSSSignParameters
-    {
-        public TElRSAPSSSignParameters() { }
+        public dynamic HashAlgorithm;
+        public dynamic MGFHashAlgorithm;
+        public dynamic StrLabel;
+        public dynamic Assign(dynamic a0) { throw Rechazo(); }
     }
     public partial class TElServerTSPInfo
     {
         public TElServerTSPInfo() { }
+        public dynamic AccuracySet;
+        public dynamic FAccuracyMicro;
+        public dynamic FAccuracyMilli;
+        public dynamic FAccuracySec;
+        public dynamic FHashAlgorithm;
+        public dynamic FNonce;
+        public dynamic FSerialNumber;
+        public dynamic TSAName;
+        public dynamic TSANameSet;
+        public dynamic Time;
     }
     public partial class TElTSPClass
     {
         public TElTSPClass() { }
+        public dynamic FDisposed;
         protected virtual void Dispose(bool Disposing) { }
     }
 }

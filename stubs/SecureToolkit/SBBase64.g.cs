@@ -13,41 +13,53 @@ namespace SBBase64
     public partial class TElAlternativeNameExtension
     {
         public TElAlternativeNameExtension() { }
+        public TElAlternativeNameExtension(dynamic a0) { }
+        public dynamic Clear() { throw Rechazo(); }
     }
     public partial class TElBasicConstraintsExtension
     {
         public TElBasicConstraintsExtension() { }
+        public dynamic Clear() { throw Rechazo(); }
     }
     public partial class TElCRLDistributionPointsExtension
     {
         public TElCRLDistributionPointsExtension() { }
+        public dynamic Clear() { throw Rechazo(); }
     }
     public partial class TElCommonName
     {
         public TElCommonName() { }
+        public dynamic Clear() { throw Rechazo(); }
     }
     public partial class TElExtendedKeyUsageExtension
     {
         public TElExtendedKeyUsageExtension() { }
+        public dynamic Clear() { throw Rechazo(); }
     }
     public partial class TElNameConstraintsExtension
     {
         public TElNameConstraintsExtension() { }
+        public dynamic Clear() { throw Rechazo(); }
     }
     public partial class TElNetscapeBaseURL
     {
         public TElNetscapeBaseURL() { }
+        public dynamic Clear() { throw Rechazo(); }
     }
     public partial class TElNetscapeCARevokeURL
     {
         public TElNetscapeCARevokeURL() { }
+        public dynamic Clear() { throw Rechazo(); }
     }
     public partial class TElNetscapeComment
     {
         public TElNetscapeComment() { }
+        public dynamic Clear() { throw Rechazo(); }
     }
     public partial class TElSubjectKeyIdentifierExtension
     {
         public TElSubjectKeyIdentifierExtension() { }
+        public dynamic KeyIdentifier;
+        public dynamic Clear() { throw Rechazo(); }
     }
 }

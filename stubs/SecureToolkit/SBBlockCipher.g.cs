@@ -10,8 +10,19 @@ using static SecureToolkit.Licencia;
 
 namespace SBBlockCipher
 {
+    using global::SBCustomCertStorage;
     public partial class TElTBSCertificate
     {
         public TElTBSCertificate() { }
+        public dynamic FIssuer;
+        public dynamic FIssuerUniqueID;
+        public dynamic FSerialNumber;
+        public dynamic FSignature;
+        public dynamic FSubject;
+        public dynamic FSubjectPublicKeyInfo;
+        public dynamic FSubjectUniqueID;
+        public dynamic FVersion;
+        public dynamic Validity;
+        public dynamic Clear() { throw Rechazo(); }
     }
 }

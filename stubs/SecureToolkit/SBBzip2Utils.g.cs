@@ -10,8 +10,15 @@ using static SecureToolkit.Licencia;
 
 namespace SBBzip2Utils
 {
+    public partial class ERangeError : Exception
+    {
+        public ERangeError() { }
+        public ERangeError(dynamic a0) : base(Convert.ToString(a0)) { }
+    }
     public partial class TSBUInt32Array
     {
         public TSBUInt32Array() { }
+        public dynamic GetData(dynamic a0) { throw Rechazo(); }
+        public dynamic SetData(dynamic a0, dynamic a1) { throw Rechazo(); }
     }
 }

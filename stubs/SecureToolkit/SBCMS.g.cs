@@ -10,18 +10,36 @@ using static SecureToolkit.Licencia;
 
 namespace SBCMS
 {
+    using global::ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle.Lines;
+    using global::Org.Mentalis.Security.Certificates;
     using global::SBWinCertStorage;
+    public partial class EElCMSError : Exception
+    {
+        public EElCMSError() { }
+        public EElCMSError(dynamic a0) : base(Convert.ToString(a0)) { }
+    }
     public partial class TElCMSCRLValidatedID
     {
         public TElCMSCRLValidatedID() { }
+        public dynamic CRLMatches(dynamic a0) { throw Rechazo(); }
+        public dynamic Import(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public dynamic LoadFromTag(dynamic a0) { throw Rechazo(); }
+        public dynamic SaveToTag(dynamic a0) { throw Rechazo(); }
     }
     public partial class TElCMSContent
     {
         public TElCMSContent() { }
+        public TElCMSContent(dynamic a0) { }
+        public dynamic Size;
+        public dynamic Read<T0>(ref T0 a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
     }
     public partial class TElCMSProperty
     {
         public TElCMSProperty() { }
+        public dynamic FDisposed;
+        public dynamic Included;
+        public dynamic Signed;
+        public dynamic fj;
         internal protected virtual byte[] GetObjectID() { throw Rechazo(); }
         internal protected virtual byte[] GetValue() { throw Rechazo(); }
         internal protected virtual void SetValue(byte[] Value) { }
@@ -30,17 +48,54 @@ namespace SBCMS
     public partial class TElCMSRevocationValues
     {
         public TElCMSRevocationValues() { }
+        public dynamic CRLCount;
+        public dynamic FOtherRevType;
+        public dynamic Included;
+        public dynamic OCSPResponseCount;
+        public dynamic AddCRL() { throw Rechazo(); }
+        public dynamic AddOCSPResponse() { throw Rechazo(); }
+        public dynamic Clear() { throw Rechazo(); }
+        public dynamic GetCRLCount() { throw Rechazo(); }
+        public dynamic GetOCSPResponseCount() { throw Rechazo(); }
+        public dynamic GetValue() { throw Rechazo(); }
+        public dynamic SetValue(dynamic a0) { throw Rechazo(); }
+        public dynamic get_OCSPResponses(dynamic a0) { throw Rechazo(); }
     }
     public partial class TElCMSSignaturePolicy
     {
         public TElCMSSignaturePolicy() { }
+        public dynamic Included;
+        public dynamic Signed;
+        public dynamic GetValue() { throw Rechazo(); }
+        public dynamic SetValue(dynamic a0) { throw Rechazo(); }
+    }
+    public partial class TElCMSSignerIdentifier
+    {
+        public TElCMSSignerIdentifier() { }
     }
     public partial class TElCMSSigningCertificate
     {
         public TElCMSSigningCertificate() { }
+        public dynamic Included;
+        public dynamic AddCertID() { throw Rechazo(); }
+        public dynamic Clear() { throw Rechazo(); }
+        public dynamic GetValue() { throw Rechazo(); }
+        public dynamic SetValue(dynamic a0) { throw Rechazo(); }
     }
     public partial class TElCMSTimestamp
     {
         public TElCMSTimestamp() { }
+        public TElCMSTimestamp(dynamic a0, dynamic a1) { }
+        public dynamic Certificates;
+        public dynamic FCertificates;
+        public dynamic FInfo;
+        public dynamic FSubject;
+        public dynamic FTSTInfo;
+        public dynamic FTimestampType;
+        public dynamic SignatureCount;
+        public dynamic TimestampType;
+        public dynamic BeforeSave() { throw Rechazo(); }
+        public dynamic Save() { throw Rechazo(); }
+        public dynamic Validate() { throw Rechazo(); }
     }
 }

@@ -14,6 +14,10 @@ namespace SBCMSCommon
     public partial class TElCMSMessage
     {
         public TElCMSMessage() { }
+        public dynamic Content;
+        public dynamic FContent;
+        public dynamic FDisposed;
+        public dynamic FMessage;
         protected internal virtual void AfterLoad() { }
         protected internal virtual void BeforeSave() { }
         protected internal virtual void Reset() { }

@@ -13,5 +13,6 @@ namespace SBCRL
     public partial class TElMemoryCRLStorage
     {
         public TElMemoryCRLStorage() { }
+        public dynamic Count;
     }
 }

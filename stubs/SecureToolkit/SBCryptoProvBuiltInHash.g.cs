@@ -10,6 +10,9 @@ using static SecureToolkit.Licencia;
 
 namespace SBCryptoProvBuiltInHash
 {
-    using global::SBWinCertStorage;
-    internal static class __Unidad { }
+    public partial class TElBuiltInMACKey
+    {
+        public TElBuiltInMACKey() { }
+        public TElBuiltInMACKey(dynamic a0) { }
+    }
 }

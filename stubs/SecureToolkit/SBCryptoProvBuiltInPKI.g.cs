@@ -26,6 +26,12 @@ namespace SBCryptoProvBuiltInPKI
     public partial class TElBuiltInPublicKeyCrypto
     {
         public TElBuiltInPublicKeyCrypto() { }
+        public dynamic FFinished;
+        public dynamic FInputIsHash;
+        public dynamic FKeyMaterial;
+        public dynamic FOutput;
+        public dynamic FOutputIsStream;
+        public dynamic KeyMaterial;
         protected virtual bool GetSupportsEncryption() { throw Rechazo(); }
         protected virtual bool GetSupportsSigning() { throw Rechazo(); }
         protected virtual void Reset() { }

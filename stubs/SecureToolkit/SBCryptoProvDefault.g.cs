@@ -26,6 +26,7 @@ namespace SBCryptoProvDefault
     using global::SBASN1Tree;
     using global::SBCMS;
     using global::SBCRL;
+    using global::SBCamellia;
     using global::SBConstants;
     using global::SBCryptoProv;
     using global::SBCryptoProvBuiltIn;
@@ -37,6 +38,7 @@ namespace SBCryptoProvDefault
     using global::SBCustomCertStorage;
     using global::SBDES;
     using global::SBDSA;
+    using global::SBElgamal;
     using global::SBJKS;
     using global::SBMD;
     using global::SBMSKeyBlob;
@@ -49,19 +51,25 @@ namespace SBCryptoProvDefault
     using global::SBPKCS10;
     using global::SBPKCS11Base;
     using global::SBPKCS11CertStorage;
+    using global::SBPKCS12;
     using global::SBPKCS5;
     using global::SBPKCS7;
     using global::SBPKCS7Utils;
+    using global::SBPKCS8;
     using global::SBPKIAsync;
     using global::SBPKICommon;
     using global::SBPublicKeyCrypto;
+    using global::SBRC2;
     using global::SBRC4;
     using global::SBRDN;
+    using global::SBRIPEMD;
     using global::SBRSA;
     using global::SBRabbit;
     using global::SBRevokedKeys;
     using global::SBSHA;
+    using global::SBSHA2;
     using global::SBSMIMESignatures;
+    using global::SBSRP;
     using global::SBSocket;
     using global::SBSymmetricCrypto;
     using global::SBTSPClient;
@@ -71,6 +79,13 @@ namespace SBCryptoProvDefault
     using global::SBWinCrypt;
     using global::SBX509;
     using global::TALVADOR;
+    public partial class CK_MECHANISM
+    {
+        public CK_MECHANISM() { }
+        public dynamic mechanism;
+        public dynamic pParameter;
+        public dynamic ulParameterLen;
+    }
     public partial class TElExternalCryptoProvider
     {
         public TElExternalCryptoProvider() { }

@@ -15,15 +15,18 @@ namespace SBCryptoProvUtils
     using global::SBASN1Tree;
     using global::SBCMS;
     using global::SBCRL;
+    using global::SBCamellia;
     using global::SBConstants;
     using global::SBCryptoProv;
     using global::SBCryptoProvBuiltIn;
     using global::SBCryptoProvBuiltInPKI;
     using global::SBCryptoProvDefault;
+    using global::SBCryptoProvPKCS11;
     using global::SBCryptoProvWin32;
     using global::SBCustomCertStorage;
     using global::SBDES;
     using global::SBDSA;
+    using global::SBElgamal;
     using global::SBJKS;
     using global::SBMD;
     using global::SBMSKeyBlob;
@@ -36,18 +39,24 @@ namespace SBCryptoProvUtils
     using global::SBPKCS10;
     using global::SBPKCS11Base;
     using global::SBPKCS11CertStorage;
+    using global::SBPKCS12;
     using global::SBPKCS5;
     using global::SBPKCS7;
     using global::SBPKCS7Utils;
+    using global::SBPKCS8;
     using global::SBPKIAsync;
     using global::SBPKICommon;
     using global::SBPublicKeyCrypto;
+    using global::SBRC2;
     using global::SBRC4;
+    using global::SBRIPEMD;
     using global::SBRSA;
     using global::SBRabbit;
     using global::SBRevokedKeys;
     using global::SBSHA;
+    using global::SBSHA2;
     using global::SBSMIMESignatures;
+    using global::SBSRP;
     using global::SBSocket;
     using global::SBTSPCommon;
     using global::SBUtils;
@@ -57,5 +66,7 @@ namespace SBCryptoProvUtils
     using global::TALVADOR;
     public partial class __Global
     {
+        public static dynamic GetBoolFromBuffer(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic GetIntegerPropFromBuffer(dynamic a0, dynamic a1) { throw Rechazo(); }
     }
 }

@@ -10,12 +10,39 @@ using static SecureToolkit.Licencia;
 
 namespace SBCustomCertStorage
 {
+    using global::SBBlockCipher;
     public partial class TElCertificateLookup
     {
         public TElCertificateLookup() { }
+        public TElCertificateLookup(dynamic a0) { }
+        public dynamic Criteria;
+        public dynamic FLastIndex;
+        public dynamic IssuerRDN;
+        public dynamic Options;
+        public dynamic PublicKeyHash;
+        public dynamic PublicKeyHashAlgorithm;
+        public dynamic SerialNumber;
+        public dynamic SubjectKeyIdentifier;
+        public dynamic SubjectRDN;
+        public dynamic FindNext(dynamic a0) { throw Rechazo(); }
     }
     public partial class TElMemoryCertStorage
     {
         public TElMemoryCertStorage() { }
+        public TElMemoryCertStorage(dynamic a0) { }
+        public dynamic ChainCount;
+        public dynamic Count;
+        public dynamic Add(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public dynamic Clear() { throw Rechazo(); }
+        public dynamic ExportTo(dynamic a0) { throw Rechazo(); }
+        public dynamic FindFirst(dynamic a0) { throw Rechazo(); }
+        public dynamic GetIssuerCertificate(dynamic a0) { throw Rechazo(); }
+        public dynamic IndexOf(dynamic a0) { throw Rechazo(); }
+        public dynamic Remove(dynamic a0) { throw Rechazo(); }
+        public dynamic get_Chains(dynamic a0) { throw Rechazo(); }
+    }
+    public partial class TElTBSCertificate
+    {
+        public TElTBSCertificate() { }
     }
 }

@@ -12,14 +12,85 @@ namespace SBCustomCrypto
 {
     using global::ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle.Lines;
     using global::ElectronicDocumentLibrary.Manage;
+    using global::QUABELIO;
+    using global::SBASN1;
+    using global::SBASN1Tree;
+    using global::SBCMS;
+    using global::SBCRL;
+    using global::SBCamellia;
+    using global::SBConstants;
+    using global::SBCryptoProv;
+    using global::SBCryptoProvBuiltIn;
+    using global::SBCryptoProvBuiltInPKI;
+    using global::SBCryptoProvDefault;
+    using global::SBCryptoProvPKCS11;
+    using global::SBCryptoProvUtils;
+    using global::SBCryptoProvWin32;
+    using global::SBCustomCertStorage;
+    using global::SBDES;
+    using global::SBDSA;
+    using global::SBElgamal;
+    using global::SBJKS;
+    using global::SBMD;
+    using global::SBMSKeyBlob;
+    using global::SBMath;
+    using global::SBMessages;
+    using global::SBOCSPClient;
+    using global::SBOCSPCommon;
+    using global::SBOCSPServer;
+    using global::SBPEM;
+    using global::SBPKCS10;
+    using global::SBPKCS11Base;
+    using global::SBPKCS11CertStorage;
+    using global::SBPKCS12;
+    using global::SBPKCS5;
+    using global::SBPKCS7;
+    using global::SBPKCS7Utils;
+    using global::SBPKCS8;
+    using global::SBPKIAsync;
+    using global::SBPKICommon;
+    using global::SBPublicKeyCrypto;
+    using global::SBRC2;
+    using global::SBRC4;
+    using global::SBRIPEMD;
+    using global::SBRSA;
+    using global::SBRabbit;
+    using global::SBRevokedKeys;
+    using global::SBSHA;
+    using global::SBSHA2;
+    using global::SBSMIMESignatures;
+    using global::SBSRP;
+    using global::SBSocket;
+    using global::SBTSPCommon;
+    using global::SBUtils;
+    using global::SBWinCertStorage;
+    using global::SBWinCrypt;
+    using global::SBX509;
+    using global::TALVADOR;
+    public partial class EElMessageUserCancelledException : Exception
+    {
+        public EElMessageUserCancelledException() { }
+        public EElMessageUserCancelledException(dynamic a0) : base(Convert.ToString(a0)) { }
+    }
     public partial class TElCustomCrypto
     {
         public TElCustomCrypto() { }
+        public dynamic IsDisposed;
+        public dynamic __Global;
         protected virtual void Dispose(bool Disposing) { }
+    }
+    public partial class TElHMACKeyMaterial
+    {
+        public TElHMACKeyMaterial() { }
+        public TElHMACKeyMaterial(dynamic a0) { }
+        public dynamic Key;
     }
     public partial class TElKeyMaterial
     {
         public TElKeyMaterial() { }
+        public dynamic Bits;
+        public dynamic FDisposed;
+        public dynamic Clone() { throw Rechazo(); }
         protected virtual int GetBits() { throw Rechazo(); }
         protected virtual void Dispose(bool Disposing) { }
         public virtual void Generate(int Bits) { }

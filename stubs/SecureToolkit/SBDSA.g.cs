@@ -15,15 +15,18 @@ namespace SBDSA
     using global::SBASN1Tree;
     using global::SBCMS;
     using global::SBCRL;
+    using global::SBCamellia;
     using global::SBConstants;
     using global::SBCryptoProv;
     using global::SBCryptoProvBuiltIn;
     using global::SBCryptoProvBuiltInPKI;
     using global::SBCryptoProvDefault;
+    using global::SBCryptoProvPKCS11;
     using global::SBCryptoProvUtils;
     using global::SBCryptoProvWin32;
     using global::SBCustomCertStorage;
     using global::SBDES;
+    using global::SBElgamal;
     using global::SBJKS;
     using global::SBMD;
     using global::SBMSKeyBlob;
@@ -36,18 +39,24 @@ namespace SBDSA
     using global::SBPKCS10;
     using global::SBPKCS11Base;
     using global::SBPKCS11CertStorage;
+    using global::SBPKCS12;
     using global::SBPKCS5;
     using global::SBPKCS7;
     using global::SBPKCS7Utils;
+    using global::SBPKCS8;
     using global::SBPKIAsync;
     using global::SBPKICommon;
     using global::SBPublicKeyCrypto;
+    using global::SBRC2;
     using global::SBRC4;
+    using global::SBRIPEMD;
     using global::SBRSA;
     using global::SBRabbit;
     using global::SBRevokedKeys;
     using global::SBSHA;
+    using global::SBSHA2;
     using global::SBSMIMESignatures;
+    using global::SBSRP;
     using global::SBSocket;
     using global::SBTSPCommon;
     using global::SBUtils;
@@ -57,5 +66,7 @@ namespace SBDSA
     using global::TALVADOR;
     public partial class __Global
     {
+        public static dynamic DecodePrivateKey<T2,T3,T4,T5,T6,T7,T8,T9,T10>(dynamic a0, dynamic a1, ref T2 a2, ref T3 a3, ref T4 a4, ref T5 a5, ref T6 a6, ref T7 a7, ref T8 a8, ref T9 a9, ref T10 a10) { throw Rechazo(); }
+        public static dynamic DecodeSignature<T1,T2,T3,T4>(dynamic a0, ref T1 a1, ref T2 a2, ref T3 a3, ref T4 a4) { throw Rechazo(); }
     }
 }

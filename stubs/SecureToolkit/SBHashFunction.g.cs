@@ -13,5 +13,11 @@ namespace SBHashFunction
     public partial class TElHashFunction
     {
         public TElHashFunction() { }
+        public TElHashFunction(dynamic a0, dynamic a1) { }
+        public dynamic Finish() { throw Rechazo(); }
+        public static dynamic IsAlgorithmSupported(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public dynamic Reset() { throw Rechazo(); }
+        public dynamic Update(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public dynamic Update(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
     }
 }

@@ -15,16 +15,19 @@ namespace SBMath
     using global::SBASN1Tree;
     using global::SBCMS;
     using global::SBCRL;
+    using global::SBCamellia;
     using global::SBConstants;
     using global::SBCryptoProv;
     using global::SBCryptoProvBuiltIn;
     using global::SBCryptoProvBuiltInPKI;
     using global::SBCryptoProvDefault;
+    using global::SBCryptoProvPKCS11;
     using global::SBCryptoProvUtils;
     using global::SBCryptoProvWin32;
     using global::SBCustomCertStorage;
     using global::SBDES;
     using global::SBDSA;
+    using global::SBElgamal;
     using global::SBJKS;
     using global::SBMD;
     using global::SBMSKeyBlob;
@@ -36,18 +39,24 @@ namespace SBMath
     using global::SBPKCS10;
     using global::SBPKCS11Base;
     using global::SBPKCS11CertStorage;
+    using global::SBPKCS12;
     using global::SBPKCS5;
     using global::SBPKCS7;
     using global::SBPKCS7Utils;
+    using global::SBPKCS8;
     using global::SBPKIAsync;
     using global::SBPKICommon;
     using global::SBPublicKeyCrypto;
+    using global::SBRC2;
     using global::SBRC4;
+    using global::SBRIPEMD;
     using global::SBRSA;
     using global::SBRabbit;
     using global::SBRevokedKeys;
     using global::SBSHA;
+    using global::SBSHA2;
     using global::SBSMIMESignatures;
+    using global::SBSRP;
     using global::SBSocket;
     using global::SBTSPCommon;
     using global::SBUtils;
@@ -58,8 +67,24 @@ namespace SBMath
     public partial class TLInt
     {
         public TLInt() { }
+        public dynamic Digits;
+        public dynamic Length;
     }
     public partial class __Global
     {
+        public static dynamic LCreate<T0>(out T0 a0) { a0 = default; throw Rechazo(); }
+        public static dynamic SB_KEYPROP_ELGAMAL_G;
+        public static dynamic SB_KEYPROP_ELGAMAL_P;
+        public static dynamic SB_KEYPROP_ELGAMAL_X;
+        public static dynamic SB_KEYPROP_ELGAMAL_Y;
+        public static dynamic CompareContent(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic LCopy<T0>(ref T0 a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic LCopy2(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic LDestroy<T0>(ref T0 a0) { throw Rechazo(); }
+        public static dynamic LInit<T0>(ref T0 a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic LMModPower<T3>(dynamic a0, dynamic a1, dynamic a2, ref T3 a3, dynamic a4, dynamic a5, dynamic a6) { throw Rechazo(); }
+        public static dynamic LNull(dynamic a0) { throw Rechazo(); }
+        public static dynamic LZero<T0>(ref T0 a0) { throw Rechazo(); }
+        public static dynamic TrimParam(dynamic a0) { throw Rechazo(); }
     }
 }

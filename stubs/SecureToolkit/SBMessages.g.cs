@@ -15,16 +15,19 @@ namespace SBMessages
     using global::SBASN1Tree;
     using global::SBCMS;
     using global::SBCRL;
+    using global::SBCamellia;
     using global::SBConstants;
     using global::SBCryptoProv;
     using global::SBCryptoProvBuiltIn;
     using global::SBCryptoProvBuiltInPKI;
     using global::SBCryptoProvDefault;
+    using global::SBCryptoProvPKCS11;
     using global::SBCryptoProvUtils;
     using global::SBCryptoProvWin32;
     using global::SBCustomCertStorage;
     using global::SBDES;
     using global::SBDSA;
+    using global::SBElgamal;
     using global::SBJKS;
     using global::SBMD;
     using global::SBMSKeyBlob;
@@ -36,18 +39,24 @@ namespace SBMessages
     using global::SBPKCS10;
     using global::SBPKCS11Base;
     using global::SBPKCS11CertStorage;
+    using global::SBPKCS12;
     using global::SBPKCS5;
     using global::SBPKCS7;
     using global::SBPKCS7Utils;
+    using global::SBPKCS8;
     using global::SBPKIAsync;
     using global::SBPKICommon;
     using global::SBPublicKeyCrypto;
+    using global::SBRC2;
     using global::SBRC4;
+    using global::SBRIPEMD;
     using global::SBRSA;
     using global::SBRabbit;
     using global::SBRevokedKeys;
     using global::SBSHA;
+    using global::SBSHA2;
     using global::SBSMIMESignatures;
+    using global::SBSRP;
     using global::SBSocket;
     using global::SBTSPCommon;
     using global::SBUtils;
@@ -55,7 +64,21 @@ namespace SBMessages
     using global::SBWinCrypt;
     using global::SBX509;
     using global::TALVADOR;
+    public partial class TElMessageSigner
+    {
+        public TElMessageSigner() { }
+        public dynamic AuthenticatedAttributes;
+        public dynamic CertStorage;
+        public dynamic ContentType;
+        public dynamic HashAlgorithm;
+        public dynamic IncludeCertificates;
+        public dynamic UseUndefSize;
+        public virtual int Sign(byte[] InBuffer, ref byte[] OutBuffer, ref int OutSize, bool Detached) { throw Rechazo(); }
+    }
     public partial class __Global
     {
+        public static dynamic UnformatAttributeValue<T1>(dynamic a0, out T1 a1) { a1 = default; throw Rechazo(); }
+        public static dynamic RC2Identifiers2KeyLength;
+        public static dynamic RC2KeyLength2Identifiers;
     }
 }

@@ -10,6 +10,17 @@ using static SecureToolkit.Licencia;
 
 namespace SBPKCS11
 {
-    using global::SBWinCertStorage;
-    internal static class __Unidad { }
+    using global::QUABELIO;
+    public partial class Const
+    {
+        public Const() { }
+        public static dynamic CKA_ALWAYS_AUTHENTICATE;
+        public static dynamic CKA_DECRYPT;
+        public static dynamic CKA_EXTRACTABLE;
+        public static dynamic CKA_SENSITIVE;
+        public static dynamic CKA_SIGN;
+        public static dynamic CKA_SIGN_RECOVER;
+        public static dynamic CKA_SUBJECT;
+        public static dynamic CKA_UNWRAP;
+    }
 }

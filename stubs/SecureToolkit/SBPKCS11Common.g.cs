@@ -13,5 +13,17 @@ namespace SBPKCS11Common
     public partial class TPKCS11Attribute
     {
         public TPKCS11Attribute() { }
+        public dynamic _type;
+        public dynamic pValue;
+        public dynamic ulValueLen;
+    }
+    public partial class TPKCS11Info
+    {
+        public TPKCS11Info() { }
+        public dynamic libraryDescription;
+    }
+    public partial class TPKCS11SessionInfo
+    {
+        public TPKCS11SessionInfo() { }
     }
 }

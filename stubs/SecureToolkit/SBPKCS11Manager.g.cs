@@ -14,6 +14,9 @@ namespace SBPKCS11Manager
     public partial class TElPKCS11KeyObject
     {
         public TElPKCS11KeyObject() { }
+        public TElPKCS11KeyObject(dynamic a0) { }
+        public dynamic ReadBinaryAttribute<T1>(dynamic a0, out T1 a1) { a1 = default; throw Rechazo(); }
+        public dynamic ReadBoolAttribute<T2>(dynamic a0, dynamic a1, out T2 a2) { a2 = default; throw Rechazo(); }
         internal protected virtual void LoadProperties() { }
     }
 }

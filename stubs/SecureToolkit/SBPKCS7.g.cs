@@ -15,16 +15,19 @@ namespace SBPKCS7
     using global::SBASN1Tree;
     using global::SBCMS;
     using global::SBCRL;
+    using global::SBCamellia;
     using global::SBConstants;
     using global::SBCryptoProv;
     using global::SBCryptoProvBuiltIn;
     using global::SBCryptoProvBuiltInPKI;
     using global::SBCryptoProvDefault;
+    using global::SBCryptoProvPKCS11;
     using global::SBCryptoProvUtils;
     using global::SBCryptoProvWin32;
     using global::SBCustomCertStorage;
     using global::SBDES;
     using global::SBDSA;
+    using global::SBElgamal;
     using global::SBJKS;
     using global::SBMD;
     using global::SBMSKeyBlob;
@@ -37,17 +40,23 @@ namespace SBPKCS7
     using global::SBPKCS10;
     using global::SBPKCS11Base;
     using global::SBPKCS11CertStorage;
+    using global::SBPKCS12;
     using global::SBPKCS5;
     using global::SBPKCS7Utils;
+    using global::SBPKCS8;
     using global::SBPKIAsync;
     using global::SBPKICommon;
     using global::SBPublicKeyCrypto;
+    using global::SBRC2;
     using global::SBRC4;
+    using global::SBRIPEMD;
     using global::SBRSA;
     using global::SBRabbit;
     using global::SBRevokedKeys;
     using global::SBSHA;
+    using global::SBSHA2;
     using global::SBSMIMESignatures;
+    using global::SBSRP;
     using global::SBSocket;
     using global::SBTSPCommon;
     using global::SBUtils;
@@ -58,8 +67,31 @@ namespace SBPKCS7
     public partial class TElPKCS7Issuer
     {
         public TElPKCS7Issuer() { }
+        public dynamic Issuer;
+        public dynamic SerialNumber;
+        public dynamic Assign(dynamic a0) { throw Rechazo(); }
+    }
+    public partial class TElPKCS7Message
+    {
+        public TElPKCS7Message() { }
+        public dynamic AuthenticatedData;
+        public dynamic ContentType;
+        public dynamic EncryptedData;
+        public dynamic EnvelopedData;
+        public dynamic NoOuterContentInfo;
+        public dynamic SignedData;
+        public dynamic LoadFromBuffer(dynamic a0) { throw Rechazo(); }
+        public dynamic LoadFromStream(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public dynamic SaveSignedData(dynamic a0) { throw Rechazo(); }
     }
     public partial class __Global
     {
+        public static dynamic SB_OID_PKCS7_DATA;
+        public static dynamic SB_OID_PKCS7_SIGNED_DATA;
+        public static dynamic ProcessAlgorithmIdentifier<T1,T2>(dynamic a0, ref T1 a1, ref T2 a2, dynamic a3) { throw Rechazo(); }
+        public static dynamic ProcessAttributes(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic ProcessSignerInfo(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic RaisePKCS7Error(dynamic a0) { throw Rechazo(); }
+        public static dynamic SaveSignerInfo(dynamic a0, dynamic a1) { throw Rechazo(); }
     }
 }

@@ -13,5 +13,14 @@ namespace SBPKIAsync
     public partial class TElPublicKeyAsyncCalculator
     {
         public TElPublicKeyAsyncCalculator() { }
+        public dynamic Priority;
+        public dynamic AddTokenToList(dynamic a0) { throw Rechazo(); }
+        public dynamic BeginDSAGeneration(dynamic a0) { throw Rechazo(); }
+        public dynamic BeginElgamalEncryption(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public dynamic BeginElgamalSigning(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public dynamic BeginRSAGeneration(dynamic a0) { throw Rechazo(); }
+        public dynamic EndDSAGeneration<T3>(dynamic a0, dynamic a1, dynamic a2, ref T3 a3) { throw Rechazo(); }
+        public dynamic EndRSAGeneration<T3>(dynamic a0, dynamic a1, dynamic a2, ref T3 a3) { throw Rechazo(); }
+        public dynamic Release(dynamic a0) { throw Rechazo(); }
     }
 }

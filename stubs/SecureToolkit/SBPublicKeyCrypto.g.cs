@@ -25,9 +25,68 @@ namespace SBPublicKeyCrypto
     using global::SBTSPClient;
     using global::SBWinCertStorage;
     using global::SBX509;
+    public partial class EElPublicKeyCryptoError : Exception
+    {
+        public EElPublicKeyCryptoError() { }
+        public EElPublicKeyCryptoError(dynamic a0) : base(Convert.ToString(a0)) { }
+    }
+    public partial class TElDHKeyMaterial
+    {
+        public TElDHKeyMaterial() { }
+        public TElDHKeyMaterial(dynamic a0) { }
+    }
+    public partial class TElDSAKeyMaterial
+    {
+        public TElDSAKeyMaterial() { }
+        public TElDSAKeyMaterial(dynamic a0) { }
+        public dynamic QBits;
+        public dynamic Assign(dynamic a0) { throw Rechazo(); }
+        public dynamic ExportPublicKey<T0,T2,T3,T5,T6>(ref T0 a0, dynamic a1, ref T2 a2, ref T3 a3, dynamic a4, ref T5 a5, ref T6 a6, dynamic a7, dynamic a8) { throw Rechazo(); }
+    }
+    public partial class TElElGamalKeyMaterial
+    {
+        public TElElGamalKeyMaterial() { }
+        public dynamic P;
+    }
     public partial class TElPublicKeyCrypto
     {
         public TElPublicKeyCrypto() { }
+        public TElPublicKeyCrypto(dynamic a0) { }
+        public dynamic FBusy;
+        public dynamic FContext;
+        public dynamic FHashAlg;
+        public dynamic FInputEncoding;
+        public dynamic FInputIsHash;
+        public dynamic FKeyMaterial;
+        public dynamic FOutputEncoding;
+        public dynamic FWorkingThread;
+        public dynamic HashAlgorithm;
+        public dynamic InputEncoding;
+        public dynamic InputIsHash;
+        public dynamic KeyMaterial;
+        public dynamic OutputEncoding;
+        public dynamic Decrypt<T3,T5>(dynamic a0, dynamic a1, dynamic a2, ref T3 a3, dynamic a4, ref T5 a5) { throw Rechazo(); }
+        public dynamic Encrypt<T3,T5>(dynamic a0, dynamic a1, dynamic a2, ref T3 a3, dynamic a4, ref T5 a5) { throw Rechazo(); }
+        public dynamic GetSuitableCryptoProvider() { throw Rechazo(); }
+        public dynamic InternalDecrypt() { throw Rechazo(); }
+        public dynamic InternalDecrypt(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public dynamic InternalEncrypt() { throw Rechazo(); }
+        public dynamic InternalEncrypt(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public dynamic InternalSign() { throw Rechazo(); }
+        public dynamic InternalSign(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public dynamic InternalSignDetached() { throw Rechazo(); }
+        public dynamic InternalSignDetached(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public dynamic InternalVerify() { throw Rechazo(); }
+        public dynamic InternalVerify(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public dynamic InternalVerifyDetached() { throw Rechazo(); }
+        public dynamic InternalVerifyDetached(dynamic a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
+        public dynamic OnThreadTerminate(dynamic a0) { throw Rechazo(); }
+        public dynamic SignDetached(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public dynamic SignDetached(dynamic a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
+        public dynamic SignDetached<T3,T5>(dynamic a0, dynamic a1, dynamic a2, ref T3 a3, dynamic a4, ref T5 a5) { throw Rechazo(); }
+        public dynamic VerifyDetached(dynamic a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
+        public dynamic VerifyDetached(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5) { throw Rechazo(); }
+        public dynamic WriteToOutput(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
         protected internal virtual TSBPublicKeyVerificationResult VerifyFinal() { throw Rechazo(); }
         protected internal virtual bool GetSupportsEncryption() { throw Rechazo(); }
         protected internal virtual bool GetSupportsSigning() { throw Rechazo(); }
@@ -65,5 +124,46 @@ namespace SBPublicKeyCrypto
     public partial class TElPublicKeyMaterial
     {
         public TElPublicKeyMaterial() { }
+        public dynamic Bits;
+        public dynamic CertHandle;
+        public dynamic Exportable;
+        public dynamic SecretKey;
+        public dynamic Valid;
+        public dynamic ClearSecret() { throw Rechazo(); }
+        public dynamic Clone() { throw Rechazo(); }
+        public dynamic Generate(dynamic a0) { throw Rechazo(); }
+        public dynamic InternalGenerate(dynamic a0) { throw Rechazo(); }
+        public dynamic LoadPublic(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public dynamic LoadSecret(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public dynamic OnThreadTerminate(dynamic a0) { throw Rechazo(); }
+        public dynamic SavePublic<T0,T2>(ref T0 a0, dynamic a1, ref T2 a2) { throw Rechazo(); }
+        public dynamic SaveSecret<T0,T2>(ref T0 a0, dynamic a1, ref T2 a2) { throw Rechazo(); }
+    }
+    public partial class TElRSAKeyMaterial
+    {
+        public TElRSAKeyMaterial() { }
+        public TElRSAKeyMaterial(dynamic a0) { }
+        public dynamic HashAlgorithm;
+        public dynamic KeyFormat;
+        public dynamic MGFAlgorithm;
+        public dynamic PublicExponent;
+        public dynamic PublicModulus;
+        public dynamic SaltSize;
+        public dynamic TrailerField;
+        public dynamic Assign(dynamic a0) { throw Rechazo(); }
+        public static dynamic ReadOAEPParams<T3,T4,T5>(dynamic a0, dynamic a1, dynamic a2, ref T3 a3, ref T4 a4, ref T5 a5) { throw Rechazo(); }
+        public static dynamic ReadPSSParams<T3,T4,T5,T6,T7>(dynamic a0, dynamic a1, dynamic a2, ref T3 a3, ref T4 a4, ref T5 a5, ref T6 a6, ref T7 a7) { throw Rechazo(); }
+        public static dynamic WriteOAEPParams(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic WriteOAEPParams(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public static dynamic WritePSSParams(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic WritePSSParams(dynamic a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
+    }
+    public partial class TSBSignatureResult
+    {
+        public TSBSignatureResult() { }
+        public static dynamic srGeneralError;
+        public static dynamic srInvalid;
+        public static dynamic srSignerNotFound;
+        public static dynamic srValid;
     }
 }

@@ -13,6 +13,8 @@ namespace SBRDN
     public partial class TElBaseCertStorage
     {
         public TElBaseCertStorage() { }
+        public dynamic TSearchCriteria;
+        public dynamic AddToChain(dynamic a0, dynamic a1) { throw Rechazo(); }
         protected virtual void Dispose(bool Disposing) { }
     }
 }

@@ -10,8 +10,79 @@ using static SecureToolkit.Licencia;
 
 namespace SBRIPEMD
 {
+    using global::QUABELIO;
+    using global::SBASN1;
+    using global::SBASN1Tree;
+    using global::SBCMS;
+    using global::SBCRL;
+    using global::SBCamellia;
+    using global::SBConstants;
+    using global::SBCryptoProv;
+    using global::SBCryptoProvBuiltIn;
+    using global::SBCryptoProvBuiltInPKI;
+    using global::SBCryptoProvDefault;
+    using global::SBCryptoProvPKCS11;
+    using global::SBCryptoProvUtils;
+    using global::SBCryptoProvWin32;
+    using global::SBCustomCertStorage;
+    using global::SBDES;
+    using global::SBDSA;
+    using global::SBElgamal;
+    using global::SBJKS;
+    using global::SBMD;
+    using global::SBMSKeyBlob;
+    using global::SBMath;
+    using global::SBMessages;
+    using global::SBOCSPClient;
+    using global::SBOCSPCommon;
+    using global::SBOCSPServer;
+    using global::SBPEM;
+    using global::SBPKCS10;
+    using global::SBPKCS11Base;
+    using global::SBPKCS11CertStorage;
+    using global::SBPKCS12;
+    using global::SBPKCS5;
+    using global::SBPKCS7;
+    using global::SBPKCS7Utils;
+    using global::SBPKCS8;
+    using global::SBPKIAsync;
+    using global::SBPKICommon;
+    using global::SBPublicKeyCrypto;
+    using global::SBRC2;
+    using global::SBRC4;
+    using global::SBRSA;
+    using global::SBRabbit;
+    using global::SBRevokedKeys;
+    using global::SBSHA;
+    using global::SBSHA2;
+    using global::SBSMIMESignatures;
+    using global::SBSRP;
+    using global::SBSocket;
+    using global::SBTSPCommon;
+    using global::SBUtils;
+    using global::SBWinCertStorage;
+    using global::SBWinCrypt;
+    using global::SBX509;
+    using global::TALVADOR;
     public partial class TRMD160Context
     {
         public TRMD160Context() { }
+        public dynamic BufSize;
+        public dynamic Buffer;
+        public dynamic MessageSizeHi;
+        public dynamic MessageSizeLo;
+        public dynamic h1;
+        public dynamic h2;
+        public dynamic h3;
+        public dynamic h4;
+        public dynamic h5;
+    }
+    public partial class __Global
+    {
+        public __Global() { }
+        public static dynamic FinalizeRMD160<T0>(ref T0 a0) { throw Rechazo(); }
+        public static dynamic HashRMD160(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic HashRMD160<T0>(ref T0 a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public static dynamic InitializeRMD160<T0>(ref T0 a0) { throw Rechazo(); }
     }
 }

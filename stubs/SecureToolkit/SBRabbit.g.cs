@@ -13,9 +13,15 @@ namespace SBRabbit
     public partial class Rabbit_Context
     {
         public Rabbit_Context() { }
+        public dynamic Rabbit;
+        public dynamic Rabbit_Master;
     }
     public partial class Rabbit_Instance
     {
         public Rabbit_Instance() { }
+        public dynamic C;
+        public dynamic Carry;
+        public dynamic K;
+        public dynamic X;
     }
 }

@@ -21,6 +21,7 @@ namespace SBRandom
     using global::ElectronicDocumentLibrary.Complementos.TimbreFiscalDigital;
     using global::ElectronicDocumentLibrary.Document;
     using global::ElectronicDocumentLibrary.ReporteMensual;
+    using global::SB3DES;
     using global::SBCryptoProv;
     using global::SBCryptoProvBuiltIn;
     using global::SBCryptoProvBuiltInPKI;
@@ -36,6 +37,10 @@ namespace SBRandom
     using global::SBTSPClient;
     using global::SBUtils;
     using global::SBX509;
+    public partial class EElCryptoProviderError : Exception
+    {
+        public EElCryptoProviderError() { }
+    }
     public partial class TElBlackboxCryptoProvider
     {
         public TElBlackboxCryptoProvider() { }
@@ -64,6 +69,9 @@ namespace SBRandom
         public virtual TElCustomCryptoKey CreateKey(int Algorithm, int Mode, TElRelativeDistinguishedName Params = null) { throw Rechazo(); }
         public virtual TElCustomCryptoKeyStorage CreateKeyStorage(bool Persistent, TElRelativeDistinguishedName Params = null) { throw Rechazo(); }
         public virtual void RandomInit(byte[] BaseData, int BaseStartIndex, int BaseDataSize, TElRelativeDistinguishedName Params = null) { }
+        public dynamic Decrypt<T7,T9>(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, ref T7 a7, dynamic a8, ref T9 a9, dynamic a10, dynamic a11, dynamic a12) { throw Rechazo(); }
+        public dynamic DoCreateObject(dynamic a0) { throw Rechazo(); }
+        public dynamic DoDestroyObject(dynamic a0) { throw Rechazo(); }
         public virtual TElCustomCryptoKey CloneKey(TElCustomCryptoKey Key) { throw Rechazo(); }
         public virtual TElCustomCryptoProvider.MetaClass GetMetaClass() { throw Rechazo(); }
         public virtual bool IsAlgorithmSupported(byte[] AlgOID, byte[] AlgParams, int Mode) { throw Rechazo(); }
@@ -90,13 +98,94 @@ namespace SBRandom
             public virtual void SetAsDefault() { }
         }
     }
+    public partial class TElBuiltInCryptoContext
+    {
+        public TElBuiltInCryptoContext() { }
+        public TElBuiltInCryptoContext(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4) { }
+        public TElBuiltInCryptoContext(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5) { }
+        public dynamic FPKICrypto;
+        public dynamic FSpool;
+    }
+    public partial class TElBuiltInCryptoKey
+    {
+        public TElBuiltInCryptoKey() { }
+        public virtual void Generate(int Bits, TElRelativeDistinguishedName Params = default(TElRelativeDistinguishedName), TSBProgressFunc ProgressFunc = default(TSBProgressFunc), object ProgressData = default(object)) { }
+        public virtual TElCustomCryptoKey Clone(TElRelativeDistinguishedName Params = default(TElRelativeDistinguishedName)) { throw Rechazo(); }
+        public virtual TElCustomCryptoKey ClonePublic(TElRelativeDistinguishedName Params = default(TElRelativeDistinguishedName)) { throw Rechazo(); }
+        public virtual byte[] GetKeyProp(byte[] PropID, byte[] Default = default(byte[])) { throw Rechazo(); }
+        public virtual void ExportPublic(ref byte[] Buffer, int StartIndex, ref int Size, TElRelativeDistinguishedName Params = default(TElRelativeDistinguishedName)) { }
+        public virtual void ExportSecret(ref byte[] Buffer, int StartIndex, ref int Size, TElRelativeDistinguishedName Params = default(TElRelativeDistinguishedName)) { }
+        public virtual void ImportPublic(byte[] Buffer, int StartIndex, int Size, TElRelativeDistinguishedName Params = default(TElRelativeDistinguishedName)) { }
+        public virtual void ImportSecret(byte[] Buffer, int StartIndex, int Size, TElRelativeDistinguishedName Params = default(TElRelativeDistinguishedName)) { }
+        public virtual void PrepareForEncryption(bool MultiUse = false) { }
+        public virtual void PrepareForSigning(bool MultiUse = false) { }
+        public dynamic FCryptoProvider;
+        public dynamic FDisposed;
+        protected virtual TElCustomCryptoKeyStorage GetKeyStorage() { throw Rechazo(); }
+        protected virtual bool GetIsExportable() { throw Rechazo(); }
+        protected virtual bool GetIsPersistent() { throw Rechazo(); }
+        protected virtual bool GetIsPublic() { throw Rechazo(); }
+        protected virtual bool GetIsSecret() { throw Rechazo(); }
+        protected virtual bool GetIsValid() { throw Rechazo(); }
+        protected virtual int GetAlgorithm() { throw Rechazo(); }
+        protected virtual int GetBits() { throw Rechazo(); }
+        protected virtual void Dispose(bool Disposing) { }
+        public virtual TElCustomCryptoKey.MetaClass GetMetaClass() { throw Rechazo(); }
+        public virtual bool AsyncOperationFinished() { throw Rechazo(); }
+        public virtual void CancelPreparation() { }
+        public virtual void ClearPublic() { }
+        public virtual void ClearSecret() { }
+        public virtual void Reset() { }
+        public virtual void SetKeyProp(byte[] PropID, byte[] Value) { }
+        public partial class MetaClass
+        {
+            public MetaClass() { }
+            public virtual Type ActualType { get { throw Rechazo(); } set { } }
+            public virtual object @new(TElCustomCryptoProvider CryptoProvider) { throw Rechazo(); }
+        }
+    }
+    public partial class TElBuiltInDHCryptoKey
+    {
+        public TElBuiltInDHCryptoKey() { }
+        public TElBuiltInDHCryptoKey(dynamic a0) { }
+    }
+    public partial class TElBuiltInDSACryptoKey
+    {
+        public TElBuiltInDSACryptoKey() { }
+        public TElBuiltInDSACryptoKey(dynamic a0) { }
+    }
+    public partial class TElBuiltInRSACryptoKey
+    {
+        public TElBuiltInRSACryptoKey() { }
+        public TElBuiltInRSACryptoKey(dynamic a0) { }
+    }
+    public partial class TElBuiltInSymmetricCryptoKey
+    {
+        public TElBuiltInSymmetricCryptoKey() { }
+        public TElBuiltInSymmetricCryptoKey(dynamic a0, dynamic a1, dynamic a2) { }
+    }
+    public partial class TElChunkedEncryptingStream
+    {
+        public TElChunkedEncryptingStream() { }
+        public TElChunkedEncryptingStream(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4) { }
+    }
     public partial class TElPKCS7EnvelopedData
     {
         public TElPKCS7EnvelopedData() { }
+        public dynamic ContentEncryptionAlgorithm;
+        public dynamic EncryptedContent;
+        public dynamic RecipientCount;
+        public dynamic Version;
+        public dynamic AddRecipient() { throw Rechazo(); }
+        public dynamic RemoveRecipient(dynamic a0) { throw Rechazo(); }
     }
     public partial class TElRandom
     {
         public TElRandom() { }
+        public dynamic Generate(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public dynamic Generate<T0>(ref T0 a0, dynamic a1) { throw Rechazo(); }
+        public dynamic Randomize(dynamic a0) { throw Rechazo(); }
+        public dynamic Seed(dynamic a0) { throw Rechazo(); }
     }
     public partial class TSBLongwordPair
     {

@@ -10,12 +10,108 @@ using static SecureToolkit.Licencia;
 
 namespace SBSHA2
 {
+    using global::QUABELIO;
+    using global::SBASN1;
+    using global::SBASN1Tree;
+    using global::SBCMS;
+    using global::SBCRL;
+    using global::SBCamellia;
+    using global::SBConstants;
+    using global::SBCryptoProv;
+    using global::SBCryptoProvBuiltIn;
+    using global::SBCryptoProvBuiltInPKI;
+    using global::SBCryptoProvDefault;
+    using global::SBCryptoProvPKCS11;
+    using global::SBCryptoProvUtils;
+    using global::SBCryptoProvWin32;
+    using global::SBCustomCertStorage;
+    using global::SBDES;
+    using global::SBDSA;
+    using global::SBElgamal;
+    using global::SBJKS;
+    using global::SBMD;
+    using global::SBMSKeyBlob;
+    using global::SBMath;
+    using global::SBMessages;
+    using global::SBOCSPClient;
+    using global::SBOCSPCommon;
+    using global::SBOCSPServer;
+    using global::SBPEM;
+    using global::SBPKCS10;
+    using global::SBPKCS11Base;
+    using global::SBPKCS11CertStorage;
+    using global::SBPKCS12;
+    using global::SBPKCS5;
+    using global::SBPKCS7;
+    using global::SBPKCS7Utils;
+    using global::SBPKCS8;
+    using global::SBPKIAsync;
+    using global::SBPKICommon;
+    using global::SBPublicKeyCrypto;
+    using global::SBRC2;
+    using global::SBRC4;
+    using global::SBRIPEMD;
+    using global::SBRSA;
+    using global::SBRabbit;
+    using global::SBRevokedKeys;
+    using global::SBSHA;
+    using global::SBSMIMESignatures;
+    using global::SBSRP;
+    using global::SBSocket;
+    using global::SBTSPCommon;
+    using global::SBUtils;
+    using global::SBWinCertStorage;
+    using global::SBWinCrypt;
+    using global::SBX509;
+    using global::TALVADOR;
     public partial class TSHA256Context
     {
         public TSHA256Context() { }
+        public dynamic A;
+        public dynamic B;
+        public dynamic BufSize;
+        public dynamic Buffer;
+        public dynamic C;
+        public dynamic D;
+        public dynamic E;
+        public dynamic F;
+        public dynamic G;
+        public dynamic H;
+        public dynamic Size;
     }
     public partial class TSHA512Context
     {
         public TSHA512Context() { }
+        public dynamic A;
+        public dynamic B;
+        public dynamic BufSize;
+        public dynamic Buffer;
+        public dynamic C;
+        public dynamic D;
+        public dynamic E;
+        public dynamic F;
+        public dynamic G;
+        public dynamic H;
+        public dynamic Size;
+    }
+    public partial class __Global
+    {
+        public __Global() { }
+        public static dynamic FinalizeSHA224<T0>(ref T0 a0) { throw Rechazo(); }
+        public static dynamic FinalizeSHA256<T0>(ref T0 a0) { throw Rechazo(); }
+        public static dynamic FinalizeSHA384<T0>(ref T0 a0) { throw Rechazo(); }
+        public static dynamic FinalizeSHA512<T0>(ref T0 a0) { throw Rechazo(); }
+        public static dynamic HashSHA224(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public static dynamic HashSHA224<T0>(ref T0 a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
+        public static dynamic HashSHA256(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public static dynamic HashSHA256<T0>(ref T0 a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
+        public static dynamic HashSHA384(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public static dynamic HashSHA384<T0>(ref T0 a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
+        public static dynamic HashSHA512(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public static dynamic HashSHA512<T0>(ref T0 a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
+        public static dynamic InitializeSHA224<T0>(ref T0 a0) { throw Rechazo(); }
+        public static dynamic InitializeSHA256<T0>(ref T0 a0) { throw Rechazo(); }
+        public static dynamic InitializeSHA384<T0>(ref T0 a0) { throw Rechazo(); }
+        public static dynamic InitializeSHA512<T0>(ref T0 a0) { throw Rechazo(); }
     }
 }

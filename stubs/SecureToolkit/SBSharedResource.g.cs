@@ -13,5 +13,8 @@ namespace SBSharedResource
     public partial class TElSharedResource
     {
         public TElSharedResource() { }
+        public dynamic Done() { throw Rechazo(); }
+        public dynamic WaitToRead() { throw Rechazo(); }
+        public dynamic WaitToWrite() { throw Rechazo(); }
     }
 }

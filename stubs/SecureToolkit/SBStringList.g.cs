@@ -13,5 +13,6 @@ namespace SBStringList
     public partial class TElStringList
     {
         public TElStringList() { }
+        public dynamic Add(dynamic a0) { throw Rechazo(); }
     }
 }

@@ -10,6 +10,10 @@ using static SecureToolkit.Licencia;
 
 namespace SBSymmetricCrypto
 {
-    using global::SBWinCertStorage;
-    internal static class __Unidad { }
+    using global::SBCryptoProvBuiltInSym;
+    public partial class EElSymmetricCryptoError : Exception
+    {
+        public EElSymmetricCryptoError() { }
+        public EElSymmetricCryptoError(dynamic a0) : base(Convert.ToString(a0)) { }
+    }
 }

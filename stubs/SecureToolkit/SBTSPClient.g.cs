@@ -13,5 +13,8 @@ namespace SBTSPClient
     public partial class TElCustomTSPClient
     {
         public TElCustomTSPClient() { }
+        public dynamic Timestamp<T1,T2,T3>(dynamic a0, out T1 a1, out T2 a2, out T3 a3) { a1 = default; a2 = default; a3 = default; throw Rechazo(); }
+        public dynamic HashAlgorithm;
+        public dynamic IncludeCertificates;
     }
 }

@@ -26,6 +26,16 @@ namespace SBTSPCommon
     public partial class TElTSPInfo
     {
         public TElTSPInfo() { }
+        public dynamic FAccuracyMicro;
+        public dynamic FAccuracyMilli;
+        public dynamic FAccuracySec;
+        public dynamic FAccuracySet;
+        public dynamic FDisposed;
+        public dynamic FNonce;
+        public dynamic FSerialNumber;
+        public dynamic FTSAName;
+        public dynamic FTSANameSet;
+        public dynamic FTime;
         protected internal virtual void Dispose(bool Disposing) { }
         public virtual SBTSPCommon.TElTSPInfo.MetaClass GetMetaClass() { throw Rechazo(); }
         public virtual byte[] Nonce { get { throw Rechazo(); } set { } }

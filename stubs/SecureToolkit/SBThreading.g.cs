@@ -25,6 +25,12 @@ namespace SBThreading
     public partial class TElThread
     {
         public TElThread() { }
+        public TElThread(dynamic a0) { }
+        public dynamic FreeOnTerminate;
+        public dynamic Priority;
+        public dynamic Terminated;
+        public dynamic Resume() { throw Rechazo(); }
+        public dynamic Terminate() { throw Rechazo(); }
         protected virtual void Execute () { }
         public virtual SBThreading.TElThread.MetaClass GetMetaClass () { throw Rechazo(); }
         public partial class MetaClass

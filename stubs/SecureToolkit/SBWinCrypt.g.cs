@@ -15,16 +15,19 @@ namespace SBWinCrypt
     using global::SBASN1Tree;
     using global::SBCMS;
     using global::SBCRL;
+    using global::SBCamellia;
     using global::SBConstants;
     using global::SBCryptoProv;
     using global::SBCryptoProvBuiltIn;
     using global::SBCryptoProvBuiltInPKI;
     using global::SBCryptoProvDefault;
+    using global::SBCryptoProvPKCS11;
     using global::SBCryptoProvUtils;
     using global::SBCryptoProvWin32;
     using global::SBCustomCertStorage;
     using global::SBDES;
     using global::SBDSA;
+    using global::SBElgamal;
     using global::SBJKS;
     using global::SBMD;
     using global::SBMSKeyBlob;
@@ -37,18 +40,24 @@ namespace SBWinCrypt
     using global::SBPKCS10;
     using global::SBPKCS11Base;
     using global::SBPKCS11CertStorage;
+    using global::SBPKCS12;
     using global::SBPKCS5;
     using global::SBPKCS7;
     using global::SBPKCS7Utils;
+    using global::SBPKCS8;
     using global::SBPKIAsync;
     using global::SBPKICommon;
     using global::SBPublicKeyCrypto;
+    using global::SBRC2;
     using global::SBRC4;
+    using global::SBRIPEMD;
     using global::SBRSA;
     using global::SBRabbit;
     using global::SBRevokedKeys;
     using global::SBSHA;
+    using global::SBSHA2;
     using global::SBSMIMESignatures;
+    using global::SBSRP;
     using global::SBSocket;
     using global::SBTSPCommon;
     using global::SBUtils;
@@ -78,5 +87,12 @@ namespace SBWinCrypt
     }
     public partial class __Global
     {
+        public static dynamic CertDuplicateCertificateContext(dynamic a0) { throw Rechazo(); }
+        public static dynamic CertOpenStore(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4) { throw Rechazo(); }
+        public static dynamic CertOpenSystemStore(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic CryptDecrypt<T5>(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, ref T5 a5) { throw Rechazo(); }
+        public static dynamic CryptDestroyKey(dynamic a0) { throw Rechazo(); }
+        public static dynamic CryptGetKeyParam<T3>(dynamic a0, dynamic a1, dynamic a2, ref T3 a3, dynamic a4) { throw Rechazo(); }
+        public static dynamic CryptReleaseContext(dynamic a0, dynamic a1) { throw Rechazo(); }
     }
 }

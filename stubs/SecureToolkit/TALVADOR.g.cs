@@ -10,16 +10,100 @@ using static SecureToolkit.Licencia;
 
 namespace TALVADOR
 {
+    using global::QUABELIO;
+    using global::SBASN1;
+    using global::SBASN1Tree;
+    using global::SBCMS;
+    using global::SBCRL;
+    using global::SBCamellia;
+    using global::SBConstants;
+    using global::SBCryptoProv;
+    using global::SBCryptoProvBuiltIn;
+    using global::SBCryptoProvBuiltInPKI;
+    using global::SBCryptoProvDefault;
+    using global::SBCryptoProvPKCS11;
+    using global::SBCryptoProvUtils;
+    using global::SBCryptoProvWin32;
+    using global::SBCustomCertStorage;
+    using global::SBDES;
+    using global::SBDSA;
+    using global::SBElgamal;
+    using global::SBJKS;
+    using global::SBMD;
+    using global::SBMSKeyBlob;
+    using global::SBMath;
+    using global::SBMessages;
+    using global::SBOCSPClient;
+    using global::SBOCSPCommon;
+    using global::SBOCSPServer;
+    using global::SBPEM;
+    using global::SBPKCS10;
+    using global::SBPKCS11Base;
+    using global::SBPKCS11CertStorage;
+    using global::SBPKCS12;
+    using global::SBPKCS5;
+    using global::SBPKCS7;
+    using global::SBPKCS7Utils;
+    using global::SBPKCS8;
+    using global::SBPKIAsync;
+    using global::SBPKICommon;
+    using global::SBPublicKeyCrypto;
+    using global::SBRC2;
+    using global::SBRC4;
+    using global::SBRIPEMD;
+    using global::SBRSA;
+    using global::SBRabbit;
+    using global::SBRevokedKeys;
+    using global::SBSHA;
+    using global::SBSHA2;
+    using global::SBSMIMESignatures;
+    using global::SBSRP;
+    using global::SBSocket;
+    using global::SBTSPCommon;
+    using global::SBUtils;
+    using global::SBWinCertStorage;
+    using global::SBWinCrypt;
+    using global::SBX509;
     public partial class TAESContext128
     {
         public TAESContext128() { }
+        public dynamic BytesLeft;
+        public dynamic ExpandedKey;
+        public dynamic Tail;
+        public dynamic TailLen;
+        public dynamic Vector;
     }
     public partial class TAESContext192
     {
         public TAESContext192() { }
+        public dynamic BytesLeft;
+        public dynamic ExpandedKey;
+        public dynamic Tail;
+        public dynamic TailLen;
+        public dynamic Vector;
     }
     public partial class TAESContext256
     {
         public TAESContext256() { }
+        public dynamic BytesLeft;
+        public dynamic ExpandedKey;
+        public dynamic Tail;
+        public dynamic TailLen;
+        public dynamic Vector;
+    }
+    public partial class __Global
+    {
+        public static dynamic Decrypt128<T2>(dynamic a0, dynamic a1, out T2 a2) { a2 = default; throw Rechazo(); }
+        public static dynamic Decrypt192<T2>(dynamic a0, dynamic a1, out T2 a2) { a2 = default; throw Rechazo(); }
+        public static dynamic Encrypt128<T2>(dynamic a0, dynamic a1, out T2 a2) { a2 = default; throw Rechazo(); }
+        public static dynamic Encrypt192<T2>(dynamic a0, dynamic a1, out T2 a2) { a2 = default; throw Rechazo(); }
+        public static dynamic Encrypt256<T2>(dynamic a0, dynamic a1, out T2 a2) { a2 = default; throw Rechazo(); }
+        public static dynamic FInv0;
+        public static dynamic FInv1;
+        public static dynamic FInv2;
+        public static dynamic FInv3;
+        public static dynamic LFInv;
+        public static dynamic LastForwardTable;
+        public static dynamic Rcon;
     }
 }

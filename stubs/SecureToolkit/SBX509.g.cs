@@ -1,0 +1,58 @@
+// Stand-in for the SBX509 unit of the crypto toolkit that 020 embeds (a commercial library whose units are not in
+// the repository and that no registry serves). Only the types and members that 020's files name, with the
+// signatures they use; members that the document jobs reach before the toolkit's licence check do the work,
+// the rest refuse as the unlicensed toolkit does.
+
+using System;
+using System.IO;
+using System.Runtime.InteropServices;
+using static SecureToolkit.Licencia;
+
+namespace SBX509
+{
+    using global::SBASN1Tree;
+    public partial class TElDHEncryptionParameters
+    {
+        public TElDHEncryptionParameters() { }
+        public dynamic G;
+        public dynamic P;
+        public dynamic Y;
+    }
+    public partial class TElDSAEncryptionParameters
+    {
+        public TElDSAEncryptionParameters() { }
+        public dynamic FG;
+        public dynamic FP;
+        public dynamic FQ;
+        public dynamic FY;
+        public dynamic G;
+        public dynamic P;
+        public dynamic Q;
+        public dynamic Y;
+    }
+    public partial class TElEncryptionParameters
+    {
+        public TElEncryptionParameters() { }
+        public dynamic Algorithm;
+        public dynamic FAlgorithm;
+    }
+    public partial class TElRSAEncryptionParameters
+    {
+        public TElRSAEncryptionParameters() { }
+        public dynamic FPublicExponent;
+        public dynamic FPublicModulus;
+    }
+    public partial class TElRSAOAEPEncryptionParameters
+    {
+        public TElRSAOAEPEncryptionParameters() { }
+    }
+    public partial class TElRSAPSSSignParameters
+    {
+        public TElRSAPSSSignParameters() { }
+        public dynamic HashAlgorithm;
+        public dynamic MGF;
+        public dynamic SaltSize;
+        public dynamic TrailerField;
+        public dynamic Assign(dynamic a0) { throw Rechazo(); }
+    }
+}
