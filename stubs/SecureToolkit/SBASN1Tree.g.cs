@@ -10,6 +10,8 @@ using static SecureToolkit.Licencia;
 
 namespace SBASN1Tree
 {
+    using global::SBAlgorithmDescriptors;
+    using global::SBBlowfish;
     using global::SBOCSPClient;
     using global::SBX509;
     public partial class EElOCSPError : Exception
@@ -29,7 +31,7 @@ namespace SBASN1Tree
     {
         public SB_ASN1_SET() { }
     }
-    public partial class TElASN1ConstrainedTag
+    public partial class TElASN1ConstrainedTag : SBBlowfish.TElASN1CustomTag
     {
         public TElASN1ConstrainedTag() { }
         public dynamic Count;
@@ -55,7 +57,7 @@ namespace SBASN1Tree
         public dynamic Read(dynamic a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
         public dynamic ToBuffer() { throw Rechazo(); }
     }
-    public partial class TElASN1SimpleTag
+    public partial class TElASN1SimpleTag : SBBlowfish.TElASN1CustomTag
     {
         public TElASN1SimpleTag() { }
         public dynamic Content;

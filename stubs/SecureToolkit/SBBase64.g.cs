@@ -10,53 +10,54 @@ using static SecureToolkit.Licencia;
 
 namespace SBBase64
 {
-    public partial class TElAlternativeNameExtension
+    using global::SBX509Ext;
+    public partial class TElAlternativeNameExtension : SBX509Ext.TElCustomExtension
     {
         public TElAlternativeNameExtension() { }
         public TElAlternativeNameExtension(dynamic a0) { }
         public dynamic Clear() { throw Rechazo(); }
     }
-    public partial class TElBasicConstraintsExtension
+    public partial class TElBasicConstraintsExtension : SBX509Ext.TElCustomExtension
     {
         public TElBasicConstraintsExtension() { }
         public dynamic Clear() { throw Rechazo(); }
     }
-    public partial class TElCRLDistributionPointsExtension
+    public partial class TElCRLDistributionPointsExtension : SBX509Ext.TElCustomExtension
     {
         public TElCRLDistributionPointsExtension() { }
         public dynamic Clear() { throw Rechazo(); }
     }
-    public partial class TElCommonName
+    public partial class TElCommonName : SBX509Ext.TElCustomExtension
     {
         public TElCommonName() { }
         public dynamic Clear() { throw Rechazo(); }
     }
-    public partial class TElExtendedKeyUsageExtension
+    public partial class TElExtendedKeyUsageExtension : SBX509Ext.TElCustomExtension
     {
         public TElExtendedKeyUsageExtension() { }
         public dynamic Clear() { throw Rechazo(); }
     }
-    public partial class TElNameConstraintsExtension
+    public partial class TElNameConstraintsExtension : SBX509Ext.TElCustomExtension
     {
         public TElNameConstraintsExtension() { }
         public dynamic Clear() { throw Rechazo(); }
     }
-    public partial class TElNetscapeBaseURL
+    public partial class TElNetscapeBaseURL : SBX509Ext.TElCustomExtension
     {
         public TElNetscapeBaseURL() { }
         public dynamic Clear() { throw Rechazo(); }
     }
-    public partial class TElNetscapeCARevokeURL
+    public partial class TElNetscapeCARevokeURL : SBX509Ext.TElCustomExtension
     {
         public TElNetscapeCARevokeURL() { }
         public dynamic Clear() { throw Rechazo(); }
     }
-    public partial class TElNetscapeComment
+    public partial class TElNetscapeComment : SBX509Ext.TElCustomExtension
     {
         public TElNetscapeComment() { }
         public dynamic Clear() { throw Rechazo(); }
     }
-    public partial class TElSubjectKeyIdentifierExtension
+    public partial class TElSubjectKeyIdentifierExtension : SBX509Ext.TElCustomExtension
     {
         public TElSubjectKeyIdentifierExtension() { }
         public dynamic KeyIdentifier;

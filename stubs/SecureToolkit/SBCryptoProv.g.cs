@@ -63,6 +63,7 @@ namespace SBCryptoProv
     using global::SBSymmetricCrypto;
     using global::SBTSPClient;
     using global::SBTSPCommon;
+    using global::SBThreading;
     using global::SBUtils;
     using global::SBWinCertStorage;
     using global::SBWinCrypt;
@@ -178,10 +179,13 @@ namespace SBCryptoProv
             public MetaClass() { }
         }
     }
-    public partial class TElPublicKeyComputationThread
+    public partial class TElPublicKeyComputationThread : SBThreading.TElThread
     {
         public TElPublicKeyComputationThread() { }
         public TElPublicKeyComputationThread(dynamic a0) { }
+        public dynamic FBits;
+        public dynamic FElgG;
+        public dynamic FElgY;
         public dynamic FFinished;
     }
     public partial class TElSRPKeyMaterial

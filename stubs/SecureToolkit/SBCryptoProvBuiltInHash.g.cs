@@ -10,7 +10,8 @@ using static SecureToolkit.Licencia;
 
 namespace SBCryptoProvBuiltInHash
 {
-    public partial class TElBuiltInMACKey
+    using global::SBCryptoProv;
+    public partial class TElBuiltInMACKey : SBCryptoProv.TElCustomCryptoKey
     {
         public TElBuiltInMACKey() { }
         public TElBuiltInMACKey(dynamic a0) { }

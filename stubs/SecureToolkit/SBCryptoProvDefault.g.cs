@@ -144,5 +144,6 @@ namespace SBCryptoProvDefault
     }
     public partial class __Global
     {
+        public static dynamic DefaultCryptoProvider() { throw Rechazo(); }
     }
 }

@@ -67,6 +67,8 @@ namespace SBCryptoProvUtils
     public partial class __Global
     {
         public static dynamic GetBoolFromBuffer(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic GetBufferFromBool(dynamic a0) { throw Rechazo(); }
+        public static dynamic GetBufferFromInteger(dynamic a0) { throw Rechazo(); }
         public static dynamic GetIntegerPropFromBuffer(dynamic a0, dynamic a1) { throw Rechazo(); }
     }
 }

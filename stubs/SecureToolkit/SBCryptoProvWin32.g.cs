@@ -69,10 +69,12 @@ namespace SBCryptoProvWin32
         public EElWin32CryptoProviderError() { }
         public EElWin32CryptoProviderError(dynamic a0) : base(Convert.ToString(a0)) { }
     }
-    public partial class TElWin32CryptoKey
+    public partial class TElWin32CryptoKey : SBCryptoProv.TElCustomCryptoKey
     {
         public TElWin32CryptoKey() { }
         public TElWin32CryptoKey(dynamic a0) { }
+        public dynamic FAlgorithm;
+        public dynamic FHandle;
     }
     public partial class __Global
     {

@@ -26,7 +26,7 @@ namespace SBCustomCertStorage
         public dynamic SubjectRDN;
         public dynamic FindNext(dynamic a0) { throw Rechazo(); }
     }
-    public partial class TElMemoryCertStorage
+    public partial class TElMemoryCertStorage : SBCustomCertStorage.TElCustomCertStorage
     {
         public TElMemoryCertStorage() { }
         public TElMemoryCertStorage(dynamic a0) { }
@@ -41,7 +41,7 @@ namespace SBCustomCertStorage
         public dynamic Remove(dynamic a0) { throw Rechazo(); }
         public dynamic get_Chains(dynamic a0) { throw Rechazo(); }
     }
-    public partial class TElTBSCertificate
+    public partial class TElTBSCertificate : SBBlockCipher.TElTBSCertificate
     {
         public TElTBSCertificate() { }
     }

@@ -68,5 +68,6 @@ namespace SBDSA
     {
         public static dynamic DecodePrivateKey<T2,T3,T4,T5,T6,T7,T8,T9,T10>(dynamic a0, dynamic a1, ref T2 a2, ref T3 a3, ref T4 a4, ref T5 a5, ref T6 a6, ref T7 a7, ref T8 a8, ref T9 a9, ref T10 a10) { throw Rechazo(); }
         public static dynamic DecodeSignature<T1,T2,T3,T4>(dynamic a0, ref T1 a1, ref T2 a2, ref T3 a3, ref T4 a4) { throw Rechazo(); }
+        public static dynamic EncodeSignature<T2,T3>(dynamic a0, dynamic a1, ref T2 a2, ref T3 a3) { throw Rechazo(); }
     }
 }

@@ -119,6 +119,8 @@ namespace SBMD
         public static dynamic FinalizeMD5<T0>(ref T0 a0) { throw Rechazo(); }
         public static dynamic HashMD2(dynamic a0, dynamic a1) { throw Rechazo(); }
         public static dynamic HashMD2<T0>(ref T0 a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
+        public static dynamic HashMD5(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic HashMD5<T0>(ref T0 a0, dynamic a1, dynamic a2) { throw Rechazo(); }
         public static dynamic InitializeMD2<T0>(ref T0 a0) { throw Rechazo(); }
         public static dynamic InitializeMD5<T0>(ref T0 a0) { throw Rechazo(); }
     }

@@ -66,5 +66,6 @@ namespace SBMSKeyBlob
     using global::TALVADOR;
     public partial class __Global
     {
+        public static dynamic WriteMSKeyBlob<T1,T2>(dynamic a0, ref T1 a1, ref T2 a2, dynamic a3) { throw Rechazo(); }
     }
 }

@@ -67,6 +67,7 @@ namespace SBMessages
     public partial class TElMessageSigner
     {
         public TElMessageSigner() { }
+        public TElMessageSigner(dynamic a0) { }
         public dynamic AuthenticatedAttributes;
         public dynamic CertStorage;
         public dynamic ContentType;
@@ -80,5 +81,7 @@ namespace SBMessages
         public static dynamic UnformatAttributeValue<T1>(dynamic a0, out T1 a1) { a1 = default; throw Rechazo(); }
         public static dynamic RC2Identifiers2KeyLength;
         public static dynamic RC2KeyLength2Identifiers;
+        public static dynamic CompareRDN(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic FormatAttributeValue(dynamic a0, dynamic a1) { throw Rechazo(); }
     }
 }

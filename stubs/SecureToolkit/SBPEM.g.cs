@@ -66,6 +66,9 @@ namespace SBPEM
     using global::TALVADOR;
     public partial class __Global
     {
+        public static dynamic Encode<T1,T2>(dynamic a0, ref T1 a1, ref T2 a2, dynamic a3, dynamic a4, dynamic a5) { throw Rechazo(); }
+        public static dynamic IsBase64Sequence(dynamic a0) { throw Rechazo(); }
+        public static dynamic IsBase64UnicodeSequence(dynamic a0) { throw Rechazo(); }
         public static dynamic ProcessAlgorithmIdentifier<T1,T2>(dynamic a0, ref T1 a1, ref T2 a2, dynamic a3) { throw Rechazo(); }
         public static dynamic RaisePEMError(dynamic a0) { throw Rechazo(); }
     }

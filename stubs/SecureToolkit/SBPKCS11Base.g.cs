@@ -71,10 +71,13 @@ namespace SBPKCS11Base
         public EPKCS11ManagerError(dynamic a0) : base(Convert.ToString(a0)) { }
         public EPKCS11ManagerError(dynamic a0, dynamic a1, dynamic a2) : base(Convert.ToString(a0)) { }
     }
-    public partial class TElPKCS11DataObject
+    public partial class TElPKCS11DataObject : SBPKCS11Base.TElPKCS11Object
     {
         public TElPKCS11DataObject() { }
         public TElPKCS11DataObject(dynamic a0) { }
+        public dynamic Application;
+        public dynamic Label_;
+        public dynamic Value;
     }
     public partial class TElPKCS11Module
     {
@@ -102,7 +105,7 @@ namespace SBPKCS11Base
         public dynamic Handle;
         protected internal virtual void LoadProperties() { }
     }
-    public partial class TElPKCS11PublicKeyObject
+    public partial class TElPKCS11PublicKeyObject : SBPKCS11Base.TElPKCS11Object
     {
         public TElPKCS11PublicKeyObject() { }
         public TElPKCS11PublicKeyObject(dynamic a0) { }
@@ -135,6 +138,9 @@ namespace SBPKCS11Base
     }
     public partial class __Global
     {
+        public const int CKC_WTLS = 28945;
+        public const int CKC_X_509 = 28943;
+        public const int CKC_X_509_ATTR_CERT = 28944;
         public static dynamic ReadBinaryAttribute<T1>(dynamic a0, out T1 a1) { a1 = default; throw Rechazo(); }
         public static dynamic ReadBoolAttribute<T2>(dynamic a0, dynamic a1, out T2 a2) { a2 = default; throw Rechazo(); }
         public static dynamic ReadDateAttribute<T1>(dynamic a0, out T1 a1) { a1 = default; throw Rechazo(); }
@@ -152,9 +158,6 @@ namespace SBPKCS11Base
         public static dynamic CKA_TRUSTED;
         public static dynamic CKA_VALUE;
         public static dynamic CKC_VENDOR_DEFINED;
-        public static dynamic CKC_WTLS;
-        public static dynamic CKC_X_509;
-        public static dynamic CKC_X_509_ATTR_CERT;
         public static dynamic CKR_OK;
         public static dynamic ModuleList;
         public static dynamic PKCS11NotifyCallback;
@@ -177,6 +180,7 @@ namespace SBPKCS11Base
         public static dynamic GetPKCS11String(dynamic a0, dynamic a1) { throw Rechazo(); }
         public static dynamic LoadExternalModule<T1>(dynamic a0, ref T1 a1) { throw Rechazo(); }
         public static dynamic PKCS11AddAttribute<T0>(ref T0 a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
+        public static dynamic PKCS11CheckError(dynamic a0) { throw Rechazo(); }
         public static dynamic UnloadExternalModule(dynamic a0) { throw Rechazo(); }
     }
 }

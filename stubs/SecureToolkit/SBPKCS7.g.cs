@@ -80,9 +80,12 @@ namespace SBPKCS7
         public dynamic EnvelopedData;
         public dynamic NoOuterContentInfo;
         public dynamic SignedData;
+        public dynamic UseUndefSize;
         public dynamic LoadFromBuffer(dynamic a0) { throw Rechazo(); }
         public dynamic LoadFromStream(dynamic a0, dynamic a1) { throw Rechazo(); }
         public dynamic SaveSignedData(dynamic a0) { throw Rechazo(); }
+        public dynamic SaveToBuffer<T0,T1>(ref T0 a0, ref T1 a1) { throw Rechazo(); }
+        public dynamic SaveToStream(dynamic a0) { throw Rechazo(); }
     }
     public partial class __Global
     {
@@ -92,6 +95,7 @@ namespace SBPKCS7
         public static dynamic ProcessAttributes(dynamic a0, dynamic a1) { throw Rechazo(); }
         public static dynamic ProcessSignerInfo(dynamic a0, dynamic a1) { throw Rechazo(); }
         public static dynamic RaisePKCS7Error(dynamic a0) { throw Rechazo(); }
+        public static dynamic SaveAlgorithmIdentifier(dynamic a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
         public static dynamic SaveSignerInfo(dynamic a0, dynamic a1) { throw Rechazo(); }
     }
 }

@@ -30,18 +30,23 @@ namespace SBPublicKeyCrypto
         public EElPublicKeyCryptoError() { }
         public EElPublicKeyCryptoError(dynamic a0) : base(Convert.ToString(a0)) { }
     }
-    public partial class TElDHKeyMaterial
+    public partial class TElDHKeyMaterial : SBPublicKeyCrypto.TElPublicKeyMaterial
     {
         public TElDHKeyMaterial() { }
         public TElDHKeyMaterial(dynamic a0) { }
+        public dynamic G;
+        public dynamic P;
+        public dynamic X;
+        public dynamic Y;
     }
-    public partial class TElDSAKeyMaterial
+    public partial class TElDSAKeyMaterial : SBCustomCrypto.TElKeyMaterial
     {
         public TElDSAKeyMaterial() { }
         public TElDSAKeyMaterial(dynamic a0) { }
         public dynamic QBits;
         public dynamic Assign(dynamic a0) { throw Rechazo(); }
         public dynamic ExportPublicKey<T0,T2,T3,T5,T6>(ref T0 a0, dynamic a1, ref T2 a2, ref T3 a3, dynamic a4, ref T5 a5, ref T6 a6, dynamic a7, dynamic a8) { throw Rechazo(); }
+        public dynamic ImportPublicKey(dynamic a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
     }
     public partial class TElElGamalKeyMaterial
     {
@@ -121,7 +126,7 @@ namespace SBPublicKeyCrypto
             public virtual object @new(SBCryptoProv.TElCustomCryptoProvider CryptoProvider) { throw Rechazo(); }
         }
     }
-    public partial class TElPublicKeyMaterial
+    public partial class TElPublicKeyMaterial : SBCustomCrypto.TElKeyMaterial
     {
         public TElPublicKeyMaterial() { }
         public dynamic Bits;
@@ -139,7 +144,7 @@ namespace SBPublicKeyCrypto
         public dynamic SavePublic<T0,T2>(ref T0 a0, dynamic a1, ref T2 a2) { throw Rechazo(); }
         public dynamic SaveSecret<T0,T2>(ref T0 a0, dynamic a1, ref T2 a2) { throw Rechazo(); }
     }
-    public partial class TElRSAKeyMaterial
+    public partial class TElRSAKeyMaterial : SBCustomCrypto.TElKeyMaterial
     {
         public TElRSAKeyMaterial() { }
         public TElRSAKeyMaterial(dynamic a0) { }
@@ -148,11 +153,14 @@ namespace SBPublicKeyCrypto
         public dynamic MGFAlgorithm;
         public dynamic PublicExponent;
         public dynamic PublicModulus;
+        public dynamic RawPublicKey;
         public dynamic SaltSize;
         public dynamic TrailerField;
         public dynamic Assign(dynamic a0) { throw Rechazo(); }
+        public dynamic LoadPublic(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
         public static dynamic ReadOAEPParams<T3,T4,T5>(dynamic a0, dynamic a1, dynamic a2, ref T3 a3, ref T4 a4, ref T5 a5) { throw Rechazo(); }
         public static dynamic ReadPSSParams<T3,T4,T5,T6,T7>(dynamic a0, dynamic a1, dynamic a2, ref T3 a3, ref T4 a4, ref T5 a5, ref T6 a6, ref T7 a7) { throw Rechazo(); }
+        public dynamic SavePublic<T0,T2>(ref T0 a0, dynamic a1, ref T2 a2) { throw Rechazo(); }
         public static dynamic WriteOAEPParams(dynamic a0, dynamic a1) { throw Rechazo(); }
         public static dynamic WriteOAEPParams(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
         public static dynamic WritePSSParams(dynamic a0, dynamic a1) { throw Rechazo(); }
@@ -161,9 +169,9 @@ namespace SBPublicKeyCrypto
     public partial class TSBSignatureResult
     {
         public TSBSignatureResult() { }
-        public static dynamic srGeneralError;
-        public static dynamic srInvalid;
-        public static dynamic srSignerNotFound;
-        public static dynamic srValid;
+        public const int srGeneralError = 28942;
+        public const int srInvalid = 28940;
+        public const int srSignerNotFound = 28941;
+        public const int srValid = 28939;
     }
 }

@@ -67,5 +67,7 @@ namespace SBRC4
     public partial class __Global
     {
         public static dynamic Decrypt<T0,T2>(ref T0 a0, dynamic a1, ref T2 a2, dynamic a3) { throw Rechazo(); }
+        public static dynamic Encrypt<T0,T2>(ref T0 a0, dynamic a1, ref T2 a2, dynamic a3) { throw Rechazo(); }
+        public static dynamic Initialize<T0>(ref T0 a0, dynamic a1) { throw Rechazo(); }
     }
 }

@@ -36,6 +36,7 @@ namespace SBRandom
     using global::SBSymmetricCrypto;
     using global::SBTSPClient;
     using global::SBUtils;
+    using global::SBWinCertStorage;
     using global::SBX509;
     public partial class EElCryptoProviderError : Exception
     {
@@ -98,17 +99,38 @@ namespace SBRandom
             public virtual void SetAsDefault() { }
         }
     }
-    public partial class TElBuiltInCryptoContext
+    public partial class TElBuiltInCryptoContext : SBCryptoProv.TElCustomCryptoContext
     {
         public TElBuiltInCryptoContext() { }
         public TElBuiltInCryptoContext(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4) { }
         public TElBuiltInCryptoContext(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5) { }
+        public dynamic FContextType;
+        public dynamic FHashFunction;
+        public dynamic FOperation;
         public dynamic FPKICrypto;
         public dynamic FSpool;
+        public dynamic FSymCrypto;
+        protected internal override Int32 GetAlgorithm() { throw Rechazo(); }
+        protected internal override Int32 GetAlgorithmClass() { throw Rechazo(); }
+        protected internal override Int32 GetBlockSize() { throw Rechazo(); }
+        protected internal override Int32 GetDigestSize() { throw Rechazo(); }
+        protected internal override Int32 GetKeySize() { throw Rechazo(); }
+        protected internal override Int32 GetMode() { throw Rechazo(); }
+        protected internal override Int32 GetPadding() { throw Rechazo(); }
+        protected internal override void SetBlockSize(Int32 Value) { throw Rechazo(); }
+        protected internal override void SetDigestSize(Int32 Value) { throw Rechazo(); }
+        protected internal override void SetKeySize(Int32 Value) { throw Rechazo(); }
+        protected internal override void SetMode(Int32 Value) { throw Rechazo(); }
+        protected internal override void SetPadding(Int32 Value) { throw Rechazo(); }
+        public override TElCustomCryptoContext Clone([System.Runtime.InteropServices.DefaultParameterValue(null)] SBRDN.TElRelativeDistinguishedName Params) { throw Rechazo(); }
+        public override byte[] GetContextProp(byte[] PropID, [System.Runtime.InteropServices.DefaultParameterValue(null)] byte[] Default) { throw Rechazo(); }
+        public override long EstimateOutputSize(long InSize) { throw Rechazo(); }
+        public override void SetContextProp(byte[] PropID, byte[] Value) { throw Rechazo(); }
     }
-    public partial class TElBuiltInCryptoKey
+    public partial class TElBuiltInCryptoKey : SBCryptoProv.TElCustomCryptoKey
     {
         public TElBuiltInCryptoKey() { }
+        public TElBuiltInCryptoKey(dynamic a0) { }
         public virtual void Generate(int Bits, TElRelativeDistinguishedName Params = default(TElRelativeDistinguishedName), TSBProgressFunc ProgressFunc = default(TSBProgressFunc), object ProgressData = default(object)) { }
         public virtual TElCustomCryptoKey Clone(TElRelativeDistinguishedName Params = default(TElRelativeDistinguishedName)) { throw Rechazo(); }
         public virtual TElCustomCryptoKey ClonePublic(TElRelativeDistinguishedName Params = default(TElRelativeDistinguishedName)) { throw Rechazo(); }
@@ -121,6 +143,7 @@ namespace SBRandom
         public virtual void PrepareForSigning(bool MultiUse = false) { }
         public dynamic FCryptoProvider;
         public dynamic FDisposed;
+        public dynamic Mode;
         protected virtual TElCustomCryptoKeyStorage GetKeyStorage() { throw Rechazo(); }
         protected virtual bool GetIsExportable() { throw Rechazo(); }
         protected virtual bool GetIsPersistent() { throw Rechazo(); }
@@ -144,30 +167,41 @@ namespace SBRandom
             public virtual object @new(TElCustomCryptoProvider CryptoProvider) { throw Rechazo(); }
         }
     }
-    public partial class TElBuiltInDHCryptoKey
+    public partial class TElBuiltInDHCryptoKey : SBCryptoProv.TElCustomCryptoKey
     {
         public TElBuiltInDHCryptoKey() { }
         public TElBuiltInDHCryptoKey(dynamic a0) { }
     }
-    public partial class TElBuiltInDSACryptoKey
+    public partial class TElBuiltInDSACryptoKey : SBCryptoProv.TElCustomCryptoKey
     {
         public TElBuiltInDSACryptoKey() { }
         public TElBuiltInDSACryptoKey(dynamic a0) { }
     }
-    public partial class TElBuiltInRSACryptoKey
+    public partial class TElBuiltInRSACryptoKey : SBCryptoProv.TElCustomCryptoKey
     {
         public TElBuiltInRSACryptoKey() { }
         public TElBuiltInRSACryptoKey(dynamic a0) { }
     }
-    public partial class TElBuiltInSymmetricCryptoKey
+    public partial class TElBuiltInSymmetricCryptoKey : SBCryptoProv.TElCustomCryptoKey
     {
         public TElBuiltInSymmetricCryptoKey() { }
         public TElBuiltInSymmetricCryptoKey(dynamic a0, dynamic a1, dynamic a2) { }
     }
-    public partial class TElChunkedEncryptingStream
+    public partial class TElChunkedEncryptingStream : System.IO.Stream
     {
         public TElChunkedEncryptingStream() { }
         public TElChunkedEncryptingStream(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4) { }
+        public dynamic OnProgress;
+        public override bool CanRead { get { return false; } }
+        public override bool CanSeek { get { return false; } }
+        public override bool CanWrite { get { return false; } }
+        public override long Length { get { throw Rechazo(); } }
+        public override long Position { get { throw Rechazo(); } set { throw Rechazo(); } }
+        public override void Flush() { }
+        public override int Read(byte[] buffer, int offset, int count) { throw Rechazo(); }
+        public override long Seek(long offset, SeekOrigin origin) { throw Rechazo(); }
+        public override void SetLength(long value) { throw Rechazo(); }
+        public override void Write(byte[] buffer, int offset, int count) { throw Rechazo(); }
     }
     public partial class TElPKCS7EnvelopedData
     {

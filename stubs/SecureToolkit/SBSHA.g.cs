@@ -79,6 +79,9 @@ namespace SBSHA
     public partial class __Global
     {
         public static dynamic FinalizeSHA1<T0>(ref T0 a0) { throw Rechazo(); }
+        public static dynamic HashSHA1(dynamic a0) { throw Rechazo(); }
+        public static dynamic HashSHA1(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public static dynamic HashSHA1<T0>(ref T0 a0, dynamic a1, dynamic a2) { throw Rechazo(); }
         public static dynamic InitializeSHA1<T0>(ref T0 a0) { throw Rechazo(); }
     }
 }

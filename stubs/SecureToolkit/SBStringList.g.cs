@@ -10,7 +10,7 @@ using static SecureToolkit.Licencia;
 
 namespace SBStringList
 {
-    public partial class TElStringList
+    public partial class TElStringList : System.Collections.ArrayList
     {
         public TElStringList() { }
         public dynamic Add(dynamic a0) { throw Rechazo(); }

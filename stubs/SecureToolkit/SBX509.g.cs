@@ -11,14 +11,15 @@ using static SecureToolkit.Licencia;
 namespace SBX509
 {
     using global::SBASN1Tree;
-    public partial class TElDHEncryptionParameters
+    public partial class TElDHEncryptionParameters : SBX509.TElEncryptionParameters
     {
         public TElDHEncryptionParameters() { }
         public dynamic G;
         public dynamic P;
+        public dynamic Q;
         public dynamic Y;
     }
-    public partial class TElDSAEncryptionParameters
+    public partial class TElDSAEncryptionParameters : SBX509.TElEncryptionParameters
     {
         public TElDSAEncryptionParameters() { }
         public dynamic FG;
@@ -36,19 +37,24 @@ namespace SBX509
         public dynamic Algorithm;
         public dynamic FAlgorithm;
     }
-    public partial class TElRSAEncryptionParameters
+    public partial class TElRSAEncryptionParameters : SBX509.TElEncryptionParameters
     {
         public TElRSAEncryptionParameters() { }
         public dynamic FPublicExponent;
         public dynamic FPublicModulus;
     }
-    public partial class TElRSAOAEPEncryptionParameters
+    public partial class TElRSAOAEPEncryptionParameters : SBX509.TElEncryptionParameters
     {
         public TElRSAOAEPEncryptionParameters() { }
     }
-    public partial class TElRSAPSSSignParameters
+    public partial class TElRSAPSSSignParameters : SBX509.TElEncryptionParameters
     {
         public TElRSAPSSSignParameters() { }
+        public dynamic FHashAlgorithm;
+        public dynamic FMGF;
+        public dynamic FMGFHashAlgorithm;
+        public dynamic FSaltSize;
+        public dynamic FTrailerField;
         public dynamic HashAlgorithm;
         public dynamic MGF;
         public dynamic SaltSize;
