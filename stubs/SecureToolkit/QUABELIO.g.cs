@@ -68,12 +68,18 @@ namespace QUABELIO
     public partial class Const
     {
         public Const() { }
-        public static dynamic SB_ASN1_OBJECT;
-        public static dynamic SB_ASN1_OCTETSTRING;
-        public static dynamic SB_ASN1_SEQUENCE;
     }
     public partial class __Global
     {
+        public const int SB_ASN1_BITSTRING = 3;
+        public const int SB_ASN1_BOOLEAN = 1;
+        public const int SB_ASN1_ENUMERATED = 10;
+        public const int SB_ASN1_GENERALIZEDTIME = 24;
+        public const byte SB_ASN1_INTEGER = 2;
+        public const byte SB_ASN1_OBJECT = 6;
+        public const int SB_ASN1_OCTETSTRING = 4;
+        public const byte SB_ASN1_SEQUENCE = 48;
+        public const byte SB_ASN1_UTF8STRING = 12;
         public static dynamic ASN1_BIT_STRING;
         public static dynamic ASN1_BMPSTRING;
         public static dynamic ASN1_CONSTRUCTED;
@@ -81,29 +87,9 @@ namespace QUABELIO
         public static dynamic ASN1_INTEGER;
         public static dynamic ASN1_OBJECT_IDENTIFIER;
         public static dynamic ASN1_UTF8STRING;
-        public static dynamic SB_ASN1_BITSTRING;
         public static dynamic SB_ASN1_BIT_STRING;
-        public static dynamic SB_ASN1_BOOLEAN;
-        public static dynamic SB_ASN1_ENUMERATED;
-        public static dynamic SB_ASN1_GENERALIZEDTIME;
-        public static dynamic SB_ASN1_INTEGER;
-        public static dynamic SB_ASN1_OBJECT;
-        public static dynamic SB_ASN1_OCTETSTRING;
-        public static dynamic SB_ASN1_SEQUENCE;
-        public static dynamic SB_ASN1_UTF8STRING;
-        public static dynamic SB_OCSP_OID_BASIC_RESPONSE;
-        public static dynamic SB_OCSP_OID_NONCE;
         public static dynamic SB_OID_CERT_EXTENSIONS;
         public static dynamic SB_OID_CERT_EXTENSIONS_MS;
-        public static dynamic SB_OID_CONTENT_TYPE;
-        public static dynamic SB_OID_DH;
-        public static dynamic SB_OID_DSA;
-        public static dynamic SB_OID_PKCS7_DATA;
-        public static dynamic SB_OID_RSAENCRYPTION;
-        public static dynamic SB_OID_RSAOAEP;
-        public static dynamic SB_OID_RSAPSS;
-        public static dynamic SB_OID_RSASIGNATURE_RIPEMD160;
-        public static dynamic SB_OID_SIGNING_TIME;
         public static dynamic SB_OID_TSTINFO;
         public static dynamic EnumToReasonFlag(dynamic a0) { throw Rechazo(); }
         public static dynamic GetBufferLen(dynamic a0) { throw Rechazo(); }

@@ -10,6 +10,7 @@ using static SecureToolkit.Licencia;
 
 namespace SBConstants
 {
+    using global::ElectronicDocumentLibrary.Base;
     using global::QUABELIO;
     using global::SBASN1;
     using global::SBASN1Tree;
@@ -84,7 +85,7 @@ namespace SBConstants
     public partial class Unit
     {
         public Unit() { }
-        public const int SB_ALGORITHM_DGST_SHA1 = 28947;
+        public const int SB_ALGORITHM_DGST_SHA1 = 28929;
     }
     public partial class __Global
     {
@@ -97,20 +98,20 @@ namespace SBConstants
         public const int SB_ALGORITHM_CNT_CAMELLIA256 = 28965;
         public const int SB_ALGORITHM_CNT_DES = 28959;
         public const int SB_ALGORITHM_CNT_RC2 = 28957;
-        public const int SB_ALGORITHM_CNT_RC4 = 28956;
+        public const int SB_ALGORITHM_CNT_RC4 = 28673;
         public const int SB_ALGORITHM_CNT_SERPENT128 = 28966;
         public const int SB_ALGORITHM_CNT_SERPENT192 = 28967;
         public const int SB_ALGORITHM_CNT_SERPENT256 = 28968;
         public const int SB_ALGORITHM_DGST_CRC32 = 28977;
-        public const int SB_ALGORITHM_DGST_MD2 = 28948;
+        public const int SB_ALGORITHM_DGST_MD2 = 28931;
         public const int SB_ALGORITHM_DGST_MD4 = 28949;
-        public const int SB_ALGORITHM_DGST_MD5 = 28950;
-        public const int SB_ALGORITHM_DGST_RIPEMD160 = 28955;
-        public const int SB_ALGORITHM_DGST_SHA1 = 28946;
-        public const int SB_ALGORITHM_DGST_SHA224 = 28951;
-        public const int SB_ALGORITHM_DGST_SHA256 = 28952;
-        public const int SB_ALGORITHM_DGST_SHA384 = 28953;
-        public const int SB_ALGORITHM_DGST_SHA512 = 28954;
+        public const int SB_ALGORITHM_DGST_MD5 = 28930;
+        public const int SB_ALGORITHM_DGST_RIPEMD160 = 28937;
+        public const int SB_ALGORITHM_DGST_SHA1 = 28929;
+        public const int SB_ALGORITHM_DGST_SHA224 = 28935;
+        public const int SB_ALGORITHM_DGST_SHA256 = 28932;
+        public const int SB_ALGORITHM_DGST_SHA384 = 28933;
+        public const int SB_ALGORITHM_DGST_SHA512 = 28934;
         public const int SB_ALGORITHM_DGST_SSL3 = 28969;
         public const int SB_ALGORITHM_MAC_HMAC_MD5 = 28976;
         public const int SB_ALGORITHM_MAC_HMAC_RIPEMD160 = 28975;
@@ -119,6 +120,10 @@ namespace SBConstants
         public const int SB_ALGORITHM_MAC_HMAC_SHA256 = 28972;
         public const int SB_ALGORITHM_MAC_HMAC_SHA384 = 28973;
         public const int SB_ALGORITHM_MAC_HMAC_SHA512 = 28974;
+        public const int SB_ALGORITHM_PKI_DH = 29703;
+        public const int SB_ALGORITHM_PKI_DSA = 29698;
+        public const int SB_ALGORITHM_PKI_RSA = 29697;
+        public const int SB_ALGORITHM_UNKNOWN = 32767;
         public static dynamic InputIsHash;
         public static dynamic KeyMaterial;
         public static dynamic SB_ALGORITHM_CNT_BLOWFISH;
@@ -130,25 +135,12 @@ namespace SBConstants
         public static dynamic SB_ALGORITHM_GROUP_MASK;
         public static dynamic SB_ALGORITHM_GROUP_PKI;
         public static dynamic SB_ALGORITHM_GROUP_SYMMETRIC;
-        public static dynamic SB_ALGORITHM_PKI_DH;
-        public static dynamic SB_ALGORITHM_PKI_DSA;
-        public static dynamic SB_ALGORITHM_PKI_RSA;
-        public static dynamic SB_ALGORITHM_UNKNOWN;
-        public static dynamic SB_ASN1_NULL;
         public static dynamic SB_ASN1_OCTSTRING;
         public static dynamic SB_ASN1_SEQ;
-        public static dynamic SB_CTXPROP_ALGORITHM_SCHEME;
-        public static dynamic SB_CTXPROP_HASH_ALGORITHM;
-        public static dynamic SB_CTXPROP_HASH_FUNC_OID;
         public static dynamic SB_CTXPROP_MGF_ALGORITHM;
         public static dynamic SB_CTXPROP_SALT_SIZE;
         public static dynamic SB_CTXPROP_TRAILER_FIELD;
-        public static dynamic SB_CTXPROP_USE_ALGORITHM_PREFIX;
-        public static dynamic SB_KEYPROP_HASH_ALGORITHM;
-        public static dynamic SB_KEYPROP_KEYFORMAT;
         public static dynamic SB_KEYPROP_MGF_ALGORITHM;
-        public static dynamic SB_KEYPROP_RSA_E;
-        public static dynamic SB_KEYPROP_RSA_M;
         public static dynamic SB_KEYPROP_SALT_SIZE;
         public static dynamic SB_KEYPROP_STRLABEL;
         public static dynamic SB_KEYPROP_TRAILER_FIELD;

@@ -14,13 +14,13 @@ namespace SBPKCS11
     public partial class Const
     {
         public Const() { }
+        public const uint CKA_DECRYPT = 261;
+        public const uint CKA_EXTRACTABLE = 354;
+        public const uint CKA_SENSITIVE = 259;
+        public const uint CKA_SIGN = 264;
+        public const uint CKA_SUBJECT = 257;
         public static dynamic CKA_ALWAYS_AUTHENTICATE;
-        public static dynamic CKA_DECRYPT;
-        public static dynamic CKA_EXTRACTABLE;
-        public static dynamic CKA_SENSITIVE;
-        public static dynamic CKA_SIGN;
         public static dynamic CKA_SIGN_RECOVER;
-        public static dynamic CKA_SUBJECT;
         public static dynamic CKA_UNWRAP;
     }
 }

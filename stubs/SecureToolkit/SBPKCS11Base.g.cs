@@ -10,6 +10,7 @@ using static SecureToolkit.Licencia;
 
 namespace SBPKCS11Base
 {
+    using global::ElectronicDocumentLibrary.Document;
     using global::QUABELIO;
     using global::SBASN1;
     using global::SBASN1Tree;
@@ -75,19 +76,19 @@ namespace SBPKCS11Base
     {
         public TElPKCS11DataObject() { }
         public TElPKCS11DataObject(dynamic a0) { }
+        public const string Value = "value";
         public dynamic Application;
         public dynamic Label_;
-        public dynamic Value;
     }
     public partial class TElPKCS11Module
     {
         public TElPKCS11Module() { }
+        public const string Name = "name";
         public dynamic FHLib;
         public dynamic FInit;
         public dynamic FProviderDescription;
         public dynamic FSlotList;
         public dynamic HLib;
-        public dynamic Name;
         public dynamic SlotCount;
         public dynamic UniqueID;
         public dynamic UseCount;
@@ -138,8 +139,13 @@ namespace SBPKCS11Base
     }
     public partial class __Global
     {
+        public const uint CKA_CERTIFICATE_TYPE = 128;
+        public const uint CKA_ISSUER = 129;
+        public const uint CKA_SERIAL_NUMBER = 130;
+        public const uint CKA_SUBJECT = 257;
+        public const uint CKA_VALUE = 17;
         public const int CKC_WTLS = 28945;
-        public const int CKC_X_509 = 28943;
+        public const uint CKC_X_509 = 0;
         public const int CKC_X_509_ATTR_CERT = 28944;
         public static dynamic ReadBinaryAttribute<T1>(dynamic a0, out T1 a1) { a1 = default; throw Rechazo(); }
         public static dynamic ReadBoolAttribute<T2>(dynamic a0, dynamic a1, out T2 a2) { a2 = default; throw Rechazo(); }
@@ -148,15 +154,10 @@ namespace SBPKCS11Base
         public static dynamic ReadStringAttribute<T2>(dynamic a0, dynamic a1, out T2 a2) { a2 = default; throw Rechazo(); }
         public static dynamic CKA_AC_ISSUER;
         public static dynamic CKA_ATTR_TYPES;
-        public static dynamic CKA_CERTIFICATE_TYPE;
         public static dynamic CKA_END_DATE;
-        public static dynamic CKA_ISSUER;
         public static dynamic CKA_OWNER;
-        public static dynamic CKA_SERIAL_NUMBER;
         public static dynamic CKA_START_DATE;
-        public static dynamic CKA_SUBJECT;
         public static dynamic CKA_TRUSTED;
-        public static dynamic CKA_VALUE;
         public static dynamic CKC_VENDOR_DEFINED;
         public static dynamic CKR_OK;
         public static dynamic ModuleList;

@@ -20,6 +20,7 @@ namespace SBRandom
     using global::ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle;
     using global::ElectronicDocumentLibrary.Complementos.TimbreFiscalDigital;
     using global::ElectronicDocumentLibrary.Document;
+    using global::ElectronicDocumentLibrary.Manage;
     using global::ElectronicDocumentLibrary.ReporteMensual;
     using global::SB3DES;
     using global::SBCryptoProv;
@@ -206,10 +207,10 @@ namespace SBRandom
     public partial class TElPKCS7EnvelopedData
     {
         public TElPKCS7EnvelopedData() { }
+        public const string Version = "version";
         public dynamic ContentEncryptionAlgorithm;
         public dynamic EncryptedContent;
         public dynamic RecipientCount;
-        public dynamic Version;
         public dynamic AddRecipient() { throw Rechazo(); }
         public dynamic RemoveRecipient(dynamic a0) { throw Rechazo(); }
     }

@@ -131,7 +131,7 @@ namespace SBUtils
     public partial class __Global
     {
         public const int SB_CERT_ALGORITHM_DSA_SHA1 = 28932;
-        public const int SB_CERT_ALGORITHM_ID_DH = 28938;
+        public const int SB_CERT_ALGORITHM_ID_DH = 6;
         public const int SB_CERT_ALGORITHM_ID_MD2 = 28929;
         public const int SB_CERT_ALGORITHM_ID_MD5 = 28930;
         public const int SB_CERT_ALGORITHM_ID_RSAENCRYPTION = 28937;

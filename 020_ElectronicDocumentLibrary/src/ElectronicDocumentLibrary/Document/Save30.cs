@@ -2,7 +2,7 @@
 
 using System.Xml;
 using ElectronicDocumentLibrary.Base;
-using ElectronicDocumentLibrary.Shared;
+using Shared;
 
 #endregion
 

@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
-using ElectronicDocumentLibrary.Shared;
+using StringManage = Shared.StringManage;
 using ElectronicDocumentLibrary.Utils;
 
 namespace ElectronicDocumentLibrary.Manage
