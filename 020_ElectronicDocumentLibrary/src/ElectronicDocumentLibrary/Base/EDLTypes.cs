@@ -106,6 +106,10 @@ namespace ElectronicDocumentLibrary.Base
     public enum SaveOptions
     {
         /// <summary>
+        /// Sin validación ni firma: el documento se guarda como está.
+        /// </summary>
+        None = 0,
+        /// <summary>
         /// Valida el documento con los XML Schema.
         /// </summary>
         ValidateWithSchema = (1 << 0),

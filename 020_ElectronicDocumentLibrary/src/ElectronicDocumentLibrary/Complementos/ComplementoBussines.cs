@@ -556,7 +556,7 @@ namespace ElectronicDocumentLibrary.Complementos
          errorText = string.Empty;
 
          int index = StringManage.CaseOfString(complementoName,
-                                               Constants.ComplementoURI,
+                                               ElectronicDocumentLibrary.Base.Constants.ComplementoURI,
                                                false);
 
          if (index == -1)

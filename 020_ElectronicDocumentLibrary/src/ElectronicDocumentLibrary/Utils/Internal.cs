@@ -41,6 +41,11 @@ namespace ElectronicDocumentLibrary.Utils
             return DateTime.TryParse(value, CultureInfo.InvariantCulture, DateTimeStyles.None, out date) ? date : DateTime.MinValue;
         }
 
+        public static DateTime StringToDate(string value)
+        {
+            return StringToDateTime(value).Date;
+        }
+
         public static string BuildExceptionMessage(Exception exception, string text = null)
         {
             return string.IsNullOrEmpty(text) ? exception.Message : text + "\n\n" + exception.Message;

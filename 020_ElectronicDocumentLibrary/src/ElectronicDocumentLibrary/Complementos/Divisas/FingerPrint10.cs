@@ -42,7 +42,7 @@ namespace ElectronicDocumentLibrary.Complementos.Divisas
         protected FingerPrint10() : base()
         {
             // Capacity 2 matches the two fields that Donatarias adds.
-            FieldList = new List<Base.FieldBase>(2);
+            FieldList = new List<ElectronicDocumentLibrary.Base.FieldBase>(2);
 
             internalData = null;
         }

@@ -26,7 +26,7 @@ namespace ElectronicDocumentLibrary.Complementos.Donatarias {
         // The node name, including any prefix, must equal the data's TagName exactly, with case
         // taken into account.
         if (String.Compare(complemento.Name, data.TagName) != 0) return false;
-        this.DataDocument10.Donatarias(this.FieldList, this.internalData);
+        DataDocument10.Donatarias(this.FieldList, this.internalData);
         this.LoadData(complemento);
         return true;
       } finally {

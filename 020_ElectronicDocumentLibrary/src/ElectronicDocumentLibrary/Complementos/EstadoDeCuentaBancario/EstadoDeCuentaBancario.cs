@@ -34,8 +34,8 @@ namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario
 
         public bool Save(XmlNode complemento, Data data, bool headerNameSpace, ref string errorText)
         {
-            int version;
-            if(!SaveVersion(ComplementoType.EstadoDeCuentaBancario, data.Version.Value, out version, out errorText))
+            int version = 0;
+            if(!SaveVersion(ComplementoType.EstadoDeCuentaBancario, data.Version.Value, ref version, ref errorText))
                 return false;
 
             switch(version)
@@ -55,9 +55,9 @@ namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario
 
         public bool Load(XmlNode complemento, Data data, ref string errorText)
         {
-            int version;
+            int version = 0;
             // The version is read using ComplementoType.Divisas, not EstadoDeCuentaBancario.
-            if(!LoadVersion(ComplementoType.Divisas, complemento, out version, out errorText))
+            if(!LoadVersion(ComplementoType.Divisas, complemento, ref version, ref errorText))
                 return false;
 
             switch(version)

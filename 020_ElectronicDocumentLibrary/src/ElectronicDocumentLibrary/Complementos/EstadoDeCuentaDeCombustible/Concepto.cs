@@ -35,15 +35,15 @@ namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaDeCombustible
 
         private Concepto() : base()
         {
-            Identificador = ElectronicDocumentLibrary.ElectronicDocumentLibrary.Base.FieldString.NewEntity("identificador");
-            Fecha = ElectronicDocumentLibrary.ElectronicDocumentLibrary.Base.FieldDateTime.NewEntity("fecha");
-            RFC = ElectronicDocumentLibrary.ElectronicDocumentLibrary.Base.FieldString.NewEntity("rfc");
-            ClaveEstacion = ElectronicDocumentLibrary.ElectronicDocumentLibrary.Base.FieldString.NewEntity("claveEstacion");
-            Cantidad = ElectronicDocumentLibrary.ElectronicDocumentLibrary.Base.FieldDouble.NewEntity("cantidad");
-            NombreCombustible = ElectronicDocumentLibrary.ElectronicDocumentLibrary.Base.FieldString.NewEntity("nombreCombustible");
-            FolioOperacion = ElectronicDocumentLibrary.ElectronicDocumentLibrary.Base.FieldString.NewEntity("folioOperacion");
-            ValorUnitario = ElectronicDocumentLibrary.ElectronicDocumentLibrary.Base.FieldDouble.NewEntity("valorUnitario");
-            Importe = ElectronicDocumentLibrary.ElectronicDocumentLibrary.Base.FieldDouble.NewEntity("importe");
+            Identificador = ElectronicDocumentLibrary.Base.FieldString.NewEntity("identificador");
+            Fecha = ElectronicDocumentLibrary.Base.FieldDateTime.NewEntity("fecha");
+            RFC = ElectronicDocumentLibrary.Base.FieldString.NewEntity("rfc");
+            ClaveEstacion = ElectronicDocumentLibrary.Base.FieldString.NewEntity("claveEstacion");
+            Cantidad = ElectronicDocumentLibrary.Base.FieldDouble.NewEntity("cantidad");
+            NombreCombustible = ElectronicDocumentLibrary.Base.FieldString.NewEntity("nombreCombustible");
+            FolioOperacion = ElectronicDocumentLibrary.Base.FieldString.NewEntity("folioOperacion");
+            ValorUnitario = ElectronicDocumentLibrary.Base.FieldDouble.NewEntity("valorUnitario");
+            Importe = ElectronicDocumentLibrary.Base.FieldDouble.NewEntity("importe");
 
             // Traslados gets the fixed "ecc:" prefix instead of the nameSpace passed to NewEntity.
             // SetNameSpace later may or may not override it.

@@ -100,7 +100,7 @@ namespace ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle
 
             LineItem = Lines.LineItemList.NewEntity("lineItem", "detallista:");
 
-            TotalAmount = SectorDeVentasAlDetalle.TotalAmount.NewEntity("totalAmount", "detallista:");
+            TotalAmount = TotalAmount.NewEntity("totalAmount", "detallista:");
             TotalAllowanceCharge = TotalAllowanceChargeList.NewEntity("TotalAllowanceCharge", "detallista:");
         }
         #endregion

@@ -34,8 +34,8 @@ namespace ElectronicDocumentLibrary.Complementos.TimbreFiscalDigital
 
         public bool Save(XmlNode complemento, Data data, bool headerNameSpace, ref string errorText)
         {
-            int version;
-            if(!SaveVersion(ComplementoType.TimbreFiscalDigital, data.Version.Value, out version, out errorText))
+            int version = 0;
+            if(!SaveVersion(ComplementoType.TimbreFiscalDigital, data.Version.Value, ref version, ref errorText))
                 return false;
 
             // Unlike Load, an unhandled version here still returns true and writes nothing.
@@ -52,8 +52,8 @@ namespace ElectronicDocumentLibrary.Complementos.TimbreFiscalDigital
 
         public bool Load(XmlNode complemento, Data data, ref string errorText)
         {
-            int version;
-            if(!LoadVersion(ComplementoType.TimbreFiscalDigital, complemento, out version, out errorText))
+            int version = 0;
+            if(!LoadVersion(ComplementoType.TimbreFiscalDigital, complemento, ref version, ref errorText))
                 return false;
 
             switch(version)
