@@ -68,6 +68,9 @@ namespace QUABELIO
     public partial class Const
     {
         public Const() { }
+        public const byte SB_ASN1_OBJECT = 6;
+        public const int SB_ASN1_OCTETSTRING = 4;
+        public const byte SB_ASN1_SEQUENCE = 48;
     }
     public partial class __Global
     {

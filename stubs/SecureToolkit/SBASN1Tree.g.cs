@@ -17,7 +17,7 @@ namespace SBASN1Tree
     public partial class EElOCSPError : Exception
     {
         public EElOCSPError() { }
-        public EElOCSPError(dynamic a0) : base(Convert.ToString(a0)) { }
+        public EElOCSPError(dynamic a0) : base(Convert.ToString((object)a0)) { }
     }
     public partial class SB_ASN1_OBJECT
     {

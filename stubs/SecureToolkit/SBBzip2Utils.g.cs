@@ -13,7 +13,7 @@ namespace SBBzip2Utils
     public partial class ERangeError : Exception
     {
         public ERangeError() { }
-        public ERangeError(dynamic a0) : base(Convert.ToString(a0)) { }
+        public ERangeError(dynamic a0) : base(Convert.ToString((object)a0)) { }
     }
     public partial class TSBUInt32Array
     {

@@ -12,11 +12,12 @@ namespace SBCMS
 {
     using global::ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle.Lines;
     using global::Org.Mentalis.Security.Certificates;
+    using global::SBCryptoProvBuiltInSym;
     using global::SBWinCertStorage;
     public partial class EElCMSError : Exception
     {
         public EElCMSError() { }
-        public EElCMSError(dynamic a0) : base(Convert.ToString(a0)) { }
+        public EElCMSError(dynamic a0) : base(Convert.ToString((object)a0)) { }
     }
     public partial class TElCMSCRLValidatedID
     {
@@ -52,6 +53,7 @@ namespace SBCMS
         public dynamic FOtherRevType;
         public dynamic Included;
         public dynamic OCSPResponseCount;
+        public dynamic this[dynamic index] { get { throw Rechazo(); } set { throw Rechazo(); } }
         public dynamic AddCRL() { throw Rechazo(); }
         public dynamic AddOCSPResponse() { throw Rechazo(); }
         public dynamic Clear() { throw Rechazo(); }
@@ -77,6 +79,7 @@ namespace SBCMS
     {
         public TElCMSSigningCertificate() { }
         public dynamic Included;
+        public dynamic this[dynamic index] { get { throw Rechazo(); } set { throw Rechazo(); } }
         public dynamic AddCertID() { throw Rechazo(); }
         public dynamic Clear() { throw Rechazo(); }
         public dynamic GetValue() { throw Rechazo(); }
@@ -94,6 +97,7 @@ namespace SBCMS
         public dynamic FTimestampType;
         public dynamic SignatureCount;
         public dynamic TimestampType;
+        public dynamic this[dynamic index] { get { throw Rechazo(); } set { throw Rechazo(); } }
         public dynamic BeforeSave() { throw Rechazo(); }
         public dynamic Save() { throw Rechazo(); }
         public dynamic Validate() { throw Rechazo(); }

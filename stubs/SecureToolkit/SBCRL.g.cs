@@ -10,9 +10,11 @@ using static SecureToolkit.Licencia;
 
 namespace SBCRL
 {
+    using global::SBCryptoProvBuiltInSym;
     public partial class TElMemoryCRLStorage
     {
         public TElMemoryCRLStorage() { }
         public dynamic Count;
+        public dynamic this[dynamic index] { get { throw Rechazo(); } set { throw Rechazo(); } }
     }
 }

@@ -73,7 +73,7 @@ namespace SBCryptoProv
     public partial class EElPKCS11CryptoProviderError : Exception
     {
         public EElPKCS11CryptoProviderError() { }
-        public EElPKCS11CryptoProviderError(dynamic a0) : base(Convert.ToString(a0)) { }
+        public EElPKCS11CryptoProviderError(dynamic a0) : base(Convert.ToString((object)a0)) { }
     }
     public partial class TElCryptoProviderManager
     {
@@ -243,7 +243,9 @@ namespace SBCryptoProv
         public static dynamic CryptSignHash<T5>(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, ref T5 a5) { throw Rechazo(); }
         public static dynamic Decrypt<T7,T9>(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, ref T7 a7, dynamic a8, ref T9 a9, dynamic a10, dynamic a11, dynamic a12) { throw Rechazo(); }
         public static dynamic DecryptPKI(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4) { throw Rechazo(); }
+        public static dynamic DecryptPKI(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6) { throw Rechazo(); }
         public static dynamic DoSetAsDefault(dynamic a0) { throw Rechazo(); }
         public static dynamic SignPKI(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4) { throw Rechazo(); }
+        public static dynamic SignPKI(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6) { throw Rechazo(); }
     }
 }

@@ -13,6 +13,6 @@ namespace SBCryptoProvBuiltIn
     public partial class EElBuiltInCryptoProviderError : Exception
     {
         public EElBuiltInCryptoProviderError() { }
-        public EElBuiltInCryptoProviderError(dynamic a0) : base(Convert.ToString(a0)) { }
+        public EElBuiltInCryptoProviderError(dynamic a0) : base(Convert.ToString((object)a0)) { }
     }
 }

@@ -67,7 +67,7 @@ namespace SBCryptoProvWin32
     public partial class EElWin32CryptoProviderError : Exception
     {
         public EElWin32CryptoProviderError() { }
-        public EElWin32CryptoProviderError(dynamic a0) : base(Convert.ToString(a0)) { }
+        public EElWin32CryptoProviderError(dynamic a0) : base(Convert.ToString((object)a0)) { }
     }
     public partial class TElWin32CryptoKey : SBCryptoProv.TElCustomCryptoKey
     {

@@ -70,7 +70,7 @@ namespace SBCustomCrypto
     public partial class EElMessageUserCancelledException : Exception
     {
         public EElMessageUserCancelledException() { }
-        public EElMessageUserCancelledException(dynamic a0) : base(Convert.ToString(a0)) { }
+        public EElMessageUserCancelledException(dynamic a0) : base(Convert.ToString((object)a0)) { }
     }
     public partial class TElCustomCrypto
     {
@@ -85,7 +85,7 @@ namespace SBCustomCrypto
         public TElHMACKeyMaterial(dynamic a0) { }
         public dynamic Key;
     }
-    public partial class TElKeyMaterial
+    public partial class TElKeyMaterial : IDisposable
     {
         public TElKeyMaterial() { }
         public dynamic Bits;
@@ -96,5 +96,6 @@ namespace SBCustomCrypto
         public virtual void Generate(int Bits) { }
         public virtual void Load(Stream Stream, [DefaultParameterValue(0)]int Count) { }
         public virtual void Save(Stream Stream) { }
+        public void Dispose() { Dispose(true); }
     }
 }

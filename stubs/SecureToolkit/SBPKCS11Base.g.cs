@@ -21,6 +21,7 @@ namespace SBPKCS11Base
     using global::SBCryptoProv;
     using global::SBCryptoProvBuiltIn;
     using global::SBCryptoProvBuiltInPKI;
+    using global::SBCryptoProvBuiltInSym;
     using global::SBCryptoProvDefault;
     using global::SBCryptoProvPKCS11;
     using global::SBCryptoProvUtils;
@@ -69,8 +70,8 @@ namespace SBPKCS11Base
     public partial class EPKCS11ManagerError : Exception
     {
         public EPKCS11ManagerError() { }
-        public EPKCS11ManagerError(dynamic a0) : base(Convert.ToString(a0)) { }
-        public EPKCS11ManagerError(dynamic a0, dynamic a1, dynamic a2) : base(Convert.ToString(a0)) { }
+        public EPKCS11ManagerError(dynamic a0) : base(Convert.ToString((object)a0)) { }
+        public EPKCS11ManagerError(dynamic a0, dynamic a1, dynamic a2) : base(Convert.ToString((object)a0)) { }
     }
     public partial class TElPKCS11DataObject : SBPKCS11Base.TElPKCS11Object
     {
@@ -119,6 +120,7 @@ namespace SBPKCS11Base
         public dynamic FLoggedIn;
         public dynamic FModule;
         public dynamic FSlotID;
+        public dynamic this[dynamic index] { get { throw Rechazo(); } set { throw Rechazo(); } }
         public dynamic AddConsumer(dynamic a0) { throw Rechazo(); }
         public dynamic PinNeeded() { throw Rechazo(); }
         public dynamic Refresh() { throw Rechazo(); }

@@ -13,7 +13,7 @@ namespace SBPKCS5
     public partial class EElPKCS5Error : Exception
     {
         public EElPKCS5Error() { }
-        public EElPKCS5Error(dynamic a0) : base(Convert.ToString(a0)) { }
-        public EElPKCS5Error(dynamic a0, dynamic a1) : base(Convert.ToString(a0)) { }
+        public EElPKCS5Error(dynamic a0) : base(Convert.ToString((object)a0)) { }
+        public EElPKCS5Error(dynamic a0, dynamic a1) : base(Convert.ToString((object)a0)) { }
     }
 }

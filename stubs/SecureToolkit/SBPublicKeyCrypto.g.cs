@@ -28,7 +28,7 @@ namespace SBPublicKeyCrypto
     public partial class EElPublicKeyCryptoError : Exception
     {
         public EElPublicKeyCryptoError() { }
-        public EElPublicKeyCryptoError(dynamic a0) : base(Convert.ToString(a0)) { }
+        public EElPublicKeyCryptoError(dynamic a0) : base(Convert.ToString((object)a0)) { }
     }
     public partial class TElDHKeyMaterial : SBPublicKeyCrypto.TElPublicKeyMaterial
     {
@@ -45,8 +45,10 @@ namespace SBPublicKeyCrypto
         public TElDSAKeyMaterial(dynamic a0) { }
         public dynamic QBits;
         public dynamic Assign(dynamic a0) { throw Rechazo(); }
+        public dynamic ExportPublicKey(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, dynamic a7, dynamic a8, dynamic a9, dynamic a10, dynamic a11) { throw Rechazo(); }
         public dynamic ExportPublicKey<T0,T2,T3,T5,T6>(ref T0 a0, dynamic a1, ref T2 a2, ref T3 a3, dynamic a4, ref T5 a5, ref T6 a6, dynamic a7, dynamic a8) { throw Rechazo(); }
         public dynamic ImportPublicKey(dynamic a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
+        public dynamic ImportPublicKey(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, dynamic a7, dynamic a8, dynamic a9, dynamic a10, dynamic a11) { throw Rechazo(); }
     }
     public partial class TElElGamalKeyMaterial
     {
@@ -71,6 +73,7 @@ namespace SBPublicKeyCrypto
         public dynamic KeyMaterial;
         public dynamic OutputEncoding;
         public dynamic Decrypt<T3,T5>(dynamic a0, dynamic a1, dynamic a2, ref T3 a3, dynamic a4, ref T5 a5) { throw Rechazo(); }
+        public dynamic DecryptKey(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, dynamic a7, dynamic a8, dynamic a9, dynamic a10) { throw Rechazo(); }
         public dynamic Encrypt<T3,T5>(dynamic a0, dynamic a1, dynamic a2, ref T3 a3, dynamic a4, ref T5 a5) { throw Rechazo(); }
         public dynamic GetSuitableCryptoProvider() { throw Rechazo(); }
         public dynamic InternalDecrypt() { throw Rechazo(); }
@@ -139,6 +142,8 @@ namespace SBPublicKeyCrypto
         public dynamic Generate(dynamic a0) { throw Rechazo(); }
         public dynamic InternalGenerate(dynamic a0) { throw Rechazo(); }
         public dynamic LoadPublic(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public dynamic LoadPublic(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5) { throw Rechazo(); }
+        public dynamic LoadPublic(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, dynamic a7, dynamic a8) { throw Rechazo(); }
         public dynamic LoadSecret(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
         public dynamic OnThreadTerminate(dynamic a0) { throw Rechazo(); }
         public dynamic SavePublic<T0,T2>(ref T0 a0, dynamic a1, ref T2 a2) { throw Rechazo(); }

@@ -211,6 +211,7 @@ namespace SBRandom
         public dynamic ContentEncryptionAlgorithm;
         public dynamic EncryptedContent;
         public dynamic RecipientCount;
+        public dynamic this[dynamic index] { get { throw Rechazo(); } set { throw Rechazo(); } }
         public dynamic AddRecipient() { throw Rechazo(); }
         public dynamic RemoveRecipient(dynamic a0) { throw Rechazo(); }
     }

@@ -13,6 +13,6 @@ namespace SBSocket
     public partial class EElSocketError : Exception
     {
         public EElSocketError() { }
-        public EElSocketError(dynamic a0, dynamic a1, dynamic a2) : base(Convert.ToString(a0)) { }
+        public EElSocketError(dynamic a0, dynamic a1, dynamic a2) : base(Convert.ToString((object)a0)) { }
     }
 }

@@ -14,6 +14,6 @@ namespace SBSymmetricCrypto
     public partial class EElSymmetricCryptoError : Exception
     {
         public EElSymmetricCryptoError() { }
-        public EElSymmetricCryptoError(dynamic a0) : base(Convert.ToString(a0)) { }
+        public EElSymmetricCryptoError(dynamic a0) : base(Convert.ToString((object)a0)) { }
     }
 }

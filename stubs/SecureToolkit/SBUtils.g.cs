@@ -67,14 +67,14 @@ namespace SBUtils
     public partial class ECertStorageError : Exception
     {
         public ECertStorageError() { }
-        public ECertStorageError(dynamic a0) : base(Convert.ToString(a0)) { }
-        public ECertStorageError(dynamic a0, dynamic a1, dynamic a2) : base(Convert.ToString(a0)) { }
+        public ECertStorageError(dynamic a0) : base(Convert.ToString((object)a0)) { }
+        public ECertStorageError(dynamic a0, dynamic a1, dynamic a2) : base(Convert.ToString((object)a0)) { }
         public dynamic ErrorCode;
     }
     public partial class EUnicodeError : Exception
     {
         public EUnicodeError() { }
-        public EUnicodeError(dynamic a0) : base(Convert.ToString(a0)) { }
+        public EUnicodeError(dynamic a0) : base(Convert.ToString((object)a0)) { }
     }
     public partial class TMessageDigest128
     {

@@ -61,4 +61,16 @@ namespace SBX509
         public dynamic TrailerField;
         public dynamic Assign(dynamic a0) { throw Rechazo(); }
     }
+    public partial class TElX509Certificate
+    {
+        public dynamic LoadFromStream(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public dynamic LoadFromStreamPEM(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public dynamic LoadFromStreamPFX(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public dynamic LoadFromStreamSPC(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public dynamic LoadKeyFromBuffer(dynamic a0) { throw Rechazo(); }
+        public dynamic LoadKeyFromStream(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public dynamic LoadKeyFromStreamNET(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public dynamic LoadKeyFromStreamPEM(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public dynamic LoadKeyFromStreamPVK(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+    }
 }

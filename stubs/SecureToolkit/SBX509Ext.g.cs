@@ -11,11 +11,12 @@ using static SecureToolkit.Licencia;
 namespace SBX509Ext
 {
     using global::ElectronicDocumentLibrary.Document;
+    using global::SBCryptoProvBuiltInSym;
     using global::SBWinCertStorage;
     public partial class EElCertificateException : Exception
     {
         public EElCertificateException() { }
-        public EElCertificateException(dynamic a0) : base(Convert.ToString(a0)) { }
+        public EElCertificateException(dynamic a0) : base(Convert.ToString((object)a0)) { }
     }
     public partial class TElCustomExtension
     {
@@ -65,5 +66,6 @@ namespace SBX509Ext
         public dynamic FOrganization;
         public dynamic NoticeNumbersCount;
         public dynamic Organization;
+        public dynamic this[dynamic index] { get { throw Rechazo(); } set { throw Rechazo(); } }
     }
 }
