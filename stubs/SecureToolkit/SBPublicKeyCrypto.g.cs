@@ -45,8 +45,8 @@ namespace SBPublicKeyCrypto
         public TElDSAKeyMaterial(dynamic a0) { }
         public dynamic QBits;
         public dynamic Assign(dynamic a0) { throw Rechazo(); }
-        public dynamic ExportPublicKey(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, dynamic a7, dynamic a8, dynamic a9, dynamic a10, dynamic a11) { throw Rechazo(); }
         public dynamic ExportPublicKey<T0,T2,T3,T5,T6>(ref T0 a0, dynamic a1, ref T2 a2, ref T3 a3, dynamic a4, ref T5 a5, ref T6 a6, dynamic a7, dynamic a8) { throw Rechazo(); }
+        public dynamic ExportPublicKey<T0,T2,T3,T5,T6,T8,T9,T11>(ref T0 a0, dynamic a1, ref T2 a2, ref T3 a3, dynamic a4, ref T5 a5, ref T6 a6, dynamic a7, ref T8 a8, ref T9 a9, dynamic a10, ref T11 a11) { throw Rechazo(); }
         public dynamic ImportPublicKey(dynamic a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
         public dynamic ImportPublicKey(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, dynamic a7, dynamic a8, dynamic a9, dynamic a10, dynamic a11) { throw Rechazo(); }
     }
@@ -73,6 +73,7 @@ namespace SBPublicKeyCrypto
         public dynamic KeyMaterial;
         public dynamic OutputEncoding;
         public dynamic Decrypt<T3,T5>(dynamic a0, dynamic a1, dynamic a2, ref T3 a3, dynamic a4, ref T5 a5) { throw Rechazo(); }
+        public dynamic DecryptKey(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4) { throw Rechazo(); }
         public dynamic DecryptKey(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, dynamic a7, dynamic a8, dynamic a9, dynamic a10) { throw Rechazo(); }
         public dynamic Encrypt<T3,T5>(dynamic a0, dynamic a1, dynamic a2, ref T3 a3, dynamic a4, ref T5 a5) { throw Rechazo(); }
         public dynamic GetSuitableCryptoProvider() { throw Rechazo(); }
