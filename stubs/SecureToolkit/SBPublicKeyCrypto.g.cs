@@ -116,6 +116,7 @@ namespace SBPublicKeyCrypto
         protected virtual void Dispose(bool Disposing) { }
         public virtual SBCustomCrypto.TElKeyMaterial DecryptKey(byte[] EncKey, int EncKeyStartIndex, int EncKeySize, byte[] EncKeyAlgOID, byte[] EncKeyAlgParams) { throw Rechazo(); }
         public virtual TElPublicKeyCrypto.MetaClass GetMetaClass() { throw Rechazo(); }
+        public void Dispose() { Dispose(true); }
         public partial class MetaClass
         {
             public MetaClass() { }

@@ -13,8 +13,8 @@ namespace ElectronicDocumentLibrary.Complementos.Donatarias
 
     public bool Save(XmlNode complemento, Data data, bool headerNameSpace, ref string errorText)
     {
-      int version;
-      if (!SaveVersion(ComplementoType.Divisas, data.Version.Value, out version, ref errorText))
+      int version = 0;
+      if (!SaveVersion(ComplementoType.Divisas, data.Version.Value, ref version, ref errorText))
         return false;
 
       // Only version 10 is handled. Any other value passed by SaveVersion throws instead of
@@ -35,8 +35,8 @@ namespace ElectronicDocumentLibrary.Complementos.Donatarias
 
     public bool Load(XmlNode complemento, Data data, ref string errorText)
     {
-      int version;
-      if (!LoadVersion(ComplementoType.Donatarias, complemento, out version, ref errorText))
+      int version = 0;
+      if (!LoadVersion(ComplementoType.Donatarias, complemento, ref version, ref errorText))
         return false;
 
       switch (version)
