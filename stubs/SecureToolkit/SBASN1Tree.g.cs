@@ -10,8 +10,6 @@ using static SecureToolkit.Licencia;
 
 namespace SBASN1Tree
 {
-    using global::SBAlgorithmDescriptors;
-    using global::SBBlowfish;
     using global::SBOCSPClient;
     using global::SBX509;
     public partial class EElOCSPError : Exception
@@ -31,7 +29,7 @@ namespace SBASN1Tree
     {
         public SB_ASN1_SET() { }
     }
-    public partial class TElASN1ConstrainedTag : SBBlowfish.TElASN1CustomTag
+    public partial class TElASN1ConstrainedTag : SBASN1Tree.TElASN1CustomTag
     {
         public TElASN1ConstrainedTag() { }
         public dynamic Count;
@@ -47,6 +45,14 @@ namespace SBASN1Tree
         public dynamic LoadFromBuffer(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
         public dynamic SaveToBuffer<T0,T1>(ref T0 a0, ref T1 a1) { throw Rechazo(); }
     }
+    public partial class TElASN1CustomTag
+    {
+        public TElASN1CustomTag() { }
+        public dynamic IsConstrained;
+        public dynamic TagId;
+        public dynamic CheckType(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public dynamic SaveToBuffer<T0,T1>(ref T0 a0, ref T1 a1) { throw Rechazo(); }
+    }
     public partial class TElASN1DataSource
     {
         public TElASN1DataSource() { }
@@ -57,7 +63,7 @@ namespace SBASN1Tree
         public dynamic Read(dynamic a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
         public dynamic ToBuffer() { throw Rechazo(); }
     }
-    public partial class TElASN1SimpleTag : SBBlowfish.TElASN1CustomTag
+    public partial class TElASN1SimpleTag : SBASN1Tree.TElASN1CustomTag
     {
         public TElASN1SimpleTag() { }
         public dynamic Content;

@@ -10,11 +10,6 @@ using static SecureToolkit.Licencia;
 
 namespace SBBlowfish
 {
-    using global::SBAlgorithmDescriptors;
-    public partial class TElASN1CustomTag
-    {
-        public TElASN1CustomTag() { }
-    }
     public partial class TElASN1Parser
     {
         public TElASN1Parser() { }

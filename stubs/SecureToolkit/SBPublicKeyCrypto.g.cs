@@ -39,11 +39,17 @@ namespace SBPublicKeyCrypto
         public dynamic X;
         public dynamic Y;
     }
-    public partial class TElDSAKeyMaterial : SBCustomCrypto.TElKeyMaterial
+    public partial class TElDSAKeyMaterial : TElPublicKeyMaterial
     {
         public TElDSAKeyMaterial() { }
         public TElDSAKeyMaterial(dynamic a0) { }
+        public dynamic G;
+        public dynamic P;
+        public dynamic Passphrase;
+        public dynamic Q;
         public dynamic QBits;
+        public dynamic X;
+        public dynamic Y;
         public dynamic Assign(dynamic a0) { throw Rechazo(); }
         public dynamic ExportPublicKey<T0,T2,T3,T5,T6>(ref T0 a0, dynamic a1, ref T2 a2, ref T3 a3, dynamic a4, ref T5 a5, ref T6 a6, dynamic a7, dynamic a8) { throw Rechazo(); }
         public dynamic ExportPublicKey<T0,T2,T3,T5,T6,T8,T9,T11>(ref T0 a0, dynamic a1, ref T2 a2, ref T3 a3, dynamic a4, ref T5 a5, ref T6 a6, dynamic a7, ref T8 a8, ref T9 a9, dynamic a10, ref T11 a11) { throw Rechazo(); }
@@ -143,6 +149,7 @@ namespace SBPublicKeyCrypto
         public dynamic Clone() { throw Rechazo(); }
         public dynamic Generate(dynamic a0) { throw Rechazo(); }
         public dynamic InternalGenerate(dynamic a0) { throw Rechazo(); }
+        public dynamic InternalGenerate(dynamic a0, dynamic a1) { throw Rechazo(); }
         public dynamic LoadPublic(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
         public dynamic LoadPublic(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5) { throw Rechazo(); }
         public dynamic LoadPublic(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, dynamic a7, dynamic a8) { throw Rechazo(); }
@@ -151,17 +158,20 @@ namespace SBPublicKeyCrypto
         public dynamic SavePublic<T0,T2>(ref T0 a0, dynamic a1, ref T2 a2) { throw Rechazo(); }
         public dynamic SaveSecret<T0,T2>(ref T0 a0, dynamic a1, ref T2 a2) { throw Rechazo(); }
     }
-    public partial class TElRSAKeyMaterial : SBCustomCrypto.TElKeyMaterial
+    public partial class TElRSAKeyMaterial : TElPublicKeyMaterial
     {
         public TElRSAKeyMaterial() { }
         public TElRSAKeyMaterial(dynamic a0) { }
         public dynamic HashAlgorithm;
         public dynamic KeyFormat;
         public dynamic MGFAlgorithm;
+        public dynamic Passphrase;
+        public dynamic PrivateExponent;
         public dynamic PublicExponent;
         public dynamic PublicModulus;
         public dynamic RawPublicKey;
         public dynamic SaltSize;
+        public dynamic StrLabel;
         public dynamic TrailerField;
         public dynamic Assign(dynamic a0) { throw Rechazo(); }
         public dynamic LoadPublic(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
