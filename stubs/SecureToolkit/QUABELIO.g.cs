@@ -75,6 +75,7 @@ namespace QUABELIO
     public partial class __Global : SBASN1Tree.__Global
     {
         public const byte SB_ASN1_INTEGER = 2;
+        public const byte SB_ASN1_SEQUENCE = 48;
         public static dynamic ASN1_BIT_STRING;
         public static dynamic ASN1_BMPSTRING;
         public static dynamic ASN1_CONSTRUCTED;

@@ -17,18 +17,6 @@ namespace SBASN1Tree
         public EElOCSPError() { }
         public EElOCSPError(dynamic a0) : base(Convert.ToString((object)a0)) { }
     }
-    public partial class SB_ASN1_OBJECT
-    {
-        public SB_ASN1_OBJECT() { }
-    }
-    public partial class SB_ASN1_SEQUENCE
-    {
-        public SB_ASN1_SEQUENCE() { }
-    }
-    public partial class SB_ASN1_SET
-    {
-        public SB_ASN1_SET() { }
-    }
     public partial class TElASN1ConstrainedTag : SBASN1Tree.TElASN1CustomTag
     {
         public TElASN1ConstrainedTag() { }
