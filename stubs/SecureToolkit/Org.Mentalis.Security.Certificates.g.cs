@@ -23,6 +23,9 @@ namespace Org.Mentalis.Security.Certificates
     public partial class TElCMSSignerIdentifier
     {
         public TElCMSSignerIdentifier() { }
+        public dynamic FHash;
+        public dynamic FIssuer;
+        public dynamic FSerialNumber;
         public dynamic SignerIdentifierType;
         public dynamic Import(dynamic a0, dynamic a1) { throw Rechazo(); }
         public dynamic Load(dynamic a0) { throw Rechazo(); }

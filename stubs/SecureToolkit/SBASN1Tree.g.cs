@@ -69,6 +69,10 @@ namespace SBASN1Tree
     public partial class TElOCSPSingleResponse
     {
         public TElOCSPSingleResponse() { }
+        public dynamic CertStatus;
+        public dynamic NextUpdate;
+        public dynamic RevocationTime;
+        public dynamic ThisUpdate;
         public dynamic CertMatches(dynamic a0, dynamic a1) { throw Rechazo(); }
         public dynamic LoadFromTag(dynamic a0) { throw Rechazo(); }
         public dynamic SignerMatches(dynamic a0, dynamic a1) { throw Rechazo(); }
@@ -82,6 +86,10 @@ namespace SBASN1Tree
     public partial class TElRSAOAEPEncryptionParameters
     {
         public TElRSAOAEPEncryptionParameters() { }
+        public dynamic FHashAlgorithm;
+        public dynamic FMGF;
+        public dynamic FMGFHashAlgorithm;
+        public dynamic FStrLabel;
         public dynamic HashAlgorithm;
         public dynamic MGFHashAlgorithm;
         public dynamic StrLabel;

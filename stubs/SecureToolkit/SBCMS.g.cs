@@ -11,6 +11,7 @@ using static SecureToolkit.Licencia;
 namespace SBCMS
 {
     using global::ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle.Lines;
+    using global::ElectronicDocumentLibrary.Manage;
     using global::Org.Mentalis.Security.Certificates;
     using global::SBCryptoProvBuiltInSym;
     using global::SBWinCertStorage;
@@ -74,6 +75,13 @@ namespace SBCMS
     public partial class TElCMSSignerIdentifier
     {
         public TElCMSSignerIdentifier() { }
+        public dynamic FHash;
+        public dynamic FIssuer;
+        public dynamic FSerialNumber;
+        public dynamic SignerIdentifierType;
+        public dynamic Import(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public dynamic Load(dynamic a0) { throw Rechazo(); }
+        public dynamic Save() { throw Rechazo(); }
     }
     public partial class TElCMSSigningCertificate
     {

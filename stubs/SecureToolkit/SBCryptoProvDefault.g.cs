@@ -86,7 +86,7 @@ namespace SBCryptoProvDefault
         public dynamic pParameter;
         public dynamic ulParameterLen;
     }
-    public partial class TElExternalCryptoProvider
+    public partial class TElExternalCryptoProvider : SBCryptoProv.TElCustomCryptoProvider
     {
         public TElExternalCryptoProvider() { }
         public virtual TElCustomCryptoContext DecryptInit( byte[] AlgOID, byte[] AlgParams, int Mode, TElCustomCryptoKey Key, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, object ProgressData = null) { throw Rechazo(); }

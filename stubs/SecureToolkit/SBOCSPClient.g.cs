@@ -14,6 +14,13 @@ namespace SBOCSPClient
     public partial class TElOCSPSingleResponse
     {
         public TElOCSPSingleResponse() { }
+        public dynamic CertStatus;
+        public dynamic NextUpdate;
+        public dynamic RevocationTime;
+        public dynamic ThisUpdate;
+        public dynamic CertMatches(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public dynamic LoadFromTag(dynamic a0) { throw Rechazo(); }
+        public dynamic SignerMatches(dynamic a0, dynamic a1) { throw Rechazo(); }
     }
     public partial class TSBOCSPCertStatus
     {

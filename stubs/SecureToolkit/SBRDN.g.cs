@@ -10,7 +10,7 @@ using static SecureToolkit.Licencia;
 
 namespace SBRDN
 {
-    public partial class TElBaseCertStorage
+    public partial class TElBaseCertStorage : System.ComponentModel.Component
     {
         public TElBaseCertStorage() { }
         public dynamic TSearchCriteria;

@@ -43,7 +43,7 @@ namespace SBRandom
     {
         public EElCryptoProviderError() { }
     }
-    public partial class TElBlackboxCryptoProvider
+    public partial class TElBlackboxCryptoProvider : SBCryptoProv.TElCustomCryptoProvider
     {
         public TElBlackboxCryptoProvider() { }
         public virtual TElCustomCryptoContext DecryptInit(byte[] AlgOID, byte[] AlgParams, int Mode, TElCustomCryptoKey Key, TElRelativeDistinguishedName Params = null, TSBProgressFunc ProgressFunc = null, Object ProgressData = null) { throw Rechazo(); }

@@ -46,6 +46,14 @@ namespace SBX509
     public partial class TElRSAOAEPEncryptionParameters : SBX509.TElEncryptionParameters
     {
         public TElRSAOAEPEncryptionParameters() { }
+        public dynamic FHashAlgorithm;
+        public dynamic FMGF;
+        public dynamic FMGFHashAlgorithm;
+        public dynamic FStrLabel;
+        public dynamic HashAlgorithm;
+        public dynamic MGFHashAlgorithm;
+        public dynamic StrLabel;
+        public dynamic Assign(dynamic a0) { throw Rechazo(); }
     }
     public partial class TElRSAPSSSignParameters : SBX509.TElEncryptionParameters
     {
