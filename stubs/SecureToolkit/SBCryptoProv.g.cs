@@ -10,7 +10,6 @@ using static SecureToolkit.Licencia;
 
 namespace SBCryptoProv
 {
-    using global::ElectronicDocumentLibrary.Document;
     using global::QUABELIO;
     using global::SBASN1;
     using global::SBASN1Tree;
@@ -87,13 +86,13 @@ namespace SBCryptoProv
     {
         public TElCustomCryptoKey() { }
         public TElCustomCryptoKey(dynamic a0) { }
-        public const string Value = "value";
         public dynamic Algorithm;
         public dynamic Bits;
         public dynamic CryptoProvider;
         public dynamic FDestroying;
         public dynamic IV;
         public dynamic IsExportable;
+        public dynamic Value;
         protected virtual TElCustomCryptoKeyStorage GetKeyStorage() { throw Rechazo(); }
         protected virtual bool GetIsExportable() { throw Rechazo(); }
         protected virtual bool GetIsPersistent() { throw Rechazo(); }

@@ -10,7 +10,6 @@ using static SecureToolkit.Licencia;
 
 namespace SBPKCS11Base
 {
-    using global::ElectronicDocumentLibrary.Document;
     using global::QUABELIO;
     using global::SBASN1;
     using global::SBASN1Tree;
@@ -77,19 +76,19 @@ namespace SBPKCS11Base
     {
         public TElPKCS11DataObject() { }
         public TElPKCS11DataObject(dynamic a0) { }
-        public const string Value = "value";
         public dynamic Application;
         public dynamic Label_;
+        public dynamic Value;
     }
     public partial class TElPKCS11Module
     {
         public TElPKCS11Module() { }
-        public const string Name = "name";
         public dynamic FHLib;
         public dynamic FInit;
         public dynamic FProviderDescription;
         public dynamic FSlotList;
         public dynamic HLib;
+        public dynamic Name;
         public dynamic SlotCount;
         public dynamic UniqueID;
         public dynamic UseCount;

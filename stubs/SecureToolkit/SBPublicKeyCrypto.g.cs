@@ -186,9 +186,9 @@ namespace SBPublicKeyCrypto
     public partial class TSBSignatureResult
     {
         public TSBSignatureResult() { }
-        public const int srGeneralError = 28942;
-        public const int srInvalid = 28940;
-        public const int srSignerNotFound = 28941;
-        public const int srValid = 28939;
+        public dynamic srGeneralError;
+        public dynamic srInvalid;
+        public dynamic srSignerNotFound;
+        public dynamic srValid;
     }
 }

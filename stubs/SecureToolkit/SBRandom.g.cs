@@ -20,7 +20,6 @@ namespace SBRandom
     using global::ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle;
     using global::ElectronicDocumentLibrary.Complementos.TimbreFiscalDigital;
     using global::ElectronicDocumentLibrary.Document;
-    using global::ElectronicDocumentLibrary.Manage;
     using global::ElectronicDocumentLibrary.ReporteMensual;
     using global::SB3DES;
     using global::SBCryptoProv;
@@ -207,10 +206,10 @@ namespace SBRandom
     public partial class TElPKCS7EnvelopedData
     {
         public TElPKCS7EnvelopedData() { }
-        public const string Version = "version";
         public dynamic ContentEncryptionAlgorithm;
         public dynamic EncryptedContent;
         public dynamic RecipientCount;
+        public dynamic Version;
         public dynamic this[dynamic index] { get { throw Rechazo(); } set { throw Rechazo(); } }
         public dynamic AddRecipient() { throw Rechazo(); }
         public dynamic RemoveRecipient(dynamic a0) { throw Rechazo(); }

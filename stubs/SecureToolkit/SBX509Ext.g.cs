@@ -10,7 +10,6 @@ using static SecureToolkit.Licencia;
 
 namespace SBX509Ext
 {
-    using global::ElectronicDocumentLibrary.Document;
     using global::SBCryptoProvBuiltInSym;
     using global::SBWinCertStorage;
     public partial class EElCertificateException : Exception
@@ -21,10 +20,10 @@ namespace SBX509Ext
     public partial class TElCustomExtension
     {
         public TElCustomExtension() { }
-        public const string Value = "value";
         public dynamic Critical;
         public dynamic FValue;
         public dynamic OID;
+        public dynamic Value;
         public dynamic RaiseInvalidExtensionError() { throw Rechazo(); }
         protected internal virtual byte[] GetOID() { throw Rechazo(); }
         protected internal virtual byte[] GetValue() { throw Rechazo(); }
