@@ -45,4 +45,10 @@ namespace SBCustomCertStorage
     {
         public TElTBSCertificate() { }
     }
+    public partial class TSBSearchOptions
+    {
+        public TSBSearchOptions() { }
+        public static dynamic soNotAfter;
+        public static dynamic soNotBefore;
+    }
 }

@@ -19,4 +19,9 @@ namespace SBPKCS11Manager
         public dynamic ReadBoolAttribute<T2>(dynamic a0, dynamic a1, out T2 a2) { a2 = default; throw Rechazo(); }
         internal protected virtual void LoadProperties() { }
     }
+    public partial class TSBPKCS11Notification
+    {
+        public TSBPKCS11Notification() { }
+        public static dynamic CKN_SURRENDER;
+    }
 }

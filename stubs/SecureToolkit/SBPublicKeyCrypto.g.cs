@@ -39,6 +39,11 @@ namespace SBPublicKeyCrypto
         public dynamic X;
         public dynamic Y;
     }
+    public partial class TElDHPublicKeyCrypto
+    {
+        public TElDHPublicKeyCrypto() { }
+        public static dynamic MetaClass;
+    }
     public partial class TElDSAKeyMaterial : TElPublicKeyMaterial
     {
         public TElDSAKeyMaterial() { }

@@ -125,26 +125,26 @@ namespace SBRDN
 		public bool LoadFromTag(SBASN1Tree.TElASN1ConstrainedTag Tag, bool IgnoreTopSequence = false)
 		{
 			bool Result = false;
-			if (!IgnoreTopSequence && Tag.TagId != (byte)SBASN1Tree.SB_ASN1_SEQUENCE)
+			if (!IgnoreTopSequence && Tag.TagId != (byte)SBASN1Tree.__Global.SB_ASN1_SEQUENCE)
 				return Result;
 			SetCount(0);
 			for (int j = 0; j <= Tag.Count - 1; j++)
 			{
 				if (!Tag.GetField(j).IsConstrained || Tag.GetField(j).TagId
-					!= (byte)SBASN1Tree.SB_ASN1_SET)
+					!= (byte)SBASN1Tree.__Global.SB_ASN1_SET)
 					return Result;
 				SBASN1Tree.TElASN1ConstrainedTag PSetTag = Tag.GetField(j) as SBASN1Tree.TElASN1ConstrainedTag;
 
 				for (int i = 0; i <= PSetTag.Count - 1; i++)
 				{
 					if (!PSetTag.GetField(i).IsConstrained || PSetTag.GetField(i).TagId !=
-						(byte)SBASN1Tree.SB_ASN1_SEQUENCE)
+						(byte)SBASN1Tree.__Global.SB_ASN1_SEQUENCE)
 						return Result;
 					SBASN1Tree.TElASN1ConstrainedTag PAttrTag = PSetTag.GetField(i) as SBASN1Tree.TElASN1ConstrainedTag;
 					if (PAttrTag.Count != 2)
 						return Result;
 					if (PAttrTag.GetField(0).IsConstrained || PAttrTag.GetField(0).TagId !=
-						(byte)SBASN1Tree.SB_ASN1_OBJECT)
+						(byte)SBASN1Tree.__Global.SB_ASN1_OBJECT)
 						return Result;
 
 					byte[] OID = (PAttrTag.GetField(0) as SBASN1Tree.TElASN1SimpleTag).Content;
@@ -197,7 +197,7 @@ namespace SBRDN
 		/// </summary>
 		public bool SaveToTag(SBASN1Tree.TElASN1ConstrainedTag Tag)
 		{
-			Tag.TagId = (byte)SBASN1Tree.SB_ASN1_SEQUENCE;
+			Tag.TagId = (byte)SBASN1Tree.__Global.SB_ASN1_SEQUENCE;
 
 			SBASN1Tree.TElASN1ConstrainedTag PSetTag = null;
 			int FSet = -1;
@@ -207,15 +207,15 @@ namespace SBRDN
 				if ((get_Groups(i) != FSet) || (PSetTag == null))
 				{
 					PSetTag = Tag.GetField(Tag.AddField(true)) as SBASN1Tree.TElASN1ConstrainedTag;
-					PSetTag.TagId = (byte)SBASN1Tree.SB_ASN1_SET;
+					PSetTag.TagId = (byte)SBASN1Tree.__Global.SB_ASN1_SET;
 					FSet = get_Groups(i);
 				}
 
 				SBASN1Tree.TElASN1ConstrainedTag PAttrTag = PSetTag.GetField(PSetTag.AddField(true)) as SBASN1Tree.TElASN1ConstrainedTag;
-				PAttrTag.TagId = (byte)SBASN1Tree.SB_ASN1_SEQUENCE;
+				PAttrTag.TagId = (byte)SBASN1Tree.__Global.SB_ASN1_SEQUENCE;
 
 				SBASN1Tree.TElASN1SimpleTag POIDTag = PAttrTag.GetField(PAttrTag.AddField(false)) as SBASN1Tree.TElASN1SimpleTag;
-				POIDTag.TagId = (byte)SBASN1Tree.SB_ASN1_OBJECT;
+				POIDTag.TagId = (byte)SBASN1Tree.__Global.SB_ASN1_OBJECT;
 				POIDTag.Content = (byte[])FTypes[i];
 
 				SBASN1Tree.TElASN1SimpleTag PContentTag = PAttrTag.GetField(PAttrTag.AddField(false)) as SBASN1Tree.TElASN1SimpleTag;
