@@ -230,7 +230,7 @@ namespace SBRDN
 		/// Appends one entry in a new group. A zero tag is stored as 4 instead. Returns the new
 		/// entry's index.
 		/// </summary>
-		public int Add(byte[] OID, byte[] Value, byte Tag)
+		public int Add(byte[] OID, byte[] Value, byte Tag = 0)
 		{
 			int result = Count;
 			Count = Count + 1;

@@ -8,6 +8,16 @@ namespace SBUtils
     {
         public byte[] Data;
 
+        /// <summary>
+        /// One byte a value, its low byte (the OID parts written as numbers).
+        /// </summary>
+        public TBufferTypeConst(params ushort[] Values)
+        {
+            this.Data = new byte[Values.Length];
+            for (int i = 0; i < Values.Length; i++)
+                this.Data[i] = (byte)Values[i];
+        }
+
         public int Length()
         {
             return this.Data.Length;
