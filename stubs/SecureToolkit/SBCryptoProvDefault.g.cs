@@ -134,7 +134,7 @@ namespace SBCryptoProvDefault
         public virtual void  ReleaseKey(ref TElCustomCryptoKey Key) { }
         public virtual void  ReleaseKeyStorage(ref TElCustomCryptoKeyStorage KeyStorage) { }
         public virtual void  SetProviderProp(Byte[] PropID, Byte[] Value) { }
-        public partial class MetaClass
+        public partial class MetaClass : SBCryptoProv.TElCustomCryptoProvider.MetaClass
         {
             public MetaClass() { }
             public virtual Object @new() { throw Rechazo(); }

@@ -188,12 +188,5 @@ namespace SBPublicKeyCrypto
         public static dynamic WritePSSParams(dynamic a0, dynamic a1) { throw Rechazo(); }
         public static dynamic WritePSSParams(dynamic a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
     }
-    public partial class TSBSignatureResult
-    {
-        public TSBSignatureResult() { }
-        public dynamic srGeneralError;
-        public dynamic srInvalid;
-        public dynamic srSignerNotFound;
-        public dynamic srValid;
-    }
+    public enum TSBSignatureResult { srValid, srInvalid, srSignerNotFound, srGeneralError }
 }

@@ -91,7 +91,7 @@ namespace SBRandom
         public virtual void ReleaseCryptoContext(ref TElCustomCryptoContext Context) { }
         public virtual void ReleaseKey(ref TElCustomCryptoKey Key) { }
         public virtual void ReleaseKeyStorage(ref TElCustomCryptoKeyStorage KeyStorage) { }
-        public partial class MetaClass
+        public partial class MetaClass : SBCryptoProv.TElCustomCryptoProvider.MetaClass
         {
             public MetaClass() { }
             public virtual Type ActualType { get { throw Rechazo(); } set { } }
@@ -160,7 +160,7 @@ namespace SBRandom
         public virtual void ClearSecret() { }
         public virtual void Reset() { }
         public virtual void SetKeyProp(byte[] PropID, byte[] Value) { }
-        public partial class MetaClass
+        public partial class MetaClass : SBCryptoProv.TElCustomCryptoKey.MetaClass
         {
             public MetaClass() { }
             public virtual Type ActualType { get { throw Rechazo(); } set { } }

@@ -187,6 +187,20 @@ public class TElPKCS7Attributes
 	}
 
 	[System.Runtime.CompilerServices.SpecialName]
+	/// <summary>
+	/// The value lists, one an attribute, as the callers index them (Values[i]).
+	/// </summary>
+	public System.Collections.Generic.IList<ArrayList> Values
+	{
+		get
+		{
+			var list = new System.Collections.Generic.List<ArrayList>();
+			for (int i = 0; i < FValues.Count; i++)
+				list.Add(get_Values(i));
+			return list;
+		}
+	}
+
 	public ArrayList get_Values(int Index)
 	{
 		return GetValues(Index);

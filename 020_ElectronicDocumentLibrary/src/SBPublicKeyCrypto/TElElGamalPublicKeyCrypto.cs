@@ -323,7 +323,7 @@ public partial class TElElGamalPublicKeyCrypto : TElPublicKeyCrypto {
 	/// <summary>
 	/// Without an algorithm, this takes the same path as an explicit call with algorithm 14.
 	/// </summary>
-	public TElElGamalPublicKeyCrypto(SBCryptoProv.TElCustomCryptoProvider CryptoProvider) : this(14, CryptoProvider) { }
+	public TElElGamalPublicKeyCrypto(SBCryptoProv.TElCustomCryptoProvider CryptoProvider = null) : this(14, CryptoProvider) { }
 	/// <summary>
 	/// The two values are copied and encoded into a scratch buffer sized to the caller's BlobSize.
 	/// Bytes go into Blob only when the encoding fits. In every case BlobSize returns the needed

@@ -751,7 +751,7 @@ public partial class TElRSAPublicKeyCrypto : TElPublicKeyCrypto
 		FHashAlg = GetHashAlgorithmBySigAlgorithm(Alg);
 	}
 
-	public TElRSAPublicKeyCrypto(TElCustomCryptoProvider CryptoProvider)
+	public TElRSAPublicKeyCrypto(TElCustomCryptoProvider CryptoProvider = null)
 		: this(SB_OID_RSAENCRYPTION, CryptoProvider)
 	{
 		FHashFuncOID = EmptyBuffer;

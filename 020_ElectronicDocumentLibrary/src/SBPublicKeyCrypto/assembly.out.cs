@@ -312,7 +312,7 @@ namespace SBPublicKeyCrypto
 		/// Provider-only construction selects the certificate DSA OID and then sets a default hash
 		/// algorithm code.
 		/// </summary>
-		public TElDSAPublicKeyCrypto(TElCustomCryptoProvider CryptoProvider) : this((byte[])(SBUtils.__Global.SB_CERT_OID_DSA), (TElCustomCryptoProvider)(CryptoProvider))
+		public TElDSAPublicKeyCrypto(TElCustomCryptoProvider CryptoProvider = null) : this((byte[])(SBUtils.__Global.SB_CERT_OID_DSA), (TElCustomCryptoProvider)(CryptoProvider))
 		{
 			FHashAlg = 28929;
 		}
@@ -705,7 +705,7 @@ namespace SBPublicKeyCrypto
 			FKeyMaterial = Material;
 		}
 
-		public TElSRPPublicKeyCrypto(TElCustomCryptoProvider CryptoProvider) : base((TElCustomCryptoProvider)(CryptoProvider))
+		public TElSRPPublicKeyCrypto(TElCustomCryptoProvider CryptoProvider = null) : base((TElCustomCryptoProvider)(CryptoProvider))
 		{
 		}
 
