@@ -11,13 +11,14 @@ using static SecureToolkit.Licencia;
 namespace SBBlockCipher
 {
     using global::SBCustomCertStorage;
+    using global::SBX509;
     public partial class TElTBSCertificate
     {
         public TElTBSCertificate() { }
         public dynamic FIssuer;
         public dynamic FIssuerUniqueID;
         public dynamic FSerialNumber;
-        public dynamic FSignature;
+        public SBX509.TElEncryptionParameters FSignature;
         public dynamic FSubject;
         public dynamic FSubjectPublicKeyInfo;
         public dynamic FSubjectUniqueID;

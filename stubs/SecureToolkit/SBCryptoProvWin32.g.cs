@@ -78,8 +78,6 @@ namespace SBCryptoProvWin32
     }
     public partial class __Global
     {
-        public static dynamic SB_ALGSCHEME_OAEP;
         public static dynamic SB_ALGSCHEME_PKCS1;
-        public static dynamic SB_ALGSCHEME_PSS;
     }
 }

@@ -67,7 +67,7 @@ namespace SBDES
     public partial class TDESContext
     {
         public TDESContext() { }
-        public dynamic ExpandedKey;
+        public byte[,] ExpandedKey;
         public dynamic ExpandedKeyEx;
         public dynamic Tail;
         public dynamic TailLen;

@@ -87,9 +87,8 @@ namespace SBPKCS7
         public dynamic SaveToBuffer<T0,T1>(ref T0 a0, ref T1 a1) { throw Rechazo(); }
         public dynamic SaveToStream(dynamic a0) { throw Rechazo(); }
     }
-    public partial class __Global
+    public partial class __Global : SBConstants.__Global
     {
-        public static dynamic SB_OID_PKCS7_DATA;
         public static dynamic SB_OID_PKCS7_SIGNED_DATA;
         public static dynamic ProcessAlgorithmIdentifier<T1,T2>(dynamic a0, ref T1 a1, ref T2 a2, dynamic a3) { throw Rechazo(); }
         public static dynamic ProcessAttributes(dynamic a0, dynamic a1) { throw Rechazo(); }

@@ -13,7 +13,7 @@ namespace SBRabbit
     public partial class Rabbit_Context
     {
         public Rabbit_Context() { }
-        public dynamic Rabbit;
+        public SBRabbit.Rabbit_Instance Rabbit;
         public dynamic Rabbit_Master;
     }
     public partial class Rabbit_Instance

@@ -68,7 +68,7 @@ namespace TALVADOR
     {
         public TAESContext128() { }
         public dynamic BytesLeft;
-        public dynamic ExpandedKey;
+        public byte[,] ExpandedKey;
         public dynamic Tail;
         public dynamic TailLen;
         public dynamic Vector;
@@ -77,7 +77,7 @@ namespace TALVADOR
     {
         public TAESContext192() { }
         public dynamic BytesLeft;
-        public dynamic ExpandedKey;
+        public byte[,] ExpandedKey;
         public dynamic Tail;
         public dynamic TailLen;
         public dynamic Vector;
@@ -86,7 +86,7 @@ namespace TALVADOR
     {
         public TAESContext256() { }
         public dynamic BytesLeft;
-        public dynamic ExpandedKey;
+        public byte[,] ExpandedKey;
         public dynamic Tail;
         public dynamic TailLen;
         public dynamic Vector;
