@@ -235,14 +235,14 @@ namespace SBConstants
         public static dynamic SB_OID_SSL3;
         public static dynamic SB_OID_TIMESTAMP_TOKEN;
         public static dynamic DecryptOAEP(dynamic a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
-        public static dynamic DecryptOAEP(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, dynamic a7, dynamic a8, dynamic a9, dynamic a10, dynamic a11, dynamic a12) { throw Rechazo(); }
+        public static dynamic DecryptOAEP<T10,T12>(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, dynamic a7, dynamic a8, dynamic a9, ref T10 a10, dynamic a11, ref T12 a12) { throw Rechazo(); }
         public static dynamic EncryptOAEP(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
         public static dynamic EncryptOAEP(dynamic a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
-        public static dynamic EncryptOAEP(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, dynamic a7, dynamic a8, dynamic a9, dynamic a10, dynamic a11, dynamic a12, dynamic a13, dynamic a14, dynamic a15) { throw Rechazo(); }
+        public static dynamic EncryptOAEP<T15>(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, dynamic a7, dynamic a8, dynamic a9, dynamic a10, dynamic a11, dynamic a12, dynamic a13, dynamic a14, ref T15 a15) { throw Rechazo(); }
         public static dynamic GetIntegerPropFromBuffer(dynamic a0, dynamic a1) { throw Rechazo(); }
         public static dynamic GetSuitableCryptoProvider() { throw Rechazo(); }
         public static dynamic SignPSS(dynamic a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
-        public static dynamic SignPSS(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, dynamic a7, dynamic a8, dynamic a9, dynamic a10) { throw Rechazo(); }
+        public static dynamic SignPSS<T8,T10>(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, dynamic a7, ref T8 a8, dynamic a9, ref T10 a10) { throw Rechazo(); }
         public static dynamic VerifyPSS(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, dynamic a7, dynamic a8, dynamic a9, dynamic a10, dynamic a11, dynamic a12, dynamic a13) { throw Rechazo(); }
         public static dynamic WriteToOutput(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
     }

@@ -242,9 +242,9 @@ namespace SBCryptoProv
         public static dynamic CryptSignHash<T5>(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, ref T5 a5) { throw Rechazo(); }
         public static dynamic Decrypt<T7,T9>(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, ref T7 a7, dynamic a8, ref T9 a9, dynamic a10, dynamic a11, dynamic a12) { throw Rechazo(); }
         public static dynamic DecryptPKI(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4) { throw Rechazo(); }
-        public static dynamic DecryptPKI(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6) { throw Rechazo(); }
+        public static dynamic DecryptPKI<T4,T6>(dynamic a0, dynamic a1, dynamic a2, dynamic a3, ref T4 a4, dynamic a5, ref T6 a6) { throw Rechazo(); }
         public static dynamic DoSetAsDefault(dynamic a0) { throw Rechazo(); }
         public static dynamic SignPKI(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4) { throw Rechazo(); }
-        public static dynamic SignPKI(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6) { throw Rechazo(); }
+        public static dynamic SignPKI<T4,T6>(dynamic a0, dynamic a1, dynamic a2, dynamic a3, ref T4 a4, dynamic a5, ref T6 a6) { throw Rechazo(); }
     }
 }
