@@ -59,6 +59,7 @@ namespace SBConstants
     using global::SBSMIMESignatures;
     using global::SBSRP;
     using global::SBSocket;
+    using global::SBSymmetricCrypto;
     using global::SBTSPCommon;
     using global::SBUtils;
     using global::SBWinCertStorage;

@@ -58,6 +58,7 @@ namespace SBCryptoProvWin32
     using global::SBSMIMESignatures;
     using global::SBSRP;
     using global::SBSocket;
+    using global::SBSymmetricCrypto;
     using global::SBTSPCommon;
     using global::SBUtils;
     using global::SBWinCertStorage;
@@ -76,7 +77,7 @@ namespace SBCryptoProvWin32
         public dynamic FAlgorithm;
         public dynamic FHandle;
     }
-    public partial class __Global
+    public partial class __Global : SBCryptoProv.__Global
     {
         public static dynamic SB_ALGSCHEME_PKCS1;
     }

@@ -64,6 +64,7 @@ namespace SBElgamal
     using global::SBSMIMESignatures;
     using global::SBSRP;
     using global::SBSocket;
+    using global::SBSymmetricCrypto;
     using global::SBTSPCommon;
     using global::SBUtils;
     using global::SBWinCertStorage;

@@ -58,6 +58,7 @@ namespace SBMath
     using global::SBSMIMESignatures;
     using global::SBSRP;
     using global::SBSocket;
+    using global::SBSymmetricCrypto;
     using global::SBTSPCommon;
     using global::SBUtils;
     using global::SBWinCertStorage;

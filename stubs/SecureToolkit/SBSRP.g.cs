@@ -58,6 +58,7 @@ namespace SBSRP
     using global::SBSHA2;
     using global::SBSMIMESignatures;
     using global::SBSocket;
+    using global::SBSymmetricCrypto;
     using global::SBTSPCommon;
     using global::SBUtils;
     using global::SBWinCertStorage;

@@ -10,10 +10,69 @@ using static SecureToolkit.Licencia;
 
 namespace SBSymmetricCrypto
 {
+    using global::QUABELIO;
+    using global::SBASN1;
+    using global::SBASN1Tree;
+    using global::SBCMS;
+    using global::SBCRL;
+    using global::SBCamellia;
+    using global::SBConstants;
+    using global::SBCryptoProv;
+    using global::SBCryptoProvBuiltIn;
+    using global::SBCryptoProvBuiltInPKI;
     using global::SBCryptoProvBuiltInSym;
+    using global::SBCryptoProvDefault;
+    using global::SBCryptoProvPKCS11;
+    using global::SBCryptoProvUtils;
+    using global::SBCryptoProvWin32;
+    using global::SBCustomCertStorage;
+    using global::SBDES;
+    using global::SBDSA;
+    using global::SBElgamal;
+    using global::SBJKS;
+    using global::SBMD;
+    using global::SBMSKeyBlob;
+    using global::SBMath;
+    using global::SBMessages;
+    using global::SBOCSPClient;
+    using global::SBOCSPCommon;
+    using global::SBOCSPServer;
+    using global::SBPEM;
+    using global::SBPKCS10;
+    using global::SBPKCS11Base;
+    using global::SBPKCS11CertStorage;
+    using global::SBPKCS12;
+    using global::SBPKCS5;
+    using global::SBPKCS7;
+    using global::SBPKCS7Utils;
+    using global::SBPKCS8;
+    using global::SBPKIAsync;
+    using global::SBPKICommon;
+    using global::SBPublicKeyCrypto;
+    using global::SBRC2;
+    using global::SBRC4;
+    using global::SBRIPEMD;
+    using global::SBRSA;
+    using global::SBRabbit;
+    using global::SBRevokedKeys;
+    using global::SBSHA;
+    using global::SBSHA2;
+    using global::SBSMIMESignatures;
+    using global::SBSRP;
+    using global::SBSocket;
+    using global::SBTSPCommon;
+    using global::SBUtils;
+    using global::SBWinCertStorage;
+    using global::SBWinCrypt;
+    using global::SBX509;
+    using global::TALVADOR;
     public partial class EElSymmetricCryptoError : Exception
     {
         public EElSymmetricCryptoError() { }
         public EElSymmetricCryptoError(dynamic a0) : base(Convert.ToString((object)a0)) { }
+    }
+    public partial class __Global
+    {
+        public static dynamic ConvertSymmetricCryptoMode(dynamic a0) { throw Rechazo(); }
     }
 }

@@ -59,6 +59,7 @@ namespace SBUtils
     using global::SBSMIMESignatures;
     using global::SBSRP;
     using global::SBSocket;
+    using global::SBSymmetricCrypto;
     using global::SBTSPCommon;
     using global::SBWinCertStorage;
     using global::SBWinCrypt;
@@ -120,7 +121,8 @@ namespace SBUtils
     }
     public partial class TSBDisposableObjectList
     {
-        public void Dispose() { foreach (var o in this) (o as IDisposable)?.Dispose(); Clear(); }
+        public void Dispose() { if (FOwnsObjects) foreach (var o in this) (o as IDisposable)?.Dispose(); Clear(); }
+        private bool FOwnsObjects;
     }
     public partial class TSBLicenseTypes
     {

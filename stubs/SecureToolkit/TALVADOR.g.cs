@@ -59,6 +59,7 @@ namespace TALVADOR
     using global::SBSMIMESignatures;
     using global::SBSRP;
     using global::SBSocket;
+    using global::SBSymmetricCrypto;
     using global::SBTSPCommon;
     using global::SBUtils;
     using global::SBWinCertStorage;
@@ -68,7 +69,7 @@ namespace TALVADOR
     {
         public TAESContext128() { }
         public dynamic BytesLeft;
-        public byte[,] ExpandedKey;
+        public uint[] ExpandedKey;
         public dynamic Tail;
         public dynamic TailLen;
         public dynamic Vector;
@@ -77,7 +78,7 @@ namespace TALVADOR
     {
         public TAESContext192() { }
         public dynamic BytesLeft;
-        public byte[,] ExpandedKey;
+        public uint[] ExpandedKey;
         public dynamic Tail;
         public dynamic TailLen;
         public dynamic Vector;
@@ -86,7 +87,7 @@ namespace TALVADOR
     {
         public TAESContext256() { }
         public dynamic BytesLeft;
-        public byte[,] ExpandedKey;
+        public uint[] ExpandedKey;
         public dynamic Tail;
         public dynamic TailLen;
         public dynamic Vector;
