@@ -65,6 +65,10 @@ namespace SBMessages
     using global::SBWinCrypt;
     using global::SBX509;
     using global::TALVADOR;
+    public partial class TElMessageDecryptor
+    {
+        public dynamic ExtractRC2KeyParameters<T2>(dynamic a0, dynamic a1, ref T2 a2) { throw Rechazo(); }
+    }
     public partial class TElMessageSigner
     {
         public TElMessageSigner() { }

@@ -71,6 +71,8 @@ namespace SBX509
     }
     public partial class TElX509Certificate
     {
+        public dynamic EncryptPVKData<T1>(dynamic a0, ref T1 a1) { throw Rechazo(); }
+        public dynamic GeneratePVKSalt() { throw Rechazo(); }
         public dynamic LoadFromStream(dynamic a0, dynamic a1) { throw Rechazo(); }
         public dynamic LoadFromStreamPEM(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
         public dynamic LoadFromStreamPFX(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
@@ -80,5 +82,7 @@ namespace SBX509
         public dynamic LoadKeyFromStreamNET(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
         public dynamic LoadKeyFromStreamPEM(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
         public dynamic LoadKeyFromStreamPVK(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
+        public dynamic vj(dynamic a0, dynamic a1) { throw Rechazo(); }
+        public dynamic vk(dynamic a0) { throw Rechazo(); }
     }
 }
