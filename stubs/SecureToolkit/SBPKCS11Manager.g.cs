@@ -10,8 +10,9 @@ using static SecureToolkit.Licencia;
 
 namespace SBPKCS11Manager
 {
+    using global::SBPKCS11Base;
     using global::SBWinCertStorage;
-    public partial class TElPKCS11KeyObject
+    public partial class TElPKCS11KeyObject : SBPKCS11Base.TElPKCS11Object
     {
         public TElPKCS11KeyObject() { }
         public TElPKCS11KeyObject(dynamic a0) { }

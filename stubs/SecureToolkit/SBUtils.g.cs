@@ -19,6 +19,7 @@ namespace SBUtils
     using global::SBConstants;
     using global::SBCryptoProv;
     using global::SBCryptoProvBuiltIn;
+    using global::SBCryptoProvBuiltInHash;
     using global::SBCryptoProvBuiltInPKI;
     using global::SBCryptoProvDefault;
     using global::SBCryptoProvPKCS11;
@@ -132,6 +133,17 @@ namespace SBUtils
     }
     public partial class __Global
     {
+        public static byte[] Copy(byte[] Buffer, int Index, int Count)
+        {
+            // Index counts from 0; Count stops at the end of the buffer.
+            int length = Buffer == null ? 0 : Buffer.Length;
+            if (Index < 0) Index = 0;
+            if (Count > length - Index) Count = length - Index;
+            if (Count <= 0) return new byte[0];
+            byte[] result = new byte[Count];
+            Array.Copy(Buffer, Index, result, 0, Count);
+            return result;
+        }
         public const int SB_CERT_ALGORITHM_DSA_SHA1 = 28932;
         public const int SB_CERT_ALGORITHM_ID_DH = 6;
         public const int SB_CERT_ALGORITHM_ID_MD2 = 28929;

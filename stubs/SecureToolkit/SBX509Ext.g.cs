@@ -51,7 +51,7 @@ namespace SBX509Ext
         public dynamic LoadFromTag(dynamic a0, dynamic a1) { throw Rechazo(); }
         public dynamic SaveToTag(dynamic a0) { throw Rechazo(); }
     }
-    public partial class TElNetscapeString
+    public partial class TElNetscapeString : TElCustomExtension
     {
         public TElNetscapeString() { }
         public dynamic Clear() { throw Rechazo(); }

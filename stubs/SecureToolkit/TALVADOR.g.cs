@@ -99,6 +99,11 @@ namespace TALVADOR
         public static dynamic Encrypt128<T2>(dynamic a0, dynamic a1, out T2 a2) { a2 = default; throw Rechazo(); }
         public static dynamic Encrypt192<T2>(dynamic a0, dynamic a1, out T2 a2) { a2 = default; throw Rechazo(); }
         public static dynamic Encrypt256<T2>(dynamic a0, dynamic a1, out T2 a2) { a2 = default; throw Rechazo(); }
+        public static void Decrypt256(byte[] InBuf, uint[] Key, out byte[] OutBuf)
+        {
+            OutBuf = new byte[16];
+            Decrypt256(InBuf, 0, Key, ref OutBuf, 0);
+        }
         public static dynamic FInv0;
         public static dynamic FInv1;
         public static dynamic FInv2;
