@@ -79,9 +79,8 @@ namespace SBCryptoProvDefault
     using global::SBWinCrypt;
     using global::SBX509;
     using global::TALVADOR;
-    public partial class CK_MECHANISM
+    public partial struct CK_MECHANISM
     {
-        public CK_MECHANISM() { }
         public dynamic mechanism;
         public dynamic pParameter;
         public dynamic ulParameterLen;

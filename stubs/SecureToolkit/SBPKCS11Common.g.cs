@@ -10,9 +10,8 @@ using static SecureToolkit.Licencia;
 
 namespace SBPKCS11Common
 {
-    public partial class TPKCS11Attribute
+    public partial struct TPKCS11Attribute
     {
-        public TPKCS11Attribute() { }
         public dynamic _type;
         public dynamic pValue;
         public dynamic ulValueLen;

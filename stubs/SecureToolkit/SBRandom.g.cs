@@ -41,6 +41,8 @@ namespace SBRandom
     public partial class EElCryptoProviderError : Exception
     {
         public EElCryptoProviderError() { }
+        public EElCryptoProviderError(dynamic a0) : base(Convert.ToString((object)a0)) { }
+        public EElCryptoProviderError(dynamic a0, dynamic a1, dynamic a2) : base(Convert.ToString((object)a0)) { }
     }
     public partial class TElBlackboxCryptoProvider : SBCryptoProv.TElCustomCryptoProvider
     {
