@@ -139,11 +139,13 @@ namespace SBCryptoProv
         public dynamic CreateKey(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
         public dynamic Decrypt(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6) { throw Rechazo(); }
         public dynamic Decrypt<T6,T8>(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, ref T6 a6, dynamic a7, ref T8 a8, dynamic a9, dynamic a10, dynamic a11) { throw Rechazo(); }
+        public dynamic Decrypt<T7, T9>(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, ref T7 a7, dynamic a8, ref T9 a9, dynamic a10, dynamic a11, dynamic a12) { throw Rechazo(); }
         public dynamic DecryptFinal() { throw Rechazo(); }
         public dynamic DecryptFinal<T1,T3>(dynamic a0, ref T1 a1, dynamic a2, ref T3 a3, dynamic a4, dynamic a5, dynamic a6) { throw Rechazo(); }
         public dynamic DecryptInit(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5) { throw Rechazo(); }
         public dynamic DecryptInit(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6) { throw Rechazo(); }
         public dynamic DecryptKey(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4) { throw Rechazo(); }
+        public dynamic DecryptKey(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4, dynamic a5, dynamic a6, dynamic a7, dynamic a8, dynamic a9, dynamic a10) { throw Rechazo(); }
         public dynamic DecryptUpdate() { throw Rechazo(); }
         public dynamic DecryptUpdate<T4,T6>(dynamic a0, dynamic a1, dynamic a2, dynamic a3, ref T4 a4, dynamic a5, ref T6 a6, dynamic a7, dynamic a8, dynamic a9) { throw Rechazo(); }
         public static dynamic DoSetAsDefault(dynamic a0) { throw Rechazo(); }

@@ -193,7 +193,7 @@ namespace SBRandom
     {
         public TElChunkedEncryptingStream() { }
         public TElChunkedEncryptingStream(dynamic a0, dynamic a1, dynamic a2, dynamic a3, dynamic a4) { }
-        public dynamic OnProgress;
+        public event SBUtils.TSBProgressEvent OnProgress;
         public override bool CanRead { get { return false; } }
         public override bool CanSeek { get { return false; } }
         public override bool CanWrite { get { return false; } }

@@ -65,6 +65,14 @@ namespace SBCryptoProvBuiltInHash
             }
         }
 
+        /// <summary>
+        /// The same, with the algorithm named by its OID.
+        /// </summary>
+        public TElBuiltInHashFunction(byte[] OID, SBCryptoProv.TElCustomCryptoKey Key = null)
+            : this((int)SBUtils.__Global.GetAlgorithmByOID(OID, false), Key)
+        {
+        }
+
         private static int LengthOf(byte[] Value)
         {
             return Value != null ? Value.Length : 0;

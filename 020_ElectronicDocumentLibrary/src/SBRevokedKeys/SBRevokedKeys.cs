@@ -69,6 +69,27 @@ namespace SBRevokedKeys
         {
             return (A < B) ? A : B;
         }
+
+        /// <summary>
+        /// True when the revocation hash of the key is in the revoked list.
+        /// </summary>
+        public static bool IsKeyRevoked(string Key)
+        {
+            if (_RevokedKeys == null)
+                return false;
+            byte[] hash = CalculateHashNET(BytesOfString(Key));
+            foreach (byte[] revoked in _RevokedKeys)
+            {
+                if (revoked == null || revoked.Length != hash.Length)
+                    continue;
+                int i = 0;
+                while (i < hash.Length && revoked[i] == hash[i])
+                    i++;
+                if (i == hash.Length)
+                    return true;
+            }
+            return false;
+        }
     }
     [StructLayout(LayoutKind.Auto, CharSet = CharSet.Auto)]
     public class Unit : __Global

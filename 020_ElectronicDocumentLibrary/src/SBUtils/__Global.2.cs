@@ -553,7 +553,7 @@ namespace SBUtils
 			}
 		}
 
-		public static void FillChar(global::System.Byte[] X, global::System.Int32 Count, global::System.Byte Value, [global::System.Runtime.InteropServices.DefaultParameterValue(0)] global::System.Int32 FirstIndex)
+		public static void FillChar(global::System.Byte[] X, global::System.Int32 Count, global::System.Byte Value, global::System.Int32 FirstIndex = 0)
 		{
 
 
