@@ -12,6 +12,15 @@ namespace SBBlockCipher
 {
     using global::SBCustomCertStorage;
     using global::SBX509;
+    public partial class TElSubjectPublicKeyInfo
+    {
+        public TElSubjectPublicKeyInfo() { }
+        public dynamic EncryptionParameters;
+        public SBX509.TElEncryptionParameters FEncryptionParameters;
+        public dynamic FPublicKeyAlgorithm;
+        public dynamic FRawData;
+        public dynamic PublicKeyAlgorithm;
+    }
     public partial class TElTBSCertificate
     {
         public TElTBSCertificate() { }
@@ -20,7 +29,7 @@ namespace SBBlockCipher
         public dynamic FSerialNumber;
         public SBX509.TElEncryptionParameters FSignature;
         public dynamic FSubject;
-        public dynamic FSubjectPublicKeyInfo;
+        public TElSubjectPublicKeyInfo FSubjectPublicKeyInfo;
         public dynamic FSubjectUniqueID;
         public dynamic FVersion;
         public dynamic Validity;

@@ -125,9 +125,7 @@ namespace SBConstants
         public const int SB_ALGORITHM_PKI_DSA = 29698;
         public const int SB_ALGORITHM_PKI_RSA = 29697;
         public const int SB_ALGORITHM_UNKNOWN = 32767;
-        public const byte SB_ASN1_NULL = 5;
-        public const byte SB_ASN1_OBJECT = 6;
-        public static readonly byte[] SB_OID_RSAENCRYPTION = { 0x2A, 0x86, 0x48, 0x86, 0xF7, 0x0D, 0x01, 0x01, 0x01 };
+        public static readonly SBUtils.TBufferTypeConst SB_OID_RSAENCRYPTION = new SBUtils.TBufferTypeConst(new byte[] { 0x2A, 0x86, 0x48, 0x86, 0xF7, 0x0D, 0x01, 0x01, 0x01 });
         public static dynamic InputIsHash;
         public static dynamic KeyMaterial;
         public static dynamic SB_ALGORITHM_CNT_BLOWFISH;

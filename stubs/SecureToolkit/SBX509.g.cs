@@ -36,6 +36,7 @@ namespace SBX509
         public TElEncryptionParameters() { }
         public dynamic Algorithm;
         public dynamic FAlgorithm;
+        public dynamic LoadPublicKey(dynamic a0) { throw Rechazo(); }
     }
     public partial class TElRSAEncryptionParameters : SBX509.TElEncryptionParameters
     {
@@ -73,6 +74,8 @@ namespace SBX509
     {
         public dynamic EncryptPVKData<T1>(dynamic a0, ref T1 a1) { throw Rechazo(); }
         public dynamic GeneratePVKSalt() { throw Rechazo(); }
+        public dynamic LoadFromBufferPEM(dynamic a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
+        public int LoadFromBufferPEM(byte[] Buffer, int StartIndex, int Count, string PassPhrase) { throw Rechazo(); }
         public dynamic LoadFromStream(dynamic a0, dynamic a1) { throw Rechazo(); }
         public dynamic LoadFromStreamPEM(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
         public dynamic LoadFromStreamPFX(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
