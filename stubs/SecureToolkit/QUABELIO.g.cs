@@ -73,17 +73,8 @@ namespace QUABELIO
         public const int SB_ASN1_OCTETSTRING = 4;
         public const byte SB_ASN1_SEQUENCE = 48;
     }
-    public partial class __Global
+    public partial class __Global : SBASN1Tree.__Global
     {
-        public const int SB_ASN1_BITSTRING = 3;
-        public const int SB_ASN1_BOOLEAN = 1;
-        public const int SB_ASN1_ENUMERATED = 10;
-        public const int SB_ASN1_GENERALIZEDTIME = 24;
-        public const byte SB_ASN1_INTEGER = 2;
-        public const byte SB_ASN1_OBJECT = 6;
-        public const int SB_ASN1_OCTETSTRING = 4;
-        public const byte SB_ASN1_SEQUENCE = 48;
-        public const byte SB_ASN1_UTF8STRING = 12;
         public static dynamic ASN1_BIT_STRING;
         public static dynamic ASN1_BMPSTRING;
         public static dynamic ASN1_CONSTRUCTED;

@@ -38,6 +38,7 @@ namespace SBCMS
     public partial class TElCMSProperty
     {
         public TElCMSProperty() { }
+        protected const int SB_ASN1_SEQUENCE = 48;
         public dynamic FDisposed;
         public dynamic Included;
         public dynamic Signed;

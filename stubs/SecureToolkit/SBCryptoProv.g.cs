@@ -200,6 +200,8 @@ namespace SBCryptoProv
     }
     public partial class __Global
     {
+        public static readonly SBUtils.TBufferTypeConst SB_ALGSCHEME_OAEP = "oaep";
+        public static readonly SBUtils.TBufferTypeConst SB_ALGSCHEME_PSS = "pss";
         public static dynamic CALG_3DES_ID;
         public static dynamic CALG_AES_128_ID;
         public static dynamic CALG_AES_192_ID;
@@ -211,8 +213,6 @@ namespace SBCryptoProv
         public static dynamic SB_ALGPROP_BLOCK_SIZE;
         public static dynamic SB_ALGPROP_DEFAULT_KEY_SIZE;
         public static dynamic SB_ALGPROP_DIGEST_SIZE;
-        public static dynamic SB_ALGSCHEME_OAEP;
-        public static dynamic SB_ALGSCHEME_PSS;
         public static dynamic SB_CTXPROP_ALGORITHM_SCHEME;
         public static dynamic SB_CTXPROP_HASH_ALGORITHM;
         public static dynamic SB_CTXPROP_HASH_FUNC_OID;

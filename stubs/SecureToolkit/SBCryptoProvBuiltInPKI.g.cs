@@ -26,6 +26,8 @@ namespace SBCryptoProvBuiltInPKI
     public partial class TElBuiltInPublicKeyCrypto
     {
         public TElBuiltInPublicKeyCrypto() { }
+        protected const int SB_ASN1_NULL = 5;
+        protected const int SB_ASN1_OBJECT = 6;
         public dynamic FFinished;
         public dynamic FInputIsHash;
         public dynamic FKeyMaterial;

@@ -23,6 +23,7 @@ namespace SBPublicKeyCrypto
     using global::SBRDN;
     using global::SBSymmetricCrypto;
     using global::SBTSPClient;
+    using global::SBUtils;
     using global::SBWinCertStorage;
     using global::SBX509;
     public partial class EElPublicKeyCryptoError : Exception
@@ -187,6 +188,11 @@ namespace SBPublicKeyCrypto
         public static dynamic WriteOAEPParams(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
         public static dynamic WritePSSParams(dynamic a0, dynamic a1) { throw Rechazo(); }
         public static dynamic WritePSSParams(dynamic a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
+    }
+    public partial class TElRSAPublicKeyCrypto
+    {
+        private static readonly SBUtils.TBufferTypeConst SB_ALGSCHEME_OAEP = "oaep";
+        private static readonly SBUtils.TBufferTypeConst SB_ALGSCHEME_PSS = "pss";
     }
     public enum TSBSignatureResult { srValid, srInvalid, srSignerNotFound, srGeneralError }
 }

@@ -72,6 +72,8 @@ namespace SBX509
     }
     public partial class TElX509Certificate
     {
+        private const int SB_ASN1_INTEGER = 2;
+        private const int SB_ASN1_SEQUENCE = 48;
         public dynamic EncryptPVKData<T1>(dynamic a0, ref T1 a1) { throw Rechazo(); }
         public dynamic GeneratePVKSalt() { throw Rechazo(); }
         public dynamic LoadFromBufferPEM(dynamic a0, dynamic a1, dynamic a2, dynamic a3) { throw Rechazo(); }
