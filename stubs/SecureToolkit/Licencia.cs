@@ -8,9 +8,12 @@ namespace SecureToolkit
     {
         public const string Mensaje = "The toolkit licence key is not valid (no licence is installed).";
 
+        /// <summary>
+        /// The toolkit's own licence error, thrown by every member that needs the licence.
+        /// </summary>
         public static Exception Rechazo()
         {
-            return new InvalidOperationException(Mensaje);
+            return new SBUtils.EZalreNoError(Mensaje);
         }
     }
 }
