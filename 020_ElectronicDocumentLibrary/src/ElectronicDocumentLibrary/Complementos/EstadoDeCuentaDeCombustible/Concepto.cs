@@ -3,17 +3,17 @@ using Document = ElectronicDocumentLibrary.Document;
 
 namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaDeCombustible
 {
-    public class Concepto : Base.ObjectBase
+    public class Concepto : ElectronicDocumentLibrary.Base.ObjectBase
     {
-        public Base.FieldString Identificador { get; private set; }
-        public Base.FieldDateTime Fecha { get; private set; }
-        public Base.FieldString RFC { get; private set; }
-        public Base.FieldString ClaveEstacion { get; private set; }
-        public Base.FieldDouble Cantidad { get; private set; }
-        public Base.FieldString NombreCombustible { get; private set; }
-        public Base.FieldString FolioOperacion { get; private set; }
-        public Base.FieldDouble ValorUnitario { get; private set; }
-        public Base.FieldDouble Importe { get; private set; }
+        public ElectronicDocumentLibrary.Base.FieldString Identificador { get; private set; }
+        public ElectronicDocumentLibrary.Base.FieldDateTime Fecha { get; private set; }
+        public ElectronicDocumentLibrary.Base.FieldString RFC { get; private set; }
+        public ElectronicDocumentLibrary.Base.FieldString ClaveEstacion { get; private set; }
+        public ElectronicDocumentLibrary.Base.FieldDouble Cantidad { get; private set; }
+        public ElectronicDocumentLibrary.Base.FieldString NombreCombustible { get; private set; }
+        public ElectronicDocumentLibrary.Base.FieldString FolioOperacion { get; private set; }
+        public ElectronicDocumentLibrary.Base.FieldDouble ValorUnitario { get; private set; }
+        public ElectronicDocumentLibrary.Base.FieldDouble Importe { get; private set; }
         public Document.Traslados Traslados { get; private set; }
 
         /// <summary>
