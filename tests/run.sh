@@ -37,8 +37,10 @@ for _ in $(seq 50); do [ -s "$data/display" ] && break; sleep 0.2; done
 trap '[ -n "$server_pid" ] && kill $server_pid 2>/dev/null; kill $smtp_pid $xvfb_pid 2>/dev/null; rm -rf "$data"' EXIT
 export DISPLAY=:$(cat "$data/display") MONO_IOMAP=all LANG=es_MX.UTF-8
 passed=0; failed=0
+# An assembly whose run could not reach the display (seen when many X clients start at once) runs once more.
 for dll in "${dlls[@]}"; do
   out="$data/$(basename "$dll").log"
+  for try in 1 2; do
   mono "$runner" "$dll" -noshadow -parallel none -verbose > "$out" 2>&1 &
   pid=$!; t=0; fin=-1
   while kill -0 $pid 2>/dev/null; do
@@ -47,6 +49,8 @@ for dll in "${dlls[@]}"; do
     if { [ $fin -ge 0 ] && [ $((t - fin)) -ge 30 ]; } || [ $t -ge 600 ]; then kill -9 $pid 2>/dev/null; fi
   done
   wait $pid 2>/dev/null || true
+  grep -q "Could not open display" "$out" || break
+  done
   grep -v -e "\[STARTING\]" -e "\[FINISHED\]" -e "Could not set X locale modifiers" "$out" || true
   f=$(grep -c -e "\[FAIL\]$" -e "Cleanup Failure (" "$out" || true); p=$(( $(grep -c "\[FINISHED\]" "$out" || true) - f ))
   grep -q "^  Finished: " "$out" || { echo "$(basename "$dll"): did not finish in 600 s"; f=$((f + 1)); }
