@@ -63,10 +63,9 @@ Public Class VentaPOS2024Tests
     End Sub
 
     ' A service payment (code SERV, frmPagoServicios) keeps the description typed for it on its line, which the
-    ' ticket and the notes reach through the shop's SERV service item; the cash row carries the sale's reference.
+    ' ticket and the notes reach through the SERV item the schema ships; the cash row carries the sale's reference.
     <Fact>
     Public Sub PagoDeServicio_GuardaSuDescripcionYElEfectivoConReferencia()
-        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, STATUS, TIPO) VALUES ('SERV', 'PAGO DE SERVICIO', 'SERV', 'A', 'S')")
         Dim POS As New Global.clsPOS.clsPOS
         BaseDePrueba.CerrandoMensajes(Sub() POS.Mostrar2018())
         Application.DoEvents()

@@ -9,10 +9,10 @@ Public Class ReportesInveTests
     Public Sub New(ByVal Base As BaseDePrueba)
         Me.Base = Base
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CADENACONEXION", Base.Cadena)
-        If CInt(Base.Escalar("SELECT COUNT(*) FROM INVENTARIO")) = 0 Then
+        If CInt(Base.Escalar("SELECT COUNT(*) FROM INVENTARIO WHERE CODIGO='TAL-1'")) = 0 Then
             ' Two products: 2 drills at an average cost of 116 with IVA 16, 10 bits at 11.6, no IVA.
-            Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO, LINEA, MARCA, PROVEEDOR, UMEDIDA, P_IVA, P_IEPS, EXISTENCIA, COSTO_PROM, ULT_COSTO, CTO_PIVOTE, PRECIO1, PRECIO2, STATUS) VALUES ('TAL-1', 'TALADRO', 'I', 'HERR', 'ACME', '', 'PZA', 16, 0, 2, 116, 116, 116, 200, 190, 'A')")
-            Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO, LINEA, MARCA, PROVEEDOR, UMEDIDA, P_IVA, P_IEPS, EXISTENCIA, COSTO_PROM, ULT_COSTO, CTO_PIVOTE, PRECIO1, PRECIO2, STATUS) VALUES ('BRO-1', 'BROCA', 'I', 'HERR', 'ACME', '', 'PZA', 0, 0, 10, 11.6, 11.6, 11.6, 20, 18, 'A')")
+            Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO, LINEA, MARCA, PROVEEDOR, UMEDIDA, P_IVA, P_IEPS, EXISTENCIA, COSTO_PROM, ULT_COSTO, CTO_PIVOTE, PRECIO1, PRECIO2, STATUS) VALUES ('TAL-1', 'TALADRO', 'I', 'HERR', 'ACME', 'PRV1', 'PZA', 16, 0, 2, 116, 116, 116, 200, 190, 'A')")
+            Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO, LINEA, MARCA, PROVEEDOR, UMEDIDA, P_IVA, P_IEPS, EXISTENCIA, COSTO_PROM, ULT_COSTO, CTO_PIVOTE, PRECIO1, PRECIO2, STATUS) VALUES ('BRO-1', 'BROCA', 'I', 'HERR', 'ACME', 'PRV1', 'PZA', 0, 0, 10, 11.6, 11.6, 11.6, 20, 18, 'A')")
             Base.Escalar("INSERT INTO MINV (TD, DOCUMENTO, FOLIO_DOCTO, CODIGO, CANTIDAD, COSTO, PRECIO, FECHA, AFECTA_INV) VALUES ('ENT', 'ENT', 1, 'TAL-1', 3, 116, 0, '" & Today.ToString("yyyy-MM-dd") & "', 1)")
             Base.Escalar("INSERT INTO MINV (TD, DOCUMENTO, FOLIO_DOCTO, CODIGO, CANTIDAD, COSTO, PRECIO, FECHA, AFECTA_INV) VALUES ('REM', 'REM', 1, 'TAL-1', -1, 116, 200, '" & Today.ToString("yyyy-MM-dd") & "', 1)")
         End If
@@ -29,11 +29,12 @@ Public Class ReportesInveTests
         Return Application.OpenForms.Cast(Of Form).First(Function(f) Not Antes.Contains(f))
     End Function
 
-    ' Leaves the code range and supplier boxes empty (no filter), then runs the report.
+    ' Leaves the code range empty and asks for the fixture's supplier (the catalogue also holds the seeded service
+    ' items), then runs the report.
     Private Shared Function Corre(ByVal F As Form, ByVal Boton As String) As DataGridView
         For Each Caja In {"txtCodigoI", "txtCodigoF", "txtProveedor"}
             Dim Hallado = F.Controls.Find(Caja, True)
-            If Hallado.Length > 0 Then DirectCast(Hallado(0), UserControl1).Texto = ""
+            If Hallado.Length > 0 Then DirectCast(Hallado(0), UserControl1).Texto = If(Caja = "txtProveedor", "PRV1", "")
         Next
         BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, Boton).PerformClick())
         Return F.Controls.Find("grid", True).Concat(F.Controls.Find("Grid", True)).OfType(Of DataGridView).First()
@@ -170,6 +171,7 @@ Public Class ReportesInveTests
         IO.File.Delete(Xml)
         Using F = Abre("INVENTARIO")
             C(Of UserControl1)(F, "txtFormato").Texto = IO.Path.GetTempFileName()
+            C(Of UserControl1)(F, "txtProveedor").Texto = "PRV1"
             BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAcepar").PerformClick())
         End Using
         Dim ds As New DataSet
