@@ -652,7 +652,7 @@ Public Class frmZalnovik
 
         Dim dtPartidas As New DataTable, rwD As DataRow
 
-        dtPartidas = clsCT.Partidas(False, False)
+        dtPartidas = clsCT.Partidas(False, True)
         Dim ImporteDesc As Double = 0
         Dim Cant As Double
         Dim Producto As String
@@ -678,6 +678,7 @@ Public Class frmZalnovik
             ' Line numbers start at 1.
             rwD.Item("NUM_PARTIDA") = intIndice + 1
             rwD.Item("CODIGO") = Clave
+            rwD.Item("DESCRIPCION") = Producto
             rwD.Item("PRECIO_LISTA") = Partidas(intIndice).Precio
             rwD.Item("PRECIO_SIVA") = Partidas(intIndice).Precio
             rwD.Item("CANTIDAD") = Cant

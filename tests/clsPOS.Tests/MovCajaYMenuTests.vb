@@ -57,6 +57,35 @@ Public Class MovCajaYMenuTests
         Call New Global.clsPOS.clsPOS().Bridaza()
         Assert.Single(Application.OpenForms.OfType(Of Global.clsPOS.frm19Hnos)())
     End Sub
+    ' 012.8: a Zalnovik order (Punto de Venta › Venta Zalnovik) saves each line with its description, which the order
+    ' sheet it prints reads from PARTIDAS (a line saved without it ended the print).
+    <Fact>
+    Public Sub Zalnovik_GrabaLasPartidasConSuDescripcionEImprimeLaHoja()
+        Using Cn As New SqlClient.SqlConnection(Base.Cadena)
+            Cn.Open()
+            For Each Sql As String In {"INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('ABARROTES', 1, 'abarrotes', 'ABARROTES')",
+                                       "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO, LINEA) VALUES ('CAFE01', 'CAFE MOLIDO 500G', 'PZA', 116, 'A', 'P', 'ABARROTES')",
+                                       "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO, LINEA) VALUES ('AZUC02', 'AZUCAR ESTANDAR 1KG', 'PZA', 35, 'A', 'P', 'ABARROTES')"}
+                Call New SqlClient.SqlCommand(Sql, Cn).ExecuteNonQuery()
+            Next
+        End Using
+        ' The line's button pictures, beside the program as the screen reads them.
+        IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen"))
+        For Each Nombre As String In {"abarrotes", "abarrotesbn"}
+            Using Bmp As New Bitmap(8, 8)
+                Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", Nombre & ".png"), Imaging.ImageFormat.Png)
+            End Using
+        Next
+        Call New Global.clsPOS.clsPOS().Zalnovik()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmZalnovik)().Single()
+        f.Mete("CAFE01", "CAFE MOLIDO 500G", 2, 116, "PZA")
+        f.Mete("AZUC02", "AZUCAR ESTANDAR 1KG", 3, 35, "PZA")
+        Control(Of ClassLibrary1.UserControl1)(f, "txtRerencia").Texto = "HOTEL SOL"
+        Control(Of Button)(f, "btnContinuar").PerformClick()
+        Assert.Equal(337.0, CDbl(Base.Escalar("SELECT TOTAL FROM CABEZAS WHERE OBSERVACIONES='HOTEL SOL'")), 2)
+        Assert.Equal("AZUCAR ESTANDAR 1KG", CStr(Base.Escalar("SELECT DESCRIPCION FROM PARTIDAS WHERE CODIGO='AZUC02'")))
+        Assert.Equal(0, Control(Of DataGridView)(f, "grid").Rows.Count)
+    End Sub
     ' 012.38: Soldelin's Consultas/Abonar (frmConsultarAbonar) lists a route's open charges with up to three payments
     ' beside each and the balance left.
     <Fact>
