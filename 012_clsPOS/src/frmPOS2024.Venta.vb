@@ -126,8 +126,9 @@ Partial Public Class frmPOS2024
                 cmdDir.Parameters.AddWithValue("@ID", ID)
                 cmdDir.ExecuteNonQuery()
             End If
-            ' A customer's sale (not MOSTR) earns its loyalty points with Conf.ini ACUMULA, the points the cancel paths take back.
-            If ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "ACUMULA", False) Then AcumulaPuntosAtomicoAbonos(rngCabeza("CLIENTE").ToString, ID, 1, 0, Conn, Trans)
+            ' A customer's paid sale (not MOSTR) earns its loyalty points with Conf.ini ACUMULA, the points the cancel paths take back;
+            ' a credit note (CRED) earns them when it is paid off (frmAbonoTickets).
+            If CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "ACUMULA", False)) AndAlso rngCabeza("FORMA_PAGO").ToString <> "CRED" Then AcumulaPuntosAtomicoAbonos(rngCabeza("CLIENTE").ToString, ID, 1, 0, Conn, Trans)
             Trans.Commit()
             Conn.Close()
         Catch ex As Exception

@@ -111,10 +111,13 @@ Public Class VentaPOSTests
     End Sub
 
     ' Shift+F9: frmCreditazo takes the credit customer and a down payment; the note is saved on credit, the unpaid
-    ' part goes to the customer's balance and to the CREDITO income row.
+    ' part goes to the customer's balance and to the CREDITO income row.; with ACUMULA it earns no points yet (they come when
+    ' it is paid off in frmAbonoTickets, so the note counts them once).
     <Fact>
     Public Sub VentaACredito_ConAnticipo_CargaElRestoAlSaldoDelCliente()
         Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, CREDITO, SALDO, LIM_CREDITO) VALUES ('C001', 'ABARROTES LUPITA', 1, 0, 5000)")
+        Ejecuta("UPDATE INVENTARIO SET NUMLIBRE1=10")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACUMULA", "True")
         Dim f = NotaConLineas(2, "CAFE01", 3, "AZUC02")
         Dispara(f, "NotaACredito")
         Dim Cred As Global.clsPOS.frmCreditazo = Application.OpenForms.OfType(Of Global.clsPOS.frmCreditazo)().Single()
@@ -128,6 +131,7 @@ Public Class VentaPOSTests
         Assert.Equal(237.0, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='C001'")), 2)
         Assert.Equal(237.0, CDbl(Base.Escalar("SELECT SUM(IMPORTE) FROM INGRESOS_EGRESOS WHERE CONCEPTO='CREDITO'")), 2)
         Assert.Equal(100.0, CDbl(Base.Escalar("SELECT SUM(IMPORTE) FROM INGRESOS_EGRESOS WHERE CONCEPTO='EFECT'")), 2)
+        Assert.Equal(0.0, CDbl(Base.Escalar("SELECT PUNTOS FROM CLIENTES WHERE CLAVE='C001'")), 2)
     End Sub
 
     ' F11 parks the note under a reference (status M); F12 lists the parked notes and resumes one, which is then paid
