@@ -234,7 +234,7 @@ Public Class frmEmpresa
 
         ' This line is reached only after the fallback to none.png has been applied, so it always
         ' loads a path that was either found by Dir or is the fallback.
-        Boton.Image = Image.FromFile(XImagen)
+        Boton.Image = Image.FromFile(XImagen.Replace("\", IO.Path.DirectorySeparatorChar))
 
     End Sub
     ''' <summary>

@@ -190,7 +190,7 @@ Partial Public Class frmEvento
         ' none.png must exist in Galeria, since it is the fallback for both a blank IMAGEN and a
         ' missing file. If it is absent, Image.FromFile throws and the form load stops partway
         ' through the slots.
-        Boton.Image = Image.FromFile(fn)
+        Boton.Image = Image.FromFile(fn.Replace("\", IO.Path.DirectorySeparatorChar))
     End Sub
 
     ''' <summary>

@@ -86,6 +86,25 @@ Public Class MovCajaYMenuTests
         Assert.Equal("AZUCAR ESTANDAR 1KG", CStr(Base.Escalar("SELECT DESCRIPCION FROM PARTIDAS WHERE CODIGO='AZUC02'")))
         Assert.Equal(0, Control(Of DataGridView)(f, "grid").Rows.Count)
     End Sub
+    ' 012.5: Gartevik (Punto de Venta › Gartevik, clsPOS.Gartevik) shows an area's active sellers with their pictures
+    ' (VENDEDORES.IMAGEN, else Galeria\none.png beside the program).
+    <Fact>
+    Public Sub Gartevik_ElAreaMuestraSusVendedores()
+        Using Cn As New SqlClient.SqlConnection(Base.Cadena)
+            Cn.Open()
+            Call New SqlClient.SqlCommand("INSERT INTO VENDEDORES (CLAVE, NOMBRE, EMPRESA, STATUS, IMAGEN) VALUES ('V01', 'ANA RUIZ', 'MESAS', 'A', '')", Cn).ExecuteNonQuery()
+        End Using
+        IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, "Galeria"))
+        Using Bmp As New Bitmap(8, 8)
+            Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "Galeria", "none.png"), Imaging.ImageFormat.Png)
+        End Using
+        Call New Global.clsPOS.clsPOS().Gartevik()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmEmpresa)().Single()
+        Control(Of Button)(f, "btnEmpresa1").PerformClick()
+        Dim Vendedor As Button = Control(Of Button)(f, "btnUsr1")
+        Assert.Equal("V01", CStr(Vendedor.Tag))
+        Assert.NotNull(Vendedor.Image)
+    End Sub
     ' 012.38: Soldelin's Consultas/Abonar (frmConsultarAbonar) lists a route's open charges with up to three payments
     ' beside each and the balance left.
     <Fact>
