@@ -105,6 +105,29 @@ Public Class MovCajaYMenuTests
         Assert.Equal("V01", CStr(Vendedor.Tag))
         Assert.NotNull(Vendedor.Image)
     End Sub
+    ' 012.4: a table's comanda (Conf.ini COMANDA, frmMesas › frmComanda) is kept open on the table (STATUS M) and its
+    ' lines with their notes go to the kitchen printer on Grabar.
+    <Fact>
+    Public Sub Comanda_GrabaLaMesaAbiertaEImprimeLaComanda()
+        Using Cn As New SqlClient.SqlConnection(Base.Cadena)
+            Cn.Open()
+            For Each Sql As String In {"INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('BEBIDAS', 1, 'bebidas', 'BEBIDAS')",
+                                       "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO, LINEA, TXTLIBRE1, TXTLIBRE3, TXTLIBRE4) VALUES ('CAFE01', 'CAFE AMERICANO', 'PZA', 35, 'A', 'P', 'BEBIDAS', '', '', '')"}
+                Call New SqlClient.SqlCommand(Sql, Cn).ExecuteNonQuery()
+            Next
+        End Using
+        IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen"))
+        Using Bmp As New Bitmap(8, 8)
+            Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", "none.png"), Imaging.ImageFormat.Png)
+        End Using
+        Dim f As New Global.clsPOS.frmComanda With {.Mesa = 1, .Tipo = "M", .Observaciones = "FAMILIA SOTO"}
+        f.Show()
+        f.Mete("CAFE01", "CAFE AMERICANO", 2, "SIN AZUCAR", 35, "")
+        Dim Texto As String = TextoImpreso(Sub() Control(Of Button)(f, "btnGrabar").PerformClick())
+        Assert.Equal("M", CStr(Base.Escalar("SELECT STATUS FROM CABEZAS WHERE OBSERVACIONES='FAMILIA SOTO'")))
+        Assert.Contains("CAFE", Texto)
+        Assert.Contains("SIN AZUCAR", Texto)
+    End Sub
     ' 012.38: Soldelin's Consultas/Abonar (frmConsultarAbonar) lists a route's open charges with up to three payments
     ' beside each and the balance left.
     <Fact>
