@@ -110,7 +110,7 @@ Public Class frmRutasSoldelin
         gridTotal.Columns("TOTAL").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
         ' Halves the default width of the row number column.
         gridTotal.Columns("RENGLON").Width = gridTotal.Columns("RENGLON").Width * 0.5
-        gridTotal.Columns("ID").Width = 0
+        gridTotal.Columns("ID").Visible = False
         txtFecha.Fecha = DameFechaPOS()
         txtHora.Hora = Date.Now
 
