@@ -57,6 +57,77 @@ Public Class MovCajaYMenuTests
         Call New Global.clsPOS.clsPOS().Bridaza()
         Assert.Single(Application.OpenForms.OfType(Of Global.clsPOS.frm19Hnos)())
     End Sub
+    ' 012.8: a Zalnovik order (Punto de Venta › Venta Zalnovik) saves each line with its description, which the order
+    ' sheet it prints reads from PARTIDAS (a line saved without it ended the print).
+    <Fact>
+    Public Sub Zalnovik_GrabaLasPartidasConSuDescripcionEImprimeLaHoja()
+        Using Cn As New SqlClient.SqlConnection(Base.Cadena)
+            Cn.Open()
+            For Each Sql As String In {"INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('ABARROTES', 1, 'abarrotes', 'ABARROTES')",
+                                       "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO, LINEA) VALUES ('CAFE01', 'CAFE MOLIDO 500G', 'PZA', 116, 'A', 'P', 'ABARROTES')",
+                                       "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO, LINEA) VALUES ('AZUC02', 'AZUCAR ESTANDAR 1KG', 'PZA', 35, 'A', 'P', 'ABARROTES')"}
+                Call New SqlClient.SqlCommand(Sql, Cn).ExecuteNonQuery()
+            Next
+        End Using
+        ' The line's button pictures, beside the program as the screen reads them.
+        IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen"))
+        For Each Nombre As String In {"abarrotes", "abarrotesbn"}
+            Using Bmp As New Bitmap(8, 8)
+                Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", Nombre & ".png"), Imaging.ImageFormat.Png)
+            End Using
+        Next
+        Call New Global.clsPOS.clsPOS().Zalnovik()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmZalnovik)().Single()
+        f.Mete("CAFE01", "CAFE MOLIDO 500G", 2, 116, "PZA")
+        f.Mete("AZUC02", "AZUCAR ESTANDAR 1KG", 3, 35, "PZA")
+        Control(Of ClassLibrary1.UserControl1)(f, "txtRerencia").Texto = "HOTEL SOL"
+        Control(Of Button)(f, "btnContinuar").PerformClick()
+        Assert.Equal(337.0, CDbl(Base.Escalar("SELECT TOTAL FROM CABEZAS WHERE OBSERVACIONES='HOTEL SOL'")), 2)
+        Assert.Equal("AZUCAR ESTANDAR 1KG", CStr(Base.Escalar("SELECT DESCRIPCION FROM PARTIDAS WHERE CODIGO='AZUC02'")))
+        Assert.Equal(0, Control(Of DataGridView)(f, "grid").Rows.Count)
+    End Sub
+    ' 012.5: Gartevik (Punto de Venta › Gartevik, clsPOS.Gartevik) shows an area's active sellers with their pictures
+    ' (VENDEDORES.IMAGEN, else Galeria\none.png beside the program).
+    <Fact>
+    Public Sub Gartevik_ElAreaMuestraSusVendedores()
+        Using Cn As New SqlClient.SqlConnection(Base.Cadena)
+            Cn.Open()
+            Call New SqlClient.SqlCommand("INSERT INTO VENDEDORES (CLAVE, NOMBRE, EMPRESA, STATUS, IMAGEN) VALUES ('V01', 'ANA RUIZ', 'MESAS', 'A', '')", Cn).ExecuteNonQuery()
+        End Using
+        IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, "Galeria"))
+        Using Bmp As New Bitmap(8, 8)
+            Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "Galeria", "none.png"), Imaging.ImageFormat.Png)
+        End Using
+        Call New Global.clsPOS.clsPOS().Gartevik()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmEmpresa)().Single()
+        Control(Of Button)(f, "btnEmpresa1").PerformClick()
+        Dim Vendedor As Button = Control(Of Button)(f, "btnUsr1")
+        Assert.Equal("V01", CStr(Vendedor.Tag))
+        Assert.NotNull(Vendedor.Image)
+    End Sub
+    ' 012.4: a table's comanda (Conf.ini COMANDA, frmMesas › frmComanda) is kept open on the table (STATUS M) and its
+    ' lines with their notes go to the kitchen printer on Grabar.
+    <Fact>
+    Public Sub Comanda_GrabaLaMesaAbiertaEImprimeLaComanda()
+        Using Cn As New SqlClient.SqlConnection(Base.Cadena)
+            Cn.Open()
+            For Each Sql As String In {"INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('BEBIDAS', 1, 'bebidas', 'BEBIDAS')",
+                                       "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO, LINEA, TXTLIBRE1, TXTLIBRE3, TXTLIBRE4) VALUES ('CAFE01', 'CAFE AMERICANO', 'PZA', 35, 'A', 'P', 'BEBIDAS', '', '', '')"}
+                Call New SqlClient.SqlCommand(Sql, Cn).ExecuteNonQuery()
+            Next
+        End Using
+        IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen"))
+        Using Bmp As New Bitmap(8, 8)
+            Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", "none.png"), Imaging.ImageFormat.Png)
+        End Using
+        Dim f As New Global.clsPOS.frmComanda With {.Mesa = 1, .Tipo = "M", .Observaciones = "FAMILIA SOTO"}
+        f.Show()
+        f.Mete("CAFE01", "CAFE AMERICANO", 2, "SIN AZUCAR", 35, "")
+        Dim Texto As String = TextoImpreso(Sub() Control(Of Button)(f, "btnGrabar").PerformClick())
+        Assert.Equal("M", CStr(Base.Escalar("SELECT STATUS FROM CABEZAS WHERE OBSERVACIONES='FAMILIA SOTO'")))
+        Assert.Contains("CAFE", Texto)
+        Assert.Contains("SIN AZUCAR", Texto)
+    End Sub
     ' 012.38: Soldelin's Consultas/Abonar (frmConsultarAbonar) lists a route's open charges with up to three payments
     ' beside each and the balance left.
     <Fact>
