@@ -1450,18 +1450,18 @@ SaltaCiclo:
       ' USUARIO.
       If CuentaCorreo = "gmail.com" Then
         UsuarioCorreo += "@gmail.com"
-        ServidorSMTP.Host = "smtp.gmail.com"
+        ServidorSMTP.Host = ObtenerDatosIni(AppPath() & "\Conf.ini", "MAIL", "SERVIDOR", "smtp.gmail.com")
       Else
         UsuarioCorreo += "@hotmail.com"
-        ServidorSMTP.Host = "smtp.live.com"
+        ServidorSMTP.Host = ObtenerDatosIni(AppPath() & "\Conf.ini", "MAIL", "SERVIDOR", "smtp.live.com")
       End If
       PasswordCorreo = ObtenerDatosIni(AppPath() & "\Conf.ini", "CORREOCORTE", "CONTRASEÑA", "")
       RemitenteCorreo = ObtenerDatosIni(AppPath() & "\Conf.ini", "CORREOCORTE", "REMITENTE", "RenreRo, ¡Tu administración simple!")
       Eto = ObtenerDatosIni(AppPath() & "\Conf.ini", "CORREOCORTE", "ENVIARA", "")
 
-      ' Port 587 with EnableSsl uses STARTTLS.
-      ServidorSMTP.Port = 587
-      ServidorSMTP.EnableSsl = True
+      ' Port 587 with EnableSsl uses STARTTLS; Conf.ini [MAIL] SERVIDOR/PUERTO/SSL point it elsewhere.
+      ServidorSMTP.Port = ObtenerDatosIni(AppPath() & "\Conf.ini", "MAIL", "PUERTO", "587")
+      ServidorSMTP.EnableSsl = ObtenerDatosIni(AppPath() & "\Conf.ini", "MAIL", "SSL", "True")
       ServidorSMTP.Credentials = New System.Net.NetworkCredential(UsuarioCorreo, PasswordCorreo)
       Correo = New MailMessage()
       Correo.From = New MailAddress(UsuarioCorreo, RemitenteCorreo)
