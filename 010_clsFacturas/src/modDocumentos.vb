@@ -33,7 +33,7 @@ Module modDocumentos
                                          ByVal Documento As String, ByVal Serie As String, ByVal Folio As Long, ByVal Fecha As Date, ByVal Cliente As String, _
                                          ByVal Usuario As String, ByVal SubTotal As Double, ByVal Descuento As Double, ByVal IVA As Double, ByVal IEPS As Double, _
                                          ByVal Total As Double, ByVal ListaPrecios As Integer, ByVal Observaciones As String, _
-                                         ByVal Cn As SqlConnection, ByVal t As SqlTransaction) As Long
+                                         ByVal Cn As SqlConnection, ByVal t As SqlTransaction, Optional ByVal Nombre As String = "") As Long
         Dim Cab As DataRow = Cabeza.NewRow
         Cab("DOCUMENTO") = Documento
         Cab("SERIE") = Serie
@@ -55,6 +55,7 @@ Module modDocumentos
         Cab("TOTAL") = Total
         Cab("LISTA_PRECIOS") = ListaPrecios
         Cab("OBSERVACIONES") = Observaciones
+        If Cabeza.Columns.Contains("TXTLIBRE1") Then Cab("TXTLIBRE1") = Nombre ' the name the delivery notes take on linking
         Cabeza.Rows.Add(Cab)
 
         For i As Integer = 0 To Grid.Rows.Count - 1
