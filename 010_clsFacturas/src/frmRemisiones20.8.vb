@@ -31,10 +31,10 @@ Partial Public Class frmRemisiones20
         Dim Umed As String
         Dim Tipo As String
 
-        ' Writing starts at the current last row index. Rows for the whole table are added first
-        ' so every index used below exists. For example, a grid with 3 rows and a table of 2 gets
-        ' rows 2 and 3 filled, leaving 5 rows.
-        Renglon = Grid.Rows.Count - 1
+        ' Writing starts at the first row the Add makes (the grid keeps no new row). Rows for the
+        ' whole table are added first so every index used below exists. For example, a grid with 3
+        ' rows and a table of 2 gets rows 3 and 4 filled, leaving 5 rows.
+        Renglon = Grid.Rows.Count
         Grid.Rows.Add(tabla.Rows.Count)
 
         For i = 0 To tabla.Rows.Count - 1

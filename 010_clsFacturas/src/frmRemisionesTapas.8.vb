@@ -10,9 +10,9 @@ Partial Public Class frmRemisionesTapas
             ' loop changes the form's fields.
             Dim ID As Long, Codigo As String, Cantidad As Double, Precio As Double, PrecioLista As Double
             Dim PDesc As Double, Descripcion As String, PIEPS As Double, PIVA As Double, Tipo As String
-            ' Writing starts at the last row present before the Add. With 5 existing rows and 3
-            ' table lines, lines go to rows 4, 5 and 6.
-            Dim iRow As Integer = Grid.Rows.Count - 1
+            ' Writing starts at the first row the Add makes (the grid keeps no new row). With 5
+            ' existing rows and 3 table lines, lines go to rows 5, 6 and 7.
+            Dim iRow As Integer = Grid.Rows.Count
             Dim Umed As String
             Grid.Rows.Add(tabla.Rows.Count)
 
