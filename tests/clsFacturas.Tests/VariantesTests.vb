@@ -124,6 +124,36 @@ Public Class VariantesTests
         Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
     End Sub
 
+    ' 010.21: the Tapas delivery note keeps no new row, so the lines linked from a quote go after the typed ones
+    ' (an empty grid took row -1 and ended the program).
+    <Fact>
+    Public Sub RemisionTapas_EnlazaCotizacion_AgregaTrasLasPartidas()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TAPATIAS", "True")
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Remisiones
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmRemisionesTapas = VentasTests.Abierta(Of Global.clsFacturas.frmRemisionesTapas)()
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        VentasTests.Dispara(f, "txtCliente_txtLostFocus")
+        Dim Lineas As New DataTable
+        For Each Columna In {"ID", "CANTIDAD", "PRECIO", "%DESCTO", "%IEPS", "%IVA"}
+            Lineas.Columns.Add(Columna, GetType(Double))
+        Next
+        For Each Columna In {"CODIGO", "DESCRIPCION", "UMED", "TIPO_PROCTO"}
+            Lineas.Columns.Add(Columna)
+        Next
+        Lineas.Rows.Add(7, 2, 50, 0, 0, 16, "VID-6", "VIDRIO", "PZA", "P")
+        Dim Grid = VentasTests.Control(Of DataGridView)(f, "Grid")
+        VentasTests.Dispara(f, "LLenaGrid", Lineas, "C")
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCodigo").Texto = "SIL-1"
+        VentasTests.Dispara(f, "txtCodigo_Avanza")
+        VentasTests.Dispara(f, "txtCantidad_Avanza")
+        VentasTests.Dispara(f, "txtPrecio_Avanza")
+        VentasTests.Dispara(f, "LLenaGrid", Lineas, "C")
+
+        Assert.Equal({"VID-6", "SIL-1", "VID-6"}, Grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("CODIGO").Value)).ToArray())
+    End Sub
+
     ' 010.8: with TAPATIAS on, a delivery note opens in frmRemisionesTapas; a code typed as "qty*code" takes its quantity.
     <Fact>
     Public Sub RemisionTapas_CantidadPorCodigo_GrabaYDescuentaExistencia()
