@@ -116,6 +116,34 @@ Public Class CortesTests
         Assert.True(Control(Of CheckBox)(f, "chkActivos").Checked)
     End Sub
 
+    ' Y cut 2019's Mail button sends the cut's HTML mail to the host and port of Conf.ini [MAIL] SERVIDOR/PUERTO/SSL
+    ' (the mail stand-in tests/run.sh starts), not to the fixed outside host of the account.
+    <Fact>
+    Public Sub CorteY2019_EnviaElCorteAlServidorDeMail()
+        Dim Puerto As String = Environment.GetEnvironmentVariable("STANDIN_SMTP_PORT")
+        Dim Buzon As String = Environment.GetEnvironmentVariable("STANDIN_SMTP_DIR")
+        If String.IsNullOrEmpty(Puerto) OrElse String.IsNullOrEmpty(Buzon) Then Throw New InvalidOperationException("STANDIN_SMTP_PORT/STANDIN_SMTP_DIR no están definidos: inicie el servidor de correo de prueba")
+        Dim Para As String = "corte." & Guid.NewGuid().ToString("N").Substring(0, 6) & "@correo.example"
+        For Each Clave In {"DATOS|CORREO|True", "DATOS|ACTIVOS|True", "CORREOCORTE|CORREOCORTE|True", "CORREOCORTE|USUARIO|cortes", "CORREOCORTE|ENVIARA|" & Para,
+                           "MAIL|SERVIDOR|127.0.0.1", "MAIL|PUERTO|" & Puerto, "MAIL|SSL|False"}
+            Dim v = Clave.Split("|"c)
+            BaseDePrueba.EscribeIni("Conf.ini", v(0), v(1), v(2))
+        Next
+        Base.Escalar("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, IDCORTEZ, TIPO, USUARIO) VALUES (7, '" & Hoy & "', 1, 'A', 300, 0, 'POS', 'ADMIN')")
+        Base.Escalar("INSERT INTO PARTIDAS (IDVENTA, CODIGO, CANTIDAD, COSTO, PRECIO_POLITICA) SELECT ID, 'X', 1, 100, 300 FROM CABEZAS WHERE FOLIO=7")
+        Dim POS As New Global.clsPOS.clsPOS
+        Dim f As New Global.clsPOS.frmCorteY2019
+        f.Show()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CORREO", "False") ' the other cuts' tests send no mail
+        Control(Of Button)(f, "btnMostrar").PerformClick()
+        Contestando(Sub() Control(Of Button)(f, "btnMail").PerformClick())
+
+        Dim Correo As String = IO.Directory.GetFiles(IO.Path.Combine(Buzon, "new")).Select(Function(x) IO.File.ReadAllText(x)).Single(Function(x) x.Contains("To: " & Para))
+        Dim Cuerpo As String = Text.Encoding.UTF8.GetString(Convert.FromBase64String(Correo.Substring(Correo.IndexOf(vbLf & vbLf) + 2).Replace(vbLf, "").Replace(vbCr, "")))
+        Assert.Contains("cortes@gmail.com", Correo)
+        Assert.Matches("TOTAL DE VENTAS.*300\.00", Cuerpo)
+    End Sub
+
     ' Y cut 2021 (frmPOS2024's Corte Y with Conf.ini CORTE2021): the cut shows as the form loads and its mail button
     ' sends the lines to [CORREOCORTE] ENVIARA through the SMTP server of [DATOS] SMTP/SMTPPUERTO (the mail stand-in
     ' tests/run.sh starts).
