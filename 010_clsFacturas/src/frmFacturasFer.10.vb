@@ -122,7 +122,7 @@ Partial Public Class frmFacturasFer
                 DR("UMEDIDA") = Me.Grid(Me.Grid.Columns("UMED").Index, nRow).Value
                 DR("DESCRIPCION") = Me.Grid(Me.Grid.Columns("DESCRIPCION").Index, nRow).Value
                 DR("PRECIONETO") = Me.Grid(Me.Grid.Columns("PRECIO").Index, nRow).Value
-                DR("%DESCTO") = Me.Grid(Me.Grid.Columns("%DESCTO").Index, nRow).Value
+                DR("%DESCTO") = If(Me.Grid(Me.Grid.Columns("%DESCTO").Index, nRow).Value, 0)
                 DR("PRECIOSINIMP") = 0
                 DR("SUBTOTAL") = 0
                 DR("IEPS") = 0
