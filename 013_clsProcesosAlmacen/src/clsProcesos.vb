@@ -49,6 +49,16 @@ Public Class clsProcesos
     End Sub
 
     Public Sub Mostrar()
+        ' A document whose concept moves no stock (Def_Doctos AFECTA_INV 0) opens the neutral screen.
+        If AfectaInv(varDocumento) = 0 Then
+            FormaESAlmacen = New frmDoctoNeutro
+            FormaESAlmacen.Documento = varDocumento
+            FormaESAlmacen.Editar = varEditar
+            FormaESAlmacen.Cancelar = varCancelar
+            FormaESAlmacen.Folio = varFolio
+            FormaESAlmacen.Show()
+            Exit Sub
+        End If
         FormaESAlmacen20 = New frmESAlmacen20
         FormaESAlmacen20.Documento = varDocumento
         FormaESAlmacen20.Editar = varEditar
@@ -56,6 +66,18 @@ Public Class clsProcesos
         FormaESAlmacen20.Folio = varFolio
         FormaESAlmacen20.Show()
     End Sub
+
+    Private Function AfectaInv(ByVal Documento As String) As Integer
+        Dim Conexion As New clsConexiones.clsConexiones
+        Dim Cnn As New SqlClient.SqlConnection
+        If Not Conexion.Conexion(Cnn) Then Return 1
+        Dim Cmd As New SqlClient.SqlCommand("SELECT AFECTA_INV FROM DEF_DOCTOS WHERE CLAVE=@CLAVE", Cnn)
+        Cmd.Parameters.AddWithValue("@CLAVE", Documento)
+        Dim Valor As Object = Cmd.ExecuteScalar()
+        Cnn.Close()
+        If Valor Is Nothing OrElse IsDBNull(Valor) Then Return 1
+        Return CInt(Valor)
+    End Function
 
     Public Sub Proceso(ByVal Documento As String)
         varDocumento = Documento

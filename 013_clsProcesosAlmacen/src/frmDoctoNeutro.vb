@@ -1004,7 +1004,7 @@ Inicio:
                 Row("CODIGO") = Grid.Item(Grid.Columns("CODIGO").Index, C).Value
                 Row("CANTIDAD") = Grid.Item(Grid.Columns("CANTIDAD").Index, C).Value
                 Row("COSTO") = Grid.Item(Grid.Columns("COSTO").Index, C).Value
-                Row("TOTAL") = Grid.Item(Grid.Columns("Total").Index, C).Value
+                Row("TOTAL") = Grid.Item(Grid.Columns("TOTAL").Index, C).Value
 
                 DtPartidas.Rows.Add(Row)
             Next
