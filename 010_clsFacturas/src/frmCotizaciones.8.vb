@@ -32,7 +32,7 @@ Partial Public Class frmCotizaciones
             txtFolio.Texto = FolioDocumento("COTIZACIONES", Concepto, Val(txtFolio.Texto), Cn, t)
             Dim v As New clsCrearTablas.clsCrearTablas
             ID = GrabaDocumentoVentas("COTIZACIONES", v.CotizacionesCabeza, v.CotizacionesPart, Grid, Concepto, txtSerie.Texto, CLng(txtFolio.Texto), txtFecha.Fecha, txtCliente.Texto, _
-                                      txtUsuario.Texto, txtSubTotal.Valor, txtDescuento.Valor, txtIVA.Valor, txtIEPS.Valor, txtTotal.Valor, cboPrecio.SelectedIndex + 1, txtObservaciones.Text, Cn, t)
+                                      txtUsuario.Texto, txtSubTotal.Valor, txtDescuento.Valor, txtIVA.Valor, txtIEPS.Valor, txtTotal.Valor, cboPrecio.SelectedIndex + 1, txtObservaciones.Text, Cn, t, txtNombreCliente.Texto)
             t.Commit()
         Catch ex As Exception
             t.Rollback()

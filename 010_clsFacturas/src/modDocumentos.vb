@@ -33,13 +33,15 @@ Module modDocumentos
                                          ByVal Documento As String, ByVal Serie As String, ByVal Folio As Long, ByVal Fecha As Date, ByVal Cliente As String, _
                                          ByVal Usuario As String, ByVal SubTotal As Double, ByVal Descuento As Double, ByVal IVA As Double, ByVal IEPS As Double, _
                                          ByVal Total As Double, ByVal ListaPrecios As Integer, ByVal Observaciones As String, _
-                                         ByVal Cn As SqlConnection, ByVal t As SqlTransaction) As Long
+                                         ByVal Cn As SqlConnection, ByVal t As SqlTransaction, Optional ByVal Nombre As String = "") As Long
         Dim Cab As DataRow = Cabeza.NewRow
         Cab("DOCUMENTO") = Documento
         Cab("SERIE") = Serie
         Cab("FOLIO") = Folio
         Cab("TIPO") = ""
         Cab("CLIENTE") = Cliente
+        ' The customer's name, which a delivery note linked to a quote takes as its own.
+        If Cabeza.Columns.Contains("TXTLIBRE1") Then Cab("TXTLIBRE1") = Nombre
         Cab("REFERENCIA") = Serie & "-" & Folio
         Cab("FECHA") = Fecha
         If Cabeza.Columns.Contains("FECHAV") Then Cab("FECHAV") = Fecha
