@@ -570,6 +570,12 @@ Public Class frmCatalogoClientes
 
           If Perfil(I).TAG = TreeView1.SelectedNode.Tag Then
             If Acceso.Acceso(Perfil(I).Vector, True, "") Then
+              ' The sales-by-seller report is this part's own form; the other tags go to 022.
+              If TreeView1.SelectedNode.Tag = "VENDEDORES" Then
+                Dim frm As New frmFiltroReporteVentas
+                frm.Show()
+                Exit Sub
+              End If
               Dim oReportesCLientes As New clsReportesCLientes.clsReportesClientes
               oReportesCLientes.Reporte(TreeView1.SelectedNode.Tag)
               oReportesCLientes = Nothing

@@ -1052,6 +1052,12 @@ Public Class frmCatalogoInventario
 
 seguirtreeview:
 
+                ' The expiry report is this part's own form; the other report tags go to 018.
+                If TreeView1.SelectedNode.Tag = "CADUCIDAD" Then
+                    Dim frmC As New frmCaducidad
+                    frmC.Show()
+                    Exit Sub
+                End If
                 If UCase(TreeView1.SelectedNode.Parent.Text) = "REPORTES" Then
                     Dim Reportes As New clsReportesInve.clsReportesInve
                     Reportes.Reporte(TreeView1.SelectedNode.Tag)

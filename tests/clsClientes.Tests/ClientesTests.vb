@@ -300,8 +300,12 @@ Public Class ClientesTests
         IO.Directory.CreateDirectory(IO.Path.GetPathRoot(BaseDePrueba.Carpeta) & "XML")
         Dim Xml = IO.Path.GetPathRoot(BaseDePrueba.Carpeta) & "XML/ReporteVendedor.xml"
         IO.File.Delete(Xml)
-        Dim f As New Global.clsClientes.frmFiltroReporteVentas
-        f.Show()
+        ' Opened as the catalogue opens it: its Reportes node VENDEDORES.
+        Dim Cat = Catalogo()
+        Dim Arbol = Ctl(Of TreeView)(Cat, "TreeView1")
+        Arbol.SelectedNode = Arbol.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Reportes").Nodes.Cast(Of TreeNode).First(Function(n) CStr(n.Tag) = "VENDEDORES")
+        Cat.GetType().GetMethod("TreeView1_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Cat, {Cat, EventArgs.Empty})
+        Dim f = Application.OpenForms.OfType(Of Global.clsClientes.frmFiltroReporteVentas).Single()
         Ctl(Of ClassLibrary1.UserControl1)(f, "txtVendedor").Texto = "V1"
         Ctl(Of ClassLibrary1.UserControl1)(f, "txtFormato").Texto = IO.Path.GetTempFileName()
         Contestando(False, Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick(), "frmContenedor", Sub(P) P.Close())
@@ -309,6 +313,7 @@ Public Class ClientesTests
         ds.ReadXml(Xml)
         Assert.Equal({"1", "7"}, ds.Tables("RESUMEN").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("FOLIO"))).ToArray())
         f.Close()
+        Cat.Close()
     End Sub
 
     ' The card a new customer gets follows Conf.ini: GARTEVIK first, then CFDI40 with FACTURARA

@@ -14,7 +14,7 @@ Public Class InventarioTests
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TOUCH", "0")
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "POSTOUCH", "0")
         ' The signed-in user holds the catalogue, product card and report permissions.
-        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", "480,481,482,483,484,485,486,487,488,489,490,491,492,1711,1716")
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", "480,481,482,483,484,485,486,487,488,489,490,491,492,1711,1716,1723")
     End Sub
 
     Private Shared Function C(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
@@ -135,7 +135,12 @@ Public Class InventarioTests
             Assert.Equal(1, Grid.Rows.Count)
             Assert.Equal("M-1", Grid.Rows(0).Cells("CODIGO").Value)
             Dim Reportes = C(Of TreeView)(F, "TreeView1").Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Reportes")
-            Assert.Equal(12, Reportes.Nodes.Count)
+            Assert.Equal(13, Reportes.Nodes.Count)
+            ' 011.14: the expiry node opens the catalogue's own expiry report.
+            C(Of TreeView)(F, "TreeView1").SelectedNode = Reportes.Nodes.Cast(Of TreeNode).First(Function(n) CStr(n.Tag) = "CADUCIDAD")
+            F.GetType().GetMethod("TreeView1_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {F, EventArgs.Empty})
+            Dim Caducidad = Application.OpenForms.OfType(Of frmCaducidad).Single()
+            Caducidad.Close()
         End Using
     End Sub
 
