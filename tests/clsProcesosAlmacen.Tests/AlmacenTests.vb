@@ -81,6 +81,30 @@ Public Class AlmacenTests
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM DOCTOS_CAB WHERE DOCUMENTO='SAL'")))
     End Sub
 
+    ' 013.3: a warehouse document whose concept moves no stock (AFECTA_INV 0) opens the neutral screen,
+    ' which saves it, with its user and lines, and leaves the stock as it was.
+    <Fact>
+    Public Sub DocumentoNeutro_DosPartidas_GrabaSinMoverExistencias()
+        Base.Escalar("INSERT INTO DEF_DOCTOS (CLAVE, CONCEPTO, TIPO, FAMILIA, [DEFAULT], SERIE, FOLIO, AFECTA_INVENTARIO, COSTO_PROMEDIO, ULTIMO_COSTO, AFECTA_INV, CANCELABLE) VALUES ('MUE', 'MUESTRAS', 'ALMACEN', 'ALMACEN', 0, '', 1, 0, 0, 0, 0, 1)")
+        Dim Antes1 As Double = Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")
+        Dim Antes = Application.OpenForms.Cast(Of Form).ToList()
+        Contestando(Sub() Call New Global.clsProcesosAlmacen.clsProcesos().Proceso("MUE"))
+        Dim f As Global.clsProcesosAlmacen.frmDoctoNeutro = Application.OpenForms.OfType(Of Global.clsProcesosAlmacen.frmDoctoNeutro).First(Function(x) Not Antes.Contains(x))
+        Dim Grid = Ctl(Of DataGridView)(f, "Grid")
+        For Each Linea In {New Object() {"T1", 4}, New Object() {"T2", 1}}
+            Dim R = Grid.Rows.Add()
+            Grid("CODIGO", R).Value = Linea(0)
+            Grid("CANTIDAD", R).Value = Linea(1)
+            f.LLenaRenglon(R, True)
+        Next
+        Contestando(Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick())
+        f.Close()
+        Assert.Equal("ADMIN", CStr(Base.Escalar("SELECT USUARIO FROM DOCTOS_CAB WHERE DOCUMENTO='MUE'")))
+        Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM DOCTOS_PART P INNER JOIN DOCTOS_CAB C ON P.IDDOCTO=C.ID WHERE C.DOCUMENTO='MUE'")))
+        Assert.Equal(Antes1, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")))
+        Assert.Equal(0, CInt(Base.Escalar("SELECT COUNT(*) FROM MINV WHERE DOCUMENTO='MUE'")))
+    End Sub
+
     ' 013.5: a transfer of two lines moves their stock from one warehouse to the other and saves a TRASP document.
     <Fact>
     Public Sub Traspaso_DosPartidas_MueveEntreBodegas()
