@@ -315,7 +315,7 @@ Limpiar:
             IdDocto = ObjDocto.GrabaDoctoAtomico(dtEncabezado, dtPartidas, "REMISIONES", objCmd, tx)
 
             ' Stock exits are applied after the document is saved, using the final folio.
-            objCostos.SalidaAtomica(txtFecha.Fecha, txtFolio.Texto, objCmd, tx, False, False, True)
+            If gloAfectarInventario Then objCostos.SalidaAtomica(txtFecha.Fecha, txtFolio.Texto, objCmd, tx, False, False, True)
             objCostos = Nothing
 
             ' Cash income is recorded only for cash sales, and only when FormaPago is set. It is

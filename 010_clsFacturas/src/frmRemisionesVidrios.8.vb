@@ -64,6 +64,10 @@ Partial Public Class frmRemisionesVidrios
         Grid.Item(Grid.Columns("ID").Index, Renglon).Value = ID
         Grid.Item(Grid.Columns("REF").Index, Renglon).Value = Ref
         Grid.Item(Grid.Columns("TIPO").Index, Renglon).Value = Tipo
+        ' Height, width and meters start at 0 here too, as on a typed line: the save writes them.
+        For Each Medida As String In New String() {"ALTO", "ANCHO", "MTS"}
+            If Grid(Grid.Columns(Medida).Index, Renglon).Value Is Nothing Then Grid(Grid.Columns(Medida).Index, Renglon).Value = 0.0
+        Next
         Calculos(Renglon)
     End Sub
 
