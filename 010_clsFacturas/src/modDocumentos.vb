@@ -40,6 +40,8 @@ Module modDocumentos
         Cab("FOLIO") = Folio
         Cab("TIPO") = ""
         Cab("CLIENTE") = Cliente
+        ' The customer's name, which a delivery note linked to a quote takes as its own.
+        If Cabeza.Columns.Contains("TXTLIBRE1") Then Cab("TXTLIBRE1") = Nombre
         Cab("REFERENCIA") = Serie & "-" & Folio
         Cab("FECHA") = Fecha
         If Cabeza.Columns.Contains("FECHAV") Then Cab("FECHAV") = Fecha
