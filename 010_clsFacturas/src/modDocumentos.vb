@@ -57,7 +57,6 @@ Module modDocumentos
         Cab("TOTAL") = Total
         Cab("LISTA_PRECIOS") = ListaPrecios
         Cab("OBSERVACIONES") = Observaciones
-        If Cabeza.Columns.Contains("TXTLIBRE1") Then Cab("TXTLIBRE1") = Nombre ' the name the delivery notes take on linking
         Cabeza.Rows.Add(Cab)
 
         For i As Integer = 0 To Grid.Rows.Count - 1

@@ -300,8 +300,6 @@ Public Class VentasTests
         Assert.Equal(455.0, CDbl(Base.Escalar("SELECT TOTAL FROM COTIZACIONES_CAB WHERE CLIENTE='1' AND DOCUMENTO='COT'")), 2)
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM COTIZACIONES_CAB C INNER JOIN CLIENTES K ON K.CLAVE = C.CLIENTE WHERE C.TXTLIBRE1 = K.NOMBRE"))) ' the name the delivery notes take on linking
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM COTIZACIONES_PART")))
-        ' The name a delivery note linked to this quote takes as its customer's.
-        Assert.Equal(Control(Of ClassLibrary1.UserControl1)(f, "txtNombreCliente").Texto, CStr(Base.Escalar("SELECT TXTLIBRE1 FROM COTIZACIONES_CAB WHERE CLIENTE='1'")))
         Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='MAR-02'")))
     End Sub
     <Fact>
