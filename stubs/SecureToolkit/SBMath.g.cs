@@ -73,7 +73,9 @@ namespace SBMath
     }
     public partial class __Global
     {
-        public static dynamic LCreate<T0>(out T0 a0) { a0 = default; throw Rechazo(); }
+        // A TLInt holds 32-bit digits, least significant first (Digits[0]), and Length digits in use; the array is
+        // fixed, as the given code sets Length and writes Digits itself. Room for a product of two 16384-bit numbers.
+        public static dynamic LCreate<T0>(out T0 a0) { a0 = (T0)(object)new TLInt { Digits = new uint[1024], Length = 1 }; return null; }
         public static dynamic SB_KEYPROP_ELGAMAL_G;
         public static dynamic SB_KEYPROP_ELGAMAL_P;
         public static dynamic SB_KEYPROP_ELGAMAL_X;
@@ -82,10 +84,31 @@ namespace SBMath
         public static dynamic LCopy<T0>(ref T0 a0, dynamic a1) { throw Rechazo(); }
         public static dynamic LCopy2(dynamic a0, dynamic a1) { throw Rechazo(); }
         public static dynamic LDestroy<T0>(ref T0 a0) { throw Rechazo(); }
-        public static dynamic LInit<T0>(ref T0 a0, dynamic a1) { throw Rechazo(); }
+        // Reads the hex text a1 (most significant first) into a0.
+        public static dynamic LInit<T0>(ref T0 a0, dynamic a1)
+        {
+            TLInt b = (TLInt)(object)a0; string hex = a1;
+            LZero(ref b);
+            for (int i = 0, fin = hex.Length; fin > 0; i++, fin -= 8)
+                b.Digits[i] = Convert.ToUInt32(hex.Substring(Math.Max(0, fin - 8), Math.Min(8, fin)), 16);
+            b.Length = Math.Max(1, (hex.Length + 7) / 8);
+            while (b.Length > 1 && b.Digits[b.Length - 1] == 0) b.Length--;
+            return null;
+        }
         public static dynamic LMModPower<T3>(dynamic a0, dynamic a1, dynamic a2, ref T3 a3, dynamic a4, dynamic a5, dynamic a6) { throw Rechazo(); }
-        public static dynamic LNull(dynamic a0) { throw Rechazo(); }
-        public static dynamic LZero<T0>(ref T0 a0) { throw Rechazo(); }
+        // True when every digit in use is zero.
+        public static dynamic LNull(dynamic a0)
+        {
+            for (int i = 0; i < a0.Length; i++) if (a0.Digits[i] != 0) return false;
+            return true;
+        }
+        public static dynamic LZero<T0>(ref T0 a0)
+        {
+            TLInt b = (TLInt)(object)a0;
+            Array.Clear(b.Digits, 0, b.Digits.Length);
+            b.Length = 1;
+            return null;
+        }
         public static dynamic TrimParam(dynamic a0) { throw Rechazo(); }
     }
 }

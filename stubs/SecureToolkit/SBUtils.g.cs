@@ -166,7 +166,22 @@ namespace SBUtils
         public static dynamic OIDToStr(dynamic a0) { throw Rechazo(); }
         public static dynamic PlaceIntToByteArray<T0>(ref T0 a0, dynamic a1, dynamic a2) { throw Rechazo(); }
         public static dynamic SBCopy(dynamic a0, dynamic a1, dynamic a2) { throw Rechazo(); }
-        public static dynamic SetLength<T0>(ref T0 a0, dynamic a1) { throw Rechazo(); }
+        // Resizes the array (or string) a0 to a1 elements, keeping those that fit; new elements are zero.
+        public static dynamic SetLength<T0>(ref T0 a0, dynamic a1)
+        {
+            int n = a1;
+            if (typeof(T0) == typeof(string) || a0 is string)
+            {
+                string s = (string)(object)a0 ?? "";
+                a0 = (T0)(object)(s.Length >= n ? s.Substring(0, n) : s.PadRight(n, '\0'));
+                return null;
+            }
+            Type t = typeof(T0).IsArray ? typeof(T0) : ((object)a0)?.GetType();
+            Array viejo = (Array)(object)a0, nuevo = Array.CreateInstance(t.GetElementType(), n);
+            if (viejo != null) Array.Copy(viejo, nuevo, Math.Min(viejo.Length, n));
+            a0 = (T0)(object)nuevo;
+            return null;
+        }
         public static dynamic StrToIntDef(dynamic a0, dynamic a1) { throw Rechazo(); }
         public static dynamic TickDiff(dynamic a0, dynamic a1) { throw Rechazo(); }
     }

@@ -7,11 +7,12 @@ using Xunit;
 public class ElectronicDocumentLibraryTests
 {
     // 020.1: a document is made only after the library sets its licence key; the placeholder key the
-    // library gives is refused with the toolkit's licence error, so no document is made.
+    // library gives is refused by the library's own key check, so no document is made.
     [Fact]
     public void NuevoDocumento_SinLicenciaDelToolkit_SeRechaza()
     {
-        Assert.Throws<SBUtils.EZalreNoError>(() => ElectronicDocument.NewEntity());
+        var error = Assert.Throws<SBUtils.EZalreNoError>(() => ElectronicDocument.NewEntity());
+        Assert.Equal("Invalid ZalreNo registration key", error.Message);
     }
 
     // 020.2: the monthly report of two folios: file 1<RFC><MM><YYYY>.txt, one line a folio with the
