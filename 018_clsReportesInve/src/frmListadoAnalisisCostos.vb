@@ -43,4 +43,39 @@ Public Class frmListadoAnalisisCostos
         btnExpExcel.Enabled = True
         btnImprimir.Enabled = True
     End Sub
+
+    Private Sub btnCerrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCerrar.Click
+        Me.Close()
+    End Sub
+
+    ' Exp Excel: the rows of the last Mostrar, headers on row 1, as frmUtilidades exports its listing.
+    Private Sub btnExpExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExpExcel.Click
+        Dim App As Microsoft.Office.Interop.Excel.Application = CreateObject("Excel.Application")
+        App.Workbooks.Add()
+        For col As Integer = 0 To grid.ColumnCount - 1
+            App.Cells(1, col + 1) = grid.Columns(col).HeaderText
+            For ren As Integer = 0 To grid.RowCount - 1
+                App.Cells(ren + 2, col + 1) = grid(col, ren).Value
+            Next
+        Next
+        App.Visible = True
+    End Sub
+
+    ' Imp Reporte: the rows of the last Mostrar go to the layout chosen in frmRuta, as frmUtilidades prints its own.
+    Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImprimir.Click
+        Dim F As New frmRuta
+        F.Reporte = "ANALISISCOSTOS"
+        F.ShowDialog()
+        If F.Ok = False Then Exit Sub
+        Dim DS As New DataSet
+        DS.Tables.Add(CType(grid.DataSource, DataTable).Copy())
+        DS.Tables(0).TableName = "INVENTARIO"
+        Dim A As String = System.IO.Path.GetPathRoot(AppPath()) & "XML\REPANALISISCOSTOS.xml"
+        DS.WriteXml(A, XmlWriteMode.WriteSchema)
+        Dim rImp As New ReportesImpresiones.clsReportesImpresiones
+        rImp.Modo = ReportesImpresiones.clsReportesImpresiones.ModoReporte.Lista
+        rImp.Titulo = "Análisis de Costos"
+        rImp.Periodo = ""
+        rImp.SeleccionFormato(F.Formato, A)
+    End Sub
 End Class

@@ -83,6 +83,25 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
+    ' 018.10: Exp Excel writes the listed rows to a book, and Cerrar closes the window.
+    <Fact>
+    Public Sub AnalisisDeCostos_ExportaLasFilasYCierra()
+        Dim Carpeta = IO.Path.Combine(IO.Path.GetTempPath(), "anal" & Guid.NewGuid().ToString("N").Substring(0, 6))
+        IO.Directory.CreateDirectory(Carpeta)
+        Environment.SetEnvironmentVariable("EXCEL_STANDIN_DIR", Carpeta)
+        Dim F = Abre("ANALISISCOSTOS")
+        Corre(F, "btnRefresh")
+        C(Of Button)(F, "btnExpExcel").PerformClick()
+        C(Of Button)(F, "btnCerrar").PerformClick()
+        Assert.True(F.IsDisposed)
+        Using Wb As New ClosedXML.Excel.XLWorkbook(IO.Directory.GetFiles(Carpeta, "*.xlsx").Single())
+            Dim Hoja = Wb.Worksheet(1)
+            Assert.Equal({"CODIGO", "BRO-1", "TAL-1", ""}, Enumerable.Range(1, 4).Select(Function(r) Hoja.Cell(r, 1).GetString()).ToArray())
+            Assert.Equal("%UTIL", Hoja.Cell(1, 9).GetString())
+            Assert.Equal(72.41, Hoja.Cell(3, 9).GetDouble())
+        End Using
+    End Sub
+
     ' 018.6: the kardex of one product, as the catalogue's Kardex button opens it.
     <Fact>
     Public Sub Kardex_ListaLosMovimientosDelProducto()
