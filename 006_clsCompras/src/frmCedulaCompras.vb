@@ -403,4 +403,19 @@ Public Class frmCedulaCompras
         Me.Cursor = Cursors.Default
         btnExportar.Enabled = True
     End Sub
+    Private Sub btnCerrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCerrar.Click
+        Me.Close()
+    End Sub
+    ' Exp Excel: the days shown, headers on row 1, as 018 frmUtilidades exports its listing.
+    Private Sub btnExportar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExportar.Click
+        Dim App As Microsoft.Office.Interop.Excel.Application = CreateObject("Excel.Application")
+        App.Workbooks.Add()
+        For col As Integer = 0 To Grid.ColumnCount - 1
+            App.Cells(1, col + 1) = Grid.Columns(col).HeaderText
+            For ren As Integer = 0 To Grid.RowCount - 1
+                App.Cells(ren + 2, col + 1) = Grid(col, ren).Value
+            Next
+        Next
+        App.Visible = True
+    End Sub
 End Class

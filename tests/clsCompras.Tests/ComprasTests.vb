@@ -192,6 +192,28 @@ Public Class ComprasTests
         End Using
     End Sub
 
+    ' 006.9: the ledger's Exp Excel writes the days shown to a book, and Cerrar closes it.
+    <Fact>
+    Public Sub CedulaCompras_ExportaLosDiasYCierra()
+        Using F = Compra(False, "T1", 2, 20)
+        End Using
+        Dim Carpeta = IO.Path.Combine(IO.Path.GetTempPath(), "ced" & Guid.NewGuid().ToString("N").Substring(0, 6))
+        IO.Directory.CreateDirectory(Carpeta)
+        Environment.SetEnvironmentVariable("EXCEL_STANDIN_DIR", Carpeta)
+        Dim Cedula As New Global.clsCompras.frmCedulaCompras
+        Cedula.Show()
+        Ctl(Of Button)(Cedula, "btnDia").PerformClick()
+        Ctl(Of Button)(Cedula, "btnExportar").PerformClick()
+        Dim Base16 = CDbl(Ctl(Of DataGridView)(Cedula, "Grid").Item("BASET16", 0).Value)
+        Ctl(Of Button)(Cedula, "btnCerrar").PerformClick()
+        Assert.True(Cedula.IsDisposed)
+        Using Wb As New ClosedXML.Excel.XLWorkbook(IO.Directory.GetFiles(Carpeta, "*.xlsx").Single())
+            Assert.Equal("BASET16", Wb.Worksheet(1).Cell(1, 5).GetString())
+            Assert.Equal(Base16, Wb.Worksheet(1).Cell(2, 5).GetDouble())
+            Assert.NotEqual(0.0, Base16)
+        End Using
+    End Sub
+
     ' 006.3: with Conf.ini VIDRIOS the entry opens the glass-trade screen, which saves and moves stock the
     ' same way.
     <Fact>
