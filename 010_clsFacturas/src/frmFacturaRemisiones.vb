@@ -452,6 +452,7 @@ Public Class frmFacturaRemisiones
                 " WHERE STATUS ='A'  and FECHA  BETWEEN '" & FechaI_N & "' AND '" & FechaF_N & "' "
 
             Conexion.EjecutaSQLAtomico(SQL, cnx, tran)
+            tran.Commit()
 
         End If
 
