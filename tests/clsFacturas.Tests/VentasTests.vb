@@ -462,4 +462,61 @@ Public Class VentasTests
         x.Show()
         Assert.Contains("CEX", Control(Of ComboBox)(x, "cboCargo").Items.Cast(Of Object).Select(Function(i) CStr(i)))
     End Sub
+
+    ' 010.18: an EDI order file read by the viewer becomes an invoice with its receivable charge (concept FACT).
+    <Fact>
+    Public Sub Visor_ArchivoEDI_GrabaFacturaConSuCargoEnCxC()
+        Dim Carpeta As String = IO.Path.Combine(IO.Path.GetTempPath(), "edi" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        IO.Directory.CreateDirectory(Carpeta)
+        IO.File.WriteAllText(IO.Path.Combine(Carpeta, "pedido1.edi"), "UNH+1+ORDERS:D:96A:UN'BGM+220+PED-77+9'DTM+4:20261210:102'DTM+2:20261212:102'" &
+            "DTM+61:20261230:102'NAD+BY+OC01++COMPRADORA DEL BAJIO'NAD+SU+PRV9++MI EMPRESA'NAD+ST+C100++TIENDA CENTRO+AV JUAREZ 10:LEON++GTO+37000'" &
+            "LIN+1++TOR-01:SRV'PIA+1+ART-5:IN'IMD+F++:::TORNILLO 1/4'PRI+AAA:12.5'MOA+66:50'CNT+1:4'UNT+25+CTL-9'")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "RUTAEDI", Carpeta)
+        Try
+            Dim v As New Global.clsFacturas.frmVisor
+            v.Show()
+            Control(Of Button)(v, "btnCargar").PerformClick()
+            BaseDePrueba.CerrandoMensajes(Sub() Control(Of Button)(v, "btnAceptar").PerformClick())
+        Finally
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "RUTAEDI", "")
+            IO.Directory.Delete(Carpeta, True)
+        End Try
+        Assert.Equal(50.0, CDbl(Base.Escalar("SELECT TOTAL FROM FACTURAS_CAB WHERE DOCUMENTO='FACT' AND CLIENTE='C100'")), 2)
+        Assert.Equal(50.0, CDbl(Base.Escalar("SELECT CARGO FROM CXC WHERE CONCEPTO='FACT' AND REFERENCIA='A-1'")), 2)
+    End Sub
+
+    ' 010.15: customers given a billing group on the branch card list it, and their delivery notes of the period
+    ' become one invoice to the customer named after the group.
+    <Fact>
+    Public Sub FacturaRemisiones_GrupoFacturarA_DosRemisionesUnaFactura()
+        Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, STATUS, CREDITO, PRECIO, VENDEDOR) VALUES ('G1', 'GRUPO NORTE', 'A', 0, 1, '')")
+        For Each Clave In {"S1", "S2"}
+            Using Cn As New SqlConnection(Base.Cadena)
+                Cn.Open()
+                Dim Cmd As New SqlCommand("INSERT INTO CLIENTES (CLAVE, NOMBRE, STATUS, CREDITO, PRECIO, VENDEDOR, FACTURARA) VALUES (@C, @C, 'A', 0, 1, '', @G)", Cn)
+                Cmd.Parameters.AddWithValue("@C", Clave)
+                Cmd.Parameters.AddWithValue("@G", "GRUPO NORTE")
+                Cmd.ExecuteNonQuery()
+            End Using
+            Dim Ventas As New Global.clsFacturas.clsFacturas
+            Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Remisiones
+            Ventas.Mostrar()
+            Dim n As Global.clsFacturas.frmRemisiones = Abierta(Of Global.clsFacturas.frmRemisiones)()
+            Control(Of ClassLibrary1.UserControl1)(n, "txtCliente").Texto = Clave
+            Dispara(n, "txtCliente_txtLostFocus")
+            Partida(n, 0, 4, "TOR-01")
+            Acepta(n)
+            n.Close()
+        Next
+        Dim r As New Global.clsFacturas.frmFacturaRemisiones
+        r.Show()
+        Dim Grupos As ComboBox = Control(Of ComboBox)(r, "cboCliente")
+        Assert.Contains("GRUPO NORTE", Grupos.Items.Cast(Of Object).Select(Function(i) CStr(i)))
+        Grupos.SelectedItem = "GRUPO NORTE"
+        Control(Of Button)(r, "btnDia").PerformClick()
+        BaseDePrueba.CerrandoMensajes(Sub() Control(Of Button)(r, "btnAceptar").PerformClick())
+
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM FACTURAS_CAB")))
+        Assert.Equal(CDbl(Base.Escalar("SELECT SUM(TOTAL) FROM REMISIONES_CAB")), CDbl(Base.Escalar("SELECT TOTAL FROM FACTURAS_CAB WHERE CLIENTE='G1'")), 2)
+    End Sub
 End Class
