@@ -25,7 +25,6 @@ Partial Public Class frmTimbradoPeriodo33
         txtNoExterior.Texto = gloNO_EXT : txtNoInterior.Texto = gloNO_INT : txtColonia.Texto = gloCOLONIA
         txtLocalidad.Texto = gloLOCALIDAD : txtReferencia.Texto = gloREFERENCIA : txtMunicipio.Texto = gloMUNICIPIO
         txtEstado.Texto = gloESTADO : txtCP.Texto = gloLUGAREXPEDICION : txtLugarExpedicion.Texto = gloLUGAREXPEDICION
-        cboRegimen.Items.Add("[" & gloREGIMEN & "]") : cboRegimen.SelectedIndex = 0
 
         cboTipoDocto.Items.AddRange({"ingreso", "egreso"})
         cboTipoDocto.SelectedIndex = If(TipoComprobante = tipoTimbrado.egreso, 1, 0)
@@ -48,6 +47,11 @@ Partial Public Class frmTimbradoPeriodo33
             FormaPago(I) = Fila("CLAVE")
             I += 1
         Next
+        ' "[601] General de Ley..." items, as frmTimbradoPeriodo40 lists them: Aceptar takes characters 2 to 4
+        For Each Fila As DataRow In Con.LeerSQL("SELECT REGIMEN, DESCRIPCION FROM REGIMEN ORDER BY REGIMEN", Cn).Rows
+            cboRegimen.Items.Add("[" & Fila("REGIMEN") & "] " & Fila("DESCRIPCION"))
+        Next
+        cboRegimen.SelectedIndex = cboRegimen.Items.IndexOf(gloREGIMEN)
         Dim Receptor As New DataTable
         Using Cmd As New SqlCommand("SELECT * FROM CLIENTES WHERE CLAVE=@CLAVE", Cn)
             Cmd.Parameters.AddWithValue("@CLAVE", Cliente)
