@@ -141,8 +141,9 @@ sigcant:
                 Grid.Rows.RemoveAt(j)
                 Grid.Refresh()
                 ' Removing a row shifts the later rows up, so the scan starts again from row 0
-                ' instead of going on with j. Going on would skip the row that moved into position
-                ' j.
+                ' instead of going on with j (going on would skip the row that moved into position
+                ' j), over one row less.
+                i -= 1
                 GoTo sigcant
             End If
         Next

@@ -79,6 +79,27 @@ Public Class VariantesTests
         Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
     End Sub
 
+    ' 010.8: Aceptar drops a line with a quantity and no product and saves the rest (the scan reached the new row).
+    <Fact>
+    Public Sub FacturaVidrios_PartidaIncompleta_SeQuitaYGraba()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "True")
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Facturas
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmFacturasVidrios = VentasTests.Abierta(Of Global.clsFacturas.frmFacturasVidrios)()
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        VentasTests.Dispara(f, "txtCliente_txtLostFocus")
+        VentasTests.Partida(f, 0, 2, "SIL-1")
+        Dim Grid As DataGridView = VentasTests.Control(Of DataGridView)(f, "Grid")
+        Grid.Rows.Add()
+        Grid("CANTIDAD", 1).Value = 4
+
+        VentasTests.Acepta(f)
+
+        Assert.Equal(170.0, CDbl(Base.Escalar("SELECT TOTAL FROM FACTURAS_CAB WHERE CLIENTE='1'")), 2)
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM FACTURAS_PART")))
+    End Sub
+
     ' 010.4: with FER on, an invoice opens in the "Fer" form and saves its lines and stock.
     <Fact>
     Public Sub FacturaFer_DosPartidas_GrabaYDescuentaExistencia()
