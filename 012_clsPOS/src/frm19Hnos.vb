@@ -142,10 +142,10 @@ Public Class frm19Hnos
         oBoton(intIndice).Text = strCaption(intIndice)
         ' The SALIR line uses a fixed exit image instead of its own.
         If strTag(intIndice) = "SALIR" Then
-            oBoton(intIndice).Image = Image.FromFile(AppPath() & "\Imagen\salir.png")
+            oBoton(intIndice).Image = Image.FromFile((AppPath() & "\Imagen\salir.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Else
             If System.IO.File.Exists(AppPath() & "\Imagen\" & ImagenLinea(intIndice) & "bn.png") Then
-                oBoton(intIndice).Image = Image.FromFile(AppPath() & "\Imagen\" & ImagenLinea(intIndice) & "bn.png")
+                oBoton(intIndice).Image = Image.FromFile((AppPath() & "\Imagen\" & ImagenLinea(intIndice) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         End If
         oBoton(intIndice).TextAlign = ContentAlignment.TopCenter
@@ -168,7 +168,7 @@ Public Class frm19Hnos
     Private Sub TodosBN()
         Dim I As Integer
         For I = 0 To UBound(ImagenLinea)
-            oBoton(I).Image = Image.FromFile(AppPath() & "\Imagen\" & ImagenLinea(I) & "bn.png")
+            oBoton(I).Image = Image.FromFile((AppPath() & "\Imagen\" & ImagenLinea(I) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Next
     End Sub
 
@@ -176,7 +176,7 @@ Public Class frm19Hnos
         IconoLinea = "1a"
 
         If System.IO.File.Exists(AppPath() & "\Imagen\" & Imagen & ".png") Then
-            oBoton(0).Image = Image.FromFile(AppPath() & "\Imagen\" & Imagen & ".png")
+            oBoton(0).Image = Image.FromFile((AppPath() & "\Imagen\" & Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
         End If
 
         grid.Rows.Clear()
@@ -239,7 +239,7 @@ Public Class frm19Hnos
         For I = 0 To UBound(ImagenLinea)
             If Linea = strTag(I) Then
                 Imagen = ImagenLinea(I)
-                oBoton(I).Image = Image.FromFile(AppPath() & "\Imagen\" & Imagen & ".png")
+                oBoton(I).Image = Image.FromFile((AppPath() & "\Imagen\" & Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
                 Exit For
             End If
         Next
