@@ -238,7 +238,7 @@ Partial Public Class frmPOS2024
 
             IDP = frm.ID
             ' Both parts are kept in one field, for example "R1" and "urgente" give "R1/urgente".
-            txtObservaciones = frm.Referencia & "/" & frm.Observaciones
+            Observaciones = frm.Referencia & "/" & frm.Observaciones
             lblObservaciones.Visible = True
             lblObservaciones.Text = frm.Observaciones
 

@@ -4,7 +4,7 @@ Imports Xunit
 
 ' Orders from the order app (012.42): the order-app service stand-in (stubs/PedidosOff) on a free port, the proxy's URL
 ' (setting) pointed at it in memory; POS 2024's sync image (Conf.ini NUBE) lists the app's agents and open orders
-' (frmBajaPedido) and the chosen order's lines come into the sale at the app's prices.
+' (frmBajaPedido) and the chosen order's lines come into the sale at the app's prices, its reference onto the note.
 Public Class PedidosAppTests
     Implements IDisposable
 
@@ -100,5 +100,7 @@ Public Class PedidosAppTests
             f.GetType().GetMethod("Pagar", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)
         End Using
         Assert.Contains("""E""", App.LeerSQL("SELECT STATUS FROM E1_PEDIDOS WHERE ID=1"))
+        ' The note keeps the order's reference and notes.
+        Assert.Equal("APP-7/ENTREGAR 5PM", CStr(Base.Escalar("SELECT OBSERVACIONES FROM CABEZAS")))
     End Sub
 End Class
