@@ -227,6 +227,7 @@ Partial Public Class frmPOS2024
     Private strDescripcionPrecios As String
     Private IDPedidoAPP As Long
     Private IDP As Long
+    Private txtObservaciones As String
     Private IDDetalle As Long
 
     ''' <summary>
