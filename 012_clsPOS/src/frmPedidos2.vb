@@ -1039,10 +1039,10 @@ Public Class frmPedidos2
     End Enum
     Private Sub ImprimeTexto(ByVal Texto As String, ByVal X As Integer, ByVal Y As Integer, ByVal Alineación As sAlineacion, ByVal e As PrintPageEventArgs, Optional tamaño As Integer = 12)
         Dim someFont As New Font("Arial", tamaño)
-        Dim sf As New StringFormat
+        Dim sf As New StringFormat(StringFormatFlags.NoClip)
 
-        ' Derecha (3) right-aligns the text inside an 80 px box that starts at X. Other alignments
-        ' draw the text from the point (X, Y).
+        ' Derecha (3) right-aligns the text inside an 80 px box that starts at X, unclipped (Mono's
+        ' printer pages place text off the box they clip to). Other alignments draw it from (X, Y).
         If Alineación = 3 Then
             sf.Alignment = StringAlignment.Far
             sf.LineAlignment = StringAlignment.Far

@@ -86,6 +86,44 @@ Public Class MovCajaYMenuTests
         Assert.Equal("AZUCAR ESTANDAR 1KG", CStr(Base.Escalar("SELECT DESCRIPCION FROM PARTIDAS WHERE CODIGO='AZUC02'")))
         Assert.Equal(0, Control(Of DataGridView)(f, "grid").Rows.Count)
     End Sub
+    ' 012.6: Pedidos (Punto de Venta › Pedidos, clsPOS.Pedidos) saves the order on Grabar and prints its sheet with each
+    ' line's quantity right-aligned beside its description (Mono's printer pages left them out).
+    <Fact>
+    Public Sub Pedidos_LaHojaDelPedidoImprimeLasCantidades()
+        Using Cn As New SqlClient.SqlConnection(Base.Cadena)
+            Cn.Open()
+            For Each Sql As String In {"INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION, IMAGENSTR) VALUES ('BEBIDAS', 1, '', 'BEBIDAS', 'bebidas')",
+                                       "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, STATUS, TIPO, LINEA, TXTLIBRE1, TXTLIBRE2, TXTLIBRE3, TXTLIBRE4) VALUES ('AGUA1', 'AGUA 1L', 'PZA', 'A', 'P', 'BEBIDAS', '', '', '', '')",
+                                       "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, STATUS, TIPO, LINEA, TXTLIBRE1, TXTLIBRE2, TXTLIBRE3, TXTLIBRE4) VALUES ('REFR1', 'REFRESCO 600ML', 'PZA', 'A', 'P', 'BEBIDAS', '', '', '', '')"}
+                Call New SqlClient.SqlCommand(Sql, Cn).ExecuteNonQuery()
+            Next
+        End Using
+        IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen"))
+        Using Bmp As New Bitmap(8, 8)
+            Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", "none.png"), Imaging.ImageFormat.Png)
+        End Using
+        Call New Global.clsPOS.clsPOS().Pedidos()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmPedidos2)().Single()
+        ' The sheet goes to the system's default printer, here the ticket queue.
+        CType(f.GetType().GetProperty("PrintSysalor", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), Printing.PrintDocument).PrinterSettings.PrinterName = Cola
+        f.Mete("AGUA1", "AGUA 1L", 12, "PZA", "", "", "")
+        f.Mete("REFR1", "REFRESCO 600ML", 24, "PZA", "", "", "")
+        Dim Texto As String
+        ' The screen keyboard asks the customer's name, then the notes.
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each T As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmTecladoPedidos2)().ToList()
+                                           T.Controls.OfType(Of TextBox)().Single().Text = "HOTEL SOL"
+                                           T.AcceptButton.PerformClick()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Texto = TextoImpreso(Sub() Control(Of Button)(f, "btnCobrar").PerformClick())
+        End Using
+        Assert.Contains("AGUA 1L", Texto)
+        Assert.Contains("12.00", Texto)
+        Assert.Contains("24.00", Texto)
+    End Sub
     ' 012.5: Gartevik (Punto de Venta › Gartevik, clsPOS.Gartevik) shows an area's active sellers with their pictures
     ' (VENDEDORES.IMAGEN, else Galeria\none.png beside the program).
     <Fact>
