@@ -87,9 +87,9 @@ Public Class frmConfImpresoras
         For i = 0 To lstLineas1.Items.Count - 1
             If lstLineas1.GetSelected(i) Then selItems = selItems & "'" & lstLineas1.Items(i).ToString & "',"
         Next
-        ' Drops the trailing comma, so choosing PAN and CAFE saves 'PAN','CAFE'. With nothing
-        ' selected, the key is written empty.
-        If Len(selItems) > 0 Then selItems = Mid(selItems, 1, Len(selItems) - 1)
+        ' Drops the outer quotes and the trailing comma, so choosing PAN and CAFE saves PAN','CAFE, which
+        ' clsTermica.ImprimeComanda80Dos quotes into IN('PAN','CAFE'). With nothing selected, the key is written empty.
+        If Len(selItems) > 0 Then selItems = Mid(selItems, 2, Len(selItems) - 3)
         modPOS.EscribirDatosIni(strFile, "DATOS", "LINEAS1", selItems)
         ' Saves the shown printer name, which is the text BuscaEnCombo matches on load.
         modPOS.EscribirDatosIni(strFile, "DATOS", "IMPRESORA1", cboImpresora.Text)
@@ -98,7 +98,7 @@ Public Class frmConfImpresoras
         For i = 0 To lstLineas2.Items.Count - 1
             If lstLineas2.GetSelected(i) Then selItems = selItems & "'" & lstLineas2.Items(i).ToString & "',"
         Next
-        If Len(selItems) > 0 Then selItems = Mid(selItems, 1, Len(selItems) - 1)
+        If Len(selItems) > 0 Then selItems = Mid(selItems, 2, Len(selItems) - 3)
         modPOS.EscribirDatosIni(strFile, "DATOS", "LINEAS2", selItems)
         modPOS.EscribirDatosIni(strFile, "DATOS", "IMPRESORA2", cboImpresora2.Text)
 

@@ -261,7 +261,7 @@ Public Class CortesTests
     End Sub
 
     ' Answers Si to every question the action asks (clsMensaje's frmMensaje) and closes any other dialog.
-    Private Shared Sub Contestando(ByVal Accion As Action)
+    Friend Shared Sub Contestando(ByVal Accion As Action)
         Using Reloj As New Timer With {.Interval = 200}
             AddHandler Reloj.Tick, Sub()
                                        For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()

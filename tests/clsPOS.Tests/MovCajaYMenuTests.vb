@@ -166,6 +166,38 @@ Public Class MovCajaYMenuTests
         Assert.Contains("CAFE", Texto)
         Assert.Contains("SIN AZUCAR", Texto)
     End Sub
+    ' 012.4: with COMANDA2, the lines chosen for the first printer in the printer setup (frmConfImpresoras, from the POS
+    ' parameters) are the ones frmComanda2's Grabar prints on it.
+    <Fact>
+    Public Sub Comanda2_LasLineasDeLaConfiguracionSeImprimenEnSuImpresora()
+        Using Cn As New SqlClient.SqlConnection(Base.Cadena)
+            Cn.Open()
+            For Each Sql As String In {"INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('BEBIDAS', 1, 'bebidas', 'BEBIDAS')",
+                                       "INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('COCINA', 2, 'cocina', 'COCINA')",
+                                       "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO, LINEA, TXTLIBRE1, TXTLIBRE3, TXTLIBRE4) VALUES ('CAFE01', 'CAFE AMERICANO', 'PZA', 35, 'A', 'P', 'BEBIDAS', '', '', '')",
+                                       "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO, LINEA, TXTLIBRE1, TXTLIBRE3, TXTLIBRE4) VALUES ('TACO01', 'TACOS AL PASTOR', 'PZA', 60, 'A', 'P', 'COCINA', '', '', '')"}
+                Call New SqlClient.SqlCommand(Sql, Cn).ExecuteNonQuery()
+            Next
+        End Using
+        IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen"))
+        Using Bmp As New Bitmap(8, 8)
+            Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", "none.png"), Imaging.ImageFormat.Png)
+        End Using
+        Dim c As New Global.clsPOS.frmConfImpresoras
+        c.Show()
+        Control(Of ListBox)(c, "lstLineas1").SetSelected(0, True)
+        Control(Of ListBox)(c, "lstLineas1").SetSelected(1, True)
+        Dim Impresora As ComboBox = Control(Of ComboBox)(c, "cboImpresora")
+        Impresora.SelectedIndex = Impresora.Items.IndexOf(Cola)
+        CortesTests.Contestando(Sub() Control(Of Button)(c, "btnAceptar").PerformClick())
+        Dim f As New Global.clsPOS.frmComanda2 With {.Mesa = 2, .Tipo = "M", .Observaciones = "FAMILIA RUIZ"}
+        f.Show()
+        f.Mete("CAFE01", "CAFE AMERICANO", 3, "SIN AZUCAR", 35, "")
+        f.Mete("TACO01", "TACOS AL PASTOR", 2, "CON TODO", 60, "")
+        Dim Texto As String = TextoImpreso(Sub() Control(Of Button)(f, "btnGrabar").PerformClick())
+        Assert.Contains("CAFE", Texto)
+        Assert.Contains("TACOS", Texto)
+    End Sub
     ' 012.38: Soldelin's Consultas/Abonar (frmConsultarAbonar) lists a route's open charges with up to three payments
     ' beside each and the balance left.
     <Fact>
