@@ -63,19 +63,6 @@ Public Class frmListadoAnalisisCostos
 
     ' Imp Reporte: the rows of the last Mostrar go to the layout chosen in frmRuta, as frmUtilidades prints its own.
     Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImprimir.Click
-        Dim F As New frmRuta
-        F.Reporte = "ANALISISCOSTOS"
-        F.ShowDialog()
-        If F.Ok = False Then Exit Sub
-        Dim DS As New DataSet
-        DS.Tables.Add(CType(grid.DataSource, DataTable).Copy())
-        DS.Tables(0).TableName = "INVENTARIO"
-        Dim A As String = System.IO.Path.GetPathRoot(AppPath()) & "XML\REPANALISISCOSTOS.xml"
-        DS.WriteXml(A, XmlWriteMode.WriteSchema)
-        Dim rImp As New ReportesImpresiones.clsReportesImpresiones
-        rImp.Modo = ReportesImpresiones.clsReportesImpresiones.ModoReporte.Lista
-        rImp.Titulo = "Análisis de Costos"
-        rImp.Periodo = ""
-        rImp.SeleccionFormato(F.Formato, A)
+        ImprimeListado(grid, "ANALISISCOSTOS", "REPANALISISCOSTOS.xml", "Análisis de Costos")
     End Sub
 End Class

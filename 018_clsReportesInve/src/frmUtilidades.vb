@@ -323,20 +323,7 @@ Public Class frmUtilidades
     ' Imp Reporte: the rows of the last Mostrar, with their margin, go to the layout chosen in frmRuta,
     ' as frmExistenciasyCostos prints its listing.
     Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImprimir.Click
-        Dim F As New frmRuta
-        F.Reporte = "UTILIDADES"
-        F.ShowDialog()
-        If F.Ok = False Then Exit Sub
-        Dim DS As New DataSet
-        DS.Tables.Add(CType(grid.DataSource, DataTable).Copy())
-        DS.Tables(0).TableName = "INVENTARIO"
-        Dim A As String = System.IO.Path.GetPathRoot(AppPath()) & "XML\REPUTILIDADES.xml"
-        DS.WriteXml(A, XmlWriteMode.WriteSchema)
-        Dim rImp As New ReportesImpresiones.clsReportesImpresiones
-        rImp.Modo = ReportesImpresiones.clsReportesImpresiones.ModoReporte.Lista
-        rImp.Titulo = "Reporte de Utilidades"
-        rImp.Periodo = ""
-        rImp.SeleccionFormato(F.Formato, A)
+        ImprimeListado(grid, "UTILIDADES", "REPUTILIDADES.xml", "Reporte de Utilidades")
     End Sub
 
     Private Sub btnExpExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExpExcel.Click

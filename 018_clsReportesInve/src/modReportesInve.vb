@@ -45,4 +45,24 @@ Module modReportesInve
         Next
     End Sub
 
+    ''' <summary>
+    ''' Imp Reporte of the inventory listings: the grid's rows (its DataTable) go as table INVENTARIO to
+    ''' &lt;root&gt;/XML/&lt;Xml&gt; and to the layout chosen in frmRuta for Reporte.
+    ''' </summary>
+    Friend Sub ImprimeListado(ByVal Grid As DataGridView, ByVal Reporte As String, ByVal Xml As String, ByVal Titulo As String)
+        Dim F As New frmRuta
+        F.Reporte = Reporte
+        F.ShowDialog()
+        If F.Ok = False Then Exit Sub
+        Dim DS As New DataSet
+        DS.Tables.Add(CType(Grid.DataSource, DataTable).Copy())
+        DS.Tables(0).TableName = "INVENTARIO"
+        Dim A As String = System.IO.Path.GetPathRoot(AppPath()) & "XML\" & Xml
+        DS.WriteXml(A, XmlWriteMode.WriteSchema)
+        Dim rImp As New ReportesImpresiones.clsReportesImpresiones
+        rImp.Modo = ReportesImpresiones.clsReportesImpresiones.ModoReporte.Lista
+        rImp.Titulo = Titulo
+        rImp.Periodo = ""
+        rImp.SeleccionFormato(F.Formato, A)
+    End Sub
 End Module
