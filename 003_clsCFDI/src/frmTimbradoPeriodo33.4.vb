@@ -261,6 +261,7 @@ Partial Public Class frmTimbradoPeriodo33
         dr("RFCPROVCERTIF") = RfcProvCertif
         dr("USOCFDI") = ClaveUSO(cboUSOCFDI.SelectedIndex) : dr("DESCRIPCIONUSOCFDI") = cboUSOCFDI.Text
         dr("REGIMEN") = Mid(cboRegimen.Text, 2, 3)
+        dr("DESCRIPCIONREGIMEN") = Mid(cboRegimen.Text, 7)
         dt.Rows.Add(dr)
 
         Dim dt1 As DataTable = tbl.CFDIPart

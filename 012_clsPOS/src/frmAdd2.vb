@@ -102,7 +102,7 @@ Public Class frmAdd2
         ' The SALIR tag gets salir.png. Other buttons get the "<IMAGENSTR>bn.png" icon only if
         ' that file exists.
         If strTag(intIndice) = "SALIR" Then
-            oBoton(intIndice).Image = Image.FromFile(AppPath() & "\salir.png")
+            oBoton(intIndice).Image = Image.FromFile((AppPath() & "\salir.png").Replace("\", IO.Path.DirectorySeparatorChar))
         ElseIf IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png") Then
             oBoton(intIndice).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png")
         End If

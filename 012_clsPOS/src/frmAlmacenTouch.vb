@@ -265,7 +265,7 @@ Public Class frmAlmacenTouch
         ' A line named "SALIR" gets its own image and a coral background. The others use the "bn"
         ' image when it exists.
         If strTag(intIndice) = "SALIR" Then
-            oBoton(intIndice).Image = Image.FromFile(modPOS.AppPath() & "\salir.png")
+            oBoton(intIndice).Image = Image.FromFile((modPOS.AppPath() & "\salir.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Else
             If IO.File.Exists(modPOS.AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png") Then
                 oBoton(intIndice).Image = Image.FromFile(modPOS.AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png")

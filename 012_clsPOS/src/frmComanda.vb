@@ -303,7 +303,7 @@ Public Class frmComanda
         oBoton(intIndice).Tag = strTag(intIndice)
         oBoton(intIndice).Text = strCaption(intIndice)
         If strTag(intIndice) = "SALIR" Then
-            oBoton(intIndice).Image = Image.FromFile(AppPath() & "\salir.png")
+            oBoton(intIndice).Image = Image.FromFile((AppPath() & "\salir.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Else
             If File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png") Then
                 oBoton(intIndice).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png")

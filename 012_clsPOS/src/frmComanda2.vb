@@ -316,7 +316,7 @@ Public Class frmComanda2
 
         ' Line buttons show the "bn" image while idle; the plain image marks the selected line.
         If strTag(intIndice) = "SALIR" Then
-            oBoton(intIndice).Image = Image.FromFile(AppPath() & "\salir.png")
+            oBoton(intIndice).Image = Image.FromFile((AppPath() & "\salir.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Else
             If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png") Then
                 oBoton(intIndice).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png")

@@ -328,7 +328,7 @@ Public Class frmPOSSelrolin
         oBoton(intIndice).Tag = strTag(intIndice)
         oBoton(intIndice).Text = strCaption(intIndice)
         If strTag(intIndice) = "SALIR" Then
-            oBoton(intIndice).Image = Image.FromFile(AppPath() & "\salir.png")
+            oBoton(intIndice).Image = Image.FromFile((AppPath() & "\salir.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Else
             If IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png") = True Then
                 oBoton(intIndice).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png")

@@ -354,9 +354,8 @@ Public Class frmPago19Hnos
         If Val(Format(txtEfectivo.Text, "###0.00")) >= 0 Then
             Ok = True
             Cambio = Val(Format(txtCambio.Text))
-            ' On this path Efectivo is overwritten with the sale total, not the cash tendered. The
-            ' delivery path keeps the tendered amount instead.
-            Efectivo = Total
+            ' Efectivo keeps the amount typed in the cash box; the sale books the change apart.
+            Efectivo = Val(Format(txtEfectivo.Text))
             Imprimir = True
             Contado = True
 
@@ -394,7 +393,7 @@ Public Class frmPago19Hnos
             Ok = True
             Grande = True
             Cambio = Val(Format(txtCambio.Text))
-            ' Unlike the cash path, Efectivo here keeps the amount typed in the cash box.
+            ' As on the cash path, Efectivo keeps the amount typed in the cash box.
             Efectivo = Val(Format(txtEfectivo.Text))
             Direccion = txtEnvio.Text
 

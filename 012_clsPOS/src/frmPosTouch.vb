@@ -263,7 +263,7 @@ Public Class frmPosTouch
         oBoton(intIndice).Text = strCaption(intIndice)
         ' The "SALIR" tag gets a fixed image and a coral background instead of a line image.
         If strTag(intIndice) = "SALIR" Then
-            oBoton(intIndice).Image = Image.FromFile(AppPath() & "\Imagen\salir.png")
+            oBoton(intIndice).Image = Image.FromFile((AppPath() & "\Imagen\salir.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Else
             If IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png") Then
                 oBoton(intIndice).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png")

@@ -282,7 +282,7 @@ Public Class frmPosTouch2
         oBoton(intIndice).Tag = strTag(intIndice)
         oBoton(intIndice).Text = strCaption(intIndice)
         If strTag(intIndice) = "SALIR" Then
-            oBoton(intIndice).Image = Drawing.Image.FromFile(AppPath() & "\Imagen\salir.png")
+            oBoton(intIndice).Image = Drawing.Image.FromFile((AppPath() & "\Imagen\salir.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Else
             If File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png") Then
                 oBoton(intIndice).Image = Drawing.Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png")

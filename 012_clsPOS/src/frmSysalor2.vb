@@ -185,7 +185,7 @@ Public Class frmSysalor2
         ' SALIR takes salir.png from the application folder. Other lines get their bn image only
         ' if that file exists.
         If strTag(intIndice) = "SALIR" Then
-            oBoton(intIndice).Image = Drawing.Image.FromFile(AppPath() & "\salir.png")
+            oBoton(intIndice).Image = Drawing.Image.FromFile((AppPath() & "\salir.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Else
             If File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png") Then
                 oBoton(intIndice).Image = System.Drawing.Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png")

@@ -55,6 +55,8 @@ Module modReportesInve
         F.ShowDialog()
         If F.Ok = False Then Exit Sub
         Dim DS As New DataSet
+        ' The current row's values set in its cells are still an edit of its row: end it before the copy.
+        Grid.BindingContext(Grid.DataSource).EndCurrentEdit()
         DS.Tables.Add(CType(Grid.DataSource, DataTable).Copy())
         DS.Tables(0).TableName = "INVENTARIO"
         Dim A As String = System.IO.Path.GetPathRoot(AppPath()) & "XML\" & Xml
