@@ -73,6 +73,7 @@ Public Class PeriodoTests
             Assert.Equal(262D, CDec(Xml.Root.Attribute("Total").Value))
             Assert.Equal(32D, CDec(Xml.Root.Element(Cfdi + "Impuestos").Attribute("TotalImpuestosTrasladados").Value))
             Assert.Equal("601", Xml.Descendants(Cfdi + "Emisor").Single().Attribute("RegimenFiscal").Value)
+            Assert.Equal("General de Ley Personas Morales", E.Escalar("SELECT DESCRIPCIONREGIMEN FROM CFDI WHERE SERIE='H' AND FOLIO=1"))
             Assert.Equal(2, CInt(E.Escalar("SELECT COUNT(*) FROM CFDI_PART INNER JOIN CFDI ON CFDI.ID=CFDI_PART.IDCFDI WHERE CFDI.SERIE='H' AND CFDI.FOLIO=1")))
         Finally
             E.EscribeIni("Conf.ini", "DATOS", "CFDI40", "True")
