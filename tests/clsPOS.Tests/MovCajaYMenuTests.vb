@@ -57,6 +57,30 @@ Public Class MovCajaYMenuTests
         Call New Global.clsPOS.clsPOS().Bridaza()
         Assert.Single(Application.OpenForms.OfType(Of Global.clsPOS.frm19Hnos)())
     End Sub
+    ' 48.4: a 19 Hnos sale of 195 paid with 200 cash books EFECT 200 and the change EFECT -5, so its income rows net
+    ' to the sale (the cash path saved the sale total as the cash and the rows came to 190).
+    <Fact>
+    Public Sub Bridaza_ElEfectivoConCambioSumaLaVenta()
+        Using Cn As New SqlClient.SqlConnection(Base.Cadena)
+            Cn.Open()
+            Call New SqlClient.SqlCommand("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('CARNES', 1, '', 'CARNES')", Cn).ExecuteNonQuery()
+        End Using
+        Call New Global.clsPOS.clsPOS().Bridaza()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frm19Hnos)().Single()
+        f.Mete("POLLO1", "POLLO ENTERO", 1, 195)
+        ' The payment window: 200 in the cash box, then OK.
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each P As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmPago19Hnos)().ToList()
+                                           Control(Of TextBox)(P, "txtEfectivo").Text = "200"
+                                           Control(Of Button)(P, "btnOkisPrint").PerformClick()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Control(Of Button)(f, "btnCobrar").PerformClick()
+        End Using
+        Assert.Equal(195.0, CDbl(Base.Escalar("SELECT SUM(IMPORTE) FROM INGRESOS_EGRESOS")), 2)
+    End Sub
     ' 012.8: a Zalnovik order (Punto de Venta › Venta Zalnovik) saves each line with its description, which the order
     ' sheet it prints reads from PARTIDAS (a line saved without it ended the print).
     <Fact>
