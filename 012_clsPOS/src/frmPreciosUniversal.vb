@@ -19,7 +19,8 @@ Public Class frmPreciosUniversal
     Public ValorNuero As Double
 
     Private Sub frmPreciosUniversal_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        txtPrecio.Text = Precio.ToString()
+        ' The callers hand the product's prices in Precio1..5: the first is the one offered.
+        txtPrecio.Text = Precio1.ToString()
         txtValorNuero.Text = ValorNuero.ToString()
     End Sub
 
