@@ -58,7 +58,10 @@ Public Class Timbrado33Tests
 
     <Fact>
     Public Sub TimbraLaFacturaDeVidrios()
+        ' the invoice 010 saved is marked stamped, so it reopens as CFDI EMITIDO
+        E.Ejecuta("INSERT INTO FACTURAS_CAB (SERIE, FOLIO, CFDI) VALUES ('A', 503, 0)")
         Timbra(Of clsCFDI.frmTimbrado33Vidrios)("503", Sub(T) T.MostrarVidrios(), Vidrios:=True)
+        Assert.True(CBool(E.Escalar("SELECT CFDI FROM FACTURAS_CAB WHERE SERIE='A' AND FOLIO=503")))
     End Sub
 
     <Fact>
