@@ -155,6 +155,8 @@ Public Class ReportesInveTests
         Dim Taladro = Ds.Tables("INVENTARIO").Rows.Cast(Of DataRow).Single(Function(r) CStr(r("CODIGO")) = "TAL-1")
         Assert.Equal(2, Ds.Tables("INVENTARIO").Rows.Count)
         Assert.Equal(72.41, CDbl(Taladro("%UTIL")))
+        ' The first row (BRO-1, the grid's current row) keeps its margin too.
+        Assert.Equal(72.41, CDbl(Ds.Tables("INVENTARIO").Rows(0)("%UTIL")))
     End Sub
 
     ' 018.7: products with no sale in the days asked.
