@@ -5,14 +5,14 @@ Public Class clsReportesImpresiones
         Formato = 1
         Reporte = 2
         CFDI = 3
-        ' named by the inventory reports (018)
-        Vista
-        Lista
-        xDatosReporteXML
-        ModoInventario
-        Inventarios
-        NORMAL
-        MULTIPLES
+        ' named by the inventory reports (018): reports too
+        Vista = 2
+        Lista = 2
+        xDatosReporteXML = 2
+        ModoInventario = 2
+        Inventarios = 2
+        NORMAL = 2
+        MULTIPLES = 2
         ' named by the receivables reports (016); they are reports, so they pass TITULO, PERIODO and Var1..Var8
         ModoVertical = 2
         porDatasource = 2
