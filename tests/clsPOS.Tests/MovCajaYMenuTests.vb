@@ -81,6 +81,40 @@ Public Class MovCajaYMenuTests
         End Using
         Assert.Equal(195.0, CDbl(Base.Escalar("SELECT SUM(IMPORTE) FROM INGRESOS_EGRESOS")), 2)
     End Sub
+    ' 012: a touched 19 Hnos product opens the price window (frmPreciosUniversal) at the product's price, which its line
+    ' takes (the window showed Precio, which no caller sets, so it opened at 0).
+    <Fact>
+    Public Sub Bridaza_ElProductoTocadoLlevaSuPrecio()
+        Using Cn As New SqlClient.SqlConnection(Base.Cadena)
+            Cn.Open()
+            For Each Sql As String In {"INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('CARNES', 1, '', 'CARNES')",
+                                       "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO, LINEA, TXTLIBRE1) VALUES ('POLLO1', 'POLLO ENTERO', 'KG', 195, 'A', 'P', 'CARNES', '')"}
+                Call New SqlClient.SqlCommand(Sql, Cn).ExecuteNonQuery()
+            Next
+        End Using
+        IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen"))
+        Using Bmp As New Bitmap(8, 8)
+            Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", "none.png"), Imaging.ImageFormat.Png)
+        End Using
+        Call New Global.clsPOS.clsPOS().Bridaza()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frm19Hnos)().Single()
+        Dim Precio As String = ""
+        ' The price window (its boxes unnamed: price, then quantity): note the price it offers, 2 pieces, Aceptar.
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each P As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmPreciosUniversal)().ToList()
+                                           Dim Cajas = P.Controls.OfType(Of TextBox)().ToArray()
+                                           Precio = Cajas(0).Text
+                                           Cajas(1).Text = "2"
+                                           DirectCast(P.AcceptButton, Button).PerformClick()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Control(Of Panel)(f, "PanelTodos").Controls.OfType(Of Button)().Single(Function(b) b.Text = "POLLO ENTERO").PerformClick()
+        End Using
+        Assert.Equal("195", Precio)
+        Assert.Equal(390.0, CDbl(Control(Of TextBox)(f, "txtTotal").Tag), 2)
+    End Sub
     ' 012.8: a Zalnovik order (Punto de Venta › Venta Zalnovik) saves each line with its description, which the order
     ' sheet it prints reads from PARTIDAS (a line saved without it ended the print).
     <Fact>
