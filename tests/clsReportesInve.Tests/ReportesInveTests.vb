@@ -140,10 +140,12 @@ Public Class ReportesInveTests
         IO.Directory.CreateDirectory(IO.Path.GetPathRoot(BaseDePrueba.Carpeta) & "XML")
         Dim Xml = IO.Path.GetPathRoot(BaseDePrueba.Carpeta) & "XML/REPUTILIDADES.xml"
         IO.File.Delete(Xml)
+        Dim Parametros As String() = {}
         Using F = Abre("UTILIDADES"), Reloj As New Timer With {.Interval = 150}
             Corre(F, "btnRefresh")
             AddHandler Reloj.Tick, Sub()
                                        For Each Otra In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
+                                           If Otra.Name = "frmContenedor" Then Parametros = DirectCast(C(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(Otra, "CrystalReportViewer1").ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataDefinition.ParameterFields.Select(Function(p) p.Name).ToArray()
                                            If Otra.Name = "frmRuta" Then C(Of Button)(Otra, "btnAceptar").PerformClick() Else Otra.Close()
                                        Next
                                    End Sub
@@ -157,6 +159,8 @@ Public Class ReportesInveTests
         Assert.Equal(72.41, CDbl(Taladro("%UTIL")))
         ' The first row (BRO-1, the grid's current row) keeps its margin too.
         Assert.Equal(72.41, CDbl(Ds.Tables("INVENTARIO").Rows(0)("%UTIL")))
+        ' The preview is a report's: it gets the title, period and company (a CFDI's gets none and writes a PDF).
+        Assert.Equal({"TITULO", "PERIODO", "EMPRESA"}, Parametros)
     End Sub
 
     ' 018.7: products with no sale in the days asked.
