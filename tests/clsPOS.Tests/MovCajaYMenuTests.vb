@@ -124,6 +124,23 @@ Public Class MovCajaYMenuTests
         Assert.Contains("12.00", Texto)
         Assert.Contains("24.00", Texto)
     End Sub
+    ' Issue 48: a line coded SALIR shows salir.png beside the program on Pedidos' line bar (its path with "\" ended the Load).
+    <Fact>
+    Public Sub Pedidos_LaLineaSalirMuestraSuImagen()
+        Using Cn As New SqlClient.SqlConnection(Base.Cadena)
+            Cn.Open()
+            For Each Sql As String In {"INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION, IMAGENSTR) VALUES ('BEBIDAS', 1, '', 'BEBIDAS', 'bebidas')",
+                                       "INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION, IMAGENSTR) VALUES ('SALIR', 2, '', 'SALIR', 'salir')"}
+                Call New SqlClient.SqlCommand(Sql, Cn).ExecuteNonQuery()
+            Next
+        End Using
+        Using Bmp As New Bitmap(8, 8)
+            Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "salir.png"), Imaging.ImageFormat.Png)
+        End Using
+        Call New Global.clsPOS.clsPOS().Pedidos()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmPedidos2)().Single()
+        Assert.NotNull(Control(Of Panel)(f, "panelTop").Controls.OfType(Of Button)().Single(Function(b) CStr(b.Tag) = "SALIR").Image)
+    End Sub
     ' 012.5: Gartevik (Punto de Venta › Gartevik, clsPOS.Gartevik) shows an area's active sellers with their pictures
     ' (VENDEDORES.IMAGEN, else Galeria\none.png beside the program).
     <Fact>
