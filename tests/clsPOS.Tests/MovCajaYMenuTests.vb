@@ -61,10 +61,7 @@ Public Class MovCajaYMenuTests
     ' to the sale (the cash path saved the sale total as the cash and the rows came to 190).
     <Fact>
     Public Sub Bridaza_ElEfectivoConCambioSumaLaVenta()
-        Using Cn As New SqlClient.SqlConnection(Base.Cadena)
-            Cn.Open()
-            Call New SqlClient.SqlCommand("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('CARNES', 1, '', 'CARNES')", Cn).ExecuteNonQuery()
-        End Using
+        Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('CARNES', 1, '', 'CARNES')")
         Call New Global.clsPOS.clsPOS().Bridaza()
         Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frm19Hnos)().Single()
         f.Mete("POLLO1", "POLLO ENTERO", 1, 195)
@@ -85,13 +82,8 @@ Public Class MovCajaYMenuTests
     ' takes (the window showed Precio, which no caller sets, so it opened at 0).
     <Fact>
     Public Sub Bridaza_ElProductoTocadoLlevaSuPrecio()
-        Using Cn As New SqlClient.SqlConnection(Base.Cadena)
-            Cn.Open()
-            For Each Sql As String In {"INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('CARNES', 1, '', 'CARNES')",
-                                       "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO, LINEA, TXTLIBRE1) VALUES ('POLLO1', 'POLLO ENTERO', 'KG', 195, 'A', 'P', 'CARNES', '')"}
-                Call New SqlClient.SqlCommand(Sql, Cn).ExecuteNonQuery()
-            Next
-        End Using
+        Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('CARNES', 1, '', 'CARNES')")
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO, LINEA, TXTLIBRE1) VALUES ('POLLO1', 'POLLO ENTERO', 'KG', 195, 'A', 'P', 'CARNES', '')")
         IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen"))
         Using Bmp As New Bitmap(8, 8)
             Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", "none.png"), Imaging.ImageFormat.Png)
@@ -185,13 +177,8 @@ Public Class MovCajaYMenuTests
     ' Issue 48: a line coded SALIR shows salir.png beside the program on Pedidos' line bar (its path with "\" ended the Load).
     <Fact>
     Public Sub Pedidos_LaLineaSalirMuestraSuImagen()
-        Using Cn As New SqlClient.SqlConnection(Base.Cadena)
-            Cn.Open()
-            For Each Sql As String In {"INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION, IMAGENSTR) VALUES ('BEBIDAS', 1, '', 'BEBIDAS', 'bebidas')",
-                                       "INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION, IMAGENSTR) VALUES ('SALIR', 2, '', 'SALIR', 'salir')"}
-                Call New SqlClient.SqlCommand(Sql, Cn).ExecuteNonQuery()
-            Next
-        End Using
+        Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION, IMAGENSTR) VALUES ('BEBIDAS', 1, '', 'BEBIDAS', 'bebidas')")
+        Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION, IMAGENSTR) VALUES ('SALIR', 2, '', 'SALIR', 'salir')")
         Using Bmp As New Bitmap(8, 8)
             Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "salir.png"), Imaging.ImageFormat.Png)
         End Using
