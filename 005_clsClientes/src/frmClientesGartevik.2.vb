@@ -365,7 +365,7 @@ Partial Public Class frmClientesGartevik
                     If IO.File.Exists(archivo) = True Then
                         ' Image.FromFile keeps the file open until the image is disposed, so the
                         ' gallery file stays locked while it is shown.
-                        Img1.Image = Image.FromFile(archivo)
+                        Img1.Image = Image.FromFile(archivo.Replace("\", IO.Path.DirectorySeparatorChar))
 
                     Else
                         Img1.Image = imgNot.Image

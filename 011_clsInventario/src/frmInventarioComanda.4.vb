@@ -143,7 +143,7 @@ Partial Public Class frmInventarioComanda
                     ' AppPath\Imagen\A100.png.
                     Dim sdimg As String = AppPath() & "\Imagen\" & txtTxt1.Texto & ".png"
                     If System.IO.File.Exists(sdimg) Then
-                        Img1.Image = System.Drawing.Image.FromFile(sdimg)
+                        Img1.Image = System.Drawing.Image.FromFile(sdimg.Replace("\", IO.Path.DirectorySeparatorChar))
                     Else
                         Img1.Image = imgNot.Image
                     End If

@@ -199,7 +199,7 @@ Partial Public Class frmInventarioTouch
                     Dim Archivo As String = AppPath() & "\Imagen\" & txtTxt1.Texto & ".png"
                     Dim ArchivoExiste As Boolean = System.IO.File.Exists(Archivo)
                     If ArchivoExiste Then
-                        Img1.Image = Image.FromFile(Archivo)
+                        Img1.Image = Image.FromFile(Archivo.Replace("\", IO.Path.DirectorySeparatorChar))
                     Else
                         Img1.Image = imgNot.Image
                     End If

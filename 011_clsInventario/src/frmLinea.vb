@@ -113,7 +113,7 @@ Public Class frmLinea
             Dim Carpeta As String = AppPath() & "\Imagen\Lineas"
             ' The picture is loaded only when the matching .png exists in Imagen\Lineas.
             If IO.File.Exists(Carpeta & "\" & Me.txtImagen.Texto & ".png") Then
-                Me.Img1.Image = System.Drawing.Image.FromFile(Carpeta & "\" & Me.txtImagen.Texto & ".png")
+                Me.Img1.Image = System.Drawing.Image.FromFile((Carpeta & "\" & Me.txtImagen.Texto & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
 
             SQLConnection.Close()

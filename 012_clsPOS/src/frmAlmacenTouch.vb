@@ -135,7 +135,7 @@ Public Class frmAlmacenTouch
     Private Sub frmAlmacenTouch_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The logo is swapped for Galeria\<Area>.png only when that file exists.
         If IO.File.Exists(modPOS.AppPath() & "\Galeria\" & Area & ".png") Then
-            picEmpresa.Image = Image.FromFile(modPOS.AppPath() & "\Galeria\" & Area & ".png")
+            picEmpresa.Image = Image.FromFile((modPOS.AppPath() & "\Galeria\" & Area & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
         End If
         txtCliente.Texto = Cliente
         txtFecha.Fecha = DameFechaPOS()
@@ -268,7 +268,7 @@ Public Class frmAlmacenTouch
             oBoton(intIndice).Image = Image.FromFile((modPOS.AppPath() & "\salir.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Else
             If IO.File.Exists(modPOS.AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png") Then
-                oBoton(intIndice).Image = Image.FromFile(modPOS.AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png")
+                oBoton(intIndice).Image = Image.FromFile((modPOS.AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         End If
         oBoton(intIndice).TextAlign = ContentAlignment.TopCenter
@@ -287,7 +287,7 @@ Public Class frmAlmacenTouch
     Private Sub TodosBN()
         For i = 0 To UBound(ImagenLinea)
             If IO.File.Exists(modPOS.AppPath() & "\Imagen\Lineas\" & ImagenLinea(i) & "bn.png") Then
-                oBoton(i).Image = Image.FromFile(modPOS.AppPath() & "\Imagen\Lineas\" & ImagenLinea(i) & "bn.png")
+                oBoton(i).Image = Image.FromFile((modPOS.AppPath() & "\Imagen\Lineas\" & ImagenLinea(i) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         Next
     End Sub
@@ -300,7 +300,7 @@ Public Class frmAlmacenTouch
         ' Carga los productos relacionados con la linea
         IconoLinea = "1a"
         If IO.File.Exists(modPOS.AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then
-            oBoton(0).Image = Image.FromFile(modPOS.AppPath() & "\Imagen\Lineas\" & Imagen & ".png")
+            oBoton(0).Image = Image.FromFile((modPOS.AppPath() & "\Imagen\Lineas\" & Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
         End If
         ' Clears the grid, so it must run before CargaAnterior fills it.
         grid.Rows.Clear()
@@ -361,7 +361,7 @@ Public Class frmAlmacenTouch
             If Linea = strTag(Y) Then
                 Dim Imagen As String = ImagenLinea(Y)
                 If IO.File.Exists(modPOS.AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then
-                    oBoton(Y).Image = Image.FromFile(modPOS.AppPath() & "\Imagen\Lineas\" & Imagen & ".png")
+                    oBoton(Y).Image = Image.FromFile((modPOS.AppPath() & "\Imagen\Lineas\" & Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
                 End If
                 Exit For
             End If

@@ -306,7 +306,7 @@ Public Class frmComanda
             oBoton(intIndice).Image = Image.FromFile((AppPath() & "\salir.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Else
             If File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png") Then
-                oBoton(intIndice).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png")
+                oBoton(intIndice).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         End If
         oBoton(intIndice).TextAlign = ContentAlignment.TopCenter
@@ -324,7 +324,7 @@ Public Class frmComanda
         Dim I As Integer = 0
         For I = 0 To UBound(ImagenLinea)
             If File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(I) & "bn.png") Then
-                oBoton(I).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(I) & "bn.png")
+                oBoton(I).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(I) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         Next
     End Sub
@@ -332,7 +332,7 @@ Public Class frmComanda
         IconoLinea = "1a"
 
         If File.Exists(AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then
-            oBoton(0).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & Imagen & ".png")
+            oBoton(0).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
         End If
         grid.Rows.Clear()
 
@@ -428,7 +428,7 @@ Public Class frmComanda
             If Linea = strTag(ixL) Then
                 Dim Imagen As String = ImagenLinea(ixL)
                 If File.Exists(AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then
-                    oBoton(ixL).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & Imagen & ".png")
+                    oBoton(ixL).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
                 End If
                 Exit For
             End If

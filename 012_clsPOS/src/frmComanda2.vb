@@ -319,7 +319,7 @@ Public Class frmComanda2
             oBoton(intIndice).Image = Image.FromFile((AppPath() & "\salir.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Else
             If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png") Then
-                oBoton(intIndice).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png")
+                oBoton(intIndice).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         End If
 
@@ -341,7 +341,7 @@ Public Class frmComanda2
     Private Sub TodosBN()
         For x = 0 To UBound(ImagenLinea)
             If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(x) & "bn.png") Then
-                oBoton(x).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(x) & "bn.png")
+                oBoton(x).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(x) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         Next
     End Sub
@@ -352,7 +352,7 @@ Public Class frmComanda2
     Private Sub CargaVerdura(ByVal Linea As String, Imagen As String)
         IconoLinea = "1a"
         If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then
-            oBoton(0).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & Imagen & ".png")
+            oBoton(0).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
         End If
         grid.Rows.Clear()
         intLeft = Inc
@@ -446,7 +446,7 @@ Public Class frmComanda2
             If Linea = strTag(x) Then
                 Dim strImagen = ImagenLinea(x)
                 If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & strImagen & ".png") Then
-                    oBoton(x).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & strImagen & ".png")
+                    oBoton(x).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & strImagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
                 End If
                 Exit For
 

@@ -94,13 +94,13 @@ Public Class frmExtrasBebidas
             ' The IMAGEN column names a .png under the Imagen folder. An empty name or a missing
             ' file falls back to none.png, so every button gets an image path.
             If Reader("IMAGEN") <> "" Then
-                ImagenPath = modPOS.AppPath & "\Imagen\" & Reader("IMAGEN") & ".png"
+                ImagenPath = (modPOS.AppPath & "\Imagen\" & Reader("IMAGEN") & ".png").Replace("\", IO.Path.DirectorySeparatorChar)
                 ' Dir returns an empty string when the file does not exist.
                 If Dir(ImagenPath) = "" Then
-                    ImagenPath = modPOS.AppPath & "\Imagen\none.png"
+                    ImagenPath = (modPOS.AppPath & "\Imagen\none.png").Replace("\", IO.Path.DirectorySeparatorChar)
                 End If
             Else
-                ImagenPath = modPOS.AppPath & "\Imagen\none.png"
+                ImagenPath = (modPOS.AppPath & "\Imagen\none.png").Replace("\", IO.Path.DirectorySeparatorChar)
             End If
 
             Select Case Extras

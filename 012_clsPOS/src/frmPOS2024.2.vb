@@ -79,7 +79,7 @@ Partial Public Class frmPOS2024
         oBoton(intIndice).Text = strCaption(intIndice)
         ' The "bn.png" variant is the unselected look; the plain ".png" is set on the chosen line.
         If IO.File.Exists(modPOS.AppPath() & "\Imagen\Lineas\" + ImagenLinea(intIndice) + "bn.png") Then
-            oBoton(intIndice).Image = Image.FromFile(modPOS.AppPath() & "\Imagen\Lineas\" + ImagenLinea(intIndice) + "bn.png")
+            oBoton(intIndice).Image = Image.FromFile((modPOS.AppPath() & "\Imagen\Lineas\" + ImagenLinea(intIndice) + "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
         End If
 
         oBoton(intIndice).TextAlign = ContentAlignment.TopCenter
@@ -106,7 +106,7 @@ Partial Public Class frmPOS2024
 
         For i = 0 To UBound(ImagenLinea)
             If IO.File.Exists(modPOS.AppPath() & "\Imagen\Lineas\" + ImagenLinea(i) + "bn.png") Then
-                oBoton(i).Image = Image.FromFile(modPOS.AppPath() & "\Imagen\Lineas\" + ImagenLinea(i) + "bn.png")
+                oBoton(i).Image = Image.FromFile((modPOS.AppPath() & "\Imagen\Lineas\" + ImagenLinea(i) + "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         Next
 
@@ -118,7 +118,7 @@ Partial Public Class frmPOS2024
     Private Sub CargaVerdura(ByVal Linea As String, ByVal Imagen As String)
         If IO.File.Exists(modPOS.AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then
             ' Button 0 is the first line, the one loaded at start, so it shows the selected image.
-            oBoton(0).Image = Image.FromFile(modPOS.AppPath() & "\Imagen\Lineas\" & Imagen & ".png")
+            oBoton(0).Image = Image.FromFile((modPOS.AppPath() & "\Imagen\Lineas\" & Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
         End If
 
         IconoLinea = "1a"

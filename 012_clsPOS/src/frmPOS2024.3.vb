@@ -26,7 +26,7 @@ Partial Public Class frmPOS2024
             If Linea = strTag(I) Then
                 imagen = ImagenLinea(I)
                 If File.Exists(AppPath() & "\Imagen\Lineas\" & imagen & ".png") Then
-                    oBoton(I).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & imagen & ".png")
+                    oBoton(I).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
                     Exit For
                 End If
                 Exit For

@@ -331,7 +331,7 @@ Public Class frmPOSSelrolin
             oBoton(intIndice).Image = Image.FromFile((AppPath() & "\salir.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Else
             If IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png") = True Then
-                oBoton(intIndice).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png")
+                oBoton(intIndice).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         End If
         oBoton(intIndice).TextAlign = ContentAlignment.TopCenter
@@ -354,7 +354,7 @@ Public Class frmPOSSelrolin
         Dim A As Integer
         For A = 0 To UBound(ImagenLinea)
             If IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(A) & "bn.png") = True Then
-                oBoton(A).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(A) & "bn.png")
+                oBoton(A).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(A) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         Next
     End Sub
@@ -365,7 +365,7 @@ Public Class frmPOSSelrolin
     Private Sub CargaVerdura(Linea As String, Imagen As String)
         IconoLinea = "1a"
         If IO.File.Exists(AppPath() & "\Imagen\Lineas\" & Imagen & ".png") = True Then
-            oBoton(0).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & Imagen & ".png")
+            oBoton(0).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
         End If
 
         grid.Rows.Clear()
@@ -451,7 +451,7 @@ Public Class frmPOSSelrolin
             If Me.Linea = strTag(A) Then
                 Dim Imagen As String = ImagenLinea(A)
                 If IO.File.Exists(AppPath() & "\Imagen\Lineas\" & Imagen & ".png") = True Then
-                    oBoton(A).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & Imagen & ".png")
+                    oBoton(A).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
                 End If
                 Exit For
             End If

@@ -21,6 +21,7 @@ Public Class frmPagoTouch2
 
     Private Sub btnAceptar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
         Pago = Val(txtPago.Text)
+        Cambio = Pago - Total
         Direccion = txtDireccion.Text
         Imprimir = chkImprimir.Checked
         Ok = True

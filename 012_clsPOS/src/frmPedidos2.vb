@@ -154,7 +154,7 @@ Public Class frmPedidos2
             oBoton(intIndice).Image = Image.FromFile((AppPath() & "\salir.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Else
             If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png") Then
-                oBoton(intIndice).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png")
+                oBoton(intIndice).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         End If
         oBoton(intIndice).TextAlign = ContentAlignment.TopCenter : oBoton(intIndice).BackColor = Color.White
@@ -177,7 +177,7 @@ Public Class frmPedidos2
         Dim c As Integer = 0
         For c = 0 To UBound(ImagenLinea)
             If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(c) & "bn.png") Then
-                oBoton(c).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(c) & "bn.png")
+                oBoton(c).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(c) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         Next
     End Sub
@@ -189,7 +189,7 @@ Public Class frmPedidos2
         Dim r As Object
         IconoLinea = "1a"
         If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then
-            oBoton(0).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & Imagen & ".png")
+            oBoton(0).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
         End If
         grid.Rows.Clear()
 
@@ -297,7 +297,7 @@ Public Class frmPedidos2
         For x = 0 To UBound(ImagenLinea)
             If Linea = strTag(x) Then
                 NomImagen = ImagenLinea(x)
-                If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & NomImagen & ".png") Then oBoton(x).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & NomImagen & ".png")
+                If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & NomImagen & ".png") Then oBoton(x).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & NomImagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
                 Exit For
 
             End If

@@ -266,7 +266,7 @@ Public Class frmPosTouch
             oBoton(intIndice).Image = Image.FromFile((AppPath() & "\Imagen\salir.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Else
             If IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png") Then
-                oBoton(intIndice).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png")
+                oBoton(intIndice).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         End If
 
@@ -286,7 +286,7 @@ Public Class frmPosTouch
     Private Sub TodosBN()
         For D As Integer = 0 To UBound(ImagenLinea)
             If IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(D) & "bn.png") Then
-                oBoton(D).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(D) & "bn.png")
+                oBoton(D).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(D) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         Next
     End Sub
@@ -297,7 +297,7 @@ Public Class frmPosTouch
     Private Sub CargaVerdura(ByVal Linea As String, ByVal Imagen As String)
         IconoLinea = Linea
         If IO.File.Exists(AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then
-            oBoton(0).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & Imagen & ".png")
+            oBoton(0).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
         End If
         grid.Rows.Clear()
         ' BotonProductos needs intLeft at the left margin before the first button.
@@ -362,7 +362,7 @@ Public Class frmPosTouch
             If Linea = strTag(Ind) Then
                 IconoLineaNueva = ImagenLinea(Ind)
                 If IO.File.Exists(AppPath() & "\Imagen\Lineas\" & IconoLineaNueva & ".png") Then
-                    oBoton(Ind).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & IconoLineaNueva & ".png")
+                    oBoton(Ind).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & IconoLineaNueva & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
                 End If
                 Exit For
             End If

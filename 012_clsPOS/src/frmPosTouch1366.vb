@@ -103,7 +103,7 @@ CicloAgrupar:
         grid.Item(0, grid.Rows.Count - 1).Value = Descripcion
         grid.Rows(grid.Rows.Count - 1).DefaultCellStyle.ForeColor = Color.Black
         ' Image.FromFile keeps the file locked for as long as the image lives in the grid cell.
-        DataImgRenglon0 = Image.FromFile(Imagen)
+        DataImgRenglon0 = Image.FromFile(Imagen.Replace("\", IO.Path.DirectorySeparatorChar))
         grid.Item(1, grid.Rows.Count - 1).Value = DataImgRenglon0
         grid.Columns(1).Visible = True
         ' Second row of the pair: "qty x price = amount" in red, with a small image so the image
@@ -111,7 +111,7 @@ CicloAgrupar:
         grid.Rows.Add()
         grid.Item(0, grid.Rows.Count - 1).Value = Cant & " x " & Format(Precio, "#,##0.00") & " = " & Format(Cant * Precio, "#,##0.00")
         grid.Rows(grid.Rows.Count - 1).DefaultCellStyle.ForeColor = Color.Red
-        DataImgRenglon2 = Image.FromFile("c:\RenreRo.net\8x8.png")
+        DataImgRenglon2 = Image.FromFile((AppPath() & "\8x8.png").Replace("\", IO.Path.DirectorySeparatorChar))
         grid.Item(1, grid.Rows.Count - 1).Value = DataImgRenglon2
 
 
@@ -251,7 +251,7 @@ Final:
         If strTag(intIndice) = "SALIR" Then
             oBoton(intIndice).Image = Image.FromFile((AppPath() & "\Imagen\salir.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Else
-            If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png") Then oBoton(intIndice).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png")
+            If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png") Then oBoton(intIndice).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
         End If
         oBoton(intIndice).TextAlign = ContentAlignment.TopCenter
         oBoton(intIndice).BackColor = Color.White
@@ -268,7 +268,7 @@ Final:
     ''' </summary>
     Private Sub TodosBN()
         For Contador As Integer = 0 To UBound(ImagenLinea)
-            If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(Contador) & "bn.png") Then oBoton(Contador).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(Contador) & "bn.png")
+            If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(Contador) & "bn.png") Then oBoton(Contador).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(Contador) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Next
     End Sub
     ''' <summary>
@@ -279,7 +279,7 @@ Final:
 
         IconoLinea = Imagen
         ' Only Load calls this, and always with the first line, so button 0 gets its color icon.
-        If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & IconoLinea & ".png") Then oBoton(0).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & IconoLinea & ".png")
+        If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & IconoLinea & ".png") Then oBoton(0).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & IconoLinea & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
         grid.Rows.Clear()
         intLeft = Inc
 
@@ -348,7 +348,7 @@ Final:
         For Contador As Integer = 0 To UBound(ImagenLinea)
             If Linea = strTag(Contador) Then
                 Imagen = ImagenLinea(Contador)
-                If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then oBoton(Contador).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & Imagen & ".png")
+                If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then oBoton(Contador).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
                 Exit For
             End If
         Next

@@ -285,7 +285,7 @@ Public Class frmPosTouch2
             oBoton(intIndice).Image = Drawing.Image.FromFile((AppPath() & "\Imagen\salir.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Else
             If File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png") Then
-                oBoton(intIndice).Image = Drawing.Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png")
+                oBoton(intIndice).Image = Drawing.Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         End If
         oBoton(intIndice).TextAlign = ContentAlignment.TopCenter
@@ -299,7 +299,7 @@ Public Class frmPosTouch2
     Private Sub TodosBN()
         For i As Integer = 0 To UBound(ImagenLinea)
             If File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(i) & "bn.png") Then
-                oBoton(i).Image = Drawing.Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(i) & "bn.png")
+                oBoton(i).Image = Drawing.Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(i) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         Next
     End Sub
@@ -310,7 +310,7 @@ Public Class frmPosTouch2
     Private Sub CargaVerdura(ByVal Linea As String, ByVal Imagen As String)
         IconoLinea = Linea
         ' Only oBoton(0) is highlighted, because this runs for the first line.
-        If File.Exists(AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then oBoton(0).Image = Drawing.Image.FromFile(AppPath() & "\Imagen\Lineas\" & Imagen & ".png")
+        If File.Exists(AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then oBoton(0).Image = Drawing.Image.FromFile((AppPath() & "\Imagen\Lineas\" & Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
         grid.Rows.Clear()
         ' intLeft is reset for the product grid; BotonProductos only resets it when it starts a
         ' new row.
@@ -383,7 +383,7 @@ Public Class frmPosTouch2
         For j As Integer = 0 To UBound(ImagenLinea)
             If Linea = strTag(j) Then
                 Dim Imagen As String = ImagenLinea(j)
-                If File.Exists(AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then oBoton(j).Image = Drawing.Image.FromFile(AppPath() & "\Imagen\Lineas\" & Imagen & ".png")
+                If File.Exists(AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then oBoton(j).Image = Drawing.Image.FromFile((AppPath() & "\Imagen\Lineas\" & Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
                 GoTo hayboton
             End If
         Next

@@ -37,7 +37,7 @@ Public Class frmPrecioSimple
         ' overwritten again at the end of Load.
         txtNumeros.Text = "1"
         ' Image.FromFile keeps the file open while the image is in use.
-        If System.IO.File.Exists(Imagen) Then Me.picImagen.Image = Image.FromFile(Imagen)
+        If System.IO.File.Exists(Imagen) Then Me.picImagen.Image = Image.FromFile(Imagen.Replace("\", IO.Path.DirectorySeparatorChar))
         ' The running total uses level 1 until a level is picked, and picking one closes the form.
         Precio = Precio1
         btnPrecio1.Text = Format(Precio1, "#,##0.00")

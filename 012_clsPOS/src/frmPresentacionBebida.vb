@@ -30,12 +30,12 @@ Public Class frmPresentacionBebida
             ' Slots count from 1. Rows after the sixth match no Case and are not shown.
             I += 1
             If R.Item("IMAGEN") <> "" Then
-                file = AppPath() & "\Imagen\" & R.Item("IMAGEN") & ".png"
+                file = (AppPath() & "\Imagen\" & R.Item("IMAGEN") & ".png").Replace("\", IO.Path.DirectorySeparatorChar)
                 ' Dir returns an empty string when the file does not exist, so a missing picture
                 ' falls back to none.png.
-                If Dir(file, FileAttribute.Normal) = "" Then file = AppPath() & "\Imagen\none.png"
+                If Dir(file, FileAttribute.Normal) = "" Then file = (AppPath() & "\Imagen\none.png").Replace("\", IO.Path.DirectorySeparatorChar)
             Else
-                file = AppPath() & "\Imagen\none.png"
+                file = (AppPath() & "\Imagen\none.png").Replace("\", IO.Path.DirectorySeparatorChar)
             End If
 
             Select Case I

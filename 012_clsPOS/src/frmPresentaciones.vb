@@ -129,7 +129,7 @@ Public Class frmPresentaciones
         oBotonInv(intIndice).Text = Catalogo(intIndice).Descripción
         ' The index stored in Tag is how EventoInv finds the Catalogo entry again.
         oBotonInv(intIndice).Tag = intIndice
-        oBotonInv(intIndice).Image = Image.FromFile(strIcono)
+        oBotonInv(intIndice).Image = Image.FromFile(strIcono.Replace("\", IO.Path.DirectorySeparatorChar))
         oBotonInv(intIndice).ImageAlign = ContentAlignment.TopCenter
         oBotonInv(intIndice).TextAlign = ContentAlignment.BottomCenter
         oBotonInv(intIndice).Visible = True

@@ -41,11 +41,11 @@ Public Class frmPresentacionesSelrolin
 
             Dim Imagen As String
             If row("IMAGEN") <> "" Then
-                Imagen = AppPath() & "\Imagen\" & row("IMAGEN") & ".png"
+                Imagen = (AppPath() & "\Imagen\" & row("IMAGEN") & ".png").Replace("\", IO.Path.DirectorySeparatorChar)
                 ' A name with no matching file falls back to none.png.
-                If Dir(Imagen) = "" Then Imagen = AppPath() & "\Imagen\none.png"
+                If Dir(Imagen) = "" Then Imagen = (AppPath() & "\Imagen\none.png").Replace("\", IO.Path.DirectorySeparatorChar)
             Else
-                Imagen = AppPath() & "\Imagen\none.png"
+                Imagen = (AppPath() & "\Imagen\none.png").Replace("\", IO.Path.DirectorySeparatorChar)
             End If
 
             Select Case x

@@ -49,12 +49,12 @@ Public Class frmPresentacionesVerdura
             ' A missing image name or a missing file both fall back to none.png. If none.png is
             ' also absent, Image.FromFile throws and the form does not finish loading.
             If Dc("IMAGEN") <> "" Then
-                Imagen = AppPath() & "\Imagen\" & Dc("IMAGEN") & ".png"
+                Imagen = (AppPath() & "\Imagen\" & Dc("IMAGEN") & ".png").Replace("\", IO.Path.DirectorySeparatorChar)
                 If Dir(Imagen) = "" Then
-                    Imagen = AppPath() & "\Imagen\" & "none.png"
+                    Imagen = (AppPath() & "\Imagen\" & "none.png").Replace("\", IO.Path.DirectorySeparatorChar)
                 End If
             Else
-                Imagen = AppPath() & "\Imagen\" & "none.png"
+                Imagen = (AppPath() & "\Imagen\" & "none.png").Replace("\", IO.Path.DirectorySeparatorChar)
             End If
             ' Rows after the sixth match no case and are not shown.
             Select Case Registro

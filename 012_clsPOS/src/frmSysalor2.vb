@@ -188,7 +188,7 @@ Public Class frmSysalor2
             oBoton(intIndice).Image = Drawing.Image.FromFile((AppPath() & "\salir.png").Replace("\", IO.Path.DirectorySeparatorChar))
         Else
             If File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png") Then
-                oBoton(intIndice).Image = System.Drawing.Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png")
+                oBoton(intIndice).Image = System.Drawing.Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(intIndice) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
 
         End If
@@ -204,7 +204,7 @@ Public Class frmSysalor2
     Private Sub TodosBN()
         For i As Integer = 0 To UBound(ImagenLinea)
             If File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(i) & "bn.png") Then
-                oBoton(i).Image = System.Drawing.Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(i) & "bn.png")
+                oBoton(i).Image = System.Drawing.Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(i) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         Next
     End Sub
@@ -213,7 +213,7 @@ Public Class frmSysalor2
         IconoLinea = "1a"
 
         If File.Exists(AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then
-            oBoton(0).Image = System.Drawing.Image.FromFile(AppPath() & "\Imagen\Lineas\" & Imagen & ".png")
+            oBoton(0).Image = System.Drawing.Image.FromFile((AppPath() & "\Imagen\Lineas\" & Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
         End If
         grid.Rows.Clear()
         intLeft = Inc
@@ -288,7 +288,7 @@ Public Class frmSysalor2
             If Linea = strTag(i) Then
                 Icono = ImagenLinea(i)
                 If File.Exists(AppPath() & "\Imagen\Lineas\" & Icono & ".png") Then
-                    oBoton(i).Image = System.Drawing.Image.FromFile(AppPath() & "\Imagen\Lineas\" & Icono & ".png")
+                    oBoton(i).Image = System.Drawing.Image.FromFile((AppPath() & "\Imagen\Lineas\" & Icono & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
                 End If
                 Exit For
             End If

@@ -50,11 +50,11 @@ Public Class frmTicket
         End Select
 
 
-        If IO.File.Exists("C:\RenreRo.net\Logo.jpg") Then
+        If IO.File.Exists(AppPath() & "\Logo.jpg") Then
             ' Image.FromFile keeps the file locked until the image is disposed. Copying it into a
             ' new Bitmap and disposing the original frees Logo.jpg, so btnCargar can later replace
             ' it.
-            Using logoActual As Image = Image.FromFile("C:\RenreRo.net\Logo.jpg")
+            Using logoActual As Image = Image.FromFile((AppPath() & "\Logo.jpg").Replace("\", IO.Path.DirectorySeparatorChar))
                 img1.Image = New Bitmap(logoActual)
             End Using
         End If
@@ -122,11 +122,11 @@ Public Class frmTicket
 
             ' File.Copy without the overwrite flag throws if the target exists, so any old logo is
             ' deleted first.
-            If System.IO.File.Exists("C:\RenreRo.net\Logo.jpg") Then
-                System.IO.File.Delete("C:\RenreRo.net\Logo.jpg")
+            If System.IO.File.Exists(AppPath() & "\Logo.jpg") Then
+                System.IO.File.Delete(AppPath() & "\Logo.jpg")
             End If
 
-            System.IO.File.Copy(logo, "C:\RenreRo.net\Logo.jpg")
+            System.IO.File.Copy(logo, AppPath() & "\Logo.jpg")
 
         Catch ex As Exception
             Mensaje.Mensaje(ex.Message, "", True, False, True)

@@ -23,8 +23,6 @@ Public Class clsReportesInve
                 Forma = New frmPrecios
             Case "PROMEDIO"
                 Forma = New frmPromedio
-            Case "KARDEX"
-                Forma = New frmKardex
             Case "SINVENTA"
                 Forma = New frmDiasSinVenta
             Case "SURTIR"

@@ -44,6 +44,40 @@ Public Class frmListadoAnalisisCostos
         btnImprimir.Enabled = True
     End Sub
 
+    ' Load: the price and order choices and the lines of INVENTARIO, as frmUtilidades fills its own.
+    Private Sub frmListadoAnalisisCostos_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        For i As Integer = 1 To 8
+            ComboBox1.Items.Add("PRECIO" & i)
+        Next
+        ComboBox1.SelectedIndex = 0
+        cboOrdenado.Items.AddRange(New Object() {"CODIGO", "DESCRIPCION"})
+        cboOrdenado.SelectedIndex = 1
+        lstLineas.Items.AddRange(Distintos("LINEA"))
+    End Sub
+
+    ' The brand refresh: the brands of INVENTARIO, the typed one chosen again, as frmUtilidades refreshes its own.
+    Private Sub btnRefreshMarca_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefreshMarca.Click
+        Dim Marca As String = cboMarca.Text
+        cboMarca.Items.Clear()
+        cboMarca.Items.AddRange(Distintos("MARCA"))
+        If cboMarca.Items.Count > 0 Then cboMarca.SelectedIndex = 0
+        BuscaEnCombo(cboMarca, Marca)
+    End Sub
+
+    ' The values of a column of INVENTARIO, once each, nulls left out.
+    Private Function Distintos(ByVal Campo As String) As Object()
+        Dim Conexion As New clsConexiones.clsConexiones
+        Dim Cn As New SqlClient.SqlConnection
+        If Not Conexion.Conexion(Cn) Then
+            MsgBox("No se pudo establecer conexión")
+            Return New Object() {}
+        End If
+        Dim Tabla As New DataTable
+        Call New SqlClient.SqlDataAdapter("SELECT DISTINCT(" & Campo & ") FROM INVENTARIO WHERE " & Campo & " IS NOT NULL ORDER BY " & Campo, Cn).Fill(Tabla)
+        Cn.Close()
+        Return (From Renglon As DataRow In Tabla.Rows Select Renglon(0)).ToArray()
+    End Function
+
     Private Sub btnCerrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCerrar.Click
         Me.Close()
     End Sub

@@ -238,7 +238,7 @@ Calar:
     Private Sub DrawImage()
 
 
-        Dim Image As Image = Image.FromFile(AppPath() & "\Logo.jpg")
+        Dim Image As Image = Image.FromFile((AppPath() & "\Logo.jpg").Replace("\", IO.Path.DirectorySeparatorChar))
         Dim LeftCM As Integer = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "XLOGO", 0)
 
         ' The logo is drawn at a quarter of its pixel size, e.g. 400x200 becomes 100x50, offset
@@ -252,7 +252,7 @@ Calar:
 
     Private Sub DrawPie58()
 
-        Dim Image As Image = Image.FromFile(AppPath() & "\LogoPie.jpg")
+        Dim Image As Image = Image.FromFile((AppPath() & "\LogoPie.jpg").Replace("\", IO.Path.DirectorySeparatorChar))
         Dim TopCM As Integer = Int(MargenSuperior)
 
         Dim DestinationRectangle As Rectangle = New Rectangle(2, TopCM, Image.Width / 4, Image.Height / 4)
@@ -266,7 +266,7 @@ Calar:
 
     Private Sub DrawPie()
 
-        Dim Image As Image = Image.FromFile(AppPath() & "\LogoPie.jpg")
+        Dim Image As Image = Image.FromFile((AppPath() & "\LogoPie.jpg").Replace("\", IO.Path.DirectorySeparatorChar))
         Dim TopCM As Integer = Int(MargenSuperior)
 
         Dim DestinationRectangle As Rectangle = New Rectangle(10, TopCM, Image.Width / 4, Image.Height / 4)

@@ -14,6 +14,7 @@ Public Class CortesTests
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CAJA", "1")
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "QUANOLIA", "0")
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ALTALIX", "0")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "IMPRESORAPOS", "TICKETS")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -84,7 +85,6 @@ Public Class CortesTests
     <Fact>
     Public Sub CorteY2019_TotalizaLasVentasYAlImprimirGrabaElCorte()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "True")
-        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "IMPRESORAPOS", "TICKETS")
         Base.Escalar("INSERT INTO CORTEZ (FECHA, CAJA, TIPO, MONTO) VALUES ('20260101', 1, 'Z', 0)") ' an earlier cut
         Base.Escalar("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, IDCORTEZ, TIPO, USUARIO) VALUES (7, '" & Hoy & "', 1, 'A', 300, 0, 'POS', 'ADMIN')")
         Base.Escalar("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, IDCORTEZ, TIPO, USUARIO) VALUES (8, '" & Hoy & "', 1, 'A', 200, 0, 'POS', 'ADMIN')")
@@ -176,7 +176,6 @@ Public Class CortesTests
     <Fact>
     Public Sub CorteZ2019_SumaLosCortesYDelDiaYAlImprimirGrabaElCierre()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "True")
-        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "IMPRESORAPOS", "TICKETS")
         For Each Y As String In {"1, 7, 300", "2, 8, 200"}
             Dim v() As String = Y.Split(","c)
             Base.Escalar("INSERT INTO CORTEZ (FECHA, HORA, USUARIO, CAJA, FOLIOINI, FOLIOFIN, TIPO, MONTO) VALUES ('" & Hoy & "', '10:00:00', 'ADMIN', 1, " & v(1) & ", " & v(1) & ", 'Y', " & v(2) & ")")
