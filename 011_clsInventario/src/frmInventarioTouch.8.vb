@@ -479,7 +479,7 @@ Partial Public Class frmInventarioTouch
         If buscar.FileName <> "" Then
             Dim Archivo As String = buscar.FileName
             ' Image.FromFile keeps the file open for as long as the Image lives.
-            Img1.Image = Image.FromFile(Archivo)
+            Img1.Image = Image.FromFile(Archivo.Replace("\", IO.Path.DirectorySeparatorChar))
             Archivo = IO.Path.GetFileName(Archivo)
             Archivo = Mid(Archivo, 1, Len(Archivo) - 4)
             txtTxt1.Texto = Archivo
