@@ -1,0 +1,93 @@
+Imports Xunit
+
+' Venta táctil (Punto de Venta › Venta táctil, clsPOS.PosTouch) with the Conf.ini flags TOUCH1366 (frmPosTouch1366)
+' and TOUCH2018 (frmPosTouch2).
+Public Class VentaTactilTests
+    Implements IDisposable
+
+    Private ReadOnly Base As New BaseDePrueba
+
+    Public Sub New()
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "USUARIO", "ADMIN")
+        For Each Clave As String In {"SYSALOR2", "COMANDA", "TOUCH1366", "TOUCH2018", "AGRUPAR", "BASCULA", "IMPRIME2020", "REDONDEO50", "REDONDEO100"}
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", Clave, "False")
+        Next
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "COLUMNAS", "8")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "RENGLONES", "5")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PANELBOTONES", "80")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PANELLATERAL", "258")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+            F.Close()
+        Next
+    End Sub
+
+    Private Shared Function Control(Of T As Windows.Forms.Control)(ByVal f As Form, ByVal nombre As String) As T
+        Return DirectCast(f.Controls.Find(nombre, True)(0), T)
+    End Function
+
+    ' Issue 51 item 2: with TOUCH1366 a touched product opens frmPrecioSimple, whose price button runs Mete with the
+    ' product's picture Imagen\<TXTLIBRE1>.png and 8x8.png beside the program (Mete read them through "\" and
+    ' c:\RenreRo.net, and the sale could not go on); the sale is saved with its change.
+    <Fact>
+    Public Sub Touch1366_ElProductoTocadoSeVendeConSuCambio()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TOUCH1366", "True")
+        Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN) VALUES ('FRUTAS', 1, 'frutas')")
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO, LINEA, NUMLIBRE1, TXTLIBRE1) VALUES ('MANZ01', 'MANZANA ROJA', 'PZA', 18, 'A', 'P', 'FRUTAS', 1, 'manzana')")
+        IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", "Lineas"))
+        For Each Nombre As String In {"manzana", "Lineas/frutas", "Lineas/frutasbn"}
+            Using Bmp As New Bitmap(8, 8)
+                Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", Nombre & ".png"), Imaging.ImageFormat.Png)
+            End Using
+        Next
+        Call New Global.clsPOS.clsPOS().PosTouch()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmPosTouch1366)().Single()
+        ' The price window: 2 pieces at its first price; then the payment window (its boxes unnamed: payment first): 50, Aceptar.
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each P As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmPrecioSimple)().ToList()
+                                           Control(Of TextBox)(P, "txtNumeros").Text = "2"
+                                           Control(Of Button)(P, "btnPrecio1").PerformClick()
+                                       Next
+                                       For Each P As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmPagoSysalor)().ToList()
+                                           P.Controls.OfType(Of TextBox)().First().Text = "50"
+                                           DirectCast(P.AcceptButton, Button).PerformClick()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Dim Producto = Control(Of Panel)(f, "PanelTodos").Controls.OfType(Of Global.btnPedidos2.btnPedidos2)().Single()
+            Producto.Controls.OfType(Of Button)().Single().PerformClick()
+            Control(Of Button)(f, "btnCobrar").PerformClick()
+        End Using
+        Assert.Equal(36.0, CDbl(Base.Escalar("SELECT TOTAL FROM CABEZAS")), 2)
+        Assert.Equal(14.0, CDbl(Base.Escalar("SELECT CAMBIO FROM CABEZAS")), 2)
+    End Sub
+
+    ' Issue 51 item 3: with TOUCH2018 the payment window (frmPagoTouch2) gives the change, which the sale saves (it
+    ' never set Cambio, so a sale of 135 paid with 150 saved 0).
+    <Fact>
+    Public Sub Touch2018_GrabaElCambioDelPago()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TOUCH2018", "True")
+        Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN) VALUES ('FRUTAS', 1, 'frutas')")
+        Call New Global.clsPOS.clsPOS().PosTouch()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmPosTouch2)().Single()
+        f.Mete("PLATKG", "PLATANO KG", 3, 25)
+        f.Mete("LECH01", "LECHE ENTERA", 2, 30)
+        ' The payment window (its boxes unnamed: payment first): 150, Imprimir (IMPRIME2020 off prints nothing), Aceptar.
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each P As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmPagoTouch2)().ToList()
+                                           P.Controls.OfType(Of TextBox)().First().Text = "150"
+                                           P.Controls.OfType(Of CheckBox)().Single().Checked = True
+                                           DirectCast(P.AcceptButton, Button).PerformClick()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Control(Of Button)(f, "btnCobrar").PerformClick()
+        End Using
+        Assert.Equal(135.0, CDbl(Base.Escalar("SELECT TOTAL FROM CABEZAS")), 2)
+        Assert.Equal(15.0, CDbl(Base.Escalar("SELECT CAMBIO FROM CABEZAS")), 2)
+    End Sub
+End Class
