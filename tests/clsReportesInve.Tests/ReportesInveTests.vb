@@ -13,6 +13,9 @@ Public Class ReportesInveTests
             ' Two products: 2 drills at an average cost of 116 with IVA 16, 10 bits at 11.6, no IVA.
             Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO, LINEA, MARCA, PROVEEDOR, UMEDIDA, P_IVA, P_IEPS, EXISTENCIA, COSTO_PROM, ULT_COSTO, CTO_PIVOTE, PRECIO1, PRECIO2, STATUS) VALUES ('TAL-1', 'TALADRO', 'I', 'HERR', 'ACME', 'PRV1', 'PZA', 16, 0, 2, 116, 116, 116, 200, 190, 'A')")
             Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO, LINEA, MARCA, PROVEEDOR, UMEDIDA, P_IVA, P_IEPS, EXISTENCIA, COSTO_PROM, ULT_COSTO, CTO_PIVOTE, PRECIO1, PRECIO2, STATUS) VALUES ('BRO-1', 'BROCA', 'I', 'HERR', 'ACME', 'PRV1', 'PZA', 0, 0, 10, 11.6, 11.6, 11.6, 20, 18, 'A')")
+            ' Another supplier's hammer of the same line and another brand, and paint of another line and the same brand.
+            Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO, LINEA, MARCA, PROVEEDOR, UMEDIDA, P_IVA, P_IEPS, EXISTENCIA, COSTO_PROM, ULT_COSTO, CTO_PIVOTE, PRECIO1, PRECIO2, STATUS) VALUES ('MAR-1', 'MARTILLO', 'I', 'HERR', 'TRUPER', 'PRV2', 'PZA', 0, 0, 1, 50, 50, 50, 90, 80, 'A')")
+            Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO, LINEA, MARCA, PROVEEDOR, UMEDIDA, P_IVA, P_IEPS, EXISTENCIA, COSTO_PROM, ULT_COSTO, CTO_PIVOTE, PRECIO1, PRECIO2, STATUS) VALUES ('PIN-1', 'PINTURA', 'I', 'PINT', 'ACME', 'PRV2', 'PZA', 0, 0, 1, 100, 100, 100, 160, 150, 'A')")
             Base.Escalar("INSERT INTO MINV (TD, DOCUMENTO, FOLIO_DOCTO, CODIGO, CANTIDAD, COSTO, PRECIO, FECHA, AFECTA_INV) VALUES ('ENT', 'ENT', 1, 'TAL-1', 3, 116, 0, '" & Today.ToString("yyyy-MM-dd") & "', 1)")
             Base.Escalar("INSERT INTO MINV (TD, DOCUMENTO, FOLIO_DOCTO, CODIGO, CANTIDAD, COSTO, PRECIO, FECHA, AFECTA_INV) VALUES ('REM', 'REM', 1, 'TAL-1', -1, 116, 200, '" & Today.ToString("yyyy-MM-dd") & "', 1)")
         End If
@@ -80,6 +83,21 @@ Public Class ReportesInveTests
             Assert.Equal(116.0, CDbl(Taladro.Cells("COSTO").Value))
             Assert.Equal(200.0, CDbl(Taladro.Cells("PRECIO").Value))
             Assert.Equal(72.41, CDbl(Taladro.Cells("%UTIL").Value))
+        End Using
+    End Sub
+
+    ' 018.10: the line picked, the brand picked after the refresh and PRECIO2 filter and price the listing.
+    <Fact>
+    Public Sub AnalisisDeCostos_LineaMarcaYPrecioElegidos()
+        Using F = Abre("ANALISISCOSTOS")
+            C(Of ListBox)(F, "lstLineas").SelectedItem = "HERR"
+            C(Of Button)(F, "btnRefreshMarca").PerformClick()
+            C(Of ComboBox)(F, "cboMarca").SelectedItem = "ACME"
+            C(Of ComboBox)(F, "ComboBox1").SelectedItem = "PRECIO2"
+            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnRefresh").PerformClick())
+            Dim Grid = C(Of DataGridView)(F, "grid")
+            Assert.Equal({"BRO-1", "TAL-1"}, Filas(Grid).Select(Function(r) CStr(r.Cells("CODIGO").Value)).ToArray())
+            Assert.Equal({18.0, 190.0}, Filas(Grid).Select(Function(r) CDbl(r.Cells("PRECIO").Value)).ToArray())
         End Using
     End Sub
 
