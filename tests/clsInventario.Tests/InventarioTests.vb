@@ -135,7 +135,7 @@ Public Class InventarioTests
             Assert.Equal(1, Grid.Rows.Count)
             Assert.Equal("M-1", Grid.Rows(0).Cells("CODIGO").Value)
             Dim Reportes = C(Of TreeView)(F, "TreeView1").Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Reportes")
-            Assert.Equal(13, Reportes.Nodes.Count)
+            Assert.Equal(12, Reportes.Nodes.Count)
             ' 011.14: the expiry node opens the catalogue's own expiry report.
             C(Of TreeView)(F, "TreeView1").SelectedNode = Reportes.Nodes.Cast(Of TreeNode).First(Function(n) CStr(n.Tag) = "CADUCIDAD")
             F.GetType().GetMethod("TreeView1_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {F, EventArgs.Empty})
