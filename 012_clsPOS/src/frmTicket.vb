@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Settings form for the receipt. Texts and options load from and save to DatosTicket.ini in the
-''' application folder, the paper width shown on load comes from Conf.ini, and the logo is kept at a
-''' fixed path.
+''' application folder, the paper width shown on load comes from Conf.ini, and the logo is kept beside
+''' the program as Logo.jpg, where the tickets read it.
 ''' </summary>
 Public Class frmTicket
 
