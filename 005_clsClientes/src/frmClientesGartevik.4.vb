@@ -431,7 +431,7 @@ Partial Public Class frmClientesGartevik
         Dim Ruta As String = oFile.FileName
 
         ' Image.FromFile keeps the file locked for as long as the image is in use.
-        Me.Img1.Image = Image.FromFile(Ruta)
+        Me.Img1.Image = Image.FromFile(Ruta.Replace("\", IO.Path.DirectorySeparatorChar))
 
         Ruta = System.IO.Path.GetFileName(Ruta)
         ' Dropping the last four characters removes the ".png" extension, so "logo.png" becomes

@@ -627,7 +627,7 @@ Partial Public Class frmInventarioComanda
             Dim Archivo As String = Dialogo.FileName
             ' Image.FromFile keeps the file open while the image is in use. A name that does not
             ' exist throws here, because the dialog does not check for it.
-            Img1.Image = Image.FromFile(Archivo)
+            Img1.Image = Image.FromFile(Archivo.Replace("\", IO.Path.DirectorySeparatorChar))
             Archivo = Path.GetFileName(Archivo)
             Archivo = Mid(Archivo, 1, Len(Archivo) - 4)
             txtTxt1.Texto = Archivo
