@@ -186,6 +186,18 @@ Public Class MovCajaYMenuTests
         Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmPedidos2)().Single()
         Assert.NotNull(Control(Of Panel)(f, "panelTop").Controls.OfType(Of Button)().Single(Function(b) CStr(b.Tag) = "SALIR").Image)
     End Sub
+    ' Issue 51: a line's picture Imagen/Lineas/<IMAGENSTR>bn.png shows on Pedidos' line bar (its path with "\" ended the Load).
+    <Fact>
+    Public Sub Pedidos_LaLineaMuestraSuImagen()
+        Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION, IMAGENSTR) VALUES ('BEBIDAS', 1, '', 'BEBIDAS', 'bebidas')")
+        IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", "Lineas"))
+        Using Bmp As New Bitmap(8, 8)
+            Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", "Lineas", "bebidasbn.png"), Imaging.ImageFormat.Png)
+        End Using
+        Call New Global.clsPOS.clsPOS().Pedidos()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmPedidos2)().Single()
+        Assert.NotNull(Control(Of Panel)(f, "panelTop").Controls.OfType(Of Button)().Single(Function(b) CStr(b.Tag) = "BEBIDAS").Image)
+    End Sub
     ' 012.5: Gartevik (Punto de Venta › Gartevik, clsPOS.Gartevik) shows an area's active sellers with their pictures
     ' (VENDEDORES.IMAGEN, else Galeria\none.png beside the program).
     <Fact>
