@@ -24,7 +24,7 @@ Public Class frmLinea
         ' FileName stays empty when the dialog is cancelled.
         If OpenFD.FileName <> "" Then
             Dim Archivo As String = OpenFD.FileName
-            Me.Img1.Image = System.Drawing.Image.FromFile(Archivo)
+            Me.Img1.Image = System.Drawing.Image.FromFile(Archivo.Replace("\", IO.Path.DirectorySeparatorChar))
             Archivo = System.IO.Path.GetFileName(Archivo)
             ' Drops the last four characters, the extension, so "Bebidas.png" is stored as
             ' "Bebidas". Load adds ".png" back.
