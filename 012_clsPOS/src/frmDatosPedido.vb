@@ -22,6 +22,15 @@ Public Class frmDatosPedido
         Direccion = txtDireccion.Text
         Observaciones = txtObservaciones.Text
         TipoNota = txtTipoNota.Text
+        ' The order's payment row, shaped as the screens' own (frmSysalor2.btnCobrar_Click).
+        dtIng = New DataTable("INGRESOS")
+        dtIng.Columns.Add("TIPO")
+        dtIng.Columns.Add("CONCEPTO")
+        dtIng.Columns.Add("REFERENCIA")
+        dtIng.Columns.Add("CANTIDAD", Type.GetType("System.Double"))
+        dtIng.Columns.Add("IMPORTE", Type.GetType("System.Double"))
+        dtIng.Columns.Add("STATUS")
+        dtIng.Rows.Add("I", "EFECT", Referencia, TotalaPagar, TotalaPagar, "A")
         Ok = True
         Me.Close()
     End Sub

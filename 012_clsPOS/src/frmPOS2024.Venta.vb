@@ -236,7 +236,7 @@ Partial Public Class frmPOS2024
         txtID.Texto = ""
         txtCliente.Texto = "MOSTR"
         DatosCliente()
-        btnImprimir.Visible = True
+        btnImprimir.Visible = False
         Grid.Enabled = True
         txtCodigo.Enabled = True
     End Sub

@@ -1119,6 +1119,7 @@ Public Class frmPOSSelrolin
         If IDNota > 0 Then
             GrabaFolio()
             NuevaNota()
+            DameFolio()
         End If
         GrabarAbierta = IDNota
     End Function
@@ -1314,6 +1315,7 @@ Public Class frmPOSSelrolin
             PrintSysalor.Print()
             GrabaFolio()
             NuevaNota()
+            DameFolio()
             Me.Cursor = Cursors.Default
         End If
 
