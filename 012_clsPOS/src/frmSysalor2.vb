@@ -124,6 +124,8 @@ Public Class frmSysalor2
         btnCorteY.Enabled = Acceso.Acceso(662, False, "")
         btnRecepcion.Enabled = Acceso.Acceso(668, False, "")
         txtFecha.Fecha = DameFechaPOS()
+        ' The counter customer, as the stock movement of the sale names it; the order sheet prints its name.
+        txtCliente.Texto = "MOSTR"
         With grid
             .SelectionMode = DataGridViewSelectionMode.FullRowSelect
             .EditMode = DataGridViewEditMode.EditProgrammatically

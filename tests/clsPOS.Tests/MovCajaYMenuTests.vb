@@ -294,4 +294,30 @@ Public Class MovCajaYMenuTests
         Assert.Equal(200.0, CDbl(Grid.Item("ABONO1", 0).Value), 2)
         Assert.Equal(300.0, CDbl(Grid.Item("SALDO", 0).Value), 2)
     End Sub
+    ' Issue 54 item 3: two Selrolin sales saved in a row get folios 1 and 2, and the screen then shows 3 (the folio shown
+    ' never moved, so both were saved as 1).
+    <Fact>
+    Public Sub Selrolin_DosVentasTomanDosFolios()
+        BaseDePrueba.EscribeIni("Folios.fol", "DATOS", "FOLIO", "1")
+        Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('BEBIDAS', 1, '', 'BEBIDAS')")
+        Call New Global.clsPOS.clsPOS().Selrolin()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmPOSSelrolin)().Single()
+        ' Grabar asks the note's text on the screen keyboard first.
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each T As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmTecladoComanda)().ToList()
+                                           T.Controls.OfType(Of TextBox)().Single().Text = "MESA 4"
+                                           T.AcceptButton.PerformClick()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            For Each Codigo As String In {"CAFE01", "TE01"}
+                f.Mete(Codigo, Codigo, 1, "", 20, 1)
+                Control(Of Button)(f, "btnGrabar").PerformClick()
+            Next
+        End Using
+        Assert.Equal(1, CInt(Base.Escalar("SELECT FOLIO FROM CABEZAS WHERE ID=(SELECT MIN(ID) FROM CABEZAS)")))
+        Assert.Equal(2, CInt(Base.Escalar("SELECT FOLIO FROM CABEZAS WHERE ID=(SELECT MAX(ID) FROM CABEZAS)")))
+        Assert.Equal("3", Control(Of ClassLibrary1.UserControl1)(f, "txtFolio").Texto)
+    End Sub
 End Class

@@ -90,4 +90,33 @@ Public Class VentaTactilTests
         Assert.Equal(135.0, CDbl(Base.Escalar("SELECT TOTAL FROM CABEZAS")), 2)
         Assert.Equal(15.0, CDbl(Base.Escalar("SELECT CAMBIO FROM CABEZAS")), 2)
     End Sub
+
+    ' Issue 54 item 1: with SYSALOR2, Envíos saves the order with its address and one income row of its total (the order
+    ' dialog handed Grabar no payment table, and the save ended the program).
+    <Fact>
+    Public Sub Sysalor2_ElEnvioGrabaLaNotaConSuIngreso()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "SYSALOR2", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VENDERCONPRECIO0", "False")
+        Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('TACOS', 1, 'tacos', 'TACOS')")
+        Call New Global.clsPOS.clsPOS().PosTouch()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmSysalor2)().Single()
+        CType(f.GetType().GetProperty("PrintSysalor", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), Printing.PrintDocument).PrinterSettings.PrinterName = Cola
+        f.Mete("TACO01", "TACO PASTOR", 3, 20)
+        f.Mete("QUES01", "QUESADILLA", 2, 25)
+        ' The order dialog (its boxes unnamed: address, notes, type): address and type, Aceptar.
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each P As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmDatosPedido)().ToList()
+                                           Dim Cajas = P.Controls.OfType(Of TextBox)().ToList()
+                                           Cajas(0).Text = "CALLE 5 NUM 10"
+                                           Cajas(2).Text = "PED"
+                                           DirectCast(P.AcceptButton, Button).PerformClick()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Control(Of Button)(f, "btnPedido").PerformClick()
+        End Using
+        Assert.Equal("CALLE 5 NUM 10", CStr(Base.Escalar("SELECT DIRECCION FROM CABEZAS WHERE TOTAL=110")))
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM INGRESOS_EGRESOS WHERE IDVENTA=(SELECT ID FROM CABEZAS) AND CONCEPTO='EFECT' AND IMPORTE=110")))
+    End Sub
 End Class
