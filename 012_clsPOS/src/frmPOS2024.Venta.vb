@@ -222,7 +222,9 @@ Partial Public Class frmPOS2024
 
     ''' <summary>Empty grid and totals, the counter customer, nothing loaded.</summary>
     Private Sub Limpiar()
+        Grid.DataSource = Nothing
         Grid.Rows.Clear()
+        ColumnasGrid()
         Totales()
         txtPago.Valor = 0
         txtCambio.Valor = 0
