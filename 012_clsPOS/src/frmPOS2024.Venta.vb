@@ -241,6 +241,7 @@ Partial Public Class frmPOS2024
         btnImprimir.Visible = False
         Grid.Enabled = True
         txtCodigo.Enabled = True
+        DameFolio()
     End Sub
 
     ''' <summary>The next folio, kept in Folios.fol; 1 when the file or key is missing.</summary>
