@@ -222,7 +222,9 @@ Partial Public Class frmPOS2024
 
     ''' <summary>Empty grid and totals, the counter customer, nothing loaded.</summary>
     Private Sub Limpiar()
+        Grid.DataSource = Nothing
         Grid.Rows.Clear()
+        ColumnasGrid()
         Totales()
         txtPago.Valor = 0
         txtCambio.Valor = 0
@@ -239,6 +241,7 @@ Partial Public Class frmPOS2024
         btnImprimir.Visible = False
         Grid.Enabled = True
         txtCodigo.Enabled = True
+        DameFolio()
     End Sub
 
     ''' <summary>The next folio, kept in Folios.fol; 1 when the file or key is missing.</summary>
