@@ -1319,6 +1319,7 @@ Public Class frmSysalor2
                 End If
 
                 NuevaNota()
+                DameFolio()
                 Cursor = Cursors.Default
 
             End If
