@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Delivery data of an order: address, notes and note type.
-''' Aceptar sets Ok; Cancelar leaves it False.
+''' Aceptar sets Ok and the order's payment row (dtIng); Cancelar leaves Ok False.
 ''' </summary>
 Public Class frmDatosPedido
 

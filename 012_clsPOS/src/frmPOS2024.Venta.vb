@@ -220,7 +220,7 @@ Partial Public Class frmPOS2024
         Limpiar()
     End Sub
 
-    ''' <summary>Empty grid and totals, the counter customer, nothing loaded.</summary>
+    ''' <summary>Empty grid and totals, the counter customer, nothing loaded, the next folio.</summary>
     Private Sub Limpiar()
         Grid.DataSource = Nothing
         Grid.Rows.Clear()
