@@ -97,6 +97,7 @@ Public Class VentaTactilTests
     Public Sub Sysalor2_ElEnvioGrabaLaNotaConSuIngreso()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "SYSALOR2", "True")
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VENDERCONPRECIO0", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "IMPRESORAPOS", "TICKETS")
         Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('TACOS', 1, 'tacos', 'TACOS')")
         Call New Global.clsPOS.clsPOS().PosTouch()
         Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmSysalor2)().Single()
