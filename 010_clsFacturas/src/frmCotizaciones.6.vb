@@ -554,7 +554,7 @@ Partial Public Class frmCotizaciones
                              Optional ByVal Tamaño As Integer = 8)
 
         Dim LE As New Font("Arial", Tamaño)
-        Dim Formato As New StringFormat
+        Dim Formato As New StringFormat(StringFormatFlags.NoClip)
 
         If Alineación = sAlineacion.Derecha Then
             Formato.Alignment = StringAlignment.Far

@@ -196,7 +196,7 @@ ByVal PIVA As Double, ByVal Observaciones As String)
         'Herramienta para imprimir textos más simple
         Dim drw As Graphics
         Dim fuente As New Font("Arial", Tamaño)
-        Dim format As New StringFormat
+        Dim format As New StringFormat(StringFormatFlags.NoClip)
         ' Centro falls to the Else branch and draws left-aligned from X.
         If Alineación = sAlineacion.Derecha Then
             format.Alignment = StringAlignment.Far

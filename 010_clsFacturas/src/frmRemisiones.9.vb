@@ -694,7 +694,7 @@ Partial Public Class frmRemisiones
     Private Sub ImprimeTexto(ByVal Texto As String, ByVal X As Integer, ByVal Y As Integer, ByVal Alineación As sAlineacion, ByVal e As System.Drawing.Printing.PrintPageEventArgs, Optional ByVal Tamaño As Integer = 8)
         Dim Fuente As New Font("Arial", Tamaño)
 
-        Dim sFormat As New StringFormat()
+        Dim sFormat As New StringFormat(StringFormatFlags.NoClip)
 
         If Alineación = sAlineacion.Derecha Then
             sFormat.Alignment = StringAlignment.Far

@@ -1049,7 +1049,7 @@ Public Class frm19Hnos
 
         Dim Fuente As Font = New System.Drawing.Font("Arial", Tamaño)
 
-        Dim formato As StringFormat = New StringFormat()
+        Dim formato As StringFormat = New StringFormat(StringFormatFlags.NoClip)
 
 
         If Alineación = sAlineacion.Derecha Then

@@ -901,7 +901,7 @@ Evaluar:
 
 
         Dim MiFont As Font = New Font("Arial", Tamaño)
-        Dim Centro As New StringFormat()
+        Dim Centro As New StringFormat(StringFormatFlags.NoClip)
         If Alineación = sAlineacion.Derecha Then
             Centro.Alignment = StringAlignment.Far
             Centro.LineAlignment = StringAlignment.Far

@@ -418,7 +418,7 @@ Partial Public Class frmConsultas2
                              Optional ByVal Tamaño As Integer = 12)
 
         Dim Fuente As New Font("Arial", Tamaño)
-        Dim StringFormat As New StringFormat()
+        Dim StringFormat As New StringFormat(StringFormatFlags.NoClip)
 
         If Alineación = sAlineacion.Derecha Then
             ' The text is anchored to the right and bottom of the box, so it ends at X + 80. A

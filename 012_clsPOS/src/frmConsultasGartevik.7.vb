@@ -422,7 +422,7 @@ Partial Public Class frmConsultasGartevik
     ''' </summary>
     Private Sub ImprimeTexto(ByVal Texto As String, ByVal X As Integer, ByVal Y As Integer, ByVal Alineación As sAlineacion, ByVal e As System.Drawing.Printing.PrintPageEventArgs, Optional ByVal Tamaño As Integer = 12)
         Dim f As New Font("Arial", Tamaño)
-        Dim sf As New StringFormat
+        Dim sf As New StringFormat(StringFormatFlags.NoClip)
         If Alineación = sAlineacion.Derecha Then
             sf.Alignment = StringAlignment.Far
             sf.LineAlignment = StringAlignment.Far

@@ -1077,7 +1077,7 @@ Public Class frmPosTouch
     ''' </summary>
     Private Sub ImprimeTexto(ByVal Texto As String, ByVal X As Integer, ByVal Y As Integer, ByVal Alineación As sAlineacion, ByVal e As System.Drawing.Printing.PrintPageEventArgs, Optional ByVal Tamaño As Integer = 12)
         Dim Fuente As New Font("Arial", Tamaño)
-        Dim SF As New StringFormat
+        Dim SF As New StringFormat(StringFormatFlags.NoClip)
         If Alineación <> sAlineacion.Derecha Then
             e.Graphics.DrawString(Texto, Fuente, Brushes.Black, X, Y)
             Exit Sub

@@ -1055,7 +1055,7 @@ Final:
     Private Sub ImprimeTexto(ByVal Texto As String, ByVal X As Integer, ByVal Y As Integer, ByVal Alineación As sAlineacion, ByVal e As System.Drawing.Printing.PrintPageEventArgs, Optional ByVal Tamaño As Integer = 12)
 
         Dim Fuente As New Font("Arial", Tamaño)
-        Dim Alinear As New StringFormat
+        Dim Alinear As New StringFormat(StringFormatFlags.NoClip)
         If Alineación = sAlineacion.Derecha Then
             Alinear.Alignment = StringAlignment.Far
             Alinear.LineAlignment = StringAlignment.Far

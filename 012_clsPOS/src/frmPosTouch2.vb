@@ -1146,7 +1146,7 @@ resolver:
     ''' </summary>
     Private Sub ImprimeTexto(ByVal Texto As String, ByVal X As Integer, ByVal Y As Integer, ByVal Alineación As sAlineacion, e As PrintPageEventArgs, Optional ByVal Tamaño As Integer = 12)
         Dim printFont As New System.Drawing.Font("Arial", Tamaño)
-        Dim FormatoCadena As New StringFormat()
+        Dim FormatoCadena As New StringFormat(StringFormatFlags.NoClip)
         If Alineación = sAlineacion.Derecha Then
             FormatoCadena.Alignment = StringAlignment.Far
             FormatoCadena.LineAlignment = StringAlignment.Far

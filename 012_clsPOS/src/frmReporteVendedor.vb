@@ -720,7 +720,7 @@ Public Class frmReporteVendedor
     Private Sub ImprimeTexto(Texto As String, X As Integer, Y As Integer, Alineación As sAlineacion, e As System.Drawing.Printing.PrintPageEventArgs, Optional Tamaño As Integer = 8)
         Dim fuente As New System.Drawing.Font("Arial", Tamaño)
 
-        Dim stringf As New StringFormat
+        Dim stringf As New StringFormat(StringFormatFlags.NoClip)
         If Alineación = sAlineacion.Derecha Then
             stringf.Alignment = StringAlignment.Far
             stringf.LineAlignment = StringAlignment.Far

@@ -1118,7 +1118,7 @@ Public Class frmSysalor2
 
         Dim fuente As New Font("Arial", Tamaño)
 
-        Dim formato As StringFormat = New StringFormat()
+        Dim formato As StringFormat = New StringFormat(StringFormatFlags.NoClip)
 
         ' Right-aligned text ends at X + 80, so X is the left edge of an 80-unit column. Centro is
         ' drawn the same way as Izquierda.

@@ -249,7 +249,7 @@ Public Class frmVerDetalle
 
     Private Sub ImprimeTexto(ByVal Texto As String, ByVal X As Integer, ByVal Y As Integer, ByVal Alineación As sAlineacion, ByVal e As System.Drawing.Printing.PrintPageEventArgs, Optional ByVal Tamaño As Integer = 8)
         Dim Fuente As New Font("Arial", Tamaño)
-        Dim sf As New StringFormat
+        Dim sf As New StringFormat(StringFormatFlags.NoClip)
         ' Right-aligned text is drawn in an 80-wide box that starts at X. For example, "Cargo" at
         ' X=300 ends at 380.
         If Alineación = sAlineacion.Derecha Then

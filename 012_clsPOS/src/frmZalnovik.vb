@@ -799,7 +799,7 @@ Public Class frmZalnovik
     ''' </summary>
     Private Sub ImprimeTexto(Texto As String, X As Integer, Y As Integer, Alineación As sAlineacion, e As System.Drawing.Printing.PrintPageEventArgs, Optional ByVal Tamaño As Integer = 12)
         Dim fuente As New Font("Arial", Tamaño)
-        Dim Formato As New StringFormat
+        Dim Formato As New StringFormat(StringFormatFlags.NoClip)
         If Alineación = sAlineacion.Derecha Then
             Formato.Alignment = StringAlignment.Far
             Formato.LineAlignment = StringAlignment.Far

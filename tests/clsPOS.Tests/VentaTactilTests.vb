@@ -99,11 +99,13 @@ Public Class VentaTactilTests
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VENDERCONPRECIO0", "False")
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "IMPRESORAPOS", "TICKETS")
         Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('TACOS', 1, 'tacos', 'TACOS')")
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO) VALUES ('TACO01', 'TACO PASTOR', 'PZA', 20, 'A', 'P')")
         Call New Global.clsPOS.clsPOS().PosTouch()
         Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmSysalor2)().Single()
         CType(f.GetType().GetProperty("PrintSysalor", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), Printing.PrintDocument).PrinterSettings.PrinterName = Cola
         f.Mete("TACO01", "TACO PASTOR", 3, 20)
         f.Mete("QUES01", "QUESADILLA", 2, 25)
+        Dim Texto As String
         ' The order dialog (its boxes unnamed: address, notes, type): address and type, Aceptar.
         Using Reloj As New Timer With {.Interval = 200}
             AddHandler Reloj.Tick, Sub()
@@ -115,8 +117,10 @@ Public Class VentaTactilTests
                                        Next
                                    End Sub
             Reloj.Start()
-            Control(Of Button)(f, "btnPedido").PerformClick()
+            Texto = TextoImpreso(Sub() Control(Of Button)(f, "btnPedido").PerformClick())
         End Using
+        ' Issue 57: the line's right-aligned quantity and price reach the printed sheet.
+        Assert.Contains("3.00 TACO PASTOR 20.00", Texto)
         Assert.Equal("CALLE 5 NUM 10", CStr(Base.Escalar("SELECT DIRECCION FROM CABEZAS WHERE TOTAL=110")))
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM INGRESOS_EGRESOS WHERE IDVENTA=(SELECT ID FROM CABEZAS) AND CONCEPTO='EFECT' AND IMPORTE=110")))
     End Sub
