@@ -369,7 +369,8 @@ Evaluar:
         ' A payment larger than the row's SALDO is reset to 0, and the method returns before the
         ' total is recalculated.
         If Val(Grid.Item("ABONO", e.RowIndex).Value) > Val(Grid.Item("SALDO", e.RowIndex).Value) Then
-            Grid.Item("ABONO", e.RowIndex).Value = 0
+            ' A Double 0: Mono parses a cell's new text to the type of the value it holds, and an Integer 0 refused 450.50.
+            Grid.Item("ABONO", e.RowIndex).Value = 0.0
             Mensaje.Mensaje("El abono no puede ser mayor que el saldo", "", True, False, True)
             Return
         End If
@@ -378,7 +379,7 @@ Evaluar:
 
         For i = 0 To x
             ' Empty ABONO cells are set to 0 so the sum below adds numbers.
-            If Val(Grid.Item("ABONO", i).Value) = 0 Then Grid.Item("ABONO", i).Value = 0
+            If Val(Grid.Item("ABONO", i).Value) = 0 Then Grid.Item("ABONO", i).Value = 0.0
             suma = suma + Grid.Item("ABONO", i).Value
         Next
         txtAbonos.Valor = suma

@@ -315,12 +315,13 @@ Public Class frmReporteVendedor
     Private Sub Grid_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles Grid.CellEndEdit
         Dim Suma As Double = 0
         If Val(Grid.Item("ABONO", e.RowIndex).Value) > Val(Grid.Item("SALDO", e.RowIndex).Value) Then
-            Grid.Item("ABONO", e.RowIndex).Value = 0
+            ' A Double 0: Mono parses a cell's new text to the type of the value it holds, and an Integer 0 refused 450.50.
+            Grid.Item("ABONO", e.RowIndex).Value = 0.0
             Mensaje.Mensaje("El abono no puede ser mayor que el saldo", "", True, False, True)
         Else
             For I = 0 To Grid.Rows.Count - 1
                 If Val(Grid.Item("ABONO", I).Value) = 0 Then
-                    Grid.Item("ABONO", I).Value = 0
+                    Grid.Item("ABONO", I).Value = 0.0
                 End If
                 Suma = Suma + Grid.Item("ABONO", I).Value
             Next

@@ -218,6 +218,7 @@ Public Class frmMenuPrincipal
 
     Private Sub mnuPOSSoldelin_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSSoldelin.Click
         If Not Acceso.Acceso(698, True, "") Then Exit Sub
+        Dim POS As New clsPOS.clsPOS ' loads the session's user and register, which Soldelin's payments are posted with
         Dim Forma As New clsPOS.frmMenuSoldelin
         Forma.Show()
     End Sub

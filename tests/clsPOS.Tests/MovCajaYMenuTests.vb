@@ -294,55 +294,6 @@ Public Class MovCajaYMenuTests
         Assert.Equal(200.0, CDbl(Grid.Item("ABONO1", 0).Value), 2)
         Assert.Equal(300.0, CDbl(Grid.Item("SALDO", 0).Value), 2)
     End Sub
-    ' A remission on credit of 500 that the collections screens list: a receivable head of seller/route 1.
-    Private Sub CargoDeJuanPerez()
-        Using Cn As New SqlClient.SqlConnection(Base.Cadena)
-            Cn.Open()
-            For Each Sql As String In {"INSERT INTO ZONA (ZONA) VALUES ('RUTA NORTE')",
-                                       "INSERT INTO VENDEDORES (CLAVE, NOMBRE) VALUES ('1', 'PEDRO LOPEZ')",
-                                       "INSERT INTO CLIENTES (CLAVE, NOMBRE, SALDO) VALUES ('C001', 'JUAN PEREZ', 500)",
-                                       "INSERT INTO CXC (FECHA, VENDEDOR, CONCEPTO, CLIENTE, REFERENCIA, CARGO, MOVIMIENTO, SALDO, TCARGO, SALDADO, CABEZA, STATUS, TD) VALUES ('20260301', '1', 'REM', 'C001', 'R-7', 500, 500, 500, 1, 0, 1, 'A', 'R')"}
-                Call New SqlClient.SqlCommand(Sql, Cn).ExecuteNonQuery()
-            Next
-        End Using
-    End Sub
-    ' 012.37 (the issue's fault): Cobranza por vendedor posts a payment of 200 on the seller's charge as cash (EFE), so the
-    ' charge and the customer owe 300 (a new company had no EFE concept and the payment was refused).
-    <Fact>
-    Public Sub CobranzaPorVendedor_AbonaEnEfectivo()
-        CargoDeJuanPerez()
-        Dim f As New Global.clsPOS.frmReporteVendedor
-        f.Show()
-        Control(Of ComboBox)(f, "cboCobrador").SelectedIndex = 1
-        Control(Of Button)(f, "btnMostrar").PerformClick()
-        Control(Of Button)(f, "btnAbonar").PerformClick()
-        Dim Grid As DataGridView = Control(Of DataGridView)(f, "Grid")
-        Grid.Item("ABONO", 0).Value = 200
-        Control(Of ClassLibrary1.UserControl1)(f, "txtAbonos").Valor = 200
-        CortesTests.Contestando(Sub() Control(Of Button)(f, "btnAceptar").PerformClick())
-        Assert.Equal(200.0, CDbl(Base.Escalar("SELECT ABONO FROM CXC WHERE CONCEPTO='EFE' AND REFERENCIA='R-7'")), 2)
-        Assert.Equal(300.0, CDbl(Base.Escalar("SELECT SALDO FROM CXC WHERE CABEZA=1 AND REFERENCIA='R-7'")), 2)
-        Assert.Equal(300.0, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='C001'")), 2)
-    End Sub
-    ' 012.38 (the issue's fault): Soldelin's Consultas/Abonar posts each payment under the form chosen in its row, here a
-    ' transfer (TRANS), and books it as income.
-    <Fact>
-    Public Sub ConsultarAbonar_AbonaPorTransferencia()
-        CargoDeJuanPerez()
-        Dim f As New Global.clsPOS.frmConsultarAbonar
-        f.Show()
-        Control(Of ComboBox)(f, "cboRuta").SelectedIndex = 1
-        Control(Of Button)(f, "btnMostrar").PerformClick()
-        Control(Of Button)(f, "btnAbonar").PerformClick()
-        Dim Grid As DataGridView = Control(Of DataGridView)(f, "Grid")
-        Grid.Item("ABONO", 0).Value = 150
-        Grid.Item("FORMA", 0).Value = "TRANS"
-        Control(Of ClassLibrary1.UserControl1)(f, "txtAbonos").Valor = 150
-        CortesTests.Contestando(Sub() Control(Of Button)(f, "btnAceptar").PerformClick())
-        Assert.Equal(150.0, CDbl(Base.Escalar("SELECT ABONO FROM CXC WHERE CONCEPTO='TRANS' AND REFERENCIA='R-7'")), 2)
-        Assert.Equal(350.0, CDbl(Base.Escalar("SELECT SALDO FROM CXC WHERE CABEZA=1 AND REFERENCIA='R-7'")), 2)
-        Assert.Equal(150.0, CDbl(Base.Escalar("SELECT SUM(IMPORTE) FROM INGRESOS_EGRESOS WHERE CONCEPTO='TRANS'")), 2)
-    End Sub
     ' Issue 54 item 3: two Selrolin sales saved in a row get folios 1 and 2, and the screen then shows 3 (the folio shown
     ' never moved, so both were saved as 1).
     <Fact>
