@@ -10,7 +10,7 @@ Public Class CobranzaTests
 
     Public Sub New()
         BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "USUARIO", "COBRADOR1")
-        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", "698,699")
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", "683,698,699")
         For Each Sql As String In {"INSERT INTO ZONA (ZONA) VALUES ('RUTA NORTE')",
                                    "INSERT INTO VENDEDORES (CLAVE, NOMBRE) VALUES ('1', 'PEDRO LOPEZ')",
                                    "INSERT INTO CLIENTES (CLAVE, NOMBRE, SALDO) VALUES ('C001', 'JUAN PEREZ', 800)",
@@ -63,6 +63,20 @@ Public Class CobranzaTests
             Reloj.Start()
             C(Of Button)(f, "btnAceptar").PerformClick()
         End Using
+    End Sub
+
+    ' Asignación de cobranza hands a charge to a seller whose key is text; the assignment records that key.
+    <Fact>
+    Public Sub Asignacion_AsignaLaNotaAlVendedor()
+        Base.Escalar("INSERT INTO VENDEDORES (CLAVE, NOMBRE) VALUES ('V02', 'RAUL DIAZ')")
+        Dim f = DelMenu("mnuPOSAsignacion", "frmAsignación")
+        Dim Cobrador = C(Of ComboBox)(f, "cboCobrador")
+        Cobrador.SelectedIndex = Cobrador.Items.IndexOf("RAUL DIAZ")
+        C(Of ClassLibrary1.UserControl1)(f, "txtID").Texto = "R-8"
+        f.GetType().GetMethod("txtID_Avanza", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+        Acepta(f)
+        Assert.Equal("V02", CStr(Base.Escalar("SELECT COBRADOR FROM ASIGNACIONES")))
+        Assert.Equal("V02", CStr(Base.Escalar("SELECT VENDEDOR FROM CXC WHERE REFERENCIA='R-8'")))
     End Sub
 
     ' 012.37: Cobranza por vendedor posts the payments typed on the seller's charges as cash (EFE); the second, with
