@@ -197,9 +197,8 @@ namespace ElectronicDocumentLibrary.Complementos
                   loadSucceeded = timbreFiscalDigital.Load(node, dataObject as TimbreFiscalDigital.Data, ref errorText);
                   break;
 
-               // This type has no loader, so loadSucceeded keeps the value from the previous
-               // child. If this is the first child, that value is false, which clears the list.
                case ComplementoType.SectorDeVentasAlDetalle:
+                  loadSucceeded = sectorDeVentasAlDetalle.Load(node, dataObject as SectorDeVentasAlDetalle.Data, ref errorText);
                   break;
                default:
                   throw new ArgumentOutOfRangeException();
@@ -557,7 +556,7 @@ namespace ElectronicDocumentLibrary.Complementos
 
          int index = StringManage.CaseOfString(complementoName,
                                                ElectronicDocumentLibrary.Base.Constants.ComplementoURI,
-                                               false);
+                                               true);
 
          if (index == -1)
             {

@@ -65,14 +65,14 @@ namespace ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle
         {
             int version = 0;
 
-            if(!LoadVersion(ComplementoType.Divisas, complemento, ref version, ref errorText))
+            if(!LoadVersion(ComplementoType.SectorDeVentasAlDetalle, complemento, ref version, ref errorText))
             {
                 return false;
             }
 
             switch(version)
             {
-                case 10:
+                case 131: //1.3.1
                     if(load10 == null)
                     {
                         load10 = Load10.NewEntity();
@@ -106,6 +106,22 @@ namespace ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle
             }
 
             return string.Empty;
+        }
+
+        /// <summary>
+        /// The detallista element carries its version in contentVersion (1.3.1, as Save writes it), not in version.
+        /// </summary>
+        protected override bool LoadVersion(ComplementoType complementoType, XmlNode complemento, ref int version, ref string errorText)
+        {
+            version = LoadBase.GetVersionAttribute(complemento, "contentVersion");
+
+            if(version == 131)
+            {
+                errorText = string.Empty;
+                return true;
+            }
+
+            return base.LoadVersion(complementoType, complemento, ref version, ref errorText);
         }
 
         #region Constructor
