@@ -174,7 +174,7 @@ Public Class MovCajaYMenuTests
         Assert.Contains("12.00", Texto)
         Assert.Contains("24.00", Texto)
     End Sub
-    ' Issue 48: a line coded SALIR shows salir.png beside the program on Pedidos' line bar (its path with "\" ended the Load).
+    ' A line coded SALIR shows salir.png beside the program on Pedidos' line bar (its path with "\" ended the Load).
     <Fact>
     Public Sub Pedidos_LaLineaSalirMuestraSuImagen()
         Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION, IMAGENSTR) VALUES ('BEBIDAS', 1, '', 'BEBIDAS', 'bebidas')")
@@ -186,7 +186,7 @@ Public Class MovCajaYMenuTests
         Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmPedidos2)().Single()
         Assert.NotNull(Control(Of Panel)(f, "panelTop").Controls.OfType(Of Button)().Single(Function(b) CStr(b.Tag) = "SALIR").Image)
     End Sub
-    ' Issue 51: a line's picture Imagen/Lineas/<IMAGENSTR>bn.png shows on Pedidos' line bar (its path with "\" ended the Load).
+    ' A line's picture Imagen/Lineas/<IMAGENSTR>bn.png shows on Pedidos' line bar (its path with "\" ended the Load).
     <Fact>
     Public Sub Pedidos_LaLineaMuestraSuImagen()
         Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION, IMAGENSTR) VALUES ('BEBIDAS', 1, '', 'BEBIDAS', 'bebidas')")
@@ -294,7 +294,7 @@ Public Class MovCajaYMenuTests
         Assert.Equal(200.0, CDbl(Grid.Item("ABONO1", 0).Value), 2)
         Assert.Equal(300.0, CDbl(Grid.Item("SALDO", 0).Value), 2)
     End Sub
-    ' Issue 54 item 3: two Selrolin sales saved in a row get folios 1 and 2, and the screen then shows 3 (the folio shown
+    ' Two Selrolin sales saved in a row get folios 1 and 2, and the screen then shows 3 (the folio shown
     ' never moved, so both were saved as 1).
     <Fact>
     Public Sub Selrolin_DosVentasTomanDosFolios()

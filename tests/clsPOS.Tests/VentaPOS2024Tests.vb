@@ -60,7 +60,7 @@ Public Class VentaPOS2024Tests
         Assert.Equal(151.0, CDbl(Base.Escalar("SELECT TOTAL FROM CABEZAS WHERE STATUS='A'")), 2)
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM PARTIDAS")))
         Assert.Equal(0.0, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor)
-        ' Issue 54 item 4: the cleared screen offers no Imprimir (it printed note 0 and ended the program).
+        ' The cleared screen offers no Imprimir (it printed note 0 and ended the program).
         Assert.False(Control(Of Button)(f, "btnImprimir").Visible)
     End Sub
 

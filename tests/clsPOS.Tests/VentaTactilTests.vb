@@ -28,7 +28,7 @@ Public Class VentaTactilTests
         Return DirectCast(f.Controls.Find(nombre, True)(0), T)
     End Function
 
-    ' Issue 51 item 2: with TOUCH1366 a touched product opens frmPrecioSimple, whose price button runs Mete with the
+    ' With TOUCH1366 a touched product opens frmPrecioSimple, whose price button runs Mete with the
     ' product's picture Imagen\<TXTLIBRE1>.png and 8x8.png beside the program (Mete read them through "\" and
     ' c:\RenreRo.net, and the sale could not go on); the sale is saved with its change.
     <Fact>
@@ -65,7 +65,7 @@ Public Class VentaTactilTests
         Assert.Equal(14.0, CDbl(Base.Escalar("SELECT CAMBIO FROM CABEZAS")), 2)
     End Sub
 
-    ' Issue 51 item 3: with TOUCH2018 the payment window (frmPagoTouch2) gives the change, which the sale saves (it
+    ' With TOUCH2018 the payment window (frmPagoTouch2) gives the change, which the sale saves (it
     ' never set Cambio, so a sale of 135 paid with 150 saved 0).
     <Fact>
     Public Sub Touch2018_GrabaElCambioDelPago()
@@ -91,7 +91,7 @@ Public Class VentaTactilTests
         Assert.Equal(15.0, CDbl(Base.Escalar("SELECT CAMBIO FROM CABEZAS")), 2)
     End Sub
 
-    ' Issue 54 item 1: with SYSALOR2, Envíos saves the order with its address and one income row of its total (the order
+    ' With SYSALOR2, Envíos saves the order with its address and one income row of its total (the order
     ' dialog handed Grabar no payment table, and the save ended the program).
     <Fact>
     Public Sub Sysalor2_ElEnvioGrabaLaNotaConSuIngreso()
@@ -119,7 +119,7 @@ Public Class VentaTactilTests
             Reloj.Start()
             Texto = TextoImpreso(Sub() Control(Of Button)(f, "btnPedido").PerformClick())
         End Using
-        ' Issue 57: the line's right-aligned quantity and price reach the printed sheet.
+        ' The line's right-aligned quantity and price reach the printed sheet.
         Assert.Contains("3.00 TACO PASTOR 20.00", Texto)
         Assert.Equal("CALLE 5 NUM 10", CStr(Base.Escalar("SELECT DIRECCION FROM CABEZAS WHERE TOTAL=110")))
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM INGRESOS_EGRESOS WHERE IDVENTA=(SELECT ID FROM CABEZAS) AND CONCEPTO='EFECT' AND IMPORTE=110")))
