@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Reaches classes of parts that the part cannot reference when it is built (for 010: stamping 003, receivables 008,
 ''' customers 005, products 011, POS 012, warehouse 013, receivables reports 016): the class is made late-bound
-''' from the part's assembly beside the program, as the recipe breaks the 003 <-> 008 cycle. 006, 011, 012, 013 and
+''' from the part's assembly beside the program, as 008 reaches 003 (the 003 <-> 008 cycle). 006, 011, 012, 013 and
 ''' 018 build this same file, linked.
 ''' </summary>
 Module modPartes
