@@ -280,14 +280,14 @@ Public Class frmMenuPrincipal
     Private Sub mnuRepComprasGeneral_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRepComprasGeneral.Click
         If Not Acceso.Acceso(1016, True, "") Then Exit Sub
         Dim Reporte As New clsReportesCompras.clsReporte
-        Reporte.TipoDocumento = 2
+        Reporte.TipoDocumento = clsCompras.clsCompras.tipoDocumento.Compras
         Reporte.Reporte("GENERAL")
     End Sub
 
     Private Sub mnuRepComprasDetallado_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRepComprasDetallado.Click
         If Not Acceso.Acceso(1017, True, "") Then Exit Sub
         Dim Reporte As New clsReportesCompras.clsReporte
-        Reporte.TipoDocumento = 2
+        Reporte.TipoDocumento = clsCompras.clsCompras.tipoDocumento.Compras
         Reporte.Reporte("DETALLADO")
     End Sub
 
