@@ -29,8 +29,8 @@ Module modCompras
 
     Sub New()
         GlobalUsuario = ObtenerDatosIni(AppPath() & "\Sesion.ini", "SESION", "USUARIO", "")
-        gloAfectarCxP = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "AFECTARCXP", CBool(False)))
-        gloREFERENCIACxP = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "REFERENCIACXP", CBool(False)))
+        gloAfectarCxP = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "AFECTARCXP", False))
+        gloREFERENCIACxP = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "REFERENCIACXP", False))
     End Sub
 
     Public Function AppPath() As String
