@@ -1,7 +1,6 @@
 ''' <summary>
-''' The helpers and settings the purchase 2.0 screens call by name (modCompras.X or X alone), written from
-''' those calls in the style of 006's modCompras. The settings load from the INI files the first time any of
-''' them is read.
+''' The helpers and settings the purchase 2.0 screens call by name (modCompras.X or X alone). The settings
+''' load from the INI files the first time any of them is read.
 ''' </summary>
 Module modCompras
     Public Structure sCosto
