@@ -1,6 +1,6 @@
 Imports System.Data
 
-'Escrita desde su llamador (frmMenuSincronizacionSAPy): baja de la nube los movimientos de CxP de la sucursal,
+'La abre frmMenuSincronizacionSAPy: baja de la nube los movimientos de CxP de la sucursal,
 'los crea en esta empresa y los salda allá, como frmSincronizarCxCSAPy con los de CxC.
 Public Class frmSincronizarCxPSAPy
     Dim ds As DataSet
