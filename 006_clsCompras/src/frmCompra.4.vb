@@ -2,9 +2,8 @@ Imports System.Data.SqlClient
 Imports clsCompras.modCompras
 
 ''' <summary>
-''' The pieces of the purchase form that the other files call but no file held: the line
-''' structures, the payable charge, the order link, sizes and colours, the scale, cancel, print
-''' and new.
+''' The pieces of the purchase form that the other files call: the line structures, the
+''' payable charge, the order link, sizes and colours, the scale, cancel, print and new.
 ''' </summary>
 Partial Public Class frmCompra
     Inherits System.Windows.Forms.Form

@@ -2,9 +2,9 @@ Imports System.Data.SqlClient
 Imports clsCompras.modCompras
 
 ''' <summary>
-''' The pieces of the glass-trade purchase form that its other files call but no file held: the
-''' payable charge, the order link, sizes and colours, the scale, cancel, print, new and the
-''' header fields' handlers (the same work as in frmCompra).
+''' The pieces of the glass-trade purchase form that its other files call: the payable charge,
+''' the order link, sizes and colours, the scale, cancel, print, new and the header fields'
+''' handlers (the same work as in frmCompra).
 ''' </summary>
 Partial Public Class frmCompraVidrios
     Inherits System.Windows.Forms.Form
