@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 
-' Handlers the Designer's controls raise that this form had lost. Most are taken as they stand in the other
-' copies of the product form: 018_clsReportesInve frmInventario, and frmInventarioComanda/frmInventarioTouch here.
+' Handlers the Designer's controls raise. Most are as they stand in the other copies of the product form:
+' 018_clsReportesInve frmInventario, and frmInventarioComanda/frmInventarioTouch here.
 Partial Public Class frmInventario
     Inherits System.Windows.Forms.Form
 
