@@ -27,7 +27,7 @@ Partial Public Class frmFacturas
     Private Sub RecalcularTodo()
         Dim n As Integer
         For n = 0 To Grid.Rows.Count - 1
-            Grid.Item(Grid.Columns("%DESCTO").Index, n).Value = CDbl(txtDescuentoGeneral.Valor)
+            Grid.Item(Grid.Columns("%DESCTO").Index, n).Value = txtDescuentoGeneral.Valor
             Calculos(n)
         Next
     End Sub

@@ -30,7 +30,7 @@ Partial Public Class frmFacturasVidrios
     Private Sub RecalcularTodo()
         Dim n As Integer
         For n = 0 To Grid.Rows.Count - 1
-            Grid.Item(Grid.Columns("%DESCTO").Index, n).Value = CDbl(txtDescuentoGeneral.Valor)
+            Grid.Item(Grid.Columns("%DESCTO").Index, n).Value = txtDescuentoGeneral.Valor
             Calculos(n)
         Next
     End Sub
