@@ -192,7 +192,7 @@ Partial Public Class frmFacturasVidrios
                 If .Item("PRECIO") > 0 Then
                     cboPrecio.SelectedIndex = .Item("PRECIO") - 1
                 ElseIf LISTA_PRECIOS > 0 Then
-                    cboPrecio.SelectedIndex = CInt(LISTA_PRECIOS) - 1
+                    cboPrecio.SelectedIndex = LISTA_PRECIOS - 1
                 End If
 
                 If txtVendedor.Visible = True Then
