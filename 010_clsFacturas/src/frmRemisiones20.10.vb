@@ -5,7 +5,7 @@ Partial Public Class frmRemisiones20
     Inherits System.Windows.Forms.Form
 
     ' Conf.ini VERSION names a trade; "REPOSTERIA" checks the cut of the note's date before saving.
-    Private VERSION As String = CStr(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "VERSION", ""))
+    Private VERSION As String = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "VERSION", "")
     ' The header's REFERENCIA.
     Private REF As String = ""
 
