@@ -205,9 +205,9 @@ Partial Class frmTimbrado33Vidrios
         ID = D.GrabaDocto(DTT, dttPartidas, "CFDI", Cn)
         D = Nothing
         ' As frmTimbrado33: the invoice is marked stamped (and its UUID kept with Conf.ini DATOS/UUID).
-        Dim UUID As Boolean = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "UUID", False)
-        Dim Cmd As New SqlCommand("Update Facturas_cab set cfdi=1" & If(UUID, ", UUID=@UUID", "") & " WHERE Serie=@Serie and folio=@Folio", Cn)
-        If UUID Then Cmd.Parameters.AddWithValue("@UUID", txtUUID.Text)
+        Dim ConUUID As Boolean = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "UUID", False)
+        Dim Cmd As New SqlCommand("Update Facturas_cab set cfdi=1" & If(ConUUID, ", UUID=@UUID", "") & " WHERE Serie=@Serie and folio=@Folio", Cn)
+        If ConUUID Then Cmd.Parameters.AddWithValue("@UUID", txtUUID.Text)
         Cmd.Parameters.AddWithValue("@Serie", txtSerie.Texto)
         Cmd.Parameters.AddWithValue("@Folio", Val(txtFolio.Texto))
         Cmd.ExecuteNonQuery()
