@@ -27,7 +27,7 @@ Partial Public Class frmFacturas
     Private Sub RecalcularTodo()
         Dim n As Integer
         For n = 0 To Grid.Rows.Count - 1
-            Grid.Item(Grid.Columns("%DESCTO").Index, n).Value = CDbl(txtDescuentoGeneral.Valor)
+            Grid.Item(Grid.Columns("%DESCTO").Index, n).Value = txtDescuentoGeneral.Valor
             Calculos(n)
         Next
     End Sub
@@ -189,7 +189,7 @@ Partial Public Class frmFacturas
                 If .Item("PRECIO") > 0 Then
                     cboPrecio.SelectedIndex = .Item("PRECIO") - 1
                 ElseIf LISTA_PRECIOS > 0 Then
-                    cboPrecio.SelectedIndex = CInt(LISTA_PRECIOS) - 1
+                    cboPrecio.SelectedIndex = LISTA_PRECIOS - 1
                 End If
 
                 If txtVendedor.Visible = True Then
