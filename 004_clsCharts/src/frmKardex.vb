@@ -673,7 +673,6 @@ Public Class frmKardex
 
 
         ' Creates the Excel interop Application.
-        Dim t As Type = Type.GetTypeFromCLSID(New Guid("00024500-0000-0000-C000-000000000046"))
         Dim applicationObject As Microsoft.Office.Interop.Excel.Application = New Microsoft.Office.Interop.Excel.Application
         Dim book As Microsoft.Office.Interop.Excel.Workbook = applicationObject.Workbooks.Add(Type.Missing)
         Dim sheet As Microsoft.Office.Interop.Excel.Worksheet = CType(book.ActiveSheet, Microsoft.Office.Interop.Excel.Worksheet)

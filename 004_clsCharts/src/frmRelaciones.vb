@@ -324,7 +324,6 @@ Public Class frmRelaciones
         End With
 
         ' The instance is created as an Excel Application.
-        Dim t As Type = Type.GetTypeFromCLSID(New Guid("00024500-0000-0000-C000-000000000046"))
         Dim ExcelApp As Microsoft.Office.Interop.Excel.Application = New Microsoft.Office.Interop.Excel.Application
         Dim Workbook As Microsoft.Office.Interop.Excel.Workbook = ExcelApp.Workbooks.Add
         Dim ExcelHoja As Microsoft.Office.Interop.Excel.Worksheet

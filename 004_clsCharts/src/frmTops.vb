@@ -260,7 +260,6 @@ Public Class frmTops
         Next
 
         ' Excel is created as the interop Application type.
-        Dim t As System.Type = System.Type.GetTypeFromCLSID(New Guid("00024500-0000-0000-C000-000000000046"))
         Dim xlApp As Microsoft.Office.Interop.Excel.Application
 
         xlApp = New Microsoft.Office.Interop.Excel.Application
