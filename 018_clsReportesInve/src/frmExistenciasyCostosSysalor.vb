@@ -352,8 +352,6 @@ Public Class frmExistenciasyCostosSysalor
         Next
 
         ' Excel is created through the interop Application type.
-        Dim guidApp As New Guid("00024500-0000-0000-C000-000000000046")
-        Dim tipoApp As Type = Type.GetTypeFromCLSID(guidApp)
         Dim excel As Microsoft.Office.Interop.Excel.Application = New Microsoft.Office.Interop.Excel.Application
 
         Dim libro As Microsoft.Office.Interop.Excel.Workbook

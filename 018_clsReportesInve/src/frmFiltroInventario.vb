@@ -437,10 +437,7 @@ Public Class frmFiltroInventario
   Next
 
   'Crea la instancia de Excel
-  Dim t As System.Type
-  Dim guid As New System.Guid("00024500-0000-0000-C000-000000000046")
   ' Excel is created through the interop Application type.
-  t = System.Type.GetTypeFromCLSID(guid)
   ObjXL = New Microsoft.Office.Interop.Excel.Application
 
   ' Se crea un nuevo libro

@@ -159,7 +159,6 @@ Public Class frmUtilidades
             Next
             rs.Tables(0).Rows.Add(dr)
         Next
-        Dim idNew As New Guid("00024500-0000-0000-C000-000000000046")
         Dim App As Excel.Application = New Excel.Application
         ' Crear libro
         Dim libro As Excel.Workbook = App.Workbooks.Add
