@@ -96,7 +96,6 @@ Partial Public Class clsTermica
         Selectivo.Print()
     End Sub
     Private Sub ImpIngresoEgreso(ByVal ID As Long)
-        Dim strSQL As String
         Añade("MOV DE CAJA", eTipo.Extra, True)
         Añade("No. " & ID, eTipo.Grande, True)
         Dim Con As New clsConexiones.clsConexiones
