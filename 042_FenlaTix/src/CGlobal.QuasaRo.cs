@@ -3,7 +3,7 @@ using System.Security.Cryptography;
 
 namespace FenlaTix
 {
-    // The helpers QuasaRo (039) calls on the same CGlobal besides those above.
+    // The helpers QuasaRo (039) calls on the same CGlobal besides those in CGlobal.cs.
     public static partial class CGlobal
     {
         /// <summary>
