@@ -1,5 +1,5 @@
 ''' <summary>
-''' Buttons of the keyboard POS that nothing joined, joined to the routines their siblings use: CFDI and Cancelar
+''' Buttons of the keyboard POS: CFDI and Cancelar
 ''' run the ticket look-up's (frmConsultas2) on the ticket on screen, which is then loaded again to show its new
 ''' status; Retiros is Shift+F12 (frmAutoretiro); the theme picture opens frmConfiguraPOS as the touch POS does.
 ''' </summary>

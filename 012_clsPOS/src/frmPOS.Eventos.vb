@@ -1,5 +1,5 @@
 ''' <summary>
-''' The controls of the keyboard POS that nothing joined: Grabar starts the payment (as F9), Usuarios switches
+''' The controls of the keyboard POS: Grabar starts the payment (as F9), Usuarios switches
 ''' the cashier, Imprimir reprints the ticket on screen, the ID box and its button load a ticket, the customer
 ''' box looks the customer up, the general discount recalculates the lines, column widths and the splitter are
 ''' kept in POS.ini / Tema.ini, Esc in the payment box gives the note back, tmrTA waits for the air-time sale and the

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Handlers of the keyboard POS that nothing joined. Filtro (Quanolia) picks tickets in frmFiltro (ArregloID,
+''' Handlers of the keyboard POS. Filtro (Quanolia) picks tickets in frmFiltro (ArregloID,
 ''' CuantosArr) and Anterior/Siguiente step through them (Actual), each shown as the ticket look-up shows one;
 ''' the form's Paint applies the note buttons' permissions as POS 2024's does; a resize lets tmrSplit put the
 ''' notes panel back at the width saved in Tema.ini.

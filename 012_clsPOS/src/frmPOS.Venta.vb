@@ -4,7 +4,6 @@ Imports System.Data.SqlClient
 ''' The sale routines of the keyboard POS that its other pieces call: saving a paid note (Grabar), its
 ''' ticket (Imprimir), the next note (NuevaNota), the freeze while a payment or an air-time sale is open,
 ''' the quick user switch, the credit sale, the scale, the customer data and filling a line from its code.
-''' Written from their callers, after the same routines of frmPOSSelrolin and frmPOS2024.
 ''' </summary>
 Partial Public Class frmPOS
     Inherits System.Windows.Forms.Form
