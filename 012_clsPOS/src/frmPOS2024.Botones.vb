@@ -1,5 +1,5 @@
 ''' <summary>
-''' Controls of POS 2024 that nothing joined, joined to the routines their siblings use: CFDI runs the ticket
+''' Controls of POS 2024: CFDI runs the ticket
 ''' look-up's (frmConsultas2) on the ticket on screen; Anterior/Siguiente page the product panel 24 buttons at a
 ''' time as the touch POS pages its own; Asignar and Selectivo open what Punto de Venta's menu opens for them; the
 ''' price list reprices the lines and the general discount applies to all of them (CambiaPrecios); the line discount

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Handlers of POS 2024 that nothing joined, written after its siblings: Envío takes the delivery address (kept in
+''' Handlers of POS 2024: Envío takes the delivery address (kept in
 ''' CABEZAS.DIRECCION as the touch and order screens keep it) and pays the note; the logo opens the cash drawer as
 ''' the touch POS's logo does; the keyboard picture types the code on the screen keyboard; a double click on the
 ''' total pays; the date label goes to the date; the date-lock label runs the keyboard POS's unlock; a value a

@@ -1,6 +1,6 @@
-' Nested types of frmPOS2024, taken from frmPOS (frmPOS.16.vb), whose pieces frmPOS2024 repeats, plus the
-' tax split of frmComanda, the catalogue entry of frmPosTouch and the alignment of frmPosTouch; fields added
-' where frmPOS2024 reads more than frmPOS's copy holds.
+' Nested types of frmPOS2024, as frmPOS (frmPOS.16.vb) holds them, whose pieces frmPOS2024 repeats, with the
+' fields frmPOS2024 reads besides; plus the tax split of frmComanda, the catalogue entry of frmPosTouch and the
+' alignment of frmPosTouch.
 Partial Class frmPOS2024
 
     Private Structure DetalleImpuestos

@@ -4,7 +4,7 @@ Imports System.Data.SqlClient
 ''' The sale routines of POS 2024 that its other pieces call: paying (Pagar -> btnPagar), saving the note
 ''' paid (Grabar), open (GrabarAbierta) or laid away (Apartalo), its ticket, the folio in Folios.fol, the
 ''' next note, open notes shown and cancelled, a line's price, the pack multiple, the quick user switch,
-''' and the sale switched off after the Z cut. Written from their callers, after frmPOS and frmPOSSelrolin.
+''' and the sale switched off after the Z cut.
 ''' </summary>
 Partial Public Class frmPOS2024
     Inherits System.Windows.Forms.Form
