@@ -1,6 +1,5 @@
 ''' <summary>
-''' The handlers of the quick receipt (frmRapida) that no file held, written from what btnAceptar reads and from the
-''' purchase screens (006/007 frmCompra): the folio of the document, the supplier, the payment concepts, cost
+''' The handlers of the quick receipt (frmRapida): the folio of the document, the supplier, the payment concepts, cost
 ''' capture, a new receipt and the reprint.
 ''' </summary>
 Partial Class frmRapida

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The receiving screen's handlers that nothing joined, written from its own hints and the sibling screens: Devolución
+''' The receiving screen's handlers: Devolución
 ''' turns the receipt into a return to the supplier (the save then writes DEVOLUCIONESCMPA and takes the stock out);
 ''' the new-product button opens the product card (as the keyboard POS's Alta de inventario); Preciar, after the save,
 ''' prices the purchase's products by margin (frmUtilidades2); a double click changes a line's cost and quantity; F9

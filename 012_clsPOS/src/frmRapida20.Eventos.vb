@@ -1,6 +1,5 @@
 ''' <summary>
-''' The handlers of the quick receipt with price columns (frmRapida20) that no file held, written from frmRapida
-''' (its btnAceptar) and the purchase screens (006/007 frmCompra): the folio of the document, the supplier, the
+''' The handlers of the quick receipt with price columns (frmRapida20): the folio of the document, the supplier, the
 ''' payment concepts, cost capture, the save, a new receipt and the reprint.
 ''' </summary>
 Partial Class frmRapida20

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The handlers of the receiving screen with price columns that nothing joined, as frmRapida's: Devolución turns the
+''' The handlers of the receiving screen with price columns, as frmRapida's: Devolución turns the
 ''' receipt into a return to the supplier; the new-product button opens the product card; Preciar, after the save,
 ''' prices the purchase's products by margin (frmUtilidades2); a double click changes a line's cost and quantity;
 ''' only the price cells are typed in, numbers only, and F9 stores the line's prices in the product; Supr drops a
