@@ -1,5 +1,5 @@
 ''' <summary>
-''' The Load of the Y cut 2021 (frmPOS2024 opens it for a new cut with CORTE2021), written from frmCorteY2020's:
+''' The Load of the Y cut 2021 (frmPOS2024 opens it for a new cut with CORTE2021), as frmCorteY2020's:
 ''' the denominations of Montos.ini in GridMontos, the blind cut (Conf.ini CORTECIEGO) keeps the final withdrawal
 ''' tab, otherwise the cut is shown at once (this form's Mostrar stays disabled); the sales tables follow TIPOCAJA;
 ''' the withdrawal concepts are the type E FORMAS_PAGO rows, preset to the last one used (DATOSPOS INDICERET).

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Names the POS forms use for access ids and settings that no file defines: the numbers are the ones the
+''' Names the POS forms use for access ids and settings: the numbers are the ones the
 ''' sibling forms pass to Acceso.Acceso for the same action (655 orders look-up, 662 Y cut, 1102 customer edit).
 ''' </summary>
 Public Module modAccesosPOS

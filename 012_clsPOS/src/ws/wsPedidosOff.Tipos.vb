@@ -1,4 +1,4 @@
-' The web-service proxy's delegates and event-argument classes (the generated Reference.vb's tail, missing here).
+' The web-service proxy's delegates and event-argument classes (the tail of the generated Reference.vb).
 Namespace ws
 
     Public Delegate Sub HelloWorldCompletedEventHandler(ByVal sender As Object, ByVal e As HelloWorldCompletedEventArgs)
