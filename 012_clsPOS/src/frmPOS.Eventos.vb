@@ -66,7 +66,7 @@ Partial Public Class frmPOS
 
     ''' <summary>Edits the customer on the note (access 1102).</summary>
     Private Sub btnCliente_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCliente.Click
-        If Not Acceso.Acceso(1102, True, "") Then Exit Sub
+        If Not Acceso.Acceso(Modulos.actualizacionCliente, True, "") Then Exit Sub
         Dim cCli As New clsClientes.clsClientes
         cCli.EditarCliente(txtCliente.Texto, False)
         DatosCliente()
