@@ -71,8 +71,7 @@ Public Class frmCorteZ
         Renglon("TIPO") = "Z"
         Renglon("MONTO") = Total
         Tabla.Rows.Add(Renglon)
-        Dim Note As New clsNotas
-        If Note.GrabarCorteZ(Tabla) = 0 Then Exit Sub
+        If New clsNotas().GrabarCorteZ(Tabla) = 0 Then Exit Sub
 
         Dim Conexiones As New clsConexiones.clsConexiones
         Dim Cnn As New SqlConnection
