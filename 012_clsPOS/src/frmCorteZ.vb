@@ -77,8 +77,8 @@ Public Class frmCorteZ
         Dim Cnn As New SqlConnection
         If Not Conexiones.Conexion(Cnn) Then Exit Sub
         Dim IDCorte As Object = Comando("SELECT MAX(ID) FROM CORTEZ WHERE TIPO='Z' AND FECHA=@Fecha AND CAJA=@Caja", Cnn).ExecuteScalar()
-        For Each Tabla2 As String In {"CABEZAS", "INGRESOS_EGRESOS"}
-            Dim Cmd As SqlCommand = Comando("UPDATE " & Tabla2 & " SET IDCORTEZ=@IDCorte" & If(Tabla2 = "CABEZAS", ", CORTEZ=1", "") & " WHERE" & Condicion(), Cnn)
+        For Each NombreTabla As String In {"CABEZAS", "INGRESOS_EGRESOS"}
+            Dim Cmd As SqlCommand = Comando("UPDATE " & NombreTabla & " SET IDCORTEZ=@IDCorte" & If(NombreTabla = "CABEZAS", ", CORTEZ=1", "") & " WHERE" & Condicion(), Cnn)
             Cmd.Parameters.AddWithValue("@IDCorte", IDCorte)
             Cmd.ExecuteNonQuery()
         Next
