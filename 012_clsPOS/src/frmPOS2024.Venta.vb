@@ -199,13 +199,13 @@ Partial Public Class frmPOS2024
     ''' <summary>Cancels the open note on screen (status C) and starts a new one.</summary>
     Private Sub CancelaAbierta()
         If Not Mensaje.Mensaje("¿Deseas cancelar la nota abierta?", "", False, True, True) Then Exit Sub
-        Dim J As New clsConexiones.clsConexiones
-        Dim C As New SqlConnection
-        If Not J.Conexion(C) Then Exit Sub
-        Dim Cmd As New SqlCommand("UPDATE CABEZAS SET STATUS='C' WHERE ID=@ID", C)
+        Dim Conexiones As New clsConexiones.clsConexiones
+        Dim Cnn As New SqlConnection
+        If Not Conexiones.Conexion(Cnn) Then Exit Sub
+        Dim Cmd As New SqlCommand("UPDATE CABEZAS SET STATUS='C' WHERE ID=@ID", Cnn)
         Cmd.Parameters.AddWithValue("@ID", ID)
         Cmd.ExecuteNonQuery()
-        C.Close()
+        Cnn.Close()
         NuevaNota()
         DameFolio()
     End Sub
