@@ -7,9 +7,9 @@ Partial Class frmRapida
     Private Sub CargarConf(ByVal Fam As String)
         Tipo = Fam
         Familia = Fam
-        Dim cn As New clsConexiones.clsConexiones, cn2 As New System.Data.SqlClient.SqlConnection
-        If Not cn.Conexion(cn2) Then Exit Sub
-        Dim Cmd As New System.Data.SqlClient.SqlCommand("SELECT CLAVE, CONCEPTO FROM DEF_DOCTOS WHERE TIPO=@TIPO AND FAMILIA=@FAMILIA ORDER BY CLAVE", cn2)
+        Dim cn As New clsConexiones.clsConexiones, cnn As New System.Data.SqlClient.SqlConnection
+        If Not cn.Conexion(cnn) Then Exit Sub
+        Dim Cmd As New System.Data.SqlClient.SqlCommand("SELECT CLAVE, CONCEPTO FROM DEF_DOCTOS WHERE TIPO=@TIPO AND FAMILIA=@FAMILIA ORDER BY CLAVE", cnn)
         Cmd.Parameters.AddWithValue("@TIPO", Tipo)
         Cmd.Parameters.AddWithValue("@FAMILIA", Familia)
         Dim d As New DataTable
@@ -21,8 +21,8 @@ Partial Class frmRapida
             Doctos(cboDocumento.Items.Count).Descripcion = dr(1)
             cboDocumento.Items.Add(dr(1))
         Next
-        Concepto = cn.BuscaDefault(Tipo, Familia, cn2)
-        cn2.Close()
+        Concepto = cn.BuscaDefault(Tipo, Familia, cnn)
+        cnn.Close()
         For i As Integer = 0 To cboDocumento.Items.Count - 1
             If Doctos(i).Clave = Concepto Then cboDocumento.SelectedIndex = i
         Next
