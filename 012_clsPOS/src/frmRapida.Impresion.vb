@@ -20,8 +20,7 @@ Partial Class frmRapida
     Private Sub ImprimirCompra()
         ' The slip reads COMPRAS; a return to the supplier has none (only the cash receipt above).
         If Not EsCompra Then Exit Sub
-        Dim t As New clsTermica80.clsTermica()
-        t.ImprimeCompra(ID)
+        Call New clsTermica80.clsTermica().ImprimeCompra(ID)
     End Sub
 
 End Class

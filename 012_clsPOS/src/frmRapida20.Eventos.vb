@@ -262,8 +262,7 @@ Partial Class frmRapida20
     Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImprimir.Click
         ' The slip reads COMPRAS; a return to the supplier has none.
         If Not EsCompra Then Exit Sub
-        Dim Termica As New clsTermica80.clsTermica()
-        Termica.ImprimeCompra(ID)
+        Call New clsTermica80.clsTermica().ImprimeCompra(ID)
     End Sub
 
 End Class
