@@ -29,7 +29,9 @@ Partial Class frmCargarPedidos2
         Me.GridDetalle.ReadOnly = True
         Me.GridDetalle.AllowUserToAddRows = False
         Me.GridDetalle.AllowUserToDeleteRows = False
-        Me.GridDetalle.Anchor = CType(15, System.Windows.Forms.AnchorStyles)
+        Me.GridDetalle.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.Controls.Add(Me.GridDetalle)
         Me.btnAceptar = New System.Windows.Forms.Button
         Me.btnAceptar.Name = "btnAceptar"

@@ -43,7 +43,9 @@ Partial Class frmCorteFinal
         Me.Grid.ReadOnly = True
         Me.Grid.AllowUserToAddRows = False
         Me.Grid.AllowUserToDeleteRows = False
-        Me.Grid.Anchor = CType(15, System.Windows.Forms.AnchorStyles)
+        Me.Grid.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.Controls.Add(Me.Grid)
         Me.btnAceptar = New System.Windows.Forms.Button
         Me.btnAceptar.Name = "btnAceptar"
