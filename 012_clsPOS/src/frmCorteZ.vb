@@ -71,15 +71,14 @@ Public Class frmCorteZ
         Renglon("TIPO") = "Z"
         Renglon("MONTO") = Total
         Tabla.Rows.Add(Renglon)
-        Dim Note As New clsNotas
-        If Note.GrabarCorteZ(Tabla) = 0 Then Exit Sub
+        If New clsNotas().GrabarCorteZ(Tabla) = 0 Then Exit Sub
 
         Dim Conexiones As New clsConexiones.clsConexiones
         Dim Cnn As New SqlConnection
         If Not Conexiones.Conexion(Cnn) Then Exit Sub
         Dim IDCorte As Object = Comando("SELECT MAX(ID) FROM CORTEZ WHERE TIPO='Z' AND FECHA=@Fecha AND CAJA=@Caja", Cnn).ExecuteScalar()
-        For Each Tabla2 As String In {"CABEZAS", "INGRESOS_EGRESOS"}
-            Dim Cmd As SqlCommand = Comando("UPDATE " & Tabla2 & " SET IDCORTEZ=@IDCorte" & If(Tabla2 = "CABEZAS", ", CORTEZ=1", "") & " WHERE" & Condicion(), Cnn)
+        For Each NombreTabla As String In {"CABEZAS", "INGRESOS_EGRESOS"}
+            Dim Cmd As SqlCommand = Comando("UPDATE " & NombreTabla & " SET IDCORTEZ=@IDCorte" & If(NombreTabla = "CABEZAS", ", CORTEZ=1", "") & " WHERE" & Condicion(), Cnn)
             Cmd.Parameters.AddWithValue("@IDCorte", IDCorte)
             Cmd.ExecuteNonQuery()
         Next

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The controls of the keyboard POS that nothing joined: Grabar starts the payment (as F9), Usuarios switches
+''' The controls of the keyboard POS: Grabar starts the payment (as F9), Usuarios switches
 ''' the cashier, Imprimir reprints the ticket on screen, the ID box and its button load a ticket, the customer
 ''' box looks the customer up, the general discount recalculates the lines, column widths and the splitter are
 ''' kept in POS.ini / Tema.ini, Esc in the payment box gives the note back, tmrTA waits for the air-time sale and the
@@ -66,7 +66,7 @@ Partial Public Class frmPOS
 
     ''' <summary>Edits the customer on the note (access 1102).</summary>
     Private Sub btnCliente_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCliente.Click
-        If Not Acceso.Acceso(1102, True, "") Then Exit Sub
+        If Not Acceso.Acceso(Modulos.actualizacionCliente, True, "") Then Exit Sub
         Dim cCli As New clsClientes.clsClientes
         cCli.EditarCliente(txtCliente.Texto, False)
         DatosCliente()

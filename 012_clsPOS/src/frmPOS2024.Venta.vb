@@ -4,7 +4,7 @@ Imports System.Data.SqlClient
 ''' The sale routines of POS 2024 that its other pieces call: paying (Pagar -> btnPagar), saving the note
 ''' paid (Grabar), open (GrabarAbierta) or laid away (Apartalo), its ticket, the folio in Folios.fol, the
 ''' next note, open notes shown and cancelled, a line's price, the pack multiple, the quick user switch,
-''' and the sale switched off after the Z cut. Written from their callers, after frmPOS and frmPOSSelrolin.
+''' and the sale switched off after the Z cut.
 ''' </summary>
 Partial Public Class frmPOS2024
     Inherits System.Windows.Forms.Form
@@ -199,13 +199,13 @@ Partial Public Class frmPOS2024
     ''' <summary>Cancels the open note on screen (status C) and starts a new one.</summary>
     Private Sub CancelaAbierta()
         If Not Mensaje.Mensaje("¿Deseas cancelar la nota abierta?", "", False, True, True) Then Exit Sub
-        Dim J As New clsConexiones.clsConexiones
-        Dim C As New SqlConnection
-        If Not J.Conexion(C) Then Exit Sub
-        Dim Cmd As New SqlCommand("UPDATE CABEZAS SET STATUS='C' WHERE ID=@ID", C)
+        Dim Conexiones As New clsConexiones.clsConexiones
+        Dim Cnn As New SqlConnection
+        If Not Conexiones.Conexion(Cnn) Then Exit Sub
+        Dim Cmd As New SqlCommand("UPDATE CABEZAS SET STATUS='C' WHERE ID=@ID", Cnn)
         Cmd.Parameters.AddWithValue("@ID", ID)
         Cmd.ExecuteNonQuery()
-        C.Close()
+        Cnn.Close()
         NuevaNota()
         DameFolio()
     End Sub

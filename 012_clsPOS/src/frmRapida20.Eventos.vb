@@ -1,6 +1,5 @@
 ''' <summary>
-''' The handlers of the quick receipt with price columns (frmRapida20) that no file held, written from frmRapida
-''' (its btnAceptar) and the purchase screens (006/007 frmCompra): the folio of the document, the supplier, the
+''' The handlers of the quick receipt with price columns (frmRapida20): the folio of the document, the supplier, the
 ''' payment concepts, cost capture, the save, a new receipt and the reprint.
 ''' </summary>
 Partial Class frmRapida20
@@ -263,8 +262,7 @@ Partial Class frmRapida20
     Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImprimir.Click
         ' The slip reads COMPRAS; a return to the supplier has none.
         If Not EsCompra Then Exit Sub
-        Dim Termica As New clsTermica80.clsTermica()
-        Termica.ImprimeCompra(ID)
+        Call New clsTermica80.clsTermica().ImprimeCompra(ID)
     End Sub
 
 End Class
