@@ -38,8 +38,7 @@ namespace FenlaTix.Utilerias.Compresor.Librerias
         /// </summary>
         public void AddStream(Compression method, string filenameInZip, Stream source, DateTime modTime, string comment)
         {
-            var level = method == Compression.Store ? CompressionLevel.NoCompression : CompressionLevel.Optimal;
-            var entry = archive.CreateEntry(filenameInZip, level);
+            var entry = archive.CreateEntry(filenameInZip, method == Compression.Store ? CompressionLevel.NoCompression : CompressionLevel.Optimal);
             entry.LastWriteTime = modTime;
             using (var destino = entry.Open())
             {
