@@ -94,8 +94,7 @@ sealed class Database
 
     object Scalar(string sql, params object[] args)
     {
-        var db = conn.Handle;
-        Check(raw.sqlite3_prepare_v2(db, sql, out var st));
+        Check(raw.sqlite3_prepare_v2(conn.Handle, sql, out var st));
         try
         {
             for (int i = 0; i < args.Length; i++) Bind(st, i + 1, args[i]);
