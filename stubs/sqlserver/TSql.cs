@@ -104,7 +104,7 @@ static class TSql
         return true;
     }
 
-    /// <summary>Translates one T-SQL batch into SQLite statements. dateCols: names of DATETIME columns in the database.</summary>
+    /// <summary>Translates one T-SQL batch into SQLite statements. isDateCol: whether a name is a DATETIME column in the database.</summary>
     public static List<Stmt> Translate(string batch, Func<string, bool> isDateCol, string dbName, IEnumerable<string> databases)
     {
         var res = new List<Stmt>();
