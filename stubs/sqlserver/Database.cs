@@ -247,7 +247,7 @@ sealed class Database
         {
             var b = m.Groups[1].Value.ToUpperInvariant();
             byte p = m.Groups[2].Success ? byte.Parse(m.Groups[2].Value) : (byte)18, s = m.Groups[3].Success ? byte.Parse(m.Groups[3].Value) : (byte)0;
-            Col k = b switch
+            Col col = b switch
             {
                 "INT" or "INTEGER" => new Col { Kind = K.Int }, "BIGINT" => new Col { Kind = K.BigInt },
                 "SMALLINT" => new Col { Kind = K.SmallInt }, "TINYINT" => new Col { Kind = K.TinyInt },
@@ -261,7 +261,7 @@ sealed class Database
                 _ when b.Contains("CHAR") || b is "SYSNAME" or "UNIQUEIDENTIFIER" or "TIME" => new Col { Kind = K.Text },
                 _ => null
             };
-            if (k != null) { if (k.Kind == K.Text) k.Plp |= values.Any(v => v is string x && x.Length > 4000); return k; }
+            if (col != null) { if (col.Kind == K.Text) col.Plp |= values.Any(v => v is string x && x.Length > 4000); return col; }
         }
         var vs = values.Where(v => v != null).ToList();
         if (vs.Any(v => v is string)) return vs.All(v => v is string x && Stored.IsMatch(x)) ? new Col { Kind = K.DateTime } : new Col { Kind = K.Text, Plp = vs.Any(v => v is string x && x.Length > 4000) };
