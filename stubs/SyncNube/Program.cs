@@ -224,10 +224,10 @@ public static class Program
         foreach (DataRow r in t.Rows)
         {
             if (Confirmada(r, sucursal)) continue;
-            var n = res.NewRow();
-            foreach (DataColumn c in res.Columns) n[c.ColumnName] = t.Columns.Contains(c.ColumnName) ? r[c.ColumnName] : "0";
-            n["SINCRONIZADO"] = Convert.ChangeType(0, res.Columns["SINCRONIZADO"].DataType);
-            res.Rows.Add(n);
+            var fila = res.NewRow();
+            foreach (DataColumn c in res.Columns) fila[c.ColumnName] = t.Columns.Contains(c.ColumnName) ? r[c.ColumnName] : "0";
+            fila["SINCRONIZADO"] = Convert.ChangeType(0, res.Columns["SINCRONIZADO"].DataType);
+            res.Rows.Add(fila);
         }
         return res;
     }
