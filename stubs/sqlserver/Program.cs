@@ -40,8 +40,7 @@ static class Program
         Console.WriteLine($"SQL Server stand-in listening on 127.0.0.1:{port}, data in {Database.Folder}");
         for (int spid = 51; ; spid++)
         {
-            var client = listener.AcceptTcpClient();
-            var s = new Session(client, spid);
+            var s = new Session(listener.AcceptTcpClient(), spid);
             new Thread(s.Serve) { IsBackground = true }.Start();
         }
     }
