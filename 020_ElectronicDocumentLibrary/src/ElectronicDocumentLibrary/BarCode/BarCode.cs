@@ -1,4 +1,5 @@
 using System;
+using System.Globalization;
 using System.Xml.Serialization;
 
 namespace ElectronicDocumentLibrary.BarCode
@@ -27,7 +28,7 @@ namespace ElectronicDocumentLibrary.BarCode
                 throw new Exception("El UUID no es válido.");
 
             // Six decimal places. For example, 1234.5 becomes "1234.500000".
-            string totalParam = string.Format("{0:0.000000}", total);
+            string totalParam = string.Format(CultureInfo.InvariantCulture, "{0:0.000000}", total);
             // The query string is built as re, rr, tt, id, in that order. Each value was checked
             // by the validations above, except the total.
             string chain = "?re=" + rfcEmisor + "&rr=" + rfcReceptor + "&tt=" + totalParam + "&id=" + uuid;
