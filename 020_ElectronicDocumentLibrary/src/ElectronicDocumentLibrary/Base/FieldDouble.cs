@@ -57,7 +57,7 @@ namespace ElectronicDocumentLibrary.Base
         public override string AsString()
         {
             // Rounding follows the decimals setting: 3.14159 with 2 decimals gives "3.14".
-            return fieldValue.ToString(formatValue);
+            return fieldValue.ToString(formatValue, System.Globalization.CultureInfo.InvariantCulture);
         }
 
 
@@ -68,8 +68,8 @@ namespace ElectronicDocumentLibrary.Base
 
         public override void SetData(string value)
         {
-            // Parsing uses the current culture and throws on text it cannot read.
-            Value = double.Parse(value);
+            // Parsing uses the invariant culture and throws on text it cannot read.
+            Value = double.Parse(value, System.Globalization.CultureInfo.InvariantCulture);
 
             // The decimals count comes from the input text: "12.500" keeps 3, and "12" keeps 0.
             var index = value.LastIndexOf('.');
