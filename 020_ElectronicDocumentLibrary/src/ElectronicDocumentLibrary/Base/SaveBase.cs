@@ -73,7 +73,7 @@ namespace ElectronicDocumentLibrary.Base
                     // TagName must be in "prefix:name" form; without a colon, xsiTag[1] throws
                     // IndexOutOfRangeException.
                     string[] xsiTag = NameSpaceDefinition.SchemaLocation.TagName.Split(':');
-                    xmlAttribute = node.OwnerDocument.CreateAttribute(xsiTag[0], xsiTag[1], URI);
+                    xmlAttribute = node.OwnerDocument.CreateAttribute(xsiTag[0], xsiTag[1], System.Xml.Schema.XmlSchema.InstanceNamespace);
                     xmlAttribute.Value = NameSpaceDefinition.SchemaLocation.Value;
                     node.Attributes.Append(xmlAttribute);
                 }
