@@ -225,6 +225,7 @@ namespace ElectronicDocumentLibrary.Certificate
 
             // Each Entity node gets the Id attribute and its certificates saved beneath it.
             XmlNode rootNode = xmlDoc.CreateElement(RootNodeName);
+            xmlDoc.AppendChild(rootNode);
 
             for (int index = 0; index < certificateList.Count; index++)
             {
@@ -232,10 +233,13 @@ namespace ElectronicDocumentLibrary.Certificate
 
                 XmlAttribute xmlAttributeID = xmlDoc.CreateAttribute(IdAttribute);
                 xmlAttributeID.Value = entityList[index];
+                xmlEntityNode.Attributes.Append(xmlAttributeID);
 
                 certificateList[index].Save(xmlEntityNode);
                 rootNode.AppendChild(xmlEntityNode);
             }
+
+            xmlDoc.Save(fileName);
         }
 
         private ElectronicCertificateList()
