@@ -53,9 +53,8 @@ namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario
                     WriteData(movimiento, internalData.Movimientos.Normales[i].TagName);
                 }
 
-                // Fiscal movements are written only when there are no normal ones; when both
-                // exist, only the normal ones appear.
-                if(internalData.Movimientos.Normales.Count == 0)
+                // Fiscal movements are written after the normal ones.
+                if(internalData.Movimientos.Fiscales.Count > 0)
                 {
                     for(int i = 0; i < internalData.Movimientos.Fiscales.Count; i++)
                     {
