@@ -18,6 +18,7 @@ namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaDeCombustible
         {
             // The list is emptied first so the caller can reuse one list for every node.
             fieldList.Clear();
+            fieldList.Add(data.Version);
             fieldList.Add(data.TipoOperacion);
             fieldList.Add(data.NumeroCuenta);
             fieldList.Add(data.SubTotal);
