@@ -25,7 +25,7 @@ namespace ElectronicDocumentLibrary.Complementos.PrestadoresDeServiciosDeCFD
 
             try
             {
-                var node = parent.SelectChildren("PrestadoresDeServiciosDeCFD", "psgecfd:");
+                var node = parent.SelectChildren("PrestadoresDeServiciosDeCFD", "http://www.sat.gob.mx/psgecfd");
                 if (node.Count == 0)
                     return true;
                 // Only the first matching child is read. Any later ones are ignored.
