@@ -21,9 +21,9 @@ namespace ElectronicDocumentLibrary.Complementos.PrestadoresDeServiciosDeCFD
          {
          int version = 0;
 
-         // The version is checked against the ImpuestosLocales type, not this supplement's own
+         // The version is checked against this supplement's own
          // type.
-         if(!SaveVersion(ComplementoType.ImpuestosLocales,
+         if(!SaveVersion(ComplementoType.PrestadoresDeServiciosDeCFD,
                          data.Version.Value,
                          ref version,
                          ref errorText))
