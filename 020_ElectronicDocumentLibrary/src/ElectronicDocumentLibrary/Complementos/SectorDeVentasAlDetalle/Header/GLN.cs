@@ -191,8 +191,8 @@ namespace ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle.Header
     }
 
     /// <summary>
-    /// Only GLN is registered. AlternatePartyIdentification is not reached by Clear or
-    /// SetNameSpace, so it keeps whatever it was created with.
+    /// GLN and AlternatePartyIdentification are both registered, so Clear and SetNameSpace
+    /// reach them.
     /// </summary>
     public class Seller : ObjectBase
     {
@@ -218,6 +218,7 @@ namespace ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle.Header
         protected override void AddToCleanList()
         {
             ObjectList.Add(GLN);
+            ObjectList.Add(AlternatePartyIdentification);
         }
 
         public static Seller NewEntity(string tagName, string nameSpace)
