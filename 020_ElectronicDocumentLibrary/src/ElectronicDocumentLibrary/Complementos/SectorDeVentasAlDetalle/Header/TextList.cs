@@ -44,9 +44,9 @@ namespace ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle.Header
 
         private SpecialInstruction()
         {
-            // TextList is never assigned in this constructor, so AddToCleanList adds a null entry
-            // for it.
+            // TextList is created in this constructor, so AddToCleanList registers it as a child.
             Code = FieldString.NewEntity("code");
+            TextList = TextList.NewEntity("text", "detallista:");
         }
 
         #endregion
