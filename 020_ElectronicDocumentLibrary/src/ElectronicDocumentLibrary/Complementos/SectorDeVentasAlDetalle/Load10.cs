@@ -21,7 +21,7 @@ namespace ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle
 
             try
             {
-                var detallistaItem = parent.SelectChildren("Divisas", "divisas");
+                var detallistaItem = parent.SelectChildren("detallista", "http://www.sat.gob.mx/detallista");
 
                 // The add-on is optional, so its absence is not an error.
                 if (detallistaItem.Count == 0)
@@ -47,6 +47,7 @@ namespace ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle
 
         private void SectorDeVentasAlDetalle()
         {
+            DataDocument10.SectorDeVentasAlDetalle(FieldList, internalData);
         }
 
 
@@ -55,6 +56,7 @@ namespace ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle
         private Load10()
         {
             dictionaryField = new Dictionary<string, FieldBase>(5);
+            FieldList = new List<FieldBase>(5);
             internalData = null;
         }
 
