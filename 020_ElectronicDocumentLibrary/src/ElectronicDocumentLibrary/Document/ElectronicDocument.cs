@@ -444,7 +444,7 @@ namespace ElectronicDocumentLibrary.Document
       }      
 
       // With no options set, the data is written as it stands, with no checks and no signature.
-      if (this.Manage.Save.Options == Base.SaveOptions.None)
+      if (this.Manage == null || this.Manage.Save.Options == Base.SaveOptions.None)
         return true;
 
       if (IsOptionOnSave(Base.SaveOptions.ValidateInformation))
