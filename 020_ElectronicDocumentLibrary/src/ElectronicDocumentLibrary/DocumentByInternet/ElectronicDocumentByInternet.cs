@@ -108,7 +108,15 @@ namespace ElectronicDocumentLibrary.DocumentByInternet
         {
             errorText = string.Empty;
             
-            xmlDocument.Load(fileToLoad);
+            try
+            {
+                xmlDocument.Load(fileToLoad);
+            }
+            catch(XmlException ex)
+            {
+                errorText = ex.Message;
+                return false;
+            }
 
             return true;
         }
