@@ -89,6 +89,7 @@ namespace ElectronicDocumentLibrary.Manage
             // nameList and certificateList must be removed together so their indexes stay aligned.
             nameList.RemoveAt(index);
             certificateList.RemoveAt(index);
+            authorityDefault = -1;
         }
 
         /// <summary>
