@@ -22,10 +22,10 @@ namespace ElectronicDocumentLibrary.PAC.Timbrado
         }
         public InformacionTimbre Timbre { get; set; }
         /// <summary>
-        /// Assumes Timbre is not null, since the constructor does not create it. The element is
+        /// Timbre may be null, since the constructor does not create it. The element is
         /// written only when Version is present.
         /// </summary>
-        public bool ShouldSerializeTimbre() { return !string.IsNullOrEmpty(this.Timbre.Version); }
+        public bool ShouldSerializeTimbre() { return this.Timbre != null && !string.IsNullOrEmpty(this.Timbre.Version); }
         public List<InformacionError> Errores { get; set; }
         /// <summary>
         /// Errores is created in the constructor, so Count can be read without a null check.
