@@ -1931,7 +1931,7 @@ namespace SBCMS
                     HashFunc.Update(TmpVal, 0, (TmpVal != null) ? TmpVal.Length : 0);
                     TmpVal = SaveCertValuesAttribute(CertificateValues);
                     HashFunc.Update(TmpVal, 0, (TmpVal != null) ? TmpVal.Length : 0);
-                    TmpVal = RevocationRefs.GetValue();
+                    TmpVal = RevocationValues.GetValue();
                     HashFunc.Update(TmpVal, 0, (TmpVal != null) ? TmpVal.Length : 0);
 
                     // Existing validation timestamps are hashed grouped by type (ESC, then
@@ -2990,7 +2990,7 @@ namespace SBCMS
                     }
                     while (T != Count);
                 }
-                if (((32 & Options) == 0) && (SigningTime < SearchTime))
+                if (((32 & Options) == 0) && (SigningTime.ToOADate() != 0) && (SigningTime < SearchTime))
                     SearchTime = SigningTime;
                 // Revocation ref 0 belongs to the end-entity certificate, which follows the layout
                 // built by AddCompleteValidationData.
@@ -3083,13 +3083,13 @@ namespace SBCMS
                         revDone = false;
                         bool retry = false;
 
-                        // Revocation is checked only when a ref exists for this level. Without
-                        // one, and with no result from the handlers, the outcome is
-                        // casvRevInfoNotFound.
-                        if (i < RevocationRefs.RefCount)
+                        // The refs for this level are searched when they exist, and the handlers
+                        // are asked in either case. Without a ref, and with no result from the
+                        // handlers, the outcome is casvRevInfoNotFound.
+                        bool HasRefs = i < RevocationRefs.RefCount;
                         {
-                            //there is revocation Info - CRL or OCSP..
-                            int Count = RevocationRefs[i].CRLIDCount-1;
+                            //revocation Info - CRL or OCSP..
+                            int Count = HasRefs ? RevocationRefs[i].CRLIDCount-1 : -1;
                             int J = 0;
                             SBCRL.TElCertificateRevocationList Crl;
                             if (J <= Count)
@@ -3123,7 +3123,7 @@ namespace SBCMS
 
                             if (!revDone && !retry)
                             {
-                                int Count1 = RevocationRefs[i].OCSPIDCount-1;
+                                int Count1 = HasRefs ? RevocationRefs[i].OCSPIDCount-1 : -1;
                                 J = 0;
                                 if (J <= Count1)
                                 {
