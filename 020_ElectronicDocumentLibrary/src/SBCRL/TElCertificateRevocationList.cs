@@ -142,11 +142,13 @@ namespace SBCRL
 
 			if (n >= Tag.Count)
 				return Result;
-			// The revokedCertificates list is recognised only by being a constrained SEQUENCE. Its
-			// result code is kept only when no field follows it.
+			// The revokedCertificates list is recognised only by being a constrained SEQUENCE. A
+			// failure while reading it ends the parse with its result code.
 			if ((Tag.GetField(n).IsConstrained == true) && (Tag.GetField(n).TagId == SB_ASN1_SEQUENCE))
 			{
 				Result = ParseRevokedCertificates(Tag.GetField(n) as TElASN1ConstrainedTag);
+				if (Result != 0)
+					return Result;
 				n++;
 			}
 
@@ -825,8 +827,8 @@ namespace SBCRL
 				return Result;
 			}
 
-			SetLength(ref Buffer, 0);
-			CRL.SaveToBuffer(ref Buffer, ref OutSize);
+			byte[] SizeBuffer = null;
+			CRL.SaveToBuffer(ref SizeBuffer, ref OutSize);
 			// Size -1 means "allocate as needed". With any other Size that is too small, the call
 			// fails and Size is set to the encoded size plus 32 bytes of slack.
 			if ((OutSize > Size) && (Size != -1))
