@@ -1018,9 +1018,11 @@ namespace SBCryptoProvBuiltIn
 			FRandomAccess.WaitToWrite();
 			try
 			{
-				// StartIndex is not passed on; generation writes Size bytes into Buffer as the
-				// generator places them.
-				FRandom.Generate(ref Buffer, Size);
+				// Size bytes are generated into a scratch buffer and copied into Buffer at
+				// StartIndex.
+				byte[] TempBuffer = new byte[Size];
+				FRandom.Generate(ref TempBuffer, Size);
+				Global.Move(TempBuffer, 0, Buffer, StartIndex, Size);
 			}
 			finally
 			{
