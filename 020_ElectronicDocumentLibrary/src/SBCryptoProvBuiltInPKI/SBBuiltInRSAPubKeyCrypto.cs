@@ -109,7 +109,7 @@ public class TElBuiltInRSAPublicKeyCrypto : TElBuiltInPublicKeyCrypto
                     if (CompareContent(FOID, SB_OID_MD5_RSAENCRYPTION))
                         Result = SB_ALGORITHM_DGST_MD5;
                     else
-                        if (CompareContent(FOID, SB_OID_SHA1_RSAENCRYPTION))
+                        if ((CompareContent(FOID, SB_OID_SHA1_RSAENCRYPTION)) || (CompareContent(FOID, SB_OID_SHA1_RSA)))
                             Result = SB_ALGORITHM_DGST_SHA1;
                         else
                             if (CompareContent(FOID, SB_OID_SHA224_RSAENCRYPTION))
@@ -486,7 +486,7 @@ public override void SignFinal(ref byte[] Buffer, int StartIndex, ref int Size)
             int ResultSize = 0;
             if (keyModSize > 0)
             {
-                int Algorithm = GetHashAlgorithmByOID(FKeyMaterial.GetKeyProp(SB_KEYPROP_HASH_ALGORITHM, EmptyBuffer));
+                int Algorithm = (HashAlgorithm == SB_ALGORITHM_UNKNOWN) ? GetHashAlgorithmByOID(FKeyMaterial.GetKeyProp(SB_KEYPROP_HASH_ALGORITHM, EmptyBuffer)) : HashAlgorithm;
 
                 int SaltSize = 0;
                 // Zero in FSaltSize, FTrailerField or FMGFAlgorithm means "take it from the key".
