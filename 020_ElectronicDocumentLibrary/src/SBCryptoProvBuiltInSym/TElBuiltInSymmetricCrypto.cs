@@ -1025,7 +1025,7 @@ namespace SBCryptoProvBuiltInSym
             }
             if (FPadding == TSBBuiltInSymmetricCipherPadding.cpPKCS5)
             {
-                if (OutBuffer == null)
+                if (OutBuffer == null || OutSize == 0)
                 {
                     OutSize = BlockSize;
                     return;
