@@ -324,6 +324,7 @@ namespace SBCryptoProvWin32 {
 						FillPars2(Pars, WinCtx);
 						Prov.Sign(AlgorithmRSA, Key, true, Buffer, StartIndex, Size,
 							ref OutBuffer, OutStartIndex, ref OutSize, Pars, null, null);
+					Result = true;
 				}
 				finally
 				{
