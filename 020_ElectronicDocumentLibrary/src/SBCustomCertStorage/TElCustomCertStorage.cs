@@ -357,7 +357,7 @@ namespace SBCustomCertStorage
               {
                 Reason = Reason & 65519;
                 Reason = Reason & 65503;
-                result = TSBCertificateValidity.cvOk;
+                result = ((Reason & 12) == 0) ? TSBCertificateValidity.cvOk : TSBCertificateValidity.cvInvalid;
                 return result;
               }
               else
@@ -372,7 +372,7 @@ namespace SBCustomCertStorage
             {
               Reason = Reason & 65519;
               Reason = Reason & 65503;
-              result = TSBCertificateValidity.cvOk;
+              result = ((Reason & 12) == 0) ? TSBCertificateValidity.cvOk : TSBCertificateValidity.cvInvalid;
               return result;
             }
             i++;
