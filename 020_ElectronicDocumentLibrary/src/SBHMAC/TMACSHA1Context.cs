@@ -25,7 +25,7 @@ namespace SBHMAC
 			// The 64-byte arrays match the SHA-1 block size.
 			NKey = new byte[64];
 			iKey = new byte[64];
-			oKey = new byte[84];
+			oKey = new byte[64];
 			Buffer = new byte[64];
 		}
     }
