@@ -174,7 +174,7 @@ namespace SBMessages
 			// hash algorithm, and the PSS branch may overwrite it with the hash named in the PSS
 			// parameters.
 			FAlgorithm = hashAlgo;
-			if (algo == 4)
+			if ((algo == 4) || (algo == 5))
 			{
 				if (VerifyDSA(signerCert, Signer, digestData))
 				{
@@ -584,9 +584,9 @@ namespace SBMessages
 							catch
 							{
 								// Any exception, including a bad hash algorithm or a stream read
-								// error, is reported as 8200, and the loop goes on to the next
-								// signer.
+								// error, is reported as 8200, and the check stops there.
 								result = 8200;
+								return result;
 							}
 						}
 						i++;
@@ -1388,6 +1388,13 @@ namespace SBMessages
 					result = 8214;
 				}
 
+				// With no Output stream, the embedded content is collected in memory so that its
+				// digest can still be checked.
+				if ((Source == null) && (Output == null))
+				{
+					Output = new MemoryStream();
+				}
+
 				// Embedded content is copied to Output even when verification failed, so Output
 				// may hold content whose signature did not verify.
 				if ((Source == null) && (Output != null))
@@ -1436,8 +1443,8 @@ namespace SBMessages
 				else
 				{
 					// For embedded content, the digest check re-reads the data from Output, so
-					// Output must be seekable and readable. If Output is empty or missing, the
-					// digest check is skipped.
+					// Output must be seekable and readable. If Output is empty, the digest check
+					// is skipped.
 					if ((Output != null) && (Output.Length > 0))
 					{
 						hsData = Output;
