@@ -246,6 +246,10 @@ namespace SBOCSPClient
 				return result;
 			}
 			responses = id.GetField(certificatesField) as TElASN1ConstrainedTag;
+			if (responses.Count > ((FCertStatus != null) ? ((Int32)(FCertStatus.Length)) : ((Int32)(0))))
+			{
+				return result;
+			}
 			tmpForFor2 = (responses.Count - 1);
 			TagIndex = 0;
 			if (TagIndex <= tmpForFor2)
