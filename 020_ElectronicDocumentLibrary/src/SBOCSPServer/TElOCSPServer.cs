@@ -491,6 +491,7 @@ namespace SBOCSPServer
           return 79873;
 
         SBUtils.__Global.SetLength(ref FCertReplies, 0);
+        SBUtils.__Global.SetLength(ref FNonce, 0);
         FRequestCertificates.Clear();
         SBUtils.__Global.SetLength(ref FSignatureValue, 0);
         try
