@@ -259,6 +259,7 @@ namespace SBPKCS10
 				SetLength(ref lst, lstLen + 1);
 				// TmpLst and LstTmp are reused as scratch buffers here after the attribute loop
 				// has finished with them.
+				SetLength(ref LstTmp, 1);
 				WriteExtensions(TmpLst, LstTmp, lst);
 			}
 
