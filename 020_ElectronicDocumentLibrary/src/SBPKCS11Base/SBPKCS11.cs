@@ -17,6 +17,7 @@ namespace SBPKCS11Base
         private bool FDisposed;
         internal ArrayList FList;
         internal SBSharedResource.TElSharedResource FRes;
+        private readonly object FLoadLock = new object();
 
         protected internal int GetModuleCount()
         {
@@ -90,6 +91,12 @@ namespace SBPKCS11Base
         /// </summary>
         public TElPKCS11Module LoadModule(String ModuleName)
         {
+            lock (FLoadLock)
+                return DoLoadModule(ModuleName);
+        }
+
+        private TElPKCS11Module DoLoadModule(String ModuleName)
+        {
             IntPtr HLib = new IntPtr();
             SBPKCS11Common.TPKCS11Info Info = new SBPKCS11Common.TPKCS11Info();
             FRes.WaitToWrite();
@@ -110,8 +117,8 @@ namespace SBPKCS11Base
             }
             finally
             {
-                // The write lock is released before the driver is loaded. Two callers loading the
-                // same new name at the same time can therefore both load it and add two entries.
+                // The write lock is released before the driver is loaded. Loads themselves are
+                // serialized by FLoadLock, so the same new name is loaded and added only once.
                 FRes.Done();
             }
 
