@@ -483,11 +483,12 @@ namespace SBPKCS11CertStorage
 						SBPKCS11Base.__Global.PKCS11AddAttribute(ref KeyTemplate, CKA_TOKEN, T_.AddrOfPinnedObject(), 1);
 						SBPKCS11Base.__Global.PKCS11AddAttribute(ref KeyTemplate, CKA_LABEL, Label__.AddrOfPinnedObject(), (uint)(Label != null ? Label.Length : (int)(0)));
 						SBPKCS11Base.__Global.PKCS11AddAttribute(ref KeyTemplate, CKA_ID, ID_.AddrOfPinnedObject(), (uint)(ID != null ? ID.Length : (int)(0)));
-						// The key is marked sensitive, and further down it is also marked private.
+						// The key is marked sensitive unless it is exportable, and further down it
+						// is also marked private.
 						// The template also carries the same token flag, label and ID as the
 						// certificate, so the key can later be matched to the certificate by
 						// CKA_ID.
-						bValue = boolTrue;
+						bValue = Exportable ? boolFalse : boolTrue;
 						GCHandle B = GCHandle.Alloc(bValue, GCHandleType.Pinned);
 						SBPKCS11Base.__Global.PKCS11AddAttribute(ref KeyTemplate, CKA_SENSITIVE, B.AddrOfPinnedObject(), 1);
 						// CKA_DECRYPT is set only for RSA keys. CKA_SIGN is set for RSA and DSA
