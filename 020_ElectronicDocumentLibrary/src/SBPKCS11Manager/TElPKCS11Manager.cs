@@ -271,8 +271,9 @@ namespace SBPKCS11Manager
             if ( !FOpened )
                 return ;
             // The session is closed before its module is unloaded. CloseSession uses FSession
-            // directly, so Close expects a session to be open while opened.
-            CloseSession();
+            // directly, so it is called only when a session is open.
+            if ( FSession != null )
+                CloseSession();
             SBPKCS11Base.__Global.ModuleList.UnloadModule(FModule);
             FModule = null;
             FOpened = false;
