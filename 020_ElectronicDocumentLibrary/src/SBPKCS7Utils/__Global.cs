@@ -23,13 +23,13 @@ namespace SBPKCS7Utils
 				Data.Content = SBUtils.__Global.CloneBuffer(Attributes.FAttributes[i] as byte[]);
 				SeqTag = SeqTag.GetField(SeqTag.AddField(true)) as TElASN1ConstrainedTag;
 				SeqTag.TagId = 49;
-				for (int j = 0; j < Attributes.Values[i].Count; j++)
+				for (int j = 0; j < Attributes.get_Values(i).Count; j++)
 				{
 					Data = SeqTag.GetField(SeqTag.AddField(false)) as TElASN1SimpleTag;
 					// Each value is already encoded DER, so its bytes are written as they are,
 					// with no new header.
 					Data.WriteHeader = false;
-					Data.Content = SBUtils.__Global.CloneBuffer(Attributes.Values[i][j] as byte[]);
+					Data.Content = SBUtils.__Global.CloneBuffer(Attributes.get_Values(i)[j] as byte[]);
 				}
 			}
 		}
