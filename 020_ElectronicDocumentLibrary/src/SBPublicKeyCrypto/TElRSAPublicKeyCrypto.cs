@@ -715,7 +715,7 @@ public partial class TElRSAPublicKeyCrypto : TElPublicKeyCrypto
 		FHashFuncOID = EmptyBuffer;
 
 		FOID = EmptyBuffer;
-		if (Alg == ALG_RSA_ENCRYPTION || Alg == ALG_MD2_RSA || Alg == ALG_MD5_RSA || Alg == ALG_SHA1_RSA || Alg == ALG_SHA224_RSA || Alg == ALG_SHA256_RSA || Alg == ALG_SHA384_RSA || Alg == ALG_SHA512_RSA || Alg == ALG_RIPEMD160_RSA)
+		if (Alg == ALG_RSA_ENCRYPTION || Alg == ALG_MD2_RSA || Alg == ALG_MD5_RSA || Alg == ALG_SHA1_RSA || Alg == ALG_SHA224_RSA || Alg == ALG_SHA256_RSA || Alg == ALG_SHA384_RSA || Alg == ALG_SHA512_RSA || Alg == ALG_RIPEMD160_RSA || Alg == ALG_PK_RSA)
 		{
 			FSupportsSigning = true;
 			FSupportsEncryption = true;
@@ -945,8 +945,8 @@ public partial class TElRSAPublicKeyCrypto : TElPublicKeyCrypto
 		protected internal override bool IsAlgorithmSupported(int Alg)
 		{
 			// ALG_PK_RSA is accepted along with the signature and scheme codes. The constructor
-			// that takes an integer does not list it.
-			return ((Alg == ALG_RSA_ENCRYPTION || Alg == ALG_MD2_RSA || Alg == ALG_MD5_RSA || Alg == ALG_SHA1_RSA || Alg == ALG_SHA224_RSA || Alg == ALG_SHA256_RSA || Alg == ALG_SHA384_RSA || Alg == ALG_SHA512_RSA || Alg == ALG_RSA_PSS || Alg == ALG_RSA_OAEP) || Alg == ALG_PK_RSA);
+			// that takes an integer lists it as well.
+			return ((Alg == ALG_RSA_ENCRYPTION || Alg == ALG_MD2_RSA || Alg == ALG_MD5_RSA || Alg == ALG_SHA1_RSA || Alg == ALG_SHA224_RSA || Alg == ALG_SHA256_RSA || Alg == ALG_SHA384_RSA || Alg == ALG_SHA512_RSA || Alg == ALG_RIPEMD160_RSA || Alg == ALG_RSA_PSS || Alg == ALG_RSA_OAEP) || Alg == ALG_PK_RSA);
 		}
 	}
 
