@@ -152,16 +152,16 @@ namespace SBSocket
         }
 
         /// <summary>
-        /// Puts Data[0..DataLen) in front of whatever is still unread in FBuffer. Unread bytes are
+        /// Puts Data[Start..Start+DataLen) in front of whatever is still unread in FBuffer. Unread bytes are
         /// first shifted to offset DataLen, and the new data is copied to offset 0. Afterwards
-        /// FBufStart is 0 and FBufLen equals the full new buffer length. Data is always copied from
-        /// index 0, so callers pass a Start and shorten DataLen to match.
+        /// FBufStart is 0 and FBufLen equals the full new buffer length. Data is copied from index
+        /// Start, so callers pass a Start and shorten DataLen to match.
         /// </summary>
         protected void ReturnData(byte[] Data, int Start, int DataLen)
         {
             SBUtils.__Global.SetLength(ref FBuffer, DataLen + (FBufLen - FBufStart));
             SBUtils.__Global.Move(FBuffer, FBufStart, FBuffer, DataLen, FBufLen - FBufStart);
-            SBUtils.__Global.Move(Data, 0, FBuffer, 0, DataLen);
+            SBUtils.__Global.Move(Data, Start, FBuffer, 0, DataLen);
             FBufStart = 0;
             this.FBufLen = (FBuffer != null) ? (int)FBuffer.Length : 0;
         }
@@ -498,7 +498,7 @@ namespace SBSocket
 
                 if ((0 != RecvResult) && (-1 != RecvResult))
                 {
-                    if (-1 == Send(sendBuf, 0, sendBufSize, ref wasSent))
+                    if (0 != Send(sendBuf, 0, sendBufSize, ref wasSent))
                     {
                         result = false;
                         return result;
@@ -547,7 +547,7 @@ namespace SBSocket
                     // Remain is reused here to receive the byte count from Receive. Because
                     // Receive drains FBuffer first, data already buffered is seen before the
                     // socket is read.
-                    if (-1 == Receive(ref tmpReadBuf, readBufSize, ref Remain))
+                    if (0 != Receive(ref tmpReadBuf, readBufSize, ref Remain) || Remain == 0)
                     {
                     	result = false;
                         break;
@@ -1038,8 +1038,8 @@ namespace SBSocket
                 try
                 {
                     Received = FSocket.ReceiveFrom(Data, DataLen, System.Net.Sockets.SocketFlags.None, ref sockAddr1);
-                    RemotePort = (ushort)sockAddr.Port;
-                    RemoteAddress = sockAddr.Address.ToString();
+                    RemotePort = (ushort)((System.Net.IPEndPoint)sockAddr1).Port;
+                    RemoteAddress = ((System.Net.IPEndPoint)sockAddr1).Address.ToString();
                     result = 0;
                 }catch(System.Net.Sockets.SocketException e)
                 {
@@ -1396,6 +1396,7 @@ namespace SBSocket
             System.Collections.ArrayList SockReadSet = new System.Collections.ArrayList();
             System.Collections.ArrayList SockWriteSet = new System.Collections.ArrayList();
             System.Collections.ArrayList SockExceptSet = new System.Collections.ArrayList();
+            uint StartTime = (uint)SBUtils.__Global.GetTickCount();
             int RemainTime = 0;
             while((State == 6) && !((RemainTime >= Timeout) && (Timeout != 0)))
             {
@@ -1417,7 +1418,7 @@ namespace SBSocket
                     // Socket.Select takes its wait time in microseconds and removes sockets that
                     // are not ready from the lists. The ready counts are therefore read back from
                     // the lists themselves.
-                    System.Net.Sockets.Socket.Select(SockReadSet, SockWriteSet, SockExceptSet, Timeout - RemainTime);
+                    System.Net.Sockets.Socket.Select(SockReadSet, SockWriteSet, SockExceptSet, (Timeout == 0) ? -1 : (Timeout - RemainTime) * 1000);
                     SelectResult = SockReadSet.Count + SockWriteSet.Count + SockExceptSet.Count;
                 }
                 catch (System.Net.Sockets.SocketException e)
@@ -1429,6 +1430,7 @@ namespace SBSocket
                 {
                     SelectResult = -1;
                 }
+                RemainTime = (int)SBUtils.__Global.TickDiff(StartTime, (uint)SBUtils.__Global.GetTickCount());
                 if(SelectResult > 0)
                 {
                     bool CloseRequested = false;
@@ -1439,7 +1441,7 @@ namespace SBSocket
                         Close(true);
                 		return result;
                     }
-                    if (IsSocketInSet(SecondarySocket.FSocket, SockReadSet) || IsSocketInSet(SecondarySocket.FSocket, SockWriteSet))
+                    if (SecondarySocket != null && (IsSocketInSet(SecondarySocket.FSocket, SockReadSet) || IsSocketInSet(SecondarySocket.FSocket, SockWriteSet)))
                     {
                         int i = 0;
                         if(IsSocketInSet(SecondarySocket.FSocket,SockReadSet))
