@@ -115,8 +115,12 @@ namespace SBSymmetricCrypto
 		
 		internal TSBSymmetricCryptoMode GetMode()
 		{
-			// Reads the mode from the active context, so it is meaningful only after
-			// InitializeEncryption or InitializeDecryption.
+			// Reads the mode from the active context when there is one, otherwise the stored mode.
+			if (FContext == null)
+			{
+				return FMode;
+			}
+			
 			return __Global.ConvertSymmetricCryptoMode(FContext.Mode);
 		}
 		
@@ -934,6 +938,11 @@ namespace SBSymmetricCrypto
 			// The base constructor leaves FAlgID at 32767, so it is overwritten here after the
 			// base has run.
 			FAlgID = 28705;
+			
+			if (IsStreamCipher)
+			{
+				FMode = TSBSymmetricCryptoMode.cmDefault;
+			}
 		}
 		
 		/// <summary>
