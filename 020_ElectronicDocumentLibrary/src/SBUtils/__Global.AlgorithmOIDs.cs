@@ -886,9 +886,9 @@ namespace SBUtils
 				if (tag.IsConstrained && tag.Count == 1)
 				{
 					// The casts rely on the loaded tree: if the only child is not a container tag,
-					// Seq is null and reading TagId throws instead of returning false.
+					// Seq is null and false is returned.
 					TElASN1ConstrainedTag Seq = tag.GetField(0) as TElASN1ConstrainedTag;
-					if (Seq.TagId == xSEQUENCE)
+					if (Seq != null && Seq.TagId == xSEQUENCE)
 					{
 						if (Seq.Count == 2)
 						{
