@@ -343,9 +343,8 @@ namespace SBX509
 		
 		protected internal bool GetPrivateKeyExtractable()
 		{
-			// Unlike GetPrivateKeyExists, this dereferences FKeyMaterial without checking it for
-			// null.
-			return FKeyMaterial.Exportable;
+			// Like GetPrivateKeyExists, this returns false when FKeyMaterial is null.
+			return FKeyMaterial != null && FKeyMaterial.Exportable;
 		}
 		
 		protected internal bool GetPrivateKeyExists()
@@ -536,6 +535,7 @@ namespace SBX509
 				}
 				finally
 				{
+					FDisposed = true;
 					base.Dispose(Disposing);
 				}
 			}
