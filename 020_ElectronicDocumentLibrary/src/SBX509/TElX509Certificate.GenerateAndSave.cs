@@ -768,9 +768,9 @@ namespace SBX509
 			}
 			bool EncryptData = passPhraseLength != 0;
 			string text;
-			// Unlike the overload with a size, algorithms 11 and 12 get the generic "PRIVATE KEY"
-			// label here, not "RSA PRIVATE KEY".
-			if (FtbsCertificate.FSubjectPublicKeyInfo.PublicKeyAlgorithm == 0)
+			// As in the overload with a size, algorithms 11 and 12 get the "RSA PRIVATE KEY"
+			// label here.
+			if (FtbsCertificate.FSubjectPublicKeyInfo.PublicKeyAlgorithm == 0 || FtbsCertificate.FSubjectPublicKeyInfo.PublicKeyAlgorithm == 11 || FtbsCertificate.FSubjectPublicKeyInfo.PublicKeyAlgorithm == 12)
 			{
 				text = "RSA PRIVATE KEY";
 			}
