@@ -137,13 +137,19 @@ namespace SBX509 {
                 return result;
             }
             // An RSA key paired with signature algorithm 11, or a key itself tagged 11, goes
-            // through the PSS path. The salt size and hash come from the certificate's own
-            // signature parameters, so they are written into the key material before verifying.
+            // through the PSS path. The salt size and hash come from the certificate's own PSS
+            // signature parameters, or fall back to a fixed hash code and a 20-byte salt for bare
+            // RSA encryption parameters, and are written into the key material before verifying.
             if ((FtbsCertificate.FSubjectPublicKeyInfo.PublicKeyAlgorithm == 0 && FtbsCertificate.FSignature.Algorithm == 11) || (FtbsCertificate.FSubjectPublicKeyInfo.PublicKeyAlgorithm == 11 && FtbsCertificate.FSignature.Algorithm == 11)) {
                 SBPublicKeyCrypto.TElRSAPublicKeyCrypto crypto = new SBPublicKeyCrypto.TElRSAPublicKeyCrypto(FCryptoProvider);
                 try {
-                    (FKeyMaterial as SBPublicKeyCrypto.TElRSAKeyMaterial).SaltSize = (FtbsCertificate.FSignature as TElRSAPSSSignParameters).SaltSize;
-                    (FKeyMaterial as SBPublicKeyCrypto.TElRSAKeyMaterial).HashAlgorithm = (FtbsCertificate.FSignature as TElRSAPSSSignParameters).HashAlgorithm;
+                    if (FtbsCertificate.FSignature is TElRSAPSSSignParameters) {
+                        (FKeyMaterial as SBPublicKeyCrypto.TElRSAKeyMaterial).SaltSize = (FtbsCertificate.FSignature as TElRSAPSSSignParameters).SaltSize;
+                        (FKeyMaterial as SBPublicKeyCrypto.TElRSAKeyMaterial).HashAlgorithm = (FtbsCertificate.FSignature as TElRSAPSSSignParameters).HashAlgorithm;
+                    } else if (FtbsCertificate.FSignature is TElRSAEncryptionParameters) {
+                        (FKeyMaterial as SBPublicKeyCrypto.TElRSAKeyMaterial).SaltSize = 20;
+                        (FKeyMaterial as SBPublicKeyCrypto.TElRSAKeyMaterial).HashAlgorithm = 28929;
+                    }
                     crypto.KeyMaterial = FKeyMaterial;
                     crypto.InputIsHash = false;
                     crypto.CryptoType = SBPublicKeyCrypto.TSBRSAPublicKeyCryptoType.rsapktPSS;
