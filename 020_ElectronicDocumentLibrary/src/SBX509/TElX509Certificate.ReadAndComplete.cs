@@ -464,10 +464,11 @@ namespace SBX509 {
                                 }
                             } catch {
                             }
-                            // DER is the fallback, and the probe does not rewind b first. This is
+                            // DER is the fallback, and the probe rewinds b first like the others. This is
                             // also the only probe that reports a match on nothing more than the
                             // absence of an exception.
                             try {
+                                b.Position = (long) 0;
                                 x509.LoadKeyFromStream(b, 0);
                                 result = KeyFileFormatDer;
                                 return result;
