@@ -380,8 +380,8 @@ namespace Shared
         /// </summary>
         public static void Show()
         {
-            // The label comes from the last timer, but the time shown is the main timer's.
-            string text = (string.IsNullOrEmpty(Last.Description) == false) ? Last.Description + " : " + AsTimeSpanString : "Tiempo : " + AsTimeSpanString;
+            // The label and the time both come from the last timer; reading the time stops it.
+            string text = (string.IsNullOrEmpty(Last.Description) == false) ? Last.Description + " : " + Last.AsTimeSpanString : "Tiempo : " + Last.AsTimeSpanString;
             GUI.ShowMessage(text);
         }
         /// <summary>
