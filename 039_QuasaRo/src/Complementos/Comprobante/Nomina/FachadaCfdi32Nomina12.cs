@@ -67,10 +67,9 @@ namespace QuasaRo.Complementos.Comprobante.Nomina
             if (_nomina.Deducciones.Deduccion == null)
                 _nomina.Deducciones.Deduccion = new System.Collections.Generic.List<NominaDeduccionesDeduccion>();
 
-            // Only TipoDeduccion "002" feeds TotalOtrasDeducciones, and only "004" feeds
-            // TotalImpuestosRetenidos. Any other type is kept in the list but counted in neither
-            // total.
-            var deducciones = _nomina.Deducciones.Deduccion.Where(x => x.TipoDeduccion == "002").ToList();
+            // Every TipoDeduccion except "002" feeds TotalOtrasDeducciones, and only "002" feeds
+            // TotalImpuestosRetenidos, so each deducción is counted in exactly one total.
+            var deducciones = _nomina.Deducciones.Deduccion.Where(x => x.TipoDeduccion != "002").ToList();
             if (deducciones.Count > 0)
             {
                 _nomina.Deducciones.TotalOtrasDeducciones = Math.Round(deducciones.Sum(i => i.Importe), 2);
@@ -79,7 +78,7 @@ namespace QuasaRo.Complementos.Comprobante.Nomina
             else
                 _nomina.Deducciones.TotalOtrasDeduccionesSpecified = false;
 
-            deducciones = _nomina.Deducciones.Deduccion.Where(x => x.TipoDeduccion == "004").ToList();
+            deducciones = _nomina.Deducciones.Deduccion.Where(x => x.TipoDeduccion == "002").ToList();
             if (deducciones.Count > 0)
             {
                 _nomina.Deducciones.TotalImpuestosRetenidos = Math.Round(deducciones.Sum(i => i.Importe), 2);
@@ -89,10 +88,10 @@ namespace QuasaRo.Complementos.Comprobante.Nomina
                 _nomina.Deducciones.TotalImpuestosRetenidosSpecified = false;
 
             // The total is always set, even when one or both subtotals are not specified. In that
-            // case the missing subtotal keeps its previous or default value. Example: 002 entries
+            // case the missing subtotal keeps its previous or default value. Example: non-002 entries
             // of 100.00 and 50.255 (stored as 50.26, because 50.255 lies exactly halfway and
             // Math.Round uses banker's rounding, which sends the tie to the even digit 6), plus a
-            // 004 entry of 300.00, give TotalDeducciones = 150.26 + 300.00 = 450.26.
+            // 002 entry of 300.00, give TotalDeducciones = 150.26 + 300.00 = 450.26.
             _nomina.TotalDeducciones = Math.Round(_nomina.Deducciones.TotalOtrasDeducciones + _nomina.Deducciones.TotalImpuestosRetenidos, 2);
             _nomina.TotalDeduccionesSpecified = true;
 
@@ -105,9 +104,9 @@ namespace QuasaRo.Complementos.Comprobante.Nomina
         /// <summary> Comprueba las percepciones </summary>
         private void ComprobarPercepciones()
         {
-            // Every type except "022" and "023" counts as sueldos. "022" and "023" each get their
-            // own total below, so each percepción is counted exactly once across the three totals.
-            var percepciones = _nomina.Percepciones.Percepcion.Where(x => x.TipoPercepcion != "022" && x.TipoPercepcion != "023").ToList();
+            // Every type except "022", "023", "025", "039" and "044" counts as sueldos. Those types
+            // get their own totals below, so each percepción is counted exactly once across the three totals.
+            var percepciones = _nomina.Percepciones.Percepcion.Where(x => x.TipoPercepcion != "022" && x.TipoPercepcion != "023" && x.TipoPercepcion != "025" && x.TipoPercepcion != "039" && x.TipoPercepcion != "044").ToList();
             if (percepciones.Count > 0)
             {
                 // Each group total is gravado plus exento. Example: gravado 1000.00 and exento
@@ -116,21 +115,21 @@ namespace QuasaRo.Complementos.Comprobante.Nomina
                 _nomina.Percepciones.TotalSueldosSpecified = true;
             }
 
-            percepciones = _nomina.Percepciones.Percepcion.Where(x => x.TipoPercepcion == "022").ToList();
+            percepciones = _nomina.Percepciones.Percepcion.Where(x => x.TipoPercepcion == "022" || x.TipoPercepcion == "023" || x.TipoPercepcion == "025").ToList();
             if (percepciones.Count > 0)
             {
                 _nomina.Percepciones.TotalSeparacionIndemnizacion = Math.Round(percepciones.Sum(i => i.ImporteGravado) + percepciones.Sum(i => i.ImporteExento), 2);
                 _nomina.Percepciones.TotalSeparacionIndemnizacionSpecified = true;
             }
 
-            percepciones = _nomina.Percepciones.Percepcion.Where(x => x.TipoPercepcion == "023").ToList();
+            percepciones = _nomina.Percepciones.Percepcion.Where(x => x.TipoPercepcion == "039" || x.TipoPercepcion == "044").ToList();
             if (percepciones.Count > 0)
             {
                 _nomina.Percepciones.TotalJubilacionPensionRetiro = Math.Round(percepciones.Sum(i => i.ImporteGravado) + percepciones.Sum(i => i.ImporteExento), 2);
                 _nomina.Percepciones.TotalJubilacionPensionRetiroSpecified = true;
             }
 
-            // TotalGravado and TotalExento cover all types, including "022" and "023", so
+            // TotalGravado and TotalExento cover all types, including separation and retirement types, so
             // TotalGravado + TotalExento equals the sum of the three group totals.
             _nomina.Percepciones.TotalGravado = Math.Round(_nomina.Percepciones.Percepcion.Sum(i => i.ImporteGravado), 2);
             _nomina.Percepciones.TotalExento = Math.Round(_nomina.Percepciones.Percepcion.Sum(i => i.ImporteExento), 2);
@@ -559,10 +558,10 @@ namespace QuasaRo.Complementos.Comprobante.Nomina
             _nomina.Receptor.RiesgoPuestoSpecified = _nomina.Receptor.RiesgoPuesto != null;
             _nomina.Receptor.PeriodicidadPago = periodicidadPago.GetSafeString();
 
-            // For TipoNomina E, PeriodicidadPago is always replaced with "09", whatever the caller
+            // For TipoNomina E, PeriodicidadPago is always replaced with "99", whatever the caller
             // passed. P04 must run before this step for the check to see the type.
             if (_nomina.TipoNomina == c_TipoNomina.E)
-                _nomina.Receptor.PeriodicidadPago = "09";
+                _nomina.Receptor.PeriodicidadPago = "99";
 
             _nomina.Receptor.Banco = banco.GetSafeString();
             _nomina.Receptor.BancoSpecified = banco != null;
