@@ -56,17 +56,16 @@ namespace QuasaRo.Complementos.Comprobante.Nomina {
             if (nomina.Deducciones.Deduccion == null) {
                 nomina.Deducciones.Deduccion = new List<NominaDeduccionesDeduccion>();
             }
-            // Only type "002" feeds TotalOtrasDeducciones. Other types except "004" are kept in
-            // the list but counted in neither subtotal.
-            var listOtras = nomina.Deducciones.Deduccion.Where(w => w.TipoDeduccion == "002").ToList();
+            // Every type except "002" feeds TotalOtrasDeducciones.
+            var listOtras = nomina.Deducciones.Deduccion.Where(w => w.TipoDeduccion != "002").ToList();
             if (listOtras.Count > 0) {
                 nomina.Deducciones.TotalOtrasDeducciones = decimal.Round(listOtras.Sum(w => w.Importe), 2);
                 nomina.Deducciones.TotalOtrasDeduccionesSpecified = true;
             } else {
                 nomina.Deducciones.TotalOtrasDeduccionesSpecified = false;
             }
-            // Only type "004" feeds TotalImpuestosRetenidos.
-            var listRetenidos = nomina.Deducciones.Deduccion.Where(w => w.TipoDeduccion == "004").ToList();
+            // Only type "002" feeds TotalImpuestosRetenidos.
+            var listRetenidos = nomina.Deducciones.Deduccion.Where(w => w.TipoDeduccion == "002").ToList();
             if (listRetenidos.Count > 0) {
                 nomina.Deducciones.TotalImpuestosRetenidos = decimal.Round(listRetenidos.Sum(w => w.Importe), 2);
                 nomina.Deducciones.TotalImpuestosRetenidosSpecified = true;
@@ -89,8 +88,8 @@ namespace QuasaRo.Complementos.Comprobante.Nomina {
         /// which the adding methods guarantee before they call it.
         /// </summary>
         private void CalcularPercepciones() {
-            // Gravado plus exento of these five types forms TotalSueldos.
-            var listGravado = nomina.Percepciones.Percepcion.Where(w => w.TipoPercepcion == "019" || w.TipoPercepcion == "038" || w.TipoPercepcion == "005" || w.TipoPercepcion == "014" || w.TipoPercepcion == "002").ToList();
+            // Gravado plus exento of every type outside the two lists below forms TotalSueldos.
+            var listGravado = nomina.Percepciones.Percepcion.Where(w => !new[] { "016", "021", "022", "024", "037", "049", "039", "040", "023", "025", "044" }.Contains(w.TipoPercepcion)).ToList();
             if (listGravado.Count > 0) {
                 nomina.Percepciones.TotalSueldos = decimal.Round(listGravado.Sum(w => w.ImporteGravado) + listGravado.Sum(w => w.ImporteExento), 2);
                 nomina.Percepciones.TotalSueldosSpecified = true;
@@ -107,13 +106,11 @@ namespace QuasaRo.Complementos.Comprobante.Nomina {
                 nomina.Percepciones.TotalJubilacionPensionRetiro = decimal.Round(listTotalJubilacionPension.Sum(w => w.ImporteGravado) + listTotalJubilacionPension.Sum(w => w.ImporteExento), 2);
                 nomina.Percepciones.TotalJubilacionPensionRetiroSpecified = true;
             }
-            // TotalGravado and TotalExento cover every perception, including types outside the
-            // three categories above.
+            // TotalGravado and TotalExento cover every perception.
             nomina.Percepciones.TotalGravado = decimal.Round(nomina.Percepciones.Percepcion.Sum(w => w.ImporteGravado), 2);
             nomina.Percepciones.TotalExento = decimal.Round(nomina.Percepciones.Percepcion.Sum(w => w.ImporteExento), 2);
             // TotalPercepciones is the sum of the three category totals only. For example, sueldos
-            // 1000.00 + separación 0 + jubilación 200.00 = 1200.00, and a perception outside all
-            // three lists adds nothing here.
+            // 1000.00 + separación 0 + jubilación 200.00 = 1200.00.
             nomina.TotalPercepciones = decimal.Round(nomina.Percepciones.TotalSueldos + nomina.Percepciones.TotalSeparacionIndemnizacion + nomina.Percepciones.TotalJubilacionPensionRetiro, 2);
             nomina.TotalPercepcionesSpecified = true;
         }
@@ -158,7 +155,8 @@ namespace QuasaRo.Complementos.Comprobante.Nomina {
             } else {
                 nomina.TotalPercepciones = Convert.ToDecimal("0.00");
                 nomina.TotalPercepcionesSpecified = false;
-                comprobante.Total = Convert.ToDecimal("0.00");
+                comprobante.SubTotal = CGlobal.GetSafeDecimal(decimal.Round(nomina.TotalOtrosPagos, 2), 2);
+                comprobante.Total = decimal.Round(nomina.TotalOtrosPagos - nomina.TotalDeducciones, 2);
             }
             // Drops the empty Impuestos node created in P01, so the receipt carries no tax
             // section.
@@ -561,7 +559,7 @@ namespace QuasaRo.Complementos.Comprobante.Nomina {
             if (nomina.Deducciones.Deduccion == null) {
                 nomina.Deducciones.Deduccion = new List<NominaDeduccionesDeduccion>();
             }
-            // TipoDeduccion is stored as passed. Only "002" and "004" count toward the totals.
+            // TipoDeduccion is stored as passed. Every type counts toward the totals.
             nomina.Deducciones.Deduccion.Add(new NominaDeduccionesDeduccion {
                 TipoDeduccion=tipoDeduccion,
                 Clave=CGlobal.GetSafeString(clave),
