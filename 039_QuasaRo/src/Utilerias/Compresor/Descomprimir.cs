@@ -23,6 +23,7 @@ namespace QuasaRo.Utilerias.Compresor
 
                 foreach (ZipArchive.ZipEntry zipEntry in zipFile.Entries())
                 {
+                    docDescomp = new MemoryStream();
                     if (zipFile.Extract(zipEntry, docDescomp))
                         listaRegistros.Add(docDescomp.ToArray());
                 }
