@@ -103,8 +103,8 @@ namespace QuasaRo.Utilerias.PortalSAT
 			get { return lstCfdis; }
 		}
 		/// <summary>
-		/// Private setter: only ObtenCfdis replaces the list, and a non-null list blocks later
-		/// result processing.
+		/// Private setter: only ObtenCfdis and StartWork replace the list, and a non-null list
+		/// blocks later result processing.
 		/// </summary>
 		private void SetCfdiEntity( List<CfdiEntity> value )
 		{
@@ -479,7 +479,10 @@ namespace QuasaRo.Utilerias.PortalSAT
 				// through the ready-state handler attached to this button.
 				HtmlElement btnSiguiente = webBrowser.Document.GetElementById( "ctl00_MainContent_BtnSiguiente" );
 				if (btnSiguiente != null)
+				{
+					SetCfdiEntity( null );
 					btnSiguiente.InvokeMember( "click" );
+				}
 			}
 			catch (Exception ex)
 			{
@@ -562,7 +565,7 @@ namespace QuasaRo.Utilerias.PortalSAT
 				return;
 
 			// Results are processed only while LstCfdis is null; ObtenCfdis sets it, so later
-			// readiness changes do not process the table again.
+			// readiness changes do not process the table again until the next page is requested.
 			HtmlElement elTable = webBrowser.Document.GetElementById( "ctl00_MainContent_tblResult" );
 			if (elTable != null && (LstCfdis == null))
 			{
@@ -588,6 +591,7 @@ namespace QuasaRo.Utilerias.PortalSAT
 		private void StartWork( )
 		{
 			// Ejecutar el objeto webBrowser.
+			SetCfdiEntity( null );
 			Thread t = new Thread( ShowActiveX ) {IsBackground = true};
 			t.SetApartmentState( ApartmentState.STA );
 
@@ -705,7 +709,7 @@ namespace QuasaRo.Utilerias.PortalSAT
 				webBrowser.DocumentCompleted -= wbDocumentComplete_Emitidos;
 
 				// Validar si navegó a la URL adecuada.
-				if (!webBrowser.Url.ToString( ).Contains( "https://verificacfdi.facturaelectronica.sat.gob.mx/verificaInternas/Consultaemit.aspx" ))
+				if (webBrowser.Url.ToString( ).IndexOf( "https://verificacfdi.facturaelectronica.sat.gob.mx/verificaInternas/Consultaemit.aspx", StringComparison.OrdinalIgnoreCase ) < 0)
 					return;
 
 				// Validar si la página esta disponible.
