@@ -115,9 +115,13 @@ namespace FenlaTix
 			suma %= 10;
 
 			var verificador = (10 - suma) % 10;
-			// Throws FormatException when the 18th character is not a digit. The first 17
+			// Returns false when the 18th character is not a digit. The first 17
 			// characters are not checked for being digits.
-			var verificadorCampo = int.Parse(clabe.Substring(17, 1));
+			int verificadorCampo;
+			if (!int.TryParse(clabe.Substring(17, 1), out verificadorCampo))
+			{
+				return false;
+			}
 			if (verificadorCampo != verificador)
 			{
 				return false;
