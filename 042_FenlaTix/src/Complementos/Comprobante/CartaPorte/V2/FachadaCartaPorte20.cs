@@ -14,8 +14,9 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 	public class FachadaCartaPorte20
 	{
 		/// <summary>
-		/// Holds every goods line added through CartaPorteMercanciaAgregar; the Mercancia list on
-		/// the complement is rebuilt from its values on each add.
+		/// Holds every goods line added through CartaPorteMercanciaAgregar or already present in a
+		/// complement passed to the constructor; the Mercancia list on the complement is rebuilt
+		/// from its values on each add.
 		/// </summary>
 		private Dictionary<string, CartaPorteMercanciasMercancia> _mercancias;
 		/// <summary>
@@ -33,15 +34,19 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 			// one built there. Its Ubicaciones and Mercancias are not initialized here and may be
 			// null.
 			ComplementoCartaPorte = complementoCartaPorte;
+			if(ComplementoCartaPorte?.Mercancias?.Mercancia != null)
+			{
+				foreach(CartaPorteMercanciasMercancia m in ComplementoCartaPorte.Mercancias.Mercancia)
+					_mercancias.Add(Guid.NewGuid().ToString("N"), m);
+			}
 		}
 		public FachadaCartaPorte20() 
 		{
 			ComplementoCartaPorte = new CartaPorte();
 			ComplementoCartaPorte.Ubicaciones = new List<CartaPorteUbicacion>();
 			ComplementoCartaPorte.Mercancias = new CartaPorteMercancias();
-			// Only this instance's dictionary is seeded. Goods already present in a complement
-			// passed to the other constructor are not in it, and are dropped from Mercancia the
-			// next time a goods line is added.
+			// Only this instance's dictionary is created here. Goods already present in a
+			// complement passed to the other constructor are added to it there.
 			_mercancias = new Dictionary<string, CartaPorteMercanciasMercancia>();
 		}
 		/// <summary>
@@ -355,8 +360,8 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 			};
 		}
 		/// <summary>
-		/// Replaces any earlier road section, together with its trailers. Assumes Mercancias is not
-		/// null, which the constructors set up.
+		/// Replaces any earlier road section, together with its trailers. Creates Mercancias when it
+		/// is null.
 		/// </summary>
 		public void CartaPorteMercanciaAutoTransporte(
 			 string permSCT
@@ -372,6 +377,8 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 			, string seguro_PolizaCarga
 			, decimal seguro_PrimaSeguro)
 		{
+			if(ComplementoCartaPorte.Mercancias == null)
+				ComplementoCartaPorte.Mercancias = new CartaPorteMercancias();
 			ComplementoCartaPorte.Mercancias.Autotransporte = new CartaPorteMercanciasAutotransporte();
 			ComplementoCartaPorte.Mercancias.Autotransporte.PermSCT = CGlobal.GetSafeString(permSCT);
 			ComplementoCartaPorte.Mercancias.Autotransporte.NumPermisoSCT = CGlobal.GetSafeString(numPermisoSCT, 50);
@@ -432,6 +439,8 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 			, string numViaje
 			, string numConocEmbarc)
 		{
+			if(ComplementoCartaPorte.Mercancias == null)
+				ComplementoCartaPorte.Mercancias = new CartaPorteMercancias();
 			ComplementoCartaPorte.Mercancias.TransporteMaritimo = new CartaPorteMercanciasTransporteMaritimo
 			{
 				PermSCT = CGlobal.GetSafeString(permSCT)
@@ -494,6 +503,8 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 			, string residenciaFiscalEmbarc
 			, string nombreEmbarcador)
 		{
+			if(ComplementoCartaPorte.Mercancias == null)
+				ComplementoCartaPorte.Mercancias = new CartaPorteMercancias();
 			ComplementoCartaPorte.Mercancias.TransporteAereo = new CartaPorteMercanciasTransporteAereo
 			{
 				PermSCT = CGlobal.GetSafeString(permSCT)
@@ -516,6 +527,8 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 			, string nombreAseg
 			, string numPolizaSeguro)
 		{
+			if(ComplementoCartaPorte.Mercancias == null)
+				ComplementoCartaPorte.Mercancias = new CartaPorteMercancias();
 			// Replaces any earlier rail section, including its rights of way and cars.
 			ComplementoCartaPorte.Mercancias.TransporteFerroviario = new CartaPorteMercanciasTransporteFerroviario
 			{
@@ -726,11 +739,10 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 							}
 						}
 						
-						// Adds to, not replaces, the current PesoBrutoTotal, so when maritime is
-						// combined with road, air or rail the detail gross weights stack on top of
-						// the PesoEnKg sum. Example: PesoEnKg 500 and detail PesoBruto 480 give
-						// 980.
-						ComplementoCartaPorte.Mercancias.PesoBrutoTotal += pesoBruto;
+						// Replaces the current PesoBrutoTotal with the sum of detail gross weights
+						// when any goods line carries a positive detail gross weight.
+						if(pesoBruto > 0)
+							ComplementoCartaPorte.Mercancias.PesoBrutoTotal = pesoBruto;
 						// Replaces the net total with the sum of DetalleMercancia.PesoNeto over
 						// goods that have a detail; lines without one add nothing.
 						ComplementoCartaPorte.Mercancias.PesoNetoTotal = pesoNeto;
@@ -802,10 +814,9 @@ namespace FenlaTix.Complementos.Comprobante.CartaPorte.V2
 							// earlier would zero those sums.
 							m.DetalleMercancia = null;
 						}
-						// One goods line not marked "Sí" is enough to clear the environmental
-						// insurer and policy for the whole vehicle, even if other lines are
-						// hazardous.
-						if(!string.Equals(m.MaterialPeligroso, "Sí", StringComparison.InvariantCultureIgnoreCase))
+						// The environmental insurer and policy for the whole vehicle are cleared
+						// only when no goods line is marked "Sí".
+						if(!ComplementoCartaPorte.Mercancias.Mercancia.Any(x => string.Equals(x.MaterialPeligroso, "Sí", StringComparison.InvariantCultureIgnoreCase)))
 						{
 							if(ComplementoCartaPorte.Mercancias?.Autotransporte != null)
 							{
