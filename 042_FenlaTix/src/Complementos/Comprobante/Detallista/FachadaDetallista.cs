@@ -161,10 +161,10 @@ namespace FenlaTix.Complementos.Comprobante.Detallista
             }
             detallistaOrderIdentification orderIdentification = new detallistaOrderIdentification();
 
-            // Only null skips the date. An empty or unparsable string makes Convert.ToDateTime
+            // A null or empty string skips the date. An unparsable string makes Convert.ToDateTime
             // throw FormatException using the current culture's date format. Calling this again
             // replaces any earlier orderIdentification.
-            if (fechaReferencia != null)
+            if (!string.IsNullOrEmpty(fechaReferencia))
             {
                 // The Specified flag is needed for the serializer to write the date at all.
                 orderIdentification.ReferenceDate = Convert.ToDateTime(fechaReferencia);
@@ -266,10 +266,10 @@ namespace FenlaTix.Complementos.Comprobante.Detallista
             // Each call replaces DeliveryNote with a new one, dropping any earlier date. The
             // references collected in step 07 are kept, because they are stored separately until
             // closing.
-            if (fechaDeReferencia == null) return true;
+            if (string.IsNullOrEmpty(fechaDeReferencia)) return true;
 
             // Parsing follows the current culture, so the same text may read differently on
-            // another machine. Empty text throws.
+            // another machine. Unparsable text throws.
             _detallista.DeliveryNote.ReferenceDate = Convert.ToDateTime(fechaDeReferencia);
             _detallista.DeliveryNote.ReferenceDateSpecified = true;
 
