@@ -611,6 +611,11 @@ namespace FenlaTix
 
             // This needs P00Setup to have succeeded so that the key and password are present.
             var sello = OpenSslKey.SignString(_keyFile, _keyPassword, CadenaOriginal);
+            if (string.IsNullOrEmpty(sello.SelloDigital))
+            {
+                ErrorMessage = "No fue posible generar el sello digital.";
+                return;
+            }
             SelloDigital = sello.SelloDigital;
             CfdV4.Sello = SelloDigital;
         }
