@@ -40,7 +40,13 @@ Public Class frmCancelarSAT40
         ' Both files are opened before any request is sent, so a wrong configured path throws
         ' here. ReadFile closes each stream.
         Dim ArchivoLlave As New System.IO.FileStream(txtLlave.Texto, IO.FileMode.Open)
-        Dim archivoCertificado As New System.IO.FileStream(txtCertificado.Texto, IO.FileMode.Open)
+        Dim archivoCertificado As System.IO.FileStream = Nothing
+        Try
+            archivoCertificado = New System.IO.FileStream(txtCertificado.Texto, IO.FileMode.Open)
+        Catch
+            ArchivoLlave.Close()
+            Throw
+        End Try
 
         Dim Folios(0) As String
         Folios(0) = txtUUID.Text
@@ -128,8 +134,10 @@ Public Class frmCancelarSAT40
             Dim x As Integer = 0
             ' Each stream is closed in the Finally block whether reading succeeds or throws. CInt
             ' throws for files longer than Integer.MaxValue bytes.
-            While (count = fileStream.Read(buffer, x, flength - x)) > 0
+            count = fileStream.Read(buffer, x, flength - x)
+            While count > 0
                 x += count
+                count = fileStream.Read(buffer, x, flength - x)
             End While
 
             Return buffer
