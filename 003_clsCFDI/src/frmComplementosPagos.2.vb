@@ -412,7 +412,7 @@ Partial Public Class frmComplementosPagos
             Console.Write(respuesta.cfdi)
             strXML = respuesta.cfdi
             If respuesta.cfdi IsNot Nothing AndAlso respuesta.cfdi.Trim.Length > 0 Then
-                txtArea.Text = ">>> TIMBRADO CORRECTO: " & nombreDelArchivoXMLTimbrado & "\n"
+                txtArea.Text = ">>> TIMBRADO CORRECTO: " & nombreDelArchivoXMLTimbrado & vbNewLine
                 txtArea.Text &= respuesta.cfdi
 
                 DocumentoDeRespuestaXML = XDocument.Parse(respuesta.cfdi)
