@@ -87,7 +87,7 @@ Partial Public Class frmComplementosPagos
             FechaEmisionTimbrado = Date.Now.ToString("yyyyMMdd")
             .Item("CTAPAGO") = ""
             .Item("RFCPROVCERTIF") = RfcProvCertif
-            .Item("USOCFDI") = "PO1"
+            .Item("USOCFDI") = "P01"
             .Item("DESCRIPCIONUSOCFDI") = cboUSOCFDI.Text
             ' The regime combo text is built in LlenaUSO as "[" & code & "] " & description, so
             ' Mid(...,2,3) takes the three characters after the bracket and Mid(...,7) skips the
@@ -125,6 +125,7 @@ Partial Public Class frmComplementosPagos
         Dim Cnx As New SqlConnection
         Dim Conex As New clsConexiones.clsConexiones
         Conex.Conexion(Cnx)
+        Try
         ' The header and its single "Pago" line are saved together as a CFDI document on the
         ' connection opened just above.
         Dim IDCFDI As Long = Docto.GrabaDocto(dtCFDI, dtCFDIDet, "CFDI", Cnx)
@@ -208,9 +209,12 @@ Partial Public Class frmComplementosPagos
                     & Replace(Convert.ToString(Grid.Item("FOLIO", i).Value), "'", "''") & "'", Cnx)
                 End If
             Next
-            ' The connection is closed here only on the successful path.
+            ' The connection is closed here and again in the Finally block below on every path.
             Cnx.Close()
         End If
+        Finally
+            Cnx.Close()
+        End Try
         Docto = Nothing
 
         ' These three lines run whether or not the document was saved.
@@ -287,13 +291,14 @@ Partial Public Class frmComplementosPagos
         Dim dt As New DataTable
         cboUSOCFDI.Items.Add("Por definir")
         ' The usage combo is fixed to a single disabled entry. The header always stores the code
-        ' "PO1", whatever this shows.
+        ' "P01", whatever this shows.
         cboUSOCFDI.SelectedIndex = 0
         cboUSOCFDI.Enabled = False
         dt = Conexion.LeerSQL("SELECT * FROM REGIMEN ORDER BY REGIMEN", Cnx)
         For Each campos In dt.Rows
             cboRegimen.Items.Add("[" & campos("REGIMEN") & "] " & campos("DESCRIPCION"))
         Next
+        Cnx.Close()
     End Sub
 
     Private Sub LlenaFormas()
