@@ -145,6 +145,8 @@ Partial Public Class frmComplementosPagos
             btnImprimir.Enabled = True
             btnCancelarsat.Visible = True
 
+            oConn.Close()
+
             ' Nothing below runs for a saved receipt.
             Exit Sub
 
