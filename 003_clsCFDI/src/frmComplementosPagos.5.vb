@@ -147,7 +147,13 @@ Partial Public Class frmComplementosPagos
             picOk.Visible = False
 
             'Apertura del archivo Xml
-            Dim ArchivoSPEI_XEL = Xml.Linq.XElement.Load(ArchivoSPEI)
+            Dim ArchivoSPEI_XEL As Xml.Linq.XElement
+            Try
+                ArchivoSPEI_XEL = Xml.Linq.XElement.Load(ArchivoSPEI)
+            Catch ex As Exception
+                Mensaje.Mensaje("El archivo que leíste no es del tipo SPEI", "", True, False, True)
+                Exit Sub
+            End Try
 
             TipoCadPago = "01"
             CertPago = CStr(ArchivoSPEI_XEL.Attribute("numeroCertificado"))
@@ -179,7 +185,7 @@ Partial Public Class frmComplementosPagos
         If e.KeyCode = Keys.F8 Then
             Dim serieFactura, folioFactura As String
 
-            If Grid.CurrentRow.Index < 0 Then Exit Sub
+            If Grid.CurrentRow Is Nothing OrElse Grid.CurrentRow.Index < 0 Then Exit Sub
 
             serieFactura = Grid.Item(Grid.Columns("SERIE").Index, Grid.CurrentRow.Index).Value
             folioFactura = Grid.Item(Grid.Columns("FOLIO").Index, Grid.CurrentRow.Index).Value
@@ -193,16 +199,19 @@ Partial Public Class frmComplementosPagos
                     ' REMANENTE=0 takes the invoice out of the list query, which needs
                     ' REMANENTE>0. Removing the row keeps the grid in line without a reload. Every
                     ' invoice with this SERIE and FOLIO is updated.
-                    EjecutaActualizacion("UPDATE CFDI SET REMANENTE=0 WHERE SERIE=@SERIE AND FOLIO=@FOLIO", Conexion,
-                                         New SqlParameter("@SERIE", serieFactura),
-                                         New SqlParameter("@FOLIO", folioFactura))
-                    Conexion.Close()
+                    Try
+                        EjecutaActualizacion("UPDATE CFDI SET REMANENTE=0 WHERE SERIE=@SERIE AND FOLIO=@FOLIO", Conexion, Nothing,
+                                             New SqlParameter("@SERIE", serieFactura),
+                                             New SqlParameter("@FOLIO", folioFactura))
+                    Finally
+                        Conexion.Close()
+                    End Try
                     Grid.Rows.Remove(Grid.CurrentRow)
 
                 End If
 
             Catch ex As Exception
-
+                Mensaje.Mensaje("No se pudo marcar la factura como saldada", ex.Message, True, False, True)
             End Try
 
         End If
@@ -230,25 +239,34 @@ Partial Public Class frmComplementosPagos
         Dim Conexion As New SqlConnection
         cnn.Conexion(Conexion)
 
-        ' Every grid row is reversed, not only ticked ones. ABONO goes back into REMANENTE and one
-        ' instalment is removed. For example, REMANENTE 0 with ABONO 400 becomes 400, and
-        ' PARCIALIDAD 2 becomes 1.
-        For i As Integer = 0 To Grid.Rows.Count - 1
-            intSerieFactura = Grid.Item("SERIE", i).Value
-            intFolioFactura = Grid.Item("FOLIO", i).Value
-            MontoAbono = Grid.Item("ABONO", i).Value
-            EjecutaActualizacion("UPDATE CFDI SET REMANENTE = REMANENTE + @ABONO, PARCIALIDAD=PARCIALIDAD-1 " & "WHERE SERIE=@SERIE AND FOLIO=@FOLIO", Conexion,
-                                 New SqlParameter("@ABONO", MontoAbono),
-                                 New SqlParameter("@SERIE", intSerieFactura),
-                                 New SqlParameter("@FOLIO", intFolioFactura))
-        Next i
+        Dim Transaccion As SqlTransaction = Conexion.BeginTransaction()
+        Try
+            ' Every grid row is reversed, not only ticked ones. ABONO goes back into REMANENTE and one
+            ' instalment is removed. For example, REMANENTE 0 with ABONO 400 becomes 400, and
+            ' PARCIALIDAD 2 becomes 1.
+            For i As Integer = 0 To Grid.Rows.Count - 1
+                intSerieFactura = Grid.Item("SERIE", i).Value
+                intFolioFactura = Grid.Item("FOLIO", i).Value
+                MontoAbono = Grid.Item("ABONO", i).Value
+                EjecutaActualizacion("UPDATE CFDI SET REMANENTE = REMANENTE + @ABONO, PARCIALIDAD=PARCIALIDAD-1 " & "WHERE SERIE=@SERIE AND FOLIO=@FOLIO", Conexion, Transaccion,
+                                     New SqlParameter("@ABONO", MontoAbono),
+                                     New SqlParameter("@SERIE", intSerieFactura),
+                                     New SqlParameter("@FOLIO", intFolioFactura))
+            Next i
 
-        ' The receipt itself is marked cancelled only after the invoices it paid have been
-        ' restored.
-        EjecutaActualizacion("UPDATE CFDI SET ST='C', STATUS=0  WHERE SERIE=@SERIE AND FOLIO=@FOLIO", Conexion,
-                             New SqlParameter("@SERIE", txtSeriePago.Texto),
-                             New SqlParameter("@FOLIO", txtFolioPago.Texto))
-        Conexion.Close()
+            ' The receipt itself is marked cancelled only after the invoices it paid have been
+            ' restored.
+            EjecutaActualizacion("UPDATE CFDI SET ST='C', STATUS=0  WHERE SERIE=@SERIE AND FOLIO=@FOLIO", Conexion, Transaccion,
+                                 New SqlParameter("@SERIE", txtSeriePago.Texto),
+                                 New SqlParameter("@FOLIO", txtFolioPago.Texto))
+            Transaccion.Commit()
+        Catch ex As Exception
+            Transaccion.Rollback()
+            Mensaje.Mensaje("No se pudo cancelar el complemento de pago", ex.Message, True, False, True)
+            Exit Sub
+        Finally
+            Conexion.Close()
+        End Try
 
         ' A second run would add each ABONO back again, so the button is disabled after one
         ' cancellation.
@@ -264,8 +282,8 @@ Partial Public Class frmComplementosPagos
     ''' The connection must already be open, and the caller closes it. A parameter whose Value is
     ''' Nothing is not sent by SqlCommand, so it is passed as DBNull to become SQL NULL.
     ''' </summary>
-    Private Sub EjecutaActualizacion(strSQL As String, Conexion As SqlConnection, ParamArray parametros() As SqlParameter)
-        Using cmd As New SqlCommand(strSQL, Conexion)
+    Private Sub EjecutaActualizacion(strSQL As String, Conexion As SqlConnection, Transaccion As SqlTransaction, ParamArray parametros() As SqlParameter)
+        Using cmd As New SqlCommand(strSQL, Conexion, Transaccion)
             For Each p As SqlParameter In parametros
                 If p.Value Is Nothing Then p.Value = DBNull.Value
                 cmd.Parameters.Add(p)
