@@ -104,6 +104,7 @@ Partial Public Class frmComplementosPagosCxC
         '''Guardar movimiento
 
         trn = cn.BeginTransaction("COMPRA")
+        Try
 
         Movimiento = ""
         Usuario = ObtenerDatosIni(AppPath() + "\Sesion.ini", "SESION", "USUARIO", "")
@@ -131,6 +132,11 @@ Partial Public Class frmComplementosPagosCxC
 
             Movimiento = Movimiento & oConCXC.CreaMovimientoCxCAtomico(cn, trn, Concepto, Usuario, Me.ClaveCliente, "", FechaEmision, FechaVencimiento, False, Cargo, Referencia, Descripción, IdDoctoCxP, 0, False, False, "A", 0, False, RFC, "", False, "") & vbNewLine
         Next
+        Catch
+            trn.Rollback()
+            cn.Close()
+            Throw
+        End Try
 
         ' All movements are committed together, only after every selected row was created.
         trn.Commit()
@@ -159,7 +165,7 @@ Partial Public Class frmComplementosPagosCxC
         ' Success is judged only by a non-empty cfdi. Otherwise the service message is shown and
         ' temp.xml stays on disk.
         If data.cfdi IsNot Nothing AndAlso data.cfdi.Trim().Length > 0 Then
-            txtArea.Text = ">>> TIMBRADO CORRECTO: " & nombreDelArchivoXMLTimbrado & "\n"
+            txtArea.Text = ">>> TIMBRADO CORRECTO: " & nombreDelArchivoXMLTimbrado & vbNewLine
             txtArea.Text &= data.cfdi
 
             Dim document As XDocument = XDocument.Parse(data.cfdi)
@@ -309,7 +315,7 @@ Partial Public Class frmComplementosPagosCxC
         FechaEmisionTimbrado = Date.Now.ToString("yyyyMMdd")
         Registro("CTAPAGO") = ""
         Registro("RFCPROVCERTIF") = RfcProvCertif
-        Registro("USOCFDI") = "PO1"
+        Registro("USOCFDI") = "P01"
         Registro("DESCRIPCIONUSOCFDI") = Me.cboUSOCFDI.Text
         Registro("REGIMEN") = Mid(Me.cboRegimen.Text, 2, 3)
         Registro("DESCRIPCIONREGIMEN") = Mid(Me.cboRegimen.Text, 7, Me.cboRegimen.Text.Length)
@@ -420,6 +426,8 @@ Partial Public Class frmComplementosPagosCxC
             Next
 
             cn2.Close()
+        Else
+            cn2.Close()
         End If
 
         oDocto = Nothing
@@ -479,9 +487,9 @@ Partial Public Class frmComplementosPagosCxC
         T = oCon.LeerSQL("SELECT CLAVEPRODSERV, CLAVEUNIDAD FROM INVENTARIO WHERE CODIGO='" & Replace(Codigo, "'", "''") & "'", cn)
 
         ' When either key is null, the returned structure keeps its default empty fields.
-        If (T(0)(0) IsNot DBNull.Value) And (T(0)(1) IsNot DBNull.Value) Then
-            DameComplemento.CLAVEPRODSERV = T(0)(0)
-            DameComplemento.CLAVEUNIDAD = T(0)(1)
+        If (T.Rows(0)(0) IsNot DBNull.Value) And (T.Rows(0)(1) IsNot DBNull.Value) Then
+            DameComplemento.CLAVEPRODSERV = T.Rows(0)(0)
+            DameComplemento.CLAVEUNIDAD = T.Rows(0)(1)
         End If
 
         cn.Close()
