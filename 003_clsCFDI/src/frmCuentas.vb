@@ -191,6 +191,7 @@ Public Class frmCuentas
             txtRFCBanco.Texto = ayuda.RFC
             txtNombreBanco.Texto = ayuda.Nombre
         End If
+        ayuda.Dispose()
     End Sub
 
     Private Sub txtRFCBanco_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtRFCBanco.Load
