@@ -199,6 +199,7 @@ Partial Public Class frmTimbradoFer
         ContCFDI.Conexion(ConSql)
         IdDocto = objDoctos.GrabaDocto(dtDatos, dtDatosPart, "CFDI", ConSql)
         objDoctos = Nothing
+        ConSql.Close()
 
         ' Locks the form once saved. btnImprimir becomes usable only now, which guarantees the
         ' seal, UUID and emission date exist before printing. gridPartidas_CellDoubleClick checks
@@ -350,6 +351,7 @@ Partial Public Class frmTimbradoFer
             imgQR.Image.Save(System.IO.Path.Combine(AppPath(), "QR.jpg"), ImageFormat.Jpeg)
         Catch Exc As Exception
             MsgBox(Exc.Message, MsgBoxStyle.Critical)
+            imgQR.Image = Nothing
             Exit Sub
         End Try
 
@@ -375,7 +377,12 @@ Partial Public Class frmTimbradoFer
 
 
         ' The QR image is written before the export, so the report finds it on disk.
+        imgQR.Image = Nothing
         GeneraQR()
+        If imgQR.Image Is Nothing Then
+            Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         Dim ConReporte As clsConexiones.clsConexiones
         Dim myDS As DataSet
