@@ -44,7 +44,7 @@ Partial Public Class frmTimbrado33
 
         ' Both keys are copied only when both are non-null; otherwise both stay "", which the grid
         ' treats as missing.
-        If DT(0)(0) IsNot DBNull.Value And DT(0)(1) IsNot DBNull.Value Then
+        If DT.Rows.Count > 0 AndAlso (DT(0)(0) IsNot DBNull.Value And DT(0)(1) IsNot DBNull.Value) Then
             Complemento.CLAVEPRODSERV = DT(0)(0)
             Complemento.CLAVEUNIDAD = DT(0)(1)
         End If
