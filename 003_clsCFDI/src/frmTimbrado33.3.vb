@@ -154,6 +154,7 @@ Partial Public Class frmTimbrado33
             Dim cn As New SqlClient.SqlConnection
 
             If Not obj.Conexion(cn) Then
+                Cursor = Cursors.Default
                 Exit Sub
             End If
 
@@ -386,7 +387,7 @@ Partial Public Class frmTimbrado33
 
                 gridPartidas.Item(gridPartidas.Columns("IVA").Index, row).Value = importeiva
 
-                gridPartidas.Item(gridPartidas.Columns("TOTAL").Index, row).Value = Trunca(Importe + importeiva, 6)
+                gridPartidas.Item(gridPartidas.Columns("TOTAL").Index, row).Value = Trunca(Importe + importeieps + importeiva, 6)
 
                 gridPartidas.Item(gridPartidas.Columns("IVA").Index, row).Value = importeiva
 
