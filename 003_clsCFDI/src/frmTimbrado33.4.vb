@@ -294,13 +294,13 @@ Partial Public Class frmTimbrado33
                 ' entirely. It adds no concept, no taxes, and nothing to the IEPS or IVA flags.
                 If Cantidad = "0" Or PrecioSinIVA = "0" Then
                 Else
-                    Partida = factura.P05ConceptosAgregar(ClaveProdServ, NoIdentificacion, Cantidad, ClaveUnidad, Unidad, Descripcion, PrecioSinIVA, Importe, Descuento)
                     If varFacturaPeriodo = True Then
                         NoIdentificacion = DameFolio(gridPartidas.Item(gridPartidas.Columns("DESCRIPCION").Index, i).Value)
                         Descripcion = "Venta"
                         Unidad = Nothing
 
                     End If
+                    Partida = factura.P05ConceptosAgregar(ClaveProdServ, NoIdentificacion, Cantidad, ClaveUnidad, Unidad, Descripcion, PrecioSinIVA, Importe, Descuento)
 
                     If Val(strIEPS) > 0 Then
                         Renglon = True
