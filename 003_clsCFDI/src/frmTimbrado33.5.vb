@@ -46,7 +46,7 @@ Partial Public Class frmTimbrado33
         ' An empty or missing cfdi means the service refused the document, and the reason comes
         ' back in mensaje.
         If Not logResp.cfdi Is Nothing AndAlso logResp.cfdi.Trim.Length > 0 Then
-            txtArea.Text = ">>> TIMBRADO CORRECTO :" & nombreDelArchivoXMLTimbrado & "\n"
+            txtArea.Text = ">>> TIMBRADO CORRECTO :" & nombreDelArchivoXMLTimbrado & vbCrLf
             txtArea.Text &= logResp.cfdi
 
             strXML = logResp.cfdi
@@ -488,7 +488,7 @@ Partial Public Class frmTimbrado33
         DTCab = Conex.LeerSQL("SELECT ID FROM CFDI WHERE SERIE='" & Replace(txtSerie.Texto, "'", "''") & "' AND FOLIO=" & Val(txtFolio.Texto), Cnn) 'OBTENEMOS ID PARA RECUPERAR PARTIDAS
         ' The invoice must already be stored in CFDI, since the first row is read here without a
         ' check.
-        dr = DTCab(0)
+        dr = DTCab.Rows(0)
         ID = dr(0)
 
         ' Two statements in one batch. Fill returns them as Tables(0) and Tables(1), in this
