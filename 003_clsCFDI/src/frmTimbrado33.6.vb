@@ -29,6 +29,9 @@ Partial Public Class frmTimbrado33
         End If
         Dim f As frmDatosRenglon = New frmDatosRenglon()
         Dim fila As Integer = e.RowIndex
+        If fila < 0 Then
+            Exit Sub
+        End If
         f.Descripcion = gridPartidas.Item(gridPartidas.Columns("DESCRIPCION").Index, fila).Value
         f.ShowDialog()
         ' The cell is overwritten only when the dialog reports Ok; otherwise the old description
@@ -44,7 +47,7 @@ Partial Public Class frmTimbrado33
         f.UUID = txtUUID.Text
         f.Serie = txtSerie.Texto
         f.Folio = txtFolio.Texto
-        f.Show()
+        f.ShowDialog()
         If f.Ok Then
             txtArea.Visible = True
             txtArea.ForeColor = Color.Red
