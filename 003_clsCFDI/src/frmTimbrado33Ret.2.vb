@@ -58,7 +58,7 @@ Partial Public Class frmTimbrado33Ret
 
         ' Both keys must be non-null to be used. If either is null, both stay empty, so the line
         ' is treated as missing its keys.
-        If Not (Tabla(0)(0) Is DBNull.Value) And Not (Tabla(0)(1) Is DBNull.Value) Then
+        If Tabla.Rows.Count > 0 AndAlso (Not (Tabla(0)(0) Is DBNull.Value) And Not (Tabla(0)(1) Is DBNull.Value)) Then
             Retorno.CLAVEPRODSERV = CStr(Tabla(0)(0))
             Retorno.CLAVEUNIDAD = CStr(Tabla(0)(1))
         End If
