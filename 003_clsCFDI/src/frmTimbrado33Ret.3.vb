@@ -284,7 +284,7 @@ Partial Public Class frmTimbrado33Ret
 
                 _Dscto = gridPartidas.Item(gridPartidas.Columns("DESCTO").Index, i).Value
 
-                divisorI = Trunca(_Dscto / 1.16, 6)
+                divisorI = Trunca(_Dscto / (1 + gridPartidas.Item(gridPartidas.Columns("%IEPS").Index, i).Value / 100) / (1 + IIf(Paper, 0, gridPartidas.Item(gridPartidas.Columns("%IVA").Index, i).Value / 100)), 6)
 
                 _PrecioSinIVADesc = DescuentoD - (divisorI / gridPartidas.Item(gridPartidas.Columns("CANTIDAD").Index, i).Value)
 
@@ -367,9 +367,9 @@ Partial Public Class frmTimbrado33Ret
         txtPRetIVA.Valor = Val(PRetencionIVA)
         txtPRetISR.Valor = Val(PRetencionISR)
 
-        ' The total adds VAT to the pre-discount subtotal minus the discount and subtracts both
-        ' retentions; IEPS is not part of it.
-        txtTotal.Valor = Trunca((_SubTotalAntes - _DesctoNeto) + _IVA - RetencionISR - RetencionIVA, 2)
+        ' The total adds VAT and IEPS to the pre-discount subtotal minus the discount and subtracts
+        ' both retentions.
+        txtTotal.Valor = Trunca((_SubTotalAntes - _DesctoNeto) + _IVA + _IEPS - Val(RetencionISR) - Val(RetencionIVA), 2)
 
 
         ' When ColumnasGrid returns False, the form stays open for viewing but cannot be accepted.
@@ -392,7 +392,7 @@ Partial Public Class frmTimbrado33Ret
     ''' </summary>
     Public Sub Refrescar()
         For i As Integer = 0 To gridPartidas.Rows.Count - 1
-            If gridPartidas.Item(gridPartidas.Columns("CLAVEPRODSERV").Index, i).Value = "" Or gridPartidas.Item(gridPartidas.Columns("CLAVEUNIDAD").Index, i).Value = "" Or gridPartidas.Item(gridPartidas.Columns("DESCRIPCIONSAT").Index, i).Value = "" Or gridPartidas.Item(gridPartidas.Columns("UNIDADSAT").Index, i).Value = "" Then
+            If Convert.ToString(gridPartidas.Item(gridPartidas.Columns("CLAVEPRODSERV").Index, i).Value) = "" Or Convert.ToString(gridPartidas.Item(gridPartidas.Columns("CLAVEUNIDAD").Index, i).Value) = "" Or Convert.ToString(gridPartidas.Item(gridPartidas.Columns("DESCRIPCIONSAT").Index, i).Value) = "" Or Convert.ToString(gridPartidas.Item(gridPartidas.Columns("UNIDADSAT").Index, i).Value) = "" Then
                 gridPartidas.Rows(i).DefaultCellStyle.BackColor = ConvertToRbg("#ff9999")
             End If
         Next
