@@ -26,6 +26,7 @@ Partial Public Class frmTimbrado33Ret
         Dim ID As Long
 
         Conexiones.Conexion(Cn)
+        Try
         Dim Comando As New SqlClient.SqlCommand("SELECT * FROM CFDI WHERE SERIE=@Serie AND FOLIO=@Folio", Cn)
         Comando.Parameters.AddWithValue("@Serie", "" & Serie)
         Comando.Parameters.AddWithValue("@Folio", Folio)
@@ -163,7 +164,9 @@ Partial Public Class frmTimbrado33Ret
         gridPartidas.DataSource = t
         gridPartidas.Refresh()
 
-        Cn.Close()
+        Finally
+            Cn.Close()
+        End Try
         btnCancelarsat.Visible = True
     End Sub
 
@@ -300,13 +303,13 @@ Partial Public Class frmTimbrado33Ret
 
                 Dim Concepto As ComprobanteConcepto
 
-                Concepto = factura.P05ConceptosAgregar(strClaveSat, strCodigo, strCant, strClaveSatUnidad, strUdMedida, strDescripcion, CPrecioSIVA, strSubTot, iDescuento)
-
                 If varFacturaPeriodo Then       'No modificar
                     strCodigo = DameFolio(gridPartidas.Item(gridPartidas.Columns("DESCRIPCION").Index, i).Value)
                     strDescripcion = "Venta"
                     strUdMedida = Nothing
                 End If
+
+                Concepto = factura.P05ConceptosAgregar(strClaveSat, strCodigo, strCant, strClaveSatUnidad, strUdMedida, strDescripcion, CPrecioSIVA, strSubTot, iDescuento)
 
                 ' Only a %IEPS of 3, 6 or 8 adds an IEPS transfer. Each amount also goes into its
                 ' own rate total.
@@ -350,6 +353,8 @@ Partial Public Class frmTimbrado33Ret
 
                 End If
 
+                Dim strBaseRet As String = Trunca((gridPartidas.Item(gridPartidas.Columns("SUBTOTAL").Index, i).Value), 2) - Trunca((gridPartidas.Item(gridPartidas.Columns("DESCTO").Index, i).Value), 2)
+
                 'Retencion IVA
                 If txtPRetIVA.Valor > 0 Then
 
@@ -357,15 +362,15 @@ Partial Public Class frmTimbrado33Ret
 
                     ' The percent becomes a six-decimal rate, kept as text for the tax element.
                     ' For example, 10.6667 gives 0.106667.
-                    Dim svaTasaRetIVA As String = Math.Round(txtPRetIVA.Valor / 100, 6)
+                    Dim svaTasaRetIVA As String = Format(Math.Round(txtPRetIVA.Valor / 100, 6), "0.000000")
 
-                    ' The withholding is taken on the line subtotal, not the discounted amount.
+                    ' The withholding is taken on the line subtotal less its discount.
                     ' For example, 1000 × 0.106667 = 106.667, which Math.Round makes 106.67
                     ' (halves go to even).
-                    Dim vatRetIVA As Double = CDbl(strSubTot) * CDbl(svaTasaRetIVA)
-                    Dim svatRetIVA As String = Math.Round(vatRetIVA, 2)
+                    Dim vatRetIVA As Double = CDbl(strBaseRet) * CDbl(svaTasaRetIVA)
+                    Dim svatRetIVA As String = Format(Math.Round(vatRetIVA, 2), "0.00")
 
-                    factura.P05ConceptoAgregarImpuestoRetencion(strSubTot, "002", "Tasa", svaTasaRetIVA, svatRetIVA, Concepto)
+                    factura.P05ConceptoAgregarImpuestoRetencion(strBaseRet, "002", "Tasa", svaTasaRetIVA, svatRetIVA, Concepto)
 
                 End If
 
@@ -373,11 +378,11 @@ Partial Public Class frmTimbrado33Ret
                 If txtPRetISR.Valor > 0 Then
                     ' ISR is withheld on the same subtotal base as IVA. For example, 10 percent of
                     ' 1000 gives 0.100000 and 100.00.
-                    Dim svaTasaRetISR As String = Math.Round(txtPRetISR.Valor / 100, 6)
-                    Dim vatRetISR As Double = CDbl(strSubTot) * CDbl(svaTasaRetISR)
-                    Dim svatRetISR As String = Math.Round(vatRetISR, 2)
+                    Dim svaTasaRetISR As String = Format(Math.Round(txtPRetISR.Valor / 100, 6), "0.000000")
+                    Dim vatRetISR As Double = CDbl(strBaseRet) * CDbl(svaTasaRetISR)
+                    Dim svatRetISR As String = Format(Math.Round(vatRetISR, 2), "0.00")
 
-                    factura.P05ConceptoAgregarImpuestoRetencion(strSubTot, "001", "Tasa", svaTasaRetISR, svatRetISR, Concepto)
+                    factura.P05ConceptoAgregarImpuestoRetencion(strBaseRet, "001", "Tasa", svaTasaRetISR, svatRetISR, Concepto)
                 End If
 
             Next i
