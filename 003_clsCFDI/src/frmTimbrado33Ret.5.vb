@@ -40,7 +40,7 @@ Partial Public Class frmTimbrado33Ret
         ' An empty or Nothing cfdi counts as a rejection; the service's mensaje is then the only
         ' result shown.
         If Not responseT.cfdi Is Nothing AndAlso responseT.cfdi.Trim.Length > 0 Then
-            txtArea.Text = ">>> TIMBRADO CORRECTO :" & nombreDelArchivoXMLTimbrado & "\n"
+            txtArea.Text = ">>> TIMBRADO CORRECTO :" & nombreDelArchivoXMLTimbrado & vbCrLf
             txtArea.Text &= responseT.cfdi
             strXML = responseT.cfdi
 
@@ -515,9 +515,10 @@ Partial Public Class frmTimbrado33Ret
             "FROM   dbo.CFDI INNER JOIN  dbo.CLIENTES ON dbo.CFDI.CLIENTE = dbo.CLIENTES.CLAVE  " &
             "WHERE CFDI.SERIE='" & Replace(txtSerie.Texto, "'", "''") & "' AND CFDI.FOLIO='" & Replace(txtFolio.Texto, "'", "''") & "'"
 
+        Try
         Tabla2 = Cfg.LeerSQL("SELECT ID FROM CFDI WHERE SERIE='" & Replace(txtSerie.Texto, "'", "''") & "' AND FOLIO='" & Replace(txtFolio.Texto, "'", "''") & "'", cConexion)
         ' Needs a stored CFDI row for this Serie/Folio; with no row, reading row 0 throws.
-        Row = Tabla2(0)
+        Row = Tabla2.Rows(0)
         Id = Row(0)
 
         ' Both SELECTs run in one batch so Fill creates two tables in this order; the names set
@@ -574,6 +575,9 @@ Partial Public Class frmTimbrado33Ret
         cReportes.SeleccionFormato(Formato, Archivo)
 
         cReportes = Nothing
+        Finally
+            cConexion.Close()
+        End Try
     End Sub
 #Region "BOTONES EXTRAS"
     Private Sub btnCerrar_Click(sender As Object, e As EventArgs) Handles btnCerrar.Click
