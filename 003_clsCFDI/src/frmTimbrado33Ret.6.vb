@@ -21,6 +21,7 @@ Partial Public Class frmTimbrado33Ret
         Dim frm As New clsCFDI.frmDatosRenglon
         Dim i As Integer
         i = e.RowIndex
+        If i < 0 Then Exit Sub
         frm.Descripcion = gridPartidas(gridPartidas.Columns("DESCRIPCION").Index, i).Value
         frm.ShowDialog()
         ' The description is written back only when the dialog reports Ok. Cancelling keeps the
