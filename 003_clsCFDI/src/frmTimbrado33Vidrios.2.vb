@@ -407,7 +407,8 @@ Partial Public Class frmTimbrado33Vidrios
 
         ' Quotes in the series are doubled, and Val turns a non-numeric folio into 0.
         rsCFD = con.LeerSQL("SELECT * FROM CFDI WHERE SERIE='" & Replace(Serie, "'", "''") & "' AND FOLIO=" & Val(Folio), SqlCon)
-        ' If no row matches, Rows(0) throws.
+        ' If no row matches, the connection is closed and Rows(0) throws.
+        If rsCFD.Rows.Count = 0 Then SqlCon.Close()
         rstCFD = rsCFD.Rows(0)
         ' Any type other than "ingreso" is shown as egreso.
         If rstCFD("TipoComprobante") = "ingreso" Then
