@@ -278,8 +278,14 @@ Partial Public Class frmTimbrado33Vidrios
 
         Dim servicio As New clsCFDI.mx.facturacfdi.v33.WSForcogsaService
         ' A new token is requested on every stamping call and passed straight to Timbrar.
-        Dim autenticacion As mx.facturacfdi.v33.wsAutenticarResponse = servicio.Autenticar(modCFDI.USUARIOWS, modCFDI.CONTRASEÑAWS)
-        Dim resultado As clsCFDI.mx.facturacfdi.v33.wsTimbradoResponse = servicio.Timbrar(documentoXMLSinTimbrar, autenticacion.token)
+        Dim resultado As clsCFDI.mx.facturacfdi.v33.wsTimbradoResponse = Nothing
+        Try
+            Dim autenticacion As mx.facturacfdi.v33.wsAutenticarResponse = servicio.Autenticar(modCFDI.USUARIOWS, modCFDI.CONTRASEÑAWS)
+            resultado = servicio.Timbrar(documentoXMLSinTimbrar, autenticacion.token)
+        Catch ex As Exception
+            txtArea.Text = ex.Message
+            Exit Function
+        End Try
 
         System.Console.Write(resultado.cfdi)
         txtArea.Text = resultado.cfdi
