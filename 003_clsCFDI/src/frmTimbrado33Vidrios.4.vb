@@ -451,7 +451,7 @@ Partial Class frmTimbrado33Vidrios
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
 
 
-        MsgBox("RFC: " & RFC & vbCrLf & "RUTA CER: " & rutaCertificado & vbCrLf & "RUTAKEY: " & rutaKey & "RUTAXML: " & RutaXML & "USER: " & USUARIOWS & "PASS: " & CONTRASEÑAWS)
+        MsgBox("RFC: " & RFC & vbCrLf & "RUTA CER: " & rutaCertificado & vbCrLf & "RUTAKEY: " & rutaKey & "RUTAXML: " & RutaXML & "USER: " & USUARIOWS & "PASS: ********")
 
     End Sub
 
@@ -530,7 +530,7 @@ Partial Class frmTimbrado33Vidrios
         F.UUID = txtUUID.Text
         F.Serie = txtSerie.Texto
         F.Folio = txtFolio.Texto
-        F.Show()
+        F.ShowDialog()
 
         If F.Ok Then txtArea.Visible = True : txtArea.ForeColor = Color.Red : txtArea.Text = "CANCELADO ANTE EL SAT"
 
