@@ -51,7 +51,7 @@ Partial Public Class frmTimbrado40
 
         ' Both keys must be non-null. If either is null, both stay "" and the caller sees the item
         ' as having no SAT keys.
-        If (dtb(0)(0) IsNot DBNull.Value) And (dtb(0)(1) IsNot DBNull.Value) Then
+        If dtb.Rows.Count > 0 AndAlso ((dtb(0)(0) IsNot DBNull.Value) And (dtb(0)(1) IsNot DBNull.Value)) Then
             DameComplemento.CLAVEPRODSERV = dtb(0)(0)
             DameComplemento.CLAVEUNIDAD = dtb(0)(1)
         End If
@@ -124,8 +124,8 @@ Partial Public Class frmTimbrado40
             dsDescripcion = DameDescripcion(gridPartidas.Item(gridPartidas.Columns.Item("CLAVEPRODSERV").Index, fila).Value, gridPartidas.Item(gridPartidas.Columns.Item("CLAVEUNIDAD").Index, fila).Value)
 
             gridPartidas.Item(gridPartidas.Columns.Item("DESCRIPCIONSAT").Index, fila).Value = dsDescripcion.DESCRIPCIONCLAVE
-            'desripcion igual
-            gridPartidas.Item(gridPartidas.Columns.Item("UNIDADSAT").Index, fila).Value = dsDescripcion.DESCRIPCIONCLAVE
+            'desripcion unidad
+            gridPartidas.Item(gridPartidas.Columns.Item("UNIDADSAT").Index, fila).Value = dsDescripcion.DESCRIPCIONUNIDAD
 
             ' A row turns red if any of the four SAT fields is empty. Rows that pass are never
             ' repainted, so an earlier red background stays.
@@ -508,7 +508,7 @@ Partial Public Class frmTimbrado40
             Elemento = cboRegimen.Items(Indice)
             ' Substring match, so the first item whose text contains the client's regime wins.
             ' Items start with "[601]" and similar, so a key normally hits its own bracket.
-            If InStr(Elemento, RegimenCliente) > 0 Then
+            If RegimenCliente <> "" AndAlso InStr(Elemento, RegimenCliente) > 0 Then
                 txtRegimenCliente.Texto = Elemento
                 Exit Sub
             End If
