@@ -43,7 +43,7 @@ Partial Public Class frmTimbrado40
 
         If Not timbr.cfdi Is Nothing AndAlso timbr.cfdi.Trim.Length > 0 Then
 
-            txtMensaje.Text = ">>> TIMBRADO CORRECTO :" + nombreDelArchivoXMLTimbrado + "\n"
+            txtMensaje.Text = ">>> TIMBRADO CORRECTO :" + nombreDelArchivoXMLTimbrado + vbCrLf
             txtMensaje.Text += timbr.cfdi
             strXML = timbr.cfdi
             Dim xdoc As XDocument = XDocument.Parse(timbr.cfdi)
@@ -484,6 +484,7 @@ Partial Public Class frmTimbrado40
         Conn = New SqlClient.SqlConnection
 
         If objConexion.Conexion(Conn) = False Then
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
 
@@ -499,7 +500,7 @@ Partial Public Class frmTimbrado40
 
         ' The ID of the stored CFDI row for this Serie/Folio is needed to filter the lines query.
         Tabla = objConexion.LeerSQL("SELECT ID FROM CFDI WHERE SERIE='" & Replace(txtSerie.Texto, "'", "''") & "' AND FOLIO=" & Val(txtFolio.Texto), Conn)
-        dr = Tabla(0)
+        dr = Tabla.Rows(0)
         ID = dr(0)
 
         ' The joins are inner, so a line whose code has no INVENTARIO, CLAVEPRODSERV or UNIDADES
