@@ -55,7 +55,7 @@ Partial Public Class frmTimbrado40
         f.UUID = txtUUID.Text
         f.Serie = txtSerie.Texto
         f.Folio = txtFolio.Texto
-        f.Show()
+        f.ShowDialog()
         If f.Ok Then
             txtMensaje.Visible = True
             txtMensaje.ForeColor = Color.Red
@@ -103,11 +103,14 @@ Partial Public Class frmTimbrado40
         'Cuando occeda esto grabarlo en Cliente
         Dim cnn2 As New clsConexiones.clsConexiones
         Dim Conn As New SqlConnection
-        cnn2.Conexion(Conn)
-        ' Single quotes are doubled so that values containing an apostrophe stay inside the SQL
-        ' string literals.
-        cnn2.EjecutaSQL("UPDATE CLIENTES SET RFC='" + Replace(s, "'", "''") + "' WHERE CLAVE='" + Replace(Cliente, "'", "''") + "'", Conn)
-        Conn.Close()
+        Try
+            cnn2.Conexion(Conn)
+            ' Single quotes are doubled so that values containing an apostrophe stay inside the SQL
+            ' string literals.
+            cnn2.EjecutaSQL("UPDATE CLIENTES SET RFC='" + Replace(s, "'", "''") + "' WHERE CLAVE='" + Replace(Cliente, "'", "''") + "'", Conn)
+        Finally
+            Conn.Close()
+        End Try
     End Sub
 
     Private Sub Label37_Click(sender As Object, e As EventArgs) Handles Label37.Click
@@ -174,9 +177,7 @@ Partial Public Class frmTimbrado40
 
     Private Function Special() As XmlElement
         Dim specialInstruction = doc.CreateElement("specialInstruction")
-        Dim specialInstruction_attribute = doc.CreateElement("specialInstruction")
-        specialInstruction_attribute.SetAttribute("code", "ZZZ")
-        specialInstruction.AppendChild(specialInstruction_attribute)
+        specialInstruction.SetAttribute("code", "ZZZ")
 
         'text
         Dim text = doc.CreateElement("text")
@@ -453,13 +454,12 @@ Partial Public Class frmTimbrado40
     End Function
 
     ''' <summary>
-    ''' Taken from grid row 0 rather than txtTotal. The two differ whenever there is more than one
-    ''' row or the total was edited.
+    ''' Taken from txtTotal, the invoice total.
     ''' </summary>
     Private Function totalAmount() As XmlElement
         totalAmount = doc.CreateElement("totalAmount")
         Dim Amount = doc.CreateElement("Amount")
-        Amount.InnerText = AplicaFormato(gridPartidas.Item("TOTAL", 0).Value)
+        Amount.InnerText = AplicaFormato(txtTotal.Valor)
         totalAmount.AppendChild(Amount)
         Return totalAmount
     End Function
@@ -476,7 +476,7 @@ Partial Public Class frmTimbrado40
     Private Function payableAmount() As XmlElement
         payableAmount = doc.CreateElement("payableAmount")
         Dim Amount = doc.CreateElement("Amount")
-        Amount.InnerText = AplicaFormato(gridPartidas.Item("TOTAL", 0).Value)
+        Amount.InnerText = AplicaFormato(txtTotal.Valor)
         payableAmount.AppendChild(Amount)
         Return payableAmount
     End Function
