@@ -245,15 +245,15 @@ Partial Public Class frmTimbrado40
                             End If
                         End If
                 End Select
-                If I = 4 Then
-                    ' "mil" is added unless the amount has millions and its thousands group is all
-                    ' zeros. Mid(Millones, Len - 5, 3) takes those three digits, so 5000000 gives
-                    ' "cinco millones" with no "mil".
+                If I = 4 And Mid(Millones, CentenaInd, 1) <> "-" Then
+                    ' "mil" is added unless this place holds the minus sign, or the amount has
+                    ' millions and its thousands group is all zeros. Mid(Millones, Len - 5, 3) takes
+                    ' those three digits, so 5000000 gives "cinco millones" with no "mil".
                     If Len(Millones) <= 6 OrElse Mid(Millones, Len(Millones) - 5, 3) <> "000" Then Miles = Miles & "mil "
                 End If
-                If I = 7 Then
+                If I = 7 And Mid(Millones, CentenaInd, 1) <> "-" Then
                     ' "millón" is used only when the integer text is exactly seven characters and
-                    ' starts with "1". Every other value reaching this place gets "millones".
+                    ' starts with "1". Every other digit reaching this place gets "millones".
                     If Len(Millones) = 7 And Mid(Millones, 1, 1) = "1" Then
                         Miles = Miles & "millón "
                     Else
@@ -261,6 +261,7 @@ Partial Public Class frmTimbrado40
                     End If
                 End If
             Next I
+            If Miles = "" Then Miles = "cero "
             Miles = Miles & " pesos "
             If Fraccion <> "" Then
                 ' A negative amount is prefixed with "menos" and shows its cents as "con NN",
