@@ -120,7 +120,7 @@ Partial Public Class frmTimbrado40
             Dim Conexion As SqlConnection = New SqlConnection
             ' When the connection fails, the rest of the load is skipped, including the grid and
             ' totals.
-            If cnn.Conexion(Conexion) = False Then Exit Sub
+            If cnn.Conexion(Conexion) = False Then Me.Cursor = Cursors.Default : Exit Sub
 
             Dim DtClientes As DataTable = cnn.Leer("Clientes", "Clave", Cliente, Conexion, "", "", "", "", "")
             Dim FACTURARA As Boolean = ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "FACTURARA", False)
@@ -130,11 +130,11 @@ Partial Public Class frmTimbrado40
             ' another customer, the form is filled from that record and Cliente takes its key.
             If FACTURARA Then
                 ' This assumes the customer lookup returned at least one row.
-                NombreSucursal = DtClientes(0)("NOMBRE")
-                DireccionSucursal = DtClientes(0)("CALLE") & " #" & DtClientes(0)("NO_EXT")
-                CiudadSucursal = DtClientes(0)("LOCALIDAD")
-                CPSucursal = DtClientes(0)("CP")
-                Dim nombreFacturarA As String = DtClientes(0)("FACTURARA")
+                NombreSucursal = DtClientes.Rows(0)("NOMBRE")
+                DireccionSucursal = DtClientes.Rows(0)("CALLE") & " #" & DtClientes.Rows(0)("NO_EXT")
+                CiudadSucursal = DtClientes.Rows(0)("LOCALIDAD")
+                CPSucursal = DtClientes.Rows(0)("CP")
+                Dim nombreFacturarA As String = DtClientes.Rows(0)("FACTURARA")
                 If nombreFacturarA <> "" Then
                     Dim cmdFacturarA As New SqlCommand("SELECT * FROM CLIENTES WHERE NOMBRE=@NOMBRE", Conexion)
                     cmdFacturarA.Parameters.AddWithValue("@NOMBRE", nombreFacturarA)
@@ -142,7 +142,7 @@ Partial Public Class frmTimbrado40
                     Dim daFacturarA As New SqlDataAdapter(cmdFacturarA)
                     daFacturarA.Fill(DtClientes)
                     If DtClientes.Rows.Count > 0 Then
-                        Cliente = DtClientes(0)("CLAVE")
+                        Cliente = DtClientes.Rows(0)("CLAVE")
                     Else
                         Mensaje.Mensaje("No se encontro el registro del cliente FacturarA", nombreFacturarA, True, False, True)
                     End If
@@ -357,7 +357,7 @@ Partial Public Class frmTimbrado40
 
                 gridPartidas.Item(gridPartidas.Columns("IEPS").Index, registro).Value = IEPS
                 gridPartidas.Item(gridPartidas.Columns("IVA").Index, registro).Value = IVA
-                gridPartidas.Item(gridPartidas.Columns("TOTAL").Index, registro).Value = Trunca(subTotalPartida + IVA, 4)
+                gridPartidas.Item(gridPartidas.Columns("TOTAL").Index, registro).Value = Trunca(subTotalPartida + IEPS + IVA, 4)
 
                 gridPartidas.Item(gridPartidas.Columns("IVA").Index, registro).Value = IVA
 
