@@ -137,14 +137,14 @@ Partial Public Class frmTimbradoFer
         Dim RW As Integer
         For RW = 0 To gridPartidas.Rows.Count - 1 Step 1
             ' Each row runs two catalog lookups, one for the product key and one for the unit.
-            Desc = DameDescripcion(CStr(gridPartidas.Item(gridPartidas.Columns("CLAVEPRODSERV").Index, RW).Value), CStr(gridPartidas.Item(gridPartidas.Columns("CLAVEUNIDAD").Index, RW).Value))
+            Desc = DameDescripcion(Convert.ToString(gridPartidas.Item(gridPartidas.Columns("CLAVEPRODSERV").Index, RW).Value), Convert.ToString(gridPartidas.Item(gridPartidas.Columns("CLAVEUNIDAD").Index, RW).Value))
             gridPartidas.Item(gridPartidas.Columns("DESCRIPCIONSAT").Index, RW).Value = Desc.DESCRIPCIONCLAVE
             gridPartidas.Item(gridPartidas.Columns("UNIDADSAT").Index, RW).Value = Desc.DESCRIPCIONUNIDAD
 
             ' A row turns red when either code is empty or has no match in its catalog. The
             ' message below covers only empty codes, so a code with no catalog match is flagged by
             ' colour alone.
-            If gridPartidas.Item(gridPartidas.Columns("CLAVEPRODSERV").Index, RW).Value = "" Or gridPartidas.Item(gridPartidas.Columns("CLAVEUNIDAD").Index, RW).Value = "" Or _
+            If Convert.ToString(gridPartidas.Item(gridPartidas.Columns("CLAVEPRODSERV").Index, RW).Value) = "" Or Convert.ToString(gridPartidas.Item(gridPartidas.Columns("CLAVEUNIDAD").Index, RW).Value) = "" Or _
             gridPartidas.Item(gridPartidas.Columns("DESCRIPCIONSAT").Index, RW).Value = "" Or gridPartidas.Item(gridPartidas.Columns("UNIDADSAT").Index, RW).Value = "" Then
                 gridPartidas.Rows(RW).DefaultCellStyle.BackColor = Color.Red
             End If
@@ -152,7 +152,7 @@ Partial Public Class frmTimbradoFer
             Dim Codigo As String = gridPartidas.Item(gridPartidas.Columns("CODIGO").Index, RW).Value
             Dim Descripcion As String = gridPartidas.Item(gridPartidas.Columns("DESCRIPCION").Index, RW).Value
 
-            If gridPartidas.Item(gridPartidas.Columns("CLAVEPRODSERV").Index, RW).Value = "" Or gridPartidas.Item(gridPartidas.Columns("CLAVEUNIDAD").Index, RW).Value = "" Then
+            If Convert.ToString(gridPartidas.Item(gridPartidas.Columns("CLAVEPRODSERV").Index, RW).Value) = "" Or Convert.ToString(gridPartidas.Item(gridPartidas.Columns("CLAVEUNIDAD").Index, RW).Value) = "" Then
                 MsgBox("No se ha especificado la CLAVEPRODSERV o CLAVEUNIDAD para el código " & Codigo & ", " & Descripcion)
                 gridOk = False
             End If
