@@ -136,6 +136,8 @@ Partial Public Class frmTimbradoFer
         ' If the connection fails, the rest of the load is skipped, including the client data and
         ' the totals.
         If Not obj.Conexion(cn) Then
+            modCFDI.varFacturaPeriodo = False
+            Cursor = Cursors.Default
             Exit Sub
         End If
 
@@ -292,7 +294,7 @@ Partial Public Class frmTimbradoFer
                 Subtotal = Precio * gridPartidas(gridPartidas.Columns("CANTIDAD").Index, indice).Value
                 Subtotal = modCFDI.Trunca(Subtotal, 6)
 
-                IVA = modCFDI.Trunca(gridPartidas(gridPartidas.Columns("DESCTO").Index, indice).Value / 1.16, 6)
+                IVA = modCFDI.Trunca(gridPartidas(gridPartidas.Columns("DESCTO").Index, indice).Value / (1 + (gridPartidas(gridPartidas.Columns("%IVA").Index, indice).Value / 100)), 6)
                 Precio = PrecioCalc - (IVA / gridPartidas(gridPartidas.Columns("CANTIDAD").Index, indice).Value)
 
                 gridPartidas(gridPartidas.Columns("PRECIOCONDESC").Index, indice).Value = Precio
@@ -346,7 +348,7 @@ Partial Public Class frmTimbradoFer
             gridPartidas(gridPartidas.Columns("IEPS").Index, indice).Value = IEPSCalc
             gridPartidas(gridPartidas.Columns("IVA").Index, indice).Value = IVACalc
 
-            gridPartidas(gridPartidas.Columns("TOTAL").Index, indice).Value = modCFDI.Trunca(Subtotal + IVACalc, 6)
+            gridPartidas(gridPartidas.Columns("TOTAL").Index, indice).Value = modCFDI.Trunca(Subtotal + IEPSCalc + IVACalc, 6)
             gridPartidas(gridPartidas.Columns("IVA").Index, indice).Value = IVACalc
 
             ' Each line keeps 6 decimals in the grid, but the totals add each line's 2-decimal
@@ -392,7 +394,7 @@ Partial Public Class frmTimbradoFer
     Public Sub Refrescar()
 
         For laFila As Integer = 0 To gridPartidas.Rows.Count - 1
-            If gridPartidas.Item(gridPartidas.Columns("CLAVEPRODSERV").Index, laFila).Value = "" Or gridPartidas.Item(gridPartidas.Columns("CLAVEUNIDAD").Index, laFila).Value = "" Or gridPartidas.Item(gridPartidas.Columns("DESCRIPCIONSAT").Index, laFila).Value = "" Or gridPartidas.Item(gridPartidas.Columns("UNIDADSAT").Index, laFila).Value = "" Then
+            If Convert.ToString(gridPartidas.Item(gridPartidas.Columns("CLAVEPRODSERV").Index, laFila).Value) = "" Or Convert.ToString(gridPartidas.Item(gridPartidas.Columns("CLAVEUNIDAD").Index, laFila).Value) = "" Or Convert.ToString(gridPartidas.Item(gridPartidas.Columns("DESCRIPCIONSAT").Index, laFila).Value) = "" Or Convert.ToString(gridPartidas.Item(gridPartidas.Columns("UNIDADSAT").Index, laFila).Value) = "" Then
                 gridPartidas.Rows(laFila).DefaultCellStyle.BackColor = ConvertToRbg("#ff9999")
             End If
         Next
