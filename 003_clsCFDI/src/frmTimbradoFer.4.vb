@@ -15,6 +15,7 @@ Partial Public Class frmTimbradoFer
         Dim IDCFDI As Long
 
         clsConn.Conexion(connLocal)
+        Try
         ' Serie has its single quotes doubled and Folio passes through Val, so a folio like "12A"
         ' is queried as 12 and a non-numeric one as 0.
         tblLocal = clsConn.LeerSQL("SELECT * FROM CFDI WHERE SERIE='" & Replace(Serie, "'", "''") & "' AND FOLIO=" & Val(Folio), sqlConn:=connLocal)
@@ -153,6 +154,9 @@ Partial Public Class frmTimbradoFer
         ' Both reads share connLocal, so it is closed only after the lines are loaded.
         connLocal.Close()
         btnCancelarsat.Visible = True
+        Finally
+            connLocal.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -224,13 +228,13 @@ Partial Public Class frmTimbradoFer
                     GoTo SiguienteRenglon
                 End If
 
-                comprobanteConcepto = factura.P05ConceptosAgregar(strClaveProdServ, strCodigo, strCantidad, strClaveUnidad, strUnidad, strDescr, strPrecio, strSubtotal, strDescuento)
-
                 If varFacturaPeriodo Then
                     strCodigo = DameFolio(gridPartidas(gridPartidas.Columns("DESCRIPCION").Index, intCol).Value)
                     strDescr = "Venta"
                     strUnidad = Nothing
                 End If
+
+                comprobanteConcepto = factura.P05ConceptosAgregar(strClaveProdServ, strCodigo, strCantidad, strClaveUnidad, strUnidad, strDescr, strPrecio, strSubtotal, strDescuento)
 
                 ' Only IEPS percentages of 3, 6 or 8 add a transfer and a running total. Any other
                 ' positive IEPS still sets siIEPS3 but adds nothing.
