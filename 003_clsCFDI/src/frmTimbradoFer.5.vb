@@ -210,13 +210,14 @@ Partial Public Class frmTimbradoFer
                 Else
 
                     Dim proConepto As QuasaRo.Cfdv33.ComprobanteConcepto
-                    proConepto = factura.P05ConceptosAgregar(strClaveProdServ, strCodigo, strCANTIDAD, strClaveUnidad, strUMEDIDA, StrDescripcion, strPRECIOCONIMP, strSUBPRECIO, strDSCTOPP)
 
                     If varFacturaPeriodo Then
                         strCodigo = DameFolio(gridPartidas.Item(gridPartidas.Columns("DESCRIPCION").Index, lngCancion).Value)
                         StrDescripcion = "Venta"
                         strUMEDIDA = Nothing
                     End If
+
+                    proConepto = factura.P05ConceptosAgregar(strClaveProdServ, strCodigo, strCANTIDAD, strClaveUnidad, strUMEDIDA, StrDescripcion, strPRECIOCONIMP, strSUBPRECIO, strDSCTOPP)
 
                     ' Only %IEPS values 3, 6 and 8 produce an IEPS tax node and add to a per-rate
                     ' total. A row with IEPS above zero and any other rate still sets CEROVECERO
@@ -430,11 +431,17 @@ Partial Public Class frmTimbradoFer
         ' Nothing is sent when the file could not be read, and Timbrado stays False.
         If CFDI.Trim.Length = 0 Then Exit Function
 
-        timbradoServicio = New WSForcogsaService()
-        ' A new token is obtained on every call and is passed only to this one Timbrar request.
-        Dim authService As wsAutenticarResponse = timbradoServicio.Autenticar(USUARIOWS, CONTRASEÑAWS)
+        Dim result As wsTimbradoResponse
+        Try
+            timbradoServicio = New WSForcogsaService()
+            ' A new token is obtained on every call and is passed only to this one Timbrar request.
+            Dim authService As wsAutenticarResponse = timbradoServicio.Autenticar(USUARIOWS, CONTRASEÑAWS)
 
-        Dim result As wsTimbradoResponse = timbradoServicio.Timbrar(CFDI, authService.token)
+            result = timbradoServicio.Timbrar(CFDI, authService.token)
+        Catch ex As Exception
+            Me.txtArea.Text = ex.Message
+            Exit Function
+        End Try
 
         ro = result
         Console.Write(ro.cfdi)
@@ -446,7 +453,7 @@ Partial Public Class frmTimbradoFer
         ' shown, and temp.xml is kept.
         If Not ro.cfdi Is Nothing AndAlso ro.cfdi.Trim.Length > 0 Then
 
-            Me.txtArea.Text = ">>> TIMBRADO CORRECTO :" + nombreDelArchivoXMLTimbrado + "\n"
+            Me.txtArea.Text = ">>> TIMBRADO CORRECTO :" + nombreDelArchivoXMLTimbrado + vbCrLf
             Me.txtArea.Text += ro.cfdi
             strXML = ro.cfdi
 
