@@ -69,7 +69,11 @@ Partial Public Class frmTimbradoPeriodo33
         Dim CONNECT As New SqlClient.SqlConnection
         Dim DRAux As DataRow
         Dim idcfdi As Long
-        If objConex.Conexion(CONNECT) = False Then Exit Sub
+        If objConex.Conexion(CONNECT) = False Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
+        Try
         Dim ds As DataSet
 
         Dim Comando As String
@@ -91,7 +95,7 @@ Partial Public Class frmTimbradoPeriodo33
 
         ' The first matching row's ID keys the line query; serie and folio are expected to pick
         ' one invoice.
-        DRAux = DT2(0)
+        DRAux = DT2.Rows(0)
         idcfdi = CType(DRAux(0), Long)
 
         ' A second statement is appended after a semicolon so one Fill returns both result sets;
@@ -127,11 +131,13 @@ Partial Public Class frmTimbradoPeriodo33
         ' read back.
         ds.WriteXml(Ruta, XmlWriteMode.WriteSchema)
 
+        Finally
         Me.Cursor = Cursors.Default
 
         ' The connection is closed before the report runs; the report works from the XML path
         ' passed below.
         CONNECT.Close()
+        End Try
         ''------------EMAIL CTE-----------------------------
         Dim objProcedures As New clsProcedures.clsProcedures
         Dim sEmailTo As String
@@ -145,8 +151,8 @@ Partial Public Class frmTimbradoPeriodo33
         objRpt.Exportar = True
         objRpt.EmailCliente = sEmailTo
         objRpt.Serie = txtSerie.Texto
-        ' Here the folio is converted with CLng, so non-numeric text raises instead of becoming 0.
-        objRpt.Folio = CLng(txtFolio.Texto)
+        ' Here the folio is read with Val as above, so it matches the folio used in the queries.
+        objRpt.Folio = CLng(Val(txtFolio.Texto))
         objRpt.Monto = txtTotal.Valor
         objRpt.Emisor = txtRFC.Texto
         objRpt.Receptor = txtRFCCliente.Texto
