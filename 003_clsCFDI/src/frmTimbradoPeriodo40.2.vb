@@ -370,10 +370,17 @@ Partial Public Class frmTimbradoPeriodo40
             Exit Function
         End If
         Dim wsTimbrado As WSForcogsaService = New WSForcogsaService()
-        Dim resp As wsAutenticarResponse = wsTimbrado.Autenticar(USUARIOWS, CONTRASEÑAWS)
-        ' Timbrar needs the token from Autenticar. Exceptions from either call are not caught
-        ' here.
-        Dim tres As wsTimbradoResponse = wsTimbrado.Timbrar(strXML, resp.token)
+        Dim resp As wsAutenticarResponse = Nothing
+        Dim tres As wsTimbradoResponse = Nothing
+        ' Timbrar needs the token from Autenticar. If either call fails, its message is left
+        ' in txtArea and the result is False.
+        Try
+            resp = wsTimbrado.Autenticar(USUARIOWS, CONTRASEÑAWS)
+            tres = wsTimbrado.Timbrar(strXML, resp.token)
+        Catch ex As Exception
+            txtArea.Text = ex.Message
+            Exit Function
+        End Try
         Console.Write(tres.cfdi)
         txtArea.Text = tres.cfdi   'resultado del timbrado del documento
         Me.strXML = tres.cfdi           'resultado del timbrado del documento
