@@ -192,8 +192,8 @@ Partial Public Class frmTimbradoPeriodo40
             ' amounts still adds up.
             Renglon.Item("PRECIOUNISD") = Trunca(Val(gridPartidas(gridPartidas.Columns("T16").Index, Row).Value) + Val(gridPartidas(gridPartidas.Columns("T0").Index, Row).Value), 2)
             Renglon.Item("IMPORTESD") = Trunca(Val(gridPartidas(gridPartidas.Columns("T16").Index, Row).Value) + Val(gridPartidas(gridPartidas.Columns("T0").Index, Row).Value), 2)
-            Renglon.Item("PRECIOUNICD") = Trunca((Val(gridPartidas(gridPartidas.Columns("T16").Index, Row).Value) + Val(gridPartidas(gridPartidas.Columns("T0").Index, Row).Value)) - Val(gridPartidas(gridPartidas.Columns("DESCTOT16").Index, Row).Value) + Val(gridPartidas(gridPartidas.Columns("DESCTOT0").Index, Row).Value), 2)
-            Renglon.Item("IMPORTECD") = Trunca((Val(gridPartidas(gridPartidas.Columns("T16").Index, Row).Value) + Val(gridPartidas(gridPartidas.Columns("T0").Index, Row).Value)) - Val(gridPartidas(gridPartidas.Columns("DESCTOT16").Index, Row).Value) + Val(gridPartidas(gridPartidas.Columns("DESCTOT0").Index, Row).Value), 2)
+            Renglon.Item("PRECIOUNICD") = Trunca((Val(gridPartidas(gridPartidas.Columns("T16").Index, Row).Value) + Val(gridPartidas(gridPartidas.Columns("T0").Index, Row).Value)) - Val(gridPartidas(gridPartidas.Columns("DESCTOT16").Index, Row).Value) - Val(gridPartidas(gridPartidas.Columns("DESCTOT0").Index, Row).Value), 2)
+            Renglon.Item("IMPORTECD") = Trunca((Val(gridPartidas(gridPartidas.Columns("T16").Index, Row).Value) + Val(gridPartidas(gridPartidas.Columns("T0").Index, Row).Value)) - Val(gridPartidas(gridPartidas.Columns("DESCTOT16").Index, Row).Value) - Val(gridPartidas(gridPartidas.Columns("DESCTOT0").Index, Row).Value), 2)
 
             Renglon.Item("DESCUENTO_PORC") = 0
 
@@ -448,7 +448,7 @@ Partial Public Class frmTimbradoPeriodo40
         Dim Conexion = New clsConexiones.clsConexiones
         Dim Conn = New SqlClient.SqlConnection
 
-        If Not Conexion.Conexion(Conn) Then Exit Sub
+        If Not Conexion.Conexion(Conn) Then Cursor = Cursors.Default : Exit Sub
 
         Dim Reportes As ReportesImpresiones.clsReportesImpresiones
         Dim Ruta, Sql As String
@@ -615,6 +615,7 @@ Partial Public Class frmTimbradoPeriodo40
 
         ' After saving, descriptions can no longer be edited.
         If Not btnAceptar.Enabled Then Exit Sub
+        If e.RowIndex < 0 Then Exit Sub
 
         Dim DatosRenglon As New frmDatosRenglon
         Dim Renglon As Integer
