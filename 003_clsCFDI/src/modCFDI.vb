@@ -57,7 +57,7 @@ Module modCFDI
             gloREGIMEN = Row.Item("REGIMEN")
             gloLUGAREXPEDICION = Row.Item("LUGAREXPEDICION")
             gloVIGENCIA = Row.Item("VIGENCIAHASTA")
-            If Row.Item("EXPEDIDO") Then gloEXPEDIDO = True
+            gloEXPEDIDO = CBool(Row.Item("EXPEDIDO"))
             If gloEXPEDIDO Then
                 gloCALLEE = Row.Item("CALLEE")
                 gloNO_EXTE = Row.Item("NO_EXTE")
@@ -99,7 +99,7 @@ Module modCFDI
             gloREGIMEN = Row.Item("REGIMEN")
             gloLUGAREXPEDICION = Row.Item("LUGAREXPEDICION")
             gloVIGENCIA = Row.Item("VIGENCIAHASTA")
-            If Row.Item("EXPEDIDO") Then gloEXPEDIDO = True
+            gloEXPEDIDO = CBool(Row.Item("EXPEDIDO"))
             If gloEXPEDIDO Then
                 gloCALLEE = Row.Item("CALLEE")
                 gloNO_EXTE = Row.Item("NO_EXTE")
