@@ -49,15 +49,17 @@ Friend Class GeneralVentas
 
         Dim areaDiagram As XtremeChartControl.ChartDiagram2D
         areaDiagram = Me.ChartControl.Content.Series(0).Diagram
-        areaDiagram.AxisY.Title.Text = "Population Growth (Millions)"
+        areaDiagram.AxisY.Title.Text = "Population Growth (Thousands)"
         areaDiagram.AxisY.Title.Visible = True
         areaDiagram.AxisX.Title.Text = "Decade / Year"
         areaDiagram.AxisX.Title.Visible = True
         areaDiagram.AxisX.Range.SideMargins = False
 
         ' The SelectedIndex settings above fired their handlers before these styles were created,
-        ' so the transparency is applied again here.
+        ' so the transparency, label angle and marker type are applied again here.
         Me.cmbTransparency_SelectedIndexChanged(Nothing, Nothing)
+        Me.cmbLabelAngle_SelectedIndexChanged(Nothing, Nothing)
+        Me.cmbMarkerType_SelectedIndexChanged(Nothing, Nothing)
     End Sub
 
     Public Sub AddSeriesCombination()
