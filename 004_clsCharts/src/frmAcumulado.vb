@@ -93,7 +93,7 @@ Public Class frmAcumulado
             Sql = "SELECT        TOP (100) PERCENT dbo.PARTIDAS.CODIGO, dbo.INVENTARIO.DESCRIPCION, SUM(dbo.PARTIDAS.CANTIDAD) AS CANTIDAD, " _
                 & "SUM(dbo.PARTIDAS.COSTO * dbo.PARTIDAS.CANTIDAD) AS COSTO,   SUM(dbo.PARTIDAS.PRECIO_POLITICA * dbo.PARTIDAS.CANTIDAD) AS PRECIO  " _
                 & "FROM   dbo.CABEZAS INNER JOIN  dbo.PARTIDAS ON dbo.CABEZAS.ID = dbo.PARTIDAS.IDVENTA INNER JOIN  " _
-                & "dbo.INVENTARIO ON dbo.PARTIDAS.CODIGO = dbo.INVENTARIO.CODIGO  WHERE  dbo.CABEZAS.STATUS " & Cad_Status _
+                & "dbo.INVENTARIO ON dbo.PARTIDAS.CODIGO = dbo.INVENTARIO.CODIGO  WHERE  " & If(Cad_Status = "", "1 = 1", "dbo.CABEZAS.STATUS " & Cad_Status) _
                 & " AND dbo.CABEZAS.FECHA BETWEEN '" & cFecha_Ini & "' AND '" & cFecha_Fin & "'  " _
                 & "GROUP BY dbo.PARTIDAS.CODIGO, dbo.INVENTARIO.DESCRIPCION  HAVING    dbo.PARTIDAS.CODIGO <> 'DESC'  " _
                 & "ORDER BY dbo.INVENTARIO.DESCRIPCION"
@@ -102,7 +102,7 @@ Public Class frmAcumulado
             Sql = "SELECT        TOP (100) PERCENT dbo.INVENTARIO.LINEA, SUM(dbo.PARTIDAS.CANTIDAD) AS CANTIDAD, SUM(dbo.PARTIDAS.COSTO * dbo.PARTIDAS.CANTIDAD) AS COSTO, " _
                 & " SUM(dbo.PARTIDAS.PRECIO_POLITICA * dbo.PARTIDAS.CANTIDAD) AS PRECIO  " _
                 & "FROM   dbo.CABEZAS INNER JOIN dbo.PARTIDAS ON dbo.CABEZAS.ID = dbo.PARTIDAS.IDVENTA INNER JOIN  " _
-                & "dbo.INVENTARIO ON dbo.PARTIDAS.CODIGO = dbo.INVENTARIO.CODIGO WHERE  dbo.CABEZAS.STATUS " & Cad_Status _
+                & "dbo.INVENTARIO ON dbo.PARTIDAS.CODIGO = dbo.INVENTARIO.CODIGO WHERE  " & If(Cad_Status = "", "1 = 1", "dbo.CABEZAS.STATUS " & Cad_Status) _
                 & " AND dbo.CABEZAS.FECHA BETWEEN '" & cFecha_Ini & "' AND '" & cFecha_Fin & "'  " _
                 & "AND dbo.PARTIDAS.CODIGO <> 'DESC' GROUP BY dbo.INVENTARIO.LINEA"
 
@@ -160,7 +160,7 @@ Public Class frmAcumulado
             ' in txtPrecio.
             Utilidad_Promedio = Utilidad_Promedio + Prec
             Dim Unidad As Double
-            Unidad = (Prec - Cto) / Cto
+            Unidad = If(Cto = 0, 0, (Prec - Cto) / Cto)
             ' %UTIL is markup over cost, not margin over price. For example, COSTO 80 and PRECIO
             ' 100 give UTILIDAD 20 and %UTIL 25.00.
             grid.Item(grid.Columns("%UTIL").Index, i).Value = Unidad * 100
@@ -260,12 +260,12 @@ Public Class frmAcumulado
             ChartControl.Content.Titles.DeleteAll()
         End If
 
-        ChartControl.Content.Titles.Add("Top 10 States by Population")
+        ChartControl.Content.Titles.Add("Utilidad por línea")
         ChartControl.Content.Legend.Visible = True
         ChartControl.Content.Legend.HorizontalAlignment = XtremeChartControl.ChartLegendAlignment.xtpChartLegendNearOutside
 
         Dim s As XtremeChartControl.ChartSeries
-        s = ChartControl.Content.Series.Add("Top 10 States by Population")
+        s = ChartControl.Content.Series.Add("Utilidad por línea")
         Dim i As Integer
         For i = 0 To grid.Rows.Count - 1
             ' This reads LINEA, which only the monthly query returns, so it needs a grid filled in
@@ -303,7 +303,7 @@ Public Class frmAcumulado
         ChartControl.Content.Legend.Visible = True
         ChartControl.Content.Legend.HorizontalAlignment = XtremeChartControl.ChartLegendAlignment.xtpChartLegendFar
         Dim s As XtremeChartControl.ChartSeries, DatX As String
-        s = ChartControl.Content.Series.Add("Precio")
+        s = ChartControl.Content.Series.Add("Costo")
         DatX = ""
         If radDiario.Checked = True Then
             DatX = "CODIGO"
@@ -314,7 +314,7 @@ Public Class frmAcumulado
         For i As Integer = 0 To grid.Rows.Count - 1
             s.Points.Add(grid.Item(DatX, i).Value, grid.Item("COSTO", i).Value)
         Next
-        s = ChartControl.Content.Series.Add("Costo")
+        s = ChartControl.Content.Series.Add("Utilidad")
         For i As Integer = 0 To grid.Rows.Count - 1
             s.Points.Add(grid.Item(DatX, i).Value, grid.Item("UTILIDAD", i).Value)
         Next
