@@ -20,7 +20,7 @@ Public Class frmKardex
     Private dtGrid As New System.Data.DataTable
 
     ''' <summary>
-    ''' Builds today as dd/MM/yy text, and the return converts it back to Date implicitly. The
+    ''' Builds today as dd/MM/yy text, and the return parses it back to Date with that exact format. The
     ''' result has no time part.
     ''' </summary>
     Function DameFecha() As Date
@@ -34,7 +34,7 @@ Public Class frmKardex
         Ago = Ago.Substring(2, 2)
         If Dia.Length = 1 Then Dia = "0" & Dia
         If Mes.Length = 1 Then Mes = "0" & Mes
-        DameFecha = Dia & "/" & Mes & "/" & Ago
+        DameFecha = Date.ParseExact(Dia & "/" & Mes & "/" & Ago, "dd/MM/yy", System.Globalization.CultureInfo.InvariantCulture)
     End Function
 
     Private Sub Columnas()
@@ -307,6 +307,7 @@ Public Class frmKardex
 
         RSclsConexiones = New clsConexiones.clsConexiones
         Cnn = New SqlClient.SqlConnection
+        Try
         RSclsConexiones.Conexion(Cnn)
         RS = New System.Data.DataTable
         RS = RSclsConexiones.LeerSQL(Qini, Cnn)
@@ -444,7 +445,10 @@ Public Class frmKardex
         ' The footer value is the sum of CTO FINAL over the listed codes only, so it follows the
         ' line filter.
         lblValor.Text = Format(kFinalC, "#,##0.00")
-        Me.Cursor = Cursors.Default
+        Finally
+            Cnn.Close()
+            Me.Cursor = Cursors.Default
+        End Try
     End Sub
 
     Private Sub Detallado()
@@ -692,9 +696,9 @@ Public Class frmKardex
             'SI ES LA COLUMNA DEL CODIGO, PONERLA COMO TEXTO
             verificar = dc.ColumnName = "CODIGO"
             If verificar Then
-                Letra = "A"
+                Letra = Chr(Asc("A") + I - 1)
                 applicationObject.Columns(Letra & ":" & Letra).Select()
-                ' The "@" format makes Excel keep values in column A as entered text, so codes
+                ' The "@" format makes Excel keep values in that column as entered text, so codes
                 ' with leading zeros keep them.
                 applicationObject.Selection.NumberFormat = "@"
             End If
