@@ -22,9 +22,9 @@ Public Class frmRelaciones
         año = año.Substring(2, 2)
         If day.Length = 1 Then day = "0" & day
         If mes.Length = 1 Then mes = "0" & mes
-        ' The string is built as day/month/two-digit year and read back by CDate under the current
-        ' culture.
-        Return CDate(day & "/" & mes & "/" & año)
+        ' The string is built as day/month/two-digit year, but today's date is returned as a Date
+        ' so no culture-dependent parsing takes place.
+        Return d.Date
     End Function
 
 
@@ -164,31 +164,31 @@ Public Class frmRelaciones
         ' Opening stock sums every movement type strictly before FechaIni. The start day itself
         ' belongs to the period, because BETWEEN in the other queries includes both ends.
         dtMINV = cls.LeerSQL("SELECT SUM(CANTIDAD) FROM MINV WHERE CODIGO='" & Replace(Codigo, "'", "''") & "' AND FECHA <'" & FechaIni & "'", cnx)
-        If dtMINV(0)(0) IsNot DBNull.Value Then Return dtMINV(0)(0) Else Return 0
+        If dtMINV.Rows(0)(0) IsNot DBNull.Value Then Return dtMINV.Rows(0)(0) Else Return 0
     End Function
 
     Private Function DameCompras(ByVal Codigo As String) As Double
         dtMINV = cls.LeerSQL("SELECT SUM(CANTIDAD) FROM MINV WHERE CODIGO='" & Replace(Codigo, "'", "''") & "' AND FECHA BETWEEN '" & FechaIni & "' AND '" & FechaFin & "'  AND TD='CM'", cnx)
-        If dtMINV(0)(0) IsNot DBNull.Value Then Return dtMINV(0)(0) Else Return 0
+        If dtMINV.Rows(0)(0) IsNot DBNull.Value Then Return dtMINV.Rows(0)(0) Else Return 0
     End Function
 
     Private Function DameVentas(ByVal Codigo As String) As Double
         dtMINV = cls.LeerSQL("SELECT SUM(CANTIDAD) FROM MINV WHERE CODIGO='" & Replace(Codigo, "'", "''") & "' AND FECHA BETWEEN '" & FechaIni & "' AND '" & FechaFin & "' AND TD='V'", cnx)
         ' The summed sale quantity is made positive so the FINAL formula can subtract it. A sum of
         ' -3 shows as 3.
-        If dtMINV(0)(0) IsNot DBNull.Value Then Return Math.Abs(dtMINV(0)(0)) Else Return 0
+        If dtMINV.Rows(0)(0) IsNot DBNull.Value Then Return Math.Abs(dtMINV.Rows(0)(0)) Else Return 0
     End Function
 
     Private Function DameAlmacenPos(ByVal Codigo As String) As Double
         ' 'ES' movements are split by sign: positive ones count as entries here and negative ones
         ' as exits in DameAlmacenNeg. Zero quantities fall in neither.
         dtMINV = cls.LeerSQL("SELECT SUM(CANTIDAD) FROM MINV WHERE CODIGO='" & Replace(Codigo, "'", "''") & "' AND FECHA BETWEEN '" & FechaIni & "' AND '" & FechaFin & "' AND TD='ES' AND CANTIDAD>0", cnx)
-        If dtMINV(0)(0) IsNot DBNull.Value Then Return dtMINV(0)(0) Else Return 0
+        If dtMINV.Rows(0)(0) IsNot DBNull.Value Then Return dtMINV.Rows(0)(0) Else Return 0
     End Function
 
     Private Function DameAlmacenNeg(ByVal Codigo As String) As Double
         dtMINV = cls.LeerSQL("SELECT SUM(CANTIDAD) FROM MINV WHERE CODIGO='" & Replace(Codigo, "'", "''") & "' AND FECHA BETWEEN '" & FechaIni & "' AND '" & FechaFin & "' AND TD='ES' AND CANTIDAD<0", cnx)
-        If dtMINV(0)(0) IsNot DBNull.Value Then Return Math.Abs(dtMINV(0)(0)) Else Return 0
+        If dtMINV.Rows(0)(0) IsNot DBNull.Value Then Return Math.Abs(dtMINV.Rows(0)(0)) Else Return 0
     End Function
 
     Private Sub btnMostrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMostrar.Click
