@@ -24,7 +24,7 @@ Public Class frmTops
         cYear = cYear.Substring(2, 2)
         If cDay.Length = 1 Then cDay = "0" & cDay
         If cMonth.Length = 1 Then cMonth = "0" & cMonth
-        Return cDay & "/" & cMonth & "/" & cYear
+        Return Date.ParseExact(cDay & "/" & cMonth & "/" & cYear, "dd/MM/yy", System.Globalization.CultureInfo.InvariantCulture)
     End Function
 
     Private Sub frmListadoServicios_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
@@ -105,7 +105,7 @@ Public Class frmTops
                                                                             " dbo.CABEZAS ON dbo.PARTIDAS.IDVENTA = dbo.CABEZAS.ID " &
                                                                             " WHERE dbo.CABEZAS.FECHA BETWEEN '" & Fi & "' and '" & Ff & "'" &
                                                                             "GROUP BY dbo.INVENTARIO.CODIGO, dbo.INVENTARIO.DESCRIPCION, dbo.PARTIDAS.IEPS_PORC, dbo.PARTIDAS.IVA_PORC,  " &
-                                                                            " dbo.CABEZAS.STATUS HAVING dbo.CABEZAS.STATUS  " & status & "" &
+                                                                            " dbo.CABEZAS.STATUS HAVING " & If(status = "", "1 = 1", "dbo.CABEZAS.STATUS  " & status) & "" &
                                                                             "  AND dbo.INVENTARIO.CODIGO <> 'DESC' ORDER BY " & Condicion & " DESC"
 
         Dim mconSQL As New SqlClient.SqlConnection
@@ -174,6 +174,7 @@ Public Class frmTops
     Private Sub btnMostrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMostrar.Click
         Cursor = Cursors.WaitCursor
 
+        If Val(txtTops.Texto) > 0 Then EscribirDatosIni(AppPath() & "\Conf.ini", "DATOS", "TOPS", Val(txtTops.Texto))
         Tops()
 
         ChartControl.Content.Legend.Visible = True
@@ -315,7 +316,7 @@ Public Class frmTops
     End Sub
 
     Private Sub txtTops_txtGotFocus() Handles txtTops.txtGotFocus
-        ' The value is saved only when the box gains focus and is above 0.
+        ' The value is saved when the box gains focus or the report runs, and only when above 0.
         If Val(txtTops.Texto) > 0 Then EscribirDatosIni(AppPath() & "\Conf.ini", "DATOS", "TOPS", Val(txtTops.Texto))
     End Sub
 End Class
