@@ -11,7 +11,7 @@ Public Class frmVentas
     Private PaletteIndex As Integer
     ''' <summary>
     ''' Builds today as a two-digit "dd/MM/yy" string, e.g. day 5 of month 3 gives "05/03/yy". The
-    ''' implicit String-to-Date conversion on return reads that string with the current culture's
+    ''' Date returned is today itself, so it does not depend on the current culture's
     ''' date order.
     ''' </summary>
     Public Function DameFecha() As Date
@@ -24,7 +24,7 @@ Public Class frmVentas
         ano = ano.Substring(2, 2)
         If dia.Length = 1 Then dia = "0" & dia
         If mes.Length = 1 Then mes = "0" & mes
-        Return dia & "/" & mes & "/" & ano
+        Return hoy
     End Function
     Private Sub frmListadoServicios_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         txtFechaIni.Fecha = DameFecha()
@@ -97,6 +97,7 @@ Public Class frmVentas
         Dim Dr As DataRow
         Dim Tabla As New DataTable
         Dim sStatus As String = DameStatus()
+        If sStatus = "" Then sStatus = " IN ('A','F')"
         ' The unseparated yyyyMMdd literal is read by SQL Server the same way whatever the
         ' session's date language.
         Dim sFecha1 As String = Format(txtFechaIni.Fecha, "yyyyMMdd")
@@ -111,7 +112,7 @@ Public Class frmVentas
             sSQL = "SELECT        TOP (100) PERCENT " & _
              "dbo.CABEZAS.FECHA, SUM(dbo.CABEZAS.TOTAL) AS TOTAL " & _
             "FROM   dbo.CABEZAS  " & _
-            "WHERE   dbo.CABEZAS.STATUS IN ('A', 'F') " & cad & _
+            "WHERE   dbo.CABEZAS.STATUS" & sStatus & " " & cad & _
             " GROUP BY dbo.CABEZAS.FECHA " & _
             " HAVING    dbo.CABEZAS.FECHA BETWEEN '" & sFecha1 & "' AND '" & sFecha2 & "' " & _
             " ORDER BY dbo.CABEZAS.FECHA"
@@ -119,7 +120,7 @@ Public Class frmVentas
             sSQL = "SELECT        TOP (100) PERCENT " & _
              "dbo.CABEZAS.FECHA, COUNT(dbo.CABEZAS.ID) AS TOTAL " & _
             "FROM   dbo.CABEZAS  " & _
-            "WHERE   dbo.CABEZAS.STATUS IN ('A', 'F') " & cad & _
+            "WHERE   dbo.CABEZAS.STATUS" & sStatus & " " & cad & _
             " GROUP BY dbo.CABEZAS.FECHA " & _
             " HAVING    dbo.CABEZAS.FECHA BETWEEN '" & sFecha1 & "' AND '" & sFecha2 & "' " & _
             " ORDER BY dbo.CABEZAS.FECHA"
@@ -143,6 +144,7 @@ Public Class frmVentas
             dTemp = dTemp + Dr("TOTAL")
         Next
         lblAcumulado.Text = Format(dTemp, "#,##0.00")
+        ChartControl.Content.Series.DeleteAll()
         Dim content As XtremeChartControl.ChartContent = ChartControl.Content
 
         content.Legend.Visible = True
@@ -229,6 +231,7 @@ Public Class frmVentas
         content.Diagrams.DeleteAll()
         ChartControl.Content.Titles.DeleteAll()
         ChartControl.Content.Titles.Add("Acumulado de ventas")
+        ChartControl.Content.Series.DeleteAll()
 
         Dim pSeries As XtremeChartControl.ChartSeries = content.Series.Add("Ventas diarias")
         pSeries.Style = New XtremeChartControl.ChartBarSeriesStyle
@@ -287,6 +290,7 @@ Public Class frmVentas
         content.Legend.HorizontalAlignment = XtremeChartControl.ChartLegendAlignment.xtpChartLegendCenter
         content.Legend.Direction = XtremeChartControl.ChartLegendDirection.xtpChartLegendLeftToRight
         content.Diagrams.DeleteAll()
+        ChartControl.Content.Series.DeleteAll()
         ChartControl.Content.Titles.DeleteAll()
         ChartControl.Content.Titles.Add("Comportamiento de las ventas")
 
