@@ -56,6 +56,7 @@ Public Class frmArmado
         ' Ok starts false so closing by Cerrar or the window box tells the caller nothing was
         ' accepted.
         Ok = False
+        Me.KeyPreview = True
         txtCodigo.Texto = CodigoPadre
 
         If Editar Then
