@@ -228,6 +228,7 @@ Public Class frmCatalogoClientes
   End Sub
 
   Private Sub Eliminar()
+    Dim Conx As SqlConnection = Nothing
     Try
       Dim Clave As String
 
@@ -250,7 +251,7 @@ Public Class frmCatalogoClientes
 
       Dim oConn As clsConexiones.clsConexiones
       oConn = New clsConexiones.clsConexiones
-      Dim Conx As New SqlConnection
+      Conx = New SqlConnection
 
       If Not oConn.Conexion(Conx) Then
         Exit Sub
@@ -305,7 +306,10 @@ Public Class frmCatalogoClientes
       Mensaje.Mensaje("Cliente eliminado con éxito.", "", True, False, True)
 
     Catch ex As Exception
-
+      If Conx IsNot Nothing Then
+        Conx.Close()
+        MsgBox(ex.Message)
+      End If
     End Try
 
 
@@ -378,6 +382,7 @@ Public Class frmCatalogoClientes
   ''' then returns to the page and row that were current before.
   ''' </summary>
   Private Sub Refrescada()
+    Dim cnx As SqlConnection = Nothing
     Try
       Grid.VirtualMode = True
       dt = New DataTable
@@ -387,7 +392,7 @@ Public Class frmCatalogoClientes
       Dim paginaAct As Integer = cbxPaginas.SelectedIndex
       Dim filaActual As Long = Grid.CurrentRow.Index
 
-      Dim cnx As New SqlConnection
+      cnx = New SqlConnection
       Dim Cn As New clsConexiones.clsConexiones
 
       If Not Cn.Conexion(cnx) Then Exit Sub
@@ -441,6 +446,7 @@ Public Class frmCatalogoClientes
       BindingSource1.DataSource = dt
 
       cnx.Close()
+      cnx = Nothing
 
       ' PFiltro is True again, so this selection fires SelectedIndexChanged and pages to the saved
       ' page. If the saved row index is now past the row count, the Catch leaves the grid on that
@@ -451,7 +457,10 @@ Public Class frmCatalogoClientes
 
 
     Catch ex As Exception
-
+      If cnx IsNot Nothing Then
+        cnx.Close()
+        MsgBox(ex.Message)
+      End If
     End Try
 
   End Sub
@@ -462,7 +471,7 @@ Public Class frmCatalogoClientes
 
   ''' <summary>
   ''' Maps the page number in cbxPaginas to ini and fin. With 100 per page, page 1 gives 0 to 99,
-  ''' page 2 gives 99 to 199 and page 3 gives 199 to 299. fin is capped to the last row index once
+  ''' page 2 gives 100 to 199 and page 3 gives 200 to 299. fin is capped to the last row index once
   ''' it exceeds the row count.
   ''' </summary>
   Private Sub cambiar_pagina()
@@ -470,8 +479,8 @@ Public Class frmCatalogoClientes
     If cbxPaginas.Text = "1" Then
       fin = VistaDefault - 1
     Else
-      ini = ((Convert.ToInt32(cbxPaginas.Text) - 1) * (VistaDefault)) - 1
-      fin = ini + VistaDefault
+      ini = ((Convert.ToInt32(cbxPaginas.Text) - 1) * (VistaDefault))
+      fin = ini + VistaDefault - 1
     End If
     If fin > dt.Rows.Count Then
       fin = dt.Rows.Count - 1
@@ -763,16 +772,22 @@ Public Class frmCatalogoClientes
       End If
     End If
 
-    cmd = New SqlCommand(BusquedaSQL, cnx)
+    Try
+      cmd = New SqlCommand(BusquedaSQL, cnx)
 
-    cmd.Parameters.Add("@Cod", SqlDbType.VarChar)
-    cmd.Parameters("@Cod").Value = txtFiltro.Text
-    Dim da As New SqlDataAdapter(cmd)
-    da.Fill(dt)
+      cmd.Parameters.Add("@Cod", SqlDbType.VarChar)
+      cmd.Parameters("@Cod").Value = txtFiltro.Text
+      Dim da As New SqlDataAdapter(cmd)
+      da.Fill(dt)
 
 
-    cnx.Close()
-    RefrescaGrid()
+      cnx.Close()
+      RefrescaGrid()
+    Catch ex As Exception
+      cnx.Close()
+      Me.Cursor = Cursors.Default
+      MsgBox(ex.Message)
+    End Try
 
   End Sub
 
@@ -876,6 +891,7 @@ Public Class frmCatalogoClientes
     Dim Z As Integer
 
     If Not Cn.Conexion(cnx) Then
+      Me.Cursor = Cursors.Default
       Exit Sub
     End If
 
