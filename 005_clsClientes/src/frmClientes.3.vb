@@ -302,11 +302,11 @@ Partial Public Class frmClientes
         Trabajo = Cnt.LeerSQL("SELECT PUNTOS FROM CLIENTES WHERE CLAVE='" & Replace(txtClave.Texto, "'", "''") & "'", Cnn)
         ' Reads the first row directly. Puntos is called from CargarValores only after the
         ' customer row was found.
-        lblPuntos.Text = "Saldo en puntos: " & Format(Trabajo(0)(0), "#,##0.00")
+        lblPuntos.Text = "Saldo en puntos: " & Format(Trabajo.Rows(0)(0), "#,##0.00")
 
         Trabajo = Cnt.LeerSQL("SELECT        TOP (100) PERCENT dbo.CABEZAS.FECHA, dbo.CABEZAS.FOLIO, dbo.INGRESOS_EGRESOS.IMPORTE " & _
             " FROM dbo.CABEZAS INNER JOIN dbo.INGRESOS_EGRESOS ON dbo.CABEZAS.ID = dbo.INGRESOS_EGRESOS.IDVENTA " & _
-            " WHERE dbo.INGRESOS_EGRESOS.CONCEPTO = N'PUNTOS' " & _
+            " WHERE dbo.INGRESOS_EGRESOS.CONCEPTO = N'PUNTOS' AND dbo.CABEZAS.CLIENTE='" & Replace(txtClave.Texto, "'", "''") & "' " & _
             "ORDER BY dbo.CABEZAS.ID", Cnn)
 
         gridAplicados.DataSource = Trabajo
@@ -378,11 +378,11 @@ Partial Public Class frmClientes
             Cnn.Close()
 
         Catch es As Exception
-
+            MsgBox(es.Message)
+            Exit Sub
         End Try
 
-        ' The Catch is empty, so after any exception this still writes the sum reached so far.
-        ' That is 0 if the query itself failed.
+        ' After any exception the message is shown and the total is not written.
         txtSaldoTotal.Valor = Saldo
 
     End Sub
@@ -411,9 +411,8 @@ Partial Public Class frmClientes
             ErrorProvider1.Clear()
         End If
 
-        ' Only lengths 2 to 4 are rejected. An empty or one-character CP, or one of 5 or more
-        ' characters, passes.
-        If Len(txtCP.Texto) > 1 And Len(txtCP.Texto) < 5 Then
+        ' An empty CP passes. Any other length than 5 characters is rejected.
+        If Len(txtCP.Texto) > 0 And Len(txtCP.Texto) <> 5 Then
             MsgBox("El código postal debe ser de 5 digitos.")
             txtCP.Enfoca()
             Exit Sub
