@@ -237,7 +237,7 @@ Partial Public Class frmClientes
 
         ' The reference comes from the current row rather than e.RowIndex, so double-clicking a
         ' header opens the row already selected.
-        If gridCxC.CurrentRow.Index < 0 Then
+        If gridCxC.CurrentRow Is Nothing OrElse gridCxC.CurrentRow.Index < 0 Then
             Exit Sub
         End If
         strFolio = gridCxC(gridCxC.Columns("REFERENCIA").Index, gridCxC.CurrentRow.Index).Value
@@ -510,7 +510,8 @@ Partial Public Class frmClientes
     End Sub
 
     Private Sub Grid_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles Grid.CellDoubleClick
-        ' Any error is swallowed, and the detail grid then keeps its previous contents.
+        ' Any error clears the detail grid and is reported in a message.
+        If Grid.CurrentRow Is Nothing Then Exit Sub
         Try
             Dim ObjCon As clsConexiones.clsConexiones
             Dim objDb As SqlConnection
@@ -548,7 +549,8 @@ Partial Public Class frmClientes
 
             End With
         Catch ex As Exception
-
+            gridDetalle.DataSource = Nothing
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
