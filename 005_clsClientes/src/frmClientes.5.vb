@@ -15,9 +15,15 @@ Partial Public Class frmClientes
             If MsgBox("¿Deseas eliminar la cuenta " + gridCuentas("CUENTA", gridCuentas.CurrentRow.Index).Value + "?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2) = MsgBoxResult.No Then Exit Sub
             Dim objConexiones As New clsConexiones.clsConexiones
             Dim cnn As New SqlClient.SqlConnection
-            objConexiones.Conexion(cnn)
-            objConexiones.EjecutaSQL("DELETE FROM CUENTAS WHERE ID=" & Id, cnn)
-            cnn.Close()
+            Try
+                objConexiones.Conexion(cnn)
+                objConexiones.EjecutaSQL("DELETE FROM CUENTAS WHERE ID=" & Id, cnn)
+            Catch exDel As Exception
+                MsgBox(exDel.Message, MsgBoxStyle.Critical)
+                Exit Sub
+            Finally
+                cnn.Close()
+            End Try
             CuentasBancarias()
             Mensaje.Mensaje("Cuenta eliminada con éxito", "", True, False, True)
         Catch ex As Exception
@@ -76,13 +82,13 @@ Partial Public Class frmClientes
     End Sub
 
     Private Function Reemplazar(ByVal Cadena As String, ByVal Descripcion1 As String, ByVal Descripcion2 As String, ByVal Precio1 As Double, ByVal Codigo As String, ByVal Cuantas As Integer) As String
+        ' Str(3) gives " 3", so Trim is needed to produce "P3". This runs first, so "P1" inside the
+        ' inserted name or code is left as it is.
+        Cadena = Replace(Cadena, "P1", "P" & Trim(Str(Cuantas)))
         Cadena = Replace(Cadena, "DESCRIPCION1", Descripcion1)
         Cadena = Replace(Cadena, "DESCRIPCION2", Descripcion2)
         Cadena = Replace(Cadena, "PRECIO1", Format(Precio1, "#,##0.00"))
         Cadena = Replace(Cadena, "CODIGO", Codigo)
-        ' Str(3) gives " 3", so Trim is needed to produce "P3". This runs last, so "P1" inside the
-        ' inserted name or code is also rewritten.
-        Cadena = Replace(Cadena, "P1", "P" & Trim(Str(Cuantas)))
         Return Cadena
     End Function
 
