@@ -424,12 +424,12 @@ Partial Public Class frmClientes40
         gridPuntos.Refresh()
 
         Dt = Conx.LeerSQL("SELECT PUNTOS FROM CLIENTES WHERE CLAVE='" & Replace(txtClave.Texto, "'", "''") & "'", Cone)
-        ' This expects exactly one CLIENTES row for the key. No row makes Dt(0) throw.
-        lblPuntos.Text = "Saldo en puntos: " & Format(Dt(0)(0), "#,##0.00")
+        ' This expects exactly one CLIENTES row for the key. No row makes Dt.Rows(0) throw.
+        lblPuntos.Text = "Saldo en puntos: " & Format(Dt.Rows(0)(0), "#,##0.00")
 
         Dt = Conx.LeerSQL("SELECT        TOP (100) PERCENT dbo.CABEZAS.FECHA, dbo.CABEZAS.FOLIO, dbo.INGRESOS_EGRESOS.IMPORTE " & _
                           " FROM dbo.CABEZAS INNER JOIN dbo.INGRESOS_EGRESOS ON dbo.CABEZAS.ID = dbo.INGRESOS_EGRESOS.IDVENTA " & _
-                           " WHERE dbo.INGRESOS_EGRESOS.CONCEPTO = N'PUNTOS' ORDER BY dbo.CABEZAS.ID", Cone)
+                           " WHERE dbo.CABEZAS.CLIENTE = '" & Replace(txtClave.Texto, "'", "''") & "' AND dbo.INGRESOS_EGRESOS.CONCEPTO = N'PUNTOS' ORDER BY dbo.CABEZAS.ID", Cone)
         gridAplicados.DataSource = Dt
         gridAplicados.Refresh()
 
@@ -498,9 +498,10 @@ Partial Public Class frmClientes40
             Next
             Cone.Close()
         Catch ex As Exception
+            MsgBox("Error al cargar los datos de crédito: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
-        ' The catch block discards any error, so the total shows whatever had been summed when it
+        ' The catch block reports any error, and the total shows whatever had been summed when it
         ' happened. That is 0 if the failure came before the loop.
         txtSaldoTotal.Valor = Saldo
     End Sub
