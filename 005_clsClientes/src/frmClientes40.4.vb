@@ -143,10 +143,10 @@ Partial Public Class frmClientes40
 
         If Editar = False Then
             res = objConexion.Grabar("CLIENTES", tabla, cnnCLIE)
-            ' This runs after Grabar whatever res is. When CLIENTESIGUIENTE is set, the stored
-            ' next code becomes this key plus one.
+            ' This runs after Grabar. When CLIENTESIGUIENTE is set and the insert succeeded, the
+            ' stored next code becomes this key plus one.
             Incrementa = ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "CLIENTESIGUIENTE", False)
-            If Incrementa = True Then
+            If Incrementa = True And res > 0 Then
                 IncrementaCodigo()
             End If
 
