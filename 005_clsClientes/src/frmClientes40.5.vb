@@ -7,6 +7,7 @@ Partial Public Class frmClientes40
     Inherits System.Windows.Forms.Form
 
     Private Sub Grid_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles Grid.CellDoubleClick
+        If Grid.CurrentRow Is Nothing Then Exit Sub
         Try
 
             Dim Conx As New clsConexiones.clsConexiones
@@ -23,9 +24,11 @@ Partial Public Class frmClientes40
                    " dbo.INVENTARIO ON dbo.PARTIDAS.CODIGO = dbo.INVENTARIO.CODIGO " & _
                    " WHERE dbo.CABEZAS.ID = " & idventa & " ORDER BY dbo.PARTIDAS.ID"
 
-            dTA = Conx.LeerSQL(SQL, Cnn)
-
-            Cnn.Close()
+            Try
+                dTA = Conx.LeerSQL(SQL, Cnn)
+            Finally
+                Cnn.Close()
+            End Try
 
             gridDetalle.DataSource = dTA
             gridDetalle.Refresh()
@@ -40,7 +43,8 @@ Partial Public Class frmClientes40
                 .Columns("DESCRIPCION").Width = 200
             End With
         Catch ex As Exception
-
+            gridDetalle.DataSource = Nothing
+            Mensaje.Mensaje(ex.Message, "", True, False, True)
         End Try
     End Sub
 
@@ -80,11 +84,14 @@ Partial Public Class frmClientes40
         Dim Cnn As New SqlConnection
         Dim dTA As New DataTable
 
-        Conx.Conexion(Cnn)
+        Try
+            Conx.Conexion(Cnn)
 
-        dTA = Conx.LeerSQL(SQL, Cnn)
-
-        Cnn.Close()
+            dTA = Conx.LeerSQL(SQL, Cnn)
+        Finally
+            Cnn.Close()
+            Me.Cursor = Cursors.Default
+        End Try
 
         gridHistorico.DataSource = dTA
 
@@ -194,7 +201,7 @@ Partial Public Class frmClientes40
     End Sub
 
     Private Sub btnEliminarCuenta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEliminarCuenta.Click
-        If txtRFC.Texto = "" Then Exit Sub
+        If txtRFC.Texto = "" Or gridCuentas.CurrentRow Is Nothing Then Exit Sub
         Dim ID As Long
         Dim Conx As clsConexiones.clsConexiones
         Dim Cnn As SqlConnection
@@ -213,7 +220,8 @@ Partial Public Class frmClientes40
             Mensaje.Mensaje("Cuenta eliminada con éxito", "", True, False, True)
 
         Catch ex As Exception
-
+            If Cnn IsNot Nothing Then Cnn.Close()
+            Mensaje.Mensaje(ex.Message, "", True, False, True)
         End Try
     End Sub
 
