@@ -404,12 +404,12 @@ Partial Public Class frmClientes40Sucursal
         Me.gridPuntos.Refresh()
 
         Tabla = cnn.LeerSQL("SELECT PUNTOS FROM CLIENTES WHERE CLAVE='" & Replace(txtClave.Texto, "'", "''") & "'", Cmm)
-        ' Tabla(0)(0) needs the client row to exist. The format shows 1234.5 as "1,234.50".
-        Me.lblPuntos.Text = "Saldo en puntos: " & Format(Tabla(0)(0), "#,##0.00")
+        ' Tabla.Rows(0)(0) needs the client row to exist. The format shows 1234.5 as "1,234.50".
+        Me.lblPuntos.Text = "Saldo en puntos: " & Format(Tabla.Rows(0)(0), "#,##0.00")
 
         Tabla = cnn.LeerSQL("SELECT        TOP (100) PERCENT dbo.CABEZAS.FECHA, dbo.CABEZAS.FOLIO, dbo.INGRESOS_EGRESOS.IMPORTE " & _
                             " FROM dbo.CABEZAS INNER JOIN dbo.INGRESOS_EGRESOS ON dbo.CABEZAS.ID = dbo.INGRESOS_EGRESOS.IDVENTA " & _
-                            " WHERE dbo.INGRESOS_EGRESOS.CONCEPTO = N'PUNTOS' ORDER BY dbo.CABEZAS.ID", Cmm)
+                            " WHERE dbo.INGRESOS_EGRESOS.CONCEPTO = N'PUNTOS' AND dbo.CABEZAS.CLIENTE='" & Replace(txtClave.Texto, "'", "''") & "' ORDER BY dbo.CABEZAS.ID", Cmm)
 
         Me.gridAplicados.DataSource = Tabla
         Me.gridAplicados.Refresh()
@@ -441,9 +441,8 @@ Partial Public Class frmClientes40Sucursal
         Dim Total As Double = 0
         Dim I As Integer
 
-        ' Any failure in this block, such as no connection or a missing column, is ignored. The
-        ' total then keeps whatever was summed before the failure, and 0 if the failure came
-        ' before the loop.
+        ' Any failure in this block, such as no connection or a missing column, is reported to the
+        ' user and the method returns without setting the total.
         Try
             Dim cnn As New clsConexiones.clsConexiones, con As New System.Data.SqlClient.SqlConnection
             Dim Tabla As DataTable
@@ -482,11 +481,12 @@ Partial Public Class frmClientes40Sucursal
             con.Close()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Return
         End Try
 
 
-        ' This is set even after a failure above, so the field always shows the last computed
+        ' This is set only when the block above completed, so the field shows the computed
         ' total.
         txtSaldoTotal.Valor = Total
     End Sub
