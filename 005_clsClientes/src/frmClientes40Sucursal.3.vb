@@ -143,7 +143,7 @@ Partial Public Class frmClientes40Sucursal
             ' after an insert.
             intOpcion = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "CLIENTESIGUIENTE", False)
 
-            If intOpcion Then
+            If intOpcion And Grabar > 0 Then
                 'Incrementar Código del Cliente
                 IncrementaCodigo()
             End If
@@ -212,6 +212,7 @@ Partial Public Class frmClientes40Sucursal
            "FROM dbo.CLIENTES WHERE CLAVE ='" & Replace(txtClave.Texto, "'", "''") & "'"
 
         Dim dtCliente As New DataTable
+        Try
         dtCliente = cnn.LeerSQL(strSQL, cnnWork)
         dtCliente.TableName = "CLIENTES"
         Me.Cursor = Cursors.WaitCursor
@@ -235,7 +236,9 @@ Partial Public Class frmClientes40Sucursal
                 Mensaje.Mensaje("Cliente Agregado/Actualizado con éxito.", "", True, False, True)
             End If
         Next
-        cnnWork.Close()
+        Finally
+            cnnWork.Close()
+        End Try
 
         ds = Nothing
 
