@@ -109,10 +109,10 @@ Partial Public Class frmClientes40Sucursal
         Dim clsCnn As clsConexiones.clsConexiones
         Dim cnn As SqlClient.SqlConnection
 
+        If Grid.CurrentRow Is Nothing Then Exit Sub
         Try
-            ' Any failure here, such as no current row, a missing column or a FOLIO that CDbl
-            ' cannot convert, falls into the empty Catch. The detail grid then keeps its previous
-            ' contents.
+            ' Any failure here, such as a missing column or a FOLIO that CDbl cannot convert,
+            ' falls into the Catch. The detail grid is then cleared and the error is shown.
             ID = CLng(Grid.Item(Grid.Columns("ID").Index, Grid.CurrentRow.Index).Value)
             Folio = CDbl(Grid.Item(Grid.Columns("FOLIO").Index, Grid.CurrentRow.Index).Value)
 
@@ -148,7 +148,9 @@ Partial Public Class frmClientes40Sucursal
             End With
 
         Catch ex As Exception
-
+            If cnn IsNot Nothing Then cnn.Close()
+            gridDetalle.DataSource = Nothing
+            Mensaje.Mensaje(ex.Message, "", True, False, True)
         End Try
 
     End Sub
@@ -291,7 +293,7 @@ Partial Public Class frmClientes40Sucursal
     End Sub
 
     Private Sub btnEliminarCuenta_Click(sender As System.Object, e As System.EventArgs) Handles btnEliminarCuenta.Click
-        If txtRFC.Texto = "" Then Exit Sub
+        If txtRFC.Texto = "" Or gridCuentas.CurrentRow Is Nothing Then Exit Sub
         Dim ID As Long
         Dim clsCnn As clsConexiones.clsConexiones
         Dim cnn As SqlClient.SqlConnection
@@ -315,7 +317,8 @@ Partial Public Class frmClientes40Sucursal
 
             Mensaje.Mensaje("Cuenta eliminada con éxito", "", True, False, True)
         Catch ex As Exception
-
+            If cnn IsNot Nothing Then cnn.Close()
+            Mensaje.Mensaje(ex.Message, "", True, False, True)
         End Try
     End Sub
 
