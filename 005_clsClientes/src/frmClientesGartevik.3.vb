@@ -22,9 +22,8 @@ Partial Public Class frmClientesGartevik
             ErrorProvider1.Clear()
         End If
 
-        ' Only lengths 2 through 4 are rejected, so an empty postal code, a one-character code and
-        ' codes of five or more characters all pass this check.
-        If Len(txtCP.Texto) > 1 And Len(txtCP.Texto) < 5 Then
+        ' An empty postal code passes this check; any other length than five is rejected.
+        If Len(txtCP.Texto) > 0 And Len(txtCP.Texto) <> 5 Then
             MsgBox("El código postal debe ser de 5 digitos.")
             txtCP.Enfoca()
             Exit Sub
@@ -57,8 +56,8 @@ Partial Public Class frmClientesGartevik
         tblClientes.Columns.Add("IMAGEN")
 
         Dim dc As New DataColumn("FECHA_EVENTO")
-        ' The column is typed DateTime, so the text assigned to FECHA_EVENTO below must convert to
-        ' a date or the assignment throws.
+        ' The column is typed DateTime, so the value assigned to FECHA_EVENTO below must be a
+        ' date or the assignment throws.
         dc.DataType = System.Type.GetType("System.DateTime")
         tblClientes.Columns.Add(dc)
 
@@ -93,7 +92,7 @@ Partial Public Class frmClientesGartevik
         row("DIAS_CREDITO") = txtDiasCredito.Valor
         row("OBSERVACIONES") = txtObservaciones.Text
         row("CLASIFICACION") = cboClasificacion.Text
-        row("FECHA_EVENTO") = Format(txtFechaEvento.Fecha, "dd/MM/yyyy")
+        row("FECHA_EVENTO") = txtFechaEvento.Fecha.Date
         row("CC") = txtCC.Texto
         row("DESCTO_CONTADO") = txtDesctoContado.Valor
         row("DESCTO_CREDITO") = txtDesctoCredito.Valor
@@ -140,10 +139,10 @@ Partial Public Class frmClientesGartevik
 
         If Editar = False Then
             resultado = objConexion.Grabar("CLIENTES", tblClientes, con)
-            ' The next-code counter is advanced only for inserts, after Grabar, whatever resultado
-            ' holds.
+            ' The next-code counter is advanced only for inserts, after Grabar, when a row was
+            ' saved.
             Dim MetodoSiguiente As Boolean = ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "CLIENTESIGUIENTE", False)
-            If MetodoSiguiente = True Then
+            If MetodoSiguiente = True And resultado > 0 Then
                 Call IncrementaCodigo()
             End If
         Else
@@ -223,6 +222,7 @@ Partial Public Class frmClientesGartevik
         Dim cmdClientes As New SqlCommand(str, con)
         cmdClientes.Parameters.AddWithValue("@CLAVE", txtClave.Texto)
         Dim daClientes As New SqlDataAdapter(cmdClientes)
+        Try
         daClientes.Fill(dtClientes)
         dtClientes.TableName = "CLIENTES"
 
@@ -257,9 +257,11 @@ Partial Public Class frmClientesGartevik
                 Mensaje.Mensaje("Cliente Agregado/Actualizado con éxito.", "", True, False, True)
             End If
         Next
+        Finally
         con.Close()
         dsMensaje = Nothing
         Me.Cursor = Cursors.Default
+        End Try
     End Sub
 
     Private Sub btnRefreshClasif_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefreshClasif.Click
@@ -518,7 +520,7 @@ Partial Public Class frmClientesGartevik
     End Sub
 
     Private Sub gridCxC_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gridCxC.CellDoubleClick
-        If gridCxC.CurrentRow.Index < 0 Then Exit Sub
+        If gridCxC.CurrentRow Is Nothing OrElse gridCxC.CurrentRow.Index < 0 Then Exit Sub
 
         Dim strRef As String = gridCxC.Item(gridCxC.Columns("REFERENCIA").Index, gridCxC.CurrentRow.Index).Value
         Dim frm As New clsCxC.clsCxC
