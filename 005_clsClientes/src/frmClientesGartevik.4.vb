@@ -115,8 +115,11 @@ Partial Public Class frmClientesGartevik
             " WHERE dbo.CABEZAS.ID = " & IDVenta & _
             " ORDER BY dbo.PARTIDAS.ID"
 
-            dt = Con.LeerSQL(SQL, SqlCon)
-            SqlCon.Close()
+            Try
+                dt = Con.LeerSQL(SQL, SqlCon)
+            Finally
+                SqlCon.Close()
+            End Try
 
             gridDetalle.DataSource = dt
             gridDetalle.Refresh()
@@ -305,7 +308,7 @@ Partial Public Class frmClientesGartevik
 
     Private Sub btnEliminarCuenta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEliminarCuenta.Click
 
-        If txtRFC.Texto = "" Then
+        If txtRFC.Texto = "" Or gridCuentas.CurrentRow Is Nothing Then
             Return
         End If
 
@@ -321,15 +324,18 @@ Partial Public Class frmClientesGartevik
             Dim SqlCon As New SqlClient.SqlConnection
 
             oCon.Conexion(SqlCon)
-            ' IDCuenta is a Long, so only a number is placed in the DELETE.
-            oCon.EjecutaSQL("DELETE FROM CUENTAS WHERE ID=" & IDCuenta, SqlCon)
-            SqlCon.Close()
+            Try
+                ' IDCuenta is a Long, so only a number is placed in the DELETE.
+                oCon.EjecutaSQL("DELETE FROM CUENTAS WHERE ID=" & IDCuenta, SqlCon)
+            Finally
+                SqlCon.Close()
+            End Try
             CuentasBancarias()
 
             Mensaje.Mensaje("Cuenta eliminada con éxito", "", True, False, True)
 
         Catch ex As Exception
-
+            Mensaje.Mensaje("No se pudo eliminar la cuenta", ex.Message, True, False, True)
         End Try
 
 
@@ -420,7 +426,7 @@ Partial Public Class frmClientesGartevik
         Dim oFile As New OpenFileDialog
         oFile.Filter = "Archivo de imágen (*.png)|*.png"
         oFile.Multiselect = False
-        oFile.CheckFileExists = False
+        oFile.CheckFileExists = True
         oFile.Title = "Selección del archivo"
         Dim sRutaIni As String = AppPath() & "\Galeria"
         oFile.InitialDirectory = sRutaIni
