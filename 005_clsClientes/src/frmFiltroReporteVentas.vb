@@ -206,7 +206,7 @@ Public Class frmFiltroReporteVentas
             ' If the key has no VENDEDORES row, the title and layout stay as they were, but the
             ' key stays in the box.
             If Resultado.Rows.Count > 0 Then
-                txtTitulo.Texto = "Reporte de ventas " & Resultado(0)(0)
+                txtTitulo.Texto = "Reporte de ventas " & Resultado.Rows(0)(0)
                 ' Any layout path typed since loading is replaced by the saved one.
                 txtFormato.Texto = ObtenerDatosIni(AppPath() & "\Formatos.ini", "VENDEDORES", "REPORTE", "")
             End If
