@@ -146,6 +146,7 @@ Public Class clsExportar
         If sc.Conexion(cnn) = False Then
             Exit Sub
         End If
+        Try
 
         DsDatos = New DataSet
 
@@ -186,7 +187,9 @@ Public Class clsExportar
         ' These renames depend on the order of the two SELECTs in Consulta.
         DsDatos.Tables(0).TableName = "CABEZA"
         DsDatos.Tables(1).TableName = "PARTIDAS"
-        cnn.Close()
+        Finally
+            cnn.Close()
+        End Try
         ' The file holds XML with its schema, whatever extension the user picks, so the column
         ' types can be read back with it.
         DsDatos.WriteXml(RUTA, XmlWriteMode.WriteSchema)
