@@ -300,6 +300,7 @@ Partial Public Class frmCompra
                 Mensaje.Mensaje("Error al registrar el documento." & vbCrLf & ex.Message, "", True, False, True)
                 Return
             Catch ex2 As Exception
+                cn.Close()
                 Mensaje.Mensaje("Error al registrar el documento." & vbCrLf & ex2.Message, ex2.Message, True, False, True)
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
