@@ -241,7 +241,7 @@ Partial Public Class frmCompra
         Dim DirectorioArchivoModelo As String = ""
         Dim Dlg_Abrir As New OpenFileDialog
         Dlg_Abrir.Filter = "Archivos Modelo (*.modcv)|*.modcv"
-        Dlg_Abrir.CheckFileExists = False
+        Dlg_Abrir.CheckFileExists = True
         Dlg_Abrir.Title = "Selección del archivo a importar"
         Dlg_Abrir.ShowDialog()
         ' Cancelling leaves FileName empty, so nothing is imported.
@@ -309,6 +309,7 @@ Partial Public Class frmCompra
                 dt.Rows.Add(Rn)
             End If
         Next
+        cnn2.Close()
         ' The grid is rebuilt around dt, which drops all designer columns. Rows can then only be
         ' changed from code, not added or deleted by the user.
         With Grid
