@@ -157,6 +157,7 @@ Posicionar:
             ' %IVA if IVA is captured, otherwise to CANTIDAD on the next row.
             Case "COSTO"
                 Calculos(e.RowIndex)
+                Renglon = e.RowIndex
                 If CapturarDesctoPartidas Then
                     Columna = Grid.Columns("%DESCTO").Index
                     IniciarEdicion = True
@@ -172,6 +173,7 @@ Posicionar:
                 End If
             Case "%DESCTO"
                 Calculos(e.RowIndex)
+                Renglon = e.RowIndex
                 If VariosDescuentos Then
                     Columna = Grid.Columns("%DESCTO2").Index
                     IniciarEdicion = True
@@ -189,6 +191,7 @@ Posicionar:
                 End If
             Case "%DESCTO2"
                 Calculos(e.RowIndex)
+                Renglon = e.RowIndex
                 IniciarEdicion = True
                 Columna = Grid.Columns("%DESCTO3").Index
                 tmrPosicionar.Enabled = True
@@ -212,7 +215,7 @@ Posicionar:
         Dim C As New clsConexiones.clsConexiones
         Dim cn As New SqlClient.SqlConnection
         If Not C.Conexion(cn) Then Exit Sub
-        rw = C.BuscaCodigo(codigo, "DESCRIPCION, ULT_COSTO, P_IVA, P_IEPS, UMEDIDA", cn)
+        rw = C.BuscaCodigo(codigo, "DESCRIPCION, ULT_COSTO, P_IVA, P_IEPS, UMEDIDA, COSTO_PROM", cn)
         cn.Close()
         If rw.Item(0) Is DBNull.Value Then
             Mensaje.Mensaje("Código desconocido", "", True, False, True)
@@ -274,7 +277,7 @@ Posicionar:
         If e.RowIndex > 0 Then
             If Grid.Item(cantidadIndex, e.RowIndex).Value Is DBNull.Value Or Grid.Item(cantidadIndex, e.RowIndex).Value Is Nothing Then cantidad = 0 Else cantidad = Grid.Item(cantidadIndex, e.RowIndex).Value
             If Grid.Item(codigoIndex, e.RowIndex).Value Is DBNull.Value Or Grid.Item(codigoIndex, e.RowIndex).Value Is Nothing Then Codigo = "" Else Codigo = Grid.Item(codigoIndex, e.RowIndex).Value
-            If Grid.Item(codigoIndex, e.RowIndex).Value Is DBNull.Value Or Grid.Item(codigoIndex, e.RowIndex).Value Is Nothing Then Descripcion = "" Else Descripcion = Grid.Item(descripcionIndex, e.RowIndex).Value
+            If Grid.Item(descripcionIndex, e.RowIndex).Value Is DBNull.Value Or Grid.Item(descripcionIndex, e.RowIndex).Value Is Nothing Then Descripcion = "" Else Descripcion = Grid.Item(descripcionIndex, e.RowIndex).Value
 
             Select Case Grid.Columns.Item(e.ColumnIndex).Name
                 Case "CANTIDAD"
@@ -325,7 +328,7 @@ Posicionar:
         If e.KeyCode = Keys.F2 Then
             ' F2 opens the inventory search, and its result replaces the cell text. A cancelled
             ' search returns "" and clears the text.
-            If Columna = Grid.Columns("CODIGO").Index Then
+            If Grid.CurrentCell.ColumnIndex = Grid.Columns("CODIGO").Index Then
                 Dim buscar As String = cellTextBox.Text
                 cellTextBox.Text = HelpInventario(buscar)
             End If
@@ -371,6 +374,7 @@ Posicionar:
     Private WithEvents cellTextBox As DataGridViewTextBoxEditingControl
     Private Sub Grid_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles Grid.EditingControlShowing
         Dim tb As TextBox = e.Control
+        RemoveHandler tb.KeyPress, AddressOf validar_Keypress
         AddHandler tb.KeyPress, AddressOf validar_Keypress
 
         ' TryCast leaves cellTextBox as Nothing when the editing control is not a text box.
