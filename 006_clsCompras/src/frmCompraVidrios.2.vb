@@ -169,7 +169,7 @@ Partial Public Class frmCompraVidrios
 
         If Grid.Columns(e.ColumnIndex).Name = "CANTIDAD" Then
             Try
-                If CDbl(Grid(e.ColumnIndex, e.RowIndex).Value) = 0 Then
+                If (Grid(e.ColumnIndex, e.RowIndex).Value Is Nothing OrElse IsNumeric(Grid(e.ColumnIndex, e.RowIndex).Value)) AndAlso CDbl(Grid(e.ColumnIndex, e.RowIndex).Value) = 0 Then
                     Mensaje.Mensaje("La cantidad no puede ser 0.", "", True, False, True)
                     ' Focus is moved later through the timer, because the current cell cannot be
                     ' changed from inside CellEndEdit.
@@ -254,6 +254,7 @@ Calcular:
         ElseIf Grid.Columns(e.ColumnIndex).Name = "COSTO" Then
             Calculos(e.RowIndex)
             ' After cost, the order is per-line discount, then IVA, then CANTIDAD on the next row.
+            Renglon = e.RowIndex
             If CapturarDesctoPartidas Then Columna = Grid.Columns("%DESCTO").Index : IniciarEdicion = True : tmrPosicionar.Enabled = True : Exit Sub
             If CapturaIVA Then Columna = Grid.Columns("%IVA").Index : IniciarEdicion = True : tmrPosicionar.Enabled = True : Exit Sub
             Renglon = e.RowIndex + 1 : Columna = Grid.Columns("CANTIDAD").Index : tmrPosicionar.Enabled = True
@@ -292,7 +293,7 @@ Calcular:
         If clsConexiones.Conexion(Conn) = False Then Exit Sub
 
         Dim Detalles As DataRow
-        Detalles = clsConexiones.BuscaCodigo(Codigo, "DESCRIPCION, ULT_COSTO, P_IVA, P_IEPS, UMEDIDA", Conn)
+        Detalles = clsConexiones.BuscaCodigo(Codigo, "DESCRIPCION, ULT_COSTO, P_IVA, P_IEPS, UMEDIDA, COSTO_PROM", Conn)
         Conn.Close()
 
         If Detalles(0) Is DBNull.Value Then
