@@ -93,6 +93,7 @@ Partial Public Class frmCompraVidrios
     Private Sub Grid_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles Grid.EditingControlShowing
         ' Every editable column is assumed to host a text box, because this cast has no fallback.
         Dim tb As TextBox = CType(e.Control, TextBox)
+        RemoveHandler tb.KeyPress, AddressOf validar_Keypress
         AddHandler tb.KeyPress, AddressOf validar_Keypress
         'References cell
 
@@ -483,8 +484,11 @@ Partial Public Class frmCompraVidrios
                 Dim cmd As New SqlClient.SqlCommand("SELECT TALLA, COLOR, PRECIO1, EXISTENCIA FROM INVENTARIO WHERE CODIGO=@CODIGO", cn)
                 cmd.Parameters.AddWithValue("@CODIGO", CodigoPr)
                 Dim da As New SqlClient.SqlDataAdapter(cmd)
-                da.Fill(dt)
-                cn.Close()
+                Try
+                    da.Fill(dt)
+                Finally
+                    cn.Close()
+                End Try
 
                 If dt.Rows.Count = 0 Then
                     Exit Sub
