@@ -36,7 +36,7 @@ Partial Public Class frmCompraVidrios
                 ErrorProvider1.Clear()
                 btnProveedor.Enabled = True
                 ' A null column makes the conversion throw, so the later fields stay unfilled
-                ' while the button remains enabled.
+                ' and the error is shown.
                 txtNombreProveedor.Texto = CStr(Proveedor("NOMBRE"))
                 txtDescuentoGeneral.Valor = CDbl(Proveedor("DESCTO_BASE"))
                 txtDiasCredito.Texto = CStr(Proveedor("DIAS_CREDITO"))
@@ -45,6 +45,7 @@ Partial Public Class frmCompraVidrios
                 End If
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
