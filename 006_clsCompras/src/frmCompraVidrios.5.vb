@@ -248,7 +248,7 @@ siguiente:
                 renglonpart("IEPS") = Grid.Item(Grid.Columns("IEPS").Index, i).Value
                 renglonpart("DESCUENTO") = Grid.Item(Grid.Columns("DESCUENTO").Index, i).Value
                 renglonpart("SUBTOTAL_ANTES_DESC") = Grid.Item(Grid.Columns("SUBTOTAL").Index, i).Value
-                renglonpart("SUBTOTAL_DESP_DESC") = Grid.Item(Grid.Columns("SUBTOTAL").Index, i).Value
+                renglonpart("SUBTOTAL_DESP_DESC") = Grid.Item(Grid.Columns("SUBTOTAL").Index, i).Value - Grid.Item(Grid.Columns("DESCUENTO").Index, i).Value
                 renglonpart("TOTAL") = Grid.Item(Grid.Columns("TOTAL").Index, i).Value
                 renglonpart("DEVOLUCIONES") = 0
                 renglonpart("TXTLIBRE1") = Grid.Item(Grid.Columns("TIPO").Index, i).Value
@@ -323,6 +323,8 @@ siguiente:
             Catch ex2 As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
+                Mensaje.Mensaje("Error al registrar el documento." & vbCrLf + ex.Message, "", True, False, True)
+                Exit Sub
             End Try
         End Try
 
