@@ -282,6 +282,7 @@ Partial Public Class frmCompraVidrios
         ' If no connection opens, Load stops here, with no warehouses, no grid columns and no
         ' purchase loaded.
         If ConexionN.Conexion(CN) = False Then Exit Sub
+        Try
 
 
 
@@ -459,7 +460,9 @@ Partial Public Class frmCompraVidrios
 
             cboBodega.Enabled = False
         End If
-        CN.Close()
+        Finally
+            CN.Close()
+        End Try
     End Sub
 
     Private Sub cellTextBox_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles cellTextBox.KeyPress
