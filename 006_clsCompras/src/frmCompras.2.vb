@@ -214,7 +214,7 @@ Partial Public Class frmCompra
             If e.KeyCode = Keys.F8 Then
                 ' F8 deletes the current row only while more than one row exists. Row numbers and
                 ' totals are rebuilt afterwards because both depend on the remaining rows.
-                If Grid.Rows.Count > 1 Then Grid.Rows.Remove(Grid.CurrentRow) : Numerar() : Totales()
+                If Grid.Rows.Count > 1 AndAlso Not Grid.CurrentRow.IsNewRow Then Grid.Rows.Remove(Grid.CurrentRow) : Numerar() : Totales()
             ElseIf e.KeyCode = Keys.F2 Then
                 If Grid.Columns("CODIGO").Index = Grid.CurrentCell.ColumnIndex Then
                     Dim I As Object = Tardio("clsInventario.clsInventario")
@@ -441,6 +441,9 @@ Partial Public Class frmCompra
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+        Finally
+            cn.Close()
         End Try
 
     End Sub
