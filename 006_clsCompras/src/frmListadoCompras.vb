@@ -160,6 +160,10 @@ Public Class frmListadoCompras
         ' The workbook is left open and visible for the user to save; nothing is written to disk
         ' here.
         oExcel.Visible = True
+        ' Only a COM object is released: the managed stand-in Excel has no COM reference to release.
+        If IsComObject(oExcel) Then ReleaseComObject(oSheet) : ReleaseComObject(oBook) : ReleaseComObject(oExcel)
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
 
     End Sub
     Private Sub Ver(Optional ByVal Cancelar As Boolean = False)
@@ -221,10 +225,10 @@ Public Class frmListadoCompras
         If cbxPaginas.Text = "1" Then
             fin = VistaDefault - 1
         Else
-            ini = (Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault - 1
-            fin = ini + VistaDefault
+            ini = (Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault
+            fin = ini + VistaDefault - 1
         End If
-        If fin > dtTemp.Rows.Count Then
+        If fin >= dtTemp.Rows.Count Then
             fin = dtTemp.Rows.Count - 1
         End If
     End Sub
@@ -325,6 +329,7 @@ Public Class frmListadoCompras
                 ObjRep = Nothing
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
 
         End Try
     End Sub
@@ -526,6 +531,7 @@ Public Class frmListadoCompras
         sqlCmd.Parameters.Add("@FechaF", SqlDbType.Date)
         sqlCmd.Parameters("@FechaF").Value = FechaF
 
+        Try
         Dim da As New SqlDataAdapter(sqlCmd)
         If tipoDoctos = famCompras.Compras Then
             da.Fill(dtComp)
@@ -538,8 +544,10 @@ Public Class frmListadoCompras
             da.Fill(dtOrd)
             dtTemp = dtOrd
         End If
-
-        sqlConn.Close()
+        Finally
+            sqlConn.Close()
+            Me.Cursor = Cursors.Default
+        End Try
         RefrescaGrid()
     End Sub
     Public Sub RefrescaGrid()
@@ -633,21 +641,24 @@ Public Class frmListadoCompras
         ' rebuilds the menu and title.
         BindingSource1.DataSource = dtComp
         tipoDoctos = famCompras.Compras
-        paginar()
+        dtTemp = dtComp
+        RefrescaGrid()
         IniciarMenu()
     End Sub
     Private Sub imgOrden_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles imgOrden.Click
         If tipoDoctos = famCompras.OrdenesCompra Then Exit Sub
         BindingSource1.DataSource = dtOrd
         tipoDoctos = famCompras.OrdenesCompra
-        paginar()
+        dtTemp = dtOrd
+        RefrescaGrid()
         IniciarMenu()
     End Sub
     Private Sub imgDevoluciones_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles imgDevoluciones.Click
         If tipoDoctos = famCompras.DevCompra Then Exit Sub
         BindingSource1.DataSource = dtDev
         tipoDoctos = famCompras.DevCompra
-        paginar()
+        dtTemp = dtDev
+        RefrescaGrid()
         IniciarMenu()
     End Sub
     Private Sub TreeView1_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
