@@ -61,7 +61,7 @@ Public Class frmTallaColor
             ' Val turns blank or text cells into 0, so only positive entries count.
             If Val(grid.Item(grid.Columns("CANT").Index, i).Value) > 0 Then
                 cont = cont + 1
-                Sum = Sum + grid.Item(grid.Columns("CANT").Index, i).Value
+                Sum = Sum + Val(grid.Item(grid.Columns("CANT").Index, i).Value)
             End If
         Next
 
