@@ -110,8 +110,8 @@ Module modCompras
 
     Public Function DameFecha() As Date
         ' Builds today's date as "dd/MM/yy" text. For example, day 5 of month 3 gives "05/03/"
-        ' plus the last two year digits. The return converts that text to Date using the current
-        ' culture's date order.
+        ' plus the last two year digits. The return converts that text to Date reading it as
+        ' day, month, year whatever the current culture.
         Dim CadenaFecha As String
         Dim Locfecha As DateTime = DateTime.Today
         Dim Strdia As String
@@ -129,7 +129,7 @@ Module modCompras
             Strmes = "0" + Strmes
         End If
         CadenaFecha = Strdia + "/" + Strmes + "/" + Stranio
-        Return CadenaFecha
+        Return Date.ParseExact(CadenaFecha, "dd/MM/yy", System.Globalization.CultureInfo.InvariantCulture)
     End Function
     Public Function IncrementaFecha(ByVal Fecha As Date, ByVal Incremento As Double) As Date
         ' A negative Incremento moves back in time, and a fraction adds hours. For example, 1.5
