@@ -249,6 +249,7 @@ Partial Public Class frmCompra
             If txtCantidad.Texto = "0" Then
                 modCompras.Mensaje.Mensaje("La cantidad no puede ser 0", , , , True)
                 txtCantidad.Enfoca()
+                Exit Sub
             End If
             Meter(txtCodigo.Texto, lblDescripcion.Text, UMEDIDA, txtCantidad.Valor, txtCosto.Valor, txtIEPSP.Valor, txtIVAP.Valor, _
                   txtDescuentoGeneral.Valor)
@@ -276,6 +277,7 @@ Partial Public Class frmCompra
             Call cn.Conexion(cnn)
             ' Single quotes are doubled before the key is placed in the query text.
             DT = cn.LeerSQL("SELECT NOMBRE, DIAS_CREDITO, DESCTO_BASE FROM PROVEEDORES WHERE CLAVE='" & Replace(txtProveedor.Texto, "'", "''") & "'", cnn)
+            cnn.Close()
             If DT.Rows.Count = 0 Then
                 MsgBox("El Proveedor con la clave " & txtProveedor.Texto & " no se encontró.", MsgBoxStyle.Information)
                 ErrorProvider1.SetError(txtProveedor, "El Proveedor con la clave " & txtProveedor.Texto & " no se encontró.")
@@ -297,6 +299,7 @@ Partial Public Class frmCompra
 
             End If
         Catch er As Exception
+            MsgBox(er.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
     Private Sub CargaComportamiento(ByVal Concepto As String)
