@@ -283,6 +283,7 @@ Partial Public Class frmCompra
                 Mensaje.Mensaje("Error al registrar el documento." + vbNewLine + ex.Message, "", True, False, True)
                 Exit Sub
             Catch ex3 As Exception
+                cnl.Close()
                 Mensaje.Mensaje("Error al registrar el documento." + vbNewLine + ex3.Message, ex3.Message, True, False, True)
                 Console.WriteLine("Rollback Exception Type: {0}", ex3.GetType())
                 Console.WriteLine("  Message: {0}", ex3.Message)
@@ -524,6 +525,7 @@ Partial Public Class frmCompra
         Dim cc As New clsConexiones.clsConexiones
         Dim cnl As New SqlConnection
         If cc.Conexion(cnl) = False Then
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
 
@@ -533,29 +535,37 @@ Partial Public Class frmCompra
         ' serie are doubled.
         Dim FolioSQL As String = CStr(CLng(Val(txtFolio.Texto)))
         Dim SerieSQL As String = Replace(txtSerie.Texto, "'", "''")
+        Dim DoctoSQL As String = Replace(CStr(Concepto), "'", "''")
         '   SQL PARA GRID 
         Dim sSQL As String = "SELECT     dbo.COMPRAS_CAB.*, dbo.PROVEEDORES.*  FROM dbo.COMPRAS_CAB INNER JOIN " _
         & " dbo.PROVEEDORES ON dbo.COMPRAS_CAB.PROVEEDOR = dbo.PROVEEDORES.CLAVE " _
-        & " WHERE dbo.COMPRAS_CAB.FOLIO = " + FolioSQL + " AND dbo.COMPRAS_CAB.SERIE = '" + SerieSQL + "'"
+        & " WHERE dbo.COMPRAS_CAB.FOLIO = " + FolioSQL + " AND dbo.COMPRAS_CAB.SERIE = '" + SerieSQL + "' AND dbo.COMPRAS_CAB.DOCUMENTO = '" + DoctoSQL + "'"
 
         '   OBTNER ID DE DOCTO PARA ABRIR LA PARTIDAS
         Dim dt As New DataTable
-        dt = cc.LeerSQL("SELECT ID FROM COMPRAS_CAB WHERE FOLIO = " + FolioSQL + " AND SERIE = '" + SerieSQL + "'", cnl)
-        dr = dt.AsEnumerable().ElementAtOrDefault(0)
-        Me.ID = dr("ID")
-        dt = Nothing
+        Try
+            dt = cc.LeerSQL("SELECT ID FROM COMPRAS_CAB WHERE FOLIO = " + FolioSQL + " AND SERIE = '" + SerieSQL + "' AND DOCUMENTO = '" + DoctoSQL + "'", cnl)
+            dr = dt.AsEnumerable().ElementAtOrDefault(0)
+            If dr Is Nothing Then
+                Me.Cursor = Cursors.Default
+                Mensaje.Mensaje("No se encontró el documento.", "", True, False, True)
+                Exit Sub
+            End If
+            Me.ID = dr("ID")
+            dt = Nothing
 
-        '  CONCATENAR SELECT DE PARTIDAS
-        sSQL = sSQL + ";SELECT     dbo.COMPRAS_PART.*, dbo.INVENTARIO.*  FROM   dbo.COMPRAS_PART INNER JOIN " _
-        & " dbo.INVENTARIO ON dbo.COMPRAS_PART.CODIGO = dbo.INVENTARIO.CODIGO " _
-        & " WHERE dbo.COMPRAS_PART.IDDOCTO = " & CStr(Me.ID)
+            '  CONCATENAR SELECT DE PARTIDAS
+            sSQL = sSQL + ";SELECT     dbo.COMPRAS_PART.*, dbo.INVENTARIO.*  FROM   dbo.COMPRAS_PART INNER JOIN " _
+            & " dbo.INVENTARIO ON dbo.COMPRAS_PART.CODIGO = dbo.INVENTARIO.CODIGO " _
+            & " WHERE dbo.COMPRAS_PART.IDDOCTO = " & CStr(Me.ID)
 
-        Dim da As New SqlDataAdapter(sSQL, cnl)
-        da.Fill(ds)
-        ds.Tables(0).TableName = "CABEZA"
-        ds.Tables(1).TableName = "PARTIDAS"
-
-        cnl.Close()
+            Dim da As New SqlDataAdapter(sSQL, cnl)
+            da.Fill(ds)
+            ds.Tables(0).TableName = "CABEZA"
+            ds.Tables(1).TableName = "PARTIDAS"
+        Finally
+            cnl.Close()
+        End Try
         ' directorio
         Dim strArchivo As String
         strArchivo = AppPath()
