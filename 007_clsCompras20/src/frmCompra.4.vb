@@ -300,12 +300,11 @@ Partial Public Class frmCompra
                 ' Only quantity, price and discount can be edited in the grid. Every other
                 ' column's edit is cancelled.
                 Case "CANTIDAD", "PRECIO", "%DESCTO"
-
+                    CantidadOriginal = Grid.Item("CANTIDAD", e.RowIndex).Value
 
                 Case Else
                     e.Cancel = True
 
-                    CantidadOriginal = Grid.Item("CANTIDAD", e.RowIndex).Value
             End Select
         Catch ex As Exception
 
@@ -419,9 +418,6 @@ Partial Public Class frmCompra
 
         PrimerRenglon = Grid.Rows.Count - 1
 
-        ' Rows.Add with a count appends that many empty rows in one call and raises RowsAdded.
-        Grid.Rows.Add(tabla.Rows.Count)
-
         Descripcion = ""
 
         For i As Integer = 0 To tabla.Rows.Count - 1
@@ -435,7 +431,7 @@ Partial Public Class frmCompra
             PIVA = tabla.AsEnumerable().ElementAtOrDefault(i).Item("%IVA")
             UMEDIDA = tabla.AsEnumerable().ElementAtOrDefault(i).Item("UMED")
 
-            Meter(Codigo, Descripcion, UMEDIDA, Cantidad, Costo, PIVA, PIEPS, PDescto)
+            Meter(Codigo, Descripcion, UMEDIDA, Cantidad, Costo, PIEPS, PIVA, PDescto)
 
             PrimerRenglon = PrimerRenglon + 1
         Next i
@@ -478,9 +474,9 @@ Partial Public Class frmCompra
     End Sub
 
     Private Sub CambiaCostos(Optional ByVal CambiarDescto As Boolean = False)
+        Dim CN As New SqlConnection
         Try
             Dim Con As New clsConexiones.clsConexiones
-            Dim CN As New SqlConnection
             Dim Codigo As String
 
             If Con.Conexion(CN) = False Then Exit Sub
@@ -502,6 +498,8 @@ Partial Public Class frmCompra
 
         Catch ex As Exception
 
+        Finally
+            CN.Close()
         End Try
     End Sub
 
