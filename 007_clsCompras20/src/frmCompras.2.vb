@@ -66,7 +66,7 @@ Partial Public Class frmCompra
 
             CancelButton = btnCerrar
             btnAceptar.Enabled = False
-            btnImprimir.Enabled = True
+            btnImprimir.Enabled = Acceso.Acceso(1402, False, "")
             btnNuevo.Visible = False
             txtDescuentoGeneral.Enabled = False
             lblF9.Visible = True
@@ -448,6 +448,7 @@ Partial Public Class frmCompra
             End If
         Loop
         If d.Rows.Count = 0 Then
+            CnnOLD.Close()
             Mensaje.Desconocido()
             txtCodigo.Enfoca()
             Exit Sub
