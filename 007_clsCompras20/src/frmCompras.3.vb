@@ -132,6 +132,7 @@ Quito:
 
         Dim cmd As SqlClient.SqlCommand
         Dim SQLDR As SqlClient.SqlDataReader
+        Try
 
 
         ' Only purchases with a type set come from orders. Each linked row gives its quantity back
@@ -189,6 +190,12 @@ Quito:
 
         tr.Commit()
         cnn.Close()
+        Catch ex As Exception
+            If SQLDR IsNot Nothing AndAlso Not SQLDR.IsClosed Then SQLDR.Close()
+            tr.Rollback()
+            cnn.Close()
+            Throw
+        End Try
 
         lblCancelado.Visible = True
         btnCancelar.Enabled = False
