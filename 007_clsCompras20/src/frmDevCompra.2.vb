@@ -40,7 +40,7 @@ Partial Public Class frmDevCompra
             lblPIEPS.Enabled = False
             CancelButton = btnCerrar
             btnAceptar.Enabled = False
-            btnImprimir.Enabled = True
+            btnImprimir.Enabled = Acceso.Acceso(1402, False, "")
             btnNuevo.Visible = False
             txtDescuentoGeneral.Enabled = False
             btnProveedor.Enabled = True
@@ -440,6 +440,7 @@ Partial Public Class frmDevCompra
             End If
         Loop
         If Tabla.Rows.Count = 0 Then
+            Cnn.Close()
             Mensaje.Desconocido()
             txtCodigo.Enfoca()
             Exit Sub
