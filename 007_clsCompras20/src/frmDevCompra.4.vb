@@ -30,7 +30,7 @@ Partial Public Class frmDevCompra
         Dim i As Integer
         ' Each returned quantity must lie between 0 and the purchased quantity. Checking stops at
         ' the first bad row.
-        For i = 0 To Grid.Rows.Count - 2
+        For i = 0 To Grid.Rows.Count - 1
             If Grid(Grid.Columns("DEVOLUCION").Index, i).Value > Grid(Grid.Columns("CANTIDAD").Index, i).Value Then
                 Mensaje.Mensaje("La devolución no puede ser mayor que la cantidad de la compra.", "", True, False, True)
                 Exit Sub
@@ -210,6 +210,9 @@ Partial Public Class frmDevCompra
             Catch ex2 As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
+                Mensaje.Mensaje("Error al registrar el documento." & vbNewLine &
+                        ex.Message, "", True, False, True)
+                Exit Sub
             End Try
         End Try
         con.Close()
@@ -455,7 +458,7 @@ Partial Public Class frmDevCompra
             ' used.
             dt = conn.LeerSQL("SELECT ID FROM DEVOLUCIONESCMPA_CAB WHERE FOLIO = " & strFolioSQL &
                   " AND SERIE = '" & strSerieSQL & "'", con)
-            Dim tbDocto = dt(0)
+            Dim tbDocto = dt.Rows(0)
             ID = tbDocto("ID")
             dt = Nothing
             ' Both SELECT statements go in one batch, so Fill creates two tables. They are named
