@@ -200,6 +200,7 @@ Partial Public Class frmDevCompra
         ' DirectCast throws if the editing control is not a TextBox, so every editable grid column
         ' must be a text column.
         Dim Validar As TextBox = DirectCast(e.Control, TextBox)
+        RemoveHandler Validar.KeyPress, AddressOf Me.validar_Keypress
         AddHandler Validar.KeyPress, AddressOf Me.validar_Keypress
 
         Me.cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
@@ -369,14 +370,14 @@ Partial Public Class frmDevCompra
             Dim renglon As Integer
             If Conn.Conexion(SQLConn) = False Then Exit Sub
 
-            ' The loop stops at the first row whose CANTIDAD is DBNull, and it leaves the method
-            ' entirely on a row with no code. Rows after either of those keep their old discount.
+            ' The loop stops at the first row whose CANTIDAD is DBNull, and it also stops on a
+            ' row with no code. Rows after either of those keep their old discount.
             For renglon = 0 To Grid.Rows.Count - 1
                 If Grid.Item(Grid.Columns("CANTIDAD").Index, renglon).Value Is DBNull.Value Then
                     Exit For
                 End If
                 Codigo = Grid.Item(Grid.Columns("CODIGO").Index, renglon).Value
-                If Codigo Is Nothing Then Exit Sub
+                If Codigo Is Nothing Then Exit For
                 If CambiarDescto = True Then
                     ' This overwrites each row's own %DESCTO with the general discount.
                     Grid.Item(Grid.Columns("%DESCTO").Index, renglon).Value = txtDescuentoGeneral.Valor
