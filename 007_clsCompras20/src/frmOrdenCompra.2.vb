@@ -93,6 +93,7 @@ Partial Public Class frmOrdenCompra
             If cnn.Conexion(cn) = False Then
                 Exit Sub
             End If
+            Try
 
             ' Single quotes in Serie are doubled so the value stays inside the SQL literal. Folio
             ' is placed unquoted, so it must be numeric.
@@ -204,6 +205,9 @@ Partial Public Class frmOrdenCompra
             ' helps tell the two modes apart.
             Grid.RowsDefaultCellStyle.BackColor = Color.White
             Grid.AlternatingRowsDefaultCellStyle.BackColor = Color.LightBlue
+            Finally
+                cn.Close()
+            End Try
         End If
     End Sub
 
