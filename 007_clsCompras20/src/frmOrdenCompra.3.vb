@@ -149,6 +149,7 @@ Repite:
             If rs.Rows.Count = 0 Then
                 Mensaje.Desconocido()
                 txtCodigo.Enfoca()
+                cn.Close()
                 Exit Sub
             End If
             CodigoBarras = rs(0).Item(0)
@@ -239,7 +240,7 @@ Repite:
                 GoTo EncontroArticulo
             End If
         Next
-        CostoT = (100 - CostoT) / 100 * Costo
+        CostoT = (100 - PDescto) / 100 * Costo
         ' New rows keep four decimals, while repeated rows are rounded to two.
         CostoT = Math.Round(CostoT, 4)
         'Aun no existe, no se encontro el codigo de producto en rejilla
@@ -467,6 +468,7 @@ LimpiaTodo:
             If txtCantidad.Texto = "0" Then
                 Mensaje.Mensaje("La cantidad no puede ser 0", , True)
                 txtCantidad.Enfoca()
+                Exit Sub
             End If
             ' Meter rejects a zero quantity on its own as well.
             Meter(txtCodigo.Texto, lblDescripcion.Text, UMEDIDA, _
@@ -500,6 +502,7 @@ LimpiaTodo:
             consulta = "SELECT NOMBRE, DIAS_CREDITO, DESCTO_BASE " & _
                        "FROM PROVEEDORES WHERE CLAVE='" & Replace(txtProveedor.Texto, "'", "''") & "'"
             TablaClientes = Clase.LeerSQL(consulta, cnn)
+            cnn.Close()
             If TablaClientes.Rows.Count = 0 Then
                 MsgBox("El Proveedor con la clave " & txtProveedor.Texto & " no se encontró.", MsgBoxStyle.Information)
                 ErrorProvider1.SetError(txtProveedor, "El Proveedor con la clave " & txtProveedor.Texto & " no se encontró.")
@@ -521,6 +524,7 @@ LimpiaTodo:
                 btnProveedor.Enabled = True
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
 
         End Try
     End Sub
@@ -599,6 +603,7 @@ LimpiaTodo:
             Next
             Totales()
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
 
         End Try
     End Sub
