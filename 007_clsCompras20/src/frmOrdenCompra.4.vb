@@ -49,6 +49,7 @@ Partial Public Class frmOrdenCompra
 
         ' When the screen allows payables, the user picks credit or cash. The choice overwrites
         ' AfectaCxP, and Limpiar restores it from auxAfectaCxP for the next order.
+        AfectaCxP = auxAfectaCxP
         If AfectaCxP = True Then
 
             frmPago = New frmFormaPago()
@@ -191,7 +192,7 @@ Partial Public Class frmOrdenCompra
                 End If
 
                 xPart("SUBTOTAL_ANTES_DESC") = Grid(Grid.Columns("SUBTOTAL").Index, pRenglon).Value
-                xPart("SUBTOTAL_DESP_DESC") = Grid(Grid.Columns("SUBTOTAL").Index, pRenglon).Value
+                xPart("SUBTOTAL_DESP_DESC") = Grid(Grid.Columns("SUBTOTAL").Index, pRenglon).Value - xPart("DESCUENTO")
 
                 xPart("TOTAL") = Grid(Grid.Columns("TOTAL").Index, pRenglon).Value
 
@@ -223,6 +224,8 @@ Partial Public Class frmOrdenCompra
             Catch ex2 As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
+                Mensaje("Error al registrar el documento." & vbCrLf & ex.Message, , True, , True)
+                Exit Sub
             End Try
         End Try
 
@@ -590,9 +593,11 @@ Partial Public Class frmOrdenCompra
         cnSQL = New SqlClient.SqlConnection
 
         If cn.Conexion(cnSQL) = False Then
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
 
+        Try
         ds = New DataSet
 
         pSQL = "SELECT     dbo.COMPRAS_CAB.*, dbo.PROVEEDORES.*  FROM dbo.COMPRAS_CAB INNER JOIN  " & _
@@ -605,7 +610,7 @@ Partial Public Class frmOrdenCompra
         dt = cn.LeerSQL("SELECT ID FROM COMPRAS_CAB WHERE FOLIO = " & Val(txtFolio.Texto) & " AND SERIE = '" & Replace(txtSerie.Texto, "'", "''") & "'", cnSQL)
 
         Dim dRow As DataRow
-        dRow = dt(0)
+        dRow = dt.Rows(0)
 
         ID = dRow("ID")
         dt = Nothing
@@ -625,6 +630,13 @@ Partial Public Class frmOrdenCompra
 
         ds.Tables(0).TableName = "CABEZA"
         ds.Tables(1).TableName = "PARTIDAS"
+
+        Catch ex As Exception
+            cnSQL.Close()
+            Me.Cursor = Cursors.Default
+            Mensaje("Error al imprimir el documento." & vbCrLf & ex.Message, , True, , True)
+            Exit Sub
+        End Try
 
         cnSQL.Close()
 
@@ -802,7 +814,7 @@ Partial Public Class frmOrdenCompra
             End If
 
         Catch ex As Exception
-
+            Mensaje(ex.Message, , True, , True)
         End Try
 
    
