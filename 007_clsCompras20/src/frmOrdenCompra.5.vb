@@ -254,7 +254,7 @@ Partial Public Class frmOrdenCompra
         If e.KeyCode = Keys.Subtract Then
             ' The minus key only acts above 1, so it never takes a quantity below 1. Deleting the
             ' line is the way to drop it.
-            If Grid.Item(Grid.Columns("CANTIDAD").Index, Grid.CurrentRow.Index).Value > 1 Then
+            If Grid.Rows.Count > 0 AndAlso Grid.CurrentRow IsNot Nothing AndAlso Grid.Item(Grid.Columns("CANTIDAD").Index, Grid.CurrentRow.Index).Value > 1 Then
                 Grid.Item(Grid.Columns("CANTIDAD").Index, Grid.CurrentRow.Index).Value = Val(Grid.Item(Grid.Columns("CANTIDAD").Index, Grid.CurrentRow.Index).Value) - 1
                 Dim codigo As String = Grid("CODIGO", Grid.CurrentCell.RowIndex).Value
                 Calculos(Grid.CurrentRow.Index)
@@ -395,7 +395,9 @@ Partial Public Class frmOrdenCompra
 
 
         Dim Renglon As Integer = Grid.Rows.Count - 1
-        Grid.Rows.Add(tabla.Rows.Count)
+        If tabla.Rows.Count > 0 Then
+            Grid.Rows.Add(tabla.Rows.Count)
+        End If
 
         c3 = ""
 
@@ -476,7 +478,7 @@ Partial Public Class frmOrdenCompra
                 End If
                 Dim getInfCodigo As String = Grid.Item(Grid.Columns("CODIGO").Index, f).Value
                 If getInfCodigo Is Nothing Then
-                    Exit Sub
+                    Exit For
                 End If
                 If CambiarDescto Then
                     Grid.Item(Grid.Columns("%DESCTO").Index, f).Value = txtDescuentoGeneral.Valor
