@@ -210,11 +210,11 @@ Public Class Form1
         txtReferencia2.Texto = ""
         txtCargo2.Valor = 0
         txtAbono2.Valor = 0
+        txtMonto2.Valor = 0
         txtSaldo2.Valor = 0
 
-        ' The date is set to Date's default and takes DameFecha again when the next reference is
-        ' checked.
-        txtFecha2.Fecha = Nothing
+        ' The date is set back to DameFecha for the next movement.
+        txtFecha2.Fecha = DameFecha()
 
         txtReferencia2.Enfoca()
     End Sub
