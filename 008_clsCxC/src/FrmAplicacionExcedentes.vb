@@ -107,11 +107,11 @@ Public Class frmAplicacionExcedentes
         ' Clearing the excess reference zeroes its charge, credit and balance fields.
         If Len(txtReferenciaExcedente.Texto) = 0 Then
             txtCargo.Valor = 0
-            txtAbonos.Valor = 0
+            txtAbono.Valor = 0
             txtSaldo.Valor = 0
             Exit Sub
         End If
-        If Not txtReferencia.ButtonVisible Then Exit Sub
+        If Not txtReferenciaExcedente.ButtonVisible Then Exit Sub
         Dim clsProcedure As New clsProcedures.clsProcedures
         Dim drReferencia As DataRow
         drReferencia = clsProcedure.BuscaReferencia(txtCliente.Texto, txtReferenciaExcedente.Texto, True, False)
@@ -165,11 +165,18 @@ Public Class frmAplicacionExcedentes
         If Not clsConexion.Conexion(sqlConn) Then Exit Sub
         Dim sqlTrans As SqlClient.SqlTransaction = sqlConn.BeginTransaction("COMPRA")
         Dim clsCxC As New clsCxC
+        Try
         ' The charge goes on the excess document and names the target as its counterpart; the next
         ' call mirrors it with a credit on the target. Both use the same amount and concept order,
         ' so they must stay paired.
         Call clsCxC.CreaMovimientoCxCAtomico(sqlConn, sqlTrans, cboCargo.Text, GlobalUsuario, txtCliente.Texto, "", txtFecha.Fecha, txtFecha.Fecha, False, txtAbonos.Valor, txtReferenciaExcedente.Texto, txtReferencia.Texto, "EXCENDENTE", 0, False, False, "A", 0, False, "", "", False, "")
         Call clsCxC.CreaMovimientoCxCAtomico(sqlConn, sqlTrans, cboAbono.Text, GlobalUsuario, txtCliente.Texto, "", txtFecha.Fecha, txtFecha.Fecha, False, txtAbonos.Valor, txtReferencia.Texto, txtReferenciaExcedente.Texto, "EXCENDENTE", 0, False, False, "A", 0, False, "", "", False, "")
+        Catch ex As Exception
+            sqlTrans.Rollback()
+            sqlConn.Close()
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+            Exit Sub
+        End Try
         ' Both movements share this transaction and are committed together here, so neither one is
         ' kept without the other.
         sqlTrans.Commit()
