@@ -150,8 +150,11 @@ Public Class clsNotas
         Dim Da As New SqlDataAdapter(Cmd)
         Dim Dt As New DataTable
 
-        Da.Fill(Dt)
-        Cnl.Close()
+        Try
+            Da.Fill(Dt)
+        Finally
+            Cnl.Close()
+        End Try
 
         Return Dt
     End Function
