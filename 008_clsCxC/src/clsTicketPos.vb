@@ -171,6 +171,7 @@ Public Class clsTicketPos
 
         Do While Len(Aux) > 0
             Condicion = False
+            FID = New FID
             Aux = UCase(Aux)
             ' Mid(Aux, 7) skips the five-letter keyword and one separator; FUNCION skips 8.
             ' CAT and CAF lines are passed whole and strip their own prefix.
@@ -292,7 +293,11 @@ Public Class clsTicketPos
                 RenglonDetalle = RenglonDetalle & Detalles1(Paso).CampoDet & ","
             Next
 
-            RenglonDetalle = Mid(RenglonDetalle, 1, Len(RenglonDetalle) - 1)
+            If i > 0 Then
+                RenglonDetalle = Mid(RenglonDetalle, 1, Len(RenglonDetalle) - 1)
+            Else
+                RenglonDetalle = "PARTIDAS" & strAux & ".ID"
+            End If
 
             Dim cmdDetalles As OdbcCommand
             cadenaDet = "Select " & RenglonDetalle & " FROM " & " (CABEZAS" & strAux & " INNER JOIN PARTIDAS" & strAux & " ON CABEZAS" & strAux & ".ID = PARTIDAS" & strAux & ".IDVENTA" & ") INNER JOIN INVENTARIO ON " & "PARTIDAS" & strAux & ".CODIGO = INVENTARIO.CODIGO " & " WHERE CABEZAS" & strAux & ".ID=" & IDVenta & " ORDER BY PARTIDAS" & strAux & ".NUM_PARTIDA" & ", PARTIDAS" & strAux & ".ID ASC"
@@ -340,6 +345,7 @@ Public Class clsTicketPos
                     ' The table prefix is removed because DataRow columns carry no table name:
                     ' "PARTIDAS.CANTIDAD" becomes "CANTIDAD".
                     campo2 = Mid(campo2, InStr(campo2, ".") + 1)
+                    campo2 = Replace(Replace(campo2, "{", ""), "}", "")
                     ' Null values leave their columns blank.
                     If rsDetCon(campo2) Is DBNull.Value Then
                     Else
@@ -365,6 +371,8 @@ Public Class clsTicketPos
                             ' width is cut off instead of wrapping.
                             Mid$(Buf, Columna) = dat
                         ElseIf Detalles1(a).AlineacionDet = 1 Then
+                            Columna = Detalles1(a).X
+                            Mid$(Buf, Math.Max(1, Columna - Len(dat) \ 2)) = dat
                         ElseIf Detalles1(a).AlineacionDet = 2 Then
                             Columna = Detalles1(a).X
                             Mid$(Buf, Columna - Len(dat)) = dat
@@ -373,7 +381,9 @@ Public Class clsTicketPos
                     End If
                 Next
 
-                impr.TextoIzquierda(Buf)
+                If i > 0 Then
+                    impr.TextoIzquierda(Buf)
+                End If
 
                 Buf = Space(Caracteres)
 
@@ -381,6 +391,7 @@ Public Class clsTicketPos
                     Dim campo2 As String
                     campo2 = Detalles2(b).CampoDet
                     campo2 = Mid(campo2, InStr(campo2, ".") + 1)
+                    campo2 = Replace(Replace(campo2, "{", ""), "}", "")
 
                     ' rs2 is read by position Renglon, so its rows must line up one-to-one
                     ' with rs. Both queries share the same joins, filter and ORDER BY
@@ -408,6 +419,8 @@ Public Class clsTicketPos
                             Columna = Detalles2(b).X
                             Mid$(Buf, Columna) = dat
                         ElseIf Detalles2(b).AlineacionDet = 1 Then
+                            Columna = Detalles2(b).X
+                            Mid$(Buf, Math.Max(1, Columna - Len(dat) \ 2)) = dat
                         ElseIf Detalles2(b).AlineacionDet = 2 Then
                             Columna = Detalles2(b).X
                             ' A right-aligned DETALLE2 field with no column falls back to 40,
@@ -422,7 +435,7 @@ Public Class clsTicketPos
                 Next
 
                 ' A DETALLE2 line that comes out blank is skipped, while the DETALLE1 line
-                ' above it is always printed.
+                ' above it is printed whenever DETALLE1 has lines.
                 If Len(Trim(Buf)) > 0 Then
                     impr.TextoIzquierda(Buf)
                 End If
@@ -442,6 +455,7 @@ Public Class clsTicketPos
             fp = False
             Condicion = False
             Ref = False
+            FID = New FID
             Aux = UCase(Aux)
 
             If Mid(Aux, 1, 5) = "CAMPO" Then
@@ -1012,9 +1026,10 @@ ErrHandler:
     End Function
 
     ''' <summary>
-    ''' Evaluates a function named in the layout. HORA, PAGO and CAMBIO return text. FORMASPAGO
-    ''' and REFERENCIA return an empty string but fill FPago or FReferencia and set fp or Ref
-    ''' for the footer loop. Any other name returns an empty string.
+    ''' Evaluates a function named in the layout. HORA, ESCRIBETOTAL (the sale's total rounded to
+    ''' cents), PAGO and CAMBIO return text. FORMASPAGO and REFERENCIA return an empty string
+    ''' but fill FPago or FReferencia and set fp or Ref for the footer loop. Any other name
+    ''' returns an empty string.
     ''' </summary>
     Private Function Regresa_Funcion(ByVal Tabla As String) As String
         Regresa_Funcion = ""
@@ -1084,6 +1099,7 @@ ErrHandler:
 
                 Total = rs(0)(0)
                 Total = Math.Round(Total, 2)
+                param = Total
 
             Case "REFERENCIA"
                 Dim Conexion As New clsConexiones.clsConexiones
@@ -1093,6 +1109,7 @@ ErrHandler:
                     Exit Function
                 End If
 
+                Try
                 Dim rs As DataTable = New DataTable
                 ' REFERENCIA always reads CABEZAS_PAGOS, whatever strAux holds, and looks up
                 ' each referenced total in CABEZAS without the suffix.
@@ -1144,7 +1161,9 @@ ErrHandler:
                     PVenta2 = PVenta2 + 1
                 End If
 
-                cnx.Close()
+                Finally
+                    cnx.Close()
+                End Try
 
             Case "FORMASPAGO"
 
