@@ -37,11 +37,14 @@ Public Class frmBuscarMovs
         Dim DatosR As New DataTable
         Dim cnn0 As New SqlConnection
 
+        Try
         Call cnnR.Conexion(cnn0)
         DatosR = cnnR.LeerSQL(SQLstring, cnn0)
         gridCxC.DataSource = DatosR
         gridCxC.Refresh()
+        Finally
         cnn0.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -79,6 +82,7 @@ Public Class frmBuscarMovs
         Dim DatosR As New DataTable
         Dim cnn0 As New SqlConnection
 
+        Try
         Call cnnR.Conexion(cnn0)
         DatosR = cnnR.LeerSQL("Select Concepto, Descripcion from Conceptos_CxC order by Concepto", cnn0)
         cboConcepto.Items.Clear()
@@ -96,7 +100,9 @@ Public Class frmBuscarMovs
             Concepto(i) = CStr(UnConcepto.Item(0))
             i += 1
         Next
+        Finally
         cnn0.Close()
+        End Try
     End Sub
 
     Private Sub btnCerrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCerrar.Click
