@@ -38,11 +38,6 @@ namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario
         {
             EstadoDeCuentaBancario();
 
-            // Fiscal movements are added only when there are no normal movements. Otherwise the
-            // string has the header fields only.
-            if (internalData.Movimientos.Normales.Count != 0)
-                return;
-
             // Each fiscal movement adds date, seller RFC and amount, in list order.
             for (var index = 0; index < internalData.Movimientos.Fiscales.Count; index++)
                 MovimientoFiscal(internalData.Movimientos.Fiscales[index]);
