@@ -16,7 +16,7 @@ namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaDeCombustible
       internalData.Clear();
       try
       {
-        XPathNodeIterator nodeIterator = parent.SelectChildren("EstadoDeCuentaCombustible", "ecc:");
+        XPathNodeIterator nodeIterator = parent.SelectChildren("EstadoDeCuentaCombustible", "http://www.sat.gob.mx/ecc");
         // A missing section is not an error; the load counts as successful.
         if (nodeIterator.Count == 0)
           return true;
@@ -28,11 +28,11 @@ namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaDeCombustible
         DataDocument10.EstadoCuentaCombustible(FieldList, internalData);
         LoadData(look);
 
-        nodeIterator = look.SelectChildren("Conceptos", "ecc:");
+        nodeIterator = look.SelectChildren("Conceptos", "http://www.sat.gob.mx/ecc");
         if (nodeIterator.Count > 0)
         {
           nodeIterator.MoveNext();
-          nodeIterator = nodeIterator.Current.SelectChildren("ConceptoEstadoDeCuentaCombustible", "ecc:");
+          nodeIterator = nodeIterator.Current.SelectChildren("ConceptoEstadoDeCuentaCombustible", "http://www.sat.gob.mx/ecc");
 
           if (nodeIterator.Count > 0)
           {
@@ -46,11 +46,11 @@ namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaDeCombustible
               DataDocument10.Concepto(FieldList, internalData.Conceptos[count]);
               LoadData(conceptLook);
 
-              XPathNodeIterator trasladosIterator = conceptLook.SelectChildren("Traslados", "ecc:");
+              XPathNodeIterator trasladosIterator = conceptLook.SelectChildren("Traslados", "http://www.sat.gob.mx/ecc");
               if (trasladosIterator.Count > 0)
               {
                 trasladosIterator.MoveNext();
-                XPathNodeIterator conceptIterator = trasladosIterator.Current.SelectChildren("Traslado", "ecc:");
+                XPathNodeIterator conceptIterator = trasladosIterator.Current.SelectChildren("Traslado", "http://www.sat.gob.mx/ecc");
                 if (conceptIterator.Count > 0)
                 {
                   // Same rule as above: Traslados are added before each one is filled by index.
