@@ -14,7 +14,7 @@ namespace ElectronicDocumentLibrary.Complementos.Donatarias
     public bool Save(XmlNode complemento, Data data, bool headerNameSpace, ref string errorText)
     {
       int version = 0;
-      if (!SaveVersion(ComplementoType.Divisas, data.Version.Value, ref version, ref errorText))
+      if (!SaveVersion(ComplementoType.Donatarias, data.Version.Value, ref version, ref errorText))
         return false;
 
       // Only version 10 is handled. Any other value passed by SaveVersion throws instead of
