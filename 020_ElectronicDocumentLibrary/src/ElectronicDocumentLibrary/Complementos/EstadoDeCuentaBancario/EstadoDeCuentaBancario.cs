@@ -56,8 +56,7 @@ namespace ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario
         public bool Load(XmlNode complemento, Data data, ref string errorText)
         {
             int version = 0;
-            // The version is read using ComplementoType.Divisas, not EstadoDeCuentaBancario.
-            if(!LoadVersion(ComplementoType.Divisas, complemento, ref version, ref errorText))
+            if(!LoadVersion(ComplementoType.EstadoDeCuentaBancario, complemento, ref version, ref errorText))
                 return false;
 
             switch(version)
