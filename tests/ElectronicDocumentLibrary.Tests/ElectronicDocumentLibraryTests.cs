@@ -1,7 +1,16 @@
 using System;
+using System.Globalization;
 using System.IO;
+using System.Threading;
+using System.Xml;
+using ElectronicDocumentLibrary.Base;
+using ElectronicDocumentLibrary.Certificate;
 using ElectronicDocumentLibrary.Document;
 using ElectronicDocumentLibrary.ReporteMensual;
+using Ecb = ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario;
+using Ecc = ElectronicDocumentLibrary.Complementos.EstadoDeCuentaDeCombustible;
+using Psgecfd = ElectronicDocumentLibrary.Complementos.PrestadoresDeServiciosDeCFD;
+using Detallista = ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle;
 using Xunit;
 
 public class ElectronicDocumentLibraryTests
@@ -47,6 +56,147 @@ public class ElectronicDocumentLibraryTests
                 "|XAXX010101000|A|1|202412345|01/03/2024 10:00:00|1160.50|160.07|1|I||||" + Environment.NewLine +
                 "|XAXX010101000|A|2|202412345|02/03/2024 10:00:00|2321.00|320.14|1|I||||" + Environment.NewLine,
                 File.ReadAllText(fileName));
+        }
+        finally
+        {
+            Directory.Delete(dir, true);
+        }
+    }
+
+    // 020.1: an amount read from a document ("1160.50") keeps its value and is written back with a
+    // point, also where the machine's culture writes decimals with a comma.
+    [Fact]
+    public void Importe_ConCulturaDeComaDecimal_SeLeeYEscribeConPunto()
+    {
+        var culture = Thread.CurrentThread.CurrentCulture;
+        Thread.CurrentThread.CurrentCulture = new CultureInfo("es-ES");
+        try
+        {
+            var importe = FieldDouble.NewEntity("importe");
+            importe.SetData("1160.50");
+            Assert.Equal(1160.5, importe.Value);
+            Assert.Equal("1160.50", importe.AsString());
+        }
+        finally
+        {
+            Thread.CurrentThread.CurrentCulture = culture;
+        }
+    }
+
+    // 020.1: a bank statement with a normal and a fiscal movement writes both movements, and its
+    // original string (what the seal covers) carries the fiscal one.
+    private static Ecb.Data EstadoDeCuentaConMovimientoNormalYFiscal()
+    {
+        var data = Ecb.Data.NewEntity("EstadoDeCuentaBancario", "ecb:");
+        data.Version.Value = "1.0";
+        data.NumeroCuenta.Value = "123";
+        data.NombreCliente.Value = "CLIENTE";
+        data.Periodo.Value = "2011";
+        var normal = data.Movimientos.Normales.Add();
+        normal.Fecha.Value = new DateTime(2011, 1, 2);
+        normal.Descripcion.Value = "DEPOSITO";
+        normal.Importe.Value = 10;
+        var fiscal = data.Movimientos.Fiscales.Add();
+        fiscal.Fecha.Value = new DateTime(2011, 1, 3);
+        fiscal.Descripcion.Value = "COMPRA";
+        fiscal.RFCEnajenante.Value = "AAA010101AAA";
+        fiscal.Importe.Value = 20;
+        return data;
+    }
+
+    [Fact]
+    public void EstadoDeCuentaBancario_ConMovimientoNormalYFiscal_EscribeAmbos()
+    {
+        var xml = new XmlDocument();
+        var complemento = xml.AppendChild(xml.CreateElement("Complemento"));
+        Ecb.Save10.NewEntity().Save(complemento, EstadoDeCuentaConMovimientoNormalYFiscal(), false);
+        var ns = new XmlNamespaceManager(xml.NameTable);
+        ns.AddNamespace("ecb", "http://www.sat.gob.mx/ecb");
+        Assert.Equal(1, xml.SelectNodes("//ecb:MovimientoECB", ns).Count);
+        Assert.Equal(1, xml.SelectNodes("//ecb:MovimientoECBFiscal", ns).Count);
+    }
+
+    [Fact]
+    public void EstadoDeCuentaBancario_ConMovimientoNormalYFiscal_LaCadenaOriginalLlevaElFiscal()
+    {
+        Assert.Equal("1.0|123|CLIENTE|2011-01-03T00:00:00|AAA010101AAA|20.00|",
+            Ecb.FingerPrint10.NewEntity().Get(EstadoDeCuentaConMovimientoNormalYFiscal()));
+    }
+
+    // 020.1: a fuel statement written to a document carries its version and reads back with it.
+    [Fact]
+    public void EstadoDeCuentaCombustible_GuardadoYLeido_ConservaLaVersion()
+    {
+        var data = Ecc.Data.NewEntity("EstadoDeCuentaCombustible", "ecc:");
+        data.Version.Value = "1.0";
+        data.TipoOperacion.Value = "monedero electronico";
+        data.NumeroCuenta.Value = "123";
+        data.SubTotal.Value = 100;
+        data.Total.Value = 116;
+        var xml = new XmlDocument();
+        var complemento = xml.AppendChild(xml.CreateElement("Complemento"));
+        Ecc.Save10.NewEntity().Save(complemento, data, false);
+
+        var leido = Ecc.Data.NewEntity("EstadoDeCuentaCombustible", "ecc:");
+        Assert.True(Ecc.Load10.NewEntity().Load(complemento.CreateNavigator(), leido));
+        Assert.Equal("1.0", leido.Version.Value);
+        Assert.Equal(116, leido.Total.Value);
+    }
+
+    // 020.1: the CFD service provider add-on written to a document is read back.
+    [Fact]
+    public void PrestadoresDeServiciosDeCFD_GuardadoYLeido_ConservaLosDatos()
+    {
+        var data = Psgecfd.Data.NewEntity("PrestadoresDeServiciosDeCFD", "psgecfd:");
+        data.Nombre.Value = "PROVEEDOR";
+        data.RFC.Value = "AAA010101AAA";
+        data.NumeroAutorizacion.Value = "12345";
+        var xml = new XmlDocument();
+        var complemento = xml.AppendChild(xml.CreateElement("Complemento"));
+        Psgecfd.Save10.NewEntity().Save(complemento, data, false);
+
+        var leido = Psgecfd.Data.NewEntity("PrestadoresDeServiciosDeCFD", "psgecfd:");
+        Assert.True(Psgecfd.Load10.NewEntity().Load(complemento.CreateNavigator(), leido));
+        Assert.Equal("PROVEEDOR", leido.Nombre.Value);
+        Assert.Equal("AAA010101AAA", leido.RFC.Value);
+    }
+
+    // 020.1: the retail (detallista) add-on written to a document is read back.
+    [Fact]
+    public void Detallista_GuardadoYLeido_ConservaLosDatos()
+    {
+        var data = Detallista.Data.NewEntity("detallista", "detallista:");
+        data.Type.Value = "SimpleInvoiceType";
+        data.ContentVersion.Value = "1.3.1";
+        data.DocumentStatus.Value = "ORIGINAL";
+        var xml = new XmlDocument();
+        var complemento = xml.AppendChild(xml.CreateElement("Complemento"));
+        Detallista.Save10.NewEntity().Save(complemento, data, false);
+
+        var leido = Detallista.Data.NewEntity("detallista", "detallista:");
+        Assert.True(Detallista.Load10.NewEntity().Load(complemento.CreateNavigator(), leido));
+        Assert.Equal("ORIGINAL", leido.DocumentStatus.Value);
+        Assert.Equal("1.3.1", leido.ContentVersion.Value);
+    }
+
+    // 020.1: the list of issuers' certificates saved to a file keeps every issuer.
+    [Fact]
+    public void ListaDeCertificados_GuardadaYLeida_ConservaLosEmisores()
+    {
+        var dir = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"));
+        Directory.CreateDirectory(dir);
+        try
+        {
+            var origen = Path.Combine(dir, "origen.xml");
+            File.WriteAllText(origen, "<ECL><Entity Id=\"AAA010101AAA\" /></ECL>");
+            var lista = ElectronicCertificateList.NewEntity();
+            Assert.True(lista.Load(origen));
+            var guardada = Path.Combine(dir, "guardada.xml");
+            lista.Save(guardada);
+
+            var leida = ElectronicCertificateList.NewEntity();
+            Assert.True(leida.Load(guardada));
+            Assert.Equal(0, leida.FindEntity("AAA010101AAA"));
         }
         finally
         {
