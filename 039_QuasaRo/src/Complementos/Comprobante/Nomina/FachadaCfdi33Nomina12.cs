@@ -89,19 +89,19 @@ namespace QuasaRo.Complementos.Comprobante.Nomina {
         /// </summary>
         private void CalcularPercepciones() {
             // Gravado plus exento of every type outside the two lists below forms TotalSueldos.
-            var listGravado = nomina.Percepciones.Percepcion.Where(w => !new[] { "016", "021", "022", "024", "037", "049", "039", "040", "023", "025", "044" }.Contains(w.TipoPercepcion)).ToList();
+            var listGravado = nomina.Percepciones.Percepcion.Where(w => !new[] { "022", "023", "025", "039", "044" }.Contains(w.TipoPercepcion)).ToList();
             if (listGravado.Count > 0) {
                 nomina.Percepciones.TotalSueldos = decimal.Round(listGravado.Sum(w => w.ImporteGravado) + listGravado.Sum(w => w.ImporteExento), 2);
                 nomina.Percepciones.TotalSueldosSpecified = true;
             }
-            // These eight types form TotalSeparacionIndemnizacion.
-            var listTotalSeparacion = nomina.Percepciones.Percepcion.Where(w => w.TipoPercepcion == "016" || w.TipoPercepcion == "021" || w.TipoPercepcion == "022" || w.TipoPercepcion == "024" || w.TipoPercepcion == "037" || w.TipoPercepcion == "049" || w.TipoPercepcion == "039" || w.TipoPercepcion == "040").ToList();
+            // These three types form TotalSeparacionIndemnizacion.
+            var listTotalSeparacion = nomina.Percepciones.Percepcion.Where(w => w.TipoPercepcion == "022" || w.TipoPercepcion == "023" || w.TipoPercepcion == "025").ToList();
             if (listTotalSeparacion.Count > 0) {
                 nomina.Percepciones.TotalSeparacionIndemnizacion = decimal.Round(listTotalSeparacion.Sum(w => w.ImporteGravado) + listTotalSeparacion.Sum(w => w.ImporteExento), 2);
                 nomina.Percepciones.TotalSeparacionIndemnizacionSpecified = true;
             }
-            // These three types form TotalJubilacionPensionRetiro.
-            var listTotalJubilacionPension = nomina.Percepciones.Percepcion.Where(w => w.TipoPercepcion == "023" || w.TipoPercepcion == "025" || w.TipoPercepcion == "044").ToList();
+            // These two types form TotalJubilacionPensionRetiro.
+            var listTotalJubilacionPension = nomina.Percepciones.Percepcion.Where(w => w.TipoPercepcion == "039" || w.TipoPercepcion == "044").ToList();
             if (listTotalJubilacionPension.Count > 0) {
                 nomina.Percepciones.TotalJubilacionPensionRetiro = decimal.Round(listTotalJubilacionPension.Sum(w => w.ImporteGravado) + listTotalJubilacionPension.Sum(w => w.ImporteExento), 2);
                 nomina.Percepciones.TotalJubilacionPensionRetiroSpecified = true;
