@@ -179,8 +179,7 @@ namespace QuasaRo.Complementos.Comprobante.Nomina
             // Comprobar los datos de las percepciones
             if (_nomina.Percepciones != null && _nomina.Percepciones.Percepcion.Count > 0)
             {
-                // subTotal and total are set only when at least one percepción exists. Otherwise
-                // only total is forced to 0, and subTotal keeps its earlier value.
+                // With no percepción, subTotal and total come from otros pagos alone (below).
                 _cfd.subTotal = Math.Round(_nomina.TotalPercepciones + _nomina.TotalOtrosPagos, 2);
 
                 // Total = percepciones + otros pagos − deducciones. Example: 1250.50 + 200.00 −
@@ -192,7 +191,8 @@ namespace QuasaRo.Complementos.Comprobante.Nomina
                 _nomina.TotalPercepciones = Convert.ToDecimal("0");
                 _nomina.TotalPercepcionesSpecified = false;
 
-                _cfd.total = Convert.ToDecimal("0");
+                _cfd.subTotal = Math.Round(_nomina.TotalOtrosPagos, 2);
+                _cfd.total = Math.Round(_nomina.TotalOtrosPagos - _nomina.TotalDeducciones, 2);
             }
         }
 
