@@ -200,6 +200,59 @@ namespace FenlaTix.Tests
             Assert.Equal("120.5", cartaPorte.GetAttribute("TotalDistRec"));
         }
 
+        // A waybill handed to the facade keeps its goods when one more line is added.
+        [Fact]
+        public void CartaPorteRecibidaConservaSusMercancias()
+        {
+            var previa = new FenlaTix.Complementos.Comprobante.CartaPorte.V2.FachadaCartaPorte20();
+            previa.CartaPorteMercanciaAgregar("50202306", null, "Refresco", 10, "H87", "PZA", null, null, null, null, null, 10.5m, 0, null, null, null);
+            var carta = new FenlaTix.Complementos.Comprobante.CartaPorte.V2.FachadaCartaPorte20(previa.ComplementoCartaPorte);
+            carta.CartaPorteMercanciaAgregar("50181900", null, "Pan", 4, "H87", "PZA", null, null, null, null, null, 4m, 0, null, null, null);
+
+            Assert.Equal(new[] { "Refresco", "Pan" }, carta.ComplementoCartaPorte.Mercancias.Mercancia.Select(m => m.Descripcion));
+            Assert.Equal(14.5m, carta.ComplementoCartaPorte.Mercancias.PesoBrutoTotal);
+        }
+
+        // By sea, one good of 500 kg whose detail also weighs 500 kg gross: the total gross weight is 500.
+        [Fact]
+        public void CartaPorteMaritimaNoSumaDosVecesElPeso()
+        {
+            var carta = new FenlaTix.Complementos.Comprobante.CartaPorte.V2.FachadaCartaPorte20();
+            carta.CartaPorte("No", null, null, null, 0);
+            carta.CartaPorteMercanciaTransporteMaritimo("TPTM01", "PERM-2", "ASEGURADORA", "POL-2", "B01", "MAT-1", "IMO1234567", 2015,
+                "NAVE", "MEX", 100m, "CGS", "ITC-1", 0, 0, 0, null, null, null, null, null);
+            string id = carta.CartaPorteMercanciaAgregar("50202306", null, "Refresco", 10, "H87", "PZA", null, null, null, null, null, 500m, 0, null, null, null);
+            carta.CartaPorteMercanciaDetalleMercancia(id, "KGM", 500m, 480m, 20m, 10);
+            carta.CompletarCartaPorte();
+
+            Assert.Equal(500m, carta.ComplementoCartaPorte.Mercancias.PesoBrutoTotal);
+        }
+
+        // A truck carrying one hazardous and one ordinary good keeps its environmental insurance.
+        [Fact]
+        public void CartaPorteConMaterialPeligrosoConservaElSeguroAmbiental()
+        {
+            var carta = new FenlaTix.Complementos.Comprobante.CartaPorte.V2.FachadaCartaPorte20();
+            carta.CartaPorte("No", null, null, null, 0);
+            carta.CartaPorteMercanciaAutoTransporte("TPAF01", "PERM-1", "C2", "ABC1234", 2020, "ASEGURADORA", "POL-1", "AMBIENTAL", "POL-AMB", null, null, 0);
+            carta.CartaPorteMercanciaAgregar("12352301", null, "Gas", 1, "H87", "PZA", null, "Sí", "1075", null, null, 20m, 0, null, null, null);
+            carta.CartaPorteMercanciaAgregar("50202306", null, "Refresco", 10, "H87", "PZA", null, "No", null, null, null, 10m, 0, null, null, null);
+            carta.CompletarCartaPorte();
+
+            Assert.Equal("AMBIENTAL", carta.ComplementoCartaPorte.Mercancias.Autotransporte.Seguros.AseguraMedAmbiente);
+            Assert.Equal("POL-AMB", carta.ComplementoCartaPorte.Mercancias.Autotransporte.Seguros.PolizaMedAmbiente);
+        }
+
+        // The retail complement's optional dates left empty, as its steps 03 and 06 say to.
+        [Fact]
+        public void DetallistaSinFechasDeReferencia()
+        {
+            var d = new FenlaTix.Complementos.Comprobante.Detallista.FachadaDetallista();
+            d.ComplementoDetallista01_Detallista(detallistaDocumentStatus.ORIGINAL, detallistaRequestForPaymentIdentificationEntityType.INVOICE);
+            Assert.True(d.ComplementoDetallista03_OrderIdentification(""));
+            Assert.True(d.ComplementoDetallista06_AgregarNotasDeEntrega_Opcional(""));
+        }
+
         [Fact]
         public void ZipDeDosXmlSeAbreIgual()
         {
