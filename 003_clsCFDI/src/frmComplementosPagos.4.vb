@@ -389,6 +389,7 @@ Partial Public Class frmComplementosPagos
             imgQR.Image.Save(System.IO.Path.Combine(AppPath(), "QR.jpg"), System.Drawing.Imaging.ImageFormat.Jpeg)
         Catch oex As Exception
             MsgBox(oex.Message, MsgBoxStyle.Critical)
+            imgQR.Image = Nothing
         End Try
 
     End Sub
@@ -413,7 +414,12 @@ Partial Public Class frmComplementosPagos
         Cursor = Cursors.WaitCursor
 
         ' Runs before the export so the QR image file matches the receipt being printed.
+        imgQR.Image = Nothing
         GeneraQR()
+        If imgQR.Image Is Nothing Then
+            Cursor = Cursors.Default
+            Exit Sub
+        End If
 
 
         Dim Conexion As New clsConexiones.clsConexiones
