@@ -243,6 +243,7 @@ Partial Public Class frmComplementosPagosCxC
             btnImprimir.Enabled = True
             btnCancelarsat.Visible = True
 
+            cnSQL.Close()
             Exit Sub
         End If
 
