@@ -69,6 +69,7 @@ Partial Public Class frmComplementosPagosCxC
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
+            imgQR.Image = Nothing
         End Try
 
     End Sub
@@ -87,9 +88,14 @@ Partial Public Class frmComplementosPagosCxC
 
         Cursor = Cursors.WaitCursor
 
-        ' The QR image must exist on disk before the report is built. A QR error is only shown,
-        ' and printing still goes on.
+        ' The QR image must exist on disk before the report is built. A QR error is shown and
+        ' stops the printing.
+        imgQR.Image = Nothing
         GeneraQR()
+        If imgQR.Image Is Nothing Then
+            Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         Dim RutaPDF As String
 
@@ -520,7 +526,8 @@ Partial Public Class frmComplementosPagosCxC
         Dim Folio As String
         Dim Serie As String
 
-
+        Dim trn As SqlClient.SqlTransaction = cnn.BeginTransaction()
+        Try
         For I As Integer = 0 To Grid.Rows.Count - 1
 
             ' All grid rows are reversed, selected or not, so the grid must hold exactly the rows
@@ -530,15 +537,21 @@ Partial Public Class frmComplementosPagosCxC
             Monto = Grid("ABONO", I).Value
 
             ' Gives each row's ABONO back to its invoice's REMANENTE and undoes one PARCIALIDAD.
-            c.EjecutaSQL("UPDATE CFDI SET REMANENTE = REMANENTE + " & Monto & ", PARCIALIDAD=PARCIALIDAD-1 WHERE SERIE='" & Replace(Serie, "'", "''") & "' AND FOLIO=" & Val(Folio), cnn)
+            c.EjecutaSQLAtomico("UPDATE CFDI SET REMANENTE = REMANENTE + " & Monto & ", PARCIALIDAD=PARCIALIDAD-1 WHERE SERIE='" & Replace(Serie, "'", "''") & "' AND FOLIO=" & Val(Folio), cnn, trn)
         Next
 
 
         ' The receipt is cancelled only in the local database. Cancelling at the SAT is a separate
         ' step, btnCancelarsat.
-        c.EjecutaSQL("UPDATE CFDI SET ST='C', STATUS=0  WHERE SERIE='" & Replace(txtSeriePago.Texto, "'", "''") & "' AND FOLIO=" & Val(txtFolioPago.Texto), cnn)
-
-        cnn.Close()
+        c.EjecutaSQLAtomico("UPDATE CFDI SET ST='C', STATUS=0  WHERE SERIE='" & Replace(txtSeriePago.Texto, "'", "''") & "' AND FOLIO=" & Val(txtFolioPago.Texto), cnn, trn)
+        trn.Commit()
+        Catch ex As Exception
+            trn.Rollback()
+            Mensaje.Mensaje("No se pudo cancelar el complemento de pago", ex.Message, True, False, True)
+            Exit Sub
+        Finally
+            cnn.Close()
+        End Try
 
         btnCancelar.Enabled = False
         lblCancelado.Visible = True
