@@ -431,6 +431,7 @@ Partial Public Class frmTimbrado33
             imgQR.Image.Save(System.IO.Path.Combine(AppPath(), "QR.jpg"), ImageFormat.Jpeg)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
+            imgQR.Image = Nothing
         End Try
     End Sub
 
@@ -468,12 +469,18 @@ Partial Public Class frmTimbrado33
 
         Me.Cursor = Cursors.WaitCursor
 
+        imgQR.Image = Nothing
         GeneraQR()
+        If imgQR.Image Is Nothing Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
         Conex = New clsConexiones.clsConexiones
         Cnn = New SqlClient.SqlConnection
         If Not Conex.Conexion(Cnn) Then
             Exit Sub
         End If
+        Try
         DTDatos = New DataSet
 
 
@@ -521,7 +528,9 @@ Partial Public Class frmTimbrado33
         ' The schema is written along with the data so the column types travel with the file.
         DTDatos.WriteXml(Path, XmlWriteMode.WriteSchema)
         Me.Cursor = Cursors.Default
-        Cnn.Close()
+        Finally
+            Cnn.Close()
+        End Try
 
         Dim Obj As New clsProcedures.clsProcedures
         Dim Email As String
