@@ -457,8 +457,8 @@ Partial Public Class frmTimbrado33Ret
         qrCodificar.QRCodeForegroundColor = System.Drawing.Color.FromArgb(colorQR)
 
 
-        ' Encoding or file-saving errors are only shown in a message box, and printing continues
-        ' after them.
+        ' Encoding or file-saving errors are shown in a message box and leave no image, so printing
+        ' stops.
         Try
             'Mostramos el código QR que se ha creado, dentro del control imgQR
             If opForzarUTF.Checked = True Then
@@ -472,6 +472,7 @@ Partial Public Class frmTimbrado33Ret
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
+            imgQR.Image = Nothing
         End Try
     End Sub
 
@@ -495,7 +496,12 @@ Partial Public Class frmTimbrado33Ret
 
         Me.Cursor = Cursors.WaitCursor
 
+        imgQR.Image = Nothing
         GeneraQR()
+        If imgQR.Image Is Nothing Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         Dim cConexion As SqlClient.SqlConnection
         Dim Cfg As clsConexiones.clsConexiones
