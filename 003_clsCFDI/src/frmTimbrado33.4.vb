@@ -16,6 +16,7 @@ Partial Public Class frmTimbrado33
         Dim objCnn As New clsConexiones.clsConexiones
         Dim Cnn As New SqlClient.SqlConnection
         objCnn.Conexion(Cnn)
+        Try
         Dim Tabla As New DataTable
 
         ' At least one matching row is expected; with none, Rows(0) throws. Quotes in the series
@@ -146,7 +147,9 @@ Partial Public Class frmTimbrado33
         Tabla = objCnn.LeerSQL(Cadena, Cnn)
         Me.gridPartidas.DataSource = Tabla
         Me.gridPartidas.Refresh()
-        Cnn.Close()
+        Finally
+            Cnn.Close()
+        End Try
         Me.btnCancelarsat.Visible = True
 
     End Sub
