@@ -14,8 +14,8 @@ Public Class frmAcumulado
 
 
     ''' <summary>
-    ''' Builds today's date from a two-digit day, month and year string; day 5 of month 3 gives
-    ''' "05/03/yy" before CDate.
+    ''' Builds a two-digit day, month and year string (day 5 of month 3 gives "05/03/yy"), but
+    ''' returns today itself, so the current culture's date order does not matter.
     ''' </summary>
     Public Function DameFecha() As Date
         Dim d As Date = Date.Today
@@ -25,7 +25,7 @@ Public Class frmAcumulado
         AnioN = AnioN.Substring(2, 2)
         If DiaN.Length = 1 Then DiaN = "0" + DiaN
         If MesN.Length = 1 Then MesN = "0" + MesN
-        Return CDate(DiaN & "/" & MesN & "/" & AnioN)
+        Return d
     End Function
 
     Private Sub frmAcumulado_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
