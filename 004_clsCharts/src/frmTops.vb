@@ -157,9 +157,8 @@ Public Class frmTops
             Utilidad = Utilidad + Util
             CostoFinal = CostoFinal + Cto
             PrecTotal = PrecTotal + Prec
-            ' Markup is measured on cost, so 80 and 100 give 25. A zero cost gives Infinity or
-            ' NaN, because this is Double division.
-            Dim iUtil As Double = (Prec - Cto) / Cto
+            ' Markup is measured on cost, so 80 and 100 give 25. A zero cost gives 0.
+            Dim iUtil As Double = If(Cto = 0, 0, (Prec - Cto) / Cto)
             grid.Item(grid.Columns.Item("%UTIL").Index, i).Value = (iUtil * 100)
             i = i + 1
         Next
