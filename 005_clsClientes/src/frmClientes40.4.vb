@@ -30,9 +30,8 @@ Partial Public Class frmClientes40
         Else
             Me.ErrorProvider1.Clear()
         End If
-        ' Only lengths 2 to 4 are rejected. An empty postal code, a single character, or a code of
-        ' 5 or more characters all pass this check.
-        If Len(txtCP.Texto) > 1 And Len(txtCP.Texto) < 5 Then
+        ' An empty postal code passes. Any other length than 5 characters is rejected.
+        If Len(txtCP.Texto) > 0 And Len(txtCP.Texto) <> 5 Then
             MsgBox("El código postal debe ser de 5 digitos.")
             txtCP.Enfoca()
             Exit Sub
