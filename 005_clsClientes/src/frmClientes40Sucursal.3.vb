@@ -34,9 +34,8 @@ Partial Public Class frmClientes40Sucursal
             ErrorProvider1.Clear()
         End If
 
-        ' Only postal codes of length 2 to 4 are rejected. An empty code passes, and no upper
-        ' length is checked here.
-        If Len(txtCP.Texto) > 1 And Len(txtCP.Texto) < 5 Then
+        ' An empty postal code passes. Any other length than 5 characters is rejected.
+        If Len(txtCP.Texto) > 0 And Len(txtCP.Texto) <> 5 Then
             MsgBox("El código postal debe ser de 5 digitos.")
             txtCP.Enfoca()
             Exit Sub
