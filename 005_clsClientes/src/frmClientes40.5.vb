@@ -292,12 +292,12 @@ Partial Public Class frmClientes40
 
     Private Function Reemplazar(ByVal Cadena As String, ByVal Descripcion1 As String, ByVal Descripcion2 As String, ByVal Precio1 As Double, ByVal Codigo As String, ByVal Cuantas As Integer) As String
 
+        Cadena = Replace(Cadena, "P1", "P" & Trim(Str(Cuantas)))
         Cadena = Replace(Cadena, "DESCRIPCION1", Descripcion1)
         Cadena = Replace(Cadena, "DESCRIPCION2", Descripcion2)
         Cadena = Replace(Cadena, "PRECIO1", Format(Precio1, "#,##0.00"))
         Cadena = Replace(Cadena, "CODIGO", Codigo)
 
-        Cadena = Replace(Cadena, "P1", "P" & Trim(Str(Cuantas)))
         Reemplazar = Cadena
 
     End Function
