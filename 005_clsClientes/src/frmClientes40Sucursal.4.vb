@@ -401,8 +401,12 @@ Partial Public Class frmClientes40Sucursal
 
     Private Function Reemplazar(Cadena As String, Descripcion1 As String, Descripcion2 As String, Precio1 As Double, Codigo As String, Cuantas As Integer) As String
         ' The placeholders are replaced in this order across the whole text. Text inserted by an
-        ' earlier step is also searched by later ones, so a name containing CODIGO or P1 is
-        ' changed too.
+        ' earlier step is also searched by later ones, so a name containing CODIGO is changed
+        ' too; P1 goes first, so a P1 inside the name or code is kept.
+        '-->VEECES QUE SE IMPRIME LA ETIQUETA 
+        ' Str leaves a leading space for the sign, and Trim removes it. With Cuantas = 3, Str
+        ' gives " 3" and P1 becomes P3.
+        Cadena = Replace(Cadena, "P1", "P" & Trim(Str(Cuantas)))
         Cadena = Replace(Cadena, "DESCRIPCION1", Descripcion1)
 
         Cadena = Replace(Cadena, "DESCRIPCION2", Descripcion2)
@@ -410,10 +414,6 @@ Partial Public Class frmClientes40Sucursal
         Cadena = Replace(Cadena, "PRECIO1", Format(Precio1, "#,##0.00"))
         '-->CAPTURA EL CODIGO EN EL SCANER
         Cadena = Replace(Cadena, "CODIGO", Codigo)
-        '-->VEECES QUE SE IMPRIME LA ETIQUETA 
-        Cadena = Replace(Cadena, "P1", "P" & Trim(Str(Cuantas)))
-        ' Str leaves a leading space for the sign, and Trim removes it. With Cuantas = 3, Str
-        ' gives " 3" and P1 becomes P3.
         Reemplazar = Cadena
     End Function
 
