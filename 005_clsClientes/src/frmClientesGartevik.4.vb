@@ -399,14 +399,14 @@ Partial Public Class frmClientesGartevik
 
     Private Function Reemplazar(ByVal Cadena As String, ByVal Descripcion1 As String, ByVal Descripcion2 As String, ByVal Precio1 As Double, ByVal Codigo As String, ByVal Cuantas As Integer) As String
 
-        Reemplazar = Replace(Cadena, "DESCRIPCION1", Descripcion1)
+        ' Str puts a leading space before positive numbers, which Trim removes. For example,
+        ' Cuantas = 3 turns "P1" into "P3", and Cuantas = 1 leaves "P1" unchanged. This runs
+        ' first, so a "P1" inside the inserted name or code is left as it is.
+        Reemplazar = Replace(Cadena, "P1", "P" & Trim(Str(Cuantas)))
+        Reemplazar = Replace(Reemplazar, "DESCRIPCION1", Descripcion1)
         Reemplazar = Replace(Reemplazar, "DESCRIPCION2", Descripcion2)
         Reemplazar = Replace(Reemplazar, "PRECIO1", Format(Precio1, "#,##0.00"))
         Reemplazar = Replace(Reemplazar, "CODIGO", Codigo)
-        ' Str puts a leading space before positive numbers, which Trim removes. For example,
-        ' Cuantas = 3 turns "P1" into "P3", and Cuantas = 1 leaves "P1" unchanged. PRECIO1 is
-        ' replaced first and does not contain "P1", so this step cannot alter it.
-        Reemplazar = Replace(Reemplazar, "P1", "P" & Trim(Str(Cuantas)))
 
     End Function
 
