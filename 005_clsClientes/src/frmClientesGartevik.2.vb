@@ -431,7 +431,7 @@ Partial Public Class frmClientesGartevik
         ' The format "#,##0.00" shows 1234.5 as 1,234.50.
         lblPuntos.Text = "Saldo en puntos: " + Format(Tabla(0)(0), "#,##0.00")
 
-        Tabla = Leer.LeerSQL("SELECT        TOP (100) PERCENT dbo.CABEZAS.FECHA, dbo.CABEZAS.FOLIO, dbo.INGRESOS_EGRESOS.IMPORTE  FROM dbo.CABEZAS INNER JOIN dbo.INGRESOS_EGRESOS ON dbo.CABEZAS.ID = dbo.INGRESOS_EGRESOS.IDVENTA  WHERE dbo.INGRESOS_EGRESOS.CONCEPTO = N'PUNTOS' ORDER BY dbo.CABEZAS.ID", Cnn)
+        Tabla = Leer.LeerSQL("SELECT        TOP (100) PERCENT dbo.CABEZAS.FECHA, dbo.CABEZAS.FOLIO, dbo.INGRESOS_EGRESOS.IMPORTE  FROM dbo.CABEZAS INNER JOIN dbo.INGRESOS_EGRESOS ON dbo.CABEZAS.ID = dbo.INGRESOS_EGRESOS.IDVENTA  WHERE dbo.INGRESOS_EGRESOS.CONCEPTO = N'PUNTOS' AND dbo.CABEZAS.CLIENTE='" & Replace(txtClave.Texto, "'", "''") & "' ORDER BY dbo.CABEZAS.ID", Cnn)
 
         gridAplicados.DataSource = Tabla
         gridAplicados.Refresh()
@@ -503,11 +503,11 @@ Partial Public Class frmClientesGartevik
 
             cnx.Close()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
+            Exit Sub
         End Try
 
-        ' Any failure above is swallowed. This shows the sum reached before the error, or 0 if the
-        ' query itself failed.
+        ' After any failure above the message is shown and the total is not written.
         txtSaldoTotal.Valor = saldo
 
     End Sub
