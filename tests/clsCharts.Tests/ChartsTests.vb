@@ -7,10 +7,14 @@ Imports AxXtremeChartControl
 Public Class ChartsTests
     Implements IClassFixture(Of BaseDePrueba)
 
+    Private ReadOnly Base As BaseDePrueba
+
     Public Sub New(ByVal Base As BaseDePrueba)
+        Me.Base = Base
         VentasDePrueba.Carga(Base)
         ' the point-of-sale setting "active sales" (frmParametrosPOS), which the profit screens filter by
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PAGADOS", "False")
     End Sub
 
     Private Shared Function Abre(ByVal F As Form) As Form
@@ -28,6 +32,16 @@ Public Class ChartsTests
         Assert.Equal(1395.0, CDbl(C(Of UserControl1)(F, "txtPrecio").Texto))
         Assert.Equal(470.0, CDbl(C(Of UserControl1)(F, "txtUtilidad").Texto))
         Assert.Equal(2, C(Of AxChartControl)(F, "ChartControl").Content.Series(0).Points.Count)
+        F.Close()
+    End Sub
+
+    ' 004.1 with neither ACTIVOS nor PAGADOS set: every sale of the period counts.
+    <Fact>
+    Public Sub Acumulado_SinFiltroDeStatusCuentaTodas()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "False")
+        Dim F = Abre(New Global.clsCharts.frmAcumulado)
+        C(Of Button)(F, "btnMostrar").PerformClick()
+        Assert.Equal(1395.0, CDbl(C(Of UserControl1)(F, "txtPrecio").Texto))
         F.Close()
     End Sub
 
@@ -63,6 +77,33 @@ Public Class ChartsTests
         Assert.Equal({"AZU01", "JAB01"}, Grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells("CODIGO").Value)))
         Assert.Equal(230.0, CDbl(C(Of UserControl1)(F, "txtUtilidad").Texto))
         F.Close()
+    End Sub
+
+    ' 004.4 with neither ACTIVOS nor PAGADOS set: the tops of every sale of the period.
+    <Fact>
+    Public Sub Tops_SinFiltroDeStatus()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "False")
+        Dim F = Abre(New Global.clsCharts.frmTops)
+        C(Of UserControl1)(F, "txtTops").Texto = "2"
+        C(Of Button)(F, "btnMostrar").PerformClick()
+        Assert.Equal(230.0, CDbl(C(Of UserControl1)(F, "txtUtilidad").Texto))
+        F.Close()
+    End Sub
+
+    ' 004.5 with PAGADOS: only the paid tickets are summed.
+    <Fact>
+    Public Sub Ventas_ConPagadosSumaSoloLosPagados()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PAGADOS", "True")
+        Base.Escalar("INSERT INTO CABEZAS (TIPO, FECHA, USUARIO, STATUS, TOTAL) VALUES ('V', '" & Format(Date.Today, "yyyyMMdd") & "', 'ADMIN', 'P', 50)")
+        Try
+            Dim F = Abre(New Global.clsCharts.frmVentas)
+            C(Of Button)(F, "btnMostrar").PerformClick()
+            Assert.Equal(50.0, CDbl(C(Of Label)(F, "lblAcumulado").Text))
+            F.Close()
+        Finally
+            Base.Escalar("DELETE FROM CABEZAS WHERE STATUS='P'")
+        End Try
     End Sub
 
     ' 004.5: the sales of each day, their sum and the day bars.
