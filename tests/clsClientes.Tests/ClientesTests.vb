@@ -8,7 +8,7 @@ Public Class ClientesTests
     Private ReadOnly Mensajes As New List(Of String)
 
     Public Sub New()
-        For Each Clave In {"CFDI40", "FACTURARA", "GARTEVIK", "FRESNOS"}
+        For Each Clave In {"CFDI40", "FACTURARA", "GARTEVIK", "FRESNOS", "ACUMULA"}
             BaseDePrueba.EscribeIni("Conf.ini", "DATOS", Clave, "False")
         Next
         ' The preview's PDF goes to the company's RUTAXML: a folder of this test, so no older file is met.
@@ -172,6 +172,23 @@ Public Class ClientesTests
         Assert.Equal("FERRETERIA LA LLAVE", Abierta)
         Assert.Equal("FERRETERIA LA LLAVE 2", Bd.Escalar("SELECT NOMBRE FROM CLIENTES WHERE CLAVE='C001'"))
         Assert.Equal(2, Bd.Escalar("SELECT COUNT(*) FROM CLIENTES"))
+    End Sub
+
+    ' The card's points page (ACUMULA) lists only the points this customer redeemed.
+    <Fact>
+    Public Sub Puntos_SoloLosAplicadosDelCliente()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACUMULA", "True")
+        For Each Venta In {({"1", "C001", "30"}), ({"2", "C002", "70"})}
+            Ejecuta("INSERT INTO CABEZAS (FOLIO, TIPO, FECHA, STATUS, CLIENTE, TOTAL) VALUES (" & Venta(0) & ", 'V', '" & Format(Today, "yyyyMMdd") & "', 'A', '" & Venta(1) & "', 100)",
+                    "INSERT INTO INGRESOS_EGRESOS (IMPORTE, CONCEPTO, IDVENTA) SELECT " & Venta(2) & ", 'PUNTOS', MAX(ID) FROM CABEZAS")
+        Next
+        Dim Aplicados As DataTable = Nothing
+        Contestando(False, Sub() Call New Global.clsClientes.clsClientes().EditarCliente("C001", False), "frmClientes",
+                    Sub(F)
+                        Aplicados = DirectCast(Ctl(Of DataGridView)(F, "gridAplicados").DataSource, DataTable)
+                        F.Close()
+                    End Sub)
+        Assert.Equal({30.0}, Aplicados.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r("IMPORTE"))).ToArray())
     End Sub
 
     ' 005.3: ELIMINAR deletes the selected customer once confirmed.
