@@ -239,8 +239,7 @@ Partial Public Class frmCompra
                 Ren("DESCUENTO") = Grid.Item(Grid.Columns.Item("DESCUENTO").Index, contador).Value
 
                 Ren("SUBTOTAL_ANTES_DESC") = Grid.Item(Grid.Columns.Item("SUBTOTAL").Index, contador).Value
-                ' Both subtotal columns take the same grid SUBTOTAL value.
-                Ren("SUBTOTAL_DESP_DESC") = Grid.Item(Grid.Columns.Item("SUBTOTAL").Index, contador).Value
+                Ren("SUBTOTAL_DESP_DESC") = Grid.Item(Grid.Columns.Item("SUBTOTAL").Index, contador).Value - Grid.Item(Grid.Columns.Item("DESCUENTO").Index, contador).Value
                 Ren("TOTAL") = Grid.Item(Grid.Columns.Item("TOTAL").Index, contador).Value
                 Ren("DEVOLUCIONES") = 0
 
