@@ -20,9 +20,7 @@ Partial Public Class frmCompraVidrios
 
         'Presses F2 to search an article
         If e.KeyCode = Keys.F2 Then
-            ' This checks the stored Columna, not the current cell, so it only fires when Columna
-            ' points at the code column.
-            If Me.Columna = Me.Grid.Columns("CODIGO").Index Then
+            If Me.Grid.CurrentCell.ColumnIndex = Me.Grid.Columns("CODIGO").Index Then
                 Dim codigo As String = Me.cellTextBox.Text
                 ' HelpInventario returns "" when the lookup is cancelled, so cancelling clears
                 ' what was typed.
@@ -396,7 +394,7 @@ Partial Public Class frmCompraVidrios
             If e.KeyCode = Keys.F8 Then
                 ' At least one row is always kept. After a removal the rows are renumbered and the
                 ' totals rebuilt, so the header matches the grid.
-                If Grid.Rows.Count > 1 Then
+                If Grid.Rows.Count > 1 AndAlso Not Grid.CurrentRow.IsNewRow Then
                     Grid.Rows.Remove(Grid.CurrentRow)
                     Numerar()
                     Totales()
