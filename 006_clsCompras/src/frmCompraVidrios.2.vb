@@ -247,7 +247,7 @@ Buscar:
 Calcular:
             Calculos(e.RowIndex)
             ' Fabric rows go to ALTO first, so height and width are captured before cost.
-            If TipoTela Then Columna = Grid.Columns("ALTO").Index : IniciarEdicion = True : tmrPosicionar.Enabled = True : Exit Sub
+            If TipoTela Then Renglon = e.RowIndex : Columna = Grid.Columns("ALTO").Index : IniciarEdicion = True : tmrPosicionar.Enabled = True : Exit Sub
             Renglon = e.RowIndex : Columna = Grid.Columns("COSTO").Index : IniciarEdicion = True : tmrPosicionar.Enabled = True
             Detalles = Nothing
 
@@ -260,12 +260,13 @@ Calcular:
             Renglon = e.RowIndex + 1 : Columna = Grid.Columns("CANTIDAD").Index : tmrPosicionar.Enabled = True
         ElseIf Grid.Columns(e.ColumnIndex).Name = "ALTO" Then
             Calculos(e.RowIndex)
-            Columna = Grid.Columns("ANCHO").Index : IniciarEdicion = True : tmrPosicionar.Enabled = True
+            Renglon = e.RowIndex : Columna = Grid.Columns("ANCHO").Index : IniciarEdicion = True : tmrPosicionar.Enabled = True
         ElseIf Grid.Columns(e.ColumnIndex).Name = "ANCHO" Then
             Calculos(e.RowIndex)
-            Columna = Grid.Columns("COSTO").Index : IniciarEdicion = True : tmrPosicionar.Enabled = True
+            Renglon = e.RowIndex : Columna = Grid.Columns("COSTO").Index : IniciarEdicion = True : tmrPosicionar.Enabled = True
         ElseIf Grid.Columns(e.ColumnIndex).Name = "%DESCTO" Then
             Calculos(e.RowIndex)
+            Renglon = e.RowIndex
             ' With several discounts, the chain is %DESCTO, %DESCTO2, %DESCTO3, then the next row.
             If VariosDescuentos Then
                 Columna = Grid.Columns("%DESCTO2").Index : IniciarEdicion = True : tmrPosicionar.Enabled = True : Exit Sub
@@ -274,7 +275,7 @@ Calcular:
             Renglon = e.RowIndex + 1 : Columna = Grid.Columns("CANTIDAD").Index : tmrPosicionar.Enabled = True
         ElseIf Grid.Columns(e.ColumnIndex).Name = "%DESCTO2" Then
             Calculos(e.RowIndex) : IniciarEdicion = True
-            Columna = Grid.Columns("%DESCTO3").Index : tmrPosicionar.Enabled = True
+            Renglon = e.RowIndex : Columna = Grid.Columns("%DESCTO3").Index : tmrPosicionar.Enabled = True
         ElseIf Grid.Columns(e.ColumnIndex).Name = "%DESCTO3" Then
             Calculos(e.RowIndex)
             Renglon = e.RowIndex + 1 : Columna = Grid.Columns("CANTIDAD").Index : tmrPosicionar.Enabled = True
@@ -370,7 +371,7 @@ Calcular:
             Else
                 Codigo = Grid(IndexCodigo, e.RowIndex).Value
             End If
-            If Grid(IndexCodigo, e.RowIndex).Value Is DBNull.Value Or Grid(IndexCodigo, e.RowIndex).Value Is Nothing Then
+            If Grid(IndexDescripcion, e.RowIndex).Value Is DBNull.Value Or Grid(IndexDescripcion, e.RowIndex).Value Is Nothing Then
                 Descripcion = ""
             Else
                 Descripcion = Grid(IndexDescripcion, e.RowIndex).Value
