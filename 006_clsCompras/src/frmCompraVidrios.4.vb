@@ -23,6 +23,7 @@ Partial Public Class frmCompraVidrios
             ' Single quotes in the code are doubled so the code stays inside the SQL string
             ' literal; an unescaped quote would end it early.
             DtProveedor = con2.LeerSQL("SELECT NOMBRE, DIAS_CREDITO, DESCTO_BASE FROM PROVEEDORES WHERE CLAVE='" & Replace(txtProveedor.Texto, "'", "''") & "'", Conn)
+            Conn.Close()
             If DtProveedor.Rows.Count = 0 Then
                 MsgBox("El Proveedor con la clave " & txtProveedor.Texto & " no se encontró.", MsgBoxStyle.Information)
                 ErrorProvider1.SetError(txtProveedor, "El Proveedor con la clave " & txtProveedor.Texto & " no se encontró.")
