@@ -321,6 +321,7 @@ siguiente:
                 Mensaje.Mensaje("Error al registrar el documento." & vbCrLf + ex.Message, "", True, False, True)
                 Exit Sub
             Catch ex2 As Exception
+                Cnn.Close()
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
                 Mensaje.Mensaje("Error al registrar el documento." & vbCrLf + ex.Message, "", True, False, True)
