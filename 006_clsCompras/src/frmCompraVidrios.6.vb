@@ -171,7 +171,7 @@ Partial Public Class frmCompraVidrios
     Private Sub btnImportar_Click(sender As Object, e As EventArgs) Handles btnImportar.Click
         Dim Dlg_Abrir As New OpenFileDialog
         Dlg_Abrir.Filter = "Archivos Modelo (*.modcv)|*.modcv"
-        Dlg_Abrir.CheckFileExists = False
+        Dlg_Abrir.CheckFileExists = True
         Dlg_Abrir.Title = "Selección del archivo a importar"
         Dlg_Abrir.ShowDialog()
         If Dlg_Abrir.FileName = "" Then Exit Sub
