@@ -38,10 +38,9 @@ Partial Public Class frmCompra
         Select Case Grid.Columns(e.ColumnIndex).Name
             Case "CANTIDAD"
                 Try
-                    ' A zero quantity sends the cursor back to the same cell. An empty or
-                    ' non-numeric value makes CDbl throw, and the Catch below lets it fall through
-                    ' to the next check.
-                    If CDbl(Grid.Item(e.ColumnIndex, e.RowIndex).Value) = 0 Then
+                    ' A zero quantity sends the cursor back to the same cell. A non-numeric value
+                    ' skips this check and goes on to the code check below.
+                    If (Grid.Item(e.ColumnIndex, e.RowIndex).Value Is Nothing OrElse IsNumeric(Grid.Item(e.ColumnIndex, e.RowIndex).Value)) AndAlso CDbl(Grid.Item(e.ColumnIndex, e.RowIndex).Value) = 0 Then
                         Mensaje.Mensaje("La cantidad no puede ser 0.", "", True, False, True)
                         Renglon = e.RowIndex
                         Columna = e.ColumnIndex
