@@ -29,6 +29,7 @@ Partial Public Class frmCompra
         ' grid setup and no document types.
         If Not clsCnx.Conexion(CnSQL) Then
         Else
+            Try
             'Se obtienen las bodegas para seleccionar
             Dim Bodegas As New DataTable
             Dim BodRow As DataRow
@@ -218,7 +219,9 @@ Partial Public Class frmCompra
 
 
             End If
-            CnSQL.Close()
+            Finally
+                CnSQL.Close()
+            End Try
         End If
     End Sub
 
