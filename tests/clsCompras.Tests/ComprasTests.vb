@@ -245,6 +245,39 @@ Public Class ComprasTests
         Assert.Equal(6.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM DETALLE_TALLAS_COLORES WHERE CODIGO = 'C1' AND TALLA = 'CH' AND COLOR = 'ROJO'")))
     End Sub
 
+    ''' <summary>Captures and saves from P1 one line of 2 × T1 at 20 with a 10% line discount; returns the saved line's
+    ''' subtotal after the discount.</summary>
+    Private Function SubtotalConDescuento() As Double
+        Using F = NuevaCompra()
+            Ctl(Of UserControl1)(F, "txtProveedor").Texto = "P1"
+            Llama(F, "DatosProveedor")
+            Ctl(Of DataGridView)(F, "Grid").Rows.Insert(0, 1)
+            Escribe(F, "CODIGO", 0, "T1")
+            Escribe(F, "CANTIDAD", 0, 2)
+            Escribe(F, "COSTO", 0, 20)
+            Escribe(F, "%DESCTO", 0, 10)
+            Contestando(False, Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
+        End Using
+        Return CDbl(Base.Escalar("SELECT SUBTOTAL_DESP_DESC FROM COMPRAS_PART WHERE IDDOCTO = (SELECT MAX(ID) FROM COMPRAS_CAB)"))
+    End Function
+
+    ' 006.2: a line's discount is taken off the subtotal the line is saved with (the purchases ledger's base).
+    <Fact>
+    Public Sub CompraConDescuento_GuardaElSubtotalDespuesDelDescuento()
+        Assert.Equal(36.0, SubtotalConDescuento(), 2)
+    End Sub
+
+    ' 006.3: the glass-trade screen saves the line's subtotal after its discount the same way.
+    <Fact>
+    Public Sub CompraVidriosConDescuento_GuardaElSubtotalDespuesDelDescuento()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "True")
+        Try
+            Assert.Equal(36.0, SubtotalConDescuento(), 2)
+        Finally
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "False")
+        End Try
+    End Sub
+
     ' 006.11: the layout chosen for purchases is kept in Formatos.ini for the next print.
     <Fact>
     Public Sub Ruta_GuardaElFormatoDeCompras()
