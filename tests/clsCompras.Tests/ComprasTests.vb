@@ -278,6 +278,35 @@ Public Class ComprasTests
         End Try
     End Sub
 
+    ''' <summary>Presses F8 on the grid's empty new row of a purchase with one line; returns the rows left.</summary>
+    Private Shared Function F8EnRenglonNuevo() As Integer
+        Using F = NuevaCompra()
+            Dim G = Ctl(Of DataGridView)(F, "Grid")
+            G.Rows.Insert(0, 1)
+            Escribe(F, "CODIGO", 0, "T1")
+            G.CurrentCell = G.Item("CODIGO", G.NewRowIndex)
+            Llama(F, "Grid_KeyDown", G, New KeyEventArgs(Keys.F8))
+            Return G.Rows.Count
+        End Using
+    End Function
+
+    ' 006.2: F8 on the empty new row removes nothing and the capture goes on.
+    <Fact>
+    Public Sub F8EnElRenglonNuevo_NoBorraNada()
+        Assert.Equal(2, F8EnRenglonNuevo())
+    End Sub
+
+    ' 006.3: the same on the glass-trade screen.
+    <Fact>
+    Public Sub F8EnElRenglonNuevoDeVidrios_NoBorraNada()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "True")
+        Try
+            Assert.Equal(2, F8EnRenglonNuevo())
+        Finally
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "False")
+        End Try
+    End Sub
+
     ' 006.11: the layout chosen for purchases is kept in Formatos.ini for the next print.
     <Fact>
     Public Sub Ruta_GuardaElFormatoDeCompras()
