@@ -307,6 +307,20 @@ Public Class ComprasTests
         End Try
     End Sub
 
+    ' 006.2: a new purchase is dated today whatever the culture's date order (the invariant culture reads
+    ' month first).
+    <Fact>
+    Public Sub DameFecha_EsHoyEnCualquierCultura()
+        Dim Antes = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        Try
+            Dim Modulo = GetType(Global.clsCompras.clsCompras).Assembly.GetType("clsCompras.modCompras")
+            Assert.Equal(Date.Today, CDate(Modulo.GetMethod("DameFecha").Invoke(Nothing, Nothing)))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Antes
+        End Try
+    End Sub
+
     ' 006.11: the layout chosen for purchases is kept in Formatos.ini for the next print.
     <Fact>
     Public Sub Ruta_GuardaElFormatoDeCompras()
