@@ -321,6 +321,23 @@ Public Class ComprasTests
         End Try
     End Sub
 
+    ' 006.1: the list's Excel writes the purchases shown to a book.
+    <Fact>
+    Public Sub ListadoCompras_ExportaLasComprasAExcel()
+        Using F = Compra(False, "T1", 1, 20)
+        End Using
+        Dim Carpeta = IO.Path.Combine(IO.Path.GetTempPath(), "lis" & Guid.NewGuid().ToString("N").Substring(0, 6))
+        IO.Directory.CreateDirectory(Carpeta)
+        Environment.SetEnvironmentVariable("EXCEL_STANDIN_DIR", Carpeta)
+        Using L = Abre(Sub() Call New Global.clsCompras.clsCompras With {.TDocto = Global.clsCompras.clsCompras.tipoDocumento.Compras}.VerCompras())
+            Ctl(Of Button)(L, "btnMostrar").PerformClick()
+            Llama(L, "ExportaExcel")
+        End Using
+        Using Wb As New ClosedXML.Excel.XLWorkbook(IO.Directory.GetFiles(Carpeta, "*.xlsx").Single())
+            Assert.Equal(CInt(Base.Escalar("SELECT COUNT(*) FROM COMPRAS_CAB")), Wb.Worksheet(1).RowsUsed().Count() - 1)
+        End Using
+    End Sub
+
     ' 006.11: the layout chosen for purchases is kept in Formatos.ini for the next print.
     <Fact>
     Public Sub Ruta_GuardaElFormatoDeCompras()
