@@ -245,6 +245,7 @@ Partial Public Class frmDevCompra
             If txtCantidad.Texto = "0" Then
                 Mensaje.Mensaje("La cantidad no puede ser 0", "", True, False, True)
                 txtCantidad.Enfoca()
+                Exit Sub
             End If
             Meter(txtCodigo.Texto, lblDescripcion.Text, UMEDIDA, txtCantidad.Valor, txtCosto.Valor, txtIEPSP.Valor, txtIVAP.Valor, txtDescuentoGeneral.Valor)
         Else
@@ -275,6 +276,7 @@ Partial Public Class frmDevCompra
             Cmd.Parameters.AddWithValue("@CLAVE", txtProveedor.Texto)
             Dim DA As New SqlClient.SqlDataAdapter(Cmd)
             DA.Fill(RS)
+            cnn.Close()
             If RS.Rows.Count = 0 Then
                 ' A missing supplier shows both a message box and an error mark on the field.
                 MsgBox("El Proveedor con la clave " & txtProveedor.Texto & " no se encontró.", MsgBoxStyle.Information)
@@ -297,6 +299,7 @@ Partial Public Class frmDevCompra
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
     End Sub
