@@ -78,7 +78,7 @@ Partial Public Class frmOrdenCompra
             CancelButton = btnCerrar
 
             btnAceptar.Enabled = False
-            btnImprimir.Enabled = True
+            btnImprimir.Enabled = Acceso.Acceso(1402, False)
             btnNuevo.Visible = False
             txtDescuentoGeneral.Enabled = False
             btnProveedor.Enabled = True
