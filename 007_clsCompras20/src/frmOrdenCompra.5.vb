@@ -275,12 +275,12 @@ Partial Public Class frmOrdenCompra
             ' column are cancelled.
             Select Case Grid.Columns.Item(e.ColumnIndex).Name
                 Case "CANTIDAD", "PRECIO", "%DESCTO"
+                    CantidadOriginal = Grid("CANTIDAD", e.RowIndex).Value
 
                 Case Else
                     e.Cancel = True
 
 
-                    CantidadOriginal = Grid("CANTIDAD", e.RowIndex).Value
             End Select
         Catch ex As Exception
 
@@ -395,9 +395,6 @@ Partial Public Class frmOrdenCompra
 
 
         Dim Renglon As Integer = Grid.Rows.Count - 1
-        If tabla.Rows.Count > 0 Then
-            Grid.Rows.Add(tabla.Rows.Count)
-        End If
 
         c3 = ""
 
@@ -415,7 +412,7 @@ Partial Public Class frmOrdenCompra
             c9 = tabla.Rows(f).Item("UMED")
 
 
-            Meter(c1, c3, c9, c2, c4, c6, c8, c7)
+            Meter(c1, c3, c9, c2, c4, c8, c6, c7)
 
             Renglon = Renglon + 1
         Next
