@@ -438,6 +438,7 @@ Partial Public Class frmDevCompra
             Dim conn As New clsConexiones.clsConexiones
             Dim con As New SqlClient.SqlConnection
             If Not conn.Conexion(con) Then
+                Me.Cursor = Cursors.Default
                 Exit Sub
             End If
             '-------------------ARMA EL DATASET PARA EL REPORTE-----------
@@ -447,17 +448,24 @@ Partial Public Class frmDevCompra
             ' are placed in the SQL text.
             Dim strFolioSQL As String = Val(txtFolio.Texto)
             Dim strSerieSQL As String = Replace(txtSerie.Texto, "'", "''")
+            Dim strDoctoSQL As String = Replace(CStr(Concepto), "'", "''")
             strSQL = "SELECT     dbo.DEVOLUCIONESCMPA_CAB.*, dbo.PROVEEDORES.*  " & _
                      "FROM dbo.DEVOLUCIONESCMPA_CAB INNER JOIN  " & _
                      "dbo.PROVEEDORES ON dbo.DEVOLUCIONESCMPA_CAB.PROVEEDOR = dbo.PROVEEDORES.CLAVE  " & _
                      "WHERE dbo.DEVOLUCIONESCMPA_CAB.FOLIO = " & strFolioSQL & _
-                     " AND dbo.DEVOLUCIONESCMPA_CAB.SERIE = '" & strSerieSQL & "'"
+                     " AND dbo.DEVOLUCIONESCMPA_CAB.SERIE = '" & strSerieSQL & "'" & _
+                     " AND dbo.DEVOLUCIONESCMPA_CAB.DOCUMENTO = '" & strDoctoSQL & "'"
             Dim dt As DataTable
             dt = New DataTable
-            ' The document ID is looked up by folio and series, and the first row returned is
-            ' used.
+            ' The document ID is looked up by folio, series and document.
+            Try
             dt = conn.LeerSQL("SELECT ID FROM DEVOLUCIONESCMPA_CAB WHERE FOLIO = " & strFolioSQL &
-                  " AND SERIE = '" & strSerieSQL & "'", con)
+                  " AND SERIE = '" & strSerieSQL & "' AND DOCUMENTO = '" & strDoctoSQL & "'", con)
+            If dt.Rows.Count = 0 Then
+                Me.Cursor = Cursors.Default
+                Mensaje.Mensaje("No se encontró el documento.", "", True, False, True)
+                Exit Sub
+            End If
             Dim tbDocto = dt.Rows(0)
             ID = tbDocto("ID")
             dt = Nothing
@@ -475,7 +483,9 @@ Partial Public Class frmDevCompra
             objDataSet.Tables(1).TableName = "PARTIDAS"
             '-------------Fin Dataset----------------
             '-----------Manda el archivo XML del reporte
-            con.Close()
+            Finally
+                con.Close()
+            End Try
             'Graba archivo para hacer Merge y choicepoint
             Dim xmlPath As String
             xmlPath = AppPath()
