@@ -81,6 +81,7 @@ Partial Public Class frmCompra
             If Not cnn.Conexion(cn) Then
                 Exit Sub
             End If
+            Try
 
             d = cnn.LeerSQL("Select * from COMPRAS_CAB where Serie='" & Replace(Serie, "'", "''") & "' and folio=" & (Folio), cn)
             dr = d(0)
@@ -149,7 +150,9 @@ Partial Public Class frmCompra
                             "  dbo.COMPRAS_PART.TOTAL FROM         dbo.COMPRAS_PART INNER JOIN " & _
                             " dbo.INVENTARIO ON dbo.COMPRAS_PART.CODIGO = dbo.INVENTARIO.CODIGO " & _
                             " WHERE(dbo.COMPRAS_PART.IDDOCTO = " & ID & ")", cn)
-            cn.Close()
+            Finally
+                cn.Close()
+            End Try
 
             With Grid
                 .DataSource = d
