@@ -50,6 +50,7 @@ Partial Public Class frmDevCompra
             Dim Conexion As New clsConexiones.clsConexiones
             Dim Cnn As New SqlClient.SqlConnection
             If Conexion.Conexion(Cnn) = False Then Exit Sub
+            Try
             Dim Tabla As DataTable
             Dim TablaDetalle As DataTable
             Tabla = Conexion.LeerSQL("Select * from DEVOLUCIONESCMPA_CAB where Serie='" & Replace(Serie, "'", "''") & "' and folio=" & Folio, Cnn)
@@ -132,6 +133,9 @@ Partial Public Class frmDevCompra
             txtArticulos.Texto = CantidadTotal
             Grid.RowsDefaultCellStyle.BackColor = Color.White
             Grid.AlternatingRowsDefaultCellStyle.BackColor = ConvertToRbg("#D5C8EB")
+            Finally
+                Cnn.Close()
+            End Try
         End If
 
 
