@@ -7,6 +7,7 @@ Public Class Compras20Tests
     Private ReadOnly Base As BaseDePrueba
     Private ReadOnly Mensajes As New List(Of String)
     Private ACredito As Boolean
+    Private Proveedor As String = "P1"
     Private Const Privado As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
     Public Sub New(ByVal Base As BaseDePrueba)
@@ -19,6 +20,8 @@ Public Class Compras20Tests
             Base.Escalar("INSERT INTO PROVEEDORES (CLAVE, NOMBRE, DIAS_CREDITO, DESCTO_BASE) VALUES ('P1', 'ACEROS DEL NORTE', 30, 0)")
             Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, EXISTENCIA, ULT_COSTO, COSTO_PROM, P_IVA, P_IEPS, TIPO) VALUES ('T1', 'TORNILLO', 'PZA', 10, 11.6, 10, 16, 0, 'P')")
             Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, EXISTENCIA, ULT_COSTO, COSTO_PROM, P_IVA, P_IEPS, TIPO) VALUES ('T2', 'TUERCA', 'PZA', 0, 0, 0, 16, 0, 'P')")
+            Base.Escalar("INSERT INTO PROVEEDORES (CLAVE, NOMBRE, DIAS_CREDITO, DESCTO_BASE) VALUES ('P2', 'FIERROS DEL SUR', 0, 0)")
+            Base.Escalar("INSERT INTO PROVEEDORES (CLAVE, NOMBRE, DIAS_CREDITO, DESCTO_BASE) VALUES ('P3', 'PINTURAS DEL CENTRO', 0, 10)")
         End If
     End Sub
 
@@ -48,7 +51,7 @@ Public Class Compras20Tests
                                            ElseIf F.Name = "frmImprimir" Then
                                                Ctl(Of RadioButton)(F, "radMini").Checked = True
                                                Ctl(Of Button)(F, "btnAceptar").PerformClick()
-                                           ElseIf F.Name = "frmReferenciasDevsCompra" Then
+                                           ElseIf F.Name = "frmReferenciasDevsCompra" OrElse F.Name = "frmReferenciasCompras" Then
                                                Ctl(Of Button)(F, "btnAceptar").PerformClick()
                                            ElseIf Now > Limite AndAlso F.Modal Then
                                                F.Close()
@@ -60,9 +63,10 @@ Public Class Compras20Tests
         End Using
     End Sub
 
-    ''' <summary>Supplier P1 and the lines (code, quantity, cost) typed as the capture boxes take them.</summary>
+    ''' <summary>The supplier (P1 unless a test sets Proveedor) and the lines (code, quantity, cost) typed as the
+    ''' capture boxes take them.</summary>
     Private Sub Captura(ByVal F As Form, ParamArray Lineas() As Object)
-        Ctl(Of UserControl1)(F, "txtProveedor").Texto = "P1"
+        Ctl(Of UserControl1)(F, "txtProveedor").Texto = Proveedor
         Llama(F, "DatosProveedor")
         For i As Integer = 0 To Lineas.Length - 1 Step 3
             Ctl(Of UserControl1)(F, "txtCodigo").Texto = Lineas(i)
@@ -159,6 +163,73 @@ Public Class Compras20Tests
             Assert.Contains("TORNILLO", Texto)
             Assert.Contains("TUERCA", Texto)
         End Using
+    End Sub
+
+    ' 007.1 with the line discount box shown: the line keeps the product's VAT as VAT, not as IEPS.
+    <Fact>
+    Public Sub CompraConDescuentoPorPartida_GuardaElIVAComoIVA()
+        Using F As New Global.clsCompras20.frmCompra
+            F.Show()
+            Ctl(Of CheckBox)(F, "chkDescuento").Checked = True
+            Captura(F, "T1", 2, 20)
+            Ctl(Of UserControl1)(F, "txtReferencia").Texto = "FAC-90"
+            Contestando(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
+        End Using
+        Dim Id = Base.Escalar("SELECT MAX(ID) FROM COMPRAS_CAB")
+        Assert.Equal(16.0, CDbl(Base.Escalar("SELECT IVA_PORC FROM COMPRAS_PART WHERE IDDOCTO = " & Id)))
+        Assert.Equal(0.0, CDbl(Base.Escalar("SELECT IEPS_PORC FROM COMPRAS_PART WHERE IDDOCTO = " & Id)))
+    End Sub
+
+    ' 007.1 from a purchase order: the order's line comes in with its VAT as VAT and the purchase saves it so.
+    <Fact>
+    Public Sub CompraDesdeOrden_GuardaElIVAComoIVA()
+        Base.Escalar("INSERT INTO ORDENES_CAB (DOCUMENTO, SERIE, FOLIO, PROVEEDOR, FECHA, STATUS, TOTAL) VALUES ('OC', '', 900, 'P2', '2026-01-05', 'A', 46.4)")
+        Base.Escalar("INSERT INTO ORDENES_PART (IDDOCTO, NUM_PARTIDA, CODIGO, CANTIDAD, COSTO, IVA_PORC, IEPS_PORC, DESCUENTO_PORC, ENLAZADOS) VALUES (" & Base.Escalar("SELECT MAX(ID) FROM ORDENES_CAB") & ", 1, 'T1', 4, 10, 16, 0, 0, 0)")
+        Proveedor = "P2"
+        Using F As New Global.clsCompras20.frmCompra
+            F.Show()
+            Captura(F)
+            Contestando(Sub() Llama(F, "txtDoctoReferencia_btnClick"))
+            Ctl(Of UserControl1)(F, "txtReferencia").Texto = "FAC-91"
+            Contestando(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
+        End Using
+        Dim Id = Base.Escalar("SELECT MAX(ID) FROM COMPRAS_CAB")
+        Assert.Equal(16.0, CDbl(Base.Escalar("SELECT IVA_PORC FROM COMPRAS_PART WHERE IDDOCTO = " & Id)))
+        Assert.Equal(Math.Round(4 * 10 * 0.16, 2), Math.Round(CDbl(Base.Escalar("SELECT IVA FROM COMPRAS_CAB WHERE ID = " & Id)), 2))
+    End Sub
+
+    ' 007.2: a return of more than was bought on its last line is refused and nothing is written.
+    <Fact>
+    Public Sub Devolucion_MayorALaCompraEnLaUltimaPartida_NoSeGuarda()
+        Using C = Compra("T1", 4, 10, "T2", 2, 5)
+        End Using
+        Dim Devs = CInt(Base.Escalar("SELECT COUNT(*) FROM DEVOLUCIONESCMPA_CAB"))
+        Using F As New Global.clsCompras20.frmDevCompra
+            F.Show()
+            Ctl(Of UserControl1)(F, "txtProveedor").Texto = "P1"
+            Llama(F, "DatosProveedor")
+            Contestando(Sub() Llama(F, "txtDoctoReferencia_btnClick"))
+            Dim G = Ctl(Of DataGridView)(F, "Grid")
+            Dim U = G.Rows.Count - 1
+            G.Item("DEVOLUCION", U).Value = Val(G.Item("CANTIDAD", U).Value) + 1
+            Llama(F, "Grid_CellEndEdit", G, New DataGridViewCellEventArgs(G.Columns("DEVOLUCION").Index, U))
+            Contestando(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
+        End Using
+        Assert.Contains("La devolución no puede ser mayor que la cantidad de la compra.", Mensajes)
+        Assert.Equal(Devs, CInt(Base.Escalar("SELECT COUNT(*) FROM DEVOLUCIONESCMPA_CAB")))
+    End Sub
+
+    ' 007.3 for a supplier with a base discount: each order line is saved with its subtotal after the discount.
+    <Fact>
+    Public Sub OrdenConDescuento_GuardaElSubtotalDespuesDelDescuento()
+        Proveedor = "P3"
+        Using F As New Global.clsCompras20.frmOrdenCompra
+            F.Show()
+            Captura(F, "T1", 5, 20)
+            Contestando(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
+        End Using
+        Dim Id = Base.Escalar("SELECT MAX(ID) FROM ORDENES_CAB")
+        Assert.Equal(90.0, CDbl(Base.Escalar("SELECT SUBTOTAL_DESP_DESC FROM ORDENES_PART WHERE IDDOCTO = " & Id)))
     End Sub
 
     ' A purchase order without a supplier is refused before anything is written.
