@@ -417,8 +417,8 @@ Public Class frmListadoFacturas
         If cbxPaginas.Text = "1" Then
             fin = VistaDefault - 1
         Else
-            ini = (Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault - 1
-            fin = ini + VistaDefault
+            ini = (Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault
+            fin = ini + VistaDefault - 1
         End If
 
         ' When fin exceeds the row count, it becomes the last row index. For 250 rows, page 3 ends

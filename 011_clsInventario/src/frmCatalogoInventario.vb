@@ -524,8 +524,8 @@ Public Class frmCatalogoInventario
         If cbxPaginas.Text = "1" Then
             fin = VistaDefault - 1
         Else
-            ini = (Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault - 1
-            fin = ini + VistaDefault
+            ini = (Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault
+            fin = ini + VistaDefault - 1
         End If
         If fin > dt.Rows.Count Then
             fin = dt.Rows.Count - 1

@@ -359,10 +359,10 @@ Public Class frmListadoIngresos
         If cbxPaginas.Text = "1" Then
             fin = VistaDefault - 1
         Else
-            ' Worked example with 100 rows per page: page 2 gives ini = 99 and fin = 199, and page
-            ' 3 gives ini = 199 and fin = 299.
-            ini = (Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault - 1
-            fin = ini + VistaDefault
+            ' Worked example with 100 rows per page: page 2 gives ini = 100 and fin = 199, and page
+            ' 3 gives ini = 200 and fin = 299.
+            ini = (Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault
+            fin = ini + VistaDefault - 1
         End If
 
         ' With 250 rows, page 3 would end at 299, so fin is clamped to 249, the last row index.

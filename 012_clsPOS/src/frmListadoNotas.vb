@@ -186,10 +186,10 @@ Public Class frmListadoNotas
         If cbxPaginas.Text = "1" Then
             fin = VistaDefault - 1
         Else
-            ' Page n starts one row before (n-1)*VistaDefault. With 100 per page, page 3 gives ini
-            ' 199 and fin 299.
-            ini = ((Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault) - 1
-            fin = ini + VistaDefault
+            ' Page n starts at (n-1)*VistaDefault. With 100 per page, page 3 gives ini
+            ' 200 and fin 299.
+            ini = ((Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault)
+            fin = ini + VistaDefault - 1
         End If
 
         ' fin is clamped only when it is past Count; with 250 rows the last page of 100 gives fin

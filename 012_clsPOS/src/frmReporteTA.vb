@@ -289,10 +289,10 @@ Public Class frmReporteTA
         If cbxPaginas.Text = "1" Then
             fin = VistaDefault - 1
         Else
-            ' For page n the bounds are (n-1)*VistaDefault-1 through that plus VistaDefault. Page
-            ' 2 at 100 per page gives ini 99 and fin 199.
-            ini = (System.Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault - 1
-            fin = ini + VistaDefault
+            ' For page n the bounds are (n-1)*VistaDefault through that plus VistaDefault-1. Page
+            ' 2 at 100 per page gives ini 100 and fin 199.
+            ini = (System.Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault
+            fin = ini + VistaDefault - 1
         End If
 
         ' fin is clamped to the last row index when the last page is short.

@@ -180,9 +180,9 @@ Public Class frmListadoAlmacen
             fin = VistaDefault - 1
         Else
             ' Worked numbers with 100 per page: page 1 gives ini=0, fin=99, and page 3 gives
-            ' ini=199, fin=299. Both values go to PaginarDGV as they are.
-            ini = (Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault - 1
-            fin = ini + VistaDefault
+            ' ini=200, fin=299. Both values go to PaginarDGV as they are.
+            ini = (Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault
+            fin = ini + VistaDefault - 1
         End If
 
         ' fin is pulled back to the last row index only when it goes past Rows.Count.

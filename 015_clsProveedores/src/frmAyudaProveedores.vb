@@ -24,10 +24,10 @@ Public Class frmAyudaProveedores
         If cbxPaginas.Text = "1" Then
             fin = VistaDefault - 1
         Else
-            ' Page N starts from (N - 1) * VistaDefault - 1. For page 2 at 100 per page, ini = 99
+            ' Page N starts from (N - 1) * VistaDefault. For page 2 at 100 per page, ini = 100
             ' and fin = 199.
-            ini = ((Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault) - 1
-            fin = ini + VistaDefault
+            ini = ((Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault)
+            fin = ini + VistaDefault - 1
         End If
         ' Keeps fin within the rows that were loaded.
         If fin > dt.Rows.Count Then

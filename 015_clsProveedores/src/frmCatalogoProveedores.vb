@@ -320,10 +320,10 @@ Public Class frmCatalogoProveedores
         If cbxPaginas.Text = "1" Then
             fin = VistaDefault - 1
         Else
-            ' For pages after the first with 100 rows per page: page 2 gives ini = 99, fin = 199.
-            ' For page 3 of 250 rows, ini = 199, and fin = 299 is cut to 249 below.
-            ini = (Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault - 1
-            fin = ini + VistaDefault
+            ' For pages after the first with 100 rows per page: page 2 gives ini = 100, fin = 199.
+            ' For page 3 of 250 rows, ini = 200, and fin = 299 is cut to 249 below.
+            ini = (Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault
+            fin = ini + VistaDefault - 1
         End If
         ' fin is only clamped when it is strictly greater than the row count.
         If fin > dt.Rows.Count Then

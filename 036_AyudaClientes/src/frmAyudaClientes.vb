@@ -19,10 +19,10 @@ Public Class frmAyudaClientes
         If (cbxPaginas.Text = "1") Then
             fin = (VistaDefault - 1)
         Else
-            ' With 100 rows per page, page 2 gives ini 99 and fin 199, and page 3 gives ini 199
+            ' With 100 rows per page, page 2 gives ini 100 and fin 199, and page 3 gives ini 200
             ' and fin 299.
-            ini = (Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault - 1
-            fin = ini + VistaDefault
+            ini = (Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault
+            fin = ini + VistaDefault - 1
         End If
         ' The bound is cut back to the last row index only when fin is greater than the row count.
         If (fin > dt.Rows.Count) Then
