@@ -36,6 +36,7 @@ Partial Public Class frmTimbrado40
         Dim da As New SqlDataAdapter(cmd)
         da.Fill(rs)
 
+        If rs.Rows.Count = 0 Then sqlCon.Close()
         Dim dr As DataRow = rs.Rows(0)
         Dim Fecha As Date
 
