@@ -32,9 +32,15 @@ Partial Public Class frmTimbrado40
         If xmlTimbrado.Trim.Length = 0 Then Exit Function
 
         Dim wsTimbra As WSForcogsaService = New WSForcogsaService
-        Dim resp As wsAutenticarResponse = wsTimbra.Autenticar(USUARIOWS, CONTRASEÑAWS)
-        ' Authentication runs on every stamp, and its token is passed straight to Timbrar.
-        Dim timbr As wsTimbradoResponse = wsTimbra.Timbrar(xmlTimbrado, resp.token)
+        Dim timbr As wsTimbradoResponse
+        Try
+            Dim resp As wsAutenticarResponse = wsTimbra.Autenticar(USUARIOWS, CONTRASEÑAWS)
+            ' Authentication runs on every stamp, and its token is passed straight to Timbrar.
+            timbr = wsTimbra.Timbrar(xmlTimbrado, resp.token)
+        Catch ex As Exception
+            txtMensaje.Text = ex.Message
+            Exit Function
+        End Try
 
 
         Console.Write(timbr.cfdi)
@@ -591,7 +597,7 @@ Partial Public Class frmTimbrado40
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         MsgBox("RFC: " + RFC + vbCrLf + "RUTA CER: " + rutaCertificado + vbCrLf + _
-               "RUTAKEY: " + rutaKey + "RUTAXML: " + RutaXML + "USER: " + USUARIOWS + "PASS: " + CONTRASEÑAWS)
+               "RUTAKEY: " + rutaKey + "RUTAXML: " + RutaXML + "USER: " + USUARIOWS + "PASS: ********")
     End Sub
 
     Private Sub txtUUIDRelacion_btnClick() Handles txtUUIDRelacion.btnClick
