@@ -120,7 +120,7 @@ Partial Public Class frmTimbrado40
             Dim Conexion As SqlConnection = New SqlConnection
             ' When the connection fails, the rest of the load is skipped, including the grid and
             ' totals.
-            If cnn.Conexion(Conexion) = False Then Me.Cursor = Cursors.Default : Exit Sub
+            If cnn.Conexion(Conexion) = False Then Me.Cursor = Cursors.Default : varFacturaPeriodo = False : Exit Sub
 
             Dim DtClientes As DataTable = cnn.Leer("Clientes", "Clave", Cliente, Conexion, "", "", "", "", "")
             Dim FACTURARA As Boolean = ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "FACTURARA", False)
@@ -302,7 +302,7 @@ Partial Public Class frmTimbrado40
 
                     subTotalPartida = Trunca(subDTotal * gridPartidas.Item(gridPartidas.Columns("CANTIDAD").Index, registro).Value, 4)
 
-                    Dim descuentoSinIVA As Double = Trunca(gridPartidas.Item(gridPartidas.Columns("DESCTO").Index, registro).Value / 1.16, 4)
+                    Dim descuentoSinIVA As Double = Trunca(gridPartidas.Item(gridPartidas.Columns("DESCTO").Index, registro).Value / (1 + (gridPartidas.Item(gridPartidas.Columns("%IVA").Index, registro).Value / 100)), 4)
 
                     ' subDTotal is overwritten here with the discounted unit price, so from this
                     ' point on it no longer holds the price before discount.
@@ -318,8 +318,8 @@ Partial Public Class frmTimbrado40
 
 
                     descuentoPartida = Trunca(descuentoPartida, 4)
-                    ' DESCTO is replaced by the amount divided by 1.16, so the grid shows the
-                    ' reduced figure and not the captured one.
+                    ' DESCTO is replaced by the amount without the line's VAT, so the grid shows
+                    ' the reduced figure and not the captured one.
                     gridPartidas.Item(gridPartidas.Columns("DESCTO").Index, registro).Value = descuentoSinIVA
 
                 Else
