@@ -22,7 +22,7 @@ Partial Public Class frmTimbrado33Vidrios
 
         ' Both keys are copied only when both are non-null; otherwise both stay "", which the grid
         ' treats as missing.
-        If DT(0)(0) IsNot DBNull.Value And DT(0)(1) IsNot DBNull.Value Then
+        If DT.Rows.Count > 0 AndAlso (DT(0)(0) IsNot DBNull.Value And DT(0)(1) IsNot DBNull.Value) Then
             Complemento.CLAVEPRODSERV = DT(0)(0)
             Complemento.CLAVEUNIDAD = DT(0)(1)
         End If
