@@ -176,8 +176,14 @@ Partial Public Class frmTimbradoPeriodo33
         Dim xmlTemp As String = GetXmlString(Temp)
         If xmlTemp.Trim.Length = 0 Then Return False
         Dim fac As New WSForcogsaService
-        Dim auth As wsAutenticarResponse = fac.Autenticar(USUARIOWS, CONTRASEÑAWS)
-        Dim logResp As wsTimbradoResponse = fac.Timbrar(xmlTemp, auth.token)
+        Dim logResp As wsTimbradoResponse
+        Try
+            Dim auth As wsAutenticarResponse = fac.Autenticar(USUARIOWS, CONTRASEÑAWS)
+            logResp = fac.Timbrar(xmlTemp, auth.token)
+        Catch ex As Exception
+            txtArea.Text = ex.Message
+            Return False
+        End Try
         If logResp.cfdi Is Nothing OrElse logResp.cfdi.Trim.Length = 0 Then
             txtArea.Text = logResp.mensaje
             MsgBox(logResp.mensaje)
