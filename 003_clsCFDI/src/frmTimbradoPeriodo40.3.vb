@@ -452,6 +452,7 @@ Partial Public Class frmTimbradoPeriodo40
 
         Dim Reportes As ReportesImpresiones.clsReportesImpresiones
         Dim Ruta, Sql As String
+        Try
 
         Dim Ds As DataSet
         Dim Adp As SqlDataAdapter
@@ -509,10 +510,12 @@ Partial Public Class frmTimbradoPeriodo40
         ' back.
         Ds.WriteXml(Ruta, XmlWriteMode.WriteSchema)
 
+        Finally
         Cursor = Cursors.Default
 
         '30/03/2010 01:08 pm
         Conn.Close()
+        End Try
 
         Dim Procs As New clsProcedures.clsProcedures
         Dim Email As String
@@ -575,7 +578,7 @@ Partial Public Class frmTimbradoPeriodo40
             vbCrLf & "RUTAKEY: " & .rutaKey & _
             "RUTAXML: " & RutaXML & _
             "USER: " & USUARIOWS & _
-            "PASS: " & CONTRASEÑAWS
+            "PASS: ********"
 
             MsgBox(Cadena)
 
