@@ -1,0 +1,64 @@
+Imports System.IO
+Imports System.Xml.Linq
+Imports Xunit
+
+''' <summary>frmTimbrado40 (CFDI 4.0, clsTimbrado.Mostrar) on lines and answers the stamping screen must take.</summary>
+<Collection("PAC")>
+Public Class Timbrado40Tests
+    Private ReadOnly E As Empresa
+    Private Shared ReadOnly Cfdi As XNamespace = "http://www.sat.gob.mx/cfd/4"
+
+    Public Sub New(ByVal E As Empresa)
+        Me.E = E
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CFDI40", "True")
+    End Sub
+
+    ''' <summary>The invoice of serie HV with the one line given (CODIGO, PRECIONETO, %IVA, DESCTO).</summary>
+    Public Shared Function Factura(ByVal Folio As String, ByVal Codigo As String, ByVal Precio As Double, ByVal Iva As Double, ByVal Descuento As Double) As clsCFDI.clsTimbrado
+        Dim T = TimbradoTests.Factura(Folio)
+        T.Serie = "HV"
+        T.dtPartidas.Rows.Clear()
+        T.dtPartidas.Rows.Add(Codigo, "ARTICULO", "PZA", 1, Precio, 0, Descuento, Iva, 0, 0, 0, 0, 0, 0, 0)
+        Return T
+    End Function
+
+    <Fact>
+    Public Sub LineaSinArticuloEnInventario_AbreYNoDejaTimbrar()
+        Dim T = Factura("1", "X9", 116, 16, 0)
+        Dim Pantalla As Form = Nothing
+        ' the load's warning comes up while the screen is already shown, so it is looked at once closed
+        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) Pantalla = F)
+
+        Assert.False(Control(Of Button)(Pantalla, "btnAceptar").Enabled, String.Join(" | ", Mensajes))
+        Assert.False(File.Exists(Path.Combine(E.Xml, "HV1.xml")))
+    End Sub
+
+    <Fact>
+    Public Sub PacSinRespuesta_AvisaYNoTimbra()
+        Dim Ajustes As Configuration.SettingsBase = GetType(clsCFDI.clsTimbrado).Assembly.GetType("clsCFDI.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        Dim Url As String = Ajustes("clsCFDI_mx_facturacfdi_v33_WSForcogsaService")
+        Ajustes("clsCFDI_mx_facturacfdi_v33_WSForcogsaService") = "http://127.0.0.1:1/WSForcogsaService"
+        Try
+            Dim T = Factura("2", "P1", 116, 16, 0)
+            Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
+
+            Assert.Contains(Mensajes, Function(M) M.Contains("Error al timbrar"))
+            Assert.False(File.Exists(Path.Combine(E.Xml, "HV2.xml")))
+        Finally
+            Ajustes("clsCFDI_mx_facturacfdi_v33_WSForcogsaService") = Url
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DescuentoDeUnaLineaSinIVA_NoSeLeQuitaIVA()
+        ' a 0% VAT line of 100 with a discount of 10: the invoice carries the 10 as it is
+        Dim T = Factura("3", "P2", 100, 0, 10)
+        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
+
+        Dim Archivo As String = Path.Combine(E.Xml, "HV3.xml")
+        Assert.True(File.Exists(Archivo), String.Join(" | ", Mensajes))
+        Dim Xml = XDocument.Load(Archivo)
+        Assert.Equal(10D, CDec(Xml.Descendants(Cfdi + "Concepto").Single().Attribute("Descuento").Value))
+        Assert.Equal(90D, CDec(Xml.Root.Attribute("Total").Value))
+    End Sub
+End Class
