@@ -37,8 +37,13 @@ Partial Public Class frmTimbrado33
 
 
         ' Authentication runs on every stamping, and the returned token is what Timbrar needs.
-        auth = fac.Autenticar(USUARIOWS, CONTRASEÑAWS)
-        logResp = fac.Timbrar(xmlTemp, auth.token)
+        Try
+            auth = fac.Autenticar(USUARIOWS, CONTRASEÑAWS)
+            logResp = fac.Timbrar(xmlTemp, auth.token)
+        Catch ex As Exception
+            txtArea.Text = ex.Message
+            Exit Function
+        End Try
         Console.Write(logResp.cfdi)
 
         txtArea.Text = logResp.cfdi
@@ -591,7 +596,7 @@ Partial Public Class frmTimbrado33
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         'clase usada
-        MsgBox("RFC: " & RFC & vbCrLf & "RUTA CER: " & rutaCertificado & vbCrLf & "RUTAKEY: " & rutaKey & "RUTAXML: " & RutaXML & "USER: " & USUARIOWS & "PASS: " & CONTRASEÑAWS)
+        MsgBox("RFC: " & RFC & vbCrLf & "RUTA CER: " & rutaCertificado & vbCrLf & "RUTAKEY: " & rutaKey & "RUTAXML: " & RutaXML & "USER: " & USUARIOWS & "PASS: ********")
 
 
     End Sub
