@@ -29,10 +29,15 @@ Partial Public Class frmTimbrado33Ret
         If data.Trim.Length = 0 Then Exit Function
 
         Serv = New WSForcogsaService
-        response = Serv.Autenticar(USUARIOWS, CONTRASEÑAWS)
-        ' The token from Autenticar is what authorizes this Timbrar call, so the two calls must
-        ' stay in this order.
-        responseT = Serv.Timbrar(data, response.token)
+        Try
+            response = Serv.Autenticar(USUARIOWS, CONTRASEÑAWS)
+            ' The token from Autenticar is what authorizes this Timbrar call, so the two calls must
+            ' stay in this order.
+            responseT = Serv.Timbrar(data, response.token)
+        Catch ex As Exception
+            txtArea.Text = ex.Message
+            Exit Function
+        End Try
         Console.Write(responseT.cfdi)
         txtArea.Text = responseT.cfdi
         strXML = responseT.cfdi
@@ -627,7 +632,7 @@ Partial Public Class frmTimbrado33Ret
                "RUTAKEY: " & rutaKey &
                "RUTAXML: " & RutaXML &
                "USER: " & USUARIOWS &
-               "PASS: " & CONTRASEÑAWS)
+               "PASS: ********")
     End Sub
 
     Private Sub txtUUIDRelacion_btnClick() Handles txtUUIDRelacion.btnClick
