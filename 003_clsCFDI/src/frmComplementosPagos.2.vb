@@ -407,8 +407,14 @@ Partial Public Class frmComplementosPagos
         Else
             Dim servicioTimbrado = New mx.facturacfdi.v33.WSForcogsaService()
 
-            Dim credenciales = servicioTimbrado.Autenticar(USUARIOWS, CONTRASEÑAWS)
-            Dim respuesta = servicioTimbrado.Timbrar(XmlComprobante, credenciales.token)
+            Dim respuesta As mx.facturacfdi.v33.wsTimbradoResponse
+            Try
+                Dim credenciales = servicioTimbrado.Autenticar(USUARIOWS, CONTRASEÑAWS)
+                respuesta = servicioTimbrado.Timbrar(XmlComprobante, credenciales.token)
+            Catch ex As Exception
+                txtArea.Text = ex.Message
+                Return Result
+            End Try
             Console.Write(respuesta.cfdi)
             strXML = respuesta.cfdi
             If respuesta.cfdi IsNot Nothing AndAlso respuesta.cfdi.Trim.Length > 0 Then
