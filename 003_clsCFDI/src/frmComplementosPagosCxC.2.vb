@@ -156,8 +156,14 @@ Partial Public Class frmComplementosPagosCxC
         If cadenaXML.Trim().Length = 0 Then Exit Function
 
         Dim servicio As New clsCFDI.mx.facturacfdi.v33.WSForcogsaService
-        Dim au = servicio.Autenticar(USUARIOWS, CONTRASEÑAWS)
-        Dim data = servicio.Timbrar(cadenaXML, au.token)
+        Dim data As clsCFDI.mx.facturacfdi.v33.wsTimbradoResponse
+        Try
+            Dim au = servicio.Autenticar(USUARIOWS, CONTRASEÑAWS)
+            data = servicio.Timbrar(cadenaXML, au.token)
+        Catch ex As Exception
+            txtArea.Text = ex.Message
+            Exit Function
+        End Try
         System.Console.Write(data.cfdi)
 
         strXML = data.cfdi
