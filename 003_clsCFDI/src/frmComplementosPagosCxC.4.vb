@@ -506,7 +506,7 @@ Partial Public Class frmComplementosPagosCxC
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
-        MsgBox("RFC: " & RFC & vbNewLine & "RUTA CER: " & rutaCertificado & vbNewLine & "RUTAKEY: " & rutaKey & "RUTAXML: " & RutaXML & "USER: " & USUARIOWS & "PASS: " & CONTRASEÑAWS)
+        MsgBox("RFC: " & RFC & vbNewLine & "RUTA CER: " & rutaCertificado & vbNewLine & "RUTAKEY: " & rutaKey & "RUTAXML: " & RutaXML & "USER: " & USUARIOWS & "PASS: ********")
     End Sub
 
 
