@@ -495,7 +495,7 @@ Partial Public Class frmTimbradoFer
         MsgBox("RFC: " & RFC & vbNewLine & _
                "RUTA CER: " & rutaCertificado & vbNewLine & _
                "RUTAKEY: " & rutaKey & _
-               "RUTAXML: " & RutaXML & "USER: " & USUARIOWS & "PASS: " & CONTRASEÑAWS)
+               "RUTAXML: " & RutaXML & "USER: " & USUARIOWS & "PASS: ********")
 
     End Sub
 
@@ -624,12 +624,14 @@ Partial Public Class frmTimbradoFer
         'Grabar el RFC correcto.
         ContCostoProm = New clsConexiones.clsConexiones
         ConSql = New SqlClient.SqlConnection
-        ContCostoProm.Conexion(ConSql)
-        ' Writes the corrected RFC to the customer record, not only to this invoice. Quotes are
-        ' doubled for the SQL literal.
-        ContCostoProm.EjecutaSQL("UPDATE CLIENTES SET RFC='" & Replace(Valor, "'", "''") & "' WHERE CLAVE='" & Replace(Cliente, "'", "''") & "'", ConSql)
-
-        ConSql.Close()
+        Try
+            ContCostoProm.Conexion(ConSql)
+            ' Writes the corrected RFC to the customer record, not only to this invoice. Quotes are
+            ' doubled for the SQL literal.
+            ContCostoProm.EjecutaSQL("UPDATE CLIENTES SET RFC='" & Replace(Valor, "'", "''") & "' WHERE CLAVE='" & Replace(Cliente, "'", "''") & "'", ConSql)
+        Finally
+            ConSql.Close()
+        End Try
 
     End Sub
 
