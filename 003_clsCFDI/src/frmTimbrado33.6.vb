@@ -100,11 +100,14 @@ Partial Public Class frmTimbrado33
         txtRFCCliente.Texto = strRFC
         Dim cnnProcessos As New clsConexiones.clsConexiones
         Dim cnn As New SqlClient.SqlConnection
-        cnnProcessos.Conexion(cnn)
-        ' Single quotes are doubled so the RFC and customer key stay inside their SQL string
-        ' literals.
-        cnnProcessos.EjecutaSQL("UPDATE CLIENTES SET RFC='" & Replace(strRFC, "'", "''") & "' WHERE CLAVE='" & Replace(Cliente, "'", "''") & "'", cnn)
-        cnn.Close()
+        Try
+            cnnProcessos.Conexion(cnn)
+            ' Single quotes are doubled so the RFC and customer key stay inside their SQL string
+            ' literals.
+            cnnProcessos.EjecutaSQL("UPDATE CLIENTES SET RFC='" & Replace(strRFC, "'", "''") & "' WHERE CLAVE='" & Replace(Cliente, "'", "''") & "'", cnn)
+        Finally
+            cnn.Close()
+        End Try
     End Sub
 
     Private Sub Label37_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label37.Click
