@@ -90,12 +90,15 @@ Partial Public Class frmTimbrado33Ret
         If S = "" Then Exit Sub
 
         txtRFCCliente.Texto = S
-        cn.Conexion(c1)
-        ' Single quotes are doubled so the RFC and the client key stay inside their SQL string
-        ' literals. A Nothing Cliente becomes an empty key, so only rows whose CLAVE is empty
-        ' would change.
-        cn.EjecutaSQL("UPDATE CLIENTES SET RFC='" + S.Replace("'", "''") + "' WHERE CLAVE='" + If(Cliente, "").Replace("'", "''") + "'", c1)
-        c1.Close()
+        Try
+            cn.Conexion(c1)
+            ' Single quotes are doubled so the RFC and the client key stay inside their SQL string
+            ' literals. A Nothing Cliente becomes an empty key, so only rows whose CLAVE is empty
+            ' would change.
+            cn.EjecutaSQL("UPDATE CLIENTES SET RFC='" + S.Replace("'", "''") + "' WHERE CLAVE='" + If(Cliente, "").Replace("'", "''") + "'", c1)
+        Finally
+            c1.Close()
+        End Try
 
     End Sub
 
