@@ -94,7 +94,7 @@ Partial Public Class frmCompra
         ' Writing starts at the index of the last row that existed before the add. Example: 1
         ' existing row and 3 order lines give iCont = 0, so the lines land in rows 0, 1 and 2.
         iCont = Grid.Rows.Count - 1
-        Grid.Rows.Add(tabla.Rows.Count)
+        If tabla.Rows.Count > 0 Then Grid.Rows.Add(tabla.Rows.Count)
 
         Dim Msgs As String = ""
 
@@ -135,7 +135,7 @@ Partial Public Class frmCompra
         Dim PIVA, PIEPS As Double
         Dim iInicial, iCont As Integer
         iCont = Grid.Rows.Count - 1
-        Grid.Rows.Add(tabla.Rows.Count)
+        If tabla.Rows.Count > 0 Then Grid.Rows.Add(tabla.Rows.Count)
 
         Dim Msgs As String = ""
 
