@@ -428,7 +428,7 @@ Public Class frmListadoCxC
         Dim WherEmpresa As String = ""
         ' The first combo item is empty, meaning no company filter. The condition is appended
         ' right after the join's ON clause, so it narrows the join rather than acting as a WHERE.
-        If cboEmpresa.Text <> "" Then WherEmpresa = "AND CXC.EMPRESA='" & cboEmpresa.Text & "' "
+        If cboEmpresa.Text <> "" Then WherEmpresa = "AND CXC.EMPRESA='" & Replace(cboEmpresa.Text, "'", "''") & "' "
         If txtCliente.Texto = "TODOS" Or txtCliente.Texto = "" Then
             If chkSaldados.Checked Then
                 ' The INNER JOIN with CXC limits the list to customers with at least one movement.
@@ -861,7 +861,7 @@ Public Class frmListadoCxC
         For Each row As DataRow In tblVacia.Rows
             ' One UPDATE runs per grouped customer. The key is quote-doubled because it is pasted
             ' into the statement text.
-            cnSAE.EjecutaSQL("Update clientes set saldo= " & row("SALDOTE") & " WHERE CLAVE='" & Replace(row("CLIENTE").ToString(), "'", "''") & "'", Con)
+            cnSAE.EjecutaSQL("Update clientes set saldo= " & Convert.ToString(row("SALDOTE"), System.Globalization.CultureInfo.InvariantCulture) & " WHERE CLAVE='" & Replace(row("CLIENTE").ToString(), "'", "''") & "'", Con)
 
         Next
         Con.Close()
