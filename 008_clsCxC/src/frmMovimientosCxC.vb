@@ -245,12 +245,12 @@ Public Class frmMovimientosCxC
             Exit Sub
         End If
 
-        ' This uses the same CON/SIN filter as the first tab, reading optCon and optSIN from the
-        ' first tab.
+        ' The second tab applies payments to existing charges, so with either optCon or optSIN
+        ' from the first tab it reads concepts that require a reference.
         If optCon.Checked Then
             dtw = myConw.LeerSQL("SELECT DESCRIPCION, CARGO, ABONO, CAJON FROM CONCEPTOS_CXC WHERE CONCEPTO='" & Replace(Concepto, "'", "''") & "' AND REQUIERE_PREVIO=1", Cnxw)
         ElseIf optSIN.Checked Then
-            dtw = myConw.LeerSQL("SELECT DESCRIPCION, CARGO, ABONO, CAJON FROM CONCEPTOS_CXC WHERE CONCEPTO='" & Replace(Concepto, "'", "''") & "' AND REQUIERE_PREVIO=0", Cnxw)
+            dtw = myConw.LeerSQL("SELECT DESCRIPCION, CARGO, ABONO, CAJON FROM CONCEPTOS_CXC WHERE CONCEPTO='" & Replace(Concepto, "'", "''") & "' AND REQUIERE_PREVIO=1", Cnxw)
         End If
 
 
@@ -271,9 +271,9 @@ Public Class frmMovimientosCxC
             lblNombreConcepto2.ForeColor = Color.Black
             AfectaCajon = dtw(0)("CAJON")
 
-            Activar(True)
+            Activar2(True)
 
-            txtReferencia.Enfoca()
+            txtDocumento2.Enfoca()
         Else
             optAbono.Checked = False
             optCargo.Checked = False
@@ -326,8 +326,8 @@ Public Class frmMovimientosCxC
         txtFecha2.Enabled = Estado
         lblDocumento2.Enabled = Estado
         txtDocumento2.Enabled = Estado
-        lblObservaciones.Enabled = Estado
-        txtObservaciones.Enabled = Estado
+        lblObservaciones2.Enabled = Estado
+        txtObservaciones2.Enabled = Estado
     End Sub
 
     Private Sub txtReferencia_txtLostFocus() Handles txtReferencia.txtLostFocus
@@ -355,6 +355,7 @@ Public Class frmMovimientosCxC
                     txtFechaCargo.Fecha = dr("FECHA")
                     ' PorAbonar keeps the amount already paid on the charge.
                     PorAbonar = dr("ABONO")
+                    txtAbono.Valor = dr("ABONO")
                     txtCargo.Valor = dr("CARGO")
 
                     ' The balance is suggested as the amount only when none has been typed, so an
@@ -460,6 +461,7 @@ Public Class frmMovimientosCxC
                 Exit Sub
             End If
             grid.Rows.Remove(grid.CurrentRow)
+            Sumas()
         Catch ex As Exception
         End Try
     End Sub
@@ -589,6 +591,7 @@ Public Class frmMovimientosCxC
         Dim dtw As DataTable
 
         If Not myConw.Conexion(Cnxw) Then
+            btnAceptar.Enabled = True
             Exit Sub
         End If
 
@@ -596,6 +599,7 @@ Public Class frmMovimientosCxC
 
         Nota = ""
 
+        Try
         For Linea = 0 To grid2.Rows.Count - 1
             ' In VB, comparing a cell value to Nothing treats Nothing as False. This skips rows
             ' whose SEL is unchecked as well as rows where it is empty.
@@ -635,6 +639,13 @@ Public Class frmMovimientosCxC
 
 SiguienteRenglon:
         Next
+        Catch ex As Exception
+            myTrans.Rollback()
+            Cnxw.Close()
+            btnAceptar.Enabled = True
+            Mensaje.Mensaje(ex.Message, "", True, False, True)
+            Exit Sub
+        End Try
 
         ' Commit runs only after every selected row has been written. Until then, none of the
         ' movements or petty-cash incomes in this batch are committed.
@@ -681,6 +692,7 @@ SiguienteRenglon:
         Dim dtw As DataTable
 
         If Not myConw.Conexion(Cnxw) Then
+            btnAceptar.Enabled = True
             Exit Sub
         End If
 
@@ -688,6 +700,7 @@ SiguienteRenglon:
 
         Nota = ""
 
+        Try
         For Linea = 0 To grid.Rows.Count - 1
             Concepto = grid(grid.Columns("CONCEPTO").Index, Linea).Value
             fch1 = grid(grid.Columns("FECHA").Index, Linea).Value
@@ -719,15 +732,18 @@ SiguienteRenglon:
 
                     dtnc = myConw.LeerSQLAtomico("SELECT SUBTOTAL_DESP_DESC, IVA, TOTAL FROM FACTURAS_CAB WHERE REFERENCIA='" & Replace(Ref, "'", "''") & "'", Cnxw, myTrans)
 
-                    ' This line is recorded only if the reference has a FACTURAS_CAB row. If none
-                    ' matches, no movement is created for it, but the petty-cash check below still
-                    ' runs for its concept.
+                    ' With a FACTURAS_CAB row the line is recorded proportionally. If none
+                    ' matches, it is recorded as an ordinary payment.
                     If dtnc.Rows.Count > 0 Then
+                        SDT = dtnc(0)("SUBTOTAL_DESP_DESC")
+                        TotalNcOrig = dtnc(0)("TOTAL")
                         MontoCargo = grid(grid.Columns("MONTO").Index, Linea).Value
                         AbonoProp = MontoCargo * SDT / TotalNcOrig
                         ' This branch passes "P" and AbonoProp where the other branches pass "A"
                         ' and 0.
-                        Nota = myCxC.CreaMovimientoCxCAtomico(Cnxw, myTrans, Concepto, GlobalUsuario, txtCliente.Texto, "", fch1, fch2, False, Monto, Ref, Documento, Obs, 0, False, False, "P", AbonoProp, False, strEmpresa, "", False, "")
+                        Nota = Nota & myCxC.CreaMovimientoCxCAtomico(Cnxw, myTrans, Concepto, GlobalUsuario, txtCliente.Texto, "", fch1, fch2, False, Monto, Ref, Documento, Obs, 0, False, False, "P", AbonoProp, False, strEmpresa, "", False, "") & vbNewLine
+                    Else
+                        Nota = Nota & myCxC.CreaMovimientoCxCAtomico(Cnxw, myTrans, Concepto, GlobalUsuario, txtCliente.Texto, "", fch1, fch2, False, Monto, Ref, Documento, Obs, 0, False, False, "A", 0, False, strEmpresa, "", False, "") & vbNewLine
                     End If
                 Else
                     Nota = Nota & myCxC.CreaMovimientoCxCAtomico(Cnxw, myTrans, Concepto, GlobalUsuario, txtCliente.Texto, "", fch1, fch2, False, Monto, Ref, Documento, Obs, 0, False, False, "A", 0, False, strEmpresa, "", False, "") & vbNewLine
@@ -742,6 +758,13 @@ SiguienteRenglon:
                 GrabaIngreso(Concepto, Monto, Obs, txtFecha.Fecha, Cnxw, myTrans)
             End If
         Next
+        Catch ex As Exception
+            myTrans.Rollback()
+            Cnxw.Close()
+            btnAceptar.Enabled = True
+            Mensaje.Mensaje(ex.Message, "", True, False, True)
+            Exit Sub
+        End Try
 
         myTrans.Commit()
         Cnxw.Close()
@@ -938,11 +961,11 @@ SiguienteRenglon:
 
         Dim X As Integer = 0
 
-        For X = 0 To grid2.Rows.Count - 1
+        ' This header is printed once, before the selected rows.
+        Texto = "REF     FECHA       SALDO         ABONO"
+        myPrint.TextoIzquierda(Texto)
 
-            ' This header is printed once per grid row, whether or not the row is selected.
-            Texto = "REF     FECHA       SALDO         ABONO"
-            myPrint.TextoIzquierda(Texto)
+        For X = 0 To grid2.Rows.Count - 1
 
             If grid2(grid2.Columns("SEL").Index, X).Value = True Then
                 Texto = Space(40)
@@ -1078,7 +1101,7 @@ SiguienteRenglon:
     Private Sub Grid_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles grid.CellBeginEdit
         Dim NomColumna As String = grid.Columns(e.ColumnIndex).Name
         Select Case NomColumna
-            Case "ABONO"
+            Case "ABONO", "MONTO"
             Case Else
                 e.Cancel = True
         End Select
