@@ -248,7 +248,7 @@ Public Class frmMovimientosQuanolia
              "WHERE CONCEPTO='" & Replace(Concepto, "'", "''") & "' AND REQUIERE_PREVIO=1", cnn)
         ElseIf optSIN.Checked Then
             DtReturn = Con.LeerSQL("SELECT DESCRIPCION, CARGO, ABONO, CAJON FROM CONCEPTOS_CXC " & _
-             "WHERE CONCEPTO='" & Replace(Concepto, "'", "''") & "' AND REQUIERE_PREVIO=0", cnn)
+             "WHERE CONCEPTO='" & Replace(Concepto, "'", "''") & "' AND REQUIERE_PREVIO=1", cnn)
         End If
 
 
@@ -273,9 +273,9 @@ Public Class frmMovimientosQuanolia
 
             AfectaCajon = DtReturn(0).Item("CAJON")
 
-            Activar(True)
+            Activar2(True)
             btnAceptar.Enabled = True
-            txtReferencia.Enfoca()
+            txtDocumento2.Enfoca()
         Else
             optAbono.Checked = False
             optCargo.Checked = False
@@ -332,8 +332,8 @@ Public Class frmMovimientosQuanolia
         lblDocumento2.Enabled = Estado
         txtDocumento2.Enabled = Estado
 
-        Me.lblObservaciones.Enabled = Estado
-        Me.txtObservaciones.Enabled = Estado
+        Me.lblObservaciones2.Enabled = Estado
+        Me.txtObservaciones2.Enabled = Estado
 
 
     End Sub
@@ -367,6 +367,7 @@ Public Class frmMovimientosQuanolia
                 If Not DtReturn.IsNull("FECHA") Then
                     txtFechaCargo.Fecha = DtReturn("FECHA")
                     PorAbonar = DtReturn("ABONO")
+                    txtAbono.Valor = DtReturn("ABONO")
                     txtCargo.Valor = DtReturn("CARGO")
 
                     ' The amount defaults to the remaining balance only when nothing has been
@@ -475,6 +476,7 @@ Public Class frmMovimientosQuanolia
             ' does nothing.
             If grid.CurrentRow.Index < 0 Then Exit Sub
             grid.Rows.Remove(grid.CurrentRow)
+            Sumas()
         Catch ex As Exception
 
         End Try
@@ -611,7 +613,7 @@ Public Class frmMovimientosQuanolia
         Dim Cxp As New clsCxC
         Dim Con As New clsConexiones.clsConexiones
         Dim cnn As New SqlConnection
-        If Not Con.Conexion(cnn) Then Exit Sub
+        If Not Con.Conexion(cnn) Then btnAceptar.Enabled = True : Exit Sub
 
         Dim Xi As Int32
         Dim Concepto As String
@@ -632,6 +634,7 @@ Public Class frmMovimientosQuanolia
 
         Dim Mensajito As String = ""
 
+        Try
         For Xi = 0 To grid2.Rows.Count - 1
             Concepto = txtConcepto2.Texto
             Cliente = txtCliente2.Texto
@@ -662,6 +665,13 @@ Public Class frmMovimientosQuanolia
             End If
         Next
         myTrans.Commit()
+        Catch ex As Exception
+            myTrans.Rollback()
+            cnn.Close()
+            Mensaje.Mensaje(ex.Message, "", True, False, True)
+            btnAceptar.Enabled = True
+            Exit Sub
+        End Try
         cnn.Close()
 
         Mensaje.Mensaje(Mensajito, "", True, False, True)
@@ -984,7 +994,7 @@ Public Class frmMovimientosQuanolia
 
     Private Sub Grid_CellBeginEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles grid.CellBeginEdit
         Dim ColName As String = grid.Columns.Item(e.ColumnIndex).Name()
-        If ColName <> "ABONO" Then e.Cancel = True
+        If ColName <> "MONTO" Then e.Cancel = True
 
     End Sub
 
