@@ -528,6 +528,7 @@ Public Class clsCxP
             ElseIf Abono And Not Docto_Previo Then
                 dt = Con.LeerSQL("SELECT * FROM CXP WHERE REFERENCIA=" & Chr(39) & SQLTexto(Referencia) & Chr(39) & " and cabeza=1 and status='A'", cnn)
             End If
+            If motivo > 1 Then Exit For
         Next
 
         cnn.Close()
@@ -636,7 +637,7 @@ Public Class clsCxP
             Con.EjecutaSQLAtomico(SQL, cnl, Trans)
             SQL = "UPDATE Proveedores SET SALDO=SALDO - " & Monto_Orginal_Cargo & " WHERE CLAVE=" & Chr(39) & SQLTexto(Proveedor) & Chr(39)
             Con.EjecutaSQLAtomico(SQL, cnl, Trans)
-            SQL = "UPDATE COMPRAS_CAB SET SALDO=SALDO - " & Monto_Orginal_Cargo & ", ABONOS=ABONOS- " & Monto_Orginal_Cargo _
+            SQL = "UPDATE COMPRAS_CAB SET SALDO=SALDO - " & Monto_Orginal_Cargo & ", CARGOS=CARGOS- " & Monto_Orginal_Cargo _
                     & sqlMonto & " WHERE REFERENCIA=" & Chr(39) & SQLTexto(Referencia) & Chr(39)
 
             Con.EjecutaSQLAtomico(SQL, cnl, Trans)
@@ -654,7 +655,7 @@ Public Class clsCxP
             ' SALDO raised by the original payment.
             dt = Con.LeerSQLAtomico("SELECT SALDO FROM CXP WHERE REFERENCIA=" & Chr(39) & SQLTexto(Referencia) & Chr(39) & " AND CABEZA=1 AND Proveedor='" & SQLTexto(Proveedor) & "'", cnl, Trans)
             Saldo = dt(0)(0)
-            If Saldo - Monto_Orginal_Abono = 0 Then
+            If Saldo + Monto_Orginal_Abono = 0 Then
                 sqlMonto = ", SALDADO=1 "
             Else
                 sqlMonto = ", SALDADO=0 "
@@ -978,7 +979,7 @@ Public Class clsCxP
             ' increments above did. Example: active heads with 1,000 and -200 leave the supplier
             ' at 800.
             dtShow = Con.LeerSQLAtomico("SELECT  SUM(SALDO) AS SALDOTE  FROM dbo.CXP  WHERE CABEZA=1 AND STATUS='A' AND PROVEEDOR=" & Chr(39) & SQLTexto(Proveedor) & Chr(39), cnl, Trans)
-            Con.EjecutaSQLAtomico("Update Proveedores set saldo= " & dtShow(0)("SALDOTE") & " WHERE CLAVE=" & Chr(39) & SQLTexto(Proveedor) & Chr(39), cnl, Trans)
+            Con.EjecutaSQLAtomico("Update Proveedores set saldo= " & Convert.ToString(dtShow(0)("SALDOTE"), System.Globalization.CultureInfo.InvariantCulture) & " WHERE CLAVE=" & Chr(39) & SQLTexto(Proveedor) & Chr(39), cnl, Trans)
 
             motivo = 1
             auxOK = True
@@ -1108,7 +1109,7 @@ motivomensaje:
             Con.EjecutaSQLAtomico(SQL, cnl, trans)
             SQL = "Update CXP set SALDO=SALDO - " & Monto_Restar & ", CARGO=CARGO - " & Monto_Restar & " where REFERENCIA='" & SQLTexto(Referencia) & "'  and cabeza=1 and Proveedor='" & SQLTexto(Proveedor) & "'"
             Con.EjecutaSQLAtomico(SQL, cnl, trans)
-            SQL = "Update REMISIONES_CAB set SALDO=SALDO - " & Monto_Restar & ", CARGOS=CARGOS - " & Monto_Restar & (sqlMonto) & " where REFERENCIA='" & SQLTexto(Referencia) & "'"
+            SQL = "Update COMPRAS_CAB set SALDO=SALDO - " & Monto_Restar & ", CARGOS=CARGOS - " & Monto_Restar & (sqlMonto) & " where REFERENCIA='" & SQLTexto(Referencia) & "'"
             Con.EjecutaSQLAtomico(SQL, cnl, trans)
             ModificaMovimientoCXPAtomico = 1
             GoTo motivomensaje
@@ -1124,7 +1125,7 @@ motivomensaje:
 
             Dim strMonto As String = Format(Fecha, "yyyyMMdd")
             Dim strMonto1 As String = Format(Fecha_Venc, "yyyyMMdd")
-            SQL = "Update CXP set Abono = " & Monto & ", Movimiento=" & Monto & ", Saldo= Saldo + " & Monto_Restar & ",Documento='" & SQLTexto(Documento) & "', Iva= " & IVA & ", Fecha='" & strMonto & "' , Fecha_venc='" & strMonto1 & "', Observaciones='" & SQLTexto(Observaciones) & "', Sincronizado=0 Where ID=" & ID
+            SQL = "Update CXP set Abono = " & Monto & ", Movimiento=" & -(Monto) & ", Saldo= Saldo + " & Monto_Restar & ",Documento='" & SQLTexto(Documento) & "', Iva= " & IVA & ", Fecha='" & strMonto & "' , Fecha_venc='" & strMonto1 & "', Observaciones='" & SQLTexto(Observaciones) & "', Sincronizado=0 Where ID=" & ID
             Con.EjecutaSQLAtomico(SQL, cnl, trans)
             SQL = "Update Proveedores set SALDO=SALDO + " & Monto_Restar & " WHERE CLAVE='" & SQLTexto(Proveedor) & "'"
             Con.EjecutaSQLAtomico(SQL, cnl, trans)
@@ -1145,7 +1146,7 @@ motivomensaje:
             Dim strMonto As String = Format(Fecha, "yyyyMMdd")
             Dim strMonto1 As String = Format(Fecha_Venc, "yyyyMMdd")
 
-            SQL = "Update CXP set Abono = " & Monto & ", Movimiento=" & Monto & ",Documento='" & SQLTexto(Documento) & "', Iva= " & IVA & ", Fecha='" & strMonto & "' , Fecha_venc='" & strMonto1 & "', Observaciones='" & SQLTexto(Observaciones) & "', Sincronizado=0 Where ID=" & ID
+            SQL = "Update CXP set Abono = " & Monto & ", Movimiento=" & -(Monto) & ",Documento='" & SQLTexto(Documento) & "', Iva= " & IVA & ", Fecha='" & strMonto & "' , Fecha_venc='" & strMonto1 & "', Observaciones='" & SQLTexto(Observaciones) & "', Sincronizado=0 Where ID=" & ID
             Con.EjecutaSQLAtomico(SQL, cnl, trans)
             SQL = "Update Proveedores set SALDO=SALDO + " & Monto_Restar & " WHERE CLAVE='" & SQLTexto(Proveedor) & "'"
             Con.EjecutaSQLAtomico(SQL, cnl, trans)
@@ -1216,7 +1217,7 @@ motivomensaje:
 
         If Status = "A" Then
             'Actualiza saldo del documento de cabeza.
-            dtx = Con.LeerSQL("SELECT * FROM CXP WHERE REFERENCIA=" & Chr(39) & SQLTexto(Referencia) & Chr(39) & " and cabeza=1 and status='A'", cnn)
+            dtx = Con.LeerSQL("SELECT * FROM CXP WHERE REFERENCIA=" & Chr(39) & SQLTexto(Referencia) & Chr(39) & " and cabeza=1 and status='A'" & " AND PROVEEDOR=" & Chr(39) & SQLTexto(ProveedorAct) & Chr(39), cnn)
             If dtx.Rows.Count > 0 Then
                 dr = dtx.Rows(0)
                 ID = dr("ID")
