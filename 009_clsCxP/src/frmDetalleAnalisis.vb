@@ -32,7 +32,7 @@ Public Class frmDetalleAnalisis
     ''' <summary>
     ''' The export copies the cell values as shown, totals row included, into a DataTable keyed by
     ''' header text. It then writes them to a new workbook one cell at a time. Any exception is
-    ''' swallowed.
+    ''' shown to the user in a message box.
     ''' </summary>
     Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles btnExpExcel.Click
         Try
@@ -83,6 +83,7 @@ Public Class frmDetalleAnalisis
                 ReportApp.Visible = True
             End With
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -95,7 +96,7 @@ Public Class frmDetalleAnalisis
         Dim fh As Date
         fh = txtFecha.Fecha.ToString
         With grid
-            Dim d1 As Date, d2 As Date, d3 As Date, d4 As Date, d5 As Date
+            Dim d1 As Date, d2 As Date, d3 As Date, d4 As Date, d5 As Date, d6 As Date
             Dim f1 As Integer, f As String
 
             .Columns.Clear()
@@ -145,7 +146,7 @@ Public Class frmDetalleAnalisis
             f1 = Val(txtIntervalo.Texto)
             f = "Pos " & f1 + 1 & "-" & f1 * 2
             f1 = (f1 * 2)
-            d3 = DateAdd(DateInterval.Day, f1, fh)
+            d6 = DateAdd(DateInterval.Day, f1, fh)
             .Columns.Add(f, f)
             .Columns(f).DefaultCellStyle.Format = "#,##0.00"
             .Columns(f).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
@@ -176,15 +177,18 @@ Public Class frmDetalleAnalisis
                 Exit Sub
             End If
             Dim mDt = New DataTable
-            Using cmd As New SqlCommand(sSQL, sConn)
-                ' A Nothing supplier is sent as an empty string so the parameter always carries a
-                ' value.
-                cmd.Parameters.AddWithValue("@Proveedor", If(Proveedor, ""))
-                Using da As New SqlDataAdapter(cmd)
-                    da.Fill(mDt)
+            Try
+                Using cmd As New SqlCommand(sSQL, sConn)
+                    ' A Nothing supplier is sent as an empty string so the parameter always carries a
+                    ' value.
+                    cmd.Parameters.AddWithValue("@Proveedor", If(Proveedor, ""))
+                    Using da As New SqlDataAdapter(cmd)
+                        da.Fill(mDt)
+                    End Using
                 End Using
-            End Using
-            sConn.Close()
+            Finally
+                sConn.Close()
+            End Try
             '...revisar todas las filas de la consulta
 
             grid.Columns("FECHA").DefaultCellStyle.Format = "dd/MMM/yy"
@@ -212,19 +216,19 @@ Public Class frmDetalleAnalisis
                 ' Every fc lands in exactly one ageing column. Dates before fh are caught by the
                 ' first three tests, fh itself by the fourth, and any later date by the last
                 ' three. SALDO always receives the amount as well.
-                If fc < d1 Then
+                If fc < d2 Then
                     grid.Item(3, rw).Value = grid.Item(3, rw).Value + mR("SALDO")
-                ElseIf fc < d2 Then
+                ElseIf fc < d3 Then
                     grid.Item(4, rw).Value = grid.Item(4, rw).Value + mR("SALDO")
                 ElseIf fc < fh Then
                     grid.Item(5, rw).Value = grid.Item(5, rw).Value + mR("SALDO")
                 ElseIf fc = fh Then
                     grid.Item(6, rw).Value = grid.Item(6, rw).Value + mR("SALDO")
-                ElseIf fc > d4 Then
+                ElseIf fc <= d4 Then
                     grid.Item(7, rw).Value = grid.Item(7, rw).Value + mR("SALDO")
-                ElseIf fc > d3 Then
+                ElseIf fc <= d6 Then
                     grid.Item(8, rw).Value = grid.Item(8, rw).Value + mR("SALDO")
-                ElseIf fc > fh Then
+                ElseIf fc > d6 Then
                     grid.Item(9, rw).Value = grid.Item(9, rw).Value + mR("SALDO")
                 End If
                 grid.Item(10, rw).Value = grid.Item(10, rw).Value + mR("SALDO")
