@@ -100,6 +100,7 @@ Public Class frmDetalleMovs
             f.ID = CLng(ID)
             f.Cancelar = Cancelar
             f.ShowDialog()
+            f.Dispose()
             f = Nothing
         Catch ex As Exception
 
