@@ -129,6 +129,7 @@ Public Class frmListadoCxP
     End Sub
 
     Private Sub RefrescaProveedor()
+        If Not Acceso.Acceso(1212, True, "") Then Exit Sub
         Dim Sub_total As Double
         Dim Iva As Double
         Dim Total As Double
@@ -282,7 +283,7 @@ Public Class frmListadoCxP
 
             ' Perfil pairs each menu TAG with its ID, which TreeView1_DoubleClick passes to
             ' Acceso.Acceso. With no menu rows, Perfil stays Nothing, UBound throws there, and the
-            ' Catch swallows it.
+            ' Catch reports it.
             ReDim Preserve Perfil(X)
             Perfil(X).TAG = dt.Rows(X).Item(4)
             Perfil(X).Vector = dt.Rows(X).Item("ID")
@@ -434,11 +435,9 @@ Public Class frmListadoCxP
 
     ''' <summary>
     ''' This also handles btnRefreshCxP.Click, alongside btnRefreshCxP_Click. Its Exit Sub does not
-    ''' stop that refresh.
+    ''' stop that refresh, which checks access 1212 itself.
     ''' </summary>
     Private Sub btnProveedor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefreshCxP.Click
-
-        If Not Acceso.Acceso(1212, True, "") Then Exit Sub
 
 
         If Len(txtProveedor.Texto) = 0 Then
@@ -496,7 +495,7 @@ Public Class frmListadoCxP
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -516,7 +515,7 @@ Public Class frmListadoCxP
             x = Nothing
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -573,7 +572,7 @@ Public Class frmListadoCxP
                               " WHERE CABEZA=1 AND STATUS='A' GROUP BY PROVEEDOR", c)
 
         For Each row2 In dt.Rows
-            x.EjecutaSQL("Update Proveedores set saldo= " & row2("SALDOTE") & " WHERE CLAVE='" & Replace(row2("PROVEEDOR").ToString(), "'", "''") & "'", c)
+            x.EjecutaSQL("Update Proveedores set saldo= " & Convert.ToString(row2("SALDOTE"), System.Globalization.CultureInfo.InvariantCulture) & " WHERE CLAVE='" & Replace(row2("PROVEEDOR").ToString(), "'", "''") & "'", c)
         Next
         c.Close()
 
