@@ -37,8 +37,11 @@ Public Class clsCargarNotas
         cmdhistorial = New SqlCommand(Query, Cnctmp)
         adaptadort = New SqlDataAdapter(cmdhistorial)
         Dim dtt As New DataTable
-        adaptadort.Fill(dtt)
-        Cnctmp.Close()
+        Try
+            adaptadort.Fill(dtt)
+        Finally
+            Cnctmp.Close()
+        End Try
         Return dtt
     End Function
 
@@ -55,9 +58,11 @@ Public Class clsCargarNotas
         strSQL = "UPDATE CABEZAS SET STATUS='F' WHERE ID=" + CStr(IDSaldar)
 
         Cmdx = New SqlCommand(strSQL, Cnnx)
-        Regresa = Cmdx.ExecuteNonQuery()
-
-        Cnnx.Close()
+        Try
+            Regresa = Cmdx.ExecuteNonQuery()
+        Finally
+            Cnnx.Close()
+        End Try
 
         Return Regresa
     End Function
@@ -78,11 +83,14 @@ Public Class clsCargarNotas
         strFecha1 = FechaIni.ToString("yyyyMMdd")
         strFecha2 = FechaFin.ToString("yyyyMMdd")
 
-        strSQL = "UPDATE CABEZAS SET STATUS='F' WHERE FECHA BETWEEN (" + "'" + strFecha1 + "'" + " AND " + "'" + strFecha2 + "'" + ") AND " + Status
+        strSQL = "UPDATE CABEZAS SET STATUS='F' WHERE FECHA BETWEEN " + "'" + strFecha1 + "'" + " AND " + "'" + strFecha2 + "'" + " AND " + Status
 
         Cmdx = New SqlCommand(strSQL, Cnnx)
-        Regresa = Cmdx.ExecuteNonQuery()
-        Cnnx.Close()
+        Try
+            Regresa = Cmdx.ExecuteNonQuery()
+        Finally
+            Cnnx.Close()
+        End Try
 
         Return Regresa
     End Function
