@@ -50,9 +50,10 @@ Public Class clsExportar
         " WHERE dbo." & Tabla & "_CAB.FOLIO = " + CStr(Folio) & " AND dbo." & Tabla & "_CAB.SERIE = '" & Replace(Serie, "'", "''") & "'"
 
         tblDocCabeza = New DataTable
+        Try
         tblDocCabeza = Conn.LeerSQL("SELECT ID FROM " & Tabla & "_CAB WHERE FOLIO = " & CStr(Folio) & " AND " & _
                              "SERIE = '" & Replace(Serie, "'", "''") & "'", Cnn)
-        rowDoc = tblDocCabeza(0)
+        rowDoc = tblDocCabeza.Rows(0)
         idDoc = rowDoc("ID")
         tblDocCabeza = Nothing
 
@@ -66,7 +67,9 @@ Public Class clsExportar
         Ds.Tables(0).TableName = "CABEZA"
         Ds.Tables(1).TableName = "PARTIDAS"
 
-        Cnn.Close()
+        Finally
+            Cnn.Close()
+        End Try
 
         Ds.WriteXml(f, XmlWriteMode.WriteSchema)
         Ds = Nothing
