@@ -130,7 +130,7 @@ Partial Class frmCantidad
         '
         'btnAceptar
         '
-        Me.btnAceptar.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnAceptar.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnAceptar.Dock = System.Windows.Forms.DockStyle.Right
         Me.btnAceptar.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.btnAceptar.Location = New System.Drawing.Point(339, 0)
