@@ -25,7 +25,7 @@ Public Class frmClave
 
 
         ''Generamos una llave valida
-        Llave = GenerarLLave(New System.Security.Cryptography.RijndaelManaged, 8)
+        Llave = GenerarLLave(New System.Security.Cryptography.RijndaelManaged, 256)
         ' The key is passed around as Base64 text, so each step can use its own RijndaelManaged
         ' instance.
         Cadena = "94420252"
