@@ -35,7 +35,7 @@ Partial Public Class frmCotizaciones
             Try
                 ' If the row already has a product, changing the quantity needs no new lookup. It
                 ' jumps straight to the shared recompute and cursor step.
-                If Len(Grid.Item(e.ColumnIndex, e.RowIndex).Value) > 1 Then
+                If Len(Grid.Item(e.ColumnIndex, e.RowIndex).Value) > 0 Then
                     If Grid.Item(Grid.Columns("DESCRIPCION").Index, e.RowIndex).Value <> Nothing Then
                         _EXIS = 0
                         GoTo calcular
@@ -431,11 +431,21 @@ calcular:
         End If
         Return funcValor
     End Function
+    Private fuenteEdicion As Font
+
+    Private Sub frmCotizaciones_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If fuenteEdicion IsNot Nothing Then
+            fuenteEdicion.Dispose()
+            fuenteEdicion = Nothing
+        End If
+    End Sub
+
     Private Sub Grid_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles Grid.EditingControlShowing
         'Referenciamos el DataGridViewTextBoxEditingControl subyacente
         Dim valida As TextBox = CType(e.Control, TextBox)
         ' This runs every time an editing control is shown, for any column. The KeyPress filter
         ' itself checks the current column.
+        RemoveHandler valida.KeyPress, AddressOf validar_Keypress
         AddHandler valida.KeyPress, AddressOf validar_Keypress
 
         'Control para Columna CODIGO mayúsculas
@@ -445,7 +455,10 @@ calcular:
         Dim txtGroupBeginEdit As TextBox = CType(e.Control, System.Windows.Forms.TextBox)
         ' The cell being edited is shown bold, 10 pt, white on red.
         With e.CellStyle
-            .Font = New Font(e.CellStyle.Font.FontFamily, 10, FontStyle.Bold)
+            If fuenteEdicion Is Nothing Then
+                fuenteEdicion = New Font(e.CellStyle.Font.FontFamily, 10, FontStyle.Bold)
+            End If
+            .Font = fuenteEdicion
             .BackColor = Color.Red
             .ForeColor = Color.White
         End With
