@@ -119,14 +119,13 @@ Partial Public Class frmCotizaciones
         If Grid.Item(Grid.Columns("%IVA").Index, Renglon).Value Is DBNull.Value Then
             Calcular.IVA = 0
         Else
-            ' CInt rounds to the nearest integer and takes the even one on halves, so a 16.5 rate
-            ' is calculated as 16.
-            Calcular.IVA = CInt(CDbl(Grid.Item(Grid.Columns("%IVA").Index, Renglon).Value))
+            ' The rate keeps its decimals, so a 16.5 rate is calculated as 16.5.
+            Calcular.IVA = CDbl(Grid.Item(Grid.Columns("%IVA").Index, Renglon).Value)
         End If
         If Grid.Item(Grid.Columns("%IEPS").Index, Renglon).Value Is DBNull.Value Then
             Calcular.IEPS = 0
         Else
-            Calcular.IEPS = CInt(CDbl(Grid.Item(Grid.Columns("%IEPS").Index, Renglon).Value))
+            Calcular.IEPS = CDbl(Grid.Item(Grid.Columns("%IEPS").Index, Renglon).Value)
         End If
         ' The price is adjusted before the calculation only when chkIVA is hidden. PREC_DESC is
         ' passed through PrecioMASIVA afterwards in every case.
@@ -178,6 +177,7 @@ Partial Public Class frmCotizaciones
         Dim PrecioSinIVA As Double
 
 
+        Try
         For rr As Integer = 0 To Grid.Rows.Count - 1
             If Grid.Item(Grid.Columns("CODIGO").Index, rr).Value Is DBNull.Value Or Grid.Item(Grid.Columns("DESCRIPCION").Index, rr).Value Is DBNull.Value Then
                 Continue For
@@ -212,7 +212,9 @@ Partial Public Class frmCotizaciones
 
             End If
         Next
-        CONN.Close()
+        Finally
+            CONN.Close()
+        End Try
     End Sub
     Private Sub Grid_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Grid.KeyDown
         ' The empty branch lets Editando take priority. Keys are ignored only when Editar is set
@@ -248,6 +250,7 @@ Partial Public Class frmCotizaciones
                     ' Remembers which row the price panel was opened for.
                     RengloPrecios = Grid.CurrentRow.Index
                     CargarPrecios(CODE)
+                    If gridPrecios.Columns.Count = 0 Then Exit Sub
                     Dim RECT As System.Drawing.Rectangle
                     RECT = Grid.GetCellDisplayRectangle(Grid.CurrentCell.ColumnIndex, Grid.CurrentCell.RowIndex, False)
                     ' The cell rectangle is relative to the grid, so the grid's location is added.
@@ -273,7 +276,11 @@ Partial Public Class frmCotizaciones
         TablaPrecios = CONEXION.LeerSQL("Select Precio1, Precio2, Precio3, Precio4, Precio5 from Inventario where codigo='" & Replace(Codigo, "'", "''") & "'", conn)
         conn.Close()
 
-        ' A code not found in Inventario leaves the table empty, and Rows(0) throws.
+        ' A code not found in Inventario leaves the table empty, so the price grid is cleared.
+        If TablaPrecios.Rows.Count = 0 Then
+            Me.gridPrecios.Columns.Clear()
+            Exit Sub
+        End If
         r = TablaPrecios.Rows(0)
 
         With Me.gridPrecios
@@ -395,8 +402,11 @@ Partial Public Class frmCotizaciones
             conx.Conexion(CONN)
             sqlSTR = "SELECT NOMBRE, CREDITO, DIAS_CREDITO, DESCTO_CREDITO, DESCTO_CONTADO, SALDO, LIM_CREDITO, STATUS, PRECIO " & _
             "FROM CLIENTES WHERE CLAVE='" & Replace(Me.txtCliente.Texto, "'", "''") & "'"
-            DtCliente = conx.LeerSQL(sqlSTR, CONN)
-            CONN.Close()
+            Try
+                DtCliente = conx.LeerSQL(sqlSTR, CONN)
+            Finally
+                CONN.Close()
+            End Try
             ' When the key is not found, the name is cleared and btnCliente is disabled.
             ' btnAceptar keeps its previous state.
             If DtCliente.Rows.Count = 0 Then
