@@ -36,7 +36,10 @@ Partial Public Class frmCotizaciones
 
         op = New clsConexiones.clsConexiones
         cn = New SqlClient.SqlConnection
-        If op.Conexion(cn) = False Then Exit Sub
+        If op.Conexion(cn) = False Then
+            Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         Dim dtFolio As DataTable
 
@@ -53,6 +56,12 @@ Partial Public Class frmCotizaciones
         dtFolio = New DataTable()
 
         dtFolio = op.LeerSQL("SELECT ID FROM COTIZACIONES_CAB WHERE FOLIO = " & Val(txtFolio.Texto) & " AND SERIE = '" & Replace(txtSerie.Texto, "'", "''") & "'", cn)
+        If dtFolio.Rows.Count = 0 Then
+            cn.Close()
+            Cursor = Cursors.Default
+            Mensaje.Mensaje("No se encuentra registrada la cotización que deseas imprimir.", "", True, False, True)
+            Exit Sub
+        End If
         dbRow = dtFolio(0)
 
         ' The header ID is what links the lines through IDDOCTO. It is looked up by folio and
@@ -141,6 +150,7 @@ Partial Public Class frmCotizaciones
         Else
             btnEditar.Visible = True
 
+            btnImprimir.Enabled = True
             If Acceso.Acceso(1400, False, "") = False Then
                 btnImprimir.Enabled = False
             End If
@@ -148,7 +158,6 @@ Partial Public Class frmCotizaciones
             Me.CancelButton = btnCerrar
 
             btnAceptar.Enabled = False
-            btnImprimir.Enabled = True
             btnNuevo.Visible = False
             cboPrecio.Enabled = False
             Dim op As New clsConexiones.clsConexiones
@@ -305,10 +314,10 @@ Partial Public Class frmCotizaciones
     End Sub
 
     Private Sub CambiaPrecios(Optional ByVal CambiarDescto As Boolean = False)
+        Dim cn As New SqlClient.SqlConnection
         Try
 
             Dim op As New clsConexiones.clsConexiones
-            Dim cn As New SqlClient.SqlConnection
             Dim Codigo As String
             Dim dbrow As DataRow
             Dim Multimoneda As Boolean
@@ -354,6 +363,8 @@ Partial Public Class frmCotizaciones
 
         Catch ex As Exception
 
+        Finally
+            cn.Close()
         End Try
     End Sub
 
