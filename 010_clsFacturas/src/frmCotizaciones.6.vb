@@ -378,6 +378,7 @@ Partial Public Class frmCotizaciones
         Dim cnnSQL As New SqlConnection
         cnn.Conexion(cnnSQL)
 
+        Try
         For r As Integer = 0 To tabla.Rows.Count - 1
             Dim dtArt As DataTable = cnn.LeerSQL("SELECT DESCRIPCION, P_IVA, UMEDIDA FROM INVENTARIO WHERE CODIGO='" _
                                                  & Replace(CStr(tabla(r).Item("CODIGO")), "'", "''") & "'", cnnSQL)
@@ -385,15 +386,23 @@ Partial Public Class frmCotizaciones
             Cantidad = tabla(r).Item("CANTIDAD")
             precio = tabla(r).Item("PRECIO")
             Proveedor = 0
-            Descripcion = dtArt(0).Item("DESCRIPCION")
             Existencia = 0
-            CodigoProv = dtArt(0).Item("P_IVA")
-            UMed = dtArt(0).Item("UMEDIDA")
+            If dtArt IsNot Nothing AndAlso dtArt.Rows.Count > 0 Then
+                Descripcion = dtArt(0).Item("DESCRIPCION")
+                CodigoProv = dtArt(0).Item("P_IVA")
+                UMed = dtArt(0).Item("UMEDIDA")
+            Else
+                Descripcion = ""
+                CodigoProv = 0
+                UMed = ""
+            End If
             LLenaRenglonReferenciadoWS(Renglon, Cantidad, Codigo,
                                     Descripcion, UMed, precio, Proveedor, Existencia, CodigoProv, Observaciones)
             Renglon += 1
         Next
-        cnnSQL.Close()
+        Finally
+            cnnSQL.Close()
+        End Try
 
         AjustaGrid()
 
@@ -553,8 +562,8 @@ Partial Public Class frmCotizaciones
                              Alineación As sAlineacion, e As System.Drawing.Printing.PrintPageEventArgs, _
                              Optional ByVal Tamaño As Integer = 8)
 
-        Dim LE As New Font("Arial", Tamaño)
-        Dim Formato As New StringFormat(StringFormatFlags.NoClip)
+        Using LE As New Font("Arial", Tamaño)
+        Using Formato As New StringFormat(StringFormatFlags.NoClip)
 
         If Alineación = sAlineacion.Derecha Then
             Formato.Alignment = StringAlignment.Far
@@ -563,6 +572,8 @@ Partial Public Class frmCotizaciones
         Else
             e.Graphics.DrawString(Texto, LE, Brushes.Black, X, Y)
         End If
+        End Using
+        End Using
     End Sub
 
 End Class
