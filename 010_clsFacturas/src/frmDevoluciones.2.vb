@@ -128,6 +128,10 @@ Partial Public Class frmDevoluciones
             Catch ex2 As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
+                mConn.Close()
+                Me.Cursor = Cursors.Default
+                Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & "Intenta de nuevo.", "", True, False, True)
+                Exit Sub
             End Try
         End Try
 
@@ -154,9 +158,9 @@ Partial Public Class frmDevoluciones
     ''' Item(0) is that list's price.
     ''' </summary>
     Private Sub CambiaPrecios()
+        Dim mdbc As New clsConexiones.clsConexiones
+        Dim mConn As New SqlClient.SqlConnection
         Try
-            Dim mdbc As New clsConexiones.clsConexiones
-            Dim mConn As New SqlClient.SqlConnection
 
             If mdbc.Conexion(mConn) = False Then Exit Sub
 
@@ -172,7 +176,7 @@ Partial Public Class frmDevoluciones
                     CODIGO = Grid(Grid.Columns("CODIGO").Index, renglon).Value
                     ' A row without a code stops the whole repricing, not just that row.
                     If CODIGO Is Nothing Then
-                        Exit Sub
+                        Exit For
                     End If
 
                     drBusca = mdbc.BuscaCodigo(CODIGO, cboPrecio.Text & ", P_IVA", mConn)
@@ -198,6 +202,8 @@ Partial Public Class frmDevoluciones
 
             mConn.Close()
         Catch ex As Exception
+            mConn.Close()
+            Mensaje.Mensaje("Error al cambiar los precios." & vbNewLine & ex.Message, "", True, False, True)
         End Try
     End Sub
 
