@@ -139,6 +139,8 @@ Public Class frmFPago
 
         Next
 
+        Total = Math.Round(Total, 2)
+
         ' Aceptar is enabled when Total is greater than or equal to TotalaPagar; the equal case is
         ' set below.
         If Total > TotalaPagar Then
