@@ -63,6 +63,7 @@ Public Class frmFactGlobal
         Dim Sql As String = "SELECT  CONCEPTO, FOLIO, SERIE, CAPTURA_DESC_CAB, CAPTURA_DESC_PART, AFECTA_CXC, COSTO_PROMEDIO, ULTIMO_COSTO, CONCEPTOCXCP,  CAPTURA_VENDEDOR, PRECIO_CABEZA,MODIFICAR_PRECIOS, LISTA_PRECIOS, CANCELABLE  FROM DEF_DOCTOS WHERE CLAVE='" & Replace(Concepto, "'", "''") & "'"
         Dim dt As DataTable = cls.LeerSQL(Sql, cnx)
         If dt.Rows.Count = 0 Then
+            cnx.Close()
             Mensaje.Mensaje("No se ha especificado el documento por Default para esta familia.", , True, , True)
             btnAceptar.Enabled = False
             Exit Sub
@@ -393,13 +394,16 @@ Public Class frmFactGlobal
         ' replaced by that ticket's grid row index, which btnCFDI_Click then uses as a row index.
         For i = 0 To Grid.Rows.Count - 1
             If Grid.Item("IDDEV", i).Value > 0 Then
+                Dim Hallado As Boolean = False
                 For ii = i + 1 To Grid.Rows.Count - 1
                     If Grid.Item("ID", ii).Value = Grid.Item("IDDEV", i).Value Then
                         Grid.Rows(ii).DefaultCellStyle.BackColor = Color.Red
                         Grid.Item("IDDEV", i).Value = ii
+                        Hallado = True
                         Exit For
                     End If
                 Next
+                If Not Hallado Then Grid.Item("IDDEV", i).Value = Nothing
             End If
         Next
         dt = New DataTable
@@ -520,10 +524,9 @@ Public Class frmFactGlobal
                             Ticket.DesctoT16 += fila("DESCUENTO")
                             Ticket.IEPS += (fila("SUBTOTAL") - fila("DESCUENTO")) * 0.06
                             ' IVA for this group is taken on the amount after discount plus
-                            ' Ticket.IEPS, which at this point is the running IEPS of every group
-                            ' read so far. With only this group, a subtotal of 100 and no discount
+                            ' this group's own IEPS. A subtotal of 100 and no discount
                             ' gives IEPS 6.00 and IVA (100 + 6) * 0.16 = 16.96.
-                            Ticket.IVA += ((fila("SUBTOTAL") - fila("DESCUENTO") + Ticket.IEPS) * 0.16)
+                            Ticket.IVA += ((fila("SUBTOTAL") - fila("DESCUENTO") + (fila("SUBTOTAL") - fila("DESCUENTO")) * 0.06) * 0.16)
                         End If
                     End If
                 End If
@@ -581,8 +584,8 @@ Public Class frmFactGlobal
                 End If
             Next
             Dim SUMAGLOBAL As Double = Porc0 + Porc16
-            ' When a ticket has no rows at rate 0 or 16, SUMAGLOBAL is 0. Double division by zero
-            ' gives NaN rather than an error, and that NaN carries into the sums.
+            ' A ticket with no rows at rate 0 or 16 has no share to split, so its bonus is skipped.
+            If SUMAGLOBAL = 0 Then Continue For
             Dim Porc0_1 As Double = Porc0 * 100 / SUMAGLOBAL
             Dim Porc16_1 As Double = Porc16 * 100 / SUMAGLOBAL
             ' The bonus is split in proportion to the ticket's totals by VAT rate. For example, an
@@ -633,6 +636,8 @@ Public Class frmFactGlobal
             Statuses = "dbo.CABEZAS.STATUS ='A'"
         ElseIf GloPagados Then
             Statuses = "dbo.CABEZAS.STATUS ='P'"
+        Else
+            Statuses = "1=0"
         End If
         ' The yyyyMMdd format is read the same way by SQL Server whatever the session language or
         ' date format. BETWEEN includes both ends of the range.
@@ -647,6 +652,7 @@ Public Class frmFactGlobal
         SQL &= " ORDER BY dbo.CABEZAS.ID"
         dt2 = cls.LeerSQL(SQL, cnx)
         If dt2.Rows.Count = 0 Then
+            cnx.Close()
             Cursor = Cursors.Default
             Mensaje.Mensaje("No se encontraron ventas en rango de fechas especificado", , True, , True)
             Exit Sub
@@ -670,10 +676,10 @@ Public Class frmFactGlobal
             Grid.Item("T0", conta).Value = Ticket.SubTotalT0
             Grid.Item("T16", conta).Value = Ticket.SubTotalT16
             ' These two lines overwrite the DTK values set just above. T0 and T16 end up holding
-            ' the after-discount sums (SUBTOTAL_DESP_DESC) by VAT rate. SUBTOTAL and DESCUENTO
-            ' below still use DTK's before-discount amounts.
-            Grid.Item("T0", conta).Value = BaseIEPS.BaseT0
-            Grid.Item("T16", conta).Value = BaseIEPS.BaseT16
+            ' the after-discount sums (SUBTOTAL_DESP_DESC) by VAT rate plus DTK's discounts, so
+            ' they are before-discount amounts like SUBTOTAL and DESCUENTO below.
+            Grid.Item("T0", conta).Value = Math.Round(BaseIEPS.BaseT0 + Ticket.DesctoT0, 2)
+            Grid.Item("T16", conta).Value = Math.Round(BaseIEPS.BaseT16 + Ticket.DesctoT16, 2)
             Grid.Item("BASE6", conta).Value = BaseIEPS.BaseT6
             Grid.Item("BASE8", conta).Value = BaseIEPS.BaseT8
             ' On this path IEPS6 and IEPS8 are recomputed from the rounded bases, for example
@@ -709,13 +715,16 @@ Public Class frmFactGlobal
         ' above.
         For i = 0 To Grid.Rows.Count - 1
             If Grid.Item("IDDEV", i).Value > 0 Then
+                Dim Hallado As Boolean = False
                 For ii = i + 1 To Grid.Rows.Count - 1
                     If Grid.Item("ID", ii).Value = Grid.Item("IDDEV", i).Value Then
                         Grid.Rows(ii).DefaultCellStyle.BackColor = Color.Red
                         Grid.Item("IDDEV", i).Value = ii
+                        Hallado = True
                         Exit For
                     End If
                 Next
+                If Not Hallado Then Grid.Item("IDDEV", i).Value = Nothing
             End If
         Next
 
@@ -947,7 +956,10 @@ Public Class frmFactGlobal
         Dim FolAtomico As Long = Val(txtFolio.Texto)
         Dim clsA As New clsConexiones.clsConexiones
         Dim cnxa As New SqlClient.SqlConnection
-        If Not clsA.Conexion(cnxa) Then Exit Sub
+        If Not clsA.Conexion(cnxa) Then
+            Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         Dim ts As SqlTransaction
         ts = cnxa.BeginTransaction("COMPRA")
@@ -1039,8 +1051,8 @@ Public Class frmFactGlobal
             Dim HuboError As Boolean = False
             Dim Cmd As New SqlClient.SqlCommand
 
-            ' Tickets are only marked when GrabaDoctoAtomico returns a folio above 0. The Commit
-            ' below runs in either case.
+            ' Tickets are only marked when GrabaDoctoAtomico returns a folio above 0. Otherwise
+            ' the save is rolled back.
             If Folio > 0 Then
 
 
@@ -1059,11 +1071,17 @@ Public Class frmFactGlobal
                     End If
                 End If
 
-                ' The tickets are marked by status 'A' and by the date range, not by the rows in
-                ' the grid. They get the same serie-folio that was written to the invoice
-                ' REFERENCIA.
-                Dim SQLUpdate1 As String = "UPDATE   CABEZAS SET STATUS='F', FACTURADO=1, FACTURA='" & Replace(txtSerie.Texto & "-" & txtFolio.Texto, "'", "''") & "' WHERE STATUS ='A'  and FECHA  BETWEEN '" & F1 & "' AND '" & F2 & "' "
+                ' The tickets are marked by the ID of each row in the grid. They get the same
+                ' serie-folio that was written to the invoice REFERENCIA.
+                Dim IDsGrid As String = ""
+                For r As Integer = 0 To Grid.Rows.Count - 1
+                    If IDsGrid <> "" Then IDsGrid &= ","
+                    IDsGrid &= CLng(Grid.Item("ID", r).Value).ToString
+                Next
+                Dim SQLUpdate1 As String = "UPDATE   CABEZAS SET STATUS='F', FACTURADO=1, FACTURA='" & Replace(txtSerie.Texto & "-" & txtFolio.Texto, "'", "''") & "' WHERE ID IN (" & IDsGrid & ") "
                 clsA.EjecutaSQLAtomico(SQLUpdate1, cnxa, ts)
+            Else
+                Throw New Exception("No se pudo grabar el documento.")
             End If
 
 
@@ -1071,7 +1089,7 @@ Public Class frmFactGlobal
 
         Catch ex As Exception
             ' On failure the transaction is rolled back, the user is told, and the sub exits. An
-            ' error raised by the rollback itself is only written to the console.
+            ' error raised by the rollback itself is also written to the console.
             Try
                 ts.Rollback()
                 cnxa.Close()
@@ -1082,6 +1100,10 @@ Public Class frmFactGlobal
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
             End Try
+            cnxa.Close()
+            Cursor = Cursors.Default
+            Mensaje.Mensaje("Error al registrar el documento." & vbCrLf & ex.Message, , True, , True)
+            Exit Sub
         End Try
         cnxa.Close()
         Cursor = Cursors.Default
@@ -1200,13 +1222,23 @@ Public Class frmFactGlobal
     End Sub
 
     ''' <summary>
-    ''' F8 removes the current row and retotals. The removal shifts the row indexes that the pairing
-    ''' loop stored in IDDEV.
+    ''' F8 removes the current row and retotals. The row indexes that the pairing loop stored in
+    ''' IDDEV are shifted to match the removal.
     ''' </summary>
     Private Sub Grid_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Grid.KeyDown
         If e.KeyCode = Keys.F8 Then
             If Grid.Rows.Count >= 1 Then
+                Dim Quitado As Integer = Grid.CurrentRow.Index
                 Grid.Rows.Remove(Grid.CurrentRow)
+                For r As Integer = 0 To Grid.Rows.Count - 1
+                    If Len(Grid.Item("IDDEV", r).Value) > 0 Then
+                        If CInt(Grid.Item("IDDEV", r).Value) = Quitado Then
+                            Grid.Item("IDDEV", r).Value = Nothing
+                        ElseIf CInt(Grid.Item("IDDEV", r).Value) > Quitado Then
+                            Grid.Item("IDDEV", r).Value = CInt(Grid.Item("IDDEV", r).Value) - 1
+                        End If
+                    End If
+                Next
                 Totales()
             End If
         End If
