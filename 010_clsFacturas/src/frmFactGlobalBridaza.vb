@@ -23,6 +23,7 @@ Public Class frmFactGlobalBridaza
         If TABLAx1.Rows.Count = 0 Then
             Mensaje.Mensaje("No se ha especificado el documento por Default para esta familia.", "", True, False, True)
             btnAceptar.Enabled = False
+            cnx.Close()
             Exit Sub
         End If
         txtUsuario.Texto = modFacturas.GlobalUsuario
@@ -347,11 +348,13 @@ Public Class frmFactGlobalBridaza
         'FIN VENTAS
 
         For j As Integer = 0 To Grid.Rows.Count - 1
-            ' An empty IDDEV compares as 0, so rows without a return are skipped. Only rows after
-            ' j are searched for the return's ticket.
+            ' An empty IDDEV compares as 0, so rows without a return are skipped. Every other row
+            ' is searched for the return's ticket; if none matches, IDDEV is left empty.
             If Grid("IDDEV", j).Value > 0 Then
-                For K As Integer = j + 1 To Grid.Rows.Count - 1
-                    If Grid("ID", K).Value = Grid("IDDEV", j).Value Then
+                Dim IDDevJ As Long = Grid("IDDEV", j).Value
+                Grid("IDDEV", j).Value = Nothing
+                For K As Integer = 0 To Grid.Rows.Count - 1
+                    If K <> j AndAlso Grid("ID", K).Value = IDDevJ Then
                         Grid.Rows(K).DefaultCellStyle.BackColor = Color.Red
                         ' From here on IDDEV holds the grid row index of the paired return, not
                         ' its ticket ID. btnCFDI_Click reads it back as a row number (Renglon).
@@ -365,10 +368,10 @@ Public Class frmFactGlobalBridaza
         Next
 
         Dim Facturas As New DataTable
-        Facturas = cls.LeerSQL("SELECT CFDI FROM FACTURAS_CAB WHERE FOLIO=" & Val(Folio), cnx)
-        ' Expects one FACTURAS_CAB row for this folio. The lookup matches FOLIO only, not the
-        ' series. The button caption is then used as the "already issued" flag.
-        If Facturas(0)(0) = True Then btnCFDI.Text = "Ver CFDI"
+        Facturas = cls.LeerSQL("SELECT CFDI FROM FACTURAS_CAB WHERE FOLIO=" & Val(Folio) & " AND SERIE='" & Replace(Serie, "'", "''") & "'", cnx)
+        ' Looks up the FACTURAS_CAB row for this series and folio, if any. The button caption is
+        ' then used as the "already issued" flag.
+        If Facturas.Rows.Count > 0 AndAlso Facturas(0)(0) = True Then btnCFDI.Text = "Ver CFDI"
 
 
         ' DTK, DameBaseIEPS2 and Devolucion all use the form-level cnx, so they must run before
@@ -484,10 +487,10 @@ Public Class frmFactGlobalBridaza
                 DTK.SubTotalT16 += row2("SUBTOTAL")
                 DTK.DesctoT16 += row2("DESCUENTO")
                 DTK.IEPS += (row2("SUBTOTAL") - row2("DESCUENTO")) * 0.06
-                ' IVA on the 6% IEPS group is charged on the base plus the IEPS held in DTK.IEPS
-                ' at this point. Example: base 100, no discount gives IEPS 6.00 and IVA (100 + 6)
+                ' IVA on the 6% IEPS group is charged on the base plus this group's own IEPS.
+                ' Example: base 100, no discount gives IEPS 6.00 and IVA (100 + 6)
                 ' × 0.16 = 16.96.
-                DTK.IVA += ((row2("SUBTOTAL") - row2("DESCUENTO")) + DTK.IEPS) * 0.16
+                DTK.IVA += ((row2("SUBTOTAL") - row2("DESCUENTO")) + (row2("SUBTOTAL") - row2("DESCUENTO")) * 0.06) * 0.16
             End If
         Next
         ' Sums are kept unrounded per group and rounded to two decimals only once, at the end.
@@ -565,15 +568,16 @@ Public Class frmFactGlobalBridaza
 
         Me.Cursor = Cursors.WaitCursor
 
-        ' At least one of GloActivos or GloPagados must be set. Otherwise SQLEstatus stays empty
-        ' and nothing follows the AND in the query. The check boxes are disabled and only mirror
-        ' those flags.
+        ' With neither GloActivos nor GloPagados set, no ticket is read. The check boxes are
+        ' disabled and only mirror those flags.
         If chkActivas.Checked = True And chkPagadas.Checked = True Then
             SQLEstatus = "dbo.CABEZAS.STATUS  IN('A','P')"
         ElseIf modFacturas.GloActivos Then
             SQLEstatus = "dbo.CABEZAS.STATUS ='A'"
         ElseIf modFacturas.GloPagados Then
             SQLEstatus = "dbo.CABEZAS.STATUS ='P'"
+        Else
+            SQLEstatus = "1=0"
         End If
         ' The yyyyMMdd form is read by SQL Server independently of the language setting, and
         ' BETWEEN includes both end dates.
@@ -586,6 +590,7 @@ Public Class frmFactGlobalBridaza
         If TicketsF.Rows.Count = 0 Then
             Me.Cursor = Cursors.Default
             Mensaje.Mensaje("No se encontraron ventas en rango de fechas especificado", "", True, False, True)
+            cnx.Close()
             Exit Sub
         End If
 
@@ -604,11 +609,6 @@ Public Class frmFactGlobalBridaza
             Grid.Item("DESCRIPCION", Linea).Value = "VENTAS"
             Grid.Item("T0", Linea).Value = Ticket.SubTotalT0
             Grid.Item("T16", Linea).Value = Ticket.SubTotalT16
-            ' Unlike Cargar, T0 and T16 here are overwritten with after-discount bases taken from
-            ' PARTIDAS.SUBTOTAL_DESP_DESC. SUBTOTAL below still uses DTK's before-discount
-            ' amounts, so the two columns are built from different sources.
-            Grid.Item("T0", Linea).Value = BaseIEPS.BaseT0
-            Grid.Item("T16", Linea).Value = BaseIEPS.BaseT16
             Grid.Item("BASE6", Linea).Value = BaseIEPS.BaseT6
             Grid.Item("BASE8", Linea).Value = BaseIEPS.BaseT8
             Grid.Item("IEPS6", Linea).Value = BaseIEPS.IEPS6
@@ -638,8 +638,10 @@ Public Class frmFactGlobalBridaza
 
         For j As Integer = 0 To Grid.Rows.Count - 1
             If Grid("IDDEV", j).Value > 0 Then
-                For K As Integer = j + 1 To Grid.Rows.Count - 1
-                    If Grid("ID", K).Value = Grid("IDDEV", j).Value Then
+                Dim IDDevJ As Long = Grid("IDDEV", j).Value
+                Grid("IDDEV", j).Value = Nothing
+                For K As Integer = 0 To Grid.Rows.Count - 1
+                    If K <> j AndAlso Grid("ID", K).Value = IDDevJ Then
                         Grid.Rows(K).DefaultCellStyle.BackColor = Color.Red
                         ' Same swap as in Cargar: IDDEV changes from the return's ticket ID to the
                         ' row index of that return, which btnCFDI_Click then uses to merge the two
@@ -798,6 +800,7 @@ Public Class frmFactGlobalBridaza
             IEPS = txtIEPS.Valor
 
             Dim totalcfd As Double
+            Total = txtSubTotalT0.Valor + txtSubTotalT16.Valor
             totalcfd = Total - descto + IVA + IEPS
             .Subtotal = Total.ToString
             .Descuento = descto.ToString
@@ -837,7 +840,10 @@ Public Class frmFactGlobalBridaza
         Dim FolioAnterior As Long = Val(txtFolio.Texto)
         Dim cls As New clsConexiones.clsConexiones
         Dim cnx As New SqlClient.SqlConnection
-        If cls.Conexion(cnx) = False Then Exit Sub
+        If cls.Conexion(cnx) = False Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         'GRABAR PARTIDAS Y DOCTOS
 
@@ -982,20 +988,26 @@ Public Class frmFactGlobalBridaza
                 End If
 
                 ' The UPDATE runs in the same transaction as the header and lines, so any failure
-                ' rolls back the invoice and the ticket marks together. It selects tickets by
-                ' STATUS='A' and the date range, not by the IDs in the grid. Cargar later finds
+                ' rolls back the invoice and the ticket marks together. It selects the active or
+                ' paid tickets whose IDs are in the grid, within the date range. Cargar later finds
                 ' these tickets again by FACTURA equal to this 'SERIE-FOLIO' string and
                 ' STATUS='F'.
-                Dim Query_Actualiza As String = "UPDATE   " & ITICK & " SET STATUS='F', FACTURADO=1, FACTURA='" & txtSerie.Texto & "-" & txtFolio.Texto & "' WHERE STATUS ='A'  and FECHA  BETWEEN '" & Fech1 & "' AND '" & Fech2 & "' "
+                Dim IDsGrid As String = ""
+                For r As Integer = 0 To Grid.Rows.Count - 1
+                    If IDsGrid <> "" Then IDsGrid &= ","
+                    IDsGrid &= CLng(Grid.Item("ID", r).Value)
+                Next
+                Dim Query_Actualiza As String = "UPDATE   " & ITICK & " SET STATUS='F', FACTURADO=1, FACTURA='" & txtSerie.Texto & "-" & txtFolio.Texto & "' WHERE STATUS IN ('A','P') AND ID IN (" & IDsGrid & ") and FECHA  BETWEEN '" & Fech1 & "' AND '" & Fech2 & "' "
                 cls.EjecutaSQLAtomico(Query_Actualiza, cnx, tran)
 
+            Else
+                Throw New Exception("No se pudo grabar el documento.")
             End If
 
             tran.Commit()
         Catch ex As Exception
             ' On failure the whole save is undone and the form stays editable for a retry. A
-            ' rollback failure is only written to the console, and execution then continues after
-            ' the Try.
+            ' rollback failure is written to the console and the save stops there as well.
             Try
                 tran.Rollback()
                 cnx.Close()
@@ -1008,6 +1020,10 @@ Public Class frmFactGlobalBridaza
                 ' back on the server.
                 Console.WriteLine("Rollback Exception Type: {0}", exRollback.GetType())
                 Console.WriteLine("  Message: {0}", exRollback.Message)
+                cnx.Close()
+                Me.Cursor = Cursors.Default
+                Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & ex.Message, "", True, False, True)
+                Exit Sub
             End Try
         End Try
         cnx.Close()
