@@ -9,7 +9,7 @@ Public Class frmFacturaDia
 
     Private Concepto As String
     ''' <summary>
-    ''' Indexes 0 to 10, so at most 11 document types fit. Entry i pairs with combo item i.
+    ''' Starts with indexes 0 to 10 and grows when more document types load. Entry i pairs with combo item i.
     ''' </summary>
     Private Doctos(10) As Documentos
 
@@ -112,6 +112,7 @@ Public Class frmFacturaDia
         Dim Row As DataRow
         For Each Row In Dt.Rows
             cboDocumento.Items.Add(Row(1))
+            If cboDocumento.Items.Count > Doctos.Length Then ReDim Preserve Doctos(cboDocumento.Items.Count - 1)
             ' The slot is the combo position just added, so SelectedIndex later finds the same
             ' key.
             Doctos(cboDocumento.Items.Count - 1).Clave = Row(0)
@@ -181,9 +182,16 @@ Public Class frmFacturaDia
 
     Private Sub btnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
 
-        ' The grid is empty when refresh was never run or the date has no active notes.
+        Button1_Click(sender, e)
+
+        ' The grid is empty when the date has no active notes.
         If Grid.Rows.Count = 0 Then
             Mensaje.Mensaje("No existente Ventas por facturar", "", True, False, True)
+            Exit Sub
+        End If
+
+        If Len(txtFolio.Texto) = 0 Then
+            Mensaje.Mensaje("Debes seleccionar el documento.", "", True, False, True)
             Exit Sub
         End If
 
@@ -320,8 +328,9 @@ Public Class frmFacturaDia
             '-------------------------
             '
             Dim Fec As String = txtFecha.Fecha.ToString("yyyyMMdd")
-            ' This touches every invoice header with that date, not only the one just saved.
-            Conn.EjecutaSQL("UPDATE FACTURAS_CAB SET STATUS='A' WHERE FECHA='" & Fec & "'", ConnCalculo)
+            ' This touches only the invoice header just saved, found by date, series and folio.
+            Conn.EjecutaSQL("UPDATE FACTURAS_CAB SET STATUS='A' WHERE FECHA='" & Fec & "' AND SERIE='" & _
+                            Replace(txtSerie.Texto, "'", "''") & "' AND FOLIO='" & Replace(txtFolio.Texto, "'", "''") & "'", ConnCalculo)
             '
             Mensaje.Mensaje("Factura creada con éxito, ahora se deberá Timbrar.", "", True, False, True)
             '
@@ -341,6 +350,8 @@ Public Class frmFacturaDia
             FacturasTimbrar = Nothing
 
         End If
+
+        ConnCalculo.Close()
 
     End Sub
 
