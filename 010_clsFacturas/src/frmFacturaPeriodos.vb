@@ -23,6 +23,7 @@ Public Class frmFacturaPeriodos
         Dim clsCnx As New clsConexiones.clsConexiones
         Dim CnxDoc As New SqlClient.SqlConnection
         If Not clsCnx.Conexion(CnxDoc) Then
+            Cursor = Cursors.Default
             Exit Sub
         End If
         ' The folio increment, the document insert and the marking of the notes all share this
@@ -129,18 +130,22 @@ Public Class frmFacturaPeriodos
                 FechaF = Format(fechaIni, "yyyyMMdd")
                 FechaI = Format(fecha, "yyyyMMdd")
                 Dim Estado As String
-                If GloActivos Then
-                    Estado = "A"
-                ElseIf GloPagados Then
-                    Estado = "P"
+                If chkActivas.Checked = True And chkPagadas.Checked = True Then
+                    Estado = "'A','P'"
+                ElseIf chkActivas.Checked Then
+                    Estado = "'A'"
+                ElseIf chkPagadas.Checked Then
+                    Estado = "'P'"
                 End If
                 ' Marks every note with the same status and date range as invoiced, storing the
                 ' invoice reference as SERIE-FOLIO. Quotes in serie and folio are doubled so they
                 ' stay inside the SQL literal.
                 Dim Sql As String = "UPDATE   CABEZAS SET STATUS='F', FACTURADO=1, FACTURA='" & Replace(txtSerie.Texto, "'", "''") & "-" & _
                 Replace(txtFolio.Texto, "'", "''") & "'" & _
-                " WHERE STATUS ='" & Estado & "' and FECHA  BETWEEN '" & FechaF & "' AND '" & FechaI & "' "
+                " WHERE STATUS IN(" & Estado & ") and FECHA  BETWEEN '" & FechaF & "' AND '" & FechaI & "' "
                 clsCnx.EjecutaSQLAtomico(Sql, CnxDoc, Trans)
+            Else
+                Throw New Exception("No se pudo grabar el documento.")
             End If
             Trans.Commit()
         Catch ex As Exception
@@ -156,6 +161,10 @@ Public Class frmFacturaPeriodos
                 Console.WriteLine("Rollback Exception Type: {0}", _
                 exRollback.GetType())
                 Console.WriteLine("  Message: {0}", exRollback.Message)
+                CnxDoc.Close()
+                Cursor = Cursors.Default
+                Mensaje.Mensaje("Error al registrar el documento." & vbCrLf & ex.Message, "", True, False, True)
+                Exit Sub
             End Try
         End Try
         CnxDoc.Close()
@@ -184,6 +193,7 @@ Public Class frmFacturaPeriodos
         ' Emitir CFDI reads its lines straight from the grid. Disabling Mostrar and the dates
         ' keeps the grid equal to what was just saved.
         btnCFDI.Enabled = True
+        btnAceptar.Enabled = False
         btnDia.Enabled = False
         txtFechaFactFin.Enabled = False
         txtFechaFactIni.Enabled = False
@@ -210,12 +220,14 @@ Public Class frmFacturaPeriodos
             If R("IVA_PORC") = 0 Then
                 T.SubTotalT0 = R("SUBTOTAL")
                 T.DesctoT0 = R("DESCUENTO")
+                T.IEPS += R("IEPS")
             ElseIf R("IVA_PORC") = 16 Then
                 T.SubTotalT16 = R("SUBTOTAL")
                 T.DesctoT16 = R("DESCUENTO")
-                ' VAT is taken as 16% of the 16% subtotal before discount. For example, a SUBTOTAL
-                ' of 250.00 gives IVA 40.00 even when that group has a discount.
-                T.IVA = R("SUBTOTAL") * 0.16
+                T.IEPS += R("IEPS")
+                ' VAT is taken as the summed line VAT of the 16% group, so any discount in that
+                ' group is already reflected in it.
+                T.IVA = R("IVA")
             End If
 
         Next
@@ -239,14 +251,19 @@ Public Class frmFacturaPeriodos
             Exit Sub
         End If
         Cursor = Cursors.WaitCursor
-        ' With both boxes checked, active and paid notes are listed. Otherwise the global setting
+        ' With both boxes checked, active and paid notes are listed. Otherwise the checked box
         ' picks one status.
         If chkActivas.Checked = True And chkPagadas.Checked = True Then
             Filtro = "dbo.CABEZAS.STATUS  IN('A','P')"
-        ElseIf GloActivos Then
+        ElseIf chkActivas.Checked Then
             Filtro = "dbo.CABEZAS.STATUS ='A'"
-        ElseIf GloPagados Then
+        ElseIf chkPagadas.Checked Then
             Filtro = "dbo.CABEZAS.STATUS ='P'"
+        Else
+            cnx.Close()
+            Cursor = Cursors.Default
+            Mensaje.Mensaje("Seleccione notas activas o pagadas.", "", True, False, True)
+            Exit Sub
         End If
         Dim FechaF As String
         Dim FechaI As String
@@ -268,6 +285,7 @@ Public Class frmFacturaPeriodos
         ' the totals.
         If dtVentas.Rows.Count = 0 Then
             Mensaje.Mensaje("No se encontraron ventas en rango de fechas especificado", "", True, False, True)
+            cnx.Close()
             Cursor = Cursors.Default
             Exit Sub
         End If
@@ -447,6 +465,8 @@ Public Class frmFacturaPeriodos
             Filtro = "dbo.CABEZAS.STATUS ='A'"
         ElseIf GloPagados Then
             Filtro = "dbo.CABEZAS.STATUS ='P'"
+        Else
+            Filtro = "1=0"
         End If
         Dim FechaF As String
         Dim FechaI As String
@@ -535,6 +555,8 @@ Public Class frmFacturaPeriodos
         If dt.Rows.Count = 0 Then
             Mensaje.Mensaje("No se ha especificado el documento por Default para esta familia.", "", True, False, True)
             btnAceptar.Enabled = False
+            cnx.Close()
+            Exit Sub
         Else
             btnAceptar.Enabled = True
         End If
@@ -614,6 +636,7 @@ Public Class frmFacturaPeriodos
             .Vendedor = ""
             .FechaVenc = txtFechaFactFin.Fecha
             .ListaPrecio = 1
+            TotalF = txtSubTotalT0.Valor + txtSubTotalT16.Valor
             Dim Descuento As Double = txtDesctoT0.Valor + txtDesctoT16.Valor
             Dim IVA As Double = txtIVA.Valor
             Dim IEPS As Double = txtIEPS.Valor
