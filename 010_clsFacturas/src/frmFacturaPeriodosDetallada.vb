@@ -25,7 +25,10 @@ Public Class frmFacturaPeriodosDetallada
         Dim FolioInicialDoctos As Long = Val(txtFolio.Texto)
         Dim cls As New clsConexiones.clsConexiones
         Dim cnx As New SqlClient.SqlConnection
-        If Not cls.Conexion(cnx) Then Exit Sub
+        If Not cls.Conexion(cnx) Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
         transaccion = cnx.BeginTransaction("COMPRA")
         Dim m As String = ""
         Dim NewFolio As Long
@@ -107,16 +110,13 @@ Public Class frmFacturaPeriodosDetallada
                 Dim FFin As Date = txtFechaFactFin.Fecha
                 Dim F1 As String = Format(FIni, "yyyyMMdd")
                 Dim F2 As String = Format(FFin, "yyyyMMdd")
-                Dim claveStatus As String
-                If GloActivos Then
-                    claveStatus = "A"
-                ElseIf GloPagados Then
-                    claveStatus = "P"
-                End If
+                Dim claveStatus As String = FiltroStatus()
                 'Actualiza Status de Notas a F de Facturado en periodo de tiempo
-                qry = "UPDATE   CABEZAS SET STATUS='F', FACTURADO=1, FACTURA='" & Replace(txtSerie.Texto, "'", "''") & "-" & Replace(txtFolio.Texto, "'", "''") & "' WHERE STATUS ='" & claveStatus & "' " & _
+                qry = "UPDATE   CABEZAS SET STATUS='F', FACTURADO=1, FACTURA='" & Replace(txtSerie.Texto, "'", "''") & "-" & Replace(txtFolio.Texto, "'", "''") & "' WHERE STATUS IN (" & claveStatus & ") " & _
                 "and FECHA  BETWEEN '" & F1 & "' AND '" & F2 & "' "
                 cls.EjecutaSQLAtomico(qry, cnx, transaccion)
+            Else
+                Throw New Exception("No se pudo grabar el documento.")
             End If
             transaccion.Commit()
         Catch ex As Exception
@@ -129,6 +129,10 @@ Public Class frmFacturaPeriodosDetallada
             Catch ex2 As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
+                cnx.Close()
+                Me.Cursor = Cursors.Default
+                Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & ex.Message, "", True, False, True)
+                Exit Sub
             End Try
         End Try
         cnx.Close()
@@ -145,12 +149,22 @@ Public Class frmFacturaPeriodosDetallada
             .SelectionMode = DataGridViewSelectionMode.FullRowSelect
         End With
         btnCFDI.Enabled = True
+        btnAceptar.Enabled = False
         btnDia.Enabled = False
         txtFechaFactFin.Enabled = False
         txtFechaFactIni.Enabled = False
     End Sub
     Private Sub Timbrado()
     End Sub
+    Private Function FiltroStatus() As String
+        Dim s As String = ""
+        If chkActivas.Checked Then s = "'A'"
+        If chkPagadas.Checked Then
+            If s <> "" Then s &= ","
+            s &= "'P'"
+        End If
+        Return s
+    End Function
     Private Function DTK(ByVal ID As Long) As TicK
         ' creamos un Dataset para obtenr las partidas por iva
         Dim dta As New DataTable
@@ -199,15 +213,14 @@ Public Class frmFacturaPeriodosDetallada
             Exit Sub
         End If
         Me.Cursor = Cursors.WaitCursor
-        If chkActivas.Checked And Me.chkPagadas.Checked Then
-            bet = "dbo.CABEZAS.STATUS  IN('A','P')"
-        Else
-            If GloActivos Then
-                bet = "dbo.CABEZAS.STATUS ='A'"
-            ElseIf GloPagados Then
-                bet = "dbo.CABEZAS.STATUS ='P'"
-            End If
+        bet = FiltroStatus()
+        If bet = "" Then
+            Mensaje.Mensaje("Seleccione el estado de las notas a facturar", "", True, False, True)
+            cnx.Close()
+            Me.Cursor = Cursors.Default
+            Exit Sub
         End If
+        bet = "dbo.CABEZAS.STATUS  IN(" & bet & ")"
         f1 = Format(txtFechaFactIni.Fecha, "yyyyMMdd")
         f = Format(txtFechaFactFin.Fecha, "yyyyMMdd")
         Dim TD0 As Double = 0
@@ -231,6 +244,7 @@ Public Class frmFacturaPeriodosDetallada
 
         If dt.Rows.Count = 0 Then
             Mensaje.Mensaje("No se encontraron ventas en rango de fechas especificado", "", True, False, True)
+            cnx.Close()
             Me.Cursor = Cursors.Default
             Exit Sub
 
@@ -388,6 +402,8 @@ Public Class frmFacturaPeriodosDetallada
                 bet = "dbo.CABEZAS.STATUS ='A'"
             ElseIf GloPagados Then
                 bet = "dbo.CABEZAS.STATUS ='P'"
+            Else
+                bet = "1=0"
             End If
         End If
         f1 = Format(txtFechaFactIni.Fecha, "yyyyMMdd")
@@ -553,6 +569,7 @@ Public Class frmFacturaPeriodosDetallada
             Dim Subt As Double
             Dim Tot As Double
 
+            Subt = txtSubTotalT0.Valor + txtSubTotalT16.Valor
             desc = txtDesctoT0.Valor + txtDesctoT16.Valor
             IVA = txtIVA.Valor
             IEPS = txtIEPS.Valor
