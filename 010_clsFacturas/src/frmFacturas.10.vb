@@ -208,6 +208,7 @@ Partial Public Class frmFacturas
         Dim varioscortes As Boolean
         Dim boolRetencion As Boolean
         Dim MonedaHabilitada As Boolean
+        Dim CnGnrl As SqlConnection = Nothing
 
         ' Any runtime error in the rest of the load jumps straight to the message box. The
         ' remaining setup is then skipped and the form stays open in whatever state it reached.
@@ -341,7 +342,7 @@ Partial Public Class frmFacturas
             Me.CancelButton = btnCerrar
             txtTC.Enabled = False
             btnAceptar.Enabled = False
-            btnImprimir.Enabled = True
+            btnImprimir.Enabled = Acceso.Acceso(1403, False)
             btnNuevo.Visible = False
             btnCliente.Enabled = True
             cboPrecio.Enabled = False
@@ -349,7 +350,7 @@ Partial Public Class frmFacturas
             txtVendedor.Enabled = False
 
             Dim ClsConexion As New clsConexiones.clsConexiones
-            Dim CnGnrl As New SqlConnection
+            CnGnrl = New SqlConnection
             ' If the connection fails, the load ends silently with the buttons already switched to
             ' view mode and no invoice data shown.
             If Not ClsConexion.Conexion(CnGnrl) Then Exit Sub
@@ -562,6 +563,7 @@ Partial Public Class frmFacturas
         Exit Sub
 control:
         MsgBox(Err.Description)
+        If CnGnrl IsNot Nothing Then CnGnrl.Close()
     End Sub
     ''' <summary>
     ''' Each SqlParameter belongs to the command built here. Callers pass new instances on every
