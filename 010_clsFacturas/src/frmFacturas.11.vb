@@ -165,9 +165,9 @@ Partial Public Class frmFacturas
         LLenaGrid(tblx, Ref.TD)
         Ref = Nothing
 
-        ' When strID has no dash, this invoice is tied to one reference. The client, elaboration
+        ' When strID has no comma, this invoice is tied to one reference. The client, elaboration
         ' type and the batch buttons are locked, and NoCambiarPrecios is set.
-        If InStr(strID, "-") = 0 Then
+        If InStr(strID, ",") = 0 Then
             txtDoctoReferencia.Texto = Referencia
             NoCambiarPrecios = True
             cboElaboracion.Enabled = False
@@ -225,8 +225,11 @@ Partial Public Class frmFacturas
         ' lines are written to rows 3, 4 and so on. Without a trailing new row, this would
         ' overwrite the last filled row.
         Contador = Grid.Rows.Count - 1
-        ' Rows.Add(count) throws for a count below 1, so the query must return at least one line
-        ' before this call.
+        ' Rows.Add(count) throws for a count below 1, so a query that returns no line leaves the
+        ' grid as it is.
+        If tabla.Rows.Count = 0 Then
+            Exit Sub
+        End If
         Grid.Rows.Add(tabla.Rows.Count)
         Dim Forma_pago As String = ""
         For i As Integer = 0 To tabla.Rows.Count - 1
@@ -301,7 +304,9 @@ Partial Public Class frmFacturas
         Dim tbl As New DataTable
         Dim on2 As New clsConexiones.clsConexiones
         Dim cn2 As New SqlConnection
-        on2.Conexion(cn2)
+        If Not on2.Conexion(cn2) Then
+            Exit Sub
+        End If
 
         ' The sales linked to this invoice are matched by FACTURA as "serie-folio". Resetting
         ' STATUS to 'A' and FACTURADO to 0 makes them invoiceable again before the invoice itself
@@ -358,7 +363,7 @@ Partial Public Class frmFacturas
         Dim Tbla As New DataTable
         Dim on2 As New clsConexiones.clsConexiones
         Dim cn2 As New SqlConnection
-        on2.Conexion(cn2)
+        If Not on2.Conexion(cn2) Then Exit Sub
         For i = 1 To R
             ' Each entry holds only the digits collected above, which is why it is appended
             ' without quotes.
