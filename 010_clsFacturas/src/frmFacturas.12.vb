@@ -42,6 +42,8 @@ Partial Public Class frmFacturas
                 Status = "dbo.CABEZAS.STATUS ='A'"
             ElseIf GloPagados = True Then
                 Status = "dbo.CABEZAS.STATUS ='P'"
+            Else
+                Status = "1=0"
             End If
         End If
 
@@ -189,6 +191,7 @@ Partial Public Class frmFacturas
     Private Sub MeteTicket()
 
         Dim i As Integer
+        Dim cnCxC As New SqlClient.SqlConnection
 
         Try
 
@@ -220,7 +223,7 @@ Partial Public Class frmFacturas
                 Status = "P"
             End If
 
-            Dim ctrlADGVCxC As New clsConexiones.clsConexiones, cnCxC As New SqlClient.SqlConnection,
+            Dim ctrlADGVCxC As New clsConexiones.clsConexiones,
                 sSqlCxC As String, Caja As String, SERIE As String
 
             ' Both queries return the same column names, so the loop below reads either source the
@@ -263,6 +266,7 @@ Partial Public Class frmFacturas
             ' too.
             If miTablaCxC.Rows.Count = 0 Then
                 Mensaje.Mensaje("Folio no encontrado, ticket cancelado o facturado.", "", True, False, True)
+                cnCxC.Close()
                 txtID.Enfoca()
                 Exit Sub
             End If
@@ -342,6 +346,7 @@ Partial Public Class frmFacturas
 
         Catch ex As Exception
             ' Any failure while adding the ticket is only shown to the user.
+            cnCxC.Close()
             MsgBox(ex.Message)
         End Try
 
