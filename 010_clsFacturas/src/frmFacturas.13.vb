@@ -165,6 +165,10 @@ Partial Public Class frmFacturas
             STATUSVENTA = "dbo.CABEZAS.STATUS ='A'"
         ElseIf GloPagados Then
             STATUSVENTA = "dbo.CABEZAS.STATUS ='P'"
+        Else
+            cnx.Close()
+            Me.Cursor = Cursors.Default
+            Exit Sub
         End If
         Dim Fecha1 As String = Format(txtFechaFactIni.Fecha, "yyyyMMdd")
         Dim Fecha2 As String = Format(txtFechaFactFin.Fecha, "yyyyMMdd")
@@ -345,6 +349,7 @@ Partial Public Class frmFacturas
                 End If
             Next
             Dim BaseTotal As Double = baseIVA0 + baseIVA16
+            If BaseTotal = 0 Then Continue For
             Dim FactIVA0 As Double = baseIVA0 * 100 / BaseTotal
             Dim FactIVA16 As Double = baseIVA16 * 100 / BaseTotal
             Bonificaciones.Tasa0 += BASEIMPORTE * FactIVA0 / 100
