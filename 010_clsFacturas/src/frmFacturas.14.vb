@@ -80,6 +80,7 @@ Partial Public Class frmFacturas
                     End If
                 Next
                 TotalTicketTasa = Tasa0 + Tasa16
+                If TotalTicketTasa = 0 Then Continue For
                 ' Turns the two totals into percentage shares that add up to 100. For example, 84
                 ' at 0% and 116 at 16% give 42 and 58, so a scaled rebate of 40 splits 16.8 /
                 ' 23.2.
@@ -147,7 +148,7 @@ Partial Public Class frmFacturas
         Grid(Grid.Columns("%IEPS").Index, Renglon).Value = dtr("P_IEPS")
         Grid(Grid.Columns("TIPO").Index, Renglon).Value = "I"
         If BuscaPrecio Then
-            Grid(Grid.Columns("PRECIO").Index, Renglon).Value = cboPrecio.Text
+            Grid(Grid.Columns("PRECIO").Index, Renglon).Value = dtr(cboPrecio.Text)
         End If
         Grid(Grid.Columns("UMED").Index, Renglon).Value = dtr("UMEDIDA").ToString
         Calculos(Renglon)
@@ -326,7 +327,7 @@ Partial Public Class frmFacturas
             dtr("DESCRIPCION") = Grid(Grid.Columns("DESCRIPCION").Index, i).Value
             dtr("CANTIDAD") = Grid(Grid.Columns("CANTIDAD").Index, i).Value
             dtr("P_IVA") = Grid(Grid.Columns("%IVA").Index, i).Value
-            dtr("COSTO_PRECIO") = Grid(Grid.Columns("PRECIO").Index, i).Value
+            dtr("COSTO_PRECIO") = Grid(Grid.Columns(If(ExisteColumna("PRECIO"), "PRECIO", "COSTO")).Index, i).Value
 
             Tabla.Rows.Add(dtr)
         Next
@@ -518,14 +519,14 @@ Partial Public Class frmFacturas
     ''' <summary>
     ''' Reprices every filled row from the price list named in cboPrecio; NoCambiarPrecios turns
     ''' this off. It stops at the first row whose CANTIDAD is DBNull or whose code is Nothing. Any
-    ''' exception ends repricing with no message, and rows already done keep their new prices.
+    ''' exception ends repricing with a message, and rows already done keep their new prices.
     ''' </summary>
     Private Sub CambiaPrecios(Optional ByVal CambiarDescto As Boolean = False)
         If NoCambiarPrecios Then Exit Sub
+        Dim cnx As New SqlConnection
         Try
             'Si cambiamos de lista cambiamos precios unitarios y descuentos
             Dim cls As New clsConexiones.clsConexiones
-            Dim cnx As New SqlConnection
             If Not cls.Conexion(cnx) Then
                 Exit Sub
             End If
@@ -568,7 +569,9 @@ Partial Public Class frmFacturas
             Next
             cnx.Close()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
+        Finally
+            cnx.Close()
         End Try
     End Sub
 
