@@ -98,6 +98,7 @@ Partial Public Class frmFacturas
                 Arr(Renglon).Ubicacion = ""
             End If
         Next
+        Cnn.Close()
 
         ' Exchange sort: each position X is compared against every later Y and swapped when out of
         ' order. Lines with equal keys may not keep their earlier relative order.
@@ -158,7 +159,7 @@ Partial Public Class frmFacturas
         ' index starting at 0.
         Dim Rento As Integer = Grid.Rows.Count - 1
         Grid.Rows.Clear()
-        Grid.Rows.Add(Rento)
+        If Rento > 0 Then Grid.Rows.Add(Rento)
 
         Dim Len As String = ""
         Lin = ""
@@ -353,6 +354,9 @@ Partial Public Class frmFacturas
                     Catch ex2 As Exception
                         Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                         Console.WriteLine("  Message: {0}", ex2.Message)
+                        Cnn.Close()
+                        Me.Cursor = Cursors.Default
+                        Mensaje.Mensaje("Error al registrar el documento." & vbCrLf & ex.Message, "", True, False, True)
                     End Try
                 End Try
             End If
@@ -378,10 +382,19 @@ Partial Public Class frmFacturas
 
         If Not Conn.Conexion(Cnn) Then Exit Sub
         Tran = Cnn.BeginTransaction("COMPRA")
-        Msg = CreaCargo(Cnn, Tran, "")
-        Tran.Commit()
-        Cnn.Close()
-        Mensaje.Mensaje(Msg, "", True, False, True)
+        Try
+            Msg = CreaCargo(Cnn, Tran, "")
+            Tran.Commit()
+            Cnn.Close()
+            Mensaje.Mensaje(Msg, "", True, False, True)
+        Catch ex As Exception
+            Try
+                Tran.Rollback()
+            Catch
+            End Try
+            Cnn.Close()
+            Mensaje.Mensaje("Error al registrar el documento." & vbCrLf & ex.Message, "", True, False, True)
+        End Try
     End Sub
 
     Private Sub txtTC_Load(sender As System.Object, e As System.EventArgs) Handles txtTC.Load
