@@ -176,7 +176,7 @@ Partial Public Class frmFacturas
                                                         End If
                                                     End If
 
-                                                    PromoPart(Aux).PrecioPromedio = PromoPart(Aux).PrecioOferta / PromoPart(Aux).Acumulados
+                                                    PromoPart(Aux).PrecioPromedio = PreciAux
                                                 End If
                                             ElseIf PromoPart(Aux).SeAplica = "MAYOR" Then
                                                 If Codigo = PromoPart(Aux).Codigos(i) Then
