@@ -21,6 +21,9 @@ Partial Public Class frmFacturas
         ' The kit arrays are used from index 1, so an upper bound of 0 means there are no kits.
         If UBound(PromoKitt) = 0 Then Exit Sub
 
+        ' Kit rows from an earlier run are removed so that a rerun does not add them a second time.
+        LimpiaRenglonesKitt()
+
         ' Totals and flags are cleared so that a rerun after the grid changes starts from zero
         ' instead of adding to the last run.
         For t = 1 To UBound(PromoKitt)
@@ -102,20 +105,19 @@ Partial Public Class frmFacturas
 
                     For m = 1 To UBound(PromoKitt)
                         Dim Cant As Integer = 0
-                        For g = 1 To UBound(PromoKitt(m).Contenido)
+                        For g = 1 To UBound(PromoKitt(w).Contenido)
                             If PromoKitt(w).Contenido(g).Encontrado = True Then
                                 Cant = Cant + 1
-                                PromoKitt(w).MontoReal = PromoKitt(w).MontoReal + PrecOferKitts
                             End If
                         Next
-                        If Cant = UBound(PromoKitt(m).Contenido) Then PromoKitt(w).HayPromocion = True
+                        If Cant = UBound(PromoKitt(w).Contenido) Then PromoKitt(w).HayPromocion = True
                     Next
 
                     If PromoKitt(w).HayPromocion = True Then
-                        ' The discount is Cuantos times the gap between the kit's regular price
+                        ' The discount is CantidadKitts times the gap between the kit's regular price
                         ' and its offer price. For example, 2 kits with MontoReal 50 and
                         ' PrecioOferta 40 give 20.
-                        MontoDesc = [Cuantos] * PromoKitt(w).MontoReal - [Cuantos] * PromoKitt(w).PrecioOferta
+                        MontoDesc = PromoKitt(w).CantidadKitts * PromoKitt(w).MontoReal - PromoKitt(w).CantidadKitts * PromoKitt(w).PrecioOferta
 
                         'Antes de descontar ponemos las cantidades que se descontaran en cada renglon
                         For m = 1 To UBound(PromoKitt)
@@ -182,7 +184,7 @@ Partial Public Class frmFacturas
                             End If
 
                             For m = 1 To UBound(PromoKitt)
-                                If PromoKitt(m).HayPromocion = True Then
+                                If m = w And PromoKitt(m).HayPromocion = True Then
                                     For g = 1 To UBound(PromoKitt(m).Contenido)
 
                                         If Codigo = PromoKitt(m).Contenido(g).Codigo Then
@@ -362,6 +364,28 @@ Partial Public Class frmFacturas
 
                 Me.gridDescuento.Rows.RemoveAt(g)
 
+            End If
+        Next
+
+    End Sub
+
+    Private Sub LimpiaRenglonesKitt()
+
+        Dim Renglon As String
+        Dim Concepto As String
+
+        For g = Me.gridDescuento.Rows.Count - 1 To 0 Step -1
+
+            Renglon = Me.gridDescuento(gridDescuento.Columns("TIPO").Index, g).Value
+            Concepto = Me.gridDescuento(gridDescuento.Columns("DESCRIPCION").Index, g).Value
+
+            If Renglon = "K" Then
+                For w = 1 To UBound(PromoKitt)
+                    If Concepto = PromoKitt(w).Clave Then
+                        Me.gridDescuento.Rows.RemoveAt(g)
+                        Exit For
+                    End If
+                Next
             End If
         Next
 
