@@ -47,7 +47,7 @@ Partial Public Class frmFacturas
 
     ''' <summary>
     ''' Reads FECHA from Conf.ini, falling back to the current time. It then rebuilds the date as a
-    ''' day-first "dd/MM/yy" string, which is implicitly converted back to Date on return. Day 5 of
+    ''' day-first "dd/MM/yy" string, which is parsed back to Date in that exact format on return. Day 5 of
     ''' month 3 gives "05/03/" plus the last two digits of the year. The rebuilt value carries no
     ''' time of day, so the loaders' range checks compare whole days.
     ''' </summary>
@@ -66,7 +66,7 @@ Partial Public Class frmFacturas
         If Dia.Length = 1 Then Dia = "0" & Dia
         If Mes.Length = 1 Then Mes = "0" & Mes
 
-        Return Dia & "/" & Mes & "/" & Ano
+        Return Date.ParseExact(Dia & "/" & Mes & "/" & Ano, "dd/MM/yy", System.Globalization.CultureInfo.InvariantCulture)
     End Function
     Private Sub CargaPoliticasCabeza()
         ' When PROMOCIONESFACT is off, the method returns before the reset. PromoCabeza then keeps
@@ -78,6 +78,7 @@ Partial Public Class frmFacturas
         Dim Doctos As New DataTable
         Dim SQL As String
         Acceso.Conexion(SqlCon)
+        Try
         SQL = "SELECT POLITICAS.CLAVE, POLITICAS.STATUS, POLITICAS.VIGENCIA, POLITICAS.FECHAI, POLITICAS.FECHAF, POLITICAS.SEAPLICA, " & _
         "POLITICAS.CUANTO, POLITICAS.CANTIDAD,  POLITICAS.TIPOOFERTA, POLITICAS.PORC_DESCTO, POLITICAS.PRECIO_OFERTA, POLITICAS.PRECIO FROM POLITICAS " & _
         " WHERE POLITICAS.STATUS='A' " & _
@@ -115,7 +116,9 @@ Partial Public Class frmFacturas
         End If
         ' One connection serves the policy query and every per-policy lookup. It is closed only
         ' after the whole loop.
+        Finally
         SqlCon.Close()
+        End Try
     End Sub
 
     Private Sub CargaPoliticasPartidas()
@@ -126,6 +129,7 @@ Partial Public Class frmFacturas
         Dim SqlCon As New SqlClient.SqlConnection
         Dim DtPartidas As New DataTable
         Acceso.Conexion(SqlCon)
+        Try
         Dim Codigos As New DataTable
         Dim Doctos As New DataTable
         Dim SQL As String
@@ -156,7 +160,7 @@ Partial Public Class frmFacturas
                         PromoPart(Contador).Clave = Renglon("CLAVE")
                         PromoPart(Contador).Vigencia = Renglon("VIGENCIA")
                         PromoPart(Contador).FechaI = Renglon("FECHAI")
-                        PromoPart(Contador).FechaI = Renglon("FECHAF")
+                        PromoPart(Contador).FechaF = Renglon("FECHAF")
                         PromoPart(Contador).Cantidad = Renglon("CANTIDAD")
                         PromoPart(Contador).PrecioOferta = Renglon("PRECIO_OFERTA")
                         PromoPart(Contador).SeAplica = Renglon("SEAPLICA")
@@ -202,7 +206,7 @@ Partial Public Class frmFacturas
                 PromoPrecio(Contador).Clave = Renglon("CLAVE")
                 PromoPrecio(Contador).Vigencia = Renglon("VIGENCIA")
                 PromoPrecio(Contador).FechaI = Renglon("FECHAI")
-                PromoPrecio(Contador).FechaI = Renglon("FECHAF")
+                PromoPrecio(Contador).FechaF = Renglon("FECHAF")
                 PromoPrecio(Contador).Cantidad = Renglon("CANTIDAD")
                 PromoPrecio(Contador).ListaPrecios = Renglon("PRECIO")
                 Dim Cadena As String = "SELECT CODIGO FROM POL_INVENTARIO WHERE CLAVE='" & Renglon("CLAVE").ToString().Replace("'", "''") & "'"
@@ -242,7 +246,7 @@ Partial Public Class frmFacturas
                 PromoDescto(Contador).Clave = Renglon("CLAVE")
                 PromoDescto(Contador).Vigencia = Renglon("VIGENCIA")
                 PromoDescto(Contador).FechaI = Renglon("FECHAI")
-                PromoDescto(Contador).FechaI = Renglon("FECHAF")
+                PromoDescto(Contador).FechaF = Renglon("FECHAF")
                 PromoDescto(Contador).Cantidad = Renglon("CANTIDAD")
                 PromoDescto(Contador).PDescto = Renglon("PORC_DESCTO")
                 Dim Cadena As String = "SELECT CODIGO FROM POL_INVENTARIO WHERE CLAVE='" & Renglon("CLAVE").ToString().Replace("'", "''") & "'"
@@ -266,6 +270,8 @@ Partial Public Class frmFacturas
 
         ' The same connection served all three policy queries and their lookups. It is closed once
         ' at the end.
+        Finally
         SqlCon.Close()
+        End Try
     End Sub
 End Class
