@@ -34,7 +34,10 @@ Partial Public Class frmFacturas
                 GoTo continuar
             End If
         Next
+        Mensaje.Mensaje("Debes especificar por lo menos una partida.", "", True, False, True)
+        Exit Sub
 
+continuar:
         If txtVendedor.Visible = True And txtVendedor.Texto = "" Then
             If MsgBox("No has especificado el vendedor del documento." + vbCrLf + "¿Deseas continuar?", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.Question) = MsgBoxResult.No Then
                 Exit Sub
@@ -45,11 +48,8 @@ Partial Public Class frmFacturas
             Mensaje.Mensaje("No puedes realizar una factura en 0.", "", True, False, True)
             Exit Sub
         End If
-        Mensaje.Mensaje("Debes especificar por lo menos una partida.", "", True, False, True)
-        Exit Sub
         '-------------------------------------------------------------------'
 
-continuar:
         Dim claveCredito As Boolean
         Dim Factura As Double
         Dim cliente, descripcion, strFecha As String
@@ -693,6 +693,10 @@ valida:
             Catch ex1 As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", ex1.GetType())
                 Console.WriteLine("  Message: {0}", ex1.Message)
+                conexion1.Close()
+                Me.Cursor = Cursors.Default
+                Mensaje.Mensaje("Error al registrar el documento." + vbCrLf + ex.Message, "", True, False, True)
+                Exit Sub
             End Try
         End Try
 
@@ -700,6 +704,7 @@ valida:
         conexion1.Close()
         Me.Cursor = Cursors.Default
 
+        Dim sinSaldar As Boolean = (IDSaldar = 0)
         ' Cleared after the save so the next invoice on this form is not treated as a settlement.
         IDSaldar = 0
         CajaSaldar = 0
@@ -760,7 +765,7 @@ valida:
             .SelectionMode = DataGridViewSelectionMode.FullRowSelect
         End With
 
-        If FactDia = False And IDSaldar = 0 Then
+        If FactDia = False And sinSaldar = True Then
             Dim objAutomatic As New clsProcedures.clsProcedures
             ' Runs after commit and outside the transaction.
             objAutomatic.EnviarExistenciasCloud()
