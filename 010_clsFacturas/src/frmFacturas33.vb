@@ -137,9 +137,9 @@ Partial Public Class frmFacturas
         '*** PRIMER LINEA
 
         If strColumna = "CODIGO" Then
-          dblCantidad = Grid(intCantidad, e.RowIndex).Value
-          strCodigo = Grid(intCodigo, e.RowIndex).Value
-          strDescripcion = Grid(intDescripcion, e.RowIndex).Value
+          dblCantidad = If(IsDBNull(Grid(intCantidad, e.RowIndex).Value), 0, CDbl(Grid(intCantidad, e.RowIndex).Value))
+          strCodigo = Convert.ToString(Grid(intCodigo, e.RowIndex).Value)
+          strDescripcion = Convert.ToString(Grid(intDescripcion, e.RowIndex).Value)
 
           If dblCantidad = 0 Then
             e.Cancel = True
@@ -237,6 +237,7 @@ Partial Public Class frmFacturas
     Dim TB As TextBox
     'Creamos el evento KeyPress, por cada celda que inicie un Evento de Edición
     TB = CType(e.Control, TextBox)
+    RemoveHandler TB.KeyPress, AddressOf validar_Keypress
     AddHandler TB.KeyPress, AddressOf validar_Keypress
 
     ' The editing control is kept so cellTextBox_KeyDown receives F2 and F4 from the cell being
@@ -246,7 +247,8 @@ Partial Public Class frmFacturas
     With DirectCast(e.Control, TextBox)
       ' The edited cell is shown bold, size 10, white on red, while editing lasts.
       With e.CellStyle
-        .Font = New Font(.Font.FontFamily, 10, FontStyle.Bold)
+        Static Negrita As New Font(.Font.FontFamily, 10, FontStyle.Bold)
+        .Font = Negrita
         .BackColor = Color.Red
         .ForeColor = Color.White
       End With
@@ -577,13 +579,14 @@ Partial Public Class frmFacturas
 
     ' One connection serves all the SoloDameCosto lookups in the loop and is closed at the end.
     Conn.Conexion(cn)
+    Try
 
     'Se revisan a detalle los que no tienen abajo
     For i = 0 To Grid.Rows.Count - 1
       '*** Código y descripción no esta vacios
       With Grid.Columns
         ' Rows with an empty code or description are not checked against cost.
-        If Grid(.Item("CODIGO").Index, i).Value <> "" And Grid(.Item("DESCRIPCION").Index, i).Value <> "" Then
+        If Convert.ToString(Grid(.Item("CODIGO").Index, i).Value) <> "" And Convert.ToString(Grid(.Item("DESCRIPCION").Index, i).Value) <> "" Then
 
           strCodigo = Grid(.Item("CODIGO").Index, i).Value
           dblPrecio = Grid(.Item("PREC_DESC").Index, i).Value
@@ -592,18 +595,19 @@ Partial Public Class frmFacturas
 
           '*** Si imprime impuestos, quitar impuestos 
           If Me.chkIVA.Visible = True Then
-            ' When chkIVA is shown, the cost is first reduced with the row's own %IEPS and %IVA
-            ' and the message is reworded.
+            ' When chkIVA is shown, the cost and the price are first reduced with the row's own
+            ' %IEPS and %IVA and the message is reworded.
             dblCosto = PrecioMENOSIVA(dblCosto, Me.Grid(.Item("%IEPS").Index, i).Value, Me.Grid(.Item("%IVA").Index, i).Value)
+            dblPrecio = PrecioMENOSIVA(dblPrecio, Me.Grid(.Item("%IEPS").Index, i).Value, Me.Grid(.Item("%IVA").Index, i).Value)
             strMsg = "El Costo del producto " & Me.Grid(.Item("DESCRIPCION").Index, i).Value & " [" & dblCosto & "] es mayor que el precio de venta [" & dblPrecio & "]" & vbNewLine & "[ANTES DE IMPUESTOS] ¿Deseas continuar con la venta?"
           End If
 
-          ' dblPrecio is PREC_DESC, which Calculos always grosses up with PrecioMASIVA.
+          ' dblPrecio starts from PREC_DESC, which Calculos always grosses up with PrecioMASIVA.
           If dblCosto > dblPrecio Then
             ' The message shows only when ABAJO is still empty, so a row already flagged is not
             ' warned again on later recalculations. It is warned again only after the else branch
             ' clears it.
-            If Me.Grid(.Item("ABAJO").Index, i).Value = "" Then
+            If Convert.ToString(Me.Grid(.Item("ABAJO").Index, i).Value) = "" Then
               '**Pone el carácter * y colorea la línea de ROJO CLARO
               Me.Grid(.Item("ABAJO").Index, i).Value = "*"
               ' ColorBase is one field shared by all rows. The restore below uses the color
@@ -624,7 +628,9 @@ Partial Public Class frmFacturas
       End With
     Next
 
-    cn.Close()
+    Finally
+      cn.Close()
+    End Try
 
   End Sub
 
