@@ -96,8 +96,9 @@ Partial Public Class frmFacturasFer
                     DESCTO = Math.Abs(Me.Grid(Me.Grid.Columns("PRECIO").Index, nRow).Value)
                     Partida = CInt(Val(InputBox("La promoción " & Me.Grid(Me.Grid.Columns("DESCRIPCION").Index, nRow).Value & " ¿En que partida a aplicar el descuento?")))
                     ' A cancelled prompt, a blank answer, 0 or non-numeric text gives 0 and
-                    ' abandons stamping. The place of issue and RFC written above stay changed.
-                    If Val(Partida) > 0 Then
+                    ' abandons stamping, as does a line number past the last row. The place of
+                    ' issue and RFC written above stay changed.
+                    If Val(Partida) > 0 AndAlso Partida <= Me.Grid.Rows.Count Then
                         Me.Grid(Me.Grid.Columns("DESCUENTO").Index, Partida - 1).Value = DESCTO
                     Else
                         Exit Sub
@@ -134,6 +135,7 @@ Partial Public Class frmFacturasFer
                 DR("%IEPS") = Me.Grid(Me.Grid.Columns("%IEPS").Index, nRow).Value
 
                 DT.Rows.Add(DR)
+                SubTOTAL += Val(Me.Grid(Me.Grid.Columns("SUBTOTAL").Index, nRow).Value)
             Next
         End If
 
