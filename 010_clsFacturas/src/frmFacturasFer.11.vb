@@ -91,7 +91,7 @@ Partial Public Class frmFacturasFer
             txtDescuentoGeneral.Enabled = False
             Me.CancelButton = btnCerrar
             btnAceptar.Enabled = False
-            btnImprimir.Enabled = True
+            If Acceso.Acceso(1403, False, "") Then btnImprimir.Enabled = True
             btnNuevo.Visible = False
             btnCliente.Enabled = True
             cboPrecio.Enabled = False
@@ -100,6 +100,7 @@ Partial Public Class frmFacturasFer
             Dim Tablas As New clsConexiones.clsConexiones
             Dim Cmd As New SqlClient.SqlConnection
             If Tablas.Conexion(Cmd) = False Then Exit Sub
+            Try
 
             Dim dtDatos As DataTable = Tablas.LeerSQL("Select * from Facturas_cab where Serie='" & Replace(Serie, "'", "''") & "' and folio=" & Folio, Cmd)
             Dim ROWCAB As DataRow
@@ -218,6 +219,9 @@ Partial Public Class frmFacturasFer
                 End If
             End If
             btnAceptar.Enabled = False
+            Finally
+                Cmd.Close()
+            End Try
 
         End If
     End Sub
@@ -248,6 +252,7 @@ Partial Public Class frmFacturasFer
         frm.txtNombreCliente.Texto = txtNombreCliente.Texto
         frm.Factura = True
         frm.ShowDialog()
+        Try
         If frm.Ok = True Then
             EsCredito = frm.EsCredito
             strReferencia = frm.Referencia
@@ -276,8 +281,9 @@ Partial Public Class frmFacturasFer
             Cmd.Close()
 
             Call LLenaGrid(dtPartidas, frm.TD)
+            frm.Dispose()
             frm = Nothing
-            If InStr(strID, "-") = 0 Then
+            If InStr(strID, ",") = 0 Then
                 txtDoctoReferencia.Texto = strReferencia
                 NoCambiarPrecios = True
                 cboPrecio.SelectedIndex = ListaPrecios - 1
@@ -297,6 +303,9 @@ Partial Public Class frmFacturasFer
             End If
 
         End If
+        Finally
+            If frm IsNot Nothing Then frm.Dispose()
+        End Try
 
     End Sub
 
