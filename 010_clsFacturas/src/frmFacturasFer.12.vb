@@ -26,7 +26,7 @@ Partial Public Class frmFacturasFer
         ' Partidas is counted before the blank rows are added, so referenced lines start at the
         ' old Rows.Count - 1. With 3 rows and 2 source rows, the grid grows to 5 and rows 2 and 3
         ' are written.
-        Grid.Rows.Add(tabla.Rows.Count)
+        If tabla.Rows.Count > 0 Then Grid.Rows.Add(tabla.Rows.Count)
 
         Dim FormaPago As String = ""
 
@@ -103,7 +103,7 @@ Partial Public Class frmFacturasFer
         Dim CnSqlAtomico As New SqlConnection
         Dim Tabla As New DataTable
 
-        ConSAtomico.Conexion(CnSqlAtomico)
+        If Not ConSAtomico.Conexion(CnSqlAtomico) Then Exit Sub
 
         Dim Sqlstring As String
         ' Counter-sale headers go back to open and unbilled. Quotes in the invoice reference are
@@ -167,7 +167,7 @@ Partial Public Class frmFacturasFer
         ConSAtomico = New clsConexiones.clsConexiones
         CnSqlAtomico = New SqlConnection
 
-        ConSAtomico.Conexion(CnSqlAtomico)
+        If Not ConSAtomico.Conexion(CnSqlAtomico) Then Exit Sub
 
         Dim j As Integer
 
@@ -306,7 +306,7 @@ Saltar:
             Sqlstring = "UPDATE FACTURAS_CAB SET STATUS='C' WHERE SERIE='" & Replace(txtSerie.Texto, "'", "''") & "' AND FOLIO='" & Replace(txtFolio.Texto, "'", "''") & "'"
             oConSQL_Local.EjecutaSQLAtomico(Sqlstring, CnLocal, TransLocal)
 
-            If AfectaCxC = True Then MsgCancelaCxC = oCxC.CancelaMovimientoCxCAtomico(IdMovCardex, CnLocal, TransLocal, "")
+            If AfectaCxC = True AndAlso gloAfectarCxC = True Then MsgCancelaCxC = oCxC.CancelaMovimientoCxCAtomico(IdMovCardex, CnLocal, TransLocal, "")
 
             'Afectar Formas de Pago
             If lblContado.Text = "CONTADO" And FormaPago = True Then
@@ -316,6 +316,7 @@ Saltar:
             End If
 
             TransLocal.Commit()
+            CnLocal.Close()
         Catch ex As Exception
             Try
                 TransLocal.Rollback()
@@ -325,6 +326,9 @@ Saltar:
             Catch exRollback As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", exRollback.GetType())
                 Console.WriteLine("  Message: {0}", exRollback.Message)
+                CnLocal.Close()
+                Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & ex.Message, "", True, False, True)
+                Exit Sub
             End Try
         End Try
 
