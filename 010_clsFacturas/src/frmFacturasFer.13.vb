@@ -17,6 +17,7 @@ Partial Public Class frmFacturasFer
     ''' while reading.
     ''' </summary>
     Private Sub MeteTicketPoncho()
+        Dim CnSAP As New SqlClient.SqlConnection
         Try
             Dim n As Integer
             Dim TIPO As String
@@ -72,14 +73,14 @@ Partial Public Class frmFacturasFer
             End If
 
             Dim Pon As New clsConexiones.clsConexiones
-            Dim CnSAP As New SqlClient.SqlConnection
             ' If the connection fails, the method exits with no message.
-            If Not Pon.ConexionPoncho(CnSAP) Then Exit Sub
+            If Not Pon.ConexionPoncho(CnSAP) Then Me.Cursor = Cursors.Default() : Exit Sub
             Rs = New DataTable
             Rs = Pon.LeerSQL(Query, CnSAP)
 
             If Rs.Rows.Count = 0 Then
                 Me.Cursor = Cursors.Default()
+                CnSAP.Close()
                 Call Mensaje.Mensaje("Folio no encontrado, ticket cancelado o facturado.", "", True, False, True)
                 txtID.Enfoca()
                 Exit Sub
@@ -157,6 +158,8 @@ Partial Public Class frmFacturasFer
             If CR > 0 Then cboDocumento.Enabled = False : cboPrecio.Enabled = False Else cboDocumento.Enabled = True : cboPrecio.Enabled = True
             Me.Cursor = Cursors.Default()
         Catch ex As Exception
+            Me.Cursor = Cursors.Default()
+            CnSAP.Close()
             MsgBox(ex.Message)
         End Try
     End Sub
@@ -166,6 +169,7 @@ Partial Public Class frmFacturasFer
     ''' the cursor.
     ''' </summary>
     Private Sub MeteTicket()
+        Dim CnSAP As New SqlClient.SqlConnection
         Try
             Dim n As Integer
             Dim TIPO As String
@@ -212,12 +216,12 @@ Partial Public Class frmFacturasFer
 
 
             Dim Pon As New clsConexiones.clsConexiones
-            Dim CnSAP As New SqlClient.SqlConnection
             If Not Pon.Conexion(CnSAP) Then Exit Sub
             Rs = New DataTable
             Rs = Pon.LeerSQL(Query, CnSAP)
 
             If Rs.Rows.Count = 0 Then
+                CnSAP.Close()
                 Call Mensaje.Mensaje("Folio no encontrado, ticket cancelado o facturado.", "", True, False, True)
                 txtID.Enfoca()
                 Exit Sub
@@ -277,6 +281,7 @@ Partial Public Class frmFacturasFer
             groupNota.Visible = False
             If CR > 0 Then cboDocumento.Enabled = False : cboPrecio.Enabled = False Else cboDocumento.Enabled = True : cboPrecio.Enabled = True
         Catch ex As Exception
+            CnSAP.Close()
             MsgBox(ex.Message)
         End Try
 
