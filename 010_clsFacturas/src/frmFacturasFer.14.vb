@@ -28,6 +28,8 @@ Partial Public Class frmFacturasFer
                 StatusNOTA = "dbo.CABEZAS.STATUS ='A'"
             ElseIf modFacturas.GloPagados = True Then
                 StatusNOTA = "dbo.CABEZAS.STATUS ='P'"
+            Else
+                StatusNOTA = "1=0"
             End If
         End If
 
@@ -44,6 +46,7 @@ Partial Public Class frmFacturasFer
                 "'" & FF & "'  AND " & StatusNOTA & _
                 " ORDER BY dbo.CABEZAS.FOLIO"
 
+        Try
         DatosNOTA = A.LeerSQL(SqlSTR, cn)
         FactDiaAccess = True
         If DatosNOTA.Rows.Count <> 0 Then
@@ -84,8 +87,10 @@ Partial Public Class frmFacturasFer
             Totales()
         End If
         Grid.Refresh()
+        Finally
         cn.Close()
         Cursor = Cursors.Default
+        End Try
         With Grid
             .AllowUserToAddRows = False
             .AllowUserToDeleteRows = False
@@ -134,6 +139,7 @@ Partial Public Class frmFacturasFer
                 "'" & FF & "'  " & _
                 "ORDER BY dbo.REMISIONES_CAB.FECHA, dbo.REMISIONES_CAB.FOLIO"
 
+        Try
         DatosNOTA = A.LeerSQL(SqlSTR, cn)
         FactDiaAccess = True
         If DatosNOTA.Rows.Count <> 0 Then
@@ -159,7 +165,7 @@ Partial Public Class frmFacturasFer
                     Grid.Item("PREC_DESC", Linea).Value = Tabla("SUB_DESP")
                     Grid.Item("SUB_DESC", Linea).Value = Tabla("SUB_DESP")
                     Grid.Item("%IVA", Linea).Value = 16
-                    Grid.Item("IVA", Linea).Value = Tabla("TOTAL") - CP
+                    Grid.Item("IVA", Linea).Value = Tabla("TOTAL") - Tabla("SUB_DESP") / 1.16
                     Grid.Item("TOTAL", Linea).Value = Tabla("TOTAL")
                     Grid.Item("IEPS", Linea).Value = 0
                     Linea = Linea + 1
@@ -200,8 +206,10 @@ Partial Public Class frmFacturasFer
             Totales()
         End If
         Grid.Refresh()
+        Finally
         cn.Close()
         Cursor = Cursors.Default
+        End Try
         With Grid
             .AllowUserToAddRows = False
             .AllowUserToDeleteRows = False
