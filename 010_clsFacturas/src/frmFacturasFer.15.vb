@@ -53,6 +53,8 @@ Partial Public Class frmFacturasFer
                     Condicion = "dbo.CABEZAS.STATUS ='A'"
                 ElseIf GloPagados Then
                     Condicion = "dbo.CABEZAS.STATUS ='P'"
+                Else
+                    Condicion = "1=0"
                 End If
             End If
             FechaIni = Format(txtFechaFactIni.Fecha, "yyyyMMdd")
@@ -254,6 +256,7 @@ Partial Public Class frmFacturasFer
             Next
 
             TotaliBoni = Porcentaje0 + Porcentaje16
+            If TotaliBoni = 0 Then Continue For
 
             Tasa0 = Porcentaje0 * 100 / TotaliBoni
             TasaIVA16 = Porcentaje16 * 100 / TotaliBoni
@@ -333,6 +336,7 @@ Partial Public Class frmFacturasFer
                 Next
 
                 TotaliBoni = Porcentaje0 + Porcentaje16
+                If TotaliBoni = 0 Then Continue For
 
                 Tasa0 = Porcentaje0 * 100 / TotaliBoni
                 Tasa16 = Porcentaje16 * 100 / TotaliBoni
@@ -385,7 +389,7 @@ Partial Public Class frmFacturasFer
             Grid(Grid.Columns("TIPO").Index, Renglon).Value = "I"
             Grid(Grid.Columns("%DESCTO").Index, Renglon).Value = 0
             If BuscaPrecio Then
-                Grid(Grid.Columns("PRECIO").Index, Renglon).Value = cboPrecio.Text
+                Grid(Grid.Columns("PRECIO").Index, Renglon).Value = drID(cboPrecio.Text)
             End If
             Grid(Grid.Columns("UMED").Index, Renglon).Value = drID("UMEDIDA").ToString
 
