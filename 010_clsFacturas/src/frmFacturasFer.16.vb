@@ -62,7 +62,7 @@ Partial Public Class frmFacturasFer
             rw("DESCRIPCION") = Grid(Grid.Columns("DESCRIPCION").Index, X).Value
             rw("CANTIDAD") = Grid(Grid.Columns("CANTIDAD").Index, X).Value
             rw("P_IVA") = Grid(Grid.Columns("%IVA").Index, X).Value
-            rw("COSTO_PRECIO") = Grid(Grid.Columns("PRECIO").Index, X).Value
+            rw("COSTO_PRECIO") = Grid(Grid.Columns(If(Grid.Columns.Contains("PRECIO"), "PRECIO", "COSTO")).Index, X).Value
             dt.Rows.Add(rw)
         Next
         Dim clase As New clsExportar
@@ -297,9 +297,9 @@ Partial Public Class frmFacturasFer
         If NoCambiarPrecios Then Exit Sub
         ' Any failure while repricing is dropped without a message, and rows already processed
         ' keep their new prices.
+        Dim Conx As SqlClient.SqlConnection = New SqlClient.SqlConnection
         Try
             Dim Clase As New clsConexiones.clsConexiones
-            Dim Conx As SqlClient.SqlConnection = New SqlClient.SqlConnection
             Dim Codigo As String
             Dim rw As DataRow
             Dim n As Integer
@@ -337,7 +337,9 @@ Partial Public Class frmFacturasFer
             Next
             Conx.Close()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
+        Finally
+            Conx.Close()
         End Try
     End Sub
 
@@ -492,6 +494,7 @@ Partial Public Class frmFacturasFer
                 c(X).Ubicacion = ""
             End If
         Next
+        Conx.Close()
         ' Exchange sort over every pair X < y. OrdenadoX picks the key: 1 code, 2 description, 3
         ' and 4 line with code or description, 5 and 6 location with code or description.
         For X As Integer = 0 To Renglones - 1
@@ -507,18 +510,18 @@ Partial Public Class frmFacturasFer
                         If c(X).Descripcion > c(y).Descripcion Then v = c(y) : c(y) = c(X) : c(X) = v
 
                     Case 3
-                        ' With cases 3 to 6 a pair swaps only when both comparisons are greater at
-                        ' once.
-                        If c(X).Linea > c(y).Linea And c(X).Codigo > c(y).Codigo Then v = c(y) : c(y) = c(X) : c(X) = v
+                        ' With cases 3 to 6 the first key decides, and the second only breaks
+                        ' ties.
+                        If c(X).Linea > c(y).Linea Or (c(X).Linea = c(y).Linea And c(X).Codigo > c(y).Codigo) Then v = c(y) : c(y) = c(X) : c(X) = v
 
                     Case 4
-                        If c(X).Linea > c(y).Linea And c(X).Descripcion > c(y).Descripcion Then v = c(y) : c(y) = c(X) : c(X) = v
+                        If c(X).Linea > c(y).Linea Or (c(X).Linea = c(y).Linea And c(X).Descripcion > c(y).Descripcion) Then v = c(y) : c(y) = c(X) : c(X) = v
 
                     Case 5
-                        If c(X).Ubicacion > c(y).Ubicacion And c(X).Codigo > c(y).Codigo Then v = c(y) : c(y) = c(X) : c(X) = v
+                        If c(X).Ubicacion > c(y).Ubicacion Or (c(X).Ubicacion = c(y).Ubicacion And c(X).Codigo > c(y).Codigo) Then v = c(y) : c(y) = c(X) : c(X) = v
 
                     Case 6
-                        If c(X).Ubicacion > c(y).Ubicacion And c(X).Descripcion > c(y).Descripcion Then v = c(y) : c(y) = c(X) : c(X) = v
+                        If c(X).Ubicacion > c(y).Ubicacion Or (c(X).Ubicacion = c(y).Ubicacion And c(X).Descripcion > c(y).Descripcion) Then v = c(y) : c(y) = c(X) : c(X) = v
                 End Select
             Next
         Next
@@ -529,7 +532,7 @@ Partial Public Class frmFacturasFer
         ' The grid is emptied and refilled with n blank rows, which LLenaRenglonReferenciado then
         ' fills in sorted order by index n.
         Grid.Rows.Clear()
-        Grid.Rows.Add(n)
+        If n > 0 Then Grid.Rows.Add(n)
 
         Dim ID As Long
         Dim Codigo2 As String
