@@ -172,9 +172,9 @@ Partial Public Class frmFacturasFer
                                                 End If
                                             End If
 
-                                            ' This replaces the average set above with the offer
-                                            ' price spread over all accumulated units.
-                                            PromoPart(x).PrecioPromedio = PromoPart(x).PrecioOferta / PromoPart(x).Acumulados
+                                            ' This keeps the average set above, the real price less
+                                            ' the surplus spread over all accumulated units.
+                                            PromoPart(x).PrecioPromedio = PromedioPrecioOferta
                                         End If
                                     ElseIf PromoPart(x).SeAplica = "MAYOR" Then
                                         If CodArt = PromoPart(x).Codigos(ixx) Then
