@@ -65,6 +65,7 @@ Partial Public Class frmFacturasFer
       Dim Ganancia, TotalGanancia, OfertasNormales As Double
       Dim Cantidades, Combinaciones As Integer
       TotalGanancia = 0
+      LimpiaRenglones("K")
       For i = 1 To UBound(PromoKitt)
          For d = 1 To UBound(PromoKitt(i).Doctos)
             ' A kit applies only when the current note is among its documents. The Exit For below
@@ -89,17 +90,16 @@ Partial Public Class frmFacturasFer
 
                For x = 1 To UBound(PromoKitt)
                   Cantidades = 0
-                  For z = 1 To UBound(PromoKitt(x).Contenido)
+                  For z = 1 To UBound(PromoKitt(i).Contenido)
                      If PromoKitt(i).Contenido(z).Encontrado Then
                         Cantidades += 1
-                        PromoKitt(i).MontoReal += Precio
                      End If
                   Next
-                  If Cantidades = UBound(PromoKitt(x).Contenido) Then PromoKitt(i).HayPromocion = True
+                  If Cantidades = UBound(PromoKitt(i).Contenido) Then PromoKitt(i).HayPromocion = True
                Next
 
                If PromoKitt(i).HayPromocion Then
-                  Ganancia = (Combinaciones * PromoKitt(i).MontoReal) - (Combinaciones * PromoKitt(i).PrecioOferta)
+                  Ganancia = (PromoKitt(i).CantidadKitts * PromoKitt(i).MontoReal) - (PromoKitt(i).CantidadKitts * PromoKitt(i).PrecioOferta)
                   For x = 1 To UBound(PromoKitt)
                      If PromoKitt(x).HayPromocion Then
                         ' Each component quantity is overwritten with the kit count. It then
@@ -182,7 +182,8 @@ Partial Public Class frmFacturasFer
          Next
       Next
 
-      ' Kit discount rows are removed only when no kit produced savings. This also removes rows
+      ' Kit discount rows are removed before the kits are evaluated and again when no kit produced
+      ' savings. This also removes rows
       ' from CreaDescuentoTasa, since those carry the same "K" type.
       If TotalGanancia = 0 Then
          LimpiaRenglones("K")
