@@ -149,9 +149,9 @@ Partial Public Class frmFacturasFer
 
         End If
 
-        ' The String is converted to the Date return type, so the day-before-month order of this
-        ' text matters. Any time of day is dropped.
-        Return Dia & "/" & Mes & "/" & Year
+        ' The date is returned from its parts, so the machine's date order does not matter. Any
+        ' time of day is dropped.
+        Return FechaPOS.Date
 
     End Function
 
@@ -178,6 +178,7 @@ Partial Public Class frmFacturasFer
             ' One connection is used for the policy query and for every per-policy lookup. It is
             ' closed at the end of the method.
             iConx.Conexion(conn)
+            Try
 
             SQL = "SELECT POLITICAS.CLAVE, POLITICAS.STATUS, POLITICAS.VIGENCIA, POLITICAS.FECHAI, POLITICAS.FECHAF, " & _
                   "POLITICAS.SEAPLICA, POLITICAS.CUANTO, POLITICAS.CANTIDAD, " & _
@@ -239,7 +240,9 @@ Partial Public Class frmFacturasFer
             End If
 
 
+            Finally
             conn.Close()
+            End Try
 
         End If
 
@@ -268,6 +271,7 @@ Partial Public Class frmFacturasFer
             dtInventario = New DataTable
 
             iConx.Conexion(Conn)
+            Try
 
             ' The INNER JOIN leaves out policies that have no POL_DOCTOS row. CANTIDAD DESC stores
             ' entries from the largest quantity down, so index 1 holds the highest quantity.
@@ -313,7 +317,7 @@ Partial Public Class frmFacturasFer
                             PromoPart(i).Clave = row("CLAVE")
                             PromoPart(i).Vigencia = row("VIGENCIA")
                             PromoPart(i).FechaI = row("FECHAI")
-                            PromoPart(i).FechaI = row("FECHAF")
+                            PromoPart(i).FechaF = row("FECHAF")
                             PromoPart(i).Cantidad = row("CANTIDAD")
                             PromoPart(i).PrecioOferta = row("PRECIO_OFERTA")
                             PromoPart(i).SeAplica = row("SEAPLICA")
@@ -400,7 +404,7 @@ Partial Public Class frmFacturasFer
                     PromoPrecio(i).Clave = row("CLAVE")
                     PromoPrecio(i).Vigencia = row("VIGENCIA")
                     PromoPrecio(i).FechaI = row("FECHAI")
-                    PromoPrecio(i).FechaI = row("FECHAF")
+                    PromoPrecio(i).FechaF = row("FECHAF")
                     PromoPrecio(i).Cantidad = row("CANTIDAD")
                     PromoPrecio(i).ListaPrecios = row("PRECIO")
 
@@ -482,7 +486,7 @@ Partial Public Class frmFacturasFer
                     PromoDescto(i).Clave = row("CLAVE")
                     PromoDescto(i).Vigencia = row("VIGENCIA")
                     PromoDescto(i).FechaI = row("FECHAI")
-                    PromoDescto(i).FechaI = row("FECHAF")
+                    PromoDescto(i).FechaF = row("FECHAF")
                     PromoDescto(i).Cantidad = row("CANTIDAD")
                     PromoDescto(i).PDescto = row("PORC_DESCTO")
 
@@ -529,8 +533,10 @@ Partial Public Class frmFacturasFer
                 Next
 
             End If
+            Finally
             ' The connection shared by all three loads and their lookups is closed here.
             conn.Close()
+            End Try
 
         End If
 
