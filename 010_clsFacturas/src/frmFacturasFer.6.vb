@@ -40,16 +40,17 @@ Partial Public Class frmFacturasFer
         Dim SqlPol As String
 
         Con.Conexion(Cnn)
+        Try
 
         Contenido = New DataTable
         Documtos = New DataTable
         NumReg = 0 'Se inicia en cero para separar cada renglon
-        ' The inner join keeps only policies linked to at least one document in POL_DOCTOS.
+        ' The EXISTS filter keeps only policies linked to at least one document in POL_DOCTOS.
         SqlPol = "SELECT     dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION, dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF, " &
                 "  dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO_OFERTA " &
-                " FROM         dbo.POLITICAS INNER JOIN " &
-                " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL" &
-                " WHERE dbo.POLITICAS.TIPOPOLITICA='KITTS' " &
+                " FROM         dbo.POLITICAS " &
+                " WHERE EXISTS (SELECT 1 FROM dbo.POL_DOCTOS WHERE dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL)" &
+                " AND dbo.POLITICAS.TIPOPOLITICA='KITTS' " &
                 " AND dbo.POLITICAS.STATUS = 'A'"
 
         DatosPolitica = Con.LeerSQL(SqlPol, Cnn)
@@ -75,7 +76,7 @@ Partial Public Class frmFacturasFer
                 PromoKitt(NumReg).Clave = CStr(Renglones("CLAVE"))
                 PromoKitt(NumReg).Vigencia = CBool(Renglones("VIGENCIA"))
                 PromoKitt(NumReg).FechaI = CDate(Renglones("FECHAI"))
-                PromoKitt(NumReg).FechaI = CDate(Renglones("FECHAF"))
+                PromoKitt(NumReg).FechaF = CDate(Renglones("FECHAF"))
                 PromoKitt(NumReg).PrecioOferta = CDbl(Renglones("PRECIO_OFERTA"))
 
 
@@ -109,7 +110,9 @@ Partial Public Class frmFacturasFer
                 Next
             Next
         End If
-        Cnn.Close()
+        Finally
+            Cnn.Close()
+        End Try
     End Sub
     Private Sub cellTextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cellTextBox.KeyPress
         Dim Tecla As Char = e.KeyChar
@@ -147,6 +150,8 @@ Partial Public Class frmFacturasFer
         If tbl.Rows.Count = 0 Then
             Mensaje.Mensaje("No se ha especificado el documento por Default para esta familia.", "", True, False, True)
             btnAceptar.Enabled = False
+            Cnn.Close()
+            Exit Sub
         Else
             btnAceptar.Enabled = True
         End If
@@ -330,7 +335,7 @@ Partial Public Class frmFacturasFer
 
                     Try
                         'solamente si trae codigo busca existencia
-                        If Len(Grid.Item(e.ColumnIndex, e.RowIndex).Value) > 1 Then
+                        If Len(Grid.Item(Grid.Columns("CODIGO").Index, e.RowIndex).Value) > 0 Then
 
                             If Grid.Item(Grid.Columns("DESCRIPCION").Index, e.RowIndex).Value <> Nothing Then
 
@@ -371,6 +376,7 @@ BuscarCodigo:
 
 
                     RowArticulo = Con.BuscaCodigo(Codigo, "CODIGO, EXISTENCIA, DESCRIPCION,P_IVA,P_IEPS, POLITICA, UMEDIDA," & cboPrecio.Text & ", TIPO ", Cnn)
+                    Cnn.Close()
 
                     ' A code that is not found comes back with DBNull in its first column. The row
                     ' is cleared to zero price and taxes and focus stays on the same cell.
@@ -502,8 +508,10 @@ ValidarExistencia:
             End Select
 
         Catch ex As Exception
-
-
+            Mensaje.Mensaje(ex.Message, "", True, False, True)
+            Renglon = e.RowIndex
+            Columna = e.ColumnIndex
+            tmrPosicionar.Enabled = True
         End Try
     End Sub
 
