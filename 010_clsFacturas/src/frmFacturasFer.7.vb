@@ -71,7 +71,7 @@ Partial Public Class frmFacturasFer
             Else
                 strCodigo = CType(Grid(bytColumnaCodigo, e.RowIndex).Value, String)
             End If
-            If Grid(bytColumnaCodigo, e.RowIndex).Value Is DBNull.Value Or Grid(bytColumnaCodigo, e.RowIndex).Value Is Nothing Then
+            If Grid(bytColumnaDescripcion, e.RowIndex).Value Is DBNull.Value Or Grid(bytColumnaDescripcion, e.RowIndex).Value Is Nothing Then
                 strDescripcion = ""
             Else
                 strDescripcion = CType(Grid(bytColumnaDescripcion, e.RowIndex).Value, String)
@@ -143,9 +143,9 @@ Partial Public Class frmFacturasFer
             ' Row 0 has no row above. CODIGO there depends only on its own quantity.
             If strColumna = "CODIGO" Then
 
-                dblCantidad = CType(Grid(bytColumnaCantidad, e.RowIndex).Value, Double)
-                strCodigo = CType(Grid(bytColumnaCodigo, e.RowIndex).Value, String)
-                strDescripcion = CType(Grid(bytColumnaDescripcion, e.RowIndex).Value, String)
+                dblCantidad = If(Grid(bytColumnaCantidad, e.RowIndex).Value Is DBNull.Value, 0, CType(Grid(bytColumnaCantidad, e.RowIndex).Value, Double))
+                strCodigo = If(Grid(bytColumnaCodigo, e.RowIndex).Value Is DBNull.Value, "", CType(Grid(bytColumnaCodigo, e.RowIndex).Value, String))
+                strDescripcion = If(Grid(bytColumnaDescripcion, e.RowIndex).Value Is DBNull.Value, "", CType(Grid(bytColumnaDescripcion, e.RowIndex).Value, String))
 
                 If dblCantidad = 0 Then
                     e.Cancel = True
@@ -246,6 +246,7 @@ Partial Public Class frmFacturasFer
         ' Every editable column must use a text box editor. Any other editing control makes this
         ' cast throw.
         Dim txt_box As TextBox = CType(e.Control, TextBox)
+        RemoveHandler txt_box.KeyPress, AddressOf validar_Keypress
         AddHandler txt_box.KeyPress, AddressOf validar_Keypress
 
         cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
@@ -255,7 +256,8 @@ Partial Public Class frmFacturasFer
         ' This style applies only to the cell while it is being edited, which marks the active
         ' cell in red.
         With cellStyle
-            .Font = New Font(cellStyle.Font.FontFamily, 10, FontStyle.Bold)
+            Static Negrita As New Font(cellStyle.Font.FontFamily, 10, FontStyle.Bold)
+            .Font = Negrita
             .BackColor = Color.Red
             .ForeColor = Color.White
         End With
@@ -515,6 +517,7 @@ Partial Public Class frmFacturasFer
         Dim conSQL As New SqlClient.SqlConnection
         ' One connection is opened for the whole loop and reused for each cost lookup.
         clsSQL.Conexion(conSQL)
+        Try
 
         Dim strCodigo As String
         Dim dblCosto As Double
@@ -526,7 +529,7 @@ Partial Public Class frmFacturasFer
 
             ' Rows without both a code and a description, such as the blank entry row, are not
             ' checked.
-            If Grid.Item(Grid.Columns("CODIGO").Index, i).Value <> "" And Grid.Item(Grid.Columns("DESCRIPCION").Index, i).Value <> "" Then
+            If Convert.ToString(Grid.Item(Grid.Columns("CODIGO").Index, i).Value) <> "" And Convert.ToString(Grid.Item(Grid.Columns("DESCRIPCION").Index, i).Value) <> "" Then
 
                 strCodigo = CType(Grid.Item(Grid.Columns("CODIGO").Index, i).Value, String)
                 ' The comparison uses PREC_DESC, which is the price after discounts as written by
@@ -535,12 +538,13 @@ Partial Public Class frmFacturasFer
 
                 dblCosto = clsSQL.SoloDameCosto(strCodigo, conSQL)
 
-                ' The net message is used when chkIVA is hidden. When chkIVA is visible, both the
-                ' cost and the message are replaced below.
+                ' The net message is used when chkIVA is hidden. When chkIVA is visible, the cost,
+                ' the price and the message are replaced below.
                 strMensaje = "El Costo NETO del producto " & Grid.Item(Grid.Columns("DESCRIPCION").Index, i).Value & " [" & dblCosto & "] es mayor que el precio de venta NETO [" & dblPreciovta & "]" & "¿Deseas continuar con la venta?"
 
                 If chkIVA.Visible Then
                     dblCosto = PrecioMENOSIVA(dblCosto, Grid.Item(Grid.Columns("%IEPS").Index, i).Value, Grid.Item(Grid.Columns("%IVA").Index, i).Value)
+                    dblPreciovta = PrecioMENOSIVA(dblPreciovta, Grid.Item(Grid.Columns("%IEPS").Index, i).Value, Grid.Item(Grid.Columns("%IVA").Index, i).Value)
                     strMensaje = "El Costo del producto " & Grid.Item(Grid.Columns("DESCRIPCION").Index, i).Value & " [" & dblCosto & "] es mayor que el precio de venta [" & dblPreciovta & "]" & "[ANTES DE IMPUESTOS] ¿Deseas continuar con la venta?"
                 End If
 
@@ -565,7 +569,9 @@ Partial Public Class frmFacturasFer
             End If
         Next
 
-        conSQL.Close()
+        Finally
+            conSQL.Close()
+        End Try
 
     End Sub
 
