@@ -211,7 +211,10 @@ SALDAR:
 
         Dim conex As New clsConexiones.clsConexiones
         cnn = New SqlClient.SqlConnection
-        If conex.Conexion(cnn) = False Then Exit Sub
+        If conex.Conexion(cnn) = False Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         Dim transaction As SqlTransaction
 
@@ -732,7 +735,7 @@ Gurda:
 
             transaction.Commit()
         Catch ex As Exception
-            ' If the rollback itself fails, the error is only written to the console.
+            ' If the rollback itself fails, the error is written to the console and reported, and nothing is marked as saved.
             Try
                 transaction.Rollback()
                 cnn.Close()
@@ -743,7 +746,10 @@ Gurda:
                 ' This catch block will handle the try errors.
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
-
+                cnn.Close()
+                Me.Cursor = Cursors.Default
+                Call Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & ex.Message, "", True, False, True)
+                Exit Sub
             End Try
 
 
