@@ -108,7 +108,7 @@ Partial Public Class frmFacturasVidrios
             frm = Nothing
 
 
-            If InStr(strID, "-") = 0 Then
+            If InStr(strID, ",") = 0 Then
 
                 txtDoctoReferencia.Texto = Referencia
                 NoCambiarPrecios = True
@@ -140,7 +140,7 @@ Partial Public Class frmFacturasVidrios
         ' Colocamos la longitud del Datagrid
         UltimaFila = Grid.Rows.Count - 1
 
-        Grid.Rows.Add(tabla.Rows.Count)
+        If tabla.Rows.Count > 0 Then Grid.Rows.Add(tabla.Rows.Count)
 
 
         Dim ID As Long
@@ -282,7 +282,7 @@ Partial Public Class frmFacturasVidrios
         Dim Conn As New clsConexiones.clsConexiones
         Dim MyConn As New SqlConnection
         Dim SQL As String
-        Conn.Conexion(MyConn)
+        If Not Conn.Conexion(MyConn) Then Exit Sub
         For I = 1 To R
             SQL = "UPDATE CABEZAS SET STATUS='A' WHERE ID=" & Tickets(I)
             Conn.EjecutaSQL(SQL, MyConn)
