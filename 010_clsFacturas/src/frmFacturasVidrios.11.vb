@@ -17,6 +17,8 @@ Partial Public Class frmFacturasVidrios
 
     Private Sub MeteTicket()
 
+        Dim Conexion As New SqlConnection
+
         Try
 
             ' An empty reference stops here. Val then reads only the leading numeric part of the
@@ -56,7 +58,6 @@ Partial Public Class frmFacturasVidrios
                                " ORDER BY PARTIDAS.ID"
 
             Dim Con As New clsConexiones.clsConexiones
-            Dim Conexion As New SqlConnection
 
             If Not Con.Conexion(Conexion) Then Exit Sub
 
@@ -66,6 +67,7 @@ Partial Public Class frmFacturasVidrios
             ' No rows means no header has that ID with the chosen status.
             If DT.Rows.Count = 0 Then
                 Mensaje.Mensaje("Folio no encontrado o ticket cancelado o facturado.", "", True, False, True)
+                Conexion.Close()
                 txtID.Enfoca()
                 Exit Sub
             End If
@@ -156,6 +158,7 @@ Partial Public Class frmFacturasVidrios
             End If
 
         Catch ex As Exception
+            Conexion.Close()
             MsgBox(ex.Message)
         End Try
 
@@ -233,6 +236,8 @@ Partial Public Class frmFacturasVidrios
             Status = "dbo.CABEZAS.STATUS ='A'"
         ElseIf GloPagados Then
             Status = "dbo.CABEZAS.STATUS ='P'"
+        Else
+            Status = "1=0"
         End If
         ' yyyyMMdd is read by SQL Server as the same date whatever its language settings.
         FechaStr = Format(txtFechaFactIni.Fecha, "yyyyMMdd")
