@@ -75,9 +75,9 @@ Partial Public Class frmFacturasVidrios
                     Grid.Item("SUB_DESC", Fi).Value = fila("SUB_DESP")
 
                     ' In this branch the rate is always 16 and VAT is taken as TOTAL minus
-                    ' SUB_ANTES. Example: SUB_ANTES 100 and TOTAL 116 give IVA 16.
+                    ' SUB_DESP. Example: SUB_DESP 100 and TOTAL 116 give IVA 16.
                     Grid.Item("%IVA", Fi).Value = 16
-                    Grid.Item("IVA", Fi).Value = fila("TOTAL") - PUnitario
+                    Grid.Item("IVA", Fi).Value = fila("TOTAL") - fila("SUB_DESP")
                     Grid.Item("TOTAL", Fi).Value = fila("TOTAL")
                     Grid.Item("IEPS", Fi).Value = 0
                     Fi += 1
@@ -186,6 +186,8 @@ Partial Public Class frmFacturasVidrios
             txtStatus = "dbo.CABEZAS.STATUS ='A'"
         ElseIf GloPagados = True Then
             txtStatus = "dbo.CABEZAS.STATUS ='P'"
+        Else
+            txtStatus = "1=0"
         End If
         ' Dates are sent as yyyyMMdd strings. BETWEEN includes both the first and the last
         ' day.
@@ -404,6 +406,7 @@ Partial Public Class frmFacturasVidrios
                 End If
             Next
             Dim TotalTs As Double = Tasa0 + Tasa16
+            If TotalTs = 0 Then Continue For
             ' The paid amount is split in proportion to each rate's share of the sale.
             ' Example: Tasa0 300 and Tasa16 700 with Pagado 100 gives 30% and 70%, so 30 goes
             ' to Tasa0 and 70 to Tasa16.
