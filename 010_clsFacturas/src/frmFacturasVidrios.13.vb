@@ -68,6 +68,7 @@ Partial Public Class frmFacturasVidrios
                 ' UM0 and UM16 are percentage shares of Total2. For example, Pr0 = 300 and Pr16 =
                 ' 700 give UM0 = 30 and UM16 = 70.
                 Total2 = Pr0 + Pr16
+                If Total2 = 0 Then Continue For
                 UM0 = Pr0 * 100 / Total2
                 UM16 = Pr16 * 100 / Total2
                 Impo = Dr("IMPORTE")
@@ -310,7 +311,7 @@ Partial Public Class frmFacturasVidrios
             Dr("DESCRIPCION") = Grid.Item(Grid.Columns("DESCRIPCION").Index, i).Value
             Dr("CANTIDAD") = Grid.Item(Grid.Columns("CANTIDAD").Index, i).Value
             Dr("P_IVA") = Grid.Item(Grid.Columns("%IVA").Index, i).Value
-            Dr("COSTO_PRECIO") = Grid.Item(Grid.Columns("PRECIO").Index, i).Value
+            Dr("COSTO_PRECIO") = Grid.Item(Grid.Columns(If(Grid.Columns.Contains("PRECIO"), "PRECIO", "COSTO")).Index, i).Value
             Dt.Rows.Add(Dr)
         Next
 
@@ -522,10 +523,10 @@ Partial Public Class frmFacturasVidrios
 
         If NoCambiarPrecios = True Then Exit Sub
 
+        Dim Cnx As New SqlConnection
         Try
 
             Dim cls As New clsConexiones.clsConexiones
-            Dim Cnx As New SqlConnection
             If cls.Conexion(Cnx) = False Then Exit Sub
             Dim Renglon As Integer, strCodigo As String
             Dim Dr As DataRow
@@ -567,7 +568,9 @@ Partial Public Class frmFacturasVidrios
             Cnx.Close()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
+        Finally
+            Cnx.Close()
         End Try
 
     End Sub
