@@ -162,6 +162,7 @@ Partial Public Class frmFacturasVidrios
                 TempArray(i).Ubicacion = ""
             End If
         Next
+        cnn.Close()
 
         'se ordena el array con las opciones del frmSort
         For i = 0 To k - 1
@@ -183,27 +184,27 @@ Partial Public Class frmFacturasVidrios
                             TempArray(i) = Tempo
                         End If
                     Case 3
-                        ' For cases 3 to 6, a swap needs both keys to be greater. A higher product
-                        ' line with a lower code stays in place.
-                        If TempArray(i).Linea > TempArray(j).Linea And TempArray(i).Codigo > TempArray(j).Codigo Then
+                        ' For cases 3 to 6, the first key decides and the second key breaks ties.
+                        ' A higher product line with a lower code is moved after the lower line.
+                        If TempArray(i).Linea > TempArray(j).Linea OrElse (TempArray(i).Linea = TempArray(j).Linea AndAlso TempArray(i).Codigo > TempArray(j).Codigo) Then
                             Tempo = TempArray(j)
                             TempArray(j) = TempArray(i)
                             TempArray(i) = Tempo
                         End If
                     Case 4
-                        If TempArray(i).Linea > TempArray(j).Linea And TempArray(i).Descripcion > TempArray(j).Descripcion Then
+                        If TempArray(i).Linea > TempArray(j).Linea OrElse (TempArray(i).Linea = TempArray(j).Linea AndAlso TempArray(i).Descripcion > TempArray(j).Descripcion) Then
                             Tempo = TempArray(j)
                             TempArray(j) = TempArray(i)
                             TempArray(i) = Tempo
                         End If
                     Case 5
-                        If TempArray(i).Ubicacion > TempArray(j).Ubicacion And TempArray(i).Codigo > TempArray(j).Codigo Then
+                        If TempArray(i).Ubicacion > TempArray(j).Ubicacion OrElse (TempArray(i).Ubicacion = TempArray(j).Ubicacion AndAlso TempArray(i).Codigo > TempArray(j).Codigo) Then
                             Tempo = TempArray(j)
                             TempArray(j) = TempArray(i)
                             TempArray(i) = Tempo
                         End If
                     Case 6
-                        If TempArray(i).Ubicacion > TempArray(j).Ubicacion And TempArray(i).Descripcion > TempArray(j).Descripcion Then
+                        If TempArray(i).Ubicacion > TempArray(j).Ubicacion OrElse (TempArray(i).Ubicacion = TempArray(j).Ubicacion AndAlso TempArray(i).Descripcion > TempArray(j).Descripcion) Then
                             Tempo = TempArray(j)
                             TempArray(j) = TempArray(i)
                             TempArray(i) = Tempo
@@ -219,10 +220,11 @@ Partial Public Class frmFacturasVidrios
 
         'Se ingresan los productos en el grid
         Codigo = ""
-        ' Lines are rewritten with an empty reference.
+        ' Lines are rewritten with the reference read from the grid.
         Referencia = ""
         Renglon = 0
         For j = 0 To k
+            Referencia = If(TempArray(j).Ref, "")
             IDPartida = TempArray(j).ID
             Codigo = TempArray(j).Codigo
             Cantidad = TempArray(j).Cantidad
