@@ -118,13 +118,13 @@ End Sub
         Dim i As Integer
         Dim Valor As Integer, Texto As String
 
-        For i = 0 To Grid.Columns.Count - 1
-            Texto = Grid.Columns(i).Name
+        For i = 0 To gridDescuento.Columns.Count - 1
+            Texto = gridDescuento.Columns(i).Name
             ' Widths are saved per column name in FACTURA.ini; the -1 default means no saved
             ' entry, so the current width stays.
             Valor = CInt(Val(ObtenerDatosIni(AppPath() & "\FACTURA.ini", "DATOS", Texto, "-1")))
             If Not (Valor = -1) Then
-                Grid.Columns(i).Width = Valor
+                gridDescuento.Columns(i).Width = Valor
             End If
         Next
 
