@@ -154,9 +154,9 @@ Reinicia:
                                                     GoTo Reinicia
                                                 End If
                                             End If
-                                            ' This overwrites the average stored above for MINPZAS
+                                            ' This keeps the average stored above for MINPZAS
                                             ' whenever a code matches.
-                                            PromoPart(X).PrecioPromedio = PromoPart(X).PrecioOferta / PromoPart(X).Acumulados
+                                            PromoPart(X).PrecioPromedio = PromedioPartida
                                         End If
                                     Case "MAYOR"
                                         If Codigo = CType(PromoPart(X).Codigos(i), String) Then
