@@ -27,7 +27,7 @@ Partial Public Class frmFacturasVidrios
 
         Dim MontoTotal, MontoCorrresp, MontoDif As Double
         Dim PIEPS, PIVA As Double
-        Dim TasaIEPS, TasaIVA As Integer
+        Dim TasaIEPS, TasaIVA As Double
         ' acumulamos la cantidad de cada codigo  
         If UBound(PromoKitt) <> 0 Then
             ' The accumulators are reset so that each call recomputes the kits from the current
@@ -38,7 +38,9 @@ Partial Public Class frmFacturasVidrios
                 PromoKitt(i).HayPromocion = False
                 For k = 1 To UBound(PromoKitt(i).Contenido)
                     PromoKitt(i).Contenido(k).Cantidad = 0
+                    PromoKitt(i).Contenido(k).Encontrado = False
                 Next
+                LimpiaRenglonesKitt(PromoKitt(i).Clave)
             Next
             Dim Cuantos As Integer
             For i = 0 To (Grid.Rows.Count - 1)
@@ -113,21 +115,20 @@ sigue:
                 For x = 1 To UBound(PromoKitt)
                     Encontrado = 0
                     For i = 1 To UBound(PromoKitt(x).Contenido)
-                        If PromoKitt(j).Contenido(i).Encontrado Then
+                        If PromoKitt(x).Contenido(i).Encontrado Then
                             Encontrado = Encontrado + 1
-                            PromoKitt(j).MontoReal = PromoKitt(j).MontoReal + Precio
                         End If
                     Next
                     If Encontrado = UBound(PromoKitt(x).Contenido) Then
-                        PromoKitt(j).HayPromocion = True
+                        PromoKitt(x).HayPromocion = True
                     End If
                 Next
                 If PromoKitt(j).HayPromocion Then
 
                     ' The discount is the gap between the regular kit value and the offer price,
-                    ' times the number of kits. With Cuantos 2, MontoReal 15 and PrecioOferta 12
+                    ' times the number of kits. With 2 kits, MontoReal 15 and PrecioOferta 12
                     ' it is 6.
-                    MontoCorrresp = Cuantos * PromoKitt(j).MontoReal - Cuantos * PromoKitt(j).PrecioOferta
+                    MontoCorrresp = PromoKitt(j).CantidadKitts * PromoKitt(j).MontoReal - PromoKitt(j).CantidadKitts * PromoKitt(j).PrecioOferta
                     ' se asigna a las cantidades surtidas la cantidad de kitts
                     For x = 1 To UBound(PromoKitt)
                         If PromoKitt(x).HayPromocion Then
@@ -188,7 +189,7 @@ sigue:
 
 
                         For x = 1 To UBound(PromoKitt)
-                            If PromoKitt(x).HayPromocion Then
+                            If x = j AndAlso PromoKitt(x).HayPromocion Then
                                 For k = 1 To UBound(PromoKitt(x).Contenido)
                                     If CodigoActual = PromoKitt(x).Contenido(k).Codigo Then
                                         TasaIVA = Grid(Grid.Columns("%IVA").Index, i).Value
@@ -357,6 +358,17 @@ sigue:
         For i = (gridDescuento.Rows.Count - 1) To 0 Step -1
             ThisTipo = gridDescuento.Item(gridDescuento.Columns("TIPO").Index, i).Value
             If Tipo = ThisTipo Then
+                gridDescuento.Rows.RemoveAt(i)
+            End If
+        Next
+    End Sub
+    Private Sub LimpiaRenglonesKitt(ByVal Clave As String)
+        Dim ThisTipo As String
+        Dim ThisDesc As String
+        For i = (gridDescuento.Rows.Count - 1) To 0 Step -1
+            ThisTipo = gridDescuento.Item(gridDescuento.Columns("TIPO").Index, i).Value
+            ThisDesc = gridDescuento.Item(gridDescuento.Columns("DESCRIPCION").Index, i).Value
+            If ThisTipo = "K" And ThisDesc = Clave Then
                 gridDescuento.Rows.RemoveAt(i)
             End If
         Next
