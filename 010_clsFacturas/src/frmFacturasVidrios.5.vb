@@ -149,9 +149,8 @@ Partial Public Class frmFacturasVidrios
             Mes = "0" & Mes
         End If
 
-        ' The string is converted back to Date on return, so any time of day is dropped. Day/month
-        ' order is parsed by the current culture.
-        DameFechaPOS = Dia & "/" & Mes & "/" & anio
+        ' The returned Date is built from the same day, month and year and has no time of day.
+        DameFechaPOS = New Date(Fecha.Year, Fecha.Month, Fecha.Day)
 
     End Function
 
@@ -185,6 +184,7 @@ Partial Public Class frmFacturasVidrios
 
 
             conn.Conexion(Cnn)
+            Try
 
 
             SQL = "SELECT POLITICAS.CLAVE, POLITICAS.STATUS, POLITICAS.VIGENCIA, POLITICAS.FECHAI, POLITICAS.FECHAF, POLITICAS.SEAPLICA, POLITICAS.CUANTO, " &
@@ -246,7 +246,9 @@ Partial Public Class frmFacturasVidrios
 
             End If
 
-            Cnn.Close()
+            Finally
+                Cnn.Close()
+            End Try
 
         End If
 
@@ -283,6 +285,7 @@ Partial Public Class frmFacturasVidrios
             Dim K, Ll, M, N, O As Integer
 
             conn.Conexion(Cnn)
+            Try
 
 
             ' The INNER JOIN with POL_DOCTOS leaves out policies linked to no document. A policy
@@ -326,7 +329,7 @@ Partial Public Class frmFacturasVidrios
                     PromoPart(I).Clave = row("CLAVE")
                     PromoPart(I).Vigencia = row("VIGENCIA")
                     PromoPart(I).FechaI = row("FECHAI")
-                    PromoPart(I).FechaI = row("FECHAF")
+                    PromoPart(I).FechaF = row("FECHAF")
                     PromoPart(I).Cantidad = row("CANTIDAD")
                     PromoPart(I).PrecioOferta = row("PRECIO_OFERTA")
                     PromoPart(I).SeAplica = row("SEAPLICA")
@@ -387,7 +390,7 @@ Partial Public Class frmFacturasVidrios
                     PromoPrecio(I).Clave = row("CLAVE")
                     PromoPrecio(I).Vigencia = row("VIGENCIA")
                     PromoPrecio(I).FechaI = row("FECHAI")
-                    PromoPrecio(I).FechaI = row("FECHAF")
+                    PromoPrecio(I).FechaF = row("FECHAF")
                     PromoPrecio(I).Cantidad = row("CANTIDAD")
                     PromoPrecio(I).ListaPrecios = row("PRECIO")
 
@@ -440,7 +443,7 @@ Partial Public Class frmFacturasVidrios
                     PromoDescto(I).Clave = row("CLAVE")
                     PromoDescto(I).Vigencia = row("VIGENCIA")
                     PromoDescto(I).FechaI = row("FECHAI")
-                    PromoDescto(I).FechaI = row("FECHAF")
+                    PromoDescto(I).FechaF = row("FECHAF")
                     PromoDescto(I).Cantidad = row("CANTIDAD")
                     PromoDescto(I).PDescto = row("PORC_DESCTO")
 
@@ -473,9 +476,11 @@ Partial Public Class frmFacturasVidrios
                 Next
             End If
 
-            ' The connection is closed only after all three arrays are filled. The same connection
+            ' The connection is closed once all three arrays are filled, or when an error occurs. The same connection
             ' is reused for every per-policy query.
-            Cnn.Close()
+            Finally
+                Cnn.Close()
+            End Try
 
         End If
 
