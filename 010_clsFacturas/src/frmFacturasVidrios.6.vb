@@ -59,7 +59,7 @@ Partial Public Class frmFacturasVidrios
             End If
 
             If (Grid.Item(ColCodigo, e.RowIndex).Value Is DBNull.Value) Or Grid.Item(ColCodigo, e.RowIndex).Value Is Nothing Then Codigo = "" Else Codigo = Grid.Item(ColCodigo, e.RowIndex).Value
-            If (Grid.Item(ColCodigo, e.RowIndex).Value Is DBNull.Value) Or Grid.Item(ColCodigo, e.RowIndex).Value Is Nothing Then Descripcion = "" Else Descripcion = Grid.Item(ColDescripcion, e.RowIndex).Value
+            If (Grid.Item(ColDescripcion, e.RowIndex).Value Is DBNull.Value) Or Grid.Item(ColDescripcion, e.RowIndex).Value Is Nothing Then Descripcion = "" Else Descripcion = Grid.Item(ColDescripcion, e.RowIndex).Value
 
             If ColumnaNombre = "CANTIDAD" Then
 
@@ -122,8 +122,8 @@ Partial Public Class frmFacturasVidrios
             If ColumnaNombre = "CODIGO" Then
 
                 Cantidad = Grid.Item(ColCantidad, e.RowIndex).Value
-                Codigo = Grid.Item(ColCodigo, e.RowIndex).Value
-                Descripcion = Grid.Item(ColDescripcion, e.RowIndex).Value
+                If (Grid.Item(ColCodigo, e.RowIndex).Value Is DBNull.Value) Or Grid.Item(ColCodigo, e.RowIndex).Value Is Nothing Then Codigo = "" Else Codigo = Grid.Item(ColCodigo, e.RowIndex).Value
+                If (Grid.Item(ColDescripcion, e.RowIndex).Value Is DBNull.Value) Or Grid.Item(ColDescripcion, e.RowIndex).Value Is Nothing Then Descripcion = "" Else Descripcion = Grid.Item(ColDescripcion, e.RowIndex).Value
 
                 If Cantidad = 0 Then e.Cancel = True
 
@@ -212,6 +212,7 @@ Partial Public Class frmFacturasVidrios
         ' Every column that can be edited must use a text-box editor, since the casts here fail
         ' for any other control.
         Dim Edicion As TextBox = CType(e.Control, TextBox)
+        RemoveHandler Edicion.KeyPress, AddressOf validar_Keypress
         AddHandler Edicion.KeyPress, AddressOf validar_Keypress
 
         cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
@@ -291,10 +292,9 @@ Partial Public Class frmFacturasVidrios
         End If
 
 
-        ' CInt rounds to the nearest whole number, with halves going to the even number. So a rate
-        ' of 16.6 is used as 17 and 8.5 as 8.
-        If Grid.Item(Grid.Columns("%IVA").Index, Renglon).Value Is DBNull.Value Then Calculo.IVA = 0 Else Calculo.IVA = CInt(CDbl(Grid.Item(Grid.Columns("%IVA").Index, Renglon).Value))
-        If Grid.Item(Grid.Columns("%IEPS").Index, Renglon).Value Is DBNull.Value Then Calculo.IEPS = 0 Else Calculo.IEPS = CInt(CDbl(Grid.Item(Grid.Columns("%IEPS").Index, Renglon).Value))
+        ' The rates keep their decimals, so a rate of 8.5 is used as 8.5.
+        If Grid.Item(Grid.Columns("%IVA").Index, Renglon).Value Is DBNull.Value Then Calculo.IVA = 0 Else Calculo.IVA = CDbl(Grid.Item(Grid.Columns("%IVA").Index, Renglon).Value)
+        If Grid.Item(Grid.Columns("%IEPS").Index, Renglon).Value Is DBNull.Value Then Calculo.IEPS = 0 Else Calculo.IEPS = CDbl(Grid.Item(Grid.Columns("%IEPS").Index, Renglon).Value)
 
         ' With chkIVA hidden, the grid price is passed through PrecioMENOSIVA with the row's IEPS
         ' and IVA rates before the calculation.
@@ -356,8 +356,8 @@ Partial Public Class frmFacturasVidrios
             If Grid.Item(Grid.Columns("%DESCTO3").Index, Renglon).Value Is DBNull.Value Then Calculo.PDesc3 = 0 Else Calculo.PDesc3 = Grid.Item(Grid.Columns("%DESCTO3").Index, Renglon).Value
         End If
 
-        If Grid.Item(Grid.Columns("%IVA").Index, Renglon).Value Is DBNull.Value Then Calculo.IVA = 0 Else Calculo.IVA = CInt(CDbl(Grid.Item(Grid.Columns("%IVA").Index, Renglon).Value))
-        If Grid.Item(Grid.Columns("%IEPS").Index, Renglon).Value Is DBNull.Value Then Calculo.IEPS = 0 Else Calculo.IEPS = CInt(CDbl(Grid.Item(Grid.Columns("%IEPS").Index, Renglon).Value))
+        If Grid.Item(Grid.Columns("%IVA").Index, Renglon).Value Is DBNull.Value Then Calculo.IVA = 0 Else Calculo.IVA = CDbl(Grid.Item(Grid.Columns("%IVA").Index, Renglon).Value)
+        If Grid.Item(Grid.Columns("%IEPS").Index, Renglon).Value Is DBNull.Value Then Calculo.IEPS = 0 Else Calculo.IEPS = CDbl(Grid.Item(Grid.Columns("%IEPS").Index, Renglon).Value)
 
 
         If Not chkIVA.Visible Then
@@ -438,6 +438,7 @@ Partial Public Class frmFacturasVidrios
         Dim Conec As New clsConexiones.clsConexiones
         Dim Cnn As New SqlClient.SqlConnection
         Conec.Conexion(Cnn)
+        Try
 
         Dim a%
         Dim Codigo$
@@ -448,7 +449,7 @@ Partial Public Class frmFacturasVidrios
         For a = 0 To Grid.Rows.Count - 1
 
             ' A row is skipped only when both code and description are "".
-            If Not (Grid.Item(Grid.Columns("CODIGO").Index, a).Value = "" And Grid.Item(Grid.Columns("DESCRIPCION").Index, a).Value = "") Then
+            If Not (Convert.ToString(Grid.Item(Grid.Columns("CODIGO").Index, a).Value) = "" And Convert.ToString(Grid.Item(Grid.Columns("DESCRIPCION").Index, a).Value) = "") Then
 
                 Codigo = Grid.Item(Grid.Columns("CODIGO").Index, a).Value
                 PrecioVenta = Grid.Item(Grid.Columns("PREC_DESC").Index, a).Value
@@ -461,6 +462,7 @@ Partial Public Class frmFacturasVidrios
                 ' taxes. Otherwise both sides are compared as net amounts.
                 If chkIVA.Visible Then
                     Costo = PrecioMENOSIVA(Costo, CDbl(Grid.Item(Grid.Columns("%IEPS").Index, a).Value), CDbl(Grid.Item(Grid.Columns("%IVA").Index, a).Value))
+                    PrecioVenta = PrecioMENOSIVA(PrecioVenta, CDbl(Grid.Item(Grid.Columns("%IEPS").Index, a).Value), CDbl(Grid.Item(Grid.Columns("%IVA").Index, a).Value))
                     msg = "El Costo del producto " & Grid.Item(Grid.Columns("DESCRIPCION").Index, a).Value & " [" & Costo & "] es mayor que el precio de venta [" & PrecioVenta & "]" _
                     & "[ANTES DE IMPUESTOS] ¿Deseas continuar con la venta?"
                 End If
@@ -495,7 +497,9 @@ Partial Public Class frmFacturasVidrios
 
         Next
 
-        Cnn.Close()
+        Finally
+            Cnn.Close()
+        End Try
     End Sub
 
 End Class
