@@ -17,7 +17,7 @@ Partial Public Class frmFacturasVidrios
 
         If e.KeyCode = Keys.F8 Then
             'ELiminar
-            If Grid.Rows.Count >= 1 Then
+            If Grid.Rows.Count >= 1 AndAlso Grid.CurrentRow IsNot Nothing AndAlso Not Grid.CurrentRow.IsNewRow Then
                 Grid.Rows.Remove(Grid.CurrentRow)
                 ' Renumber, then recalculate totals, once the row is gone.
                 Numerar()
