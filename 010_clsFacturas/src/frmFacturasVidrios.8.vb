@@ -16,18 +16,14 @@ Partial Public Class frmFacturasVidrios
         For j As Integer = 0 To Grid.Rows.Count - 1
             If Grid(Grid.Columns("DESCRIPCION").Index, j).Value <> "" Then GoTo HayPartidas
         Next
-        ' Reached only when no row has a description. Every path from here ends in Exit Sub.
+        Mensaje.Mensaje("Debes especificar por lo menos una partida.") : Exit Sub
+
+HayPartidas:
+        If txtTotal.Valor = 0 Then Mensaje.Mensaje("No puedes realizar una factura en 0.") : Exit Sub
         If txtVendedor.Visible = True And txtVendedor.Texto = "" Then
             Dim resp As MsgBoxResult = MsgBox("No has especificado el vendedor del documento." & vbNewLine & "¿Deseas continuar?", MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2)
             If resp = MsgBoxResult.No Then Exit Sub
         End If
-        If txtTotal.Valor = 0 Then
-            Mensaje.Mensaje("No puedes realizar una factura en 0.") : Exit Sub
-        Else
-            Mensaje.Mensaje("Debes especificar por lo menos una partida.") : Exit Sub
-        End If
-
-HayPartidas:
         If RemisionCredito = True Then
             ' This path asks for no payment form, so FormaP stays unset and equals neither CONTADO
             ' nor CREDITO below. Receivables are handled from the existing CXC rows instead. All
@@ -635,12 +631,17 @@ SigCantidad:
             Catch ex2 As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
+                cnSQL.Close()
+                Me.Cursor = Cursors.Default
+                Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & ex.Message)
+                Exit Sub
             End Try
         End Try
 
         cnSQL.Close()
         Me.Cursor = Cursors.Default
 
+        Dim SaldoOtraCaja As Boolean = IDSaldar > 0
         ' Cleared so the next invoice on this form does not settle the same note again.
         IDSaldar = 0
         CajaSaldar = 0
@@ -696,7 +697,7 @@ SigCantidad:
         End With
 
         'Ahora actualizaremos las existencias de Inventario Cloud
-        If FactDia = False And IDSaldar = 0 Then
+        If FactDia = False And SaldoOtraCaja = False Then
             ' Runs after the commit and outside the transaction.
             Dim p As New clsProcedures.clsProcedures
 
