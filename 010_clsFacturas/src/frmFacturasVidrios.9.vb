@@ -266,6 +266,7 @@ Partial Public Class frmFacturasVidrios
             btnSort.Visible = False
             btnExtras.Enabled = True
             CargarConf()
+            btnImprimir.Enabled = True
             If Not Acceso.Acceso(1403, False, "") Then
                 btnImprimir.Enabled = False
             End If
@@ -277,7 +278,6 @@ Partial Public Class frmFacturasVidrios
             txtDescuentoGeneral.Enabled = False
             CancelButton = btnCerrar
             btnAceptar.Enabled = False
-            btnImprimir.Enabled = True
             btnNuevo.Visible = False
             btnCliente.Enabled = True
             cboPrecio.Enabled = False
@@ -288,6 +288,7 @@ Partial Public Class frmFacturasVidrios
             If Not Conexion.Conexion(Conn) Then
                 Exit Sub
             End If
+            Try
             Dim R As DataRow
             ' Serie and Folio must name an existing header; the rest of the load reads its fields
             ' from the first row. Quotes in Serie are doubled so the value stays inside the SQL
@@ -440,6 +441,9 @@ Partial Public Class frmFacturasVidrios
 
             End If
             btnAceptar.Enabled = False
+            Finally
+                Conn.Close()
+            End Try
         End If
     End Sub
 
