@@ -65,12 +65,13 @@ Public Class frmFinalizarReparto
                          " WHERE        (dbo.DOCTOS_CAB.DOCUMENTO = N'TRANSITO') AND (dbo.DOCTOS_CAB.FOLIO = " & Val(txtSalida.Texto) & ") ORDER BY dbo.INVENTARIO.DESCRIPCION", cnnSQL)
 
         cnnSQL.Close()
+        GridContenido.DataSource = Nothing
+        gridRestantes.Rows.Clear()
         If dt.Rows.Count = 0 Then
             Mensaje.Mensaje("No se encontró el folio.", "", True, False, True)
         Else
-            ' Only the first row's STATUS is checked. Returning here leaves the grids unchanged,
-            ' so a freshly opened form keeps an empty contents grid and the three action buttons
-            ' do nothing.
+            ' Only the first row's STATUS is checked. Returning here leaves the contents grid
+            ' empty, so the three action buttons do nothing.
             If dt(0)("STATUS") <> "C" Then
                 Mensaje.Mensaje("Primero debes realizar la cancelación del documento.", "", True, False, True)
                 Exit Sub
@@ -151,6 +152,7 @@ Public Class frmFinalizarReparto
         For i = 0 To GridContenido.Rows.Count - 1
             cant = GridContenido("CANTIDAD", i).Value
         Next
+        cnnSQL.Close()
 
     End Sub
 
