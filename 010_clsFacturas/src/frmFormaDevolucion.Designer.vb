@@ -66,7 +66,7 @@ Partial Class frmFormaDevolucion
         Me.btnCerrar.Name = "btnCerrar"
         Me.btnCerrar.Size = New System.Drawing.Size(97, 25)
         Me.btnCerrar.TabIndex = 54
-        Me.btnCerrar.Text = "&Aceptar"
+        Me.btnCerrar.Text = "&Cerrar"
         Me.btnCerrar.UseVisualStyleBackColor = True
         '
         'lblConcepto
