@@ -42,10 +42,13 @@ Public Class frmListadoCFDI
         Dim cn As New SqlConnection
         Dim dtResultados As DataTable
 
-        cnCFDI.Conexion(cn)
-        dtResultados = New DataTable
-        dtResultados = cnCFDI.LeerSQL(sConsulta, cn)
-        cn.Close()
+        Try
+            cnCFDI.Conexion(cn)
+            dtResultados = New DataTable
+            dtResultados = cnCFDI.LeerSQL(sConsulta, cn)
+        Finally
+            cn.Close()
+        End Try
 
         gridDatos.DataSource = dtResultados
         gridDatos.Refresh()
@@ -56,6 +59,7 @@ Public Class frmListadoCFDI
     End Sub
 
     Private Sub ExportaExcel()
+        Dim appExcel As Microsoft.Office.Interop.Excel.Application = Nothing
         Try
             Dim dataSetExportar As New DataSet
             dataSetExportar.Tables.Add()
@@ -76,7 +80,7 @@ Public Class frmListadoCFDI
             Next
             'exportamos a excel
 
-            Dim appExcel As New Microsoft.Office.Interop.Excel.Application
+            appExcel = New Microsoft.Office.Interop.Excel.Application
             Dim libroExcel As Microsoft.Office.Interop.Excel.Workbook
             Dim hojaExcel As Microsoft.Office.Interop.Excel.Worksheet
 
@@ -118,7 +122,17 @@ Public Class frmListadoCFDI
             appExcel.Visible = True
 
         Catch ex As Exception
-
+            If appExcel IsNot Nothing Then
+                Try
+                    appExcel.DisplayAlerts = False
+                    appExcel.Quit()
+                Catch
+                End Try
+                ' Only a COM object is released: the managed stand-in Excel has no COM reference to release.
+                If System.Runtime.InteropServices.Marshal.IsComObject(appExcel) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(appExcel)
+                appExcel = Nothing
+            End If
+            MessageBox.Show("No se pudo exportar a Excel: " & ex.Message, "Exportar", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 End Class

@@ -51,6 +51,14 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public Property Selection As Object
 
+        Public Property DisplayAlerts As Boolean
+
+        ' Closes every open book without saving it, as Excel does when it quits with DisplayAlerts off.
+        Public Sub Quit()
+            _workbooks.Books.Clear()
+            ActiveWorkbook = Nothing
+        End Sub
+
         Public ReadOnly Property Range(Cell1 As Object, Optional Cell2 As Object = Nothing) As Range
             Get
                 Return Sheet.Range(Cell1, Cell2)
