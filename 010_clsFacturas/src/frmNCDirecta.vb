@@ -234,12 +234,12 @@ Public Class frmNCDirecta
             Monto = txtDTotal.Valor
         End If
 
-        ' The single line carries the VAT-inclusive amount in every price and amount column, with
+        ' The single line carries the subtotal before VAT in every price and amount column, with
         ' a quantity of 1.
-        Dr("PRECIOSD") = TotalReal
-        Dr("IMPORTESD") = TotalReal
-        Dr("PRECIOCD") = TotalReal
-        Dr("IMPORTECD") = TotalReal
+        Dr("PRECIOSD") = SubTotalReal
+        Dr("IMPORTESD") = SubTotalReal
+        Dr("PRECIOCD") = SubTotalReal
+        Dr("IMPORTECD") = SubTotalReal
 
         ' Any applied VAT marks the line with a rate of "16". Otherwise it is marked as untaxed.
         If IVAAplicado > 0 Then
@@ -387,6 +387,9 @@ Public Class frmNCDirecta
             End If
             P = Nothing
         Catch ex As Exception
+            txtNombreCliente.Texto = ""
+            btnCliente.Enabled = False
+            MsgBox(ex.Message, MsgBoxStyle.Information)
         End Try
     End Sub
 
