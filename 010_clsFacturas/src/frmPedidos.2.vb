@@ -1,6 +1,8 @@
 Partial Public Class frmPedidos
     Inherits System.Windows.Forms.Form
 
+    Private FijandoAnchos As Boolean
+
     Private Sub ColumnasGrid()
         With Grid
             .Columns.Clear()
@@ -104,11 +106,13 @@ Partial Public Class frmPedidos
 
             .Columns.Add("TIPO", "TIPO")
 
+            FijandoAnchos = True
             .Columns.Item("RENGLON").Width = 20
             .Columns.Item("UMED").Width = 35
             .Columns.Item("%DESCTO").Width = 35
             .Columns.Item("%IVA").Width = 35
             .Columns.Item("%IEPS").Width = 35
+            FijandoAnchos = False
 
             ' This runs after the fixed widths above, so any width saved in PEDIDOS.ini overrides
             ' them.
@@ -218,14 +222,14 @@ Partial Public Class frmPedidos
             cboElaboracion.SelectedIndex = 0
             btnImportar.Enabled = True
         Else
-            If Not Acceso.Acceso(1401, False, "") Then
-                btnImprimir.Enabled = False
-            End If
             'Si se esta editando un documento en vez de crearlo hemos de cargar el pedido
             Me.CancelButton = btnCerrar
             btnCliente.Enabled = True
             btnAceptar.Enabled = False
             btnImprimir.Enabled = True
+            If Not Acceso.Acceso(1401, False, "") Then
+                btnImprimir.Enabled = False
+            End If
             btnNuevo.Visible = False
             cboPrecio.Enabled = False
             txtDoctoReferencia.Visible = False
@@ -404,6 +408,9 @@ Partial Public Class frmPedidos
             Procedimientos = Nothing
 
         Catch ex As Exception
+            txtNombreCliente.Texto = ""
+            btnAceptar.Enabled = False
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     Private Sub txtCliente_Avanza() Handles txtCliente.Avanza
@@ -477,9 +484,9 @@ Partial Public Class frmPedidos
         CambiaPrecios()
     End Sub
     Private Sub CambiaPrecios(Optional ByVal CambiarDescto As Boolean = False)
+        Dim Conexion As New clsConexiones.clsConexiones
+        Dim Cnn As New SqlClient.SqlConnection
         Try
-            Dim Conexion As New clsConexiones.clsConexiones
-            Dim Cnn As New SqlClient.SqlConnection
 
             If Not Conexion.Conexion(Cnn) Then
                 Exit Sub
@@ -500,7 +507,7 @@ Partial Public Class frmPedidos
                 Codigo = Grid.Item(Grid.Columns.Item("CODIGO").Index, Renglon).Value
 
                 If Codigo Is Nothing Then
-                    Exit Sub
+                    Exit For
                 End If
 
                 ' The price column is chosen by the combo text, for example "PRECIO3, P_IVA". The
@@ -516,18 +523,24 @@ Partial Public Class frmPedidos
             Next
             Cnn.Close()
         Catch ex As Exception
+            Cnn.Close()
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
     Private Sub Grid_ColumnWidthChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewColumnEventArgs) Handles Grid.ColumnWidthChanged
-        ' Every width change is saved under the column name, and AjustaGrid reads it back. Setting
+        ' Width changes are saved under the column name, except the fixed widths set in
+        ' ColumnasGrid, and AjustaGrid reads them back. Setting
         ' a width in AjustaGrid also raises this event and writes the same value again.
+        If FijandoAnchos Then Exit Sub
         EscribirDatosIni(AppPath() & "\PEDIDOS.ini", "DATOS", e.Column.Name, CStr(e.Column.Width))
     End Sub
     Private Sub cboDocumento_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboDocumento.SelectedIndexChanged
         ' Doctos must hold the documents in the same order as the items in cboDocumento, because
         ' the selected index is used as the array index.
-        Concepto = Doctos(cboDocumento.SelectedIndex).Clave
+        If Not Editar Then
+            Concepto = Doctos(cboDocumento.SelectedIndex).Clave
+        End If
         CargaComportamiento(Concepto)
     End Sub
 End Class
