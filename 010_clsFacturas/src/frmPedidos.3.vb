@@ -172,7 +172,7 @@ Partial Public Class frmPedidos
         ' With user row adding on, Rows.Add inserts before the new-row placeholder. The first
         ' added row then takes the placeholder's old index, Rows.Count - 1.
         Dim CantRenglones As Integer = Grid.Rows.Count - 1
-        Grid.Rows.Add(tabla.Rows.Count)
+        If tabla.Rows.Count > 0 Then Grid.Rows.Add(tabla.Rows.Count)
         For ren As Integer = 0 To tabla.Rows.Count - 1
             Dim ID As Long = tabla(ren)("ID")
             Dim Cod As String = tabla(ren)("CODIGO")
@@ -477,6 +477,7 @@ Partial Public Class frmPedidos
         RengloPrecios = Grid.CurrentRow.Index
 
         CargarPrecios(strCodigoPrecios)
+        If gridPrecios.Columns.Count = 0 Then Exit Sub
         Dim rect As Rectangle = Grid.GetCellDisplayRectangle(Grid.CurrentCell.ColumnIndex, Grid.CurrentCell.RowIndex, False)
         ' The cell rectangle is relative to Grid, so Grid's location is added to place the panel
         ' in Grid's container.
@@ -492,7 +493,10 @@ Partial Public Class frmPedidos
         Dim dRow As DataRow
         Dim Cnn As New SqlConnection
         Dim Valores(0) As Object
-        objConexion.Conexion(Cnn)
+        If objConexion.Conexion(Cnn) = False Then
+            gridPrecios.Columns.Clear()
+            Exit Sub
+        End If
         Tabla = objConexion.LeerSQL("Select Precio1, Precio2, Precio3, Precio4, Precio5 from Inventario where codigo='" & Replace(Codigo, "'", "''") & "'", Cnn)
         Cnn.Close()
 
