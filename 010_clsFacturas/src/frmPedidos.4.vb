@@ -51,6 +51,7 @@ Partial Public Class frmPedidos
         Dim Conn As New clsConexiones.clsConexiones
         Dim Cmd As New SqlClient.SqlConnection
         Conn.Conexion(Cmd)
+        Try
         For I = 0 To tabla.Rows.Count - 1
             ' Quotes in the code are doubled so it stays inside the SQL literal. Tabla2(0) needs
             ' the code to exist in INVENTARIO; the first match supplies description, VAT rate and
@@ -72,8 +73,10 @@ Partial Public Class frmPedidos
             RenglonTemp = RenglonTemp + 1
 
         Next
+        Finally
         ' One connection serves every lookup in the loop and is closed only after the last one.
         Cmd.Close()
+        End Try
         AjustaGrid()
         ' Rows are recalculated after AjustaGrid so that Totales sums the refreshed values.
         For Reng = 1 To Grid.Rows.Count - 1
@@ -148,6 +151,7 @@ ByVal PIVA As Double, ByVal Observaciones As String)
         Dim row As DataRow
         Dim Descripcion As String
         Conn.Conexion(Cmd)
+        Try
         ' The series has its quotes doubled; the folio goes through Val, so non-numeric text
         ' becomes 0.
         SQL = "SELECT     dbo.CLIENTES.*, dbo.PEDIDOS_CAB.* FROM         dbo.PEDIDOS_CAB INNER JOIN  dbo.CLIENTES ON dbo.PEDIDOS_CAB.CLIENTE = dbo.CLIENTES.CLAVE " & _
@@ -162,8 +166,10 @@ ByVal PIVA As Double, ByVal Observaciones As String)
              " WHERE dbo.PEDIDOS_PART.IDDOCTO = " & ID
 
         TProductos = Conn.LeerSQL(SQL, Cmd)
+        Finally
         ' Both result sets are already loaded, so the connection is closed before any drawing.
         Cmd.Close()
+        End Try
         ' MMM gives the current culture's month abbreviation.
         Texto2 = Format(txtFecha.Fecha, "dd/MMM/yy")
         e.Graphics.DrawString(Texto2, fuente, Brushes.Black, 200, 100)
@@ -207,6 +213,7 @@ ByVal PIVA As Double, ByVal Observaciones As String)
         Else
             e.Graphics.DrawString(Texto, fuente, Brushes.Black, X, Y)
         End If
+        fuente.Dispose()
     End Sub
 #End Region
 
