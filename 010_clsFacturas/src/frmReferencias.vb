@@ -32,9 +32,9 @@ Public Class frmReferencias
 
     End Sub
     ''' <summary>
-    ''' Lists only this customer's documents with STATUS 'A' that have at least one line where
-    ''' CANTIDAD &gt; ENLAZADOS. GROUP BY keeps one row per header, so a quote with three lines, two
-    ''' of them pending, shows once.
+    ''' Lists only this customer's documents with STATUS 'A'; quotes, orders and delivery notes also
+    ''' need at least one line where CANTIDAD &gt; ENLAZADOS (invoice lines keep no ENLAZADOS). GROUP
+    ''' BY keeps one row per header, so a quote with three lines, two of them pending, shows once.
     ''' </summary>
     Private Sub Refrescada()
         Dim Consulta As String
@@ -78,6 +78,7 @@ Public Class frmReferencias
                         Consulta = "SELECT    dbo.FACTURAS_CAB.ID, dbo.FACTURAS_CAB.DOCUMENTO, dbo.FACTURAS_CAB.SERIE, dbo.FACTURAS_CAB.FOLIO, dbo.FACTURAS_CAB.FECHA, dbo.FACTURAS_CAB.SUBTOTAL_DESP_DESC, " & _
  " dbo.FACTURAS_CAB.IVA, dbo.FACTURAS_CAB.TOTAL, dbo.FACTURAS_CAB.FORMA_PAGO, dbo.FACTURAS_CAB.LISTA_PRECIOS FROM    dbo.FACTURAS_CAB INNER JOIN " & _
  " dbo.FACTURAS_PART ON dbo.FACTURAS_CAB.ID = dbo.FACTURAS_PART.IDDOCTO " & _
+" WHERE dbo.FACTURAS_CAB.CLIENTE = '" & Replace(Cliente, "'", "''") & "' AND dbo.FACTURAS_CAB.STATUS='A' " & _
 " GROUP BY dbo.FACTURAS_CAB.ID, dbo.FACTURAS_CAB.DOCUMENTO, dbo.FACTURAS_CAB.SERIE, dbo.FACTURAS_CAB.FOLIO, dbo.FACTURAS_CAB.FECHA, dbo.FACTURAS_CAB.SUBTOTAL_DESP_DESC, " & _
 " dbo.FACTURAS_CAB.IVA, dbo.FACTURAS_CAB.TOTAL, dbo.FACTURAS_CAB.FORMA_PAGO, dbo.FACTURAS_CAB.LISTA_PRECIOS"
                         strEnlace = "FACTURAS"
@@ -199,7 +200,8 @@ Public Class frmReferencias
                 End If
 
             Catch ex As Exception
-
+                Mensaje.Mensaje(ex.Message, "", True, False, True)
+                Exit Sub
             End Try
 
         Else
@@ -332,7 +334,9 @@ Public Class frmReferencias
                 Dim Cm As SqlClient.SqlConnection = New SqlClient.SqlConnection
                 Dim Id As Long
 
-                Conexion.Conexion(Cm)
+                If Not (Conexion.Conexion(Cm)) Then
+                    Exit Sub
+                End If
                 ' Reads the hidden ID column of the current row.
                 Id = Grid("ID", Grid.CurrentRow.Index).Value
 
@@ -361,7 +365,7 @@ Public Class frmReferencias
             Exit Sub
         End If
         If e.KeyCode = Keys.F2 Then
-            If Grid.Columns("CODIGO").Index = Grid.CurrentCell.ColumnIndex Then
+            If Grid.Columns.Contains("CODIGO") AndAlso Grid.Columns("CODIGO").Index = Grid.CurrentCell.ColumnIndex Then
                 Dim Mov As Object = Tardio("clsInventario.clsInventario")
                 Mov.Mostrar("")
                 If Mov.OK Then
