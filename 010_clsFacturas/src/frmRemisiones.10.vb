@@ -226,6 +226,7 @@ Partial Public Class frmRemisiones
         SQLConn = New System.Data.SqlClient.SqlConnection
         TablaCliente = New System.Data.DataTable
         conn.Conexion(SQLConn)
+        Try
 
 
         SQL = "SELECT        dbo.REMISIONES_CAB.ID, dbo.REMISIONES_CAB.TD, dbo.REMISIONES_CAB.REFERENCIA, dbo.REMISIONES_CAB.DOCUMENTO, dbo.REMISIONES_CAB.SERIE, dbo.REMISIONES_CAB.FOLIO, " & _
@@ -252,7 +253,9 @@ Partial Public Class frmRemisiones
         SQL = "SELECT     dbo.REMISIONES_PART.*, dbo.INVENTARIO.* FROM  dbo.REMISIONES_PART INNER JOIN  dbo.INVENTARIO ON dbo.REMISIONES_PART.CODIGO = dbo.INVENTARIO.CODIGO WHERE dbo.REMISIONES_PART.IDDOCTO = " & FOLIO
 
         TablaMovtos = conn.LeerSQL(SQL, SQLConn)
-        SQLConn.Close()
+        Finally
+            SQLConn.Close()
+        End Try
 
         ImprimeTexto("   ENTREGA DE MATERIAL", 0, 0, sAlineacion.Izquierda, e, 14)
 
@@ -279,6 +282,7 @@ Partial Public Class frmRemisiones
 
         sTitulo = TablaCliente(0)("NOMBREVENDEDOR")
         ImprimeTexto(sTitulo, 60, EspacioArticulos + 20, sAlineacion.Centro, e, 10)
+        cTitulo.Dispose()
 
     End Sub
 
@@ -303,6 +307,7 @@ Partial Public Class frmRemisiones
         If x.Ok Then
             IDP = x.ID
             txtObservaciones.Text = x.Referencia & "/" & x.Observaciones
+            x.Dispose()
             SQL = "SELECT CODIGO, CANTIDAD, PRECIO " & _
                   " FROM " & Empresa & "_DETALLE_PEDIDOS WHERE IDPEDIDO= " & IDP & " ORDER BY ID"
 
@@ -320,6 +325,8 @@ Partial Public Class frmRemisiones
             DatosCliente()
             btnAceptar.Focus()
 
+        Else
+            x.Dispose()
         End If
 
     End Sub
@@ -345,10 +352,16 @@ Partial Public Class frmRemisiones
         conn = New clsConexiones.clsConexiones
         cnn = New SqlClient.SqlConnection
         conn.Conexion(cnn)
+        Try
 
         For I = 0 To tabla.Rows.Count - 1
 
             TablaInv = LeerSQLParametros("SELECT DESCRIPCION, P_IVA, UMEDIDA FROM INVENTARIO WHERE CODIGO=@CODIGO", cnn, New SqlParameter("@CODIGO", tabla(I)("CODIGO").ToString()))
+            ' An article missing from the local inventory is left out, and so is the row added for it.
+            If TablaInv.Rows.Count = 0 Then
+                Grid.Rows.RemoveAt(Ultimo)
+                Continue For
+            End If
             Codigo = tabla(I)("CODIGO")
             Cantidad = tabla(I)("CANTIDAD")
             Precio = tabla(I)("PRECIO")
@@ -372,7 +385,9 @@ Partial Public Class frmRemisiones
 
         Next
 
-        cnn.Close()
+        Finally
+            cnn.Close()
+        End Try
 
         AjustaGrid()
 
