@@ -193,9 +193,8 @@ Partial Public Class frmRemisiones
                                                 End If
                                             End If
                                             ' This is reached only when no restart happened, and
-                                            ' it replaces the average set at the top with
-                                            ' PrecioOferta/Acumulados.
-                                            PromoPart(p).PrecioPromedio = PromoPart(p).PrecioOferta / PromoPart(p).Acumulados
+                                            ' it keeps the average set at the top.
+                                            PromoPart(p).PrecioPromedio = desctogral
                                         End If
                                     ElseIf PromoPart(p).SeAplica = "MAYOR" Then
                                         If CodigoViejo = PromoPart(p).Codigos(i) Then
