@@ -59,6 +59,9 @@ Partial Public Class frmRemisiones
             Next
         Next
 
+        ' Kit rows from an earlier run are removed before they are built again.
+        LimpiaRenglones("K")
+
         '--Acumula Puestos y asigna monto real
         For N As Integer = 0 To Grid.Rows.Count - 1
             If Grid(Grid.Columns("CODIGO").Index, N).Value Is Nothing Then
@@ -140,14 +143,13 @@ Calcula:
                 'Contador de articulos que hicieron KITT
                 Encontrados = 0
                 For J As Integer = 1 To UBound(PromoKitt(X).Contenido)
-                    If PromoKitt(I).Contenido(J).Encontrado = True Then
+                    If PromoKitt(X).Contenido(J).Encontrado = True Then
                         Encontrados = Encontrados + 1
-                        PromoKitt(I).MontoReal = PromoKitt(I).MontoReal + PrecioNor
                     End If
                 Next
                 'Cuando el renglon completo del KITT esta encontrado
                 If Encontrados = UBound(PromoKitt(X).Contenido) Then
-                    PromoKitt(I).HayPromocion = True
+                    PromoKitt(X).HayPromocion = True
                 End If
             Next
 
@@ -155,7 +157,7 @@ Calcula:
             If PromoKitt(I).HayPromocion = True Then
                 ' The discount is the number of kits times the gap between normal and offer price.
                 ' For 2 kits, MontoReal 25 and PrecioOferta 20, it is 10.
-                Descuento = Contador * PromoKitt(I).MontoReal - Contador * PromoKitt(I).PrecioOferta
+                Descuento = PromoKitt(I).CantidadKitts * PromoKitt(I).MontoReal - PromoKitt(I).CantidadKitts * PromoKitt(I).PrecioOferta
                 'Quita las Piezas Utilizadas en la promocion
                 For X As Long = 1 To UBound(PromoKitt)
                     If PromoKitt(X).HayPromocion Then
@@ -234,7 +236,7 @@ Calcula:
                                     MontoDescuento = Grid(Grid.Columns("CUANTOS").Index, N).Value * Grid(Grid.Columns("PRECIO").Index, N).Value - Grid(Grid.Columns("CUANTOS").Index, N).Value * Grid(Grid.Columns("PP").Index, N).Value
                                     ' One discount row is added for every matching grid line.
                                     ' CreaDescuentoKitt never checks for an existing row.
-                                    CreaDescuentoKitt(PromoKitt(I).Clave, PIVA, PIEPS, MontoDescuento)
+                                    CreaDescuentoKitt(PromoKitt(I).Clave, PIEPS, PIVA, MontoDescuento)
                                 End If
                             Next
                         End If
@@ -362,9 +364,9 @@ Siguiente:
         If PiezasReales > 0 Then
             Monto = PrecioNormal * PiezasReales - MontoKitts
         Else
-            ' When every piece went into kits, a single normal price is used in place of a
-            ' per-piece amount.
-            Monto = PrecioNormal - MontoKitts
+            ' When every piece went into kits, the amount taken off is the normal price of the kit
+            ' pieces less their kit price.
+            Monto = PrecioNormal * PiezasKitts - MontoKitts
         End If
         'Obtengo el monto real
         PrecioRealPoliticaKitts = (Total - Monto) / Cantidad
@@ -413,9 +415,9 @@ Siguiente:
         C.Precio = Precio
         C.Cantidad = Cantidad
         C.PDesc = PDecto
-        ' The tax rates are passed as Integers, so fractional rates are rounded.
-        C.IVA = CInt(IVA)
-        C.IEPS = CInt(IEPS)
+        ' The tax rates keep their decimals.
+        C.IVA = IVA
+        C.IEPS = IEPS
         With C.CalculosPOS
 
             Grid.Item(Grid.Columns("PREC_DESC").Index, Renglon).Value = .PrecioConDesc
