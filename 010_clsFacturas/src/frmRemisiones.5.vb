@@ -145,8 +145,8 @@ Partial Public Class frmRemisiones
     End Function
 
     ''' <summary>
-    ''' Builds the point-of-sale date as dd/MM/yy text. Returning it converts the text back to a
-    ''' Date, which parses it with the current culture and drops the time of day.
+    ''' Builds the point-of-sale date as dd/MM/yy text. The returned Date is built from the same
+    ''' day, month and year and has no time of day.
     ''' </summary>
     Public Function DameFechaPOS() As Date
 
@@ -173,7 +173,7 @@ Partial Public Class frmRemisiones
             Mes = "0" & Mes
         End If
 
-        DameFechaPOS = Dia & "/" & Mes & "/" & Anio
+        DameFechaPOS = New Date(FechaIni.Year, FechaIni.Month, FechaIni.Day)
 
     End Function
 
@@ -204,6 +204,7 @@ Partial Public Class frmRemisiones
         End If
 
         clsCnx.Conexion(Conexion)
+        Try
 
         ' This query has no join to POL_DOCTOS. A policy with no linked documents is still read
         ' here and then handled further down.
@@ -287,7 +288,9 @@ Partial Public Class frmRemisiones
         End If
 
 
-        Conexion.Close()
+        Finally
+            Conexion.Close()
+        End Try
 
     End Sub
 
@@ -324,6 +327,7 @@ Partial Public Class frmRemisiones
         End If
 
         clsCnx.Conexion(Conexion)
+        Try
 
         DTPoliticas = New DataTable
         i = 0
@@ -376,7 +380,7 @@ Partial Public Class frmRemisiones
                 PromoPart(i).Clave = Fila("CLAVE")
                 PromoPart(i).Vigencia = Fila("VIGENCIA")
                 PromoPart(i).FechaI = Fila("FECHAI")
-                PromoPart(i).FechaI = Fila("FECHAF")
+                PromoPart(i).FechaF = Fila("FECHAF")
                 PromoPart(i).Cantidad = Fila("CANTIDAD")
                 PromoPart(i).PrecioOferta = Fila("PRECIO_OFERTA")
                 PromoPart(i).SeAplica = Fila("SEAPLICA")
@@ -451,7 +455,7 @@ Partial Public Class frmRemisiones
                 PromoPrecio(i).Clave = Fila("CLAVE")
                 PromoPrecio(i).Vigencia = Fila("VIGENCIA")
                 PromoPrecio(i).FechaI = Fila("FECHAI")
-                PromoPrecio(i).FechaI = Fila("FECHAF")
+                PromoPrecio(i).FechaF = Fila("FECHAF")
                 PromoPrecio(i).Cantidad = Fila("CANTIDAD")
                 ' The PRECIO column is stored as ListaPrecios.
                 PromoPrecio(i).ListaPrecios = Fila("PRECIO")
@@ -520,7 +524,7 @@ Partial Public Class frmRemisiones
                 PromoDescto(i).Clave = Fila("CLAVE")
                 PromoDescto(i).Vigencia = Fila("VIGENCIA")
                 PromoDescto(i).FechaI = Fila("FECHAI")
-                PromoDescto(i).FechaI = Fila("FECHAF")
+                PromoDescto(i).FechaF = Fila("FECHAF")
                 PromoDescto(i).Cantidad = Fila("CANTIDAD")
                 ' PORC_DESCTO is stored as PDescto.
                 PromoDescto(i).PDescto = Fila("PORC_DESCTO")
@@ -566,7 +570,9 @@ Partial Public Class frmRemisiones
 
         ' A single connection is shared by all three lists and their item and document lookups,
         ' and it is closed only after the last one.
-        Conexion.Close()
+        Finally
+            Conexion.Close()
+        End Try
 
     End Sub
 #End Region
