@@ -41,6 +41,7 @@ Partial Public Class frmRemisiones
 
 
         Conexion.Conexion(SQLConexion)
+        Try
 
         DataTablePoliticas = New DataTable
         DataTablePolInventario = New DataTable
@@ -49,9 +50,9 @@ Partial Public Class frmRemisiones
         cn = 0
         SqlPolDoctos = "SELECT     dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION, dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF, " & _
                        "  dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO_OFERTA " & _
-                       " FROM         dbo.POLITICAS INNER JOIN " & _
-                       " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL " & _
-                       "WHERE dbo.POLITICAS.TIPOPOLITICA='KITTS' " & _
+                       " FROM         dbo.POLITICAS " & _
+                       " WHERE EXISTS (SELECT * FROM dbo.POL_DOCTOS WHERE dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL) " & _
+                       " AND dbo.POLITICAS.TIPOPOLITICA='KITTS' " & _
                        " AND dbo.POLITICAS.STATUS = 'A'"
         DataTablePoliticas = Conexion.LeerSQL(SqlPolDoctos, SQLConexion)
         ' Slot 0 is never filled. Active kits start at index 1, so with two active policies
@@ -82,7 +83,7 @@ Partial Public Class frmRemisiones
                         'Despeja la politica y la mete en el arreglo PromoKitt
                         PromoKitt(cn).Vigencia = DataRowPoliticas("VIGENCIA")
                         PromoKitt(cn).FechaI = DataRowPoliticas("FECHAI")
-                        PromoKitt(cn).FechaI = DataRowPoliticas("FECHAF")
+                        PromoKitt(cn).FechaF = DataRowPoliticas("FECHAF")
                         PromoKitt(cn).PrecioOferta = DataRowPoliticas("PRECIO_OFERTA")
 
                         i = 0
@@ -123,7 +124,9 @@ Partial Public Class frmRemisiones
             Next
         End If
 
-        SQLConexion.Close()
+        Finally
+            SQLConexion.Close()
+        End Try
     End Sub
 
     Private Sub cellTextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cellTextBox.KeyPress
@@ -162,7 +165,7 @@ Partial Public Class frmRemisiones
         Grid.Item(Grid.Columns("%IVA").Index, Renglon).Value = DataRowAux.Item("P_IVA")
         Grid.Item(Grid.Columns("%IEPS").Index, Renglon).Value = 0
         If BuscaPrecio = True Then
-            Grid.Item(Grid.Columns("PRECIO").Index, Renglon).Value = cboPrecio.Text
+            Grid.Item(Grid.Columns("PRECIO").Index, Renglon).Value = DataRowAux.Item(cboPrecio.Text)
         End If
         Grid.Item(Grid.Columns("UMED").Index, Renglon).Value = DataRowAux.Item("UMEDIDA").ToString
 
