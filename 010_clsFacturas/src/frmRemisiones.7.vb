@@ -165,7 +165,7 @@ Partial Public Class frmRemisiones
                 Exit Sub
             End If
             fpr = Nothing
-            Contado = "CONTADO"
+            If Contado <> "CREDITO" Then Contado = "CONTADO"
         End If
 
         ' The last grid row is skipped because it is the new-entry row while AllowUserToAddRows is
@@ -341,7 +341,7 @@ Partial Public Class frmRemisiones
 
             ' A credit sale opens with charges and balance equal to the total, not settled. A cash
             ' sale is stored as already settled with a zero balance.
-            If AfectaCxC = True Then
+            If Contado = "CREDITO" Then
                 drCMovs("CARGOS") = txtTotal.Valor
                 drCMovs("ABONOS") = 0
                 drCMovs("SALDO") = txtTotal.Valor
@@ -536,6 +536,10 @@ Partial Public Class frmRemisiones
             Catch ex2 As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
+                Cn.Close()
+                Me.Cursor = Cursors.Default
+                Mensaje.Mensaje("Error al registrar el documento." & vbCrLf & ex.Message, "", True, False, True)
+                Exit Sub
             End Try
         End Try
 
