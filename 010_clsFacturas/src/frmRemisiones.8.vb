@@ -28,6 +28,7 @@ Partial Public Class frmRemisiones
                     Exit Sub
                 End If
 
+                Try
                 Dim tabla As New DataTable
                 ' Grid.Tag keeps the source type ("C" or "P") alongside strTipo.
                 Grid.Tag = Modal.TD
@@ -51,6 +52,7 @@ Partial Public Class frmRemisiones
 
                     ' Only the quote path replaces the customer name, taking it from the first
                     ' returned row.
+                    If tabla.Rows.Count = 0 Then Exit Sub
                     txtNombreCliente.Texto = tabla(0)("TXTLIBRE1")
 
                 ElseIf Modal.TD = "P" Then
@@ -73,7 +75,9 @@ Partial Public Class frmRemisiones
                 LLenaGrid(tabla, Modal.TD)
 
                 Modal = Nothing
-                cnn.Close()
+                Finally
+                    cnn.Close()
+                End Try
             End If
         End If
     End Sub
@@ -101,7 +105,7 @@ Partial Public Class frmRemisiones
         Dim LastRow As Integer = Grid.Rows.Count - 1
         Dim i As Integer
 
-        Grid.Rows.Add(tabla.Rows.Count)
+        If tabla.Rows.Count > 0 Then Grid.Rows.Add(tabla.Rows.Count)
 
         For i = 0 To tabla.Rows.Count - 1
             Dim ID As Long = tabla(i)("ID")
@@ -279,7 +283,11 @@ Partial Public Class frmRemisiones
             Catch ex2 As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
+                Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & ex.Message, "", True, False, True)
+                Exit Sub
             End Try
+        Finally
+            cnn.Close()
         End Try
 
         ' These steps run only after the commit. A cloud sync failure below does not undo the
