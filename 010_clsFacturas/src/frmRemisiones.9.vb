@@ -288,6 +288,7 @@ Partial Public Class frmRemisiones
         If Tbl.Rows.Count = 0 Then
             modFacturas.Mensaje.Mensaje("No se ha especificado el documento por Default para esta familia.", "", True, False, True)
             btnAceptar.Enabled = False
+            Exit Sub
         End If
 
         txtUsuario.Texto = GlobalUsuario
@@ -335,9 +336,9 @@ Partial Public Class frmRemisiones
     ''' Reprices every captured line from the selected list and recalculates it.
     ''' </summary>
     Private Sub CambiaPrecios(Optional ByVal CambiarDescto As Boolean = False)
+        Dim cnSIAC As New SqlClient.SqlConnection
         Try
             Dim oData As New clsConexiones.clsConexiones
-            Dim cnSIAC As New SqlClient.SqlConnection
             If oData.Conexion(cnSIAC) = False Then
                 Exit Sub
             End If
@@ -354,7 +355,7 @@ Partial Public Class frmRemisiones
 
                 Clave = Grid(Grid.Columns("CODIGO").Index, Renglon).Value
                 ' A line without a code stops repricing of that line and of all later lines.
-                If Clave Is Nothing Then Exit Sub
+                If Clave Is Nothing Then cnSIAC.Close() : Exit Sub
 
                 ' The combo text goes in as the first field of the requested list, so Tbl(0) is
                 ' read back as the price. The combo items must therefore match the price column
@@ -387,7 +388,8 @@ Partial Public Class frmRemisiones
             cnSIAC.Close()
 
         Catch ex As Exception
-
+            cnSIAC.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -505,15 +507,16 @@ Partial Public Class frmRemisiones
     Private Sub btnWS_Click(sender As Object, e As EventArgs) Handles btnWS.Click
 
         Me.Cursor = Cursors.WaitCursor
+        Try
+            If txtCliente.Texto = "" Then Exit Sub
 
-        If txtCliente.Texto = "" Then Exit Sub
-
-        Dim oCnx As New clsSyncRenreRo.clsSyncRenreRo
-        ' Shows the balance returned by the online service for this customer.
-        txtSaldo.Valor = oCnx.SaldoCliente(txtCliente.Texto)
-        oCnx = Nothing
-
-        Me.Cursor = Cursors.Default
+            Dim oCnx As New clsSyncRenreRo.clsSyncRenreRo
+            ' Shows the balance returned by the online service for this customer.
+            txtSaldo.Valor = oCnx.SaldoCliente(txtCliente.Texto)
+            oCnx = Nothing
+        Finally
+            Me.Cursor = Cursors.Default
+        End Try
 
 
     End Sub
@@ -707,6 +710,8 @@ Partial Public Class frmRemisiones
         Else
             e.Graphics.DrawString(Texto, Fuente, Brushes.Black, X, Y)
         End If
+        Fuente.Dispose()
+        sFormat.Dispose()
     End Sub
 
     Private Sub btnExtras_Click(sender As Object, e As EventArgs) Handles btnExtras.Click
