@@ -75,11 +75,6 @@ Partial Public Class frmRemisiones20
 
             btnDevoluciones.Visible = True
 
-            ' Without permission 1402, printing is disabled.
-            If Not Acceso.Acceso(1402, False, "") Then
-                btnImprimir.Enabled = False
-            End If
-
             ' The cancel button shows only when the Cancelar flag is set, and it is enabled only
             ' with permission 803.
             If Cancelar Then
@@ -102,6 +97,10 @@ Partial Public Class frmRemisiones20
             btnAceptar.Enabled = False
 
             btnImprimir.Enabled = True
+            ' Without permission 1402, printing is disabled.
+            If Not Acceso.Acceso(1402, False, "") Then
+                btnImprimir.Enabled = False
+            End If
             btnNuevo.Visible = False
 
             txtDescuentoGeneral.Enabled = False
@@ -116,6 +115,7 @@ Partial Public Class frmRemisiones20
             If Not cFunciones1.Conexion(cnn1) Then
                 Exit Sub
             End If
+            Try
 
             ' The query expects exactly one header row for this Serie and Folio. Folio goes in
             ' unquoted, so it must hold a number. If no row comes back, dtSerie(0) throws.
@@ -265,6 +265,9 @@ Partial Public Class frmRemisiones20
             Grid.AlternatingRowsDefaultCellStyle.BackColor = Color.LightBlue
 
             btnExportar.Enabled = True
+            Finally
+                cnn1.Close()
+            End Try
         End If
 
     End Sub
