@@ -80,7 +80,7 @@ Partial Public Class frmRemisiones20
             consue.Close()
             ' The sale stops before the grid is touched when the price is below ULT_COSTO for this
             ' code. The check runs only when ABAJO is set.
-            If Precio < tab(0)(0) Then
+            If tab.Rows.Count > 0 AndAlso Not IsDBNull(tab(0)(0)) AndAlso Precio < tab(0)(0) Then
                 modFacturas.Mensaje.Mensaje("El precio de venta (" + CType(Precio, String) + ") es menor que el Ultimo Costo (" & tab(0)(0) & ")", "Imposible vender", True, False, True)
                 Exit Sub
             End If
@@ -145,9 +145,10 @@ Juntar:
         Paso = (100 - PDescto) / 100 * Precio
         Paso = Math.Round(Paso, 2)
         ' On a merge the quantities are added together and the price and net price are replaced by
-        ' the latest values. The %DESCTO cell keeps the value from the earlier add.
+        ' the latest values. The %DESCTO cell takes the latest discount as well.
         Cantidad = Grid(CantidadC, i).Value + Cantidad
         Grid(PrecioC, i).Value = Precio
+        Grid(DescuentoC, i).Value = PDescto
         Grid(PrecioNeto, i).Value = Paso
         Grid(CantidadC, i).Value = Cantidad
         Grid(TotalC, i).Value = Paso * Cantidad
@@ -256,7 +257,7 @@ Limpiar:
 
             ' Half-unit rounding works on the tenths digit. 123.27 becomes 123.3, fraction .3, so
             ' 123.5. 123.84 becomes 123.8, so 124. 123.14 becomes 123.1, so 123. Fractions .0 and
-            ' .5 leave the total unchanged.
+            ' .5 take the rounded tenths, so 123.48 becomes 123.5.
             Truncado = Math.Round(PesosT, 1)
             ' Mod on a Double leaves binary noise, such as 0.2999..., so it is rounded again
             ' before the exact comparisons below.
@@ -267,6 +268,8 @@ Limpiar:
                 PesosT = Int(PesosT) + 0.5
             ElseIf (Parcial = 0.8) Or (Parcial = 0.9) Then
                 PesosT = Int(PesosT) + 1
+            ElseIf (Parcial = 0) Or (Parcial = 0.5) Then
+                PesosT = Truncado
             End If
 
         End If
