@@ -224,7 +224,10 @@ Checarfolio:
         Dim cnn As New clsConexiones.clsConexiones
         Dim cnl As New SqlConnection
         Dim Continuar As Boolean = cnn.Conexion(cnl)
-        If Continuar = False Then Exit Sub
+        If Continuar = False Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
         ' Everything from here until Commit runs on cnl and Trans. Any exception rolls back the
         ' inventory, folio, document, link, charge and income writes together.
         Dim Trans As SqlTransaction = cnl.BeginTransaction("COMPRA")
@@ -331,7 +334,7 @@ Checarfolio:
             ' On credit the whole total is the open balance, for example total 1160 gives CARGOS
             ' 1160, SALDO 1160 and SALDADO False. On cash the balance is zero and the note is
             ' marked paid.
-            If AfectaCxC = True Then
+            If FormaPagoRemision = "CREDITO" Then
                 Encabezado("CARGOS") = txtTotal.Valor
                 Encabezado("ABONOS") = 0
                 Encabezado("SALDO") = txtTotal.Valor
@@ -494,8 +497,8 @@ Checarfolio:
 
 
         Catch ex As Exception
-            ' If the rollback itself throws, the error only goes to the console, and execution
-            ' continues after End Try with the close and the success message.
+            ' If the rollback itself throws, the error goes to the console, the connection is
+            ' closed and the error is shown before leaving.
             Try
                 Trans.Rollback()
                 cnl.Close()
@@ -505,6 +508,10 @@ Checarfolio:
             Catch ex2 As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
+                cnl.Close()
+                Me.Cursor = Cursors.Default
+                modFacturas.Mensaje.Mensaje("Error al registrar el documento." & vbCrLf & ex.Message, "", True, False, True)
+                Exit Sub
             End Try
         End Try
         cnl.Close()
