@@ -184,6 +184,8 @@ continua:
         Dim miconexcion = New clsConexiones.clsConexiones
         Dim myConn = New SqlConnection
         If Not miconexcion.Conexion(myConn) Then
+            Cursor = Cursors.Default
+            Mensaje.Mensaje("No se pudo conectar a la base de datos.", "", True, False, True)
             Exit Sub
         End If
 
@@ -219,6 +221,8 @@ continua:
                 Dim CostoPromedio As Double
 
                 For I As Integer = 0 To Grid.Rows.Count - 1
+                    If Grid.Item(Grid.Columns("CANTIDAD").Index, I).Value Is System.DBNull.Value Then Exit For
+                    If Val(Grid.Item(Grid.Columns("CANTIDAD").Index, I).Value) = 0 Or Grid.Item(Grid.Columns("DESCRIPCION").Index, I).Value = "" Then Exit For
                     sCodigo = Grid(Grid.Columns("CODIGO").Index, I).Value
                     precioneto = Convert.ToDouble(Grid(Grid.Columns("PRECIO_NETO").Index, I).Value)
 
@@ -303,7 +307,7 @@ continua:
 
             ' A credit note opens with its whole total as charge and balance. Otherwise it is
             ' stored already settled with zero balance.
-            If AfectaCxC Then
+            If sFormasPago = "CREDITO" Then
 
                 newrowCab.Item("CARGOS") = txtTotal.Valor
                 newrowCab.Item("ABONOS") = 0
@@ -323,7 +327,7 @@ continua:
             newrowCab.Item("OBSERVACIONES") = txtObservaciones.Text
             newrowCab.Item("FORMA_PAGO") = sFormasPago
 
-            ' AFECTA_CXC follows the payment form, while CARGOS/SALDO above follow AfectaCxC.
+            ' AFECTA_CXC follows the payment form, as CARGOS/SALDO above do.
             If sFormasPago = "CONTADO" Then
                 newrowCab.Item("AFECTA_CXC") = False
             ElseIf sFormasPago = "CREDITO" Then
@@ -480,6 +484,10 @@ continua:
             Catch exRollback As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", exRollback.GetType())
                 Console.WriteLine("  Message: {0}", exRollback.Message)
+                myConn.Close()
+                Cursor = Cursors.Default
+                Mensaje.Mensaje("Error al registrar el documento." & vbCrLf & ex.Message, "", True, False, True)
+                Exit Sub
             End Try
 
         End Try
@@ -632,6 +640,16 @@ continua:
 
         ' The receipt printer path prints by Me.ID and skips the screen report entirely.
         If FImp.Tipo = "MINI" Then
+            Dim conMini As New clsConexiones.clsConexiones
+            Dim ConnMini As New SqlConnection
+            If Not conMini.Conexion(ConnMini) Then
+                Exit Sub
+            End If
+            Dim cmdId As New SqlCommand("SELECT ID FROM REMISIONES_CAB WHERE FOLIO = @FOLIO AND SERIE = @SERIE", ConnMini)
+            cmdId.Parameters.AddWithValue("@FOLIO", txtFolio.Texto)
+            cmdId.Parameters.AddWithValue("@SERIE", txtSerie.Texto)
+            ID = cmdId.ExecuteScalar()
+            ConnMini.Close()
             Dim t As New clsTermica80.clsTermica
             t.ImprimeRemision(Me.ID)
             Exit Sub
