@@ -482,6 +482,7 @@ Partial Public Class frmRemisiones20
             Dim cnn2 As New SqlConnection
             ' If no connection can be opened, the load stops without any message.
             If Not cConn.Conexion(cnn2) Then Exit Sub
+            Try
 
             Dim t As New DataTable
             ' The grid's Tag keeps the source document type. strTipo is only set for "C" (quote)
@@ -509,6 +510,7 @@ Partial Public Class frmRemisiones20
                               " AND dbo.COTIZACIONES_PART.ENLAZADOS<dbo.COTIZACIONES_PART.CANTIDAD", cnn2)
                 ' For a quote, the customer name box is overwritten with TXTLIBRE1 from the first
                 ' returned row.
+                If t.Rows.Count = 0 Then Exit Sub
                 txtNombreCliente.Texto = t(0).Item("TXTLIBRE1")
             ElseIf fClientes.TD = "P" Then
                 strTipo = "P"
@@ -533,7 +535,9 @@ Partial Public Class frmRemisiones20
             ' LLenaGrid receives the pending lines together with the document type.
             LLenaGrid(t, fClientes.TD)
             fClientes = Nothing
-            cnn2.Close()
+            Finally
+                cnn2.Close()
+            End Try
         End If
 
     End Sub
