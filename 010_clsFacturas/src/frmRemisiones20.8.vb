@@ -35,7 +35,7 @@ Partial Public Class frmRemisiones20
         ' whole table are added first so every index used below exists. For example, a grid with 3
         ' rows and a table of 2 gets rows 3 and 4 filled, leaving 5 rows.
         Renglon = Grid.Rows.Count
-        Grid.Rows.Add(tabla.Rows.Count)
+        If tabla.Rows.Count > 0 Then Grid.Rows.Add(tabla.Rows.Count)
 
         For i = 0 To tabla.Rows.Count - 1
             ' Every column read here must exist in the table and must not be DBNull, or the
@@ -104,7 +104,7 @@ Partial Public Class frmRemisiones20
         ' When the discount field is hidden, the line is added straight away. Otherwise entry
         ' moves on to the discount.
         If Not txtPDescto.Visible Then
-            If txtCantidad.Texto = "0" Then
+            If Val(txtCantidad.Texto) = 0 Then
                 Mensaje.Mensaje("La cantidad no puede ser 0", "", True, False, True)
                 txtCantidad.Enfoca()
                 Exit Sub
@@ -161,6 +161,7 @@ Partial Public Class frmRemisiones20
     Private Sub grid_EditingControlShowing(ByVal sender As System.Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles Grid.EditingControlShowing
         Dim tb As TextBox = CType(e.Control, TextBox)
 
+        RemoveHandler tb.KeyPress, AddressOf validar_Keypress
         AddHandler tb.KeyPress, AddressOf validar_Keypress
         cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
         Dim datatb As TextBox = CType(e.Control, TextBox)
@@ -311,8 +312,8 @@ Partial Public Class frmRemisiones20
             ' exits before the screen is marked as cancelled.
             Trans.Commit()
         Catch Ex As Exception
-            ' If Rollback itself fails, the error only goes to the console and the user gets no
-            ' message.
+            ' If Rollback itself fails, the error goes to the console and the user is also shown
+            ' a message.
             Try
                 Trans.Rollback()
                 Conn.Close()
@@ -322,10 +323,14 @@ Partial Public Class frmRemisiones20
 
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
+                Mensaje.Mensaje("Error al registrar el documento." & vbCrLf & Ex.Message & vbCrLf & ex2.Message, "", True, False, True)
+                Conn.Close()
                 Exit Sub
             End Try
 
         End Try
+
+        Conn.Close()
 
         lblCancelado.Visible = True
         btnCancelar.Enabled = False
