@@ -85,6 +85,7 @@ Partial Public Class frmRemisionesTapas
             PV = True
             Call CargarConf()
         Else
+            btnImprimir.Enabled = True
             If Not Acceso.Acceso(1402, False, "") Then
                 btnImprimir.Enabled = False
             End If
@@ -96,7 +97,6 @@ Partial Public Class frmRemisionesTapas
             txtCodigo.Enabled = False
             CancelButton = btnCerrar
             btnAceptar.Enabled = False
-            btnImprimir.Enabled = True
             btnNuevo.Visible = False
             txtDescuentoGeneral.Enabled = False
             btnCliente.Enabled = True
@@ -111,6 +111,7 @@ Partial Public Class frmRemisionesTapas
                 Exit Sub
             End If
 
+            Try
             Dim tbl As DataTable
             Dim cmdCab As New SqlCommand("Select * from REMISIONES_CAB where Serie=@Serie and folio=@Folio", cnn)
             cmdCab.Parameters.AddWithValue("@Serie", Serie)
@@ -220,6 +221,9 @@ Partial Public Class frmRemisionesTapas
             Grid.RowsDefaultCellStyle.BackColor = Color.White
             Grid.AlternatingRowsDefaultCellStyle.BackColor = Color.LightBlue
             btnExportar.Enabled = True
+            Finally
+                cnn.Close()
+            End Try
         End If
     End Sub
 End Class
