@@ -203,9 +203,9 @@ Partial Public Class frmRemisionesTapas
             End If
         Next
 
-        ' This check returns before the empty-list check, so in this case only btnAceptar is
-        ' disabled and the other inputs stay enabled.
-        If Concepto = "" Then
+        ' With documents in the list, this check returns before the empty-list check, so only
+        ' btnAceptar is disabled and the other inputs stay enabled.
+        If Concepto = "" AndAlso Editar = False AndAlso cboDocumento.Items.Count > 0 Then
             Mensaje.Mensaje("No se especifico el documento por Default.", "", True, False, True)
             btnAceptar.Enabled = False
             Exit Sub
