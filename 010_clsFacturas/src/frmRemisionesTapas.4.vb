@@ -298,7 +298,7 @@ ContCredito:
 
             ' A credit note opens with its full total as charge and balance. A cash note is stored
             ' already settled with zero balance.
-            If AfectaCxC = True Then
+            If PorCobrar = "CREDITO" Then
                 Row1("CARGOS") = txtTotal.Valor
                 Row1("ABONOS") = 0
                 Row1("SALDO") = txtTotal.Valor
@@ -489,6 +489,10 @@ Continua7:
             Catch eex As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", eex.GetType())
                 Console.WriteLine("  Message: {0}", eex.Message)
+                Cnn1.Close()
+                Me.Cursor = System.Windows.Forms.Cursors.Default
+                Mensaje.Mensaje("Error al registrar el documento." + vbNewLine + ex.Message, "", True, False, True)
+                Exit Sub
             End Try
         End Try
 
