@@ -94,7 +94,7 @@ Partial Public Class frmRemisionesTapas
     ''' </summary>
     Private Sub txtPrecio_Avanza() Handles txtPrecio.Avanza
         If txtPDescto.Visible = False Then
-            If txtCantidad.Texto = "0" Then
+            If Val(txtCantidad.Texto) = 0 Then
                 Mensaje.Mensaje("La cantidad no puede ser 0", "", True, False, True)
                 txtCantidad.Enfoca()
                 Exit Sub
@@ -336,9 +336,9 @@ Partial Public Class frmRemisionesTapas
     ''' Rereads each line's price from the price list selected in cboPrecio.
     ''' </summary>
     Private Sub CambiaPrecios(Optional ByVal CambiarDescto As Boolean = False)
+        Dim conn As SqlClient.SqlConnection = Nothing
         Try
             Dim aux As clsConexiones.clsConexiones
-            Dim conn As SqlClient.SqlConnection
 
             Dim rw As DataRow
 
@@ -359,7 +359,7 @@ Partial Public Class frmRemisionesTapas
                 End If
                 Codigo = Grid.Item(Grid.Columns("CODIGO").Index, Contador).Value
                 If Codigo Is Nothing Then
-                    Exit Sub
+                    Exit For
                 End If
                 ' The combo's text is passed as a column name next to P_IVA, so every price-list
                 ' entry must match a price column; rw(0) is the price from that list.
@@ -372,7 +372,8 @@ Partial Public Class frmRemisionesTapas
             Next
             conn.Close()
         Catch ex As Exception
-
+            If conn IsNot Nothing Then conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
