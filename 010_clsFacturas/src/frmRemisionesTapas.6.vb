@@ -182,6 +182,7 @@ Grabar:
         Dim Cnn As New SqlConnection
 
         If aConexion.Conexion(Cnn) = False Then
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
 
@@ -283,7 +284,7 @@ Grabar:
             ' On credit the whole total becomes the open balance. For example, a total of 1160
             ' gives CARGOS 1160 and SALDO 1160. Otherwise the note is stored already settled with
             ' all three at zero.
-            If AfectaCxC = True Then
+            If AfectaCxC = True And strForma = "CREDITO" Then
                 Rw("CARGOS") = txtTotal.Valor
                 Rw("ABONOS") = 0
                 Rw("SALDO") = txtTotal.Valor
@@ -462,6 +463,10 @@ Grabar:
             Catch ExRoollback As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", ExRoollback.GetType())
                 Console.WriteLine("  Message: {0}", ExRoollback.Message)
+                Cnn.Close()
+                Me.Cursor = Cursors.Default
+                Mensaje.Mensaje("Error al registrar el documento." & vbCrLf & Excp.Message, "", True, False, True)
+                Exit Sub
             End Try
         End Try
 
@@ -633,7 +638,7 @@ Grabar:
 
         Dim dtID As New DataTable
         dtID = aConexion.LeerSQL("SELECT ID FROM REMISIONES_CAB WHERE FOLIO = " & nFolioSql & " AND SERIE = '" & nSerieSql & "'", Cnn)
-        Dim Rw As DataRow = dtID(0)
+        Dim Rw As DataRow = dtID.Rows(0)
         Me.ID = Rw("ID")
         dtID = Nothing
 
