@@ -788,10 +788,10 @@ Public Class clsCxC
                 EjecutaSQLParametros(cSQL, cnl, Trans, ParametroTexto("@Cliente", Cliente))
 
                 If TD = "R" Then
-                    cSQL = "UPDATE REMISIONES_CAB SET SALDO=SALDO - " & MontoOriginal & ", ABONOS=ABONOS- " & MontoOriginal & cSaldado & " WHERE REFERENCIA=@Referencia"
+                    cSQL = "UPDATE REMISIONES_CAB SET SALDO=SALDO - " & MontoOriginal & ", CARGOS=CARGOS- " & MontoOriginal & cSaldado & " WHERE REFERENCIA=@Referencia"
                     EjecutaSQLParametros(cSQL, cnl, Trans, ParametroTexto("@Referencia", Referencia))
                 ElseIf TD = "F" Then
-                    cSQL = "UPDATE FACTURAS_CAB SET SALDO=SALDO + " & MontoOriginal & ", ABONOS=ABONOS- " & MontoOriginal & cSaldado & " WHERE REFERENCIA=@Referencia"
+                    cSQL = "UPDATE FACTURAS_CAB SET SALDO=SALDO - " & MontoOriginal & ", CARGOS=CARGOS- " & MontoOriginal & cSaldado & " WHERE REFERENCIA=@Referencia"
                     EjecutaSQLParametros(cSQL, cnl, Trans, ParametroTexto("@Referencia", Referencia))
                 End If
 
@@ -820,7 +820,7 @@ Public Class clsCxC
                         TBL = LeerSQLParametros("SELECT SALDO, TD FROM CXC WHERE REFERENCIA=@Referencia AND CABEZA=1 AND CLIENTE=@Cliente", cnl, Trans, ParametroTexto("@Referencia", Referencia), ParametroTexto("@Cliente", Cliente))
                         Saldo = TBL(0)(0)
                         TD = TBL(0)(1)
-                        If Saldo - Monto = 0 Then
+                        If Saldo + Monto = 0 Then
                             cSaldado = ", SALDADO=1 "
                         Else
                             cSaldado = ", SALDADO=0 "
@@ -946,10 +946,10 @@ Public Class clsCxC
                 EjecutaSQLParametros(cSQL, cnl, Nothing, ParametroTexto("@Cliente", Cliente))
 
                 If TD = "R" Then
-                    cSQL = "UPDATE REMISIONES_CAB SET SALDO=SALDO - " & MontoOriginal & ", ABONOS=ABONOS- " & MontoOriginal & cSaldado & " WHERE REFERENCIA=@Referencia"
+                    cSQL = "UPDATE REMISIONES_CAB SET SALDO=SALDO - " & MontoOriginal & ", CARGOS=CARGOS- " & MontoOriginal & cSaldado & " WHERE REFERENCIA=@Referencia"
                     EjecutaSQLParametros(cSQL, cnl, Nothing, ParametroTexto("@Referencia", Referencia))
                 ElseIf TD = "F" Then
-                    cSQL = "UPDATE FACTURAS_CAB SET SALDO=SALDO + " & MontoOriginal & ", ABONOS=ABONOS- " & MontoOriginal & cSaldado & " WHERE REFERENCIA=@Referencia"
+                    cSQL = "UPDATE FACTURAS_CAB SET SALDO=SALDO - " & MontoOriginal & ", CARGOS=CARGOS- " & MontoOriginal & cSaldado & " WHERE REFERENCIA=@Referencia"
                     EjecutaSQLParametros(cSQL, cnl, Nothing, ParametroTexto("@Referencia", Referencia))
                 End If
 
@@ -974,7 +974,7 @@ Public Class clsCxC
                         TBL = LeerSQLParametros("SELECT SALDO, TD FROM CXC WHERE REFERENCIA=@Referencia AND CABEZA=1 AND CLIENTE=@Cliente", cnl, Nothing, ParametroTexto("@Referencia", Referencia), ParametroTexto("@Cliente", Cliente))
                         Saldo = TBL(0)(0)
                         TD = TBL(0)(1)
-                        If Saldo - Monto = 0 Then
+                        If Saldo + Monto = 0 Then
                             cSaldado = ", SALDADO=1 "
                         Else
                             cSaldado = ", SALDADO=0 "
@@ -1351,7 +1351,7 @@ Public Class clsCxC
         ' heads of 1,000.00 and -200.00 give 800.00.
         dtCetes = LeerSQLParametros("SELECT  SUM(SALDO) AS SALDOTE  FROM dbo.CXC  WHERE CABEZA=1 AND STATUS='A' AND CLIENTE=@Cliente", cnl, Trans, ParametroTexto("@Cliente", Cliente))
 
-        EjecutaSQLParametros("Update clientes set saldo= " & dtCetes(0)("SALDOTE") & " WHERE CLAVE=@Cliente", cnl, Trans, ParametroTexto("@Cliente", Cliente))
+        EjecutaSQLParametros("Update clientes set saldo= " & Convert.ToString(dtCetes(0)("SALDOTE"), System.Globalization.CultureInfo.InvariantCulture) & " WHERE CLAVE=@Cliente", cnl, Trans, ParametroTexto("@Cliente", Cliente))
 
 
         x = 1
@@ -1947,7 +1947,7 @@ Mensajes:
         ' Only reactivation changes balances. Other statuses just record the new status.
         If Status = "A" Then   ' Se activo de nuevo
 
-            TBLREF = LeerSQLParametros("SELECT * FROM CXC WHERE REFERENCIA=@Referencia and cabeza=1 and status='A'", cnl, Nothing, ParametroTexto("@Referencia", Referencia))
+            TBLREF = LeerSQLParametros("SELECT * FROM CXC WHERE REFERENCIA=@Referencia and cabeza=1 and status='A' AND CLIENTE=@Cliente", cnl, Nothing, ParametroTexto("@Referencia", Referencia), ParametroTexto("@Cliente", Cliente))
             condition = TBLREF.Rows.Count > 0
             If condition Then
                 drReferencia = TBLREF.Rows(0)
