@@ -43,6 +43,7 @@ Public Class frmDetalleMovs
         f.Sincronizado = grid(grid.Columns("SINCRONIZADO").Index, grid.CurrentRow.Index).Value
         f.Cancelar = Cancelar
         f.ShowDialog()
+        f.Dispose()
         f = Nothing
         Refrescar()
     End Sub
