@@ -153,7 +153,7 @@ Public Class frmAnalisisDetalle
             ' An empty selection leaves every company in. The list is only visible when the ini
             ' flag read in Load is set.
             If cboEmpresa.Text <> "" Then _
-               SQLDocumentos &= " AND CXC.EMPRESA='" & cboEmpresa.Text & "' "
+               SQLDocumentos &= " AND CXC.EMPRESA='" & Replace(cboEmpresa.Text, "'", "''") & "' "
 
             ' Rows appear in ID order, not by due date.
             SQLDocumentos &= " ORDER BY dbo.CXC.ID"
