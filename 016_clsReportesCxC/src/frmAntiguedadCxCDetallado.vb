@@ -129,7 +129,7 @@ Public Class frmAntiguedadCxCDetallado
                         "AND CXC.CABEZA=1 AND CXC.STATUS='A' "
 
         If cboEmpresa.Text <> "" Then
-            SQL &= " AND CXC.EMPRESA='" & cboEmpresa.Text & "' "
+            SQL &= " AND CXC.EMPRESA='" & Replace(cboEmpresa.Text, "'", "''") & "' "
         End If
 
         ' Rows come back in CXC.ID order, and the grid keeps that order.
