@@ -93,7 +93,7 @@ Public Class frmFiltroDetallado
             ' An empty selection means no company filter. The combo is shown only when DALVENIA is
             ' set in Conf.ini.
             If cboEmpresa.Text <> "" Then
-                qry = qry & " AND CXC.EMPRESA='" & cboEmpresa.Text & "'  "
+                qry = qry & " AND CXC.EMPRESA='" & Replace(cboEmpresa.Text, "'", "''") & "'  "
             End If
             qry = qry & " ORDER BY ID ASC"
 
