@@ -102,7 +102,7 @@ Public Class frmProyeccionCxPDetallado
 
             ' The empty first entry of cboEmpresa means no company filter.
             If cboEmpresa.Text <> "" Then
-                Sql = Sql & " AND CXP.EMPRESA='" & cboEmpresa.Text & "' "
+                Sql = Sql & " AND CXP.EMPRESA='" & Replace(cboEmpresa.Text, "'", "''") & "' "
             End If
 
             Sql = Sql & " ORDER BY dbo.CXP.ID"
