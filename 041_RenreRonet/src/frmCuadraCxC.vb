@@ -17,7 +17,7 @@ Public Class frmCuadraCxC
         Dim drr As DataRow
         For Each drr In Dt.Rows
             ' Quotes are doubled so a customer key containing an apostrophe stays one SQL literal.
-            Con.EjecutaSQL("Update clientes set saldo= " & drr("SALDOTE") & " WHERE CLAVE='" & Replace(drr("CLIENTE").ToString, "'", "''") & "'", CON1)
+            Con.EjecutaSQL("Update clientes set saldo= " & Convert.ToString(drr("SALDOTE"), System.Globalization.CultureInfo.InvariantCulture) & " WHERE CLAVE='" & Replace(drr("CLIENTE").ToString, "'", "''") & "'", CON1)
 
         Next
         CON1.Close()
