@@ -11,7 +11,7 @@ Public Class frmCuadraCxP
                  " WHERE CABEZA=1 AND STATUS='A' " & _
                  "GROUP BY PROVEEDOR", cnnAd)
         For Each rw In Tabla.Rows
-            cnn.EjecutaSQL("Update Proveedores set saldo= " & rw("SALDOTE") & " WHERE CLAVE='" & rw("PROVEEDOR").ToString.Replace("'", "''") & "'", cnnAd)
+            cnn.EjecutaSQL("Update Proveedores set saldo= " & Convert.ToString(rw("SALDOTE"), System.Globalization.CultureInfo.InvariantCulture) & " WHERE CLAVE='" & rw("PROVEEDOR").ToString.Replace("'", "''") & "'", cnnAd)
         Next
         cnnAd.Close()
         MsgBox("Actualización de CxP realizada con éxito.")
