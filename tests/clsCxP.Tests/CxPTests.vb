@@ -13,6 +13,8 @@ Public Class CxPTests
         If Base.Escalar("SELECT COUNT(*) FROM PROVEEDORES") = 0 Then
             Base.Escalar("INSERT INTO PROVEEDORES (CLAVE, NOMBRE, SALDO) VALUES ('P1', 'ACEROS DEL NORTE', 0)")
             Base.Escalar("INSERT INTO PROVEEDORES (CLAVE, NOMBRE, SALDO) VALUES ('P2', 'PAPELERA CENTRAL', 0)")
+            Base.Escalar("INSERT INTO PROVEEDORES (CLAVE, NOMBRE, SALDO) VALUES ('P3', 'MADERAS DEL SUR', 0)")
+            Base.Escalar("INSERT INTO PROVEEDORES (CLAVE, NOMBRE, SALDO) VALUES ('P4', 'VIDRIOS OCCIDENTE', 0)")
         End If
     End Sub
 
@@ -132,6 +134,67 @@ Public Class CxPTests
         Dim Grid = C(Of DataGridView)(F, "grid")
         Dim Fila = Grid.Rows.Cast(Of DataGridViewRow).First(Function(x) CStr(x.Cells("REFERENCIA").Value) = "R-5")
         Assert.Equal(640.0, CDbl(Fila.Cells("SALDO").Value))
+        F.Close()
+    End Sub
+
+    ' 009.6: a payment edited in the library stays negative in MOVIMIENTO, and cancelling a payment as large as
+    ' the head's balance gives the balance back and leaves the head pending.
+    <Fact>
+    Public Sub Abono_EditadoSigueNegativoYCanceladoDejaLaCabezaPendiente()
+        Crea("COM", "P3", 1000, "R-7")
+        Crea("PAG", "P3", 400, "R-7")
+        Dim ID As Long = Base.Escalar("SELECT ID FROM CXP WHERE REFERENCIA='R-7' AND DETALLE=1")
+        Using Cn As New SqlConnection(Base.Cadena)
+            Cn.Open()
+            Dim Tr = Cn.BeginTransaction()
+            Call New Global.clsCxP.clsCxP().ModificaMovimientoCXPAtomico(Cn, Tr, ID, "PAG", Date.Today, Date.Today, 500, "R-7", "D-R-7")
+            Tr.Commit()
+        End Using
+        Assert.Equal(-500.0, CDbl(Base.Escalar("SELECT MOVIMIENTO FROM CXP WHERE ID=" & ID)))
+        Assert.Equal(500.0, CDbl(Base.Escalar("SELECT SALDO FROM CXP WHERE REFERENCIA='R-7' AND CABEZA=1")))
+        Using Cn As New SqlConnection(Base.Cadena)
+            Cn.Open()
+            Dim Tr = Cn.BeginTransaction()
+            Call New Global.clsCxP.clsCxP().CancelaMovimientoCXPAtomico(ID, Cn, Tr)
+            Tr.Commit()
+        End Using
+        Assert.Equal(1000.0, CDbl(Base.Escalar("SELECT SALDO FROM CXP WHERE REFERENCIA='R-7' AND CABEZA=1")))
+        Assert.False(CBool(Base.Escalar("SELECT SALDADO FROM CXP WHERE REFERENCIA='R-7' AND CABEZA=1")))
+    End Sub
+
+    ' 009.6: a pending payment made active again goes to its own supplier's head, even when another supplier has
+    ' a head with the same reference.
+    <Fact>
+    Public Sub Abono_ReactivadoVaALaCabezaDeSuProveedor()
+        Crea("COM", "P3", 300, "R-8")
+        Crea("COM", "P4", 200, "R-8")
+        Using Cn As New SqlConnection(Base.Cadena)
+            Cn.Open()
+            Dim Tr = Cn.BeginTransaction()
+            Call New Global.clsCxP.clsCxP().CreaMovimientoCXPAtomico(Cn, Tr, "PAG", "ADMIN", "P4", Date.Today, Date.Today, False, 200, "R-8", "D-R-8", Status:="P")
+            Tr.Commit()
+        End Using
+        Dim ID As Long = Base.Escalar("SELECT ID FROM CXP WHERE REFERENCIA='R-8' AND DETALLE=1")
+        Call New Global.clsCxP.clsCxP().ActualizaStatus(ID, "A", "")
+        Assert.Equal(300.0, CDbl(Base.Escalar("SELECT SALDO FROM CXP WHERE REFERENCIA='R-8' AND CABEZA=1 AND PROVEEDOR='P3'")))
+        Assert.Equal(0.0, CDbl(Base.Escalar("SELECT SALDO FROM CXP WHERE REFERENCIA='R-8' AND CABEZA=1 AND PROVEEDOR='P4'")))
+    End Sub
+
+    ' 009.5: the analysis puts each open charge under the ageing column of its due date (interval 15): due in 30
+    ' days under "Pos 16-30", 20 days overdue under "Ant 16-30".
+    <Fact>
+    Public Sub Analisis_CadaCargoEnSuColumnaDeAntiguedad()
+        Crea("COM", "P3", 120, "R-9")
+        Crea("COM", "P3", 80, "R-10")
+        Base.Escalar("UPDATE CXP SET FECHA_VENC='" & Date.Today.AddDays(-20).ToString("yyyyMMdd") & "' WHERE REFERENCIA='R-10'")
+        Call New Global.clsCxP.clsCxP().Procesos("ANALISIS", "P3")
+        Dim F = Application.OpenForms.Cast(Of Form).Last()
+        C(Of UserControl1)(F, "txtIntervalo").Texto = "15"
+        C(Of Button)(F, "btnRefresh").PerformClick()
+        Dim Grid = C(Of DataGridView)(F, "grid")
+        Dim Fila = Function(Ref As String) Grid.Rows.Cast(Of DataGridViewRow).First(Function(x) CStr(x.Cells("REFERENCIA").Value) = Ref)
+        Assert.Equal(120.0, CDbl(Fila("R-9").Cells("Pos 16-30").Value))
+        Assert.Equal(80.0, CDbl(Fila("R-10").Cells("Ant 16-30").Value))
         F.Close()
     End Sub
 End Class
