@@ -131,4 +131,29 @@ Public Class CxCTests
         Dim Grid = C(Of DataGridView)(F, "grid")
         Assert.Equal("Ya existe ese número de referencia.", Grid(Grid.Columns("MENSAJE").Index, 1).Value)
     End Sub
+
+    ' 008.2: a payment on the "one payment to several charges" tab under a concept that does not exist is undone
+    ' as a whole, and Aceptar can be pressed again.
+    <Fact>
+    Public Sub AbonoVarios_ConceptoInexistenteSeDeshaceYAceptarSigueActivo()
+        Crea("CD", "C2", 700, "R-11")
+        Dim F As New Global.clsCxC.frmMovimientosCxC
+        F.Show()
+        C(Of TabControl)(F, "TabControl1").SelectedIndex = 1
+        C(Of UserControl1)(F, "txtCliente2").Texto = "C2"
+        C(Of UserControl1)(F, "txtNombreCliente2").Texto = "ABARROTES SOL"
+        ' what leaving the client box does: list the customer's open charges
+        F.GetType().GetMethod("Refrescada", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, Nothing)
+        Dim Grid = C(Of DataGridView)(F, "grid2")
+        Dim Fila = Grid.Rows.Cast(Of DataGridViewRow).First(Function(x) CStr(x.Cells("REFERENCIA").Value) = "R-11")
+        Fila.Cells("SEL").Value = True
+        F.Sumas2()
+        C(Of UserControl1)(F, "txtConcepto2").Texto = "PAGX"
+        C(Of UserControl1)(F, "txtDocumento2").Texto = "REC 11"
+        Dim Aceptar = C(Of Button)(F, "btnAceptar")
+        BaseDePrueba.CerrandoMensajes(Sub() Aceptar.PerformClick())
+        Assert.True(Aceptar.Enabled)
+        Assert.Equal(700.0, CDbl(Base.Escalar("SELECT SALDO FROM CXC WHERE REFERENCIA='R-11' AND CABEZA=1")))
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM CXC WHERE REFERENCIA='R-11'")))
+    End Sub
 End Class
