@@ -568,12 +568,11 @@ Saltar:
         Dts = New DataTable
         DtsTKitt = New DataTable
         AuxKitt = 0
-        ' The inner join gives one row per POL_DOCTOS entry, so a policy linked to two documents
-        ' yields two PromoKitt entries.
+        ' A policy linked to several documents is read once.
         SQL = "SELECT     dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION, dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF,  " &
-              " dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO_OFERTA  FROM         dbo.POLITICAS INNER JOIN" &
-              "  dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL" &
-              " WHERE dbo.POLITICAS.TIPOPOLITICA='KITTS' " &
+              " dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO_OFERTA  FROM         dbo.POLITICAS" &
+              " WHERE EXISTS (SELECT * FROM dbo.POL_DOCTOS WHERE dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL)" &
+              " AND dbo.POLITICAS.TIPOPOLITICA='KITTS' " &
               " AND dbo.POLITICAS.STATUS = 'A'"
         Dts = Leer.LeerSQL(SQL, Conexion)
         ' Slot 0 of PromoKitt stays empty and policies start at index 1. When no policy qualifies,
@@ -600,7 +599,7 @@ Saltar:
                 PromoKitt(AuxKitt).Clave = reg("CLAVE")
                 PromoKitt(AuxKitt).Vigencia = reg("VIGENCIA")
                 PromoKitt(AuxKitt).FechaI = reg("FECHAI")
-                PromoKitt(AuxKitt).FechaI = reg("FECHAF")
+                PromoKitt(AuxKitt).FechaF = reg("FECHAF")
                 PromoKitt(AuxKitt).PrecioOferta = reg("PRECIO_OFERTA")
 
                 'Capturamos los componentes de la kitt  la politica y precios.
