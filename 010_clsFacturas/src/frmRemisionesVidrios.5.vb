@@ -22,13 +22,13 @@ Partial Public Class frmRemisionesVidrios
         Dim TD As New DataTable, toP As DataTable
         Dim Carga As Integer = 0
 
-        ' The inner join drops promotions linked to no document and returns one row per linked
-        ' document.
+        ' Promotions linked to no document are left out, and one linked to several documents is
+        ' read once.
         Dim SQL As String = "SELECT     dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION, dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF,  " & _
                         " dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO_OFERTA  " & _
-                        "FROM         dbo.POLITICAS INNER JOIN " & _
-                        " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL " & _
-                        "WHERE dbo.POLITICAS.TIPOPOLITICA='KITTS'  AND dbo.POLITICAS.STATUS = 'A'"
+                        "FROM         dbo.POLITICAS " & _
+                        "WHERE EXISTS (SELECT * FROM dbo.POL_DOCTOS WHERE dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL) " & _
+                        "AND dbo.POLITICAS.TIPOPOLITICA='KITTS'  AND dbo.POLITICAS.STATUS = 'A'"
 
         Dim Datos As DataTable
 
@@ -62,7 +62,7 @@ Partial Public Class frmRemisionesVidrios
                         PromoKitt(Carga).Clave = Reg("CLAVE")
                         PromoKitt(Carga).Vigencia = Reg("VIGENCIA")
                         PromoKitt(Carga).FechaI = Reg("FECHAI")
-                        PromoKitt(Carga).FechaI = Reg("FECHAF")
+                        PromoKitt(Carga).FechaF = Reg("FECHAF")
                         PromoKitt(Carga).PrecioOferta = Reg("PRECIO_OFERTA")
                         'Leemos el detalle de la promocion
                         ii = 0
