@@ -98,9 +98,8 @@ Partial Public Class frmRemisionesVidrios
     End Function
 
     ''' <summary>
-    ''' Builds a "dd/MM/yy" string and returns it as Date through an implicit conversion. The
-    ''' current culture decides the day/month order and how the two-digit year is read. The result
-    ''' carries no time of day. For example, 5 March 2024 gives "05/03/24".
+    ''' Builds a "dd/MM/yy" string; the returned Date is built from the same day, month and year
+    ''' and carries no time of day. For example, 5 March 2024 gives "05/03/24".
     ''' </summary>
     Public Function DameFechaPOS() As Date
         ' DateTime.Now is passed as the default for the FECHA key.
@@ -122,7 +121,7 @@ Partial Public Class frmRemisionesVidrios
         End If
 
 
-        Return DiaF & "/" & MesF & "/" & AnioF
+        Return New Date(Fecha.Year, Fecha.Month, Fecha.Day)
     End Function
 
     ''' <summary>
