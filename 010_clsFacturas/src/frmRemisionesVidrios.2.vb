@@ -136,9 +136,8 @@ Salta:
                                             Continue Do
                                         End If
                                     End If
-                                    ' Replaces the average set above with PrecioOferta divided by
-                                    ' all accumulated pieces.
-                                    PromoPart(i).PrecioPromedio = PromoPart(i).PrecioOferta / PromoPart(i).Acumulados
+                                    ' Keeps the average set above.
+                                    PromoPart(i).PrecioPromedio = PrecProm
                                 End If
                             ElseIf PromoPart(i).SeAplica = "MAYOR" Then
                                 If ModeloActual = PromoPart(i).Codigos(n) Then
