@@ -145,6 +145,30 @@ Public Class VariantesTests
         Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
     End Sub
 
+    ' 010.8: a cash note in frmRemisiones20 (REM affects receivables, the customer has no credit) is stored settled.
+    <Fact>
+    Public Sub Remision20_DeContado_QuedaSaldadaSinSaldo()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FACTURARA", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PAGOFACT", "False")
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Remisiones
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmRemisiones20 = VentasTests.Abierta(Of Global.clsFacturas.frmRemisiones20)()
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        VentasTests.Dispara(f, "txtCliente_txtLostFocus")
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCodigo").Texto = "SIL-1"
+        VentasTests.Dispara(f, "txtCodigo_Avanza")
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCantidad").Texto = "2"
+        VentasTests.Dispara(f, "txtCantidad_Avanza")
+        VentasTests.Dispara(f, "txtPrecio_Avanza")
+
+        VentasTests.Acepta(f)
+
+        Assert.Equal("CONTADO", CStr(Base.Escalar("SELECT FORMA_PAGO FROM REMISIONES_CAB WHERE CLIENTE='1'")))
+        Assert.Equal(0.0, CDbl(Base.Escalar("SELECT SALDO FROM REMISIONES_CAB WHERE CLIENTE='1'")), 2)
+        Assert.True(CBool(Base.Escalar("SELECT SALDADO FROM REMISIONES_CAB WHERE CLIENTE='1'")))
+    End Sub
+
     ' 010.21: the Tapas delivery note keeps no new row, so the lines linked from a quote go after the typed ones
     ' (an empty grid took row -1 and ended the program).
     <Fact>

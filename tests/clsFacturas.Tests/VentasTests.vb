@@ -263,6 +263,25 @@ Public Class VentasTests
         Assert.Equal(96.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='TOR-01'")))
         Assert.Equal(9.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='MAR-02'")))
     End Sub
+    ' 010.5: a cash note (REM affects receivables, the customer has no credit) is stored settled, with no balance.
+    <Fact>
+    Public Sub Remision_DeContado_QuedaSaldadaSinSaldo()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PAGOFACT", "False")
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Remisiones
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmRemisiones = Abierta(Of Global.clsFacturas.frmRemisiones)()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        Dispara(f, "txtCliente_txtLostFocus")
+        Partida(f, 0, 4, "TOR-01")
+
+        Acepta(f)
+
+        Assert.Equal("CONTADO", CStr(Base.Escalar("SELECT FORMA_PAGO FROM REMISIONES_CAB WHERE CLIENTE='1'")))
+        Assert.Equal(0.0, CDbl(Base.Escalar("SELECT SALDO FROM REMISIONES_CAB WHERE CLIENTE='1'")), 2)
+        Assert.True(CBool(Base.Escalar("SELECT SALDADO FROM REMISIONES_CAB WHERE CLIENTE='1'")))
+    End Sub
+
     <Fact>
     Public Sub Pedido_DosPartidas_GrabaYDejaPendientePorSurtir()
         Dim Ventas As New Global.clsFacturas.clsFacturas
