@@ -14,7 +14,7 @@ Partial Public Class frmRemisionesTapas
             ' existing rows and 3 table lines, lines go to rows 5, 6 and 7.
             Dim iRow As Integer = Grid.Rows.Count
             Dim Umed As String
-            Grid.Rows.Add(tabla.Rows.Count)
+            If tabla.Rows.Count > 0 Then Grid.Rows.Add(tabla.Rows.Count)
 
             For I = 0 To tabla.Rows.Count - 1
                 ' A DBNull in any of these columns fails the conversion to Double or String.
