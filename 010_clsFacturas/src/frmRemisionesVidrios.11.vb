@@ -172,7 +172,7 @@ Partial Public Class frmRemisionesVidrios
             End If
 
             If (Grid.Item(ColCodigo, e.RowIndex).Value Is DBNull.Value) Or Grid.Item(ColCodigo, e.RowIndex).Value Is Nothing Then Codigo = "" Else Codigo = Grid.Item(ColCodigo, e.RowIndex).Value
-            If (Grid.Item(ColCodigo, e.RowIndex).Value Is DBNull.Value) Or Grid.Item(ColCodigo, e.RowIndex).Value Is Nothing Then Descripcion = "" Else Descripcion = Grid.Item(ColDescripcion, e.RowIndex).Value
+            If (Grid.Item(ColDescripcion, e.RowIndex).Value Is DBNull.Value) Or Grid.Item(ColDescripcion, e.RowIndex).Value Is Nothing Then Descripcion = "" Else Descripcion = Grid.Item(ColDescripcion, e.RowIndex).Value
 
             If ColumnaNombre = "CANTIDAD" Then
 
@@ -235,8 +235,8 @@ Partial Public Class frmRemisionesVidrios
             If ColumnaNombre = "CODIGO" Then
 
                 Cantidad = Grid.Item(ColCantidad, e.RowIndex).Value
-                Codigo = Grid.Item(ColCodigo, e.RowIndex).Value
-                Descripcion = Grid.Item(ColDescripcion, e.RowIndex).Value
+                If (Grid.Item(ColCodigo, e.RowIndex).Value Is DBNull.Value) Or Grid.Item(ColCodigo, e.RowIndex).Value Is Nothing Then Codigo = "" Else Codigo = Grid.Item(ColCodigo, e.RowIndex).Value
+                If (Grid.Item(ColDescripcion, e.RowIndex).Value Is DBNull.Value) Or Grid.Item(ColDescripcion, e.RowIndex).Value Is Nothing Then Descripcion = "" Else Descripcion = Grid.Item(ColDescripcion, e.RowIndex).Value
 
                 If Cantidad = 0 Then e.Cancel = True
 
