@@ -6,7 +6,8 @@ Partial Public Class frmRemisionesVidrios
         Dim Cantidad, PrecioUnitario, SubtotalRenglon As Double
         Dim Renglon As Integer
         Dim PIEPS, PIVA, SubTotalSinDesc, TotalKitts, ImporteKitts As Double
-        Dim i, X, y, IVA, IEPS, D As Integer
+        Dim i, X, y, D As Integer
+        Dim IVA, IEPS As Double
         Dim Encontrados As Integer
 
         ' Kit promotions run only when PROMOCIONESFACT in Conf.ini reads as true.
@@ -27,6 +28,10 @@ Partial Public Class frmRemisionesVidrios
             PromoKitt(i).HayPromocion = False
             For y = 1 To UBound(PromoKitt(i).Contenido)
                 PromoKitt(i).Contenido(y).Cantidad = 0
+                PromoKitt(i).Contenido(y).Encontrado = False
+            Next
+            For y = gridDescuento.Rows.Count - 1 To 0 Step -1
+                If gridDescuento.Item(gridDescuento.Columns("TIPO").Index, y).Value = "K" And gridDescuento.Item(gridDescuento.Columns("DESCRIPCION").Index, y).Value = PromoKitt(i).Clave Then gridDescuento.Rows.RemoveAt(y)
             Next
         Next
 
@@ -107,13 +112,12 @@ Partial Public Class frmRemisionesVidrios
                 For Renglon = 1 To UBound(PromoKitt)
                     Encontrados = 0
                     For i = 1 To UBound(PromoKitt(Renglon).Contenido)
-                        If PromoKitt(X).Contenido(i).Encontrado Then
+                        If PromoKitt(Renglon).Contenido(i).Encontrado Then
                             Encontrados = Encontrados + 1
-                            PromoKitt(X).MontoReal += PrecioUnitario
                         End If
                     Next
                     If Encontrados = UBound(PromoKitt(Renglon).Contenido) Then
-                        PromoKitt(X).HayPromocion = True
+                        PromoKitt(Renglon).HayPromocion = True
                     End If
                 Next
 
@@ -121,7 +125,7 @@ Partial Public Class frmRemisionesVidrios
 
                 If PromoKitt(X).HayPromocion Then
                     'Busco el precio en los renglones
-                    ImporteKitts = IEPS * PromoKitt(X).MontoReal - IEPS * PromoKitt(X).PrecioOferta
+                    ImporteKitts = PromoKitt(X).CantidadKitts * PromoKitt(X).MontoReal - PromoKitt(X).CantidadKitts * PromoKitt(X).PrecioOferta
                     For Renglon = 1 To UBound(PromoKitt)
                         If PromoKitt(Renglon).HayPromocion Then
                             For i = 1 To UBound(PromoKitt(Renglon).Contenido)
@@ -210,13 +214,11 @@ Partial Public Class frmRemisionesVidrios
                         End If
 
                         For Renglon = 1 To UBound(PromoKitt)
-                            If PromoKitt(Renglon).HayPromocion Then
+                            If Renglon = X AndAlso PromoKitt(Renglon).HayPromocion Then
 
                                 For i = 1 To UBound(PromoKitt(Renglon).Contenido)
                                     If Codigo = PromoKitt(Renglon).Contenido(i).Codigo Then
 
-                                        ' IVA and IEPS are Integer here, so a fractional rate from
-                                        ' the grid is rounded before the split.
                                         IVA = Grid.Item(Grid.Columns("%IVA").Index, D).Value
                                         IEPS = Grid.Item(Grid.Columns("%IEPS").Index, D).Value
 
