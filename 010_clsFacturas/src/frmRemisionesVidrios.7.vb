@@ -366,6 +366,10 @@ Limpiar:
                 ' back on the server. 
                 Console.WriteLine("Rollback Exception Type: {0}", exRollback.GetType())
                 Console.WriteLine("  Message: {0}", exRollback.Message)
+                objCmd.Close()
+                Me.Cursor = Cursors.Default
+                Mensaje.Mensaje("Error al registrar el documento." & vbCrLf & ex.Message, "", True, False, True)
+                Exit Sub
             End Try
         End Try
         objCmd.Close()
