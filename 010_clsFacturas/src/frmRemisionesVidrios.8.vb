@@ -14,7 +14,7 @@ Partial Public Class frmRemisionesVidrios
         ' Writing starts at the grid's last existing row and continues into the rows just added,
         ' one per source row.
         R = Grid.Rows.Count - 1
-        Grid.Rows.Add(tabla.Rows.Count)
+        If tabla.Rows.Count > 0 Then Grid.Rows.Add(tabla.Rows.Count)
 
         For fila = 0 To tabla.Rows.Count - 1
             ID = tabla.Rows(fila).Item("ID")
