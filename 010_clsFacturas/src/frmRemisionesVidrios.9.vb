@@ -212,6 +212,8 @@ Partial Public Class frmRemisionesVidrios
             Next
             CnSAE.Close()
         Catch ex As Exception
+        Finally
+            If CnSAE IsNot Nothing Then CnSAE.Close()
         End Try
     End Sub
     ''' <summary>
