@@ -27,6 +27,7 @@ Public Class VariantesTests
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FER", "False")
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FACTURARA", "False")
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TAPATIAS", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "BELMELIA", "False")
     End Sub
 
     ' 010.8: with VIDRIOS on, a delivery note opens in the glass-trade form and saves its lines and stock.
@@ -98,6 +99,60 @@ Public Class VariantesTests
 
         Assert.Equal(170.0, CDbl(Base.Escalar("SELECT TOTAL FROM FACTURAS_CAB WHERE CLIENTE='1'")), 2)
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM FACTURAS_PART")))
+    End Sub
+
+    ' 010.10: linking a document whose lines are all already linked leaves the grid as it was (adding zero rows threw);
+    ' a document with pending lines is linked after it.
+    <Fact>
+    Public Sub FacturaVidrios_EnlazaDocumentoSinPendientes_NoFalla()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "True")
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Facturas
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmFacturasVidrios = VentasTests.Abierta(Of Global.clsFacturas.frmFacturasVidrios)()
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        VentasTests.Dispara(f, "txtCliente_txtLostFocus")
+        Dim Lineas As New DataTable
+        For Each Columna In {"ID", "CANTIDAD", "PRECIO", "%DESCTO", "%IEPS", "%IVA"}
+            Lineas.Columns.Add(Columna, GetType(Double))
+        Next
+        For Each Columna In {"CODIGO", "DESCRIPCION", "UMED", "TIPO_PROCTO"}
+            Lineas.Columns.Add(Columna)
+        Next
+
+        VentasTests.Dispara(f, "LLenaGrid", Lineas, "C")
+        Lineas.Rows.Add(7, 2, 85, 0, 0, 16, "SIL-1", "SILICON TRANSPARENTE", "PZA", "P")
+        VentasTests.Dispara(f, "LLenaGrid", Lineas, "C")
+
+        Dim Grid = VentasTests.Control(Of DataGridView)(f, "Grid")
+        Assert.Equal("SIL-1", CStr(Grid("CODIGO", 0).Value))
+        Assert.Equal("C", CStr(Grid("REF", 0).Value))
+    End Sub
+
+    ' 010.12: the invoice of the period's delivery notes (BELMELIA on) takes each note's VAT as its total less its
+    ' subtotal after the discount (it took the subtotal before the discount, so a discount lowered the VAT).
+    <Fact>
+    Public Sub FacturaVidrios_RemisionesDelPeriodoConDescuento_IvaSobreElSubtotalConDescuento()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "BELMELIA", "True")
+        Using Cn As New SqlConnection(Base.Cadena)
+            Cn.Open()
+            Dim Cmd As New SqlCommand("INSERT INTO REMISIONES_CAB (DOCUMENTO, SERIE, FOLIO, CLIENTE, FECHA, STATUS, SUBTOTAL_ANTES_DESC, DESCUENTO_MONTO, SUBTOTAL_DESP_DESC, IVA, TOTAL) VALUES ('REM', 'R', 1, '1', @Fecha, 'A', 100, 10, 90, 14.4, 104.4)", Cn)
+            Cmd.Parameters.AddWithValue("@Fecha", Date.Today)
+            Cmd.ExecuteNonQuery()
+        End Using
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Facturas
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmFacturasVidrios = VentasTests.Abierta(Of Global.clsFacturas.frmFacturasVidrios)()
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtFechaFactIni").Fecha = Date.Today.AddDays(-1)
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtFechaFactFin").Fecha = Date.Today.AddDays(1)
+
+        VentasTests.Dispara(f, "CargaRemisionesXDia")
+
+        Dim Grid = VentasTests.Control(Of DataGridView)(f, "Grid")
+        Assert.Equal(14.4, CDbl(Grid("IVA", 0).Value), 2)
+        Assert.Equal(104.4, CDbl(Grid("TOTAL", 0).Value), 2)
     End Sub
 
     ' 010.4: with FER on, an invoice opens in the "Fer" form and saves its lines and stock.
