@@ -460,7 +460,7 @@ Saltar:
             Sqlstring = "UPDATE FACTURAS_CAB SET STATUS='C' WHERE SERIE='" & Replace(txtSerie.Texto, "'", "''") & "' AND FOLIO='" & Replace(txtFolio.Texto, "'", "''") & "'"
             oConSQL_Local.EjecutaSQLAtomico(Sqlstring, CnLocal, TransLocal)
 
-            If AfectaCxC = True Then MsgCancelaCxC = oCxC.CancelaMovimientoCxCAtomico(IdMovCardex, CnLocal, TransLocal, "")
+            If AfectaCxC = True AndAlso gloAfectarCxC = True Then MsgCancelaCxC = oCxC.CancelaMovimientoCxCAtomico(IdMovCardex, CnLocal, TransLocal, "")
 
             'Afectar Formas de Pago
             If lblContado.Text = "CONTADO" And FormaPago = True Then
@@ -470,6 +470,7 @@ Saltar:
             End If
 
             TransLocal.Commit()
+            CnLocal.Close()
         Catch ex As Exception
             Try
                 TransLocal.Rollback()
@@ -479,6 +480,9 @@ Saltar:
             Catch exRollback As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", exRollback.GetType())
                 Console.WriteLine("  Message: {0}", exRollback.Message)
+                CnLocal.Close()
+                Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & ex.Message, "", True, False, True)
+                Exit Sub
             End Try
         End Try
 
