@@ -121,14 +121,13 @@ AplicaKitt:
                 'Calculamos el monto a recibir de cada Kitt para poder determinar el porcentaje de descuento que le corresponde a cada articulo
                 For p = 1 To UBound(PromoKitt)
                     CantidadPromos = 0
-                    For k = 1 To UBound(PromoKitt(p).Contenido)
+                    For k = 1 To UBound(PromoKitt(i).Contenido)
                         If PromoKitt(i).Contenido(k).Encontrado = True Then
                             CantidadPromos = CantidadPromos + 1
-                            PromoKitt(i).MontoReal = PromoKitt(i).MontoReal + Precio
                         End If
                     Next
 
-                    If CantidadPromos = UBound(PromoKitt(p).Contenido) Then PromoKitt(i).HayPromocion = True
+                    If CantidadPromos = UBound(PromoKitt(i).Contenido) Then PromoKitt(i).HayPromocion = True
 
                 Next
 
