@@ -175,6 +175,54 @@ Public Class VariantesTests
         Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
     End Sub
 
+    ' 010.4 cancel: a credit invoice saved while receivables were on is cancelled after the AFECTARCXC flag was turned
+    ' off (the receivables object was left unset and every cancel rolled back).
+    <Fact>
+    Public Sub FacturaFer_CreditoConCxCApagado_SeCancela()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FER", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AFECTARCXC", "False")
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Facturas
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmFacturasFer = VentasTests.Abierta(Of Global.clsFacturas.frmFacturasFer)()
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        VentasTests.Dispara(f, "txtCliente_txtLostFocus")
+        VentasTests.Partida(f, 0, 2, "SIL-1")
+        VentasTests.Acepta(f)
+        f.Close()
+        Using Cn As New SqlConnection(Base.Cadena)
+            Cn.Open()
+            Call New SqlCommand("UPDATE FACTURAS_CAB SET AFECTA_CXC=1, FORMA_PAGO='CREDITO'", Cn).ExecuteNonQuery()
+        End Using
+
+        Ventas.Editar = True
+        Ventas.Cancelar = True
+        Ventas.Serie = CStr(Base.Escalar("SELECT SERIE FROM FACTURAS_CAB"))
+        Ventas.Folio = CStr(Base.Escalar("SELECT FOLIO FROM FACTURAS_CAB"))
+        Ventas.Mostrar()
+        ' Editar and Cancelar are kept module-wide by clsFacturas: set back for the other tests.
+        Ventas.Editar = False
+        Ventas.Cancelar = False
+        Dim c As Global.clsFacturas.frmFacturasFer = VentasTests.Abierta(Of Global.clsFacturas.frmFacturasFer)()
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each Otra As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If Otra.GetType().Name = "MessageBoxForm" Then
+                                               Dim Si = VentasTests.Todos(Otra).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "Sí")
+                                               If Si IsNot Nothing Then Si.PerformClick() Else Otra.Close()
+                                           ElseIf Otra.Modal Then
+                                               Otra.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            VentasTests.Control(Of Button)(c, "btnCancelar").PerformClick()
+        End Using
+
+        Assert.Equal("C", CStr(Base.Escalar("SELECT STATUS FROM FACTURAS_CAB")))
+        Assert.Equal(12.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
+    End Sub
+
     ' 010.8: with FACTURARA on, a delivery note opens in frmRemisiones20: code, quantity and price are typed per line.
     <Fact>
     Public Sub Remision20_CodigoCantidadYPrecio_GrabaYDescuentaExistencia()

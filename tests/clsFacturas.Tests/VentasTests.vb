@@ -160,7 +160,7 @@ Public Class VentasTests
         Assert.Equal(100.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='TOR-01'")))
     End Sub
 
-    Private Shared Function Todos(ByVal c As Windows.Forms.Control) As IEnumerable(Of Windows.Forms.Control)
+    Friend Shared Function Todos(ByVal c As Windows.Forms.Control) As IEnumerable(Of Windows.Forms.Control)
         Return c.Controls.Cast(Of Windows.Forms.Control).SelectMany(Function(h) {h}.Concat(Todos(h)))
     End Function
 
