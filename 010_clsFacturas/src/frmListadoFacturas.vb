@@ -216,7 +216,8 @@ Public Class frmListadoFacturas
     ''' so that Excel gets the grid's header texts as column names.
     ''' </summary>
     Private Sub ExportaExcel()
-        ' Any error during the export ends it without a message.
+        ' Any error during the export ends it with a message, and closes the Excel it started.
+        Dim exApp As Microsoft.Office.Interop.Excel.Application = Nothing
         Try
 
             Dim TotalRegistros As Integer
@@ -243,7 +244,7 @@ Public Class frmListadoFacturas
             Next
 
             ' Creamos las variables 
-            Dim exApp As New Microsoft.Office.Interop.Excel.Application
+            exApp = New Microsoft.Office.Interop.Excel.Application
             Dim exLibro As Microsoft.Office.Interop.Excel.Workbook
             Dim exHoja As Microsoft.Office.Interop.Excel.Worksheet
 
@@ -286,7 +287,11 @@ Public Class frmListadoFacturas
             ' Excel is shown only after every cell has been written.
             exApp.Visible = True
         Catch ex As Exception
-
+            If exApp IsNot Nothing Then
+                exApp.DisplayAlerts = False
+                exApp.Quit()
+            End If
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -310,6 +315,7 @@ Public Class frmListadoFacturas
                     Dim dtConsulta As New DataTable
                     Dim cnnConsulta As New SqlClient.SqlConnection
                     Conexion.Conexion(cnnConsulta)
+                    Try
                     ' Single quotes in the series are doubled so the literal stays closed; the
                     ' folio is numeric.
                     dtConsulta = Conexion.LeerSQL("SELECT CLIENTE, ID, FECHA, OBSERVACIONES FROM FACTURAS_CAB WHERE SERIE='" & Replace(Factura, "'", "''") & "' AND FOLIO=" & Folio, cnnConsulta)
@@ -337,6 +343,9 @@ Public Class frmListadoFacturas
 
 
                     End If
+                    Finally
+                        cnnConsulta.Close()
+                    End Try
                 End If
 
                 Dim facturas = New clsFacturas
@@ -408,7 +417,7 @@ Public Class frmListadoFacturas
     End Sub
     ''' <summary>
     ''' Works out ini and fin for the page chosen in cbxPaginas. With 100 per page, page 1 gives 0
-    ''' to 99 and page 3 gives 199 to 299.
+    ''' to 99 and page 3 gives 200 to 299.
     ''' </summary>
     Private Sub cambiar_pagina()
         ini = 0
@@ -455,9 +464,9 @@ Public Class frmListadoFacturas
 
         Dim FechaInicio As Date = Now
         FechaInicio = DateAdd(DateInterval.Day, -6, FechaInicio)
-        ' The start date is the first day of the current month. The string is built as
-        ' day/month/year and parsed with the current culture.
-        FechaInicio = "01/" & Month(Now) & "/" & Year(Now)
+        ' The start date is the first day of the current month, built from its year, month and
+        ' day.
+        FechaInicio = New Date(Year(Now), Month(Now), 1)
         txtFechaI.Fecha = FechaInicio
         txtFechaF.Fecha = Now
         Grid.RowsDefaultCellStyle.BackColor = Color.White
@@ -475,17 +484,12 @@ Public Class frmListadoFacturas
 
         ''''ABRIENDO CONFIGURACION
         IniciarMenu()
-        ' Must run before the lines below, which override its settings for buttons 0 and 7.
+        ' Must run before the lines below, which override its setting for button 7.
         InicioBotones()
 
-        'OCULTAR BOTONES CUANDO YA SE HAYA CARGADO UN PERIODO
-        If PeriodoCargado() Then
-            ' Disables NUEVO even when the user has the permission for it.
-            ToolBar1.Buttons(0).Enabled = False
-        End If
         ' Buttons 7 to 10 are COMP, PAGOS, LISTADO and FACTURAPERIODO, and CFDI33 sets their
-        ' visibility. Only Load applies this and the NUEVO override; the tab handlers rerun
-        ' InicioBotones alone.
+        ' visibility. The tab handlers rerun InicioBotones alone, which shows button 7 on the
+        ' invoice tab only when CFDI33 is on.
         ToolBar1.Buttons(7).Visible = CFDI33
         ToolBar1.Buttons(8).Visible = CFDI33
         ToolBar1.Buttons(9).Visible = CFDI33
@@ -549,9 +553,11 @@ Public Class frmListadoFacturas
         Dim Conexion As clsConexiones.clsConexiones = New clsConexiones.clsConexiones
         Dim cnn As New SqlClient.SqlConnection
 
-        If Conexion.Conexion(cnn) = False Then Exit Sub
-        table = Conexion.LeerSQL("Select * from Menus Where Seccion='" & Seccion & "' order by column2", cnn)
-        cnn.Close()
+        ' Without a connection the tree table is still made, empty, so the tree is built bare.
+        If Conexion.Conexion(cnn) Then
+            table = Conexion.LeerSQL("Select * from Menus Where Seccion='" & Seccion & "' order by column2", cnn)
+            cnn.Close()
+        End If
 
         Dim TablaArbol As DataTable = dataSetArbol.Tables.Add("TablaArbol")
 
@@ -744,7 +750,7 @@ Public Class frmListadoFacturas
         cmd.Parameters("@FechaF").Value = Fecha2
 
         Dim da As New SqlClient.SqlDataAdapter(cmd)
-
+        Try
         If tipoDoctos = famVentas.Facturas Then
             da.Fill(dtFact)
             dtTemp = dtFact
@@ -761,6 +767,12 @@ Public Class frmListadoFacturas
             da.Fill(dtDev)
             dtTemp = dtDev
         End If
+        Catch ex As Exception
+            cnn.Close()
+            Cursor = Cursors.Default
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
 
 
         txtTotal.Text = dtTemp.Rows.Count
@@ -946,11 +958,11 @@ Public Class frmListadoFacturas
             ToolBar1.Buttons.Item(4).Enabled = Acceso.Acceso(866, False, "")
             ToolBar1.Buttons.Item(5).Enabled = Acceso.Acceso(855, False, "")
             ' For invoices, buttons 6 and 7 also get permission codes; then 6 is hidden and 7 is
-            ' shown.
+            ' shown when CFDI33 is on.
             ToolBar1.Buttons.Item(6).Enabled = Acceso.Acceso(857, False, "")
             ToolBar1.Buttons.Item(7).Enabled = Acceso.Acceso(854, False, "")
             ToolBar1.Buttons.Item(6).Visible = False
-            ToolBar1.Buttons.Item(7).Visible = True
+            ToolBar1.Buttons.Item(7).Visible = CFDI33
         ElseIf tipoDoctos = famVentas.Devoluciones Then
             ToolBar1.Buttons.Item(0).Enabled = Acceso.Acceso(901, False, "")
             ToolBar1.Buttons.Item(1).Enabled = Acceso.Acceso(902, False, "")
@@ -961,6 +973,9 @@ Public Class frmListadoFacturas
             ToolBar1.Buttons.Item(6).Visible = False
             ToolBar1.Buttons.Item(7).Visible = False
         End If
+        'OCULTAR BOTONES CUANDO YA SE HAYA CARGADO UN PERIODO
+        ' Disables NUEVO even when the user has the permission for it, on every tab.
+        If PeriodoCargado() Then ToolBar1.Buttons.Item(0).Enabled = False
 
     End Sub
 
@@ -992,7 +1007,7 @@ Public Class frmListadoFacturas
                 Next
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
