@@ -16,9 +16,8 @@ Public Class frmFiltroReporteVentas
 
     Private Sub frmFiltroReporteVentas_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' The string is built day first ("01/" & month & "/" & year), so CDate yields the first of
-        ' the current month only under a culture that reads dates day/month/year.
-        txtDesde.Fecha = CDate("01/" & Month(Now) & "/" & Year(Now))
+        ' The first of the current month, built from its year, month and day.
+        txtDesde.Fecha = New Date(Year(Now), Month(Now), 1)
 
         txtHasta.Fecha = DameFecha()
 
