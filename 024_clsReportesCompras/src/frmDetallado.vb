@@ -187,7 +187,7 @@ Public Class frmDetallado
     Private Sub frmRepGeneralFact_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Defaults the period to the first day of the current month.
-        txtDesde.Fecha = "01/" & Month(Date.Now) & "/" & Year(Date.Now)
+        txtDesde.Fecha = New Date(Year(Date.Now), Month(Date.Now), 1)
         txtHasta.Fecha = Module1.DameFecha()
         If TipoDocumento = famCompras.Compras Then
             txtTitulo.Texto = "REPORTE GENERAL DE COMPRAS"
