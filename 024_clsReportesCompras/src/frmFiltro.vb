@@ -157,9 +157,8 @@ Public Class frmFiltro
     End Sub
 
     Private Sub frmRepGeneralFact_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' CDate reads this string using the current culture, so it becomes the first of the month
-        ' only where day comes before month.
-        Me.txtDesde.Fecha = CDate("01/" & Month(Date.Now) & "/" & Year(Date.Now))
+        ' The first of the current month, built from its year, month and day.
+        Me.txtDesde.Fecha = New Date(Year(Date.Now), Month(Date.Now), 1)
         Me.txtHasta.Fecha = clsMensaje.Module1.DameFecha()
         If TipoDocumento = famCompras.Compras Then
             txtTitulo.Texto = "REPORTE GENERAL DE COMPRAS"
