@@ -30,7 +30,7 @@ Public Class frmFiltroAlmacen
         ' nothing has been saved yet.
         txtFormato.Texto = ObtenerDatosIni(AppPath() & "\Formatos.ini", "ALMACEN", "GENERAL", "")
         ' Defaults the start of the range to the first day of the current month.
-        txtFechaI.Fecha = "01/" & Month(Now) & "/" & Year(Now)                                                                                                                            'Se establece la fecha inicial
+        txtFechaI.Fecha = New Date(Year(Now), Month(Now), 1)                                                                                                                            'Se establece la fecha inicial
         txtFechaF.Fecha = DameFecha()                                                                                                                                                          'Se establece la fecha final
         LlenadoFiltroX()                                                                                                                                                                       'llenado de listas
     End Sub
