@@ -26,7 +26,7 @@ Public Class frmFiltroDetallado
     Private Sub frmFiltroAlmacen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         txtFormato.Texto = ObtenerDatosIni(AppPath() + "\Formatos.ini", "ALMACEN", "GENERAL", "")
 
-        txtFechaI.Fecha = "01/" & Month(Date.Now) & "/" & Year(Date.Now)
+        txtFechaI.Fecha = New Date(Year(Date.Now), Month(Date.Now), 1)
         txtFechaF.Fecha = DameFecha()
         LlenadoFiltroX()
 
