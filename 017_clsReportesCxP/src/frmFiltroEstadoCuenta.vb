@@ -50,7 +50,7 @@ Public Class frmFiltroEstadoCuenta
     Private Sub frmFiltroEstadoCuenta_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         lblNombre.Text = ""
-        txtDesde.Fecha = CDate("01/" & Month(Date.Now) & "/" & Year(Date.Now))
+        txtDesde.Fecha = New Date(Year(Date.Now), Month(Date.Now), 1)
         txtHasta.Fecha = modCxP.DameFecha()
 
         ' Restores the last layout path. It is saved again only after it passes the checks below.
