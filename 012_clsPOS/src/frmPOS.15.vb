@@ -15,7 +15,7 @@ Partial Public Class frmPOS
 
         Dim Renglones As Integer
         Renglones = Grid.Rows.Count - 2
-        Grid.Rows.Add(tabla.Rows.Count)
+        If tabla.Rows.Count > 0 Then Grid.Rows.Add(tabla.Rows.Count)
 
 
         Dim i As Integer
