@@ -476,6 +476,7 @@ Partial Public Class frmRemisionesVidrios
         Else
             e.Graphics.DrawString(Texto, Fuente, Brushes.Black, X, Y)
         End If
+        Fuente.Dispose()
     End Sub
     Private Sub Grid_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles Grid.CellContentClick
 
