@@ -53,4 +53,27 @@ Public Class RepartoTests
         Assert.Equal(-2.0, CDbl(Base.Escalar("SELECT CANTIDAD FROM MINV WHERE TIPO_DOCTO='MERMA' AND BOD_DESTINO='T7'")))
         Assert.Equal(1, Mermas)
     End Sub
+
+    ' 010.19: a folio that is no cancelled run, entered after one that is, clears the contents the first one
+    ' loaded, so nothing is recorded from them under the second folio's reference.
+    <Fact>
+    Public Sub OtroFolioSinCancelar_VaciaElContenidoDelAnterior()
+        Ejecuta("INSERT INTO DOCTOS_CAB (DOCUMENTO, FOLIO, STATUS) VALUES ('TRANSITO', 8, 'A')")
+        Ejecuta("INSERT INTO DOCTOS_PART (IDDOCTO, CODIGO, CANTIDAD) SELECT ID, 'TOR-01', 3 FROM DOCTOS_CAB WHERE FOLIO=8")
+        Dim Antes As Integer = -1, Despues As Integer = -1
+        Manejar(Of Global.clsFacturas.frmFinalizarReparto)(
+            Sub() Call New Global.clsFacturas.frmFinalizarReparto().Show(),
+            Sub(f)
+                Dim Salida = Control(Of ClassLibrary1.UserControl1)(f, "txtSalida")
+                Salida.Texto = "7"
+                VentasTests.Dispara(f, "txtSalida_Avanza")
+                Antes = Control(Of DataGridView)(f, "GridContenido").Rows.Count
+                Salida.Texto = "8"
+                VentasTests.Dispara(f, "txtSalida_Avanza")
+                Despues = Control(Of DataGridView)(f, "GridContenido").Rows.Count
+            End Sub)
+
+        Assert.Equal(1, Antes)
+        Assert.Equal(0, Despues)
+    End Sub
 End Class

@@ -538,4 +538,70 @@ Public Class VentasTests
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM FACTURAS_CAB")))
         Assert.Equal(CDbl(Base.Escalar("SELECT SUM(TOTAL) FROM REMISIONES_CAB")), CDbl(Base.Escalar("SELECT TOTAL FROM FACTURAS_CAB WHERE CLIENTE='G1'")), 2)
     End Sub
+
+    ' 010.5 an order opened from the list keeps the document key of its header, and a user without permission
+    ' 1401 cannot print it.
+    <Fact>
+    Public Sub Pedido_AbiertoSinPermisoDeImprimir_ConservaSuDocumentoYNoSeImprime()
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Pedidos
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmPedidos = Abierta(Of Global.clsFacturas.frmPedidos)()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        Dispara(f, "txtCliente_txtLostFocus")
+        Partida(f, 0, 10, "TOR-01")
+        Acepta(f)
+        f.Close()
+        Dim Accesos As String = CStr(Base.Escalar("SELECT ACCESOS FROM USUARIOS WHERE LOGIN='ADMIN'"))
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", String.Join(",", Accesos.Split(","c).Where(Function(a) a.Trim() <> "1401")))
+
+        Ventas.Editar = True
+        Ventas.Serie = CStr(Base.Escalar("SELECT SERIE FROM PEDIDOS_CAB"))
+        Ventas.Folio = CStr(Base.Escalar("SELECT FOLIO FROM PEDIDOS_CAB"))
+        Ventas.Mostrar()
+        Ventas.Editar = False
+        Dim p As Global.clsFacturas.frmPedidos = Abierta(Of Global.clsFacturas.frmPedidos)()
+
+        Assert.Equal("PED", p.Concepto)
+        Assert.False(Control(Of Button)(p, "btnImprimir").Enabled)
+    End Sub
+
+    ' 010.5 linking quotes whose lines are all linked already brings no lines: the order's grid stays as it was.
+    <Fact>
+    Public Sub Pedido_EnlazaSinPartidasPendientes_DejaElGrid()
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Pedidos
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmPedidos = Abierta(Of Global.clsFacturas.frmPedidos)()
+        Dim Grid As DataGridView = Control(Of DataGridView)(f, "Grid")
+        Dim Antes As Integer = Grid.Rows.Count
+
+        Dispara(f, "LLenaGrid", New DataTable, "C")
+
+        Assert.Equal(Antes, Grid.Rows.Count)
+    End Sub
+
+    ' 010.2 linking with paper invoices on (PAPER): the invoices option lists only the customer's invoices in force.
+    <Fact>
+    Public Sub Referencias_Facturas_SoloLasVigentesDelCliente()
+        Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, STATUS, CREDITO, PRECIO, VENDEDOR) VALUES ('2', 'TLAPALERIA NORTE', 'A', 0, 1, '')")
+        For Each Factura In {"1, '1', 'A'", "2, '1', 'C'", "3, '2', 'A'"}
+            Ejecuta("INSERT INTO FACTURAS_CAB (DOCUMENTO, SERIE, FOLIO, CLIENTE, STATUS, FECHA, TOTAL) VALUES ('FAC', 'A', " & Factura & ", @Fecha, 116)", Date.Today)
+        Next
+        Ejecuta("INSERT INTO FACTURAS_PART (IDDOCTO, CODIGO, CANTIDAD) SELECT ID, 'TOR-01', 4 FROM FACTURAS_CAB")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PAPER", "True")
+        Dim Folios As New List(Of Long)
+        Try
+            Dim r As New Global.clsFacturas.frmReferencias With {.Cliente = "1", .Factura = True}
+            r.Show()
+            Control(Of RadioButton)(r, "optFacturas").Checked = True
+            For Each Renglon As DataGridViewRow In Control(Of DataGridView)(r, "Grid").Rows
+                If Not Renglon.IsNewRow Then Folios.Add(CLng(Renglon.Cells("FOLIO").Value))
+            Next
+        Finally
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PAPER", "False")
+        End Try
+
+        Assert.Equal({1L}, Folios)
+    End Sub
 End Class
