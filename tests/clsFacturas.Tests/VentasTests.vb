@@ -321,6 +321,34 @@ Public Class VentasTests
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM COTIZACIONES_PART")))
         Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='MAR-02'")))
     End Sub
+
+    ' A product with a 26.5 IEPS rate (its shelf price 146.74 holds both taxes): the quote keeps the rate's
+    ' decimals, so the IEPS of 100.00 is 26.50; opened again by a user without permission 1400, it cannot be printed.
+    <Fact>
+    Public Sub Cotizacion_IepsConDecimales_GrabaSuImpuestoYSinPermisoNoSeImprime()
+        Ejecuta("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, P_IVA, P_IEPS, STATUS, EXISTENCIA, TIPO) VALUES ('REF-03', 'REFRESCO 2 L', 'PZA', 146.74, 16, 26.5, 'A', 10, 'P')")
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Cotizaciones
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmCotizaciones = Abierta(Of Global.clsFacturas.frmCotizaciones)()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        Dispara(f, "txtCliente_txtLostFocus")
+        Partida(f, 0, 1, "REF-03")
+
+        Acepta(f)
+
+        Assert.Equal(26.5, CDbl(Base.Escalar("SELECT IEPS FROM COTIZACIONES_CAB WHERE CLIENTE='1'")), 2)
+        Assert.Equal(146.74, CDbl(Base.Escalar("SELECT TOTAL FROM COTIZACIONES_CAB WHERE CLIENTE='1'")), 2)
+
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", "1")
+        Dim Vista As New Global.clsFacturas.frmCotizaciones
+        Vista.Editar = True
+        Vista.Serie = CStr(Base.Escalar("SELECT SERIE FROM COTIZACIONES_CAB WHERE CLIENTE='1'"))
+        Vista.Folio = CLng(Base.Escalar("SELECT FOLIO FROM COTIZACIONES_CAB WHERE CLIENTE='1'"))
+        Vista.Show()
+        Application.DoEvents()
+        Assert.False(Control(Of Button)(Vista, "btnImprimir").Enabled)
+    End Sub
     <Fact>
     Public Sub Devolucion_DosPartidasACuenta_RegresaExistenciaAbonaAlClienteYSeImprime()
         Dim Formato As String = IO.Path.Combine(BaseDePrueba.Carpeta, "Devolucion.rpt")
