@@ -183,10 +183,9 @@ Partial Public Class frmRemisionesVidrios
 
 
 
-        ' CInt rounds to the nearest whole number, with halves going to the even number. So a rate
-        ' of 16.6 is used as 17 and 8.5 as 8.
-        If Grid.Item(Grid.Columns("%IVA").Index, Renglon).Value Is DBNull.Value Then Calculo.IVA = 0 Else Calculo.IVA = CInt(CDbl(Grid.Item(Grid.Columns("%IVA").Index, Renglon).Value))
-        If Grid.Item(Grid.Columns("%IEPS").Index, Renglon).Value Is DBNull.Value Then Calculo.IEPS = 0 Else Calculo.IEPS = CInt(CDbl(Grid.Item(Grid.Columns("%IEPS").Index, Renglon).Value))
+        ' The rates keep their decimals, so a rate of 8.5 is used as 8.5.
+        If Grid.Item(Grid.Columns("%IVA").Index, Renglon).Value Is DBNull.Value Then Calculo.IVA = 0 Else Calculo.IVA = CDbl(Grid.Item(Grid.Columns("%IVA").Index, Renglon).Value)
+        If Grid.Item(Grid.Columns("%IEPS").Index, Renglon).Value Is DBNull.Value Then Calculo.IEPS = 0 Else Calculo.IEPS = CDbl(Grid.Item(Grid.Columns("%IEPS").Index, Renglon).Value)
 
         ' With chkIVA hidden, the grid price is passed through PrecioMENOSIVA with the row's IEPS
         ' and IVA rates before the calculation.
