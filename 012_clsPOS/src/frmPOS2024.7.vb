@@ -132,10 +132,9 @@ Partial Public Class frmPOS2024
         Calculo.Precio = Precio
         Calculo.Cantidad = Cantidad
         Calculo.PDesc = PDescto
-        ' Rates reach the calculator as whole numbers. CInt rounds half to even, so 16.5 becomes
-        ' 16 and 17.5 becomes 18.
-        Calculo.IVA = CInt(PIVA)
-        Calculo.IEPS = CInt(PIEPS)
+        ' Rates reach the calculator with their decimals, so 16.5 stays 16.5.
+        Calculo.IVA = PIVA
+        Calculo.IEPS = PIEPS
 
         Calc = Calculo.CalculosPOS
 
