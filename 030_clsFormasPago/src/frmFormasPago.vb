@@ -61,6 +61,7 @@ Public Class frmFormasPago
             Parcial = Imp * Equi
             Total = Total + Parcial
         Next
+        Total = Math.Round(Total, 2)
         If Total > TotalaPagar Then
             lblMCambio.Text = "CAMBIO"
             lblMCambio.ForeColor = Color.Red
