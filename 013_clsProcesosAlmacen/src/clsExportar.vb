@@ -14,8 +14,11 @@ Public Class clsExportar
         Cmd.Parameters.AddWithValue("@DOCUMENTO", Documento)
         Cmd.Parameters.AddWithValue("@FOLIO", Folio)
         Dim daDatos As New SqlDataAdapter(Cmd)
-        daDatos.Fill(dsDatos)
-        cn.Close()
+        Try
+            daDatos.Fill(dsDatos)
+        Finally
+            cn.Close()
+        End Try
 
         'Si no se encontró el documento se sale
         If dsDatos.Tables(0).Rows.Count = 0 Then Exit Sub
