@@ -374,6 +374,7 @@ CodigoSolo:
     ''' </summary>
     Private Sub Grid_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles Grid.EditingControlShowing
         Dim validar As TextBox = DirectCast(e.Control, TextBox)
+        RemoveHandler validar.KeyPress, AddressOf Me.validar_Keypress
         AddHandler validar.KeyPress, AddressOf Me.validar_Keypress
 
 
@@ -1031,6 +1032,9 @@ Inicio:
                 Console.WriteLine("Rollback Exception Type: {0}", exRollback.GetType())
                 Console.WriteLine("  Message: {0}", exRollback.Message)
 
+                objConn.Close()
+                Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & ex.Message, "", True, False, True)
+                Exit Sub
             End Try
         End Try
 
@@ -1237,11 +1241,15 @@ Inicio:
                 objTrans.Rollback()
                 objConn.Close()
                 Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & ex.Message, "", True, False, True)
+                Exit Sub
             Catch exRollback As Exception
 
                 Console.WriteLine("Rollback Exception Type: {0}", exRollback.GetType())
                 Console.WriteLine("  Message: {0}", exRollback.Message)
 
+                objConn.Close()
+                Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & ex.Message, "", True, False, True)
+                Exit Sub
             End Try
         End Try
 
