@@ -96,6 +96,7 @@ Public Class frmTraspaso
 
 
         Dim validar As TextBox = e.Control
+        RemoveHandler validar.KeyPress, AddressOf validar_Keypress
         AddHandler validar.KeyPress, AddressOf validar_Keypress
 
     End Sub
