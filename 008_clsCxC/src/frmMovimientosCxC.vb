@@ -48,6 +48,7 @@ Public Class frmMovimientosCxC
 
     Private Sub Grid_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles grid.EditingControlShowing
         ' Attaches the numeric filter to the grid's text editor so MONTO accepts only digits.
+        RemoveHandler CType(e.Control, TextBox).KeyPress, AddressOf validar_Keypress
         AddHandler CType(e.Control, TextBox).KeyPress, AddressOf validar_Keypress
 
         Me.cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
