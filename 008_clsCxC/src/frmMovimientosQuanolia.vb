@@ -27,6 +27,7 @@ Public Class frmMovimientosQuanolia
         Dim validar As TextBox = DirectCast(e.Control, TextBox)
         ' The cell's editing control is cast to TextBox, so this only works for text columns. dtG
         ' defines only text and date columns.
+        RemoveHandler validar.KeyPress, AddressOf validar_Keypress
         AddHandler validar.KeyPress, AddressOf validar_Keypress
 
         cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
