@@ -403,6 +403,7 @@ Public Class frmPromedio
 
     Private Sub Grid_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles grid.EditingControlShowing
         Dim edit As TextBox = e.Control
+        RemoveHandler edit.KeyPress, AddressOf validar_Keypress
         AddHandler edit.KeyPress, AddressOf validar_Keypress
         ' Every time editing starts, this keeps a reference to the grid's current text editing
         ' control.
