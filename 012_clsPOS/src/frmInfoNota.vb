@@ -511,6 +511,7 @@ Public Class frmInfoNota
     End Sub
     Private Sub GridDetalle_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles GridDetalle.EditingControlShowing
         Dim objEditar As TextBox = e.Control
+        RemoveHandler objEditar.KeyPress, AddressOf validar_Keypress
         AddHandler objEditar.KeyPress, AddressOf validar_Keypress
         Me.cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
         Dim l_TextEdit As TextBox
@@ -745,6 +746,9 @@ Public Class frmInfoNota
                 ' back on the server. 
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
+                SQLConn.Close()
+                Mensaje.Mensaje("Error al registrar el documento." & vbCr & ex1.Message, "", True, False, True)
+                Exit Sub
             End Try
         End Try
         SQLConn.Close()
