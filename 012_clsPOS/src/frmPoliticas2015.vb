@@ -1261,6 +1261,7 @@ Public Class frmPoliticas2015
         Dim dataGridView As System.Windows.Forms.TextBox = _
                 CType(e.Control, TextBox)
 
+        RemoveHandler dataGridView.KeyPress, AddressOf validar_Keypress
         AddHandler dataGridView.KeyPress, AddressOf validar_Keypress
 
         ' references the textbox on the current cell, the editing control
