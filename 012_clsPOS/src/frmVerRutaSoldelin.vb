@@ -20,6 +20,7 @@ Public Class frmVerRutaSoldelin
         End If
 
         Dim _TextBox As TextBox = e.Control
+        RemoveHandler _TextBox.KeyPress, AddressOf validar_Keypress
         AddHandler _TextBox.KeyPress, AddressOf validar_Keypress
 
         'Hago que la propiedad cellTextBox haga referencia al control de edición
