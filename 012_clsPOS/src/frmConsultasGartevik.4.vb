@@ -301,6 +301,7 @@ Partial Public Class frmConsultasGartevik
     ''' </summary>
     Private Sub GridDetalle_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles GridDetalle.EditingControlShowing
 
+        RemoveHandler CType(e.Control, TextBox).KeyPress, AddressOf validar_Keypress
         AddHandler CType(e.Control, TextBox).KeyPress, AddressOf validar_Keypress
         cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
         With CType(e.Control, TextBox)
