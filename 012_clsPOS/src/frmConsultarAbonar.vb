@@ -698,6 +698,7 @@ Evaluar:
         If Entrar = False Then Exit Sub
         ' Reached only for the ABONO column, because Entrar is False for FORMA.
         Dim validar As TextBox = e.Control
+        RemoveHandler validar.KeyPress, AddressOf validar_Keypress
         AddHandler validar.KeyPress, AddressOf validar_Keypress
 
 
