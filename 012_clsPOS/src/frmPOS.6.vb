@@ -366,6 +366,7 @@ Partial Public Class frmPOS
         ' This assumes every editable column shows a TextBox. Any other editing control makes
         ' DirectCast throw.
         Dim tb = DirectCast(e.Control, TextBox)
+        RemoveHandler tb.KeyPress, AddressOf validar_Keypress
         AddHandler tb.KeyPress, AddressOf validar_Keypress
 
         Me.cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
