@@ -184,6 +184,7 @@ Public Class frmUtilidades2
 
 
         Dim validar As TextBox = CType(e.Control, TextBox)
+        RemoveHandler validar.KeyPress, AddressOf validar_Keypress
         AddHandler validar.KeyPress, AddressOf validar_Keypress
 
         cellTextBox = (TryCast(e.Control, DataGridViewTextBoxEditingControl))
