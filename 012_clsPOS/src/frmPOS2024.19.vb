@@ -163,6 +163,7 @@ Partial Public Class frmPOS2024
 
 
         Dim Tb As TextBox = CType(e.Control, TextBox)
+        RemoveHandler Tb.KeyPress, AddressOf validar_Keypress
         AddHandler Tb.KeyPress, AddressOf validar_Keypress
 
 
