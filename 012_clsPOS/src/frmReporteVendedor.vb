@@ -557,6 +557,7 @@ Public Class frmReporteVendedor
         ' Referencia a la celda en edición
         Dim validarTexto As TextBox = CType(e.Control, TextBox)
         ' Añadir el manipulador de evento
+        RemoveHandler validarTexto.KeyPress, AddressOf validar_Keypress
         AddHandler validarTexto.KeyPress, AddressOf validar_Keypress
 
         cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
