@@ -332,6 +332,7 @@ Partial Public Class frmConsultas2
     Private Sub GridDetalle_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles GridDetalle.EditingControlShowing
 
         Dim TB As TextBox = e.Control
+        RemoveHandler TB.KeyPress, AddressOf validar_Keypress
         AddHandler TB.KeyPress, AddressOf validar_Keypress
 
         cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
