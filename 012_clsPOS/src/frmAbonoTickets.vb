@@ -544,6 +544,7 @@ Public Class frmAbonoTickets
 
     Private Sub GridDetalle_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles gridDetalle.EditingControlShowing
 
+        RemoveHandler CType(e.Control, TextBox).KeyPress, AddressOf validar_Keypress
         AddHandler CType(e.Control, TextBox).KeyPress, AddressOf validar_Keypress
 
         cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
@@ -1433,8 +1434,8 @@ Public Class frmAbonoTickets
             Transaction.Commit()
         Catch ex As Exception
 
-            ' The rollback runs in its own Try. If it fails, the error goes only to the console
-            ' and the method continues to the code after the outer Try.
+            ' The rollback runs in its own Try. If it fails, the error is also shown and the method
+            ' leaves.
             Try
                 Transaction.Rollback()
                 Conx.Close()
@@ -1444,6 +1445,9 @@ Public Class frmAbonoTickets
             Catch ex2 As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
+                Conx.Close()
+                Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & ex.Message, "", True, False, True)
+                Exit Sub
             End Try
 
         End Try
