@@ -449,6 +449,7 @@ Public Class frmConsultasPedidos2
         ' This cast throws if an editor other than a text box is shown. Since only DEVOLUCION can
         ' be edited, that editor is always the one used.
         Dim T2 As TextBox = CType(e.Control, TextBox)
+        RemoveHandler T2.KeyPress, AddressOf validar_Keypress
         AddHandler T2.KeyPress, AddressOf validar_Keypress
 
         cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
