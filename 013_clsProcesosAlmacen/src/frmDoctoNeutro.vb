@@ -384,7 +384,8 @@ CodigoSolo:
         Dim CurrentCellStyle As DataGridViewCellStyle = e.CellStyle
         With CurrentCellStyle
 
-            .Font = New Font(CurrentCellStyle.Font.FontFamily, 10, FontStyle.Bold)
+            Static Negrita As New Font(CurrentCellStyle.Font.FontFamily, 10, FontStyle.Bold)
+            .Font = Negrita
             .BackColor = Color.Red
             .ForeColor = Color.White
         End With
