@@ -383,7 +383,8 @@ Posicionar:
         Dim txtEdicion As TextBox = e.Control
         ' The cell being edited is shown in bold white on red.
         With e.CellStyle
-            .Font = New Font(.Font.FontFamily, 10, FontStyle.Bold)
+            Static Negrita As New Font(.Font.FontFamily, 10, FontStyle.Bold)
+            .Font = Negrita
             .BackColor = Color.Red
             .ForeColor = Color.White
         End With
