@@ -57,7 +57,8 @@ Public Class frmMovimientosCxC
         Dim cellStyle As DataGridViewCellStyle = e.CellStyle
 
         With cellStyle
-            .Font = New Font(cellStyle.Font.FontFamily, 10, FontStyle.Bold)
+            Static Negrita As New Font(cellStyle.Font.FontFamily, 10, FontStyle.Bold)
+            .Font = Negrita
             .BackColor = Color.Red
             .ForeColor = Color.White
         End With
