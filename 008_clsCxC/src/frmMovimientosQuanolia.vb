@@ -36,7 +36,8 @@ Public Class frmMovimientosQuanolia
             Dim estilo As DataGridViewCellStyle = e.CellStyle
             ' MODIFICANDO EL ESTILO DEL CONTROL  
             With estilo
-                .Font = New Font(estilo.Font.FontFamily, 10, FontStyle.Bold)
+                Static Negrita As New Font(estilo.Font.FontFamily, 10, FontStyle.Bold)
+                .Font = Negrita
                 .BackColor = Color.Red
                 .ForeColor = Color.White
             End With
