@@ -411,7 +411,8 @@ Public Class frmPromedio
         Dim edit2 As TextBox = e.Control
         With e.CellStyle
             ' The cell being edited is shown in bold white on red.
-            .Font = New Font(.Font.FontFamily, 10, FontStyle.Bold)
+            Static Negrita As New Font(.Font.FontFamily, 10, FontStyle.Bold)
+            .Font = Negrita
             .BackColor = Color.Red
             .ForeColor = Color.White
         End With
