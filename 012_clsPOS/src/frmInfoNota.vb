@@ -517,7 +517,8 @@ Public Class frmInfoNota
         Dim l_TextEdit As TextBox
         l_TextEdit = e.Control
         With e.CellStyle
-            .Font = New Font(e.CellStyle.Font.FontFamily, 15, FontStyle.Bold)
+            Static Negrita As New Font(e.CellStyle.Font.FontFamily, 15, FontStyle.Bold)
+            .Font = Negrita
             Dim colorSELECT As Long
             colorSELECT = CLng(ObtenerDatosIni(AppPath() & "\Tema.ini", "DATOS", "COLORSELECCION", CStr(-47872)))
             .BackColor = Color.FromArgb(colorSELECT)
