@@ -1271,7 +1271,8 @@ Public Class frmPoliticas2015
         Dim aStyle As DataGridViewCellStyle = e.CellStyle
 
         With aStyle
-            .Font = New Font(aStyle.Font.FontFamily, 10, FontStyle.Bold)
+            Static Negrita As New Font(aStyle.Font.FontFamily, 10, FontStyle.Bold)
+            .Font = Negrita
             .BackColor = Color.Red
             .ForeColor = Color.White
         End With
