@@ -33,7 +33,8 @@ Public Class frmVerRutaSoldelin
         Dim style As DataGridViewCellStyle = e.CellStyle
         With style
             'Modificamos el estilo de la fuente
-            .Font = New Font(e.CellStyle.Font.FontFamily, 10, FontStyle.Bold)
+            Static Negrita As New Font(e.CellStyle.Font.FontFamily, 10, FontStyle.Bold)
+            .Font = Negrita
             'Modificamos el estilo del color de fondo
             .BackColor = Color.FromArgb(CLng(modPOS.ObtenerDatosIni(AppPath() + "\Tema.ini", "DATOS", "COLORSELECCION", &HFFFF4500)))
             'Modificamos el estilo del color de la fuente
