@@ -306,7 +306,8 @@ Partial Public Class frmConsultasGartevik
         cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
         With CType(e.Control, TextBox)
             With e.CellStyle
-                .Font = New Font(.Font.FontFamily, 10, FontStyle.Bold)
+                Static Negrita As New Font(.Font.FontFamily, 10, FontStyle.Bold)
+                .Font = Negrita
                 .BackColor = Color.Red
                 .ForeColor = Color.White
             End With
