@@ -709,7 +709,8 @@ Evaluar:
         ' to change the Font
         Dim txtStyle As DataGridViewCellStyle = e.CellStyle
         With txtStyle
-            .Font = New Font(txtStyle.Font.FontFamily, 12, FontStyle.Bold)
+            Static Negrita As New Font(txtStyle.Font.FontFamily, 12, FontStyle.Bold)
+            .Font = Negrita
             'Color de seleccion de renglon
             .BackColor = System.Drawing.Color.FromArgb(CLng(ObtenerDatosIni(AppPath() & "\Tema.ini", "DATOS", "COLORSELECCION", CStr(-47872))))
             .ForeColor = System.Drawing.Color.White
