@@ -374,7 +374,8 @@ Partial Public Class frmPOS
         Dim tx = DirectCast(e.Control, TextBox)
         Dim estilo = e.CellStyle
         With estilo
-            .Font = New Font(.Font.FontFamily, TamFuente, FontStyle.Bold)
+            Static Negrita As New Font(.Font.FontFamily, TamFuente, FontStyle.Bold)
+            .Font = Negrita
             ' The edit background comes from COLORSELECCION in Tema.ini, read as an ARGB integer,
             ' with -47872 passed as the fallback.
             .BackColor = Color.FromArgb(CLng(ObtenerDatosIni(AppPath() & "\Tema.ini", "DATOS", "COLORSELECCION", CStr(-47872))))
