@@ -192,8 +192,8 @@ Public Class frmUtilidades2
         'Sets the Textbox's font to size 10, bold, with red background, to make it stand out for editing
         Dim midata As TextBox = CType(e.Control, TextBox)
         With e.CellStyle
-            .Font = _
-                New Font(.Font.FontFamily, 10, FontStyle.Bold)
+            Static Negrita As New Font(.Font.FontFamily, 10, FontStyle.Bold)
+            .Font = Negrita
             .BackColor = Color.Red
             .ForeColor = Color.White
         End With
