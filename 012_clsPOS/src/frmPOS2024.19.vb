@@ -175,7 +175,8 @@ Partial Public Class frmPOS2024
             Dim FuenteOriginal As Font = e.CellStyle.Font
 
             ' The cell being edited is drawn bold at the size held in TamFuente.
-            .Font = New Font(FuenteOriginal.FontFamily, TamFuente, FontStyle.Bold)
+            Static Negrita As New Font(FuenteOriginal.FontFamily, TamFuente, FontStyle.Bold)
+            .Font = Negrita
             ' The edit-cell background comes from Tema.ini, with -47872 used when the key is
             ' absent.
             ColorSeleccion = ObtenerDatosIni(AppPath() & "\Tema.ini", "DATOS", "COLORSELECCION", -47872)
