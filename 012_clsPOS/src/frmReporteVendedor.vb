@@ -564,7 +564,8 @@ Public Class frmReporteVendedor
         Dim dtbTextoCelda As TextBox = DirectCast(e.Control, TextBox)
 
         With e.CellStyle
-            .Font = New Font(e.CellStyle.Font.FontFamily, 12, FontStyle.Bold)
+            Static Negrita As New Font(e.CellStyle.Font.FontFamily, 12, FontStyle.Bold)
+            .Font = Negrita
             Dim Color As Long
             Color = ObtenerDatosIni(AppPath() & "\Tema.ini", "DATOS", "COLORSELECCION", -47872)
 
