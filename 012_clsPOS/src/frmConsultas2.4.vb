@@ -341,7 +341,8 @@ Partial Public Class frmConsultas2
 
         'se especifica la fuente... especificar las medidas
         With estilo
-            .Font = New Font(estilo.Font.FontFamily, 10, FontStyle.Bold)
+            Static Negrita As New Font(estilo.Font.FontFamily, 10, FontStyle.Bold)
+            .Font = Negrita
             .BackColor = Color.Red
             .ForeColor = Color.White
         End With
