@@ -551,7 +551,8 @@ Public Class frmAbonoTickets
 
         Dim tb As TextBox = CType(e.Control, TextBox)
         With e.CellStyle
-            .Font = New Font(.Font.FontFamily, 10, FontStyle.Bold)
+            Static Negrita As New Font(.Font.FontFamily, 10, FontStyle.Bold)
+            .Font = Negrita
             .BackColor = Color.Red
             .ForeColor = Color.White
 
