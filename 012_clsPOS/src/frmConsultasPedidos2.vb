@@ -454,7 +454,8 @@ Public Class frmConsultasPedidos2
 
         cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
         With e.CellStyle
-            .Font = New Font(.Font.FontFamily, 10, FontStyle.Bold)
+            Static Negrita As New Font(.Font.FontFamily, 10, FontStyle.Bold)
+            .Font = Negrita
             .BackColor = Color.Red
             .ForeColor = Color.White
         End With
