@@ -377,7 +377,8 @@ Partial Public Class frmInventario
         Me.cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
         With CType(e.Control, System.Windows.Forms.TextBox)
             With e.CellStyle
-                .Font = New Font(.Font.FontFamily, 10, FontStyle.Bold)
+                Static Negrita As New Font(.Font.FontFamily, 10, FontStyle.Bold)
+                .Font = Negrita
                 .BackColor = Color.Red
                 .ForeColor = Color.White
             End With
