@@ -367,7 +367,8 @@ Partial Public Class frmInventarioComanda
 
         ' The bold red style applies only while the cell is being edited.
         With Estilo
-            .Font = New Font(Estilo.Font.FontFamily, 10, FontStyle.Bold)
+            Static Negrita As New Font(Estilo.Font.FontFamily, 10, FontStyle.Bold)
+            .Font = Negrita
             .BackColor = Color.Red
             .ForeColor = Color.White
         End With
