@@ -240,7 +240,8 @@ Partial Public Class frmInventarioTouch
         Dim vStyle As DataGridViewCellStyle = e.CellStyle
 
         With vStyle
-            .Font = New Font(vStyle.Font.FontFamily, 10, FontStyle.Bold)
+            Static Negrita As New Font(vStyle.Font.FontFamily, 10, FontStyle.Bold)
+            .Font = Negrita
             .BackColor = Color.Red
             .ForeColor = Color.White
         End With
