@@ -23,7 +23,8 @@ Partial Public Class frmPedidos
     Private Sub Grid_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles Grid.EditingControlShowing
         Me.cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
         With e.CellStyle
-            .Font = New Font(e.CellStyle.Font.FontFamily, 10, FontStyle.Bold)
+            Static Negrita As New Font(e.CellStyle.Font.FontFamily, 10, FontStyle.Bold)
+            .Font = Negrita
             .BackColor = Color.Red
             .ForeColor = Color.White
         End With
