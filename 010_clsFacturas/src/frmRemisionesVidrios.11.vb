@@ -265,7 +265,8 @@ Partial Public Class frmRemisionesVidrios
         Me.cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
         ' The cell being edited is shown bold, 10 pt, white on red.
         With e.CellStyle
-            .Font = New Font(e.CellStyle.Font.FontFamily, 10, FontStyle.Bold)
+            Static Negrita As New Font(e.CellStyle.Font.FontFamily, 10, FontStyle.Bold)
+            .Font = Negrita
             .BackColor = Color.Red
             .ForeColor = Color.White
         End With
