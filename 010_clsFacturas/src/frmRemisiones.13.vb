@@ -25,7 +25,8 @@ Partial Public Class frmRemisiones
         Me.cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
         ' The cell being edited is shown bold, 10 pt, white on red.
         With e.CellStyle
-            .Font = New Font(e.CellStyle.Font.FontFamily, 10, FontStyle.Bold)
+            Static Negrita As New Font(e.CellStyle.Font.FontFamily, 10, FontStyle.Bold)
+            .Font = Negrita
             .BackColor = Color.Red
             .ForeColor = Color.White
         End With
