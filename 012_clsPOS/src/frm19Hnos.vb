@@ -1062,6 +1062,7 @@ Public Class frm19Hnos
         End If
 
 
+        Fuente.Dispose() : formato.Dispose()
     End Sub
 
     Private Sub PrintNordavio_PrintPage(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintSysalor.PrintPage
