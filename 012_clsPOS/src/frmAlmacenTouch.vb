@@ -1082,6 +1082,7 @@ Public Class frmAlmacenTouch
         Else
             e.Graphics.DrawString(Texto, fuente, Brushes.Black, X, Y)
         End If
+        fuente.Dispose() : sf.Dispose()
     End Sub
 
     Private Sub btnCredito_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
