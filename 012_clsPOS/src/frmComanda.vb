@@ -1307,6 +1307,7 @@ Public Class frmComanda
         Else
             e.Graphics.DrawString(Texto, FuenteImp, Brushes.Black, X, Y)
         End If
+        FuenteImp.Dispose() : StringF.Dispose()
     End Sub
 
     Private Sub btnCredito_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
