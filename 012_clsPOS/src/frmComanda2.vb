@@ -1257,6 +1257,7 @@ Public Class frmComanda2
         Else
             e.Graphics.DrawString(Texto, Fuente, Brushes.Black, X, Y)
         End If
+        Fuente.Dispose() : Formato.Dispose()
     End Sub
 
     Private Sub btnCredito_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
