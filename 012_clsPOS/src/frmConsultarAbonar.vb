@@ -914,6 +914,7 @@ Evaluar:
             e.Graphics.DrawString(Texto, MiFont, Brushes.Black, X, Y)
         End If
 
+        MiFont.Dispose() : Centro.Dispose()
     End Sub
 
 
