@@ -431,6 +431,7 @@ Partial Public Class frmConsultas2
             e.Graphics.DrawString(Texto, Fuente, Brushes.Black, X, Y)
         End If
 
+        Fuente.Dispose() : StringFormat.Dispose()
     End Sub
 
 
