@@ -431,6 +431,7 @@ Partial Public Class frmConsultasGartevik
             e.Graphics.DrawString(Texto, f, Brushes.Black, X, Y)
         End If
 
+        f.Dispose() : sf.Dispose()
     End Sub
 
 
