@@ -848,6 +848,7 @@ Public Class frmConsultasPedidos2
         Else
             e.Graphics.DrawString(Texto, fuente, Brushes.Black, X, Y)
         End If
+        fuente.Dispose() : Alinear.Dispose()
     End Sub
 
     Private Sub PrintNordavio_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintNordavio.PrintPage
