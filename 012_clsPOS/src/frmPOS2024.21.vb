@@ -432,5 +432,6 @@ Partial Public Class frmPOS2024
         Else
             e.Graphics.DrawString(Texto, objFont, Brushes.Black, X, Y)
         End If
+        objFont.Dispose() : t.Dispose()
     End Sub
 End Class
