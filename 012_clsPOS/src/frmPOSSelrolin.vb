@@ -1258,6 +1258,7 @@ Public Class frmPOSSelrolin
         Else
             e.Graphics.DrawString(Texto, Fuente, System.Drawing.Brushes.Black, X, Y)
         End If
+        Fuente.Dispose() : Formato.Dispose()
     End Sub
 
     Private Sub btnCredito_Click(sender As Object, e As EventArgs)
