@@ -1051,6 +1051,7 @@ Public Class frmPedidos2
         Else
             e.Graphics.DrawString(Texto, someFont, Brushes.Black, X, Y)
         End If
+        someFont.Dispose() : sf.Dispose()
     End Sub
     Private Sub PrintSysalor_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintSysalor.PrintPage
         Dim f As New Font("Arial", 12)
