@@ -1080,11 +1080,13 @@ Public Class frmPosTouch
         Dim SF As New StringFormat(StringFormatFlags.NoClip)
         If Alineación <> sAlineacion.Derecha Then
             e.Graphics.DrawString(Texto, Fuente, Brushes.Black, X, Y)
+            Fuente.Dispose() : SF.Dispose()
             Exit Sub
         End If
         SF.Alignment = StringAlignment.Far
         SF.LineAlignment = StringAlignment.Far
         e.Graphics.DrawString(Texto, Fuente, Brushes.Black, New Rectangle(X, Y, 80, Fuente.Height), SF)
+        Fuente.Dispose() : SF.Dispose()
     End Sub
     ''' <summary>
     ''' Prints the credit document of sale ID, 22 lines per page, at fixed positions.
