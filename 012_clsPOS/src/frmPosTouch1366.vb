@@ -1063,6 +1063,7 @@ Final:
         Else
             e.Graphics.DrawString(Texto, Fuente, Brushes.Black, X, Y)
         End If
+        Fuente.Dispose() : Alinear.Dispose()
     End Sub
     ''' <summary>
     ''' Prints the credit note for sale ID: the date, the observations, up to 22 item lines per
