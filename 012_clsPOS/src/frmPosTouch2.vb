@@ -1155,6 +1155,7 @@ resolver:
         Else
             e.Graphics.DrawString(Texto, printFont, Brushes.Black, X, Y)
         End If
+        printFont.Dispose() : FormatoCadena.Dispose()
     End Sub
 
     ''' <summary>
