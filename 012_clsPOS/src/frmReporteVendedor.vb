@@ -731,6 +731,7 @@ Public Class frmReporteVendedor
         Else
             e.Graphics.DrawString(Texto, fuente, System.Drawing.Brushes.Black, X, Y)
         End If
+        fuente.Dispose() : stringf.Dispose()
     End Sub
 
     ''' <summary>
