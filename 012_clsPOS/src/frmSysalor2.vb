@@ -1137,6 +1137,7 @@ Public Class frmSysalor2
 
         End If
 
+        fuente.Dispose() : formato.Dispose()
     End Sub
 
 
