@@ -261,5 +261,6 @@ Public Class frmVerDetalle
             ' Left-aligned text is drawn at a point, with no box and no clipping.
             e.Graphics.DrawString(Texto, Fuente, System.Drawing.Brushes.Black, X, Y)
         End If
+        Fuente.Dispose() : sf.Dispose()
     End Sub
 End Class
