@@ -809,6 +809,7 @@ Public Class frmZalnovik
         Else
             e.Graphics.DrawString(Texto, fuente, Brushes.Black, X, Y)
         End If
+        fuente.Dispose() : Formato.Dispose()
     End Sub
 
     ''' <summary>
