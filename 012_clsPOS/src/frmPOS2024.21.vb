@@ -282,6 +282,7 @@ Partial Public Class frmPOS2024
         Dim tmp As DataTable
         Dim Renglones As Integer
 
+        Try
         For i As Integer = 0 To tabla.Rows.Count - 1
             'Consulto la descripcion
             tmp = FT.LeerSQL("SELECT DESCRIPCION, P_IVA, P_IEPS, UMEDIDA FROM INVENTARIO WHERE CODIGO='" & Replace(tabla(i)("CODIGO").ToString(), "'", "''") & "'", CT)
@@ -292,10 +293,17 @@ Partial Public Class frmPOS2024
             ' Lines loaded from a web order always start with no discount.
             DESCUENTO = 0
 
-            DESCRIPCION = tmp(0)("DESCRIPCION")
-            IEPSPORC = tmp(0)("P_IEPS")
-            IVAPORC = tmp(0)("P_IVA")
-            UMEDIDA = tmp(0)("UMEDIDA")
+            If tmp.Rows.Count > 0 Then
+                DESCRIPCION = tmp(0)("DESCRIPCION")
+                IEPSPORC = tmp(0)("P_IEPS")
+                IVAPORC = tmp(0)("P_IVA")
+                UMEDIDA = tmp(0)("UMEDIDA")
+            Else
+                DESCRIPCION = ""
+                IEPSPORC = 0
+                IVAPORC = 0
+                UMEDIDA = ""
+            End If
 
             Meter(CODIGO, DESCRIPCION, UMEDIDA, CANTIDAD, PRECIO, IEPSPORC, IVAPORC, DESCUENTO)
 
@@ -305,7 +313,9 @@ Partial Public Class frmPOS2024
 
         ' All inventory lookups share the one connection opened above, and it is closed only after
         ' the loop.
-        CT.Close()
+        Finally
+            CT.Close()
+        End Try
 
         AjustaGrid()
 
