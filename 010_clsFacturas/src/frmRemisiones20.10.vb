@@ -440,9 +440,9 @@ Partial Public Class frmRemisiones20
     ''' Rereads each line's price from the price list selected in cboPrecio.
     ''' </summary>
     Private Sub CambiaPrecios(Optional ByVal CambiarDescto As Boolean = False)
+        Dim conn As New SqlClient.SqlConnection
         Try
             Dim aux As clsConexiones.clsConexiones
-            Dim conn As SqlClient.SqlConnection
 
             Dim rw As DataRow
 
@@ -463,7 +463,7 @@ Partial Public Class frmRemisiones20
                 End If
                 Codigo = Grid.Item(Grid.Columns("CODIGO").Index, Contador).Value
                 If Codigo Is Nothing Then
-                    Exit Sub
+                    Exit For
                 End If
                 ' The combo's text is passed as a column name next to P_IVA, so every price-list
                 ' entry must match a price column; rw(0) is the price from that list.
@@ -476,7 +476,7 @@ Partial Public Class frmRemisiones20
             Next
             conn.Close()
         Catch ex As Exception
-
+            conn.Close()
         End Try
     End Sub
 
