@@ -54,6 +54,7 @@ Partial Public Class frmRemisiones
         Grid.Enabled = True
         RengloPrecios = Grid.CurrentRow.Index
         CargarPrecios(strCodigoPrecios)
+        If gridPrecios.Columns.Count = 0 Then Exit Sub
         Dim Rect As Rectangle = Grid.GetCellDisplayRectangle(Grid.CurrentCell.ColumnIndex, Grid.CurrentCell.RowIndex, False)
         panelPrecios.Location = New Point(Rect.Location.X + Grid.Location.X, Rect.Location.Y + Grid.Location.Y)
         panelPrecios.Visible = True
@@ -70,6 +71,8 @@ Partial Public Class frmRemisiones
         With gridPrecios
             .Columns.Clear()
             .Rows.Clear()
+            ' A code not found in Inventario leaves the price grid empty.
+            If Tabla.Rows.Count = 0 Then Exit Sub
             .Columns.Add("Precio", "Precio")
             ' Row i holds list i + 1.
             For Lista As Integer = 0 To 4
