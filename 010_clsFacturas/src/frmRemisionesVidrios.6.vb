@@ -11,6 +11,8 @@ Partial Public Class frmRemisionesVidrios
         ' Doubling single quotes lets the code sit inside the SQL string literal.
         Tabla = Clase.LeerSQL("Select Precio1, Precio2, Precio3, Precio4, Precio5 from Inventario where codigo='" & Replace(Codigo, "'", "''") & "'", Con)
         Con.Close()
+        ' A code not found in Inventario leaves the price grid empty.
+        If Tabla.Rows.Count = 0 Then gridPrecios.Columns.Clear() : Exit Sub
         ' The first matching row supplies all five prices.
         Registro = Tabla.Rows(0)
         With gridPrecios
@@ -38,6 +40,7 @@ Partial Public Class frmRemisionesVidrios
         ' Remembers which Grid row the price list was opened for.
         RengloPrecios = Grid.CurrentRow.Index
         CargarPrecios(strCodigoPrecios)
+        If gridPrecios.Columns.Count = 0 Then Exit Sub
         R = Grid.GetCellDisplayRectangle(Grid.CurrentCell.ColumnIndex, Grid.CurrentCell.RowIndex, False)
         ' The cell rectangle is relative to Grid, so Grid's location is added. The offset is right
         ' only while panelPrecios shares Grid's container.
