@@ -252,7 +252,8 @@ Partial Public Class frmPOS
 
         With gridPrecios
             Dim dr As DataRow
-            ' The code must exist in Inventario. With no matching row, Rows(0) throws.
+            ' A code not found in Inventario leaves the price grid empty.
+            If dtPrecios.Rows.Count = 0 Then .Columns.Clear() : Exit Sub
             dr = dtPrecios.Rows(0)
 
             ' The grid is cleared and rebuilt on every call. The eight rows are price levels 1 to
@@ -349,6 +350,7 @@ Partial Public Class frmPOS
         ' Remembers which sale line the price popup was opened for.
         RengloPrecios = Grid.CurrentRow.Index
         CargarPrecios(strCodigoPrecios)
+        If gridPrecios.Columns.Count = 0 Then Exit Sub
 
         Dim rectCelda As Rectangle
         rectCelda = Grid.GetCellDisplayRectangle(Grid.CurrentCell.ColumnIndex, Grid.CurrentCell.RowIndex, False)
