@@ -474,6 +474,7 @@ NOHAY:
                     ' RengloPrecios keeps the row being priced while panelPrecios is open.
                     RengloPrecios = Grid.CurrentRow.Index
                     CargarPrecios(C)
+                    If gridPrecios.Columns.Count = 0 Then Exit Sub
 
                     ' The cell rectangle is relative to Grid, so the grid's position is added to
                     ' place the panel over the cell.
