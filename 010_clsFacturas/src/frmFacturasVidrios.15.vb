@@ -820,6 +820,7 @@ Acceso:
                     ' only when MultiMonedaCapturar is true.
                     reg = Conex.BuscaCodigo(CODIGO, "CODIGO, EXISTENCIA, DESCRIPCION,P_IVA,P_IEPS, POLITICA, UMEDIDA," & cboPrecio.Text & ", TIPO, MONEDA ", Conexion)
                 End If
+                Conexion.Close()
 
                 ' An unknown code clears the row, recalculates it and sends focus back to the code
                 ' cell.
@@ -1080,7 +1081,7 @@ Validacion_Existencia:
         Dim tbl As New DataTable
         Dim on2 As New clsConexiones.clsConexiones
         Dim cn2 As New SqlConnection
-        on2.Conexion(cn2)
+        If Not on2.Conexion(cn2) Then Exit Sub
 
         ' The sales linked to this invoice are matched by FACTURA as "serie-folio". Resetting
         ' STATUS to 'A' and FACTURADO to 0 makes them invoiceable again before the invoice itself
