@@ -66,7 +66,7 @@ Partial Public Class frmPOS2024
                         PromoPart(Q).Descripcion = Registro1("DESCRIPCION")
                         PromoPart(Q).Vigencia = Registro1("VIGENCIA")
                         PromoPart(Q).FechaI = Registro1("FECHAI")
-                        PromoPart(Q).FechaI = Registro1("FECHAF")
+                        PromoPart(Q).FechaF = Registro1("FECHAF")
                         PromoPart(Q).Cantidad = Registro1("CANTIDAD")
                         PromoPart(Q).PrecioOferta = Registro1("PRECIO_OFERTA")
                         PromoPart(Q).SeAplica = Registro1("SEAPLICA")
@@ -137,7 +137,7 @@ SgtePolitica:
                             PromoPrecio(Q).Clave = Registro1("CLAVE")
                             PromoPrecio(Q).Vigencia = Registro1("VIGENCIA")
                             PromoPrecio(Q).FechaI = Registro1("FECHAI")
-                            PromoPrecio(Q).FechaI = Registro1("FECHAF")
+                            PromoPrecio(Q).FechaF = Registro1("FECHAF")
                             PromoPrecio(Q).Cantidad = Registro1("CANTIDAD")
                             PromoPrecio(Q).ListaPrecios = Registro1("PRECIO")
                             'Recuperamos los Doctos Permitidos para estas politicas
@@ -178,7 +178,7 @@ SgtePolitica:
                                 PromoPrecio(Q).Clave = Registro1("CLAVE")
                                 PromoPrecio(Q).Vigencia = Registro1("VIGENCIA")
                                 PromoPrecio(Q).FechaI = Registro1("FECHAI")
-                                PromoPrecio(Q).FechaI = Registro1("FECHAF")
+                                PromoPrecio(Q).FechaF = Registro1("FECHAF")
                                 PromoPrecio(Q).Cantidad = Registro1("CANTIDAD")
                                 PromoPrecio(Q).ListaPrecios = Registro1("PRECIO")
                                 'Recuperamos los Doctos Permitidos para estas politicas
@@ -228,7 +228,7 @@ SgtePolitica:
                         PromoDescto(Q).Clave = Registro1("CLAVE")
                         PromoDescto(Q).Vigencia = Registro1("VIGENCIA")
                         PromoDescto(Q).FechaI = Registro1("FECHAI")
-                        PromoDescto(Q).FechaI = Registro1("FECHAF")
+                        PromoDescto(Q).FechaF = Registro1("FECHAF")
                         PromoDescto(Q).Cantidad = Registro1("CANTIDAD")
                         PromoDescto(Q).PDescto = Registro1("PORC_DESCTO")
                         'Recuperamos los Productos Permitidos para estas politicas
@@ -320,7 +320,7 @@ SgtePolitica:
                         PromoKitt(Q).Descripcion = Registro1("DESCRIPCION")
                         PromoKitt(Q).Vigencia = Registro1("VIGENCIA")
                         PromoKitt(Q).FechaI = Registro1("FECHAI")
-                        PromoKitt(Q).FechaI = Registro1("FECHAF")
+                        PromoKitt(Q).FechaF = Registro1("FECHAF")
                         PromoKitt(Q).PrecioOferta = Registro1("PRECIO_OFERTA")
                         'Recuperamos Todos los codigos para los cuales se aplica y su cantidad adecuada
                         j = 0
