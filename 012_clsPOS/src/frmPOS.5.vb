@@ -103,7 +103,7 @@ Partial Public Class frmPOS
           PromoPart(Registros).Descripcion = dr.Item("DESCRIPCION")
           PromoPart(Registros).Vigencia = dr.Item("VIGENCIA")
           PromoPart(Registros).FechaI = dr.Item("FECHAI")
-          PromoPart(Registros).FechaI = dr.Item("FECHAF")
+          PromoPart(Registros).FechaF = dr.Item("FECHAF")
           PromoPart(Registros).Cantidad = dr.Item("CANTIDAD")
           PromoPart(Registros).PrecioOferta = dr.Item("PRECIO_OFERTA")
           PromoPart(Registros).SeAplica = dr.Item("SEAPLICA")
@@ -162,7 +162,7 @@ Partial Public Class frmPOS
             PromoPrecio(Registros).Clave = dr.Item("CLAVE")
             PromoPrecio(Registros).Vigencia = dr.Item("VIGENCIA")
             PromoPrecio(Registros).FechaI = dr.Item("FECHAI")
-            PromoPrecio(Registros).FechaI = dr.Item("FECHAF")
+            PromoPrecio(Registros).FechaF = dr.Item("FECHAF")
             PromoPrecio(Registros).Cantidad = dr.Item("CANTIDAD")
             PromoPrecio(Registros).ListaPrecios = dr.Item("PRECIO")
             ContDoctos = 0
@@ -212,7 +212,7 @@ Partial Public Class frmPOS
                 PromoPrecio(Registros).Clave = dr.Item("CLAVE")
                 PromoPrecio(Registros).Vigencia = dr.Item("VIGENCIA")
                 PromoPrecio(Registros).FechaI = dr.Item("FECHAI")
-                PromoPrecio(Registros).FechaI = dr.Item("FECHAF")
+                PromoPrecio(Registros).FechaF = dr.Item("FECHAF")
                 PromoPrecio(Registros).Cantidad = dr.Item("CANTIDAD")
                 PromoPrecio(Registros).ListaPrecios = dr.Item("PRECIO")
                 ContDoctosP = 0
@@ -260,7 +260,7 @@ Partial Public Class frmPOS
           PromoDescto(Registros).Clave = dr.Item("CLAVE")
           PromoDescto(Registros).Vigencia = dr.Item("VIGENCIA")
           PromoDescto(Registros).FechaI = dr.Item("FECHAI")
-          PromoDescto(Registros).FechaI = dr.Item("FECHAF")
+          PromoDescto(Registros).FechaF = dr.Item("FECHAF")
           PromoDescto(Registros).Cantidad = dr.Item("CANTIDAD")
           PromoDescto(Registros).PDescto = dr.Item("PORC_DESCTO")
 
@@ -360,7 +360,7 @@ Partial Public Class frmPOS
           PromoKitt(Registros).Clave = dr.Item("CLAVE")
           PromoKitt(Registros).Vigencia = dr.Item("VIGENCIA")
           PromoKitt(Registros).FechaI = dr.Item("FECHAI")
-          PromoKitt(Registros).FechaI = dr.Item("FECHAF")
+          PromoKitt(Registros).FechaF = dr.Item("FECHAF")
           PromoKitt(Registros).PrecioOferta = dr.Item("PRECIO_OFERTA")
 
           j = 0
