@@ -206,6 +206,9 @@ SiguientePaso:
             Catch exRoll As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", exRoll.GetType())
                 Console.WriteLine("  Message: {0}", exRoll.Message)
+                cn.Close()
+                Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & ex.Message, "", True, False, True)
+                Exit Sub
             End Try
         End Try
 
