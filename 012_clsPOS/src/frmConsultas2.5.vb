@@ -290,8 +290,8 @@ Partial Public Class frmConsultas2
 
         Catch ex As Exception
 
-            ' If the rollback succeeds, the method leaves before the screen is switched to its
-            ' printed state. The user can then try again.
+            ' Whether or not the rollback succeeds, the method leaves before the screen is switched
+            ' to its printed state. The user can then try again.
             Try
                 myTrans.Rollback()
                 cnx.Close()
@@ -305,6 +305,9 @@ Partial Public Class frmConsultas2
             Catch ex2 As Exception
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
+                cnx.Close()
+                Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & ex.Message, "", True, False, True)
+                Exit Sub
             End Try
 
         End Try
