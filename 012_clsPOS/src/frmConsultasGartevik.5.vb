@@ -282,6 +282,9 @@ Partial Public Class frmConsultasGartevik
                 Catch ex2 As Exception
                     Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                     Console.WriteLine("  Message: {0}", ex2.Message)
+                    cnx.Close()
+                    modPOS.Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & ex.Message, "", True, False, True)
+                    Exit Sub
                 End Try
             End Try
             cnx.Close()
