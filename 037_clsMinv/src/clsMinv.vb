@@ -2721,6 +2721,8 @@ Public Class clsMinv
                     Mensaje.Mensaje("Error al registrar el movimiento." & vbCrLf & ex.Message, "", True, False, True)
                     Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                     Console.WriteLine("  Message: {0}", ex2.Message)
+                    cnl.Close()
+                    Return resultado
                 End Try
             End Try
 
@@ -2826,6 +2828,8 @@ Public Class clsMinv
                     Mensaje.Mensaje("Error al registrar el movimiento." & vbCrLf & ex.Message, "", True, False, True)
                     Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                     Console.WriteLine("  Message: {0}", ex2.Message)
+                    cnl.Close()
+                    Return resultado
                 End Try
             End Try
 
