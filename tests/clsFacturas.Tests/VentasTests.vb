@@ -179,6 +179,54 @@ Public Class VentasTests
         Assert.Equal(1, CInt(Base.Escalar("SELECT ACTUAL FROM SERIES WHERE SERIE='A'")))
     End Sub
 
+    ' 010.2: an invoice whose only line is priced 0 totals 0 and is refused, as one without lines.
+    <Fact>
+    Public Sub Factura_PartidaEnCero_NoSeGraba()
+        Ejecuta("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, P_IVA, P_IEPS, STATUS, EXISTENCIA, TIPO) VALUES ('MUE-00', 'MUESTRA', 'PZA', 0, 16, 0, 'A', 10, 'P')")
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Facturas
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmFacturas = Abierta(Of Global.clsFacturas.frmFacturas)()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        Dispara(f, "txtCliente_txtLostFocus")
+        Partida(f, 0, 1, "MUE-00")
+
+        Acepta(f)
+
+        Assert.Equal(0, CInt(Base.Escalar("SELECT COUNT(*) FROM FACTURAS_CAB")))
+        Assert.Equal(1, CInt(Base.Escalar("SELECT ACTUAL FROM SERIES WHERE SERIE='A'")))
+    End Sub
+
+    ' 010.2 view: a saved invoice opened by a user without permission 1403 cannot be printed.
+    <Fact>
+    Public Sub Factura_AbiertaSinPermisoDeImprimir_NoSeImprime()
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Facturas
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmFacturas = Abierta(Of Global.clsFacturas.frmFacturas)()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        Dispara(f, "txtCliente_txtLostFocus")
+        Partida(f, 0, 3, "TOR-01")
+        Acepta(f)
+        f.Close()
+        Dim Accesos As String = CStr(Base.Escalar("SELECT ACCESOS FROM USUARIOS WHERE LOGIN='ADMIN'"))
+        BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", String.Join(",", Accesos.Replace(" ", "").Split(","c).Where(Function(a) a <> "1403")))
+
+        Ventas.Editar = True
+        Ventas.Serie = "A"
+        Ventas.Folio = CStr(Base.Escalar("SELECT FOLIO FROM FACTURAS_CAB WHERE SERIE='A'"))
+        Try
+            Ventas.Mostrar()
+        Finally
+            Ventas.Editar = False
+            BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", Accesos)
+        End Try
+        Dim c As Global.clsFacturas.frmFacturas = Abierta(Of Global.clsFacturas.frmFacturas)()
+
+        Assert.Equal("TOR-01", CStr(Control(Of DataGridView)(c, "Grid")("CODIGO", 0).Value))
+        Assert.False(Control(Of Button)(c, "btnImprimir").Enabled)
+    End Sub
+
     <Fact>
     Public Sub Listado_Facturas_MuestraLasGrabadas()
         Ejecuta("INSERT INTO FACTURAS_CAB (DOCUMENTO, SERIE, FOLIO, CLIENTE, REFERENCIA, FECHA, STATUS, TOTAL) VALUES ('FAC', 'A', 7, '1', 'A-7', @Fecha, 'A', 116)", Date.Today)
@@ -493,6 +541,33 @@ Public Class VentasTests
         Next
         Assert.Equal("P", CStr(Grid("REF", 0).Value))
         Assert.Equal(7L, CLng(Grid("ID", 0).Value))
+    End Sub
+
+    ' 010.21 linking an order whose lines are all already linked: the query brings no line and the grid stays
+    ' as it is.
+    <Fact>
+    Public Sub Factura_EnlazaPedidoYaSurtido_ElGridQuedaIgual()
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Facturas
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmFacturas = Abierta(Of Global.clsFacturas.frmFacturas)()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        Dispara(f, "txtCliente_txtLostFocus")
+        Partida(f, 0, 3, "TOR-01")
+        Dim Grid As DataGridView = Control(Of DataGridView)(f, "Grid")
+        Dim Renglones As Integer = Grid.Rows.Count
+        Dim Lineas As New DataTable
+        For Each Columna In {"ID", "CANTIDAD", "PRECIO", "%DESCTO", "%IEPS", "%IVA"}
+            Lineas.Columns.Add(Columna, GetType(Double))
+        Next
+        For Each Columna In {"CODIGO", "DESCRIPCION", "UMED", "TIPO_PROCTO"}
+            Lineas.Columns.Add(Columna)
+        Next
+
+        Dispara(f, "LLenaGrid", Lineas, "P")
+
+        Assert.Equal(Renglones, Grid.Rows.Count)
+        Assert.Equal("TOR-01", CStr(Grid("CODIGO", 0).Value))
     End Sub
 
     ' Seed rows the forms ask for by key: 010.15 billing of delivery notes (FACT), 010.18 EDI viewer (FP) and
