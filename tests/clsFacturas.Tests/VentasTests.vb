@@ -570,6 +570,54 @@ Public Class VentasTests
         Assert.Equal("TOR-01", CStr(Grid("CODIGO", 0).Value))
     End Sub
 
+    ' 010.21 linking two delivery notes at once into an invoice: both bring their lines, and the customer and
+    ' the batch choices stay open, as for more than one reference.
+    <Fact>
+    Public Sub Factura_EnlazaDosRemisiones_NoQuedaAtadaAUna()
+        For Each Linea In {Tuple.Create(4.0, "TOR-01"), Tuple.Create(1.0, "MAR-02")}
+            Dim Ventas As New Global.clsFacturas.clsFacturas
+            Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Remisiones
+            Ventas.Mostrar()
+            Dim n As Global.clsFacturas.frmRemisiones = Abierta(Of Global.clsFacturas.frmRemisiones)()
+            Control(Of ClassLibrary1.UserControl1)(n, "txtCliente").Texto = "1"
+            Dispara(n, "txtCliente_txtLostFocus")
+            Partida(n, 0, Linea.Item1, Linea.Item2)
+            Acepta(n)
+            n.Close()
+        Next
+        Dim Facturas As New Global.clsFacturas.clsFacturas
+        Facturas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Facturas
+        Facturas.Mostrar()
+        Dim f As Global.clsFacturas.frmFacturas = Abierta(Of Global.clsFacturas.frmFacturas)()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        Dispara(f, "txtCliente_txtLostFocus")
+
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each Otra As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If TypeOf Otra Is Global.clsFacturas.frmReferencias Then
+                                               Dim Lista As DataGridView = Control(Of DataGridView)(Otra, "Grid")
+                                               If Lista.Rows.Count < 2 Then Continue For
+                                               For Each Renglon As DataGridViewRow In Lista.Rows
+                                                   Renglon.Cells("SEL").Value = True
+                                               Next
+                                               Control(Of Button)(Otra, "btnAceptar").PerformClick()
+                                           ElseIf Otra.Modal Then
+                                               Otra.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Dispara(f, "txtDoctoReferencia_btnClick")
+        End Using
+
+        Dim Codigos = Control(Of DataGridView)(f, "Grid").Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("CODIGO").Value)).ToList()
+        Assert.Contains("TOR-01", Codigos)
+        Assert.Contains("MAR-02", Codigos)
+        Assert.True(Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Enabled)
+        Assert.Equal("", Control(Of ClassLibrary1.UserControl1)(f, "txtDoctoReferencia").Texto)
+    End Sub
+
     ' Seed rows the forms ask for by key: 010.15 billing of delivery notes (FACT), 010.18 EDI viewer (FP) and
     ' 008.3 excess application (a charge concept requiring a previous document).
     <Fact>
