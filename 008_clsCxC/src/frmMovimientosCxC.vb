@@ -247,13 +247,9 @@ Public Class frmMovimientosCxC
             Exit Sub
         End If
 
-        ' The second tab applies payments to existing charges, so with either optCon or optSIN
-        ' from the first tab it reads concepts that require a reference.
-        If optCon.Checked Then
-            dtw = myConw.LeerSQL("SELECT DESCRIPCION, CARGO, ABONO, CAJON FROM CONCEPTOS_CXC WHERE CONCEPTO='" & Replace(Concepto, "'", "''") & "' AND REQUIERE_PREVIO=1", Cnxw)
-        ElseIf optSIN.Checked Then
-            dtw = myConw.LeerSQL("SELECT DESCRIPCION, CARGO, ABONO, CAJON FROM CONCEPTOS_CXC WHERE CONCEPTO='" & Replace(Concepto, "'", "''") & "' AND REQUIERE_PREVIO=1", Cnxw)
-        End If
+        ' The second tab applies payments to existing charges, so whatever the first tab's
+        ' optCon or optSIN, it reads concepts that require a reference.
+        dtw = myConw.LeerSQL("SELECT DESCRIPCION, CARGO, ABONO, CAJON FROM CONCEPTOS_CXC WHERE CONCEPTO='" & Replace(Concepto, "'", "''") & "' AND REQUIERE_PREVIO=1", Cnxw)
 
 
         Cnxw.Close()

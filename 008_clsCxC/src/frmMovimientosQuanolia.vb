@@ -245,13 +245,8 @@ Public Class frmMovimientosQuanolia
         If Not Con.Conexion(cnn) Then Exit Sub
 
 
-        If optCon.Checked Then
-            DtReturn = Con.LeerSQL("SELECT DESCRIPCION, CARGO, ABONO, CAJON FROM CONCEPTOS_CXC " & _
-             "WHERE CONCEPTO='" & Replace(Concepto, "'", "''") & "' AND REQUIERE_PREVIO=1", cnn)
-        ElseIf optSIN.Checked Then
-            DtReturn = Con.LeerSQL("SELECT DESCRIPCION, CARGO, ABONO, CAJON FROM CONCEPTOS_CXC " & _
-             "WHERE CONCEPTO='" & Replace(Concepto, "'", "''") & "' AND REQUIERE_PREVIO=1", cnn)
-        End If
+        DtReturn = Con.LeerSQL("SELECT DESCRIPCION, CARGO, ABONO, CAJON FROM CONCEPTOS_CXC " & _
+         "WHERE CONCEPTO='" & Replace(Concepto, "'", "''") & "' AND REQUIERE_PREVIO=1", cnn)
 
 
         cnn.Close()
