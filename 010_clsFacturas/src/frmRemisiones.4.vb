@@ -100,8 +100,8 @@ Partial Public Class frmRemisiones
         Next
 
         Dim Total As Double = 0
-        Dim PIEPS As Integer
-        Dim PIVA As Integer
+        Dim PIEPS As Double
+        Dim PIVA As Double
         Dim Totl As Double
         Dim Contador As Integer
         Dim Encontrados As Integer
@@ -226,8 +226,7 @@ Calcula:
                         If PromoKitt(X).HayPromocion Then
                             For J As Integer = 1 To UBound(PromoKitt(X).Contenido)
                                 If CodigoPromo = PromoKitt(X).Contenido(J).Codigo Then
-                                    ' PIVA and PIEPS are Integers here, so fractional tax rates
-                                    ' are rounded before the discount row is built.
+                                    ' The tax rates keep their decimals.
                                     PIVA = Grid(Grid.Columns("%IVA").Index, N).Value
                                     PIEPS = Grid(Grid.Columns("%IEPS").Index, N).Value
 
