@@ -530,9 +530,10 @@ Public Class frmFactGlobalBridaza
                 End If
             Next
             Dim SubTotal As Double = T0 + T16
+            ' A ticket with no rows at rate 0 or 16 has no share to split, so its bonus is skipped.
+            If SubTotal = 0 Then Continue For
             ' Splits the bonus amount in proportion to each rate's share of the ticket total.
-            ' Example: T0 300, T16 700, Importe 50 gives 15 and 35. If both totals are 0, the
-            ' Double division yields NaN, which carries into the sums.
+            ' Example: T0 300, T16 700, Importe 50 gives 15 and 35.
             Dim Porc0 As Double = (T0 * 100) / SubTotal
             Dim Porc16 As Double = (T16 * 100) / SubTotal
 
