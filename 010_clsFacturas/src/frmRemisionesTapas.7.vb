@@ -487,6 +487,7 @@ Partial Public Class frmRemisionesTapas
                 Exit Sub
             End If
             Dim DT As New DataTable
+            Try
             ' The grid's Tag keeps the source document type, "C" or "P", alongside strTipo.
             Grid.Tag = R.TD
             If R.TD = "C" Then
@@ -496,10 +497,10 @@ Partial Public Class frmRemisionesTapas
                 ' are filtered out by the WHERE clause.
                 DT = C.LeerSQL("SELECT dbo.COTIZACIONES_PART.NUM_PARTIDA, dbo.INVENTARIO.UMEDIDA AS [UMED], dbo.COTIZACIONES_PART.CANTIDAD - dbo.COTIZACIONES_PART.ENLAZADOS AS [CANTIDAD], dbo.COTIZACIONES_PART.CODIGO, dbo.INVENTARIO.DESCRIPCION,   dbo.COTIZACIONES_PART.PRECIO_LISTA AS [PRECIO], dbo.COTIZACIONES_PART.DESCUENTO_PORC AS [%DESCTO], dbo.COTIZACIONES_PART.PRECIO_CON_DESC AS [PREC_DESC],  dbo.COTIZACIONES_PART.IVA_PORC AS [%IVA], dbo.COTIZACIONES_PART.IEPS_PORC AS [%IEPS],   dbo.COTIZACIONES_PART.SUBTOTAL_ANTES_DESC AS [SUBTOTAL], dbo.COTIZACIONES_PART.DESCUENTO AS [DESCUENTO], dbo.COTIZACIONES_PART.SUBTOTAL_DESP_DESC AS [SUB_DESC]  , dbo.COTIZACIONES_PART.IVA, dbo.COTIZACIONES_PART.IEPS,   dbo.COTIZACIONES_PART.TOTAL,  dbo.COTIZACIONES_PART.ID as [ID], dbo.COTIZACIONES_PART.ENLAZADOS, dbo.COTIZACIONES_PART.TIPO_PROCTO,  dbo.COTIZACIONES_CAB.TXTLIBRE1 FROM  dbo.COTIZACIONES_CAB INNER JOIN  dbo.COTIZACIONES_PART ON dbo.COTIZACIONES_CAB.ID = dbo.COTIZACIONES_PART.IDDOCTO INNER JOIN  dbo.INVENTARIO ON dbo.COTIZACIONES_PART.CODIGO = dbo.INVENTARIO.CODIGO  WHERE dbo.COTIZACIONES_CAB.ID IN(" & TD & ")  AND dbo.COTIZACIONES_PART.ENLAZADOS<dbo.COTIZACIONES_PART.CANTIDAD", cnn)
 
-                ' The customer name is read from the first returned row, so this branch needs at
-                ' least one pending line. Only quotations replace the name, because the orders
+                ' The customer name is read from the first returned row, when there is one. Only
+                ' quotations replace the name, because the orders
                 ' query does not select TXTLIBRE1.
-                txtNombreCliente.Texto = DT(0)("TXTLIBRE1")
+                If DT.Rows.Count > 0 Then txtNombreCliente.Texto = DT(0)("TXTLIBRE1")
             ElseIf R.TD = "P" Then
                 strTipo = "P"
                 DT = C.LeerSQL("SELECT dbo.PEDIDOS_PART.NUM_PARTIDA, dbo.INVENTARIO.UMEDIDA AS [UMED], dbo.PEDIDOS_PART.CANTIDAD - dbo.PEDIDOS_PART.ENLAZADOS AS [CANTIDAD], dbo.PEDIDOS_PART.CODIGO, dbo.INVENTARIO.DESCRIPCION,   dbo.PEDIDOS_PART.PRECIO_LISTA AS [PRECIO], dbo.PEDIDOS_PART.DESCUENTO_PORC AS [%DESCTO], dbo.PEDIDOS_PART.PRECIO_CON_DESC AS [PREC_DESC],  dbo.PEDIDOS_PART.IVA_PORC AS [%IVA], dbo.PEDIDOS_PART.IEPS_PORC AS [%IEPS],   dbo.PEDIDOS_PART.SUBTOTAL_ANTES_DESC AS [SUBTOTAL], dbo.PEDIDOS_PART.DESCUENTO AS [DESCUENTO], dbo.PEDIDOS_PART.SUBTOTAL_DESP_DESC AS [SUB_DESC]  , dbo.PEDIDOS_PART.IVA, dbo.PEDIDOS_PART.IEPS,   dbo.PEDIDOS_PART.TOTAL,  dbo.PEDIDOS_PART.ID as [ID], dbo.PEDIDOS_PART.ENLAZADOS, dbo.PEDIDOS_PART.TIPO_PROCTO  FROM   dbo.PEDIDOS_CAB INNER JOIN  dbo.PEDIDOS_PART ON dbo.PEDIDOS_CAB.ID = dbo.PEDIDOS_PART.IDDOCTO INNER JOIN  dbo.INVENTARIO ON dbo.PEDIDOS_PART.CODIGO = dbo.INVENTARIO.CODIGO  WHERE dbo.PEDIDOS_CAB.ID IN (" & TD & ")  AND dbo.PEDIDOS_PART.ENLAZADOS<dbo.PEDIDOS_PART.CANTIDAD", cnn)
@@ -509,7 +510,9 @@ Partial Public Class frmRemisionesTapas
             LLenaGrid(DT, R.TD)
 
             R = Nothing
-            cnn.Close()
+            Finally
+                cnn.Close()
+            End Try
         End If
     End Sub
 
