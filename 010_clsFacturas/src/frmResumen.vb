@@ -282,6 +282,7 @@ Public Class frmResumen
         Dim Conn As New SqlConnection
         Dim ClsAcc As New clsConexiones.clsConexiones
 
+        Try
         ClsAcc.Conexion(Conn)
 
         Dim dts As New DataTable
@@ -328,7 +329,9 @@ Public Class frmResumen
             Partidas = dts(0)(0)
         End If
 
-        Conn.Close()
+        Finally
+            Conn.Close()
+        End Try
 
         ' Example: Subtotal 1000 and Costo 750 give MargenUtil 250 and PUtil 0.25, stored as
         ' 25.00.
