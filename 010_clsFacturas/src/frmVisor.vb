@@ -23,11 +23,12 @@ Public Class frmVisor
     End Structure
     ''' <summary>
     ''' Each file is invoiced in its own transaction. A file rolled back for lack of stock is
-    ''' skipped silently, and the success message still shows at the end.
+    ''' skipped with a message, and the success message still shows at the end.
     ''' </summary>
     Private Sub btnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
         Pbar.Value = 0
-        ' Needs at least one file in the list, since ProgressBar does not accept a Maximum of -1.
+        ' Nothing to do with an empty list, since ProgressBar does not accept a Maximum of -1.
+        If ListBox1.Items.Count = 0 Then Exit Sub
         Pbar.Maximum = ListBox1.Items.Count - 1
         For i = 0 To ListBox1.Items.Count - 1
             Dim ArchivoEDI As String = CStr(ListBox1.Items(i))
@@ -267,7 +268,7 @@ Public Class frmVisor
         Grid(Grid.Columns("ESTADO").Index, Renglon).Value = Direccion.Estado
         Grid(Grid.Columns("CP").Index, Renglon).Value = Direccion.CP
         Grid(Grid.Columns("PROVEEDOR").Index, Renglon).Value = Proveedor.Nombre
-        Grid(Grid.Columns("CLAVE").Index, Renglon).Value = Proveedor.Clave
+        Grid(Grid.Columns("PROVEEDOR").Index + 1, Renglon).Value = Proveedor.Clave
         Grid(Grid.Columns("CODIGO").Index, Renglon).Value = DameValor("CODIGO", ":")
         Grid(Grid.Columns("DESCRIPCION").Index, Renglon).Value = DameValor("DESCRIPCION", "'")
         ' This cell gets the ship-to key, not DameValor("CODIGOCLIENTE"). CreaFactura reads the
@@ -292,12 +293,15 @@ Public Class frmVisor
         Dim cnx As New clsConexiones.clsConexiones
         Dim cnn As New SqlClient.SqlConnection
         If cnx.Conexion(cnn) = False Then
+            Cursor = Cursors.Default
+            Mensaje.Mensaje("No se pudo conectar a la base de datos.", "No se creó la factura.", True, False, True)
             Exit Sub
         End If
         Dim Trans As SqlClient.SqlTransaction
         ' The folio increment, the document, the stock movement and the CxC charge all share this
         ' transaction. Nothing is kept unless the Commit below is reached.
         Trans = cnn.BeginTransaction("COMPRA")
+        Try
 
         Dim CONCEPTO As String = "FACT"
         Dim Clave As String = ""
@@ -324,12 +328,13 @@ Public Class frmVisor
             Inv.UltimoCosto = False
             Inv.AddPartida("F", Codigo, Cantidad, 0, Precio, txtFecha.Fecha, CodigoCliente, "", txtUsuario.Texto, "", CONCEPTO, txtFolio.Texto, False, True, "MATRIZ", "", False, "I", 0)
             If gloPermitirNegativos = False Then
-                ' When stock is short, this file's whole transaction is undone with no message,
+                ' When stock is short, this file's whole transaction is undone with a message,
                 ' and the loop moves on to the next file.
                 If Inv.ValidaInventarioAtomica(cnn, Trans) = False Then
                     Trans.Rollback()
                     cnn.Close()
                     Cursor = Cursors.Default
+                    Mensaje.Mensaje("Inventario insuficiente. No se creó la factura del pedido " & txtPedido.Texto, "", True, False, True)
                     Exit Sub
                 End If
             End If
@@ -389,9 +394,8 @@ Public Class frmVisor
         MyNewRow("VENDEDOR") = ""
         MyNewRow("OBSERVACIONES") = txtPedido.Texto
         MyNewRow("FORMA_PAGO") = FORMA_PAGO
-        ' FORMA_PAGO is fixed to CONTADO, so this overrides the False set above. SALDADO ends True
-        ' while SALDO still holds the full amount.
-        If FORMA_PAGO = "CONTADO" Then
+        ' A cash invoice is marked settled only when it posts no CxC charge.
+        If FORMA_PAGO = "CONTADO" And Not AFECTA_CXC Then
             MyNewRow("SALDADO") = True
         End If
         MyNewRow("LISTA_PRECIOS") = 1
@@ -454,6 +458,15 @@ Public Class frmVisor
         cnn.Close()
 
         Cursor = Cursors.Default
+        Catch
+            Try
+                Trans.Rollback()
+            Catch
+            End Try
+            cnn.Close()
+            Cursor = Cursors.Default
+            Throw
+        End Try
     End Sub
     Private Function CreaCargo(ByVal cnl As SqlClient.SqlConnection, ByVal Trans As SqlClient.SqlTransaction, ByVal Cliente As String, ByVal Total As Double, Optional ByVal Observacion As String = "") As String
         Dim Concepto As String = ""
@@ -493,7 +506,8 @@ Public Class frmVisor
         ExportaExcel()
     End Sub
     Private Sub ExportaExcel()
-        ' Any error, including Excel being unavailable, is swallowed and nothing is shown.
+        ' Any error, including Excel being unavailable, closes Excel and is shown to the user.
+        Dim oExcel As Excel.Application = Nothing
         Try
             Dim numRows As Integer = Grid.Rows.Count - 1
             Dim table As New DataSet
@@ -512,7 +526,6 @@ Public Class frmVisor
 
                 table.Tables(0).Rows.Add(row)
             Next
-            Dim oExcel As Excel.Application
             Dim oBook As Excel.Workbook
             Dim oSheet As Excel.Worksheet
 
@@ -553,13 +566,15 @@ Public Class frmVisor
             'Makes Excel visible to the user.
             oExcel.Visible = True
         Catch ex As Exception
-
+            If oExcel IsNot Nothing Then oExcel.Quit()
+            Mensaje.Mensaje("No se pudo exportar a Excel.", ex.Message, True, False, True)
         End Try
     End Sub
 
     Private Sub btnCargar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCargar.Click
-        ' Also searches subfolders. The list is not cleared first, so loading twice lists each
-        ' file twice and Aceptar would invoice it twice.
+        ' Also searches subfolders. The list is cleared first, so loading twice lists each
+        ' file only once.
+        ListBox1.Items.Clear()
         For Each foundFile As String In My.Computer.FileSystem.GetFiles( _
     txtRutaXML.Texto, Microsoft.VisualBasic.FileIO.SearchOption.SearchAllSubDirectories, "*.edi")
             ListBox1.Items.Add(foundFile)
