@@ -94,8 +94,9 @@ Public Class frmVistas
                 ' INFORMATION_SCHEMA.TABLES also returns base tables, which are skipped here.
                 If oDataRow("TABLE_TYPE") = "VIEW" Then
                     ' The code may appear anywhere in the view name. InStr returns its 1-based
-                    ' position or 0, and any nonzero value counts as True.
-                    If InStr(oDataRow("TABLE_NAME"), TipoDoc) Then
+                    ' position or 0. Return views also contain "FACT", so they are kept out of
+                    ' the invoice list.
+                    If InStr(oDataRow("TABLE_NAME"), TipoDoc) <> 0 AndAlso Not (TipoDoc = "FACT" AndAlso InStr(oDataRow("TABLE_NAME"), "DEVFACT") <> 0) Then
                         Elementos(0) = oDataRow("TABLE_NAME")
                         Dim Imgen As Integer = 0
                         ' Image 1 of ImageList1 is the push pin that marks the default view.
