@@ -106,9 +106,9 @@ Module modFacturas
         If Mes.Length = 1 Then
             Mes = "0" + Mes
         End If
-        ' The dd/mm/yy text is converted back to Date using the current culture's date order. The
-        ' two-digit year is expanded by that culture's rules.
-        DameFecha = Dia & "/" & Mes & "/" & Ano
+        ' The Date is built from the day, the month and the full year, so the culture's date order
+        ' plays no part.
+        DameFecha = New Date(FechaConsulta.Year, CInt(Mes), CInt(Dia))
     End Function
 
     Public Function IncrementaFecha(ByVal Fecha As Date, ByVal Incremento As Double) As Date
@@ -243,7 +243,7 @@ Module modFacturas
                     Parametros.Add(New SqlClient.SqlParameter("@p" & Col, Fila(Col).ToString()))
                 ElseIf Ingresos.Columns(Col).DataType = System.Type.GetType("System.DateTime") Then
                     If Ingresos.Columns(Col).ColumnName = "FECHA" Then
-                        DatoCol = Fila(Col)
+                        DatoCol = CDate(Fila(Col)).ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)
                         ' Text longer than 10 characters is sent as it stands. Shorter text is
                         ' read as dd/mm/yyyy and reordered to yyyymmdd, taking characters 7-10,
                         ' then 4-5, then 1-2.
