@@ -83,6 +83,7 @@ Public Class frmActualizaInve
 
 
         If Not oCnn.Conexion(cnn) Then
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
         oTbl = New clsCrearTablas.clsCrearTablas
@@ -144,7 +145,7 @@ Public Class frmActualizaInve
                         End If
                     End If
 
-                    dtrNuevo(Campo) = ValorGrid
+                    If ValorGrid <> "" OrElse dtbTabla.Columns(Campo).DataType Is GetType(String) Then dtrNuevo(Campo) = ValorGrid
                 Next
 
                 ' Grabar receives a table holding only the new row.
@@ -194,7 +195,11 @@ Public Class frmActualizaInve
 
                         ' CODIGO is the key passed to Modificar, so it is left unchanged.
                         If Not Campo = "CODIGO" Then
-                            dtbClientes(0)(Campo) = ValorGrid
+                            If ValorGrid = "" AndAlso dtbClientes.Columns(Campo).DataType IsNot GetType(String) Then
+                                dtbClientes(0)(Campo) = DBNull.Value
+                            Else
+                                dtbClientes(0)(Campo) = ValorGrid
+                            End If
                         End If
 
                     Next    'For para los valores del Grid
