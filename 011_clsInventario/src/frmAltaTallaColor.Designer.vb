@@ -151,7 +151,7 @@ Partial Class frmAltaTallaColor
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.CancelButton = Me.btnAceptar
+        Me.CancelButton = Me.btnCerrar
         Me.ClientSize = New System.Drawing.Size(284, 185)
         Me.ControlBox = False
         Me.Controls.Add(Me.Panel1)
