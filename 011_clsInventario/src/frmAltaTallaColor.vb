@@ -64,7 +64,7 @@ Public Class frmAltaTallaColor
         End Try
 
         cnn.Close()
-        btnAceptar.Enabled = False
+        btnAceptar.Enabled = Not Ok
     End Sub
 
 End Class
