@@ -75,9 +75,14 @@ Public Class frmArmadoKitts
             Exit Sub
         End If
 
+        Dim valorCantidad As Double
+        If Not Double.TryParse(txtCantidad1.Texto, valorCantidad) Then
+            Exit Sub
+        End If
+
         Codigo = txtCodigoAlt1.Texto
         Descripcion = txtDescripcion1.Texto
-        Cantidad = txtCantidad1.Texto
+        Cantidad = valorCantidad
 
         Ok = True
 
