@@ -22,6 +22,7 @@ Public Class frmCaducidad
         Dim oConexion As New clsConexiones.clsConexiones
         Dim Cnn As New SqlConnection
         oConexion.Conexion(Cnn)
+        Try
         Dim Aux As String = ""
         If chkExist.Checked = True Then
             Aux = " AND EXISTENCIA<>0 "
@@ -50,7 +51,9 @@ Public Class frmCaducidad
         Next
 
 
-        Cnn.Close()
+        Finally
+            Cnn.Close()
+        End Try
 
 
     End Sub
