@@ -62,6 +62,7 @@ Public Class frmCatalogoTallaColor
                 ' grid.
                 If Frm.Ok Then Llenado()
 
+                Frm.Dispose()
                 Frm = Nothing
         End Select
     End Sub
