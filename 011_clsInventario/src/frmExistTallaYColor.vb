@@ -194,12 +194,13 @@ Public Class frmExistTallaYColor
     ID = Codigo & "/" & gridCuantas.Item(gridCuantas.Columns("TALLA").Index, Renglon).Value & gridCuantas.Item(gridCuantas.Columns("COLOR").Index, Renglon).Value
 
 
-    e.Graphics.DrawImage(pbCodigos.Image, 200, 20)
-    e.Graphics.DrawString(ID, fnt, Brushes.Black, 400, 20)
-    e.Graphics.DrawString(Descripcion, fntD, Brushes.Black, 400, 40)
-    e.Graphics.DrawString(strPrecio, fntP, Brushes.Black, 400, 80)
-
-    Cuantas -= 1
+    If Cuantas > 0 Then
+      e.Graphics.DrawImage(pbCodigos.Image, 200, 20)
+      e.Graphics.DrawString(ID, fnt, Brushes.Black, 400, 20)
+      e.Graphics.DrawString(Descripcion, fntD, Brushes.Black, 400, 40)
+      e.Graphics.DrawString(strPrecio, fntP, Brushes.Black, 400, 80)
+      Cuantas -= 1
+    End If
     If Cuantas > 0 Then
       e.Graphics.DrawImage(pbCodigos.Image, 200, 170)
       e.Graphics.DrawString(ID, fnt, Brushes.Black, 400, 170)
@@ -213,11 +214,13 @@ Public Class frmExistTallaYColor
         ID = Codigo & "/" & gridCuantas.Item(gridCuantas.Columns("TALLA").Index, Renglon).Value & gridCuantas.Item(gridCuantas.Columns("COLOR").Index, Renglon).Value
         Cuantas = gridCuantas.Item(gridCuantas.Columns("EXISTENCIA").Index, Renglon).Value
         CreaBarraCodigos()
-        e.Graphics.DrawImage(pbCodigos.Image, 200, 170)
-        e.Graphics.DrawString(ID, fnt, Brushes.Black, 400, 170)
-        e.Graphics.DrawString(Descripcion, fntD, Brushes.Black, 400, 190)
-        e.Graphics.DrawString(strPrecio, fntP, Brushes.Black, 400, 230)
-        Cuantas -= 1
+        If Cuantas > 0 Then
+          e.Graphics.DrawImage(pbCodigos.Image, 200, 170)
+          e.Graphics.DrawString(ID, fnt, Brushes.Black, 400, 170)
+          e.Graphics.DrawString(Descripcion, fntD, Brushes.Black, 400, 190)
+          e.Graphics.DrawString(strPrecio, fntP, Brushes.Black, 400, 230)
+          Cuantas -= 1
+        End If
       End If
     End If
 
@@ -233,11 +236,13 @@ Public Class frmExistTallaYColor
         ID = Codigo & "/" & gridCuantas.Item(gridCuantas.Columns("TALLA").Index, Renglon).Value & gridCuantas.Item(gridCuantas.Columns("COLOR").Index, Renglon).Value
         Cuantas = gridCuantas.Item(gridCuantas.Columns("EXISTENCIA").Index, Renglon).Value
         CreaBarraCodigos()
-        e.Graphics.DrawImage(pbCodigos.Image, 200, 320)
-        e.Graphics.DrawString(ID, fnt, Brushes.Black, 400, 320)
-        e.Graphics.DrawString(Descripcion, fntD, Brushes.Black, 400, 340)
-        e.Graphics.DrawString(strPrecio, fntP, Brushes.Black, 400, 380)
-        Cuantas -= 1
+        If Cuantas > 0 Then
+          e.Graphics.DrawImage(pbCodigos.Image, 200, 320)
+          e.Graphics.DrawString(ID, fnt, Brushes.Black, 400, 320)
+          e.Graphics.DrawString(Descripcion, fntD, Brushes.Black, 400, 340)
+          e.Graphics.DrawString(strPrecio, fntP, Brushes.Black, 400, 380)
+          Cuantas -= 1
+        End If
       End If
     End If
 
@@ -253,11 +258,13 @@ Public Class frmExistTallaYColor
         ID = Codigo & "/" & gridCuantas.Item(gridCuantas.Columns("TALLA").Index, Renglon).Value & gridCuantas.Item(gridCuantas.Columns("COLOR").Index, Renglon).Value
         Cuantas = gridCuantas.Item(gridCuantas.Columns("EXISTENCIA").Index, Renglon).Value
         CreaBarraCodigos()
-        e.Graphics.DrawImage(pbCodigos.Image, 200, 470)
-        e.Graphics.DrawString(ID, fnt, Brushes.Black, 400, 470)
-        e.Graphics.DrawString(Descripcion, fntD, Brushes.Black, 400, 490)
-        e.Graphics.DrawString(strPrecio, fntP, Brushes.Black, 400, 530)
-        Cuantas -= 1
+        If Cuantas > 0 Then
+          e.Graphics.DrawImage(pbCodigos.Image, 200, 470)
+          e.Graphics.DrawString(ID, fnt, Brushes.Black, 400, 470)
+          e.Graphics.DrawString(Descripcion, fntD, Brushes.Black, 400, 490)
+          e.Graphics.DrawString(strPrecio, fntP, Brushes.Black, 400, 530)
+          Cuantas -= 1
+        End If
       End If
     End If
 
@@ -265,7 +272,7 @@ Public Class frmExistTallaYColor
     ' label.
     If Cuantas > 0 Then
       e.HasMorePages = True
-    ElseIf Cuantas = 0 Then
+    ElseIf Cuantas <= 0 Then
       ' The next row is loaded here without building its barcode, because the next page calls
       ' CreaBarraCodigos at its start from the new ID.
       If Renglon < gridCuantas.Rows.Count - 1 Then
@@ -275,6 +282,11 @@ Public Class frmExistTallaYColor
         e.HasMorePages = True
       End If
     End If
+
+    fntP.Dispose()
+    fnt.Dispose()
+    fntD.Dispose()
+    fntPeque.Dispose()
 
   End Sub
 
@@ -329,6 +341,11 @@ Public Class frmExistTallaYColor
     pattern(43) = "010010100"
 
 
+    If pbCodigos.Image IsNot Nothing Then
+      Dim imgAnterior As Image = pbCodigos.Image
+      pbCodigos.Image = Nothing
+      imgAnterior.Dispose()
+    End If
     pbCodigos.Image = Nothing
     ' Drawing starts 20 pixels in to leave a margin.
     Dim bar_code_w As Integer = 20
@@ -339,7 +356,7 @@ Public Class frmExistTallaYColor
     Dim n As Long
     Dim total As Long = 0
     ' This pass checks every character before anything is drawn. Any character outside the table
-    ' leaves pbCodigos.Image as Nothing and returns.
+    ' leaves pbCodigos.Image as a blank image and returns.
     For i As Integer = 1 To Len(str)
       chr = Mid$(str, i, 1)
       Select Case chr
@@ -363,7 +380,8 @@ Public Class frmExistTallaYColor
         Case "%"
           n = 42
         Case Else
-          pbCodigos.Image = Nothing
+          gr_code.Dispose()
+          pbCodigos.Image = bmp
           Return
       End Select
       total += n
@@ -418,6 +436,8 @@ Public Class frmExistTallaYColor
       bar_code_w = bar_code_w + 1 + 1
 
     Next i
+    myPen.Dispose()
+    gr_code.Dispose()
     pbCodigos.Image = bmp
   End Sub
 
