@@ -60,7 +60,8 @@ Public Class frmExtras
         End If
         Codigo = txtCodigoAlt1.Texto
         Descripcion = txtDescripcion1.Texto
-        ' Non-numeric quantity text fails the implicit conversion to Double and throws.
+        ' Non-numeric quantity text would fail the conversion to Double, so it is not accepted.
+        If Not IsNumeric(txtCantidad1.Texto) Then Exit Sub
         Cantidad = txtCantidad1.Texto
         Ok = True
         Me.Close()
