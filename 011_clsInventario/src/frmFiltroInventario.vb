@@ -75,6 +75,7 @@ Public Class frmFiltroInventario
             ' Fill names the first table "Table" by default, so it is renamed here.
             misDatos.Tables(0).TableName = "INVENTARIO"
 
+            Conex.Close()
             Conex = Nothing
             Me.Close()
         End If
@@ -105,11 +106,11 @@ Public Class frmFiltroInventario
         miTabla = ClsConex.LeerSQL(sqlCad, Conex)
         ' The range is filled with the lowest and highest codes, so leaving it unchanged covers
         ' every item.
-        txtCodInicial.Texto = CStr(miTabla.Rows(0).Item(0))
+        txtCodInicial.Texto = miTabla.Rows(0).Item(0).ToString()
 
         sqlCad = "Select MAX(CODIGO) from INVENTARIO"
         miTabla = ClsConex.LeerSQL(sqlCad, Conex)
-        txtCodFinal.Texto = CStr(miTabla.Rows(0).Item(0))
+        txtCodFinal.Texto = miTabla.Rows(0).Item(0).ToString()
 
         Conex.Close()
 
