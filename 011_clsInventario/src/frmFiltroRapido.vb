@@ -31,7 +31,10 @@ Public Class frmFiltroRapido
         Dim conBase As New SqlClient.SqlConnection
         Dim Base As New clsConexiones.clsConexiones
 
-        If Not Base.Conexion(conBase) Then Exit Sub
+        If Not Base.Conexion(conBase) Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         Base = Nothing
 
@@ -75,6 +78,10 @@ Public Class frmFiltroRapido
         Dim adp As New SqlClient.SqlDataAdapter(cmd)
         Dim tbl As New DataTable
         adp.Fill(tbl)
+        adp.Dispose()
+        cmd.Dispose()
+        conBase.Close()
+        conBase.Dispose()
 
 
         ' The table must be assigned before RefrescaGrid, which shows the new results.
