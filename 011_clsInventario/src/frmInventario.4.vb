@@ -183,7 +183,7 @@ sigue:
 
                 If Not Rs("VENTAS_DIARIAS") Is DBNull.Value Then txtVtasDiarias.Valor = Rs("VENTAS_DIARIAS")
                 'para calcular los dias de stock
-                txtDiasStock.Valor = Math.Round(txtExistencia.Valor / txtVtasDiarias.Valor, 1)
+                If txtVtasDiarias.Valor <> 0 Then txtDiasStock.Valor = Math.Round(txtExistencia.Valor / txtVtasDiarias.Valor, 1)
 
                 ' Only "A" selects the first status entry. Every other value selects the second.
                 If Rs("STATUS") = "A" Then
@@ -296,7 +296,9 @@ sigue:
                         Using mstream As New MemoryStream(MyImage, 0, MyImage.Length)
                             'escribe la imagen en el Stream
                             mstream.Write(MyImage, 0, MyImage.Length)
-                            Img = Image.FromStream(mstream, True)
+                            Using tmpImg As Image = Image.FromStream(mstream, True)
+                                Img = New Bitmap(tmpImg)
+                            End Using
                         End Using
 
                         'carga la imagen en el control imagen
@@ -535,6 +537,8 @@ sigue:
                     cboLinea.SelectedIndex = 0
                 End If
             End While
+
+            BuscaEnCombo(cboLinea, sSelect)
 
             drd.Close()
 
