@@ -49,11 +49,12 @@ Partial Public Class frmInventario
         Cmd.Parameters.Add("@FechaF", SqlDbType.Date)
         Cmd.Parameters("@FechaF").Value = FechaF
 
-        da.Fill(dt)
-
         Dim dtx As New DataTable
         Dim Ext As Double
         Dim NumeroReg As Long
+
+        Try
+        da.Fill(dt)
 
         ' The start date is written as yyyyMMdd text and compared with FECHA < in MINV. Movements
         ' on the start date count in the listed range, which BETWEEN makes inclusive, and not in
@@ -72,12 +73,13 @@ Partial Public Class frmInventario
         Else
             Ext = 0
         End If
-        Conn.Close()
+        Finally
+            Conn.Close()
+        End Try
 
         Dim Codi As Int32
-        ' EXIST is added without a type, so it holds text, and each read in the loop below
-        ' converts it back to Double.
-        dt.Columns.Add("EXIST")
+        ' EXIST is added as a Double column, so the numeric formats set on it below apply.
+        dt.Columns.Add("EXIST", GetType(Double))
 
         'Mostrar las salidas si existe movimientos
         If NumeroReg > 0 Then
@@ -241,17 +243,17 @@ Partial Public Class frmInventario
         Dim da As New SqlClient.SqlDataAdapter(Cmd)
         Dim dt As New DataTable
 
-        da.Fill(dt)
-
         Dim dtx As New DataTable
 
         Dim ExistenciasActuales As Double
+        Dim NumeroReg As Long
+
+        Try
+        da.Fill(dt)
         Dim Fecha As String = Format(txtFechaI.Fecha, "yyyyMMdd")
 
         ''lee existencias 
         dtx = cnk.LeerSQL("SELECT SUM(CANTIDAD), COUNT(ID) FROM MINV WHERE CODIGO ='" & Replace(Codigo, "'", "''") & "' AND FECHA<'" & Fecha & "'", Conn)
-
-        Dim NumeroReg As Long
 
         If dtx(0).Item(0) Is System.DBNull.Value = False Then
             ExistenciasActuales = dtx(0).Item(0)
@@ -259,7 +261,9 @@ Partial Public Class frmInventario
         Else
             ExistenciasActuales = 0
         End If
-        Conn.Close()
+        Finally
+            Conn.Close()
+        End Try
 
         Dim Cont As Int32 = 0
         For Each row As DataRow In dt.Rows
