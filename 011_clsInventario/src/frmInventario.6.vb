@@ -34,7 +34,7 @@ Partial Public Class frmInventario
         Dim aVector()            As String
         Dim i                    As Integer
 
-        If Len(txtCodigo.Texto) = 0 Then
+        If Len(Trim(txtCodigo.Texto)) = 0 Then
             MsgBox("Debes especificar el código del producto.", MsgBoxStyle.Information)
             ErrorProvider1.SetError(txtCodigo, "Debes el código del Producto.")
             txtCodigo.Focus()
@@ -121,7 +121,7 @@ Partial Public Class frmInventario
 
             vTablaVariantes = New DataTable
 
-            vTablaVariantes = vConn.LeerSQL("SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO LIKE '" & Replace(txtCodigo.Texto, "'", "''") & "-%'", vCdn)
+            vTablaVariantes = vConn.LeerSQL("SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO LIKE '" & Replace(Replace(Replace(Replace(txtCodigo.Texto, "[", "[[]"), "%", "[%]"), "_", "[_]"), "'", "''") & "-%'", vCdn)
 
             If vTablaVariantes.Rows.Count > 0 Then
                 ' The connection is closed before the message because Exit Sub follows and nothing
@@ -281,6 +281,7 @@ Partial Public Class frmInventario
 
         vTabla.Rows.Add(vRow)
 
+        Try
         If Editar = False Then
 
             vReg = vConn.Grabar("INVENTARIO", vTabla, vCdn)
@@ -328,13 +329,15 @@ Partial Public Class frmInventario
                 vTabla.Rows.Add(vRow)
             Next
 
-            vReg = vConn.EjecutaSQL("Delete  from Alternos where codigo='" & Replace(Codigo, "'", "''") & "'", vCdn)
-            vReg = vConn.GrabarVarios("ALTERNOS", vTabla, vCdn)
+            vConn.EjecutaSQL("Delete  from Alternos where codigo='" & Replace(Codigo, "'", "''") & "'", vCdn)
+            If vTabla.Rows.Count > 0 Then vReg = vConn.GrabarVarios("ALTERNOS", vTabla, vCdn)
 
         End If
 
-
-        vCdn.Close()
+        Finally
+            If scmd IsNot Nothing Then scmd.Dispose()
+            vCdn.Close()
+        End Try
 
         'registro en la bitácora
 
@@ -364,7 +367,7 @@ Partial Public Class frmInventario
         btnKittAdd.Enabled = True
         btnKittDel.Enabled = True
 
-        ' vReg holds the result of the last write. When alternate codes were edited, that is the
+        ' vReg holds the result of the last write. When alternate code rows were written, that is the
         ' GrabarVarios call, not the product insert or update, so the success message follows the
         ' alternates save.
         If vReg > 0 Then
