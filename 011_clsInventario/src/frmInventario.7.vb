@@ -24,6 +24,7 @@ Partial Public Class frmInventario
         End If
 
 
+        Dim cnn As New SqlClient.SqlConnection
         Try
             ' Without an ID column the grid holds a different layout keyed by DOCUMENTO. The
             ' movements form opens without blocking, and no cost is edited.
@@ -46,7 +47,6 @@ Partial Public Class frmInventario
                 ' the recomputed average.
                 gridKardex.Item(gridKardex.Columns("COSTO").Index, e.RowIndex).Value = cto
                 Dim objCnn As New clsConexiones.clsConexiones
-                Dim cnn As New SqlClient.SqlConnection
                 objCnn.Conexion(cnn)
                 Dim sSQL As String
                 sSQL = "UPDATE MINV SET COSTO=@COSTO WHERE ID=@ID"
@@ -83,7 +83,10 @@ Partial Public Class frmInventario
                 Mensaje.Mensaje("Actualización realizada con éxito", "", True, False, True)
             End If
         Catch ex As Exception
-
+            ' Only a failure after the connection opened (the cost or average update) is shown.
+            If cnn.State = ConnectionState.Open Then MsgBox(ex.Message)
+        Finally
+            cnn.Close()
         End Try
 
     End Sub
@@ -606,12 +609,12 @@ Partial Public Class frmInventario
 
     Private Sub gridAlternos_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles gridAlternos.KeyDown
         If e.KeyCode = Keys.F8 Then ' Eliminar código alterno
+            Dim cnn As New SqlClient.SqlConnection
             Try
                 ' At least two rows are required. With a single row nothing is deleted.
                 If gridAlternos.Rows.Count > 1 Then
                     Dim codalterno As String = gridAlternos.Item(gridAlternos.Columns("CODALTERNO").Index, gridAlternos.CurrentRow.Index).Value
                     Dim objCnn As New clsConexiones.clsConexiones
-                    Dim cnn As New SqlClient.SqlConnection
                     objCnn.Conexion(cnn)
                     Dim cmdBorrar As New SqlClient.SqlCommand("DELETE FROM ALTERNOS WHERE CODIGO=@CODIGO AND CODALTERNO=@CODALTERNO", cnn)
                     cmdBorrar.Parameters.AddWithValue("@CODIGO", txtCodigo.Texto)
@@ -622,7 +625,9 @@ Partial Public Class frmInventario
                     gridAlternos.Rows.Remove(gridAlternos.CurrentRow)
                 End If
             Catch ex As Exception
-
+                MsgBox(ex.Message)
+            Finally
+                cnn.Close()
             End Try
         End If
     End Sub
