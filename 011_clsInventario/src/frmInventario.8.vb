@@ -69,7 +69,7 @@ Partial Public Class frmInventario
     End Sub
 
     ''' <summary>
-    ''' A Nothing CurrentRow throws inside the Try, and the click ends silently.
+    ''' A Nothing CurrentRow throws inside the Try, and the error is shown to the user.
     ''' </summary>
     Private Sub btnKittDel_Click(sender As System.Object, e As System.EventArgs) Handles btnKittDel.Click
         Try
@@ -84,12 +84,15 @@ Partial Public Class frmInventario
             obj.Conexion(Conexion)
             ' The row is deleted from KITTS first. If the DELETE throws, the grid row is left in
             ' place.
-            obj.EjecutaSQL("DELETE FROM KITTS WHERE CODIGOPADRE='" & Replace(txtCodigo.Texto, "'", "''") & "' AND CODIGO='" & Replace(sCodigo, "'", "''") & "'", Conexion)
-            Conexion.Close()
+            Try
+                obj.EjecutaSQL("DELETE FROM KITTS WHERE CODIGOPADRE='" & Replace(txtCodigo.Texto, "'", "''") & "' AND CODIGO='" & Replace(sCodigo, "'", "''") & "'", Conexion)
+            Finally
+                Conexion.Close()
+            End Try
 
             gridKitt.Rows.Remove(gridKitt.CurrentRow)
         Catch ex As Exception
-
+            MsgBox("No se pudo eliminar el componente: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
 
@@ -130,6 +133,7 @@ Partial Public Class frmInventario
             End If
 
         Catch ex As Exception
+            MsgBox("No se pudo actualizar la cantidad: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
     End Sub
@@ -172,7 +176,11 @@ Partial Public Class frmInventario
             Dim sNombre As String = Archivo.FileName
             ' Preview and stored value come from the same file. The raw file bytes are saved as
             ' they are, not re-encoded.
-            Img1.Image = Image.FromFile(sNombre)
+            Dim imgAnterior As Image = Img1.Image
+            Using imgArchivo As Image = Image.FromFile(sNombre)
+                Img1.Image = New Bitmap(imgArchivo)
+            End Using
+            If imgAnterior IsNot Nothing AndAlso imgAnterior IsNot imgNot.Image Then imgAnterior.Dispose()
 
             Dim im() As Byte = System.IO.File.ReadAllBytes(sNombre)
             ' Actualizar....
@@ -185,14 +193,20 @@ Partial Public Class frmInventario
                     & " SET IMAGEN=@Imagen" _
                     & " WHERE CODIGO=@Codigo"
 
-            Dim cmd As New SqlCommand(Mod1, Conexion)
+            Using cmd As New SqlCommand(Mod1, Conexion)
 
-            cmd.Parameters.Add("@Imagen", SqlDbType.Image)
-            cmd.Parameters("@Imagen").Value = im
-            cmd.Parameters.AddWithValue("@Codigo", If(txtCodigo.Texto, ""))
-            cmd.ExecuteNonQuery()
-
-            Conexion.Close()
+                cmd.Parameters.Add("@Imagen", SqlDbType.Image)
+                cmd.Parameters("@Imagen").Value = im
+                cmd.Parameters.AddWithValue("@Codigo", If(txtCodigo.Texto, ""))
+                Try
+                    cmd.ExecuteNonQuery()
+                Catch ex As Exception
+                    MsgBox("No se pudo guardar la imagen: " & ex.Message, MsgBoxStyle.Exclamation)
+                Finally
+                    Conexion.Close()
+                    Conexion.Dispose()
+                End Try
+            End Using
 
         End If
         Archivo = Nothing
@@ -207,8 +221,9 @@ Partial Public Class frmInventario
         Dim Li As Integer
         Li = InStr(strdetalle, "L-")
         ' This is the lot length, measured up to "C-". If "C-" is missing or comes before "L-",
-        ' the length is negative and Mid throws.
+        ' the length is not positive and the click ends without saving.
         Dim Lf As Integer = InStr(strdetalle, "C-") - Li
+        If Lf <= 0 Then Exit Sub
         Dim lote As String = Trim(Mid(strdetalle, Li, Lf))
         Li = InStr(strdetalle, "C-") + 2
         Dim caducidad As String = Mid(strdetalle, Li)
@@ -284,12 +299,15 @@ Partial Public Class frmInventario
             obj.Conexion(Conexion)
             ' Presentations are keyed by this product's CODIGO plus the component's CODIGOCOMP. As
             ' with kits, the grid row is removed only after the DELETE succeeds.
-            obj.EjecutaSQL("DELETE FROM PRESENTACIONES WHERE CODIGO='" & Replace(txtCodigo.Texto, "'", "''") & "' AND CODIGOCOMP='" & Replace(sCodigo, "'", "''") & "'", Conexion)
-            Conexion.Close()
+            Try
+                obj.EjecutaSQL("DELETE FROM PRESENTACIONES WHERE CODIGO='" & Replace(txtCodigo.Texto, "'", "''") & "' AND CODIGOCOMP='" & Replace(sCodigo, "'", "''") & "'", Conexion)
+            Finally
+                Conexion.Close()
+            End Try
 
             gridPresentaciones.Rows.Remove(gridPresentaciones.CurrentRow)
         Catch ex As Exception
-
+            MsgBox("No se pudo eliminar la presentación: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
     End Sub
