@@ -50,7 +50,8 @@ Partial Public Class frmInventarioComanda
                 ' back as one row.
                 SQLtxt = "SELECT DISTINCT(MARCA) FROM INVENTARIO ORDER BY MARCA"
                 Comando = New SqlCommand(SQLtxt, Conny)
-                Dim mDR As SqlDataReader
+                Dim mDR As SqlDataReader = Nothing
+                Try
                 mDR = Comando.ExecuteReader
                 ' The typed text is captured before Clear, because setting SelectedIndex below
                 ' replaces the combo's Text with the first item.
@@ -67,12 +68,14 @@ Partial Public Class frmInventarioComanda
                 Loop
                 ' Receives the text the user had before the list was rebuilt.
                 BuscaEnCombo(cboMarca, Acr)
+                DDM = True
+                Finally
                 ' The reader is closed before its connection.
-                mDR.Close()
+                If mDR IsNot Nothing Then mDR.Close()
                 Conny.Close()
+                End Try
             End If
         End If
-        DDM = True
 
     End Sub
 
@@ -93,7 +96,8 @@ Partial Public Class frmInventarioComanda
                 Dim Comando As SqlCommand
                 SQLtxt = "SELECT DISTINCT(UBICACION) FROM INVENTARIO ORDER BY UBICACION"
                 Comando = New SqlCommand(SQLtxt, Conny)
-                Dim mDR As SqlDataReader
+                Dim mDR As SqlDataReader = Nothing
+                Try
                 mDR = Comando.ExecuteReader
                 ' Captured before Clear for the same reason as in the brand list.
                 Dim Acr As String = cboUbicacion.Text
@@ -105,11 +109,13 @@ Partial Public Class frmInventarioComanda
                     End If
                 Loop
                 BuscaEnCombo(cboUbicacion, Acr)
-                mDR.Close()
+                DDU = True
+                Finally
+                If mDR IsNot Nothing Then mDR.Close()
                 Conny.Close()
+                End Try
             End If
         End If
-        DDU = True
 
     End Sub
 
