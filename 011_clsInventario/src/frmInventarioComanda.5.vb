@@ -57,6 +57,7 @@ Partial Public Class frmInventarioComanda
 
             Loop
             Reader.Close()
+            BuscaEnCombo(cboLinea, lineaAnterior)
 
         End If
         oConn.Close()
@@ -130,14 +131,15 @@ Partial Public Class frmInventarioComanda
         oCmd.Parameters.Add("@FechaF", SqlDbType.Date)
         oCmd.Parameters("@FechaF").Value = FechaF
 
-        oDA.Fill(oDT1)
-
         'dt para existencias iniciales
 
         Dim StrFecha As String
         Dim dtInv As New DataTable
         Dim curExistencias As Double, intNumInv As Long
         Dim oRow As DataRow
+
+        Try
+        oDA.Fill(oDT1)
 
         StrFecha = Format(txtFechaI.Fecha, "yyyyMMdd")
         ' Counts movements strictly before the start date. BETWEEN includes FechaI, so FECHA <
@@ -153,11 +155,12 @@ Partial Public Class frmInventarioComanda
         Else
             curExistencias = 0
         End If
-        oConn.Close()
+        Finally
+            oConn.Close()
+        End Try
 
-        ' A column added by name only is a String column. Running totals are stored as text and
-        ' converted back to Double when read.
-        oDT1.Columns.Add("EXIST")
+        ' EXIST is added as a Double column, so the numeric formats set on it below apply.
+        oDT1.Columns.Add("EXIST", GetType(Double))
         ' The opening row must sit at index 0 before the running total is computed, because row 0
         ' seeds the total.
         If intNumInv > 0 Then
@@ -321,7 +324,6 @@ Partial Public Class frmInventarioComanda
         Dim oDA As New SqlDataAdapter(oCmd)
 
         Dim oDT1 As New DataTable
-        oDA.Fill(oDT1)
 
 
         'dt para existencias iniciales
@@ -330,6 +332,9 @@ Partial Public Class frmInventarioComanda
         Dim dtInv As New DataTable
         Dim curExistencias As Double, intNumInv As Long
         Dim oRow As DataRow
+
+        Try
+        oDA.Fill(oDT1)
 
         ' Same rule as the kardex load: only movements strictly before the start date count toward
         ' the opening balance.
@@ -341,7 +346,9 @@ Partial Public Class frmInventarioComanda
         Else
             curExistencias = 0
         End If
-        oConn.Close()
+        Finally
+            oConn.Close()
+        End Try
 
 
         Dim iRow As Integer = 0
