@@ -13,7 +13,7 @@ Partial Public Class frmInventarioComanda
     Inherits System.Windows.Forms.Form
 
     Private Sub btnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
-        If Len(txtCodigo.Texto) = 0 Then
+        If Len(Trim(txtCodigo.Texto)) = 0 Then
             MsgBox("Debes especificar el código del producto.", MsgBoxStyle.Information)
             ErrorProvider1.SetError(txtCodigo, "Debes el código del Producto.")
             txtCodigo.Focus()
@@ -96,7 +96,7 @@ Partial Public Class frmInventarioComanda
         ' existing variant, e.g. A10 when A10-ROJA exists, is rejected.
         If bolRopa Then
             dtRopa = New DataTable
-            dtRopa = ObjConexion.LeerSQL("SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO LIKE '" & Replace(txtCodigo.Texto, "'", "''") & "-%'", ConInventario)
+            dtRopa = ObjConexion.LeerSQL("SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO LIKE '" & Replace(Replace(Replace(Replace(txtCodigo.Texto, "[", "[[]"), "%", "[%]"), "_", "[_]"), "'", "''") & "-%'", ConInventario)
             If dtRopa.Rows.Count > 0 Then
                 ' The connection is closed before the message because this path leaves the method.
                 ConInventario.Close()
@@ -228,6 +228,7 @@ Partial Public Class frmInventarioComanda
 
         dtInventario.Rows.Add(drNew)
 
+        Try
         If Not Editar Then
             intResultado = ObjConexion.Grabar("INVENTARIO", dtInventario, ConInventario)
             ' ULT_COSTO is set by a separate update after the insert and is never written on edit.
@@ -283,12 +284,14 @@ Partial Public Class frmInventarioComanda
             Next
             ' Delete-then-insert replaces the whole alternate set; an alternates grid with no
             ' complete rows removes every alternate of the product.
-            intResultado = ObjConexion.EjecutaSQL("Delete  from Alternos where codigo='" & Replace(Codigo, "'", "''") & "'", ConInventario)
-            intResultado = ObjConexion.GrabarVarios("ALTERNOS", dtInventario, ConInventario)
+            ObjConexion.EjecutaSQL("Delete  from Alternos where codigo='" & Replace(Codigo, "'", "''") & "'", ConInventario)
+            If dtInventario.Rows.Count > 0 Then intResultado = ObjConexion.GrabarVarios("ALTERNOS", dtInventario, ConInventario)
         End If
 
 
-        ConInventario.Close()
+        Finally
+            ConInventario.Close()
+        End Try
 
         ' The log entry is written when any price or the average cost differs from the values last
         ' loaded or saved; a change of description alone is not logged.
@@ -315,7 +318,7 @@ Partial Public Class frmInventarioComanda
         btnKittAdd.Enabled = True
         btnKittDel.Enabled = True
 
-        ' When alternates were edited, intResultado holds the GrabarVarios result, so the success
+        ' When alternate rows were written, intResultado holds the GrabarVarios result, so the success
         ' message and the switch to edit mode follow the alternates save, not the product save.
         If intResultado > 0 Then
             If Editar Then
@@ -531,6 +534,7 @@ Partial Public Class frmInventarioComanda
     End Sub
 
     Private Sub gridKardex_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gridKardex.CellDoubleClick
+        Dim con As New SqlConnection
         Try
 
             Dim referencia, strSQL As String
@@ -551,8 +555,11 @@ Partial Public Class frmInventarioComanda
             ' Only entries (positive CANTIDAD) can have their cost edited; exits and other rows do
             ' nothing.
             If gridKardex(gridKardex.Columns("CANTIDAD").Index, e.RowIndex).Value > 0 Then
-                actual = InputBox("Captura de costo (SIN IMPUESTOS)", , actual)
-                ' An answer of 0 leaves both the movement and the average cost unchanged.
+                Dim Respuesta As String = InputBox("Captura de costo (SIN IMPUESTOS)", , actual)
+                ' A cancelled prompt (empty answer) or an answer of 0 leaves both the movement and
+                ' the average cost unchanged.
+                If Respuesta = "" Then Exit Sub
+                actual = Respuesta
                 If actual = 0 Then Exit Sub
 
                 ' The grid cell is updated before the loop so the new cost is already part of the
@@ -560,7 +567,6 @@ Partial Public Class frmInventarioComanda
                 gridKardex(gridKardex.Columns("COSTO").Index, e.RowIndex).Value = actual
 
                 Dim Objconexion As New clsConexiones.clsConexiones
-                Dim con As New SqlConnection
                 Objconexion.Conexion(con)
 
                 strSQL = "UPDATE MINV SET COSTO=" & actual & " WHERE ID=" & IDReferencia
@@ -592,7 +598,8 @@ Partial Public Class frmInventarioComanda
             End If
 
         Catch ex As Exception
-
+            con.Close()
+            Mensaje.Mensaje(ex.Message, "", True, False, True)
         End Try
     End Sub
 End Class
