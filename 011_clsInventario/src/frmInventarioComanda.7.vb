@@ -250,7 +250,7 @@ Partial Public Class frmInventarioComanda
 
     lComand = New SqlCommand(lq, lcn)
     lrd = lComand.ExecuteReader
-    lP = cboLinea.Text
+    lP = cboClasPrecios.Text
     cboClasPrecios.Items.Clear()
     Do While lrd.Read
       If lrd.Item(0) Is DBNull.Value Then
@@ -621,13 +621,14 @@ Partial Public Class frmInventarioComanda
 
           Conn.Conexion(cn)
           Conn.EjecutaSQL("DELETE FROM ALTERNOS WHERE CODIGO='" & Replace(txtCodigo.Texto, "'", "''") & "' AND CODALTERNO='" & Replace(lAlterno, "'", "''") & "'", cn)
+          cn.Close()
 
           ' The grid row is removed only after the DELETE call returns. Any exception ends the
-          ' handler without a message.
+          ' handler with a message.
           gridAlternos.Rows.Remove(gridAlternos.CurrentRow)
         End If
       Catch ex As Exception
-
+        MsgBox(ex.Message)
       End Try
     End If
   End Sub
