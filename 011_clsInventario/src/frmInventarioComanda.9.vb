@@ -33,16 +33,18 @@ Partial Public Class frmInventarioComanda
             ' Single quotes are doubled so a code containing an apostrophe stays inside the SQL
             ' literal. The delete matches both the product code and the presentation code, so only
             ' that pairing is removed.
-            ConexionSQL.EjecutaSQL("DELETE FROM PRESENTACIONES WHERE CODIGO='" & txtCodigo.Texto.Replace("'", "''") & "' AND CODIGOCOMP='" & sCodigo.Replace("'", "''") & "'", oConn)
-
-            oConn.Close()
+            Try
+                ConexionSQL.EjecutaSQL("DELETE FROM PRESENTACIONES WHERE CODIGO='" & txtCodigo.Texto.Replace("'", "''") & "' AND CODIGOCOMP='" & sCodigo.Replace("'", "''") & "'", oConn)
+            Finally
+                oConn.Close()
+            End Try
 
             ' The grid row is removed only after the delete returns. If any earlier step throws,
             ' the catch leaves the grid unchanged.
             gridPresentaciones.Rows.Remove(gridPresentaciones.CurrentRow)
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
 
@@ -80,7 +82,7 @@ Partial Public Class frmInventarioComanda
 
         ' When Ok is false nothing is added to the grid or the table.
         If Extras.Ok Then
-            ' The grid row is filled before the insert, so it stays in the grid even if the insert
+            ' The grid row is filled before the insert and is removed again if the insert
             ' throws.
             gridExtras.Rows.Add()
             Dim i As Integer = gridExtras.Rows.Count - 1
@@ -90,21 +92,26 @@ Partial Public Class frmInventarioComanda
 
             Dim ConexionSQL As New clsConexiones.clsConexiones
             Dim oConn As New SqlConnection
-            ConexionSQL.Conexion(oConn)
+            Try
+                ConexionSQL.Conexion(oConn)
 
-            ' Opens only when Conexion left it closed, because opening an already open connection
-            ' throws.
-            If oConn.State <> System.Data.ConnectionState.Open Then oConn.Open()
+                ' Opens only when Conexion left it closed, because opening an already open connection
+                ' throws.
+                If oConn.State <> System.Data.ConnectionState.Open Then oConn.Open()
 
-            Using cmd As New SqlCommand("INSERT INTO EXTRAS (CODIGO, CANTIDAD, CODIGOPADRE) " & _
-                                        " VALUES (@CODIGO, @CANTIDAD, @CODIGOPADRE)", oConn)
-                cmd.Parameters.AddWithValue("@CODIGO", Extras.Codigo)
-                cmd.Parameters.AddWithValue("@CANTIDAD", Extras.Cantidad)
-                cmd.Parameters.AddWithValue("@CODIGOPADRE", txtCodigo.Texto)
-                cmd.ExecuteNonQuery()
-            End Using
-
-            oConn.Close()
+                Using cmd As New SqlCommand("INSERT INTO EXTRAS (CODIGO, CANTIDAD, CODIGOPADRE) " & _
+                                            " VALUES (@CODIGO, @CANTIDAD, @CODIGOPADRE)", oConn)
+                    cmd.Parameters.AddWithValue("@CODIGO", Extras.Codigo)
+                    cmd.Parameters.AddWithValue("@CANTIDAD", Extras.Cantidad)
+                    cmd.Parameters.AddWithValue("@CODIGOPADRE", txtCodigo.Texto)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Catch ex As Exception
+                gridExtras.Rows.RemoveAt(i)
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Finally
+                oConn.Close()
+            End Try
 
         End If
     End Sub
@@ -124,14 +131,16 @@ Partial Public Class frmInventarioComanda
             ConexionSQL.Conexion(oConn)
 
             ' Extras are keyed by the parent product code plus the extra's own code.
-            ConexionSQL.EjecutaSQL("DELETE FROM EXTRAS WHERE CODIGOPADRE='" & txtCodigo.Texto.Replace("'", "''") & "' AND CODIGO='" & sCodigo.Replace("'", "''") & "'", oConn)
-
-            oConn.Close()
+            Try
+                ConexionSQL.EjecutaSQL("DELETE FROM EXTRAS WHERE CODIGOPADRE='" & txtCodigo.Texto.Replace("'", "''") & "' AND CODIGO='" & sCodigo.Replace("'", "''") & "'", oConn)
+            Finally
+                oConn.Close()
+            End Try
 
             gridExtras.Rows.Remove(gridExtras.CurrentRow)
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
