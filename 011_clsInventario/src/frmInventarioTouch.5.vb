@@ -52,6 +52,7 @@ Partial Public Class frmInventarioTouch
                 End If
             End While
             da.Close()
+            BuscaEnCombo(cboLinea, s)
         End If
 
         Conn.Close()
@@ -115,11 +116,12 @@ Partial Public Class frmInventarioTouch
         cmd.Parameters("@FechaI").Value = f1
         cmd.Parameters.Add("@FechaF", SqlDbType.Date)
         cmd.Parameters("@FechaF").Value = f2
-        da.Fill(dt)
 
         Dim dtE As New DataTable
         Dim Cant As Double
         Dim Reg As Long
+        Try
+        da.Fill(dt)
         Dim sEstado As String = Format(txtFechaI.Fecha, "yyyyMMdd")
         ' FECHA<@Fecha counts only movements strictly before the start date, so the start day
         ' itself stays in the main query's range.
@@ -136,8 +138,10 @@ Partial Public Class frmInventarioTouch
         Else
             Cant = 0
         End If
-        Conn.Close()
-        dt.Columns.Add("EXIST")
+        Finally
+            Conn.Close()
+        End Try
+        dt.Columns.Add("EXIST", GetType(Double))
 
         ' The opening row has to be inserted before the running balance is computed, so that row 0
         ' seeds the balance with the quantity moved before the start date.
@@ -271,11 +275,12 @@ Partial Public Class frmInventarioTouch
 
         Dim da As New SqlClient.SqlDataAdapter(cmd)
         Dim DT As New DataTable
-        da.Fill(DT)
 
         Dim dtE As New DataTable
         Dim Cant As Double
         Dim Reg As Long
+        Try
+        da.Fill(DT)
         Dim sEstado As String = Format(txtFechaI.Fecha, "yyyyMMdd")
         Dim cmdE As New SqlClient.SqlCommand("SELECT SUM(CANTIDAD), COUNT(ID) FROM MINV WHERE CODIGO =@Cod AND FECHA<@Fecha", Conn)
         cmdE.Parameters.Add("@Cod", SqlDbType.VarChar).Value = If(Codigo, "")
@@ -288,7 +293,9 @@ Partial Public Class frmInventarioTouch
         Else
             Cant = 0
         End If
-        Conn.Close()
+        Finally
+            Conn.Close()
+        End Try
         Dim z As Integer = 0
         For Each row As DataRow In DT.Rows
             DT(z).Item("COSTO") = DT(z).Item("COSTO") * (1 + txtIVA.Valor / 100)
