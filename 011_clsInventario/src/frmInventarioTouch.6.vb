@@ -9,7 +9,7 @@ Partial Public Class frmInventarioTouch
 
     Private Sub btnAceptar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
 
-        If Len(txtCodigo.Texto) = 0 Then
+        If Len(Trim(txtCodigo.Texto)) = 0 Then
             MsgBox("Debes especificar el código del producto.", MsgBoxStyle.Information)
             ErrorProvider1.SetError(txtCodigo, "Debes el código del Producto.")
             txtCodigo.Focus()
@@ -80,7 +80,7 @@ Partial Public Class frmInventarioTouch
         ' followed by a hyphen. The connection is closed before returning.
         If blnRopa Then
             Dim dtRet As New DataTable
-            dtRet = objConexiones.LeerSQL("SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO LIKE '" & Replace(txtCodigo.Texto, "'", "''") & "-%'", sqlConn)
+            dtRet = objConexiones.LeerSQL("SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO LIKE '" & Replace(Replace(Replace(Replace(txtCodigo.Texto, "[", "[[]"), "%", "[%]"), "_", "[_]"), "'", "''") & "-%'", sqlConn)
             If dtRet.Rows.Count > 0 Then
                 sqlConn.Close()
                 Mensaje.Mensaje("No puedes utilizar el codigo " & txtCodigo.Texto & " ya que dicho prefije pertenece a otros productos", dtRet(0)(0), True, False, True)
@@ -207,6 +207,7 @@ Partial Public Class frmInventarioTouch
 
         dtDatos.Rows.Add(drDatos)
         Dim intRes As Integer
+        Try
         If Not Editar Then
             intRes = objConexiones.Grabar("INVENTARIO", dtDatos, sqlConn)
             ' ULT_COSTO is written by a separate UPDATE keyed on the code, so it must run after
@@ -216,11 +217,12 @@ Partial Public Class frmInventarioTouch
                 ' A new product receives the NotFound.png placeholder as its stored image.
                 Dim binArch() As Byte = System.IO.File.ReadAllBytes(AppPath() & "\NotFound.png")
                 Dim strSQL As String = "UPDATE INVENTARIO SET IMAGEN=@Imagen WHERE CODIGO=@Codigo"
-                Dim cmd As New SqlCommand(strSQL, sqlConn)
+                Using cmd As New SqlCommand(strSQL, sqlConn)
                 cmd.Parameters.Add("@Imagen", SqlDbType.Image)
                 cmd.Parameters("@Imagen").Value = binArch
                 cmd.Parameters.AddWithValue("@Codigo", txtCodigo.Texto)
                 cmd.ExecuteNonQuery()
+                End Using
             End If
             btnImagen.Enabled = True
 
@@ -243,11 +245,13 @@ Partial Public Class frmInventarioTouch
             Next
             ' Alternate codes are replaced as a set: every row for Codigo is deleted, then the
             ' filtered grid rows are inserted.
-            intRes = objConexiones.EjecutaSQL("Delete  from Alternos where codigo='" & Replace(Codigo, "'", "''") & "'", sqlConn)
-            intRes = objConexiones.GrabarVarios("ALTERNOS", dtDatos, sqlConn)
+            objConexiones.EjecutaSQL("Delete  from Alternos where codigo='" & Replace(Codigo, "'", "''") & "'", sqlConn)
+            If dtDatos.Rows.Count > 0 Then intRes = objConexiones.GrabarVarios("ALTERNOS", dtDatos, sqlConn)
         End If
 
-        sqlConn.Close()
+        Finally
+            sqlConn.Close()
+        End Try
         ' The price log is written only for price or average-cost changes. Unlike the SINCRONIZADO
         ' check, a change to the description alone does not log.
         If (P1 <> txtPrecio1.Valor) Or (P2 <> txtPrecio2.Valor) Or (P3 <> txtPrecio3.Valor) Or
@@ -277,7 +281,7 @@ Partial Public Class frmInventarioTouch
         btnKittAdd.Enabled = True
         btnKittDel.Enabled = True
         ' intRes holds the result of the last write, which is the alternates insert when
-        ' alternates were edited.
+        ' alternate rows were written.
         If intRes > 0 Then
             If Editar Then
                 Mensaje.Mensaje("Producto editado con éxito", "", True, False, True)
@@ -505,16 +509,16 @@ Partial Public Class frmInventarioTouch
                 ' Val returns 0 for a cancelled, empty or non-numeric input, so those cases leave
                 ' MINV, the average cost and the grid unchanged.
                 If dblCosto = 0 Then Exit Sub
-                ' The grid cell is updated before the average is recalculated, because the
-                ' recalculation reads the grid rather than MINV.
-                gridKardex(gridKardex.Columns("COSTO").Index, e.RowIndex).Value = dblCosto
-
                 'Actualiza el costo de la entrada
                 Dim objConex As New clsConexiones.clsConexiones
                 Dim sqlConn As New SqlConnection
+                Try
                 objConex.Conexion(sqlConn)
                 Dim strSQL As String = "UPDATE MINV SET COSTO=" + CStr(dblCosto) + " WHERE ID=" & lngId
                 objConex.EjecutaSQL(strSQL, sqlConn)
+                ' The grid cell is updated before the average is recalculated, because the
+                ' recalculation reads the grid rather than MINV.
+                gridKardex(gridKardex.Columns("COSTO").Index, e.RowIndex).Value = dblCosto
 
                 'Si se editó el costo, recalcula el promedio
                 Dim dblProm, dblExist As Double
@@ -535,7 +539,9 @@ Partial Public Class frmInventarioTouch
 
                 strSQL = "UPDATE INVENTARIO SET COSTO_PROM=" + CStr(dblCosto) + " WHERE CODIGO='" + Replace(txtCodigo.Texto, "'", "''") + "'"
                 objConex.EjecutaSQL(strSQL, sqlConn)
-                sqlConn.Close()
+                Finally
+                    sqlConn.Close()
+                End Try
 
 
                 ' Costo_Prom is not refreshed here, so the next save still compares against the
@@ -544,7 +550,7 @@ Partial Public Class frmInventarioTouch
                 Mensaje.Mensaje("Actualización realizada con éxito", "", True, False, True)
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
