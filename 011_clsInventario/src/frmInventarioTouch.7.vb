@@ -228,7 +228,7 @@ Partial Public Class frmInventarioTouch
         Dim sqlCmd = New SqlClient.SqlCommand(sqlSTm, oSqlCnn)
         dr = sqlCmd.ExecuteReader
         Dim ctmp As String
-        ctmp = cboLinea.Text
+        ctmp = cboClasPrecios.Text
         cboClasPrecios.Items.Clear()
         Do While dr.Read
             If Not dr(0) Is System.DBNull.Value Then
@@ -635,7 +635,7 @@ Partial Public Class frmInventarioTouch
     Private Sub gridAlternos_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles gridAlternos.KeyDown
         ' F8 deletes the current alternate code from ALTERNOS, matched on product code and
         ' alternate code. The grid row is removed only after the DELETE call returns. Any
-        ' exception is swallowed and leaves the grid as it was.
+        ' exception is shown to the user and leaves the grid as it was.
         If e.KeyCode = Keys.F8 Then
 
             Try
@@ -650,12 +650,13 @@ Partial Public Class frmInventarioTouch
                     oCnn.Conexion(oSqlCnn)
 
                     oCnn.EjecutaSQL("DELETE FROM ALTERNOS WHERE CODIGO='" & Replace(txtCodigo.Texto, "'", "''") & "' AND CODALTERNO='" & Replace(sCodigoAlterno, "'", "''") & "'", oSqlCnn)
+                    oSqlCnn.Close()
                     gridAlternos.Rows.Remove(gridAlternos.CurrentRow)
 
                     'Funcion para borrar de la tabla 
                 End If
             Catch ex As Exception
-
+                MsgBox(ex.Message)
             End Try
 
 
