@@ -29,10 +29,11 @@ Public Class frmPeps
             Exit Sub
         End If
         Call obj.Conexion(Conn)
+        Try
 
         Dim Dt As DataTable = New DataTable
         Dim Sql As String
-        Dim Cantidad As Integer
+        Dim Cantidad As Double
         Dim Costo As Double
         Dim ID As Long
         Dim Codigo As String
@@ -77,12 +78,15 @@ Public Class frmPeps
                 ID = Movimiento.Item("ID")
 
                 Costo = RestaCapas(ID, Codigo, Cantidad)
-                Sql = "UPDATE MINV SET COSTO=" & Costo & " WHERE ID=" & ID
+                Sql = "UPDATE MINV SET COSTO=" & Costo.ToString(Globalization.CultureInfo.InvariantCulture) & " WHERE ID=" & ID
                 obj.EjecutaSQL(Sql, Conn)
 
             Next
         Next
         MsgBox("Listo#")
+        Finally
+            Conn.Dispose()
+        End Try
 
     End Sub
     Private Function LeerPorCodigo(ByVal Sql As String, ByVal Codigo As Object, ByVal Conn As SqlConnection) As DataTable
@@ -255,13 +259,13 @@ Public Class frmPeps
         For item As Integer = 1 To UBound(Capas)
             ' Each subtracted amount is at most that layer's pending quantity, so PENDXCOSTEAR
             ' does not go below 0.
-            Sql = "UPDATE MINV SET PENDXCOSTEAR= PENDXCOSTEAR - " & Capas(item).Cantidad & " WHERE ID=" & Capas(item).ID
+            Sql = "UPDATE MINV SET PENDXCOSTEAR= PENDXCOSTEAR - " & Capas(item).Cantidad.ToString(Globalization.CultureInfo.InvariantCulture) & " WHERE ID=" & Capas(item).ID
             Cmd = New SqlCommand(Sql, Conn)
             RowsAfected = Cmd.ExecuteNonQuery
 
             ' IDCapa holds the sale's MINV ID here, which links each slice to the sale that
             ' consumed it.
-            Sql = "INSERT INTO DETALLE_CAPAS (IDCAPA, CANTIDAD, COSTO, IDMINV) VALUES (" & Capas(item).ID & "," & Capas(item).Cantidad & "," & Capas(item).Costo & "," & IDCapa & ")"
+            Sql = "INSERT INTO DETALLE_CAPAS (IDCAPA, CANTIDAD, COSTO, IDMINV) VALUES (" & Capas(item).ID & "," & Capas(item).Cantidad.ToString(Globalization.CultureInfo.InvariantCulture) & "," & Capas(item).Costo.ToString(Globalization.CultureInfo.InvariantCulture) & "," & IDCapa & ")"
             Cmd = New SqlCommand(Sql, Conn)
             RowsAfected = Cmd.ExecuteNonQuery
         Next
