@@ -275,6 +275,12 @@ Public Class frmPresentaciones
             txtDescripcion6.Texto = ""
             Exit Sub
         End If
+        If txtCodigoAlt6.Texto = Codigo Then
+            modInventario.Mensaje.Mensaje("El código de la presentación no puede ser igual que el código del producto principal", "", True, False, True)
+            btnAceptar.Enabled = False
+            Exit Sub
+        End If
+        btnAceptar.Enabled = True
         op = New clsProcedures.clsProcedures
         R = op.BuscaCodigo(txtCodigoAlt6.Texto, "DESCRIPCION", "UMEDIDA", "", "", "")
         txtDescripcion6.Texto = R("DESCRIPCION")
@@ -288,17 +294,17 @@ Public Class frmPresentaciones
         ' Ok becomes True when any slot's code or quantity differs from what was loaded. Slots
         ' that were never loaded hold Nothing, and VB treats Nothing as equal to "" here, so empty
         ' slots count as unchanged.
-        If varCod(0).Codigo <> txtCodigoAlt1.Texto Or varCod(0).Cantidad <> txtCantidad1.Texto Then
+        If varCod(0).Codigo <> txtCodigoAlt1.Texto Or varCod(0).Cantidad <> Val(txtCantidad1.Texto) Then
             Ok = True
-        ElseIf varCod(1).Codigo <> txtCodigoAlt2.Texto Or varCod(1).Cantidad <> txtCantidad2.Texto Then
+        ElseIf varCod(1).Codigo <> txtCodigoAlt2.Texto Or varCod(1).Cantidad <> Val(txtCantidad2.Texto) Then
             Ok = True
-        ElseIf varCod(2).Codigo <> txtCodigoAlt3.Texto Or varCod(2).Cantidad <> txtCantidad3.Texto Then
+        ElseIf varCod(2).Codigo <> txtCodigoAlt3.Texto Or varCod(2).Cantidad <> Val(txtCantidad3.Texto) Then
             Ok = True
-        ElseIf varCod(3).Codigo <> txtCodigoAlt4.Texto Or varCod(3).Cantidad <> txtCantidad4.Texto Then
+        ElseIf varCod(3).Codigo <> txtCodigoAlt4.Texto Or varCod(3).Cantidad <> Val(txtCantidad4.Texto) Then
             Ok = True
-        ElseIf varCod(4).Codigo <> txtCodigoAlt5.Texto Or varCod(4).Cantidad <> txtCantidad5.Texto Then
+        ElseIf varCod(4).Codigo <> txtCodigoAlt5.Texto Or varCod(4).Cantidad <> Val(txtCantidad5.Texto) Then
             Ok = True
-        ElseIf varCod(5).Codigo <> txtCodigoAlt6.Texto Or varCod(5).Cantidad <> txtCantidad6.Texto Then
+        ElseIf varCod(5).Codigo <> txtCodigoAlt6.Texto Or varCod(5).Cantidad <> Val(txtCantidad6.Texto) Then
             Ok = True
         End If
         ' With nothing changed, nothing is written and the dialog stays open.
@@ -321,7 +327,7 @@ Public Class frmPresentaciones
         ' filled only after a lookup, so a code that was never looked up is not saved.
         If Val(txtCantidad1.Texto) > 0 And Len(txtDescripcion1.Texto) > 0 Then
             R = dtWork.NewRow
-            R("CONTENIDO") = txtCantidad1.Texto
+            R("CONTENIDO") = Val(txtCantidad1.Texto)
             R("CODIGO") = Codigo
             R("UMEDIDA") = txtMed1.Texto
             R("CODIGOCOMP") = txtCodigoAlt1.Texto
@@ -330,7 +336,7 @@ Public Class frmPresentaciones
 
         If Val(txtCantidad2.Texto) > 0 And Len(txtDescripcion2.Texto) > 0 Then
             R = dtWork.NewRow
-            R("CONTENIDO") = txtCantidad2.Texto
+            R("CONTENIDO") = Val(txtCantidad2.Texto)
             R("CODIGO") = Codigo
             R("UMEDIDA") = txtMed2.Texto
             R("CODIGOCOMP") = txtCodigoAlt2.Texto
@@ -339,7 +345,7 @@ Public Class frmPresentaciones
 
         If Val(txtCantidad3.Texto) > 0 And Len(txtDescripcion3.Texto) > 0 Then
             R = dtWork.NewRow
-            R("CONTENIDO") = txtCantidad3.Texto
+            R("CONTENIDO") = Val(txtCantidad3.Texto)
             R("CODIGO") = Codigo
             R("UMEDIDA") = txtMed3.Texto
             R("CODIGOCOMP") = txtCodigoAlt3.Texto
@@ -348,7 +354,7 @@ Public Class frmPresentaciones
 
         If Val(txtCantidad4.Texto) > 0 And Len(txtDescripcion4.Texto) > 0 Then
             R = dtWork.NewRow
-            R("CONTENIDO") = txtCantidad4.Texto
+            R("CONTENIDO") = Val(txtCantidad4.Texto)
             R("CODIGO") = Codigo
             R("UMEDIDA") = txtMed4.Texto
             R("CODIGOCOMP") = txtCodigoAlt4.Texto
@@ -357,7 +363,7 @@ Public Class frmPresentaciones
 
         If Val(txtCantidad5.Texto) > 0 And Len(txtDescripcion5.Texto) > 0 Then
             R = dtWork.NewRow
-            R("CONTENIDO") = txtCantidad5.Texto
+            R("CONTENIDO") = Val(txtCantidad5.Texto)
             R("CODIGO") = Codigo
             R("UMEDIDA") = txtMed5.Texto
             R("CODIGOCOMP") = txtCodigoAlt5.Texto
@@ -366,7 +372,7 @@ Public Class frmPresentaciones
 
         If Val(txtCantidad6.Texto) > 0 And Len(txtDescripcion6.Texto) > 0 Then
             R = dtWork.NewRow
-            R("CONTENIDO") = txtCantidad6.Texto
+            R("CONTENIDO") = Val(txtCantidad6.Texto)
             R("CODIGO") = Codigo
             R("UMEDIDA") = txtMed6.Texto
             R("CODIGOCOMP") = txtCodigoAlt6.Texto
@@ -377,6 +383,7 @@ Public Class frmPresentaciones
         cnxLocal = New SqlConnection
         ' If the connection fails, the method returns without deleting or writing anything.
         If Cn.Conexion(cnxLocal) = False Then
+            Ok = False
             Exit Sub
         End If
 
