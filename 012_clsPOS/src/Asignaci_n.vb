@@ -42,7 +42,7 @@ Public Class frmAsignación
         Fila("CARGO") = txtTotal.Valor
         Fila("SALDO") = txtTotal.Valor
         Fila("ABONO") = 0
-        Fila("FECHA") = Format(Date.Now, "dd/MM/yyyy")
+        Fila("FECHA") = Date.Today
         Tabla.Rows.Add(Fila)
 
         Dim Cnx As New clsConexiones.clsConexiones
@@ -182,6 +182,11 @@ Public Class frmAsignación
         If e.KeyCode = Keys.Delete Then
             If Grid.Rows.Count > 0 Then
                 Grid.Rows.Remove(Grid.CurrentRow)
+                Dim SaldoGrid As Double = 0
+                For i As Integer = 0 To Grid.Rows.Count - 1
+                    SaldoGrid += Grid.Item("MONTO", i).Value
+                Next
+                txtTotal.Valor = SaldoGrid
             End If
         End If
     End Sub
