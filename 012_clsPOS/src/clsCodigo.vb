@@ -22,7 +22,9 @@ Public Class clsCodigo
             ' Adds a 14 pixel white strip under the bars for the 8 point caption.
             ImagenIncluyendoTexto = New Bitmap(bm.Width, bm.Height + 14)
             Dim gr As Graphics = Graphics.FromImage(ImagenIncluyendoTexto)
-            gr.FillRectangle(New SolidBrush(Color.White), 0, 0, bm.Width, bm.Height + 14)
+            Dim whiteBrush As New SolidBrush(Color.White)
+            gr.FillRectangle(whiteBrush, 0, 0, bm.Width, bm.Height + 14)
+            whiteBrush.Dispose()
             Dim MyFont As System.Drawing.Font = New System.Drawing.Font("Arial", 8)
             Dim myBrush As Brush = New SolidBrush(Color.Black)
             Dim MyStringSize As System.Drawing.SizeF = New SizeF
@@ -38,8 +40,13 @@ Public Class clsCodigo
             MyStringFormat.FormatFlags = StringFormatFlags.NoWrap
             gr.DrawImage(bm, 0, 0)
             Dim CodigoUsar As String
-            CodigoUsar = Codigo.Substring(1, Codigo.Length - 2)
+            If Codigo.Length >= 2 Then CodigoUsar = Codigo.Substring(1, Codigo.Length - 2)
             gr.DrawString(Codigo, MyFont, myBrush, x, y, MyStringFormat)
+            MyStringFormat.Dispose()
+            myBrush.Dispose()
+            MyFont.Dispose()
+            gr.Dispose()
+            bm.Dispose()
 
             Return ImagenIncluyendoTexto
 
