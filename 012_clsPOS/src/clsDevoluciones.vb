@@ -32,10 +32,9 @@ Public Class clsDevoluciones
         DatosTicket.Fecha = dt(0)("FECHA")
         DatosTicket.Total = dt(0)("TOTAL")
         DatosTicket.Pago = dt(0)("PAGO")
-        ' Int floors the difference, so a remainder under one unit counts as fully paid: TOTAL
-        ' 100.75 and PAGO 100 give 0.75, which floors to 0. An overpayment (negative result) is
-        ' clamped to 0 below.
-        DatosTicket.Saldo = Int(dt(0)("TOTAL") - dt(0)("PAGO"))
+        ' The balance keeps the cents: TOTAL 100.75 and PAGO 100 give 0.75. An overpayment
+        ' (negative result) is clamped to 0 below.
+        DatosTicket.Saldo = Math.Round(CDbl(dt(0)("TOTAL") - dt(0)("PAGO")), 2)
         DatosTicket.FormaPago = dt(0)("FORMA_PAGO")
         DatosTicket.CorteZ = dt(0)("CORTEZ")
         DatosTicket.Vendedor = dt(0)("VENDEDOR")
@@ -54,6 +53,7 @@ Public Class clsDevoluciones
 
         Dim myTrans As SqlClient.SqlTransaction
         myTrans = cnx.BeginTransaction("DEVOLUCION")
+        Try
 
         Dim Aux = DatosTicket(IDNota, cls, cnx, myTrans)
         Dim TipoPago As String
@@ -86,6 +86,11 @@ Public Class clsDevoluciones
         ' commit comes last, so an exception before it leaves everything uncommitted.
         cls.EjecutaSQLAtomico("UPDATE DEF_DOCTOS SET FOLIO=FOLIO +1 WHERE  CLAVE='DEVPOS'", cnx, myTrans)
         myTrans.Commit()
+        Catch
+            myTrans.Rollback()
+            cnx.Close()
+            Throw
+        End Try
         cnx.Close()
         Mensaje.Mensaje("Devolución registrada con éxito", "", True, False, True)
     End Sub
@@ -258,7 +263,7 @@ Public Class clsDevoluciones
                 Renglon("CONCEPTO") = "PEDIDO"
                 ' Raising PAGO on the order ticket lowers its pending balance by the refunded
                 ' amount instead of paying out cash.
-                cls.EjecutaSQLAtomico("UPDATE CABEZAS SET PAGO = PAGO + " & Monto & " WHERE ID=" & IDNota, cnx, myTrans)
+                cls.EjecutaSQLAtomico("UPDATE " & IIf(TIPOCAJA = "COBROS", "CABEZAS_PAGOS", "CABEZAS") & " SET PAGO = PAGO + " & Monto & " WHERE ID=" & IDNota, cnx, myTrans)
             End If
 
         Else
@@ -267,11 +272,11 @@ Public Class clsDevoluciones
                     Renglon("CONCEPTO") = "EFECTIVO"
                 Else
                     Renglon("CONCEPTO") = "CREDITO"
+                    ' A credit return reduces the customer's balance by Monto. Quotes in the key are
+                    ' doubled for the SQL literal.
+                    cls.EjecutaSQLAtomico("UPDATE CLIENTES SET SALDO = SALDO - " & Monto & " WHERE CLAVE='" & Replace(Cliente, "'", "''") & "'", cnx, myTrans)
+                    cls.EjecutaSQLAtomico("UPDATE " & IIf(TIPOCAJA = "COBROS", "CABEZAS_PAGOS", "CABEZAS") & " SET PAGO = PAGO + " & Monto & " WHERE ID=" & IDNota, cnx, myTrans)
                 End If
-                ' A credit return reduces the customer's balance by Monto. Quotes in the key are
-                ' doubled for the SQL literal.
-                cls.EjecutaSQLAtomico("UPDATE CLIENTES SET SALDO = SALDO - " & Monto & " WHERE CLAVE='" & Replace(Cliente, "'", "''") & "'", cnx, myTrans)
-                cls.EjecutaSQLAtomico("UPDATE CABEZAS SET PAGO = PAGO + " & Monto & " WHERE ID=" & IDNota, cnx, myTrans)
             Else
                 dt = cls.LeerSQLAtomico("SELECT  CONCEPTO, IMPORTE FROM INGRESOS_EGRESOS WHERE IDVENTA=" & IDNota & " ORDER BY IMPORTE DESC", cnx, myTrans)
                 Renglon("CONCEPTO") = "EFECT"
