@@ -39,9 +39,9 @@ Public Class clsDevolucionesGartevik
         Auxt.Fecha = dt(0)("FECHA")
         Auxt.Total = dt(0)("TOTAL")
         Auxt.Pago = dt(0)("PAGO")
-        ' Int floors the balance, so any balance under 1 counts as paid: a total of 100 with a
-        ' payment of 99.50 gives 0.
-        Auxt.Saldo = Int(dt(0)("TOTAL") - dt(0)("PAGO"))
+        ' The balance keeps the cents, rounded to them: a total of 100 with a payment of 99.50
+        ' gives 0.50.
+        Auxt.Saldo = Math.Round(dt(0)("TOTAL") - dt(0)("PAGO"), 2)
         Auxt.FormaPago = dt(0)("FORMA_PAGO")
         Auxt.CorteZ = dt(0)("CORTEZ")
         Auxt.Vendedor = dt(0)("VENDEDOR")
@@ -62,6 +62,7 @@ Public Class clsDevolucionesGartevik
         ' Every write below shares this transaction, and nothing is committed until all steps have
         ' run.
         myTrans = Cnx.BeginTransaction("DEVOLUCION")
+        Try
         Auxt = DatosTicket(IDNota, CLS, Cnx, myTrans)
 
         ' Order and credit sales with nothing left to pay are refunded as cash, while an open
@@ -95,7 +96,12 @@ Public Class clsDevolucionesGartevik
         'Incrementamos el consecutivo
         CLS.EjecutaSQLAtomico("UPDATE DEF_DOCTOS SET FOLIO=FOLIO +1 WHERE  CLAVE='DEVPOS'", Cnx, myTrans)
         myTrans.Commit()
-        Cnx.Close()
+        Catch
+            myTrans.Rollback()
+            Throw
+        Finally
+            Cnx.Close()
+        End Try
         Mensaje.Mensaje("Devolución registrada con éxito", "", True, False, True)
     End Sub
 
@@ -316,7 +322,7 @@ Public Class clsDevolucionesGartevik
                 'Es devolucion a credito
                 Reg("CONCEPTO") = "PEDIDO"
                 ' An open order balance is reduced by adding the refund to the ticket's PAGO.
-                cls.EjecutaSQLAtomico("UPDATE CABEZAS SET PAGO = PAGO + " & Monto & " WHERE ID=" & IDNota, cnx, myTrans)
+                cls.EjecutaSQLAtomico("UPDATE " & If(TIPOCAJA = "COBROS", "CABEZAS_PAGOS", "CABEZAS") & " SET PAGO = PAGO + " & Monto & " WHERE ID=" & IDNota, cnx, myTrans)
             End If
         ElseIf Auxt.FormaPago = "CRED" Then
             If Auxt.Saldo = 0 Then
@@ -324,10 +330,10 @@ Public Class clsDevolucionesGartevik
                 Reg("CONCEPTO") = "EFECTIVO"
             Else
                 Reg("CONCEPTO") = "CREDITO"
+                'Disminuimos el saldo del cliente
+                cls.EjecutaSQLAtomico("UPDATE CLIENTES SET SALDO = SALDO - " & Monto & " WHERE CLAVE='" & Replace(Cliente, "'", "''") & "'", cnx, myTrans)
+                cls.EjecutaSQLAtomico("UPDATE " & If(TIPOCAJA = "COBROS", "CABEZAS_PAGOS", "CABEZAS") & " SET PAGO = PAGO + " & Monto & " WHERE ID=" & IDNota, cnx, myTrans)
             End If
-            'Disminuimos el saldo del cliente
-            cls.EjecutaSQLAtomico("UPDATE CLIENTES SET SALDO = SALDO - " & Monto & " WHERE CLAVE='" & Replace(Cliente, "'", "''") & "'", cnx, myTrans)
-            cls.EjecutaSQLAtomico("UPDATE CABEZAS SET PAGO = PAGO + " & Monto & " WHERE ID=" & IDNota, cnx, myTrans)
         Else
             'Es Efectivo
             'Buscamos los datos del pago para insertar la devolucion
