@@ -280,6 +280,7 @@ Public Class clsPOS
     Sub ParametrosModal()
         Dim formParam = New frmParametrosPOS
         formParam.ShowDialog()
+        formParam.Dispose()
         formParam = Nothing
     End Sub
 
