@@ -36,7 +36,7 @@ Public Class clsPoliticas
         Sql = "Select " & "Precio" & Precio & " from Inventario where Codigo='" & Replace(Codigo, "'", "''") & "'"
         Tb = CnxClass.LeerSQL(Sql, CXN)
         CXN.Close()
-        DamePrecio = Tb(0)(0)
+        If Tb.Rows.Count > 0 Then DamePrecio = Tb.Rows(0)(0)
         Return DamePrecio
 
     End Function
@@ -127,7 +127,7 @@ Public Class clsPoliticas
         If Preguntas = 0 Then Exit Function
         ' Only the first matching row is used. The query has no ORDER BY, so when several policies
         ' match, the one that wins depends on the order SQL Server returns them.
-        Dr = Tbi(0)
+        Dr = Tbi.Rows(0)
         '   VERIFICAR SI PASA REGLA DE VIENCIA
         Aplica = False
         Siempre = False
@@ -141,11 +141,11 @@ Public Class clsPoliticas
             DtI = DateTime.Now
             ' Formatting to "yyyy-MM-dd" drops the time of day, so today's date is compared with
             ' FECHAI as a whole day. The policy counts as in force when today equals FECHAI or
-            ' lies strictly between FECHAI and FECHAF.
+            ' lies after FECHAI up to and including FECHAF.
             F1 = DtI.ToString("yyyy-MM-dd")
             If F1 = FA Then
                 Aplica = True
-            ElseIf F1 > FA And F1 < F2 Then
+            ElseIf F1 > FA And F1 <= F2 Then
                 Aplica = True
             End If
         End If
