@@ -66,6 +66,7 @@ Public Class clsTermica40
         Dim PosX As Double
         Dim TextoR As String
         Dim PosXR As Double
+        Dim Formato As New StringFormat()
 
         For i As Integer = 0 To UBound(txt40)
             Texto = txt40(i).Texto
@@ -90,13 +91,14 @@ Public Class clsTermica40
             ElseIf txt40(i).Tipo = eTipo.NormalNegrita Then
                 NombreLetra = "Arial Black"
                 TamanoLetra = 8
-            ElseIf txt40(i).Tipo = eTipo.NormalNegrita Then
+            ElseIf txt40(i).Tipo = eTipo.NormalCursiva Then
                 NombreLetra = "Arial Unicode"
                 TamanoLetra = 8
             End If
 
             ' The style is always Regular, so bold lines get their weight from the Arial Black
             ' face.
+            If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
             FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
             Dim size As SizeF = e.Graphics.MeasureString(Texto, FuenteImpresa)
@@ -117,16 +119,18 @@ Public Class clsTermica40
 
                 ' When an amount is present, the label always starts at 1 mm, whatever its
                 ' Alineacion.
-                gfx.DrawString(Texto, FuenteImpresa, Brushes.Black, 1, MargenSuperior, New StringFormat())
+                gfx.DrawString(Texto, FuenteImpresa, Brushes.Black, 1, MargenSuperior, Formato)
 
-                gfx.DrawString(TextoR, FuenteImpresa, Brushes.Black, PosXR, MargenSuperior, New StringFormat())
+                gfx.DrawString(TextoR, FuenteImpresa, Brushes.Black, PosXR, MargenSuperior, Formato)
 
             Else
-                ' Lines marked Derecha draw nothing here but still take up vertical space below.
+                ' Lines marked Derecha end at 72 mm.
                 If txt40(i).Alineacion = eAlineacion.Centro Then
-                    gfx.DrawString(Texto, FuenteImpresa, Brushes.Black, PosX, MargenSuperior, New StringFormat())
+                    gfx.DrawString(Texto, FuenteImpresa, Brushes.Black, PosX, MargenSuperior, Formato)
                 ElseIf txt40(i).Alineacion = eAlineacion.Izquierda Then
-                    gfx.DrawString(Texto, FuenteImpresa, Brushes.Black, 1, MargenSuperior, New StringFormat())
+                    gfx.DrawString(Texto, FuenteImpresa, Brushes.Black, 1, MargenSuperior, Formato)
+                ElseIf txt40(i).Alineacion = eAlineacion.Derecha Then
+                    gfx.DrawString(Texto, FuenteImpresa, Brushes.Black, 72 - size.Width, MargenSuperior, Formato)
                 End If
             End If
             ' MargenSuperior is the running vertical position. It grows by the font's line height
@@ -134,6 +138,7 @@ Public Class clsTermica40
             MargenSuperior += FuenteImpresa.GetHeight(gfx)
             contador += 1
         Next i
+        Formato.Dispose()
 
     End Sub
     ''' <summary>
@@ -148,6 +153,7 @@ Public Class clsTermica40
         Dim PosX As Double
         Dim TextoR As String
         Dim PosXR As Double
+        Dim Formato As New StringFormat()
 
         For i As Integer = 0 To UBound(txt40)
             Texto = txt40(i).Texto
@@ -170,11 +176,12 @@ Public Class clsTermica40
             ElseIf txt40(i).Tipo = eTipo.NormalNegrita Then
                 NombreLetra = "Arial Black"
                 TamanoLetra = 8
-            ElseIf txt40(i).Tipo = eTipo.NormalNegrita Then
+            ElseIf txt40(i).Tipo = eTipo.NormalCursiva Then
                 NombreLetra = "Arial Unicode"
                 TamanoLetra = 8
             End If
 
+            If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
             FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
             Dim size As SizeF = e.Graphics.MeasureString(Texto, FuenteImpresa)
@@ -189,20 +196,23 @@ Public Class clsTermica40
                 ' An amount 15 mm wide starts at 45 - 15 = 30 mm.
                 PosXR = 45 - PosXR
 
-                gfx.DrawString(Texto, FuenteImpresa, Brushes.Black, 1, MargenSuperior, New StringFormat())
+                gfx.DrawString(Texto, FuenteImpresa, Brushes.Black, 1, MargenSuperior, Formato)
 
-                gfx.DrawString(TextoR, FuenteImpresa, Brushes.Black, PosXR, MargenSuperior, New StringFormat())
+                gfx.DrawString(TextoR, FuenteImpresa, Brushes.Black, PosXR, MargenSuperior, Formato)
 
             Else
                 If txt40(i).Alineacion = eAlineacion.Centro Then
-                    gfx.DrawString(Texto, FuenteImpresa, Brushes.Black, PosX, MargenSuperior, New StringFormat())
+                    gfx.DrawString(Texto, FuenteImpresa, Brushes.Black, PosX, MargenSuperior, Formato)
                 ElseIf txt40(i).Alineacion = eAlineacion.Izquierda Then
-                    gfx.DrawString(Texto, FuenteImpresa, Brushes.Black, 1, MargenSuperior, New StringFormat())
+                    gfx.DrawString(Texto, FuenteImpresa, Brushes.Black, 1, MargenSuperior, Formato)
+                ElseIf txt40(i).Alineacion = eAlineacion.Derecha Then
+                    gfx.DrawString(Texto, FuenteImpresa, Brushes.Black, 45 - size.Width, MargenSuperior, Formato)
                 End If
             End If
             MargenSuperior += FuenteImpresa.GetHeight(gfx)
             contador += 1
         Next i
+        Formato.Dispose()
 
     End Sub
     ''' <summary>
