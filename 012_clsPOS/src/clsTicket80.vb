@@ -238,6 +238,7 @@ Public Class clsTicket80
 
         DocumentoAImprimir.PrinterSettings.PrinterName = impresora
         DocumentoAImprimir.Print()
+        ContadorR = -1
     End Sub
     ''' <summary>
     ''' -1 marks that no line has been added yet, so the next Añade starts a fresh txt40.
@@ -250,6 +251,7 @@ Public Class clsTicket80
     Private Sub DocumentoAImprimir_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles DocumentoAImprimir.PrintPage
         e.Graphics.PageUnit = System.Drawing.GraphicsUnit.Millimeter
         gfx = e.Graphics
+        Dim MargenInicial As Double = MargenSuperior
 
         Dim Texto As String
         Dim PosX As Double
@@ -280,11 +282,12 @@ Public Class clsTicket80
                 ElseIf txt40(i).Tipo = clsTermica40.eTipo.NormalNegrita Then
                     NombreLetra = "Arial Black"
                     TamanoLetra = 8
-                ElseIf txt40(i).Tipo = clsTermica40.eTipo.NormalNegrita Then
+                ElseIf txt40(i).Tipo = clsTermica40.eTipo.NormalCursiva Then
                     NombreLetra = "Arial Unicode"
                     TamanoLetra = 8
                 End If
 
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
                 Dim size As SizeF = e.Graphics.MeasureString(Texto, FuenteImpresa)
@@ -314,6 +317,7 @@ Public Class clsTicket80
                 ' below.
                 NombreLetra = "Arial"
                 TamanoLetra = 8
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
                 ' The columns start at fixed points: quantity at 1 mm, description at 10, price at
@@ -328,6 +332,7 @@ Public Class clsTicket80
             MargenSuperior += FuenteImpresa.GetHeight(gfx)
             contador += 1
         Next i
+        MargenSuperior = MargenInicial
 
     End Sub
 
