@@ -45,7 +45,7 @@ Public Class frmAbiertas
         End If
 
         ID = grid.Item(grid.Columns("ID").Index, grid.CurrentRow.Index).Value
-        ReferenciaJP = grid.Item(grid.Columns("OBSERVACIONES").Index, grid.CurrentRow.Index).Value
+        ReferenciaJP = Convert.ToString(grid.Item(grid.Columns("OBSERVACIONES").Index, grid.CurrentRow.Index).Value)
 
         ' Callers read Ok, ID and ReferenciaJP after the dialog closes; Cerrar leaves Ok False.
         Ok = True
