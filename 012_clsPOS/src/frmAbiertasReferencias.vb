@@ -50,9 +50,9 @@ Public Class frmAbiertasReferencias
                 Exit Sub
             End If
             ID = .Item(.Columns("ID").Index, .CurrentRow.Index).Value
-            Mesa = .Item(.Columns("MESA").Index, .CurrentRow.Index).Value
-            Atiende = .Item(.Columns("ATIENDE").Index, .CurrentRow.Index).Value
-            Cliente = .Item(.Columns("CLIENTE").Index, .CurrentRow.Index).Value
+            Mesa = Convert.ToString(.Item(.Columns("MESA").Index, .CurrentRow.Index).Value)
+            Atiende = Convert.ToString(.Item(.Columns("ATIENDE").Index, .CurrentRow.Index).Value)
+            Cliente = Convert.ToString(.Item(.Columns("CLIENTE").Index, .CurrentRow.Index).Value)
             ' Ok is set only here, so closing with Cerrar or Escape leaves it False for the
             ' caller.
             Ok = True
