@@ -44,7 +44,7 @@ Public Class frmAbiertasTouch
         ' Cells are read by column name, so the query must keep the ID and OBSERVACIONES column
         ' names.
         ID = grid.Item(grid.Columns("ID").Index, grid.CurrentRow.Index).Value
-        ReferenciaJP = grid.Item(grid.Columns("OBSERVACIONES").Index, grid.CurrentRow.Index).Value
+        ReferenciaJP = Convert.ToString(grid.Item(grid.Columns("OBSERVACIONES").Index, grid.CurrentRow.Index).Value)
         Ok = True
         Me.Close()
     End Sub
@@ -70,7 +70,7 @@ Public Class frmAbiertasTouch
         ' Dates are compared as eight-digit yyyyMMdd text.
         FECHAE = Format(txtFecha.Fecha, "yyyyMMdd")
         CADENA = " AND STATUS='M' "
-        Dim SQL As String = "Select ID, FOLIO, TOTAL, OBSERVACIONES from  CABEZAS where FECHA = '" & FECHAE & "'" & CADENA
+        Dim SQL As String = "Select ID, FOLIO, TOTAL, OBSERVACIONES from  " & Me.Tabla & " where FECHA = '" & FECHAE & "'" & CADENA
         Dim Cabezas As New clsNotas
         Dim Tabla As New DataTable
         Tabla = Cabezas.LeerSQL(SQL)
@@ -98,7 +98,7 @@ Public Class frmAbiertasTouch
         CADENA = " AND STATUS='M' "
         Dim SQL As String = "Select ID, FOLIO, TOTAL, OBSERVACIONES" & _
                             " from " & _
-                            "CABEZAS " & _
+                            Me.Tabla & " " & _
                             "where " & _
                             "FECHA = '" & FECHAE & "'" & CADENA
         Dim Cabezas As New clsNotas
