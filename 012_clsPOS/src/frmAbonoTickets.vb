@@ -217,7 +217,7 @@ Public Class frmAbonoTickets
 
             End If
         ElseIf radATicket.Checked Then
-            If Grid.CurrentRow.Index < 0 Then
+            If Grid.CurrentRow Is Nothing OrElse Grid.CurrentRow.Index < 0 Then
                 Mensaje.Mensaje("Debes seleccionar al ticket al que se le aplica el abono.", "", True, False, True)
 
                 Exit Sub
@@ -372,8 +372,8 @@ Public Class frmAbonoTickets
                 Dim rowIE As DataRow
                 rowIE = Tabla.NewRow()
                 rowIE("TIPO") = "I"
-                ' In ticket mode CONCEPTO is always EFECT, whatever is selected in cboConcepto.
-                rowIE("CONCEPTO") = "EFECT"
+                ' In ticket mode CONCEPTO also comes from the method selected in cboConcepto.
+                rowIE("CONCEPTO") = Conceptos(cboConcepto.SelectedIndex).Clave
                 rowIE("CANTIDAD") = txtAbono.Valor
                 rowIE("IMPORTE") = txtAbono.Valor
                 rowIE("STATUS") = "A"
@@ -387,15 +387,22 @@ Public Class frmAbonoTickets
 
             Transaction.Commit()
         Catch ex As Exception
+            Try
+                Transaction.Rollback()
+            Catch ex2 As Exception
+            End Try
+            Conx.Close()
             Me.Cursor = Cursors.Default
             MsgBox(ex.Message)
+            DatosCliente()
+            Exit Sub
         End Try
 
         ' This SUM covers every CABEZAS row of the client, with no status or payment-method
         ' filter, unlike the query in CalculaSaldo.
         Dim TablaT As DataTable = Con.LeerSQL("SELECT SUM(TOTAL-PAGO) FROM CABEZAS WHERE CLIENTE='" & Replace(txtCliente.Texto, "'", "''") & "'", Conx)
 
-        Con.EjecutaSQLAtomico("UPDATE CLIENTES SET SALDO = " & TablaT(0)(0) & " WHERE CLAVE='" & Replace(txtCliente.Texto, "'", "''") & "'", Conx, Transaction)
+        Con.EjecutaSQL("UPDATE CLIENTES SET SALDO = " & TablaT(0)(0) & " WHERE CLAVE='" & Replace(txtCliente.Texto, "'", "''") & "'", Conx)
 
         Conx.Close()
 
@@ -487,7 +494,7 @@ Public Class frmAbonoTickets
                    "ORDER BY dbo." & Tabla1 & ".ID"
         Else
             SQL = "SELECT        TOP (100) PERCENT  dbo." & Tabla1 & ".CANTIDAD - dbo." & Tabla1 & ".DEVOLUCIONES AS CANTIDAD, dbo." & Tabla1 & ".DEVOLUCIONES, dbo." & Tabla1 & ".ID, dbo." & Tabla1 & ".COSTO, " & _
-            " dbo." & Tabla1 & ".PRECIO_POLITICA, dbo." & Tabla1 & ".CODIGO, dbo.PARTIDAS.OBSERVACIONES AS DESCRIPCION, dbo." & Tabla1 & ".PRECIO_LISTA AS PRECIO, " & _
+            " dbo." & Tabla1 & ".PRECIO_POLITICA, dbo." & Tabla1 & ".CODIGO, dbo." & Tabla1 & ".OBSERVACIONES AS DESCRIPCION, dbo." & Tabla1 & ".PRECIO_LISTA AS PRECIO, " & _
             " dbo." & Tabla1 & ".IEPS_PORC AS [%IEPS], " & _
             " dbo." & Tabla1 & ".IVA_PORC AS [%IVA], dbo." & Tabla1 & ".DESCUENTO_PORC AS [%DESCTO], dbo." & Tabla1 & ".IVA, dbo." & Tabla1 & ".IEPS, dbo." & Tabla1 & ".SUBTOTAL_ANTES_DESC AS SUBTOTAL, " & _
             " dbo." & Tabla1 & ".DESCUENTO, dbo." & Tabla1 & ".TOTAL, dbo." & Tabla1 & ".UMEDIDA AS UMED " & _
@@ -498,6 +505,7 @@ Public Class frmAbonoTickets
         End If
 
         Tabla = CN.LeerSQL(SQL, SQLc)
+        SQLc.Close()
 
         Dim col As DataColumn
 
@@ -1630,6 +1638,7 @@ Public Class frmAbonoTickets
 
         End If
 
+        Dim IDDestino As Long
         For I As Integer = 0 To Grid.Rows.Count - 1
             Dim ID As Long = Grid.Item("ID", I).Value
             Dim SaldoGrid As Double = Grid.Item("SALDO", I).Value
@@ -1641,6 +1650,7 @@ Public Class frmAbonoTickets
                 ' amount is chosen. Partial spreading over several tickets is not attempted.
                 If SaldoGrid >= Abono Then
                     Mensaje.Mensaje("Se aplicará el excendente del abono al folio " & FolioGrid, "", True, False, True)
+                    IDDestino = IDGrid
 
                     GoTo PASO
 
@@ -1671,8 +1681,8 @@ PASO:
         Dim Ref_ABONO As String
 
         ' Each ABONO row is zeroed and marked C. A copy with the original date, user, cashier,
-        ' concept and amount is then inserted with IDVENTA = IDTicket, observation ABONO
-        ' REFERENCIADO and the current time.
+        ' concept and amount is then inserted with IDVENTA = IDDestino, observation ABONO
+        ' REFERENCIADO and the current time, and its amount is added to that ticket's PAGO.
         For Each Row As DataRow In Tablita.Rows
             FECHA_ABONO = Row("FECHA")
             MONTO_ABONO = Row("IMPORTE")
@@ -1690,10 +1700,16 @@ PASO:
 
 
             Cadena = "INSERT INTO INGRESOS_EGRESOS (IDVENTA, TIPO, CONCEPTO, CANTIDAD, IMPORTE, REFERENCIA, OBSERVACIONES, FECHA, HORA, USUARIO, CAJA, STATUS) " &
-                         "VALUES (" & IDTicket & ",'I','" & Replace(Concepto_ABONO, "'", "''") & "'," & MONTO_ABONO & "," & MONTO_ABONO & ",'" & Replace(Ref_ABONO, "'", "''") & "','ABONO REFERENCIADO','" & txt & "','" & txt2 & "','" & Replace(USUARIO_ABONO, "'", "''") & "'," & CAJA_ABONO & ",'A')"
+                         "VALUES (" & IDDestino & ",'I','" & Replace(Concepto_ABONO, "'", "''") & "'," & MONTO_ABONO & "," & MONTO_ABONO & ",'" & Replace(Ref_ABONO, "'", "''") & "','ABONO REFERENCIADO','" & txt & "','" & txt2 & "','" & Replace(USUARIO_ABONO, "'", "''") & "'," & CAJA_ABONO & ",'A')"
             con.EjecutaSQL(Cadena, Conx)
+            Using Cmd As New SqlCommand("UPDATE CABEZAS SET PAGO = PAGO + @MONTO WHERE ID=@ID", Conx)
+                Cmd.Parameters.AddWithValue("@MONTO", MONTO_ABONO)
+                Cmd.Parameters.AddWithValue("@ID", IDDestino)
+                Cmd.ExecuteNonQuery()
+            End Using
 
         Next
+        Conx.Close()
 
         CancelaTicket(GlobalUsuario, "PUBLICO", Folio)
 
@@ -1727,7 +1743,7 @@ PASO:
                 End If
                 Dim Codigo As String = gridDetalle.Item(gridDetalle.Columns("CODIGO").Index, I).Value
                 If Codigo <> "DESC" Then
-                    CostoNota = MinvClass.DameCostoPartida(gridDetalle.Item(gridDetalle.Columns("CODIGO").Index, I).Value, TipoNota & "-" & txtFolio.Texto, Conx, Tran)
+                    CostoNota = MinvClass.DameCostoPartida(gridDetalle.Item(gridDetalle.Columns("CODIGO").Index, I).Value, TipoNota & "-" & FolioNota, Conx, Tran)
                     Dim Precio As Double = gridDetalle.Item(gridDetalle.Columns("PRECIO_POLITICA").Index, I).Value
                     Precio = PrecioSINIVA(Precio, gridDetalle.Item(gridDetalle.Columns("%IEPS").Index, I).Value, gridDetalle.Item(gridDetalle.Columns("%IVA").Index, I).Value)
                     MinvClass.AddPartida("V", gridDetalle.Item(gridDetalle.Columns("CODIGO").Index, I).Value, gridDetalle.Item(gridDetalle.Columns("CANTIDAD").Index, I).Value, CostoNota, Precio, txtFecha.Fecha, txtCliente.Texto, "", Usuario, "", "C_" & TipoNota, FolioNota, True, False, "MATRIZ", "", False, "", 0)
@@ -1744,7 +1760,7 @@ PASO:
         Conx.Close()
 
         ' The client balance is refreshed after the commit and outside the transaction.
-        CalculaSaldo(Cliente)
+        CalculaSaldo(txtCliente.Texto)
 
         Mensaje.Mensaje("Nota cancelada con éxito", "", True, False, True)
 
@@ -1819,6 +1835,8 @@ PASO:
                         Label8.Enabled = False
                         Exit Sub
 
+                    Else
+                        CnSQL.Close()
                     End If
                 Next
 
@@ -1868,6 +1886,8 @@ PASO:
                         Label8.Enabled = False
                         Mensaje.Mensaje("Saldo aplicado a la(s) siguiente(s) nota(s) con éxito.", "", True, False, True)
                         GoTo Paso
+                    Else
+                        CnSQL.Close()
                     End If
                 Next
 
