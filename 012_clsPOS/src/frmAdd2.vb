@@ -122,6 +122,7 @@ Public Class frmAdd2
         Dim Y As Integer = UBound(ImagenLinea, 1)
         For i = 0 To Y
             If IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(i) & "bn.png") Then
+                If oBoton(i).Image IsNot Nothing Then oBoton(i).Image.Dispose()
                 oBoton(i).Image = Image.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(i) & "bn.png")
             End If
         Next
@@ -142,6 +143,7 @@ Public Class frmAdd2
         ' Single quotes in the line code are doubled so the value stays inside the SQL string
         ' literal.
         tbl = ClsConexiones.LeerSQL("SELECT CODIGO, DESCRIPCION, TXTLIBRE2,  TXTLIBRE3, TXTLIBRE4,  TXTLIBRE1, BOOLLIBRE1, BOOLLIBRE2 FROM INVENTARIO WHERE LINEA='" & Replace(Linea, "'", "''") & "' ORDER BY DESCRIPCION", cnnConexionSQL)
+        cnnConexionSQL.Close()
         ' Arrays get Count+1 slots. Products use 1..Count and slot 0 stays empty. Afterwards
         ' Indice is one past the last product.
         ReDim oBotonInv(tbl.Rows.Count())
@@ -162,8 +164,8 @@ Public Class frmAdd2
             Indice += 1
         Next
         Dim i As Integer = 1
-        ' The first page shows at most products 1 to 112.
-        Do While i <= 112 And i < Indice
+        ' The first page shows at most products 1 to 113.
+        Do While i <= 113 And i < Indice
             BotonProductos(i)
             i += 1
         Loop
@@ -236,21 +238,21 @@ Public Class frmAdd2
         'Despliega los productos de una Clasificación
         Cont = intIndice
         ' Turns the global product index into a position within its page. For example, 114 becomes
-        ' 2 and 226 becomes 1.
-        If Cont >= 339 + 113 Then
-            Cont -= 112 + 113 + 113 + 113
-        ElseIf Cont >= 339 Then
-            Cont -= 112 + 113 + 113
-        ElseIf Cont >= 226 Then
-            Cont -= 112 + 113
-        ElseIf Cont >= 113 Then
-            Cont -= 112
+        ' 1 and 226 becomes 113.
+        If Cont >= 339 + 114 Then
+            Cont -= 113 + 113 + 113 + 113
+        ElseIf Cont >= 340 Then
+            Cont -= 113 + 113 + 113
+        ElseIf Cont >= 227 Then
+            Cont -= 113 + 113
+        ElseIf Cont >= 114 Then
+            Cont -= 113
         End If
         ' Seven buttons per row. Positions up to 7 sit in the top row at y = 6. Positions 8, 15,
-        ' ... 50 start a row 102 px lower with intLeft back at 6.
+        ' 22 and every seventh after start a row 102 px lower with intLeft back at 6.
         If Cont <= 7 Then
             intTop = 0 + Inc
-        ElseIf Cont = 8 Or Cont = 15 Or Cont = 22 Or Cont = 29 Or Cont = 36 Or Cont = 43 Or Cont = 50 Then
+        ElseIf (Cont - 1) Mod 7 = 0 Then
             intTop += 102
             intLeft = 0 + Inc
         End If
@@ -281,9 +283,9 @@ Public Class frmAdd2
         Else
             ' A description ending in KG gets a peach background and one ending in CJ gets a light
             ' blue one. This applies only to products with their own image.
-            If Mid(Catalogo(intIndice).Descripción, Len(Catalogo(intIndice).Descripción) - 1) = "KG" Then
+            If Microsoft.VisualBasic.Right(Catalogo(intIndice).Descripción, 2) = "KG" Then
                 oBotonInv(intIndice).BackColor = Color.FromArgb(255, 209, 179)
-            ElseIf Mid(Catalogo(intIndice).Descripción, Len(Catalogo(intIndice).Descripción) - 1) = "CJ" Then
+            ElseIf Microsoft.VisualBasic.Right(Catalogo(intIndice).Descripción, 2) = "CJ" Then
                 oBotonInv(intIndice).BackColor = Color.FromArgb(230, 242, 255)
             End If
         End If
