@@ -31,8 +31,11 @@ Public Class frmAddPartida
         ' Single quotes are doubled so a quote in the code cannot end the SQL literal. The
         ' connection is closed right after the read because only the returned table is used after
         ' this.
-        dt = New_Cnn.LeerSQL("SELECT DESCRIPCION, P_IEPS, P_IVA, UMEDIDA, PRECIO1, PRECIO2, PRECIO3, PRECIO4, PRECIO5, BOOLLIBRE1, BOOLLIBRE2 FROM INVENTARIO WHERE CODIGO='" & Replace(txtCodigo.Texto, "'", "''") & "'", cnn)
-        cnn.Close()
+        Try
+            dt = New_Cnn.LeerSQL("SELECT DESCRIPCION, P_IEPS, P_IVA, UMEDIDA, PRECIO1, PRECIO2, PRECIO3, PRECIO4, PRECIO5, BOOLLIBRE1, BOOLLIBRE2 FROM INVENTARIO WHERE CODIGO='" & Replace(txtCodigo.Texto, "'", "''") & "'", cnn)
+        Finally
+            cnn.Close()
+        End Try
         If dt.Rows.Count > 0 Then
             lblDescripcion.Text = dt(0)("DESCRIPCION")
             Precio1 = dt(0)("Precio1")
@@ -40,6 +43,7 @@ Public Class frmAddPartida
             Precio3 = dt(0)("Precio3")
             Precio4 = dt(0)("Precio4")
             Precio5 = dt(0)("Precio5")
+            UMedida = dt(0)("UMEDIDA").ToString()
             ' Example: 1234.5 shows as "1,234.50", with separators from the current culture.
             btnPrecio1.Text = Format(Precio1, "#,##0.00")
             btnPrecio2.Text = Format(Precio2, "#,##0.00")
@@ -47,15 +51,21 @@ Public Class frmAddPartida
             btnPrecio4.Text = Format(Precio4, "#,##0.00")
             btnPrecio5.Text = Format(Precio5, "#,##0.00")
             ' Only a price above zero gets a button, so a zero price can never be chosen.
-            If Precio1 > 0 Then btnPrecio1.Visible = True
-            If Precio2 > 0 Then btnPrecio2.Visible = True
-            If Precio3 > 0 Then btnPrecio3.Visible = True
-            If Precio4 > 0 Then btnPrecio4.Visible = True
-            If Precio5 > 0 Then btnPrecio5.Visible = True
+            btnPrecio1.Visible = (Precio1 > 0)
+            btnPrecio2.Visible = (Precio2 > 0)
+            btnPrecio3.Visible = (Precio3 > 0)
+            btnPrecio4.Visible = (Precio4 > 0)
+            btnPrecio5.Visible = (Precio5 > 0)
 
             txtCantidad.Enfoca()
 
         Else
+            lblDescripcion.Text = ""
+            btnPrecio1.Visible = False
+            btnPrecio2.Visible = False
+            btnPrecio3.Visible = False
+            btnPrecio4.Visible = False
+            btnPrecio5.Visible = False
             modPOS.Mensaje.Mensaje("Código no encontrado", "", True, False, True)
 
         End If
