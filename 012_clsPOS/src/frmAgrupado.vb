@@ -49,13 +49,15 @@ Public Class frmAgrupado
             WHERE = " IN ('A','F')"
         ElseIf chkPagados.Checked Then
             WHERE = " IN ('P','F')"
+        Else
+            WHERE = " ='F'"
         End If
 
         FechaIni = Format(txtFechaIni.Fecha, "yyyyMMdd")
         FechaFin = Format(txtFechaFin.Fecha, "yyyyMMdd")
         SQL = _
         "SELECT     TIPO, SUM(SUBTOTAL_DESP_DESC) AS SUBTOTAL, SUM(IVA) AS IVA, SUM(TOTAL) AS TOTAL" & _
-        "    FROM  dbo.CABEZAS " & TABLA & " WHERE FECHA  BETWEEN '" & FechaIni & "' AND '" & FechaFin & _
+        "    FROM  dbo.CABEZAS" & TABLA & " WHERE FECHA  BETWEEN '" & FechaIni & "' AND '" & FechaFin & _
         "' AND CAJA = " & GlobalCaja & " AND STATUS  " & WHERE
         If Len(txtUsuario.Texto) > 0 Then
             ' Single quotes are doubled so a user name with an apostrophe stays inside the SQL
@@ -124,9 +126,9 @@ Public Class frmAgrupado
         Ticket.TextoIzquierda(xtext)
 
         For a As Integer = 0 To Grid.Rows.Count - 1
-            ' The loop stops at the first row whose TOTAL is null or zero, so rows after it are
-            ' never printed, while the TOTAL line below still uses the sum of all rows.
-            If Grid.Item(Grid.Columns("TOTAL").Index, a).Value Is DBNull.Value Then GoTo SALIR
+            ' Rows whose TOTAL is null or zero are skipped, and the loop goes on with the next
+            ' row. The TOTAL line below uses the sum of all rows.
+            If Grid.Item(Grid.Columns("TOTAL").Index, a).Value Is DBNull.Value Then Continue For
             ' Each row is a fixed 39-character line. Mid overwrites characters without lengthening
             ' the string, so each amount is right-aligned to end at column 18, 28 or 38. For
             ' example, "1,234.56" has 8 characters and is written at 19 - 8 = 11, filling columns
@@ -134,7 +136,7 @@ Public Class frmAgrupado
             T0 = Space(39)
 
             IMPORTE = Val(Grid.Item(Grid.Columns("TOTAL").Index, a).Value)
-            If IMPORTE = 0 Then GoTo SALIR
+            If IMPORTE = 0 Then Continue For
             xtext = Grid.Item(Grid.Columns("TIPO").Index, a).Value
             Mid(T0, 1) = xtext
 
