@@ -20,8 +20,7 @@ Public Class frmAnalisisPOS
     Dim TGraficaRangos As tipoGrafica = tipoGrafica.Pie
     ''' <summary>
     ''' Returns the status filter as an IN clause appended after a STATUS column. Activos wins when
-    ''' both boxes are checked. When neither is checked, the value from the previous call is
-    ''' returned unchanged, and that value starts as Nothing. The result is also kept in strStatus,
+    ''' both boxes are checked. When neither is checked, only invoiced (F) tickets match. The result is also kept in strStatus,
     ''' which the queries read directly.
     ''' </summary>
     Private Function DameStatus() As String
@@ -29,14 +28,16 @@ Public Class frmAnalisisPOS
             strStatus = " IN ('A','F')"
         ElseIf chkPagados.Checked = True Then
             strStatus = " IN ('P','F')"
+        Else
+            strStatus = " IN ('F')"
         End If
         Return strStatus
 
     End Function
     ''' <summary>
     ''' Builds today's date as "dd/MM/yy" text; day 5 of month 3 becomes "05/03/" followed by the
-    ''' last two digits of the year. The implicit conversion of that text to Date reads it with the
-    ''' current culture.
+    ''' last two digits of the year. The Date returned is today's date itself, so the current
+    ''' culture plays no part.
     ''' </summary>
     Public Function DameFecha() As Date
         Dim Fecha As Date
@@ -51,7 +52,7 @@ Public Class frmAnalisisPOS
         strAnoi = strAnoi.Substring(2, 2)
         If StrDiai.Length = 1 Then StrDiai = "0" & StrDiai
         If strMesi.Length = 1 Then strMesi = "0" & strMesi
-        DameFecha = StrDiai + "/" & strMesi + "/" & strAnoi
+        DameFecha = Fecha
 
     End Function
     Private Sub frmAnalisisPOS_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -264,10 +265,10 @@ Public Class frmAnalisisPOS
             txtPromedioTicket.Valor = txtVentaTotal.Valor / txtNumeroTickets.Valor
 
 
-            cnn.Close()
-
         Catch ex As Exception
-
+            MsgBox(ex.Message)
+        Finally
+            If cnn IsNot Nothing Then cnn.Close()
         End Try
     End Sub
 
@@ -361,10 +362,11 @@ Public Class frmAnalisisPOS
             gridUtilidad.Refresh()
             txtUtilidad.Valor = TPrecio
             UtilFinal = TPrecio
-            cnn.Close()
 
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            If cnn IsNot Nothing Then cnn.Close()
         End Try
     End Sub
     ''' <summary>
@@ -378,7 +380,7 @@ Public Class frmAnalisisPOS
         Dim strData As String = "<chart palette='4'>"
         strData += "<set label='Costo' value='" & Cto & "'/>"
         strData += "<set label='Utilidad' value='" & Prec - Cto & "'/>"
-        strData += "</chart>'"
+        strData += "</chart>"
         Tipo = New IO.StreamWriter(rutaData)
         Tipo.WriteLine(strData)
         Tipo.Close()
@@ -437,7 +439,7 @@ Public Class frmAnalisisPOS
 
         cnn = New SqlClient.SqlConnection
         objConexion = New clsConexiones.clsConexiones
-
+        Try
         objConexion.Conexion(cnn)
         dt = New DataTable
         dt = objConexion.LeerSQL(StrSQL, cnn)
@@ -450,7 +452,9 @@ Public Class frmAnalisisPOS
         gridTop.Columns("PRECIO").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
         gridTop.Columns("UTILIDAD").DefaultCellStyle.Format = "#,##0.00"
         gridTop.Columns("UTILIDAD").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-        cnn.Close()
+        Finally
+            cnn.Close()
+        End Try
     End Sub
 
     Private Sub GraficaTops(TGrafica As tipoGrafica)
@@ -477,6 +481,7 @@ Public Class frmAnalisisPOS
                     ' Only the first 10 characters of the description are used, to keep slice
                     ' labels short.
                     Titulo = Mid(gridTop.Item(Me.gridTop.Columns("DESCRIPCION").Index, i).Value, 1, 10)
+                    Titulo = System.Security.SecurityElement.Escape(Titulo)
                     If radPiezas.Checked = True Then
                         strData += "<set label='" & Titulo & "' value='" & gridTop.Item(Me.gridTop.Columns("CANTIDAD").Index, i).Value & "'/>"
                     ElseIf radVentas.Checked = True Then
@@ -488,7 +493,7 @@ Public Class frmAnalisisPOS
 
             Next
         End With
-        strData += "</chart>'"
+        strData += "</chart>"
         Tipo = New IO.StreamWriter(rutaData)
         Tipo.WriteLine(strData)
         Tipo.Close()
@@ -537,6 +542,7 @@ Public Class frmAnalisisPOS
         objConexion = New clsConexiones.clsConexiones
         cnn = New SqlClient.SqlConnection
 
+        Try
         objConexion.Conexion(cnn)
         dt = New DataTable
 
@@ -578,7 +584,7 @@ Public Class frmAnalisisPOS
             HoraF = Trim(Str(Hora)) + ":59"
 
             StrSQL = "SELECT     COUNT(TOTAL) AS TICKETS, SUM(TOTAL) AS TOTAL  " & _
-                           "FROM CABEZAS  WHERE  (HORA >=  '" & HoraI & "' AND HORA <='" & Trim(Str(Hora + 1)) + ":00" & _
+                           "FROM CABEZAS  WHERE  (HORA >=  '" & HoraI & "' AND HORA <'" & Trim(Str(Hora + 1)) + ":00" & _
                            "') AND (FECHA BETWEEN '" & FechaInicial & _
                            "' AND '" & FechaFinal & _
                            "') AND (STATUS  " + strStatus + ")"
@@ -617,7 +623,9 @@ Public Class frmAnalisisPOS
 
         End If
 
-        cnn.Close()
+        Finally
+            cnn.Close()
+        End Try
     End Sub
     Private Sub GraficaHora()
         Dim rutaData As String = Application.StartupPath & "\Charts\Data.xml"
@@ -708,6 +716,10 @@ Public Class frmAnalisisPOS
         RangoInicial = txtRangoInicial.Valor
         RangoFinal = txtRangoFinal.Valor
         Incremento = txtIncremento.Valor
+        If CInt(Incremento) = 0 Then
+            MsgBox("El incremento debe ser distinto de cero.")
+            Exit Sub
+        End If
         StrSQL = ""
 
         'Primera Fila
@@ -715,6 +727,7 @@ Public Class frmAnalisisPOS
         objConexion = New clsConexiones.clsConexiones
         cnn = New SqlClient.SqlConnection
 
+        Try
         objConexion.Conexion(cnn)
         dt = New DataTable
 
@@ -793,7 +806,9 @@ Public Class frmAnalisisPOS
 
         End If
 
-        cnn.Close()
+        Finally
+            cnn.Close()
+        End Try
     End Sub
     Private Sub AñadeRango(ByVal Inicial As String, ByVal Final As String, ByVal Cuantos As Double, ByVal Monto As Double)
 
