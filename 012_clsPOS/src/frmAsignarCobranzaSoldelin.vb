@@ -49,7 +49,7 @@ Public Class frmAsignarCobranzaSoldelin
         R("CARGO") = txtTotal.Valor
         R("SALDO") = txtTotal.Valor
         R("ABONO") = 0
-        R("FECHA") = Format(Date.Now, "dd/MM/yyyy")
+        R("FECHA") = Date.Today
 
         dtTabla.Rows.Add(R)
 
@@ -201,6 +201,11 @@ Public Class frmAsignarCobranzaSoldelin
     Private Sub Grid_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Grid.KeyDown
         If e.KeyCode = Keys.Delete Then
             If Grid.Rows.Count > 0 Then Grid.Rows.Remove(Grid.CurrentRow)
+            Dim sum As Double = 0
+            For S As Integer = 0 To Grid.Rows.Count - 1
+                sum = sum + Grid("MONTO", S).Value
+            Next
+            txtTotal.Valor = sum
         End If
     End Sub
 End Class
