@@ -76,6 +76,7 @@ Public Class frmBajaPedido
             Ok = True
             Me.Close()
         Catch ex As Exception
+            Mensaje.Mensaje(ex.Message, "", True, False, True)
         End Try
     End Sub
 End Class
