@@ -84,12 +84,14 @@ Public Class frmCambioUsuario
 
         ' Dibujar el fondo a partir de los valores anteriores.
         Dim rectForm As Rectangle = e.ClipRectangle
-        Dim brushForm As New Drawing2D.LinearGradientBrush(rectForm, colorInicial, colorFinal, _
+        If rectForm.Width <= 0 OrElse rectForm.Height <= 0 Then Exit Sub
+        Using brushForm As New Drawing2D.LinearGradientBrush(rectForm, colorInicial, colorFinal, _
          Drawing2D.LinearGradientMode.Horizontal)
-        e.Graphics.FillRectangle(brushForm, rectForm)
+            e.Graphics.FillRectangle(brushForm, rectForm)
+        End Using
     End Sub
 
     Private Sub Panel1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel1.Paint
-        PintarFondo(e)
+        PintarFondo(New PaintEventArgs(e.Graphics, Panel1.ClientRectangle))
     End Sub
 End Class
