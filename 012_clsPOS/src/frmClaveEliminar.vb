@@ -1,7 +1,7 @@
 Public Class frmClaveEliminar
 
     ''' <summary>
-    ''' Callers read Ok; both buttons close with DialogResult.Cancel.
+    ''' Callers read Ok; Cerrar closes with DialogResult.Cancel, Aceptar closes only on the right key.
     ''' </summary>
     Public Ok As Boolean = False
     ''' <summary>
