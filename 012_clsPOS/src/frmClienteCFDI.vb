@@ -32,6 +32,8 @@ Public Class frmClienteCFDI
             ' An empty key skips the query and leaves the edit button disabled.
             If Len(txtCliente.Texto) = 0 Then
                 txtCliente.Texto = ""
+                txtNombreCliente.Texto = ""
+                lblRFC.Text = ""
                 btnCliente.Enabled = False
                 Exit Sub
             End If
@@ -60,7 +62,9 @@ Public Class frmClienteCFDI
                 End If
             End If
         Catch ex As Exception
-
+            lblRFC.Text = ""
+            txtNombreCliente.Texto = ""
+            btnCliente.Enabled = False
         End Try
 
     End Sub
