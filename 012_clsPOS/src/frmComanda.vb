@@ -324,6 +324,7 @@ Public Class frmComanda
         Dim I As Integer = 0
         For I = 0 To UBound(ImagenLinea)
             If File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(I) & "bn.png") Then
+                If oBoton(I).Image IsNot Nothing Then oBoton(I).Image.Dispose()
                 oBoton(I).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(I) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         Next
@@ -469,6 +470,19 @@ Public Class frmComanda
             Else
                 Catalogo(Indice).Presentaciones = False
             End If
+            Dt2 = Conn.LeerSQL("SELECT  dbo.EXTRAS.CODIGO, dbo.INVENTARIO.DESCRIPCION, dbo.INVENTARIO.PRECIO1, " & _
+                               "dbo.INVENTARIO.LLEGARA" & _
+                    " FROM            dbo.INVENTARIO INNER JOIN " & _
+                             " dbo.EXTRAS ON dbo.INVENTARIO.CODIGO = dbo.EXTRAS.CODIGOPADRE " & _
+                    " WHERE dbo.EXTRAS.CODIGOPADRE = '" & Replace(dtrf("CODIGO"), "'", "''") & "'", cn)
+
+            If Dt2.Rows.Count > 0 Then
+                Catalogo(Indice).Extras = True
+                Catalogo(Indice).LLegarA = Dt2(0)("LLEGARA")
+            Else
+                Catalogo(Indice).Extras = False
+                Catalogo(Indice).LLegarA = 0
+            End If
 
             Indice += 1
         Next
@@ -552,13 +566,11 @@ Public Class frmComanda
 
         If ImagenDefault Then
         Else
-            ' A real image plus a description ending in "KG" or "CJ" tints the button. Mid needs
-            ' the description to be at least two characters long here, since a start position
-            ' below 1 throws.
-            If Mid(Catalogo(intIndice).Descripción, Len(Catalogo(intIndice).Descripción) - 1) = "KG" Then
+            ' A real image plus a description ending in "KG" or "CJ" tints the button.
+            If Microsoft.VisualBasic.Right(Catalogo(intIndice).Descripción, 2) = "KG" Then
                 oBotonInv(intIndice).BackColor = Color.FromArgb(255, 209, 179)
             Else
-                If Mid(Catalogo(intIndice).Descripción, Len(Catalogo(intIndice).Descripción) - 1) = "CJ" Then
+                If Microsoft.VisualBasic.Right(Catalogo(intIndice).Descripción, 2) = "CJ" Then
                     oBotonInv(intIndice).BackColor = Color.FromArgb(230, 242, 255)
                 End If
             End If
@@ -739,8 +751,11 @@ Public Class frmComanda
     Private Sub GrabaFolio()
         Dim Archivo As String
         Archivo = AppPath() & "\Folios.fol"
-        ' Stores the displayed folio plus one, so 57 becomes 58.
-        EscribirDatosIni(Archivo, "DATOS", "FOLIO", Val(txtFolio.Texto) + 1)
+        ' Stores the displayed folio plus one, so 57 becomes 58, unless the file already holds a
+        ' higher folio.
+        If Val(txtFolio.Texto) + 1 > Val(ObtenerDatosIni(Archivo, "DATOS", "FOLIO", "1")) Then
+            EscribirDatosIni(Archivo, "DATOS", "FOLIO", Val(txtFolio.Texto) + 1)
+        End If
     End Sub
 
     ''' <summary>
@@ -906,7 +921,7 @@ Public Class frmComanda
                 Fpago = "CONT"
             End If
         End If
-        DCabeza("CLIENTE") = "MOSTR"
+        If Not (VentaCredito Or HayCredito Or CreditoCxC) Then DCabeza("CLIENTE") = "MOSTR"
         DCabeza("FORMA_PAGO") = Fpago
         DCabeza("OBSERVACIONES") = Observaciones
         DCabeza("VENDEDOR") = ""
@@ -953,6 +968,7 @@ Public Class frmComanda
             DrPar("OBSERVACIONES") = grid.Item("OBSERVACIONES", Ix).Value
             DrPar("PRECIO_POLITICA") = grid.Item("PRECIO", Ix).Value
             TDpar.Rows.Add(DrPar)
+            CostoPartida = CostoPartida + CDbl(grid.Item("PRECIO", Ix).Value) * Cantidad
 
         Next
 
@@ -1003,10 +1019,10 @@ Public Class frmComanda
     Private Function GrabarAbierta() As Long
         Dim tablaNotas As String
         Dim tablaPartidas As String
-        ' The COBROS cash type writes to CABEZAS_PAGO and PARTIDAS_PAGOS and flags the document as
+        ' The COBROS cash type writes to CABEZAS_PAGOS and PARTIDAS_PAGOS and flags the document as
         ' a payment.
         If TIPOCAJA = "COBROS" Then
-            tablaNotas = "CABEZAS_PAGO"
+            tablaNotas = "CABEZAS_PAGOS"
             tablaPartidas = "PARTIDAS_PAGOS"
         Else
             tablaNotas = "CABEZAS"
@@ -1394,7 +1410,7 @@ Public Class frmComanda
     End Sub
 
     Private Sub GridListado_CellContentClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles grid.CellContentClick
-        If grid.CurrentRow.Index < 0 Or grid.Rows.Count = 0 Then Exit Sub
+        If grid.Rows.Count = 0 OrElse grid.CurrentRow Is Nothing OrElse grid.CurrentRow.Index < 0 Then Exit Sub
 
         Dim Indice As Integer = grid.CurrentRow.Index
 
@@ -1477,17 +1493,24 @@ Public Class frmComanda
         DtIng.Rows.Add(r)
         Dim Conn As New clsConexiones.clsConexiones
         Dim cn As New SqlClient.SqlConnection
+        Dim IDAnterior As Long = IDNota
+        IDNota = Grabar(DtIng, "CONT")
+        If IDNota = 0 Then
+            IDNota = IDAnterior
+            Me.Cursor = Cursors.Default
+            Mensaje.Mensaje("No se pudo grabar la venta.", "", True, False, True)
+            txtCodigo.Enfoca()
+            Exit Sub
+        End If
         Conn.Conexion(cn)
-        ' A reloaded open ticket is deleted on its own connection before Grabar starts its
-        ' transaction, so the paid sale is stored as a new record.
+        ' A reloaded open ticket is deleted on its own connection once Grabar has stored the
+        ' paid sale as a new record.
         If AbiertaCargada Then
-            Conn.EjecutaSQL("DELETE FROM CABEZAS WHERE ID=" & IDNota, cn)
-            Conn.EjecutaSQL("DELETE FROM PARTIDAS WHERE IDVENTA=" & IDNota, cn)
+            Conn.EjecutaSQL("DELETE FROM CABEZAS WHERE ID=" & IDAnterior, cn)
+            Conn.EjecutaSQL("DELETE FROM PARTIDAS WHERE IDVENTA=" & IDAnterior, cn)
 
             cn.Close()
         End If
-
-        IDNota = Grabar(DtIng, "CONT")
         Dim ImpresionComanda As New LibPrintTicketMatriz.Class1.CreaTicket
         Dim Impresora As String = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "IMPRESORAPOS", "")
         ImpresionComanda.impresora = Impresora
@@ -1541,7 +1564,7 @@ Public Class frmComanda
     End Sub
 
     Private Sub btnDelPartida_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelPartida.Click
-        If grid.CurrentRow.Index < 0 Then Exit Sub
+        If grid.CurrentRow Is Nothing OrElse grid.CurrentRow.Index < 0 Then Exit Sub
 
         Dim Indice As Integer = grid.CurrentRow.Index
 
