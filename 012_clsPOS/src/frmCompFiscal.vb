@@ -170,9 +170,9 @@ Public Class frmCompFiscal
                 Valor30 = Val(Grid(Grid.Columns("SUBTOTAL").Index, i).Value)
                 textImp = Format(Valor30, "#,##0.00")
                 ' Mid writes the amount so that its last character lands in column 9. For example,
-                ' "1,234.50" has 8 characters and starts at column 2. Amounts must stay at 9
-                ' characters or fewer (up to 999,999.99) so the start position stays at 1 or more.
-                Mid(linea, 10 - textImp.Length) = textImp
+                ' "1,234.50" has 8 characters and starts at column 2. Longer amounts start at
+                ' column 1 and run past column 9.
+                Mid(linea, Math.Max(1, 10 - textImp.Length)) = textImp
 
                 Valor30 = Val(Grid(Grid.Columns("IVA").Index, i).Value)
                 textImp = Format(Valor30, "#,##0.00")
