@@ -68,10 +68,10 @@ Public Class frmConfImpresoras
         For Each R As DataRow In Rs.Rows
             lstLineas1.Items.Add(R(0))
             lstLineas2.Items.Add(R(0))
-            ' The saved value is that quoted list, so a line counts as chosen when its name
-            ' appears anywhere in it.
-            If InStr(Lineas1, R(0)) > 0 Then lstLineas1.SetSelected(Conta, True)
-            If InStr(Lineas2, R(0)) > 0 Then lstLineas2.SetSelected(Conta, True)
+            ' The saved value is that quoted list without its outer quotes, so they are put back and
+            ' a line counts as chosen when its name appears in it between quotes.
+            If InStr("'" & Lineas1 & "'", "'" & R(0).ToString & "'") > 0 Then lstLineas1.SetSelected(Conta, True)
+            If InStr("'" & Lineas2 & "'", "'" & R(0).ToString & "'") > 0 Then lstLineas2.SetSelected(Conta, True)
             Conta = Conta + 1
         Next
         Cnn.Close()
