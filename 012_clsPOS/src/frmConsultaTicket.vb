@@ -61,7 +61,7 @@ Public Class frmConsultaTicket
 
             cnn.Close()
             ' Prefills the highest existing ID.
-            txtID.Texto = tbl(0)(0)
+            If Not IsDBNull(tbl(0)(0)) Then txtID.Texto = tbl(0)(0)
         End If
 
     End Sub
