@@ -23,10 +23,9 @@ Partial Public Class frmConsultas2
         DatosTicket.Fecha = dtTmp(0)("FECHA")
         DatosTicket.Total = dtTmp(0)("TOTAL")
         DatosTicket.Pago = dtTmp(0)("PAGO")
-        ' Int rounds down to a whole number, e.g. TOTAL 100.75 and PAGO 50 give a balance of 50,
-        ' not 50.75. A negative difference also rounds down, e.g. 50 - 100.75 = -50.75 becomes
-        ' -51.
-        DatosTicket.Saldo = Int(dtTmp(0)("TOTAL") - dtTmp(0)("PAGO"))
+        ' The balance keeps its cents, e.g. TOTAL 100.75 and PAGO 50 give a balance of 50.75. A
+        ' negative difference keeps its cents too, e.g. 50 - 100.75 = -50.75.
+        DatosTicket.Saldo = Math.Round(CDbl(dtTmp(0)("TOTAL") - dtTmp(0)("PAGO")), 2)
         DatosTicket.FormaPago = dtTmp(0)("FORMA_PAGO")
         DatosTicket.CorteZ = dtTmp(0)("CORTEZ")
         ' An overpayment, where PAGO exceeds TOTAL, is reported as a zero balance rather than a
