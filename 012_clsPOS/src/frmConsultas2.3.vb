@@ -84,9 +84,9 @@ Partial Public Class frmConsultas2
                       & " WHERE    dbo.CABEZAS.FECHA BETWEEN '" & xIni & "' AND '" & xFin & "' " & PARAMETRO
 
         ElseIf Len(txtDescripción.Texto) > 0 And Len(txtNombre.Texto) = 0 Then
-            ' This branch joins the line items without grouping. A sale with several lines
-            ' matching the description returns one row per matching line.
-            sqlLista = "SELECT     dbo.CABEZAS.USUARIO,  dbo.CABEZAS.FOLIO, dbo.CABEZAS.CLIENTE, dbo.CLIENTES.NOMBRE, dbo.CABEZAS.STATUS, dbo.CABEZAS.TIPO, dbo.CABEZAS.ID, dbo.CABEZAS.FECHA, dbo.CABEZAS.HORA, " _
+            ' This branch joins the line items; DISTINCT keeps one row per sale when several of
+            ' its lines match the description.
+            sqlLista = "SELECT DISTINCT    dbo.CABEZAS.USUARIO,  dbo.CABEZAS.FOLIO, dbo.CABEZAS.CLIENTE, dbo.CLIENTES.NOMBRE, dbo.CABEZAS.STATUS, dbo.CABEZAS.TIPO, dbo.CABEZAS.ID, dbo.CABEZAS.FECHA, dbo.CABEZAS.HORA, " _
                        & " CABEZAS.SUBTOTAL_ANTES_DESC, CABEZAS.DESCUENTO_MONTO, CABEZAS.IVA, CABEZAS.IEPS, dbo.CABEZAS.TOTAL, dbo.CABEZAS.FORMA_PAGO, " _
                        & " dbo.CABEZAS.OBSERVACIONES FROM dbo.CABEZAS INNER JOIN " _
                        & " dbo.PARTIDAS ON dbo.CABEZAS.ID = dbo.PARTIDAS.IDVENTA INNER JOIN dbo.CLIENTES ON dbo.CABEZAS.CLIENTE = dbo.CLIENTES.CLAVE INNER JOIN dbo.INVENTARIO ON dbo.PARTIDAS.CODIGO = dbo.INVENTARIO.CODIGO  " _
@@ -99,7 +99,7 @@ Partial Public Class frmConsultas2
             sqlLista = "SELECT    dbo.CABEZAS.USUARIO,  dbo.CABEZAS.FOLIO, dbo.CABEZAS.CLIENTE, dbo.CLIENTES.NOMBRE, dbo.CABEZAS.STATUS, dbo.CABEZAS.TIPO, dbo.CABEZAS.ID, dbo.CABEZAS.FECHA, dbo.CABEZAS.HORA, " _
                        & " CABEZAS.SUBTOTAL_ANTES_DESC, CABEZAS.DESCUENTO_MONTO, CABEZAS.IVA, CABEZAS.IEPS, dbo.CABEZAS.TOTAL, dbo.CABEZAS.FORMA_PAGO, " _
                        & " dbo.CABEZAS.OBSERVACIONES FROM  dbo.CABEZAS INNER JOIN dbo.PARTIDAS ON dbo.CABEZAS.ID = dbo.PARTIDAS.IDVENTA INNER JOIN " _
-                       & " dbo.CLIENTES ON dbo.CABEZAS.CLIENTE = dbo.CLIENTES.CLAVE GROUP BY dbo.CABEZAS.USUARIO, dbo.CABEZAS.FOLIO, dbo.CABEZAS.CLIENTE, dbo.CLIENTES.NOMBRE, dbo.CABEZAS.STATUS, dbo.CABEZAS.TIPO, dbo.CABEZAS.ID, dbo.CABEZAS.FECHA, dbo.CABEZAS.HORA, " _
+                       & " dbo.CLIENTES ON dbo.CABEZAS.CLIENTE = dbo.CLIENTES.CLAVE WHERE dbo.CABEZAS.FECHA BETWEEN '" & xIni & "' AND '" & xFin & "'" & PARAMETRO & " GROUP BY dbo.CABEZAS.USUARIO, dbo.CABEZAS.FOLIO, dbo.CABEZAS.CLIENTE, dbo.CLIENTES.NOMBRE, dbo.CABEZAS.STATUS, dbo.CABEZAS.TIPO, dbo.CABEZAS.ID, dbo.CABEZAS.FECHA, dbo.CABEZAS.HORA, " _
                        & " dbo.CABEZAS.SUBTOTAL_ANTES_DESC,  dbo.CABEZAS.DESCUENTO_MONTO, dbo.CABEZAS.IVA, dbo.CABEZAS.IEPS, dbo.CABEZAS.TOTAL, dbo.CABEZAS.FORMA_PAGO, dbo.CABEZAS.OBSERVACIONES " _
                        & " HAVING dbo.CLIENTES.NOMBRE LIKE '%" & Replace(txtNombre.Texto, "'", "''") & "%' AND dbo.CABEZAS.FECHA BETWEEN '" & xIni & "' AND '" & xFin & "'"
 
@@ -111,7 +111,7 @@ Partial Public Class frmConsultas2
                 If Len(txtCaja.Texto) > 0 Then PARAMETRO = PARAMETRO & " AND CABEZAS.USUARIO='" & Replace(txtUsuario.Texto, "'", "''") & "'" Else PARAMETRO = sqlLista & " WHERE CABEZAS.USUARIO='" & Replace(txtUsuario.Texto, "'", "''") & "'"
             End If
         ElseIf Len(txtDescripción.Texto) > 0 And Len(txtNombre.Texto) > 0 Then
-            sqlLista = "SELECT     dbo.CABEZAS.USUARIO,  dbo.CABEZAS.FOLIO, dbo.CABEZAS.CLIENTE, dbo.CLIENTES.NOMBRE, dbo.CABEZAS.STATUS, dbo.CABEZAS.TIPO, dbo.CABEZAS.ID, dbo.CABEZAS.FECHA, dbo.CABEZAS.HORA, " _
+            sqlLista = "SELECT DISTINCT    dbo.CABEZAS.USUARIO,  dbo.CABEZAS.FOLIO, dbo.CABEZAS.CLIENTE, dbo.CLIENTES.NOMBRE, dbo.CABEZAS.STATUS, dbo.CABEZAS.TIPO, dbo.CABEZAS.ID, dbo.CABEZAS.FECHA, dbo.CABEZAS.HORA, " _
                        & " CABEZAS.SUBTOTAL_ANTES_DESC, CABEZAS.DESCUENTO_MONTO, CABEZAS.IVA, CABEZAS.IEPS, dbo.CABEZAS.TOTAL, dbo.CABEZAS.FORMA_PAGO,  dbo.CABEZAS.OBSERVACIONES FROM dbo.CABEZAS INNER JOIN " _
                        & " dbo.PARTIDAS ON dbo.CABEZAS.ID = dbo.PARTIDAS.IDVENTA INNER JOIN dbo.CLIENTES ON dbo.CABEZAS.CLIENTE = dbo.CLIENTES.CLAVE INNER JOIN dbo.INVENTARIO ON dbo.PARTIDAS.CODIGO = dbo.INVENTARIO.CODIGO " _
                        & " WHERE   dbo.INVENTARIO.DESCRIPCION LIKE '%" & Replace(txtDescripción.Texto, "'", "''") & "%'  AND dbo.CLIENTES.NOMBRE LIKE '%" & Replace(txtNombre.Texto, "'", "''") & "%' AND dbo.CABEZAS.FECHA BETWEEN '" & xIni & "' AND '" & xFin & "'" & PARAMETRO
@@ -194,7 +194,7 @@ Partial Public Class frmConsultas2
         dtConsulta = oConec.LeerSQL(sSQL, cnn)
 
         txtPartidas.Texto = dtConsulta(0)(0)
-        txtArticulos.Texto = dtConsulta(0)(1)
+        txtArticulos.Texto = If(IsDBNull(dtConsulta(0)(1)), 0, dtConsulta(0)(1))
 
         ' When COMODINPOS is set, the line description is read from the sale line instead of the
         ' inventory item.
@@ -225,7 +225,7 @@ Partial Public Class frmConsultas2
                 & " WHERE dbo." & sPART & ".IDVENTA = " & ID & "ORDER BY dbo." & sPART & ".ID"
         Else
             sSQL = "SELECT        TOP (100) PERCENT  dbo." & sPART & ".CANTIDAD - dbo." & sPART & ".DEVOLUCIONES AS CANTIDAD, dbo." & sPART & ".DEVOLUCIONES, dbo." & sPART & ".ID, dbo." & sPART & ".COSTO, " _
-                   & " dbo." & sPART & ".PRECIO_POLITICA, dbo." & sPART & ".CODIGO, dbo.PARTIDAS.DESCRIPCION, dbo." & sPART & ".PRECIO_LISTA AS PRECIO, " _
+                   & " dbo." & sPART & ".PRECIO_POLITICA, dbo." & sPART & ".CODIGO, dbo." & sPART & ".DESCRIPCION, dbo." & sPART & ".PRECIO_LISTA AS PRECIO, " _
                    & " dbo." & sPART & ".IEPS_PORC AS [%IEPS],  dbo." & sPART & ".IVA_PORC AS [%IVA], dbo." & sPART & ".DESCUENTO_PORC AS [%DESCTO], " _
                    & " dbo." & sPART & ".IVA, dbo." & sPART & ".IEPS, dbo." & sPART & ".SUBTOTAL_ANTES_DESC AS SUBTOTAL, " _
                    & " dbo." & sPART & ".DESCUENTO, dbo." & sPART & ".TOTAL, dbo." & sPART & ".UMEDIDA AS UMED " _
@@ -242,8 +242,8 @@ Partial Public Class frmConsultas2
 
         'obtenemos las formas de pago
         dtFormasPago = oConec.LeerSQL("SELECT       dbo.FORMAS_PAGO.CLAVE, dbo.FORMAS_PAGO.DESCRIPCION, SUM(dbo.INGRESOS_EGRESOS.IMPORTE) AS FORMAPAGO " _
-                                      & "FROM  dbo.FORMAS_PAGO INNER JOIN dbo.INGRESOS_EGRESOS ON dbo.FORMAS_PAGO.CLAVE = dbo.INGRESOS_EGRESOS.CONCEPTO INNER JOIN  dbo.CABEZAS ON dbo.INGRESOS_EGRESOS.IDVENTA = dbo.CABEZAS.ID " _
-                                      & " WHERE dbo.CABEZAS.ID = " & IDNota & "  AND FORMAS_PAGO.CLAVE NOT IN('CREDITO','PEDIDO')  GROUP BY dbo.FORMAS_PAGO.CLAVE, dbo.FORMAS_PAGO.DESCRIPCION", cnn)
+                                      & "FROM  dbo.FORMAS_PAGO INNER JOIN dbo.INGRESOS_EGRESOS ON dbo.FORMAS_PAGO.CLAVE = dbo.INGRESOS_EGRESOS.CONCEPTO INNER JOIN  dbo." & sCAB & " ON dbo.INGRESOS_EGRESOS.IDVENTA = dbo." & sCAB & ".ID " _
+                                      & " WHERE dbo." & sCAB & ".ID = " & IDNota & "  AND FORMAS_PAGO.CLAVE NOT IN('CREDITO','PEDIDO')  GROUP BY dbo.FORMAS_PAGO.CLAVE, dbo.FORMAS_PAGO.DESCRIPCION", cnn)
         gridIngreso.DataSource = dtFormasPago
         gridIngreso.Refresh()
         gridIngreso.Columns(0).Visible = False
