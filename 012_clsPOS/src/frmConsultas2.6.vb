@@ -58,7 +58,7 @@ Partial Public Class frmConsultas2
             Dim Dt As DataTable
             Dt = Cone.LeerSQL("SELECT  CONCEPTO, IMPORTE FROM INGRESOS_EGRESOS WHERE IDVENTA=" & Me.IDNota & " ORDER BY IMPORTE DESC", Cnn)
 
-            Ren("CONCEPTO") = Dt(0).Item(0)
+            Ren("CONCEPTO") = Dt.Rows(0).Item(0)
         End If
 
 
@@ -103,10 +103,19 @@ Partial Public Class frmConsultas2
         If Me.lblCredito.Visible = True Then
             Dim Cone As New clsConexiones.clsConexiones
             Dim Cnn As New SqlClient.SqlConnection
-            Cone.Conexion(Cnn)
-            Cone.EjecutaSQL("UPDATE CLIENTES SET SALDO = SALDO - " & Me.txtMontoDevolucion.Valor & " WHERE CLAVE='" & Replace(Me.txtCliente.Texto, "'", "''") & "'", Cnn)
-            Cone.EjecutaSQL("UPDATE CABEZAS SET PAGO = PAGO + " & Me.txtMontoDevolucion.Valor & " WHERE ID=" & Me.IDNota, Cnn)
-            Cnn.Close()
+            If Cone.Conexion(Cnn) = False Then Exit Sub
+            Dim Tran As SqlClient.SqlTransaction
+            Tran = Cnn.BeginTransaction()
+            Try
+                Cone.EjecutaSQLAtomico("UPDATE CLIENTES SET SALDO = SALDO - " & Me.txtMontoDevolucion.Valor & " WHERE CLAVE='" & Replace(Me.txtCliente.Texto, "'", "''") & "'", Cnn, Tran)
+                Cone.EjecutaSQLAtomico("UPDATE CABEZAS SET PAGO = PAGO + " & Me.txtMontoDevolucion.Valor & " WHERE ID=" & Me.IDNota, Cnn, Tran)
+                Tran.Commit()
+            Catch ex As Exception
+                Tran.Rollback()
+                MsgBox(ex.Message)
+            Finally
+                Cnn.Close()
+            End Try
         End If
     End Sub
 
@@ -126,7 +135,7 @@ Partial Public Class frmConsultas2
         Dim Cone As New clsConexiones.clsConexiones
 
         If Cone.Conexion(Cnn) = False Then
-
+            Me.Cursor = Cursors.Default
         Else
 
             Dim DS As New DataSet
@@ -175,10 +184,16 @@ Partial Public Class frmConsultas2
 
             SQL = SQL & ORDEN
             DA = New SqlClient.SqlDataAdapter(SQL, Cnn)
-            DA.Fill(DS)
-            DS.Tables(0).TableName = "CABEZA"
-            DS.Tables(1).TableName = "PARTIDAS"
-            Cnn.Close()
+            Try
+                DA.Fill(DS)
+                DS.Tables(0).TableName = "CABEZA"
+                DS.Tables(1).TableName = "PARTIDAS"
+            Catch
+                Me.Cursor = Cursors.Default
+                Throw
+            Finally
+                Cnn.Close()
+            End Try
 
             Dim RutaXml As String
             RutaXml = Global.clsPOS.AppPath
@@ -294,7 +309,7 @@ Partial Public Class frmConsultas2
         Dim Cone As New clsConexiones.clsConexiones
 
         If Cone.Conexion(Cnn) = False Then
-
+            Me.Cursor = Cursors.Default
         Else
 
             Dim DS As New DataSet
@@ -336,10 +351,16 @@ Partial Public Class frmConsultas2
 
             SQL = SQL & ORDEN
             DA = New SqlClient.SqlDataAdapter(SQL, Cnn)
-            DA.Fill(DS)
-            DS.Tables(0).TableName = "CABEZA"
-            DS.Tables(1).TableName = "PARTIDAS"
-            Cnn.Close()
+            Try
+                DA.Fill(DS)
+                DS.Tables(0).TableName = "CABEZA"
+                DS.Tables(1).TableName = "PARTIDAS"
+            Catch
+                Me.Cursor = Cursors.Default
+                Throw
+            Finally
+                Cnn.Close()
+            End Try
 
             Dim Ruta As String
             Ruta = ObtenerDatosIni(Global.clsPOS.AppPath + "\Conf.ini", "DATOS", "RUTAFORMATOCXC", "")
