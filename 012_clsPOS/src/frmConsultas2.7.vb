@@ -74,6 +74,7 @@ Partial Public Class frmConsultas2
 
         ' Every call that is passed TR belongs to this one transaction, up to the commit.
         TR = conn.BeginTransaction("COMPRA")
+        Try
 
         Dim Consulta As String = ""
 
@@ -193,7 +194,7 @@ Partial Public Class frmConsultas2
                 fila3("IVA") = Math.Abs(GridDetalle.Item(GridDetalle.Columns("IVA").Index, i).Value)
                 fila3("IEPS") = Math.Abs(GridDetalle.Item(GridDetalle.Columns("IEPS").Index, i).Value)
                 fila3("DESCUENTO") = Math.Abs(GridDetalle.Item(GridDetalle.Columns("DESCUENTO").Index, i).Value)
-                fila3("PRECIO_CON_DESC") = PrecioMENOSIVA(GridDetalle.Item(GridDetalle.Columns("PRECIO").Index, i).Value, fila3("IEPS_PORC"), fila3("IVA_PORC"))
+                fila3("PRECIO_CON_DESC") = PrecioMENOSIVA(GridDetalle.Item(GridDetalle.Columns("PRECIO").Index, i).Value, fila3("IEPS_PORC"), fila3("IVA_PORC")) * (1 - fila3("DESCUENTO_PORC") / 100)
                 fila3("SUBTOTAL_ANTES_DESC") = Math.Abs(GridDetalle.Item(GridDetalle.Columns("SUBTOTAL").Index, i).Value)
                 fila3("SUBTOTAL_DESP_DESC") = Math.Abs(GridDetalle.Item(GridDetalle.Columns("SUBTOTAL").Index, i).Value)
                 fila3("TOTAL") = GridDetalle.Item(GridDetalle.Columns("TOTAL").Index, i).Value
@@ -237,21 +238,12 @@ Partial Public Class frmConsultas2
 
         Observaciones = Serie & "-" & Folio
 
-        ' This update goes through its own connection, outside TR, so it is not rolled back with
-        ' the return document. COBROS boxes keep tickets in CABEZAS_PAGOS and all others in
-        ' CABEZAS.
+        ' This update runs inside TR, so it is rolled back with the return document. COBROS
+        ' boxes keep tickets in CABEZAS_PAGOS and all others in CABEZAS.
         If TIPOCAJA = "COBROS" Then
-            Dim ConTemp As New clsConexiones.clsConexiones
-            Dim ConTemp2 As New SqlClient.SqlConnection
-            ConTemp.Conexion(ConTemp2)
-            Con1.EjecutaSQL("Update CABEZAS_PAGOS set OBSERVACIONES='" & Serie & "-" & Folio & "' where TIPO='" & Replace(NotaActual, "'", "''") & "' and folio=" & FolioNC, ConTemp2)
-            ConTemp2.Close()
+            Con1.EjecutaSQLAtomico("Update CABEZAS_PAGOS set OBSERVACIONES='" & Serie & "-" & Folio & "' where TIPO='" & Replace(NotaActual, "'", "''") & "' and folio=" & FolioNC, conn, TR)
         Else
-            Dim ConTemp As New clsConexiones.clsConexiones
-            Dim ConTemp2 As New SqlClient.SqlConnection
-            ConTemp.Conexion(ConTemp2)
-            Con1.EjecutaSQL("Update CABEZAS set OBSERVACIONES='" & Serie & "-" & Folio & "' where TIPO='" & Replace(NotaActual, "'", "''") & "' and folio=" & FolioNC, ConTemp2)
-            ConTemp2.Close()
+            Con1.EjecutaSQLAtomico("Update CABEZAS set OBSERVACIONES='" & Serie & "-" & Folio & "' where TIPO='" & Replace(NotaActual, "'", "''") & "' and folio=" & FolioNC, conn, TR)
         End If
 
         ArtActualizado = False
@@ -273,6 +265,12 @@ Partial Public Class frmConsultas2
         ' After the commit, the header, lines, folio and ticket status are stored together. The
         ' stamping below happens afterwards and cannot undo them.
         TR.Commit()
+        Catch
+            TR.Rollback()
+            conn.Close()
+            Cursor = Cursors.Default
+            Throw
+        End Try
 
         btnCFDI.Enabled = True
 
@@ -293,7 +291,7 @@ Partial Public Class frmConsultas2
 
         Cursor = Cursors.Default
 
-        Dim Subto As Double
+        Dim Subto As Double = Val(txtSubtotal.Valor)
 
         Dim DtPartidasCFDI As DataTable
 
@@ -315,17 +313,15 @@ Partial Public Class frmConsultas2
         DtPartidasCFDI.Columns.Add("%IVA")
         DtPartidasCFDI.Columns.Add("PRECIOCONDESC")
 
-        ' This loop stops at the first row whose quantity is null or empty; the first loop only
-        ' skips such rows. Lines after a blank row are saved in the return but left out of the tax
-        ' invoice.
+        ' This loop skips rows whose quantity is null or empty, as the first loop does.
         For i As Integer = 0 To GridDetalle.Rows.Count - 1
             'validar cantidad a devolver
             If GridDetalle.Item(GridDetalle.Columns("CANTIDAD").Index, i).Value Is DBNull.Value = True Then
-                Exit For
+                Continue For
             End If
 
             If Len(GridDetalle.Item(GridDetalle.Columns("CANTIDAD").Index, i).Value) = 0 Then
-                Exit For
+                Continue For
             End If
 
             If Math.Abs(GridDetalle.Item(GridDetalle.Columns("CANTIDAD").Index, i).Value) > 0 Then
@@ -403,7 +399,7 @@ Partial Public Class frmConsultas2
 
                 ' The return header is found by folio and serie, the same pair the CFDI was
                 ' stamped with.
-                Con1.EjecutaSQL("UPDATE FACTURAS_CAB SET CFDI=1 WHERE FOLIO=" & Folio & " AND SERIE='" & Serie & "'", conn)
+                Con1.EjecutaSQL("UPDATE DEVOLUCIONES_CAB SET CFDI=1 WHERE FOLIO=" & Folio & " AND SERIE='" & Serie & "'", conn)
 
                 conn.Close()
 
