@@ -47,23 +47,28 @@ Partial Public Class frmConsultas2
         Dim sSQL As String
         Dim DatosEmpresa As New DataTable()
 
-        Conexion.Conexion(ConnSQL)
-
-        sSQL = "SELECT        dbo.CLIENTES.*, dbo.CABEZAS.* FROM            dbo.CABEZAS INNER JOIN " & _
-        " dbo.CLIENTES ON dbo.CABEZAS.CLIENTE = dbo.CLIENTES.CLAVE " & _
-        "WHERE ID=" & IDNota
-
-        DatosEmpresa = Conexion.LeerSQL(sSQL, ConnSQL)
-
-        Dim TotalGeneral As Double = DatosEmpresa(0).Item("TOTAL")
-
+        Dim TotalGeneral As Double
         Dim dtDetalle As New DataTable()
-        ' The ORDER BY on PARTIDAS.ID keeps the "ID > IDDetalle" cursor right. Lines must come
-        ' back in the same order that IDDetalle advances, or lines get skipped or repeated.
-        sSQL = "SELECT   PARTIDAS.*, INVENTARIO.* FROM  PARTIDAS INNER JOIN  dbo.INVENTARIO ON PARTIDAS.CODIGO = dbo.INVENTARIO.CODIGO" & _
-        " WHERE dbo.PARTIDAS.IDVENTA = " & IDNota & " AND ID>" & IDDetalle & " ORDER BY PARTIDAS.ID"
-        dtDetalle = Conexion.LeerSQL(sSQL, ConnSQL)
-        ConnSQL.Close()
+
+        Conexion.Conexion(ConnSQL)
+        Try
+
+            sSQL = "SELECT        dbo.CLIENTES.*, dbo.CABEZAS.* FROM            dbo.CABEZAS INNER JOIN " & _
+            " dbo.CLIENTES ON dbo.CABEZAS.CLIENTE = dbo.CLIENTES.CLAVE " & _
+            "WHERE ID=" & IDNota
+
+            DatosEmpresa = Conexion.LeerSQL(sSQL, ConnSQL)
+
+            TotalGeneral = DatosEmpresa(0).Item("TOTAL")
+
+            ' The ORDER BY on PARTIDAS.ID keeps the "ID > IDDetalle" cursor right. Lines must come
+            ' back in the same order that IDDetalle advances, or lines get skipped or repeated.
+            sSQL = "SELECT   PARTIDAS.*, INVENTARIO.* FROM  PARTIDAS INNER JOIN  dbo.INVENTARIO ON PARTIDAS.CODIGO = dbo.INVENTARIO.CODIGO" & _
+            " WHERE dbo.PARTIDAS.IDVENTA = " & IDNota & " AND ID>" & IDDetalle & " ORDER BY PARTIDAS.ID"
+            dtDetalle = Conexion.LeerSQL(sSQL, ConnSQL)
+        Finally
+            ConnSQL.Close()
+        End Try
 
 
         ImprimeTexto("FOLIO: " & txtFolio.Texto, 540, 40, sAlineacion.Izquierda, e, 12)
@@ -78,6 +83,7 @@ Partial Public Class frmConsultas2
         Dim altocodigo As Integer = 25
         Dim CodigoBarras As Bitmap
         CodigoBarras = clsCodigo.Codigo128(IDNota, False, altocodigo)
+        If Not IsNothing(CodigoBarras) Then CodigoBarras.Dispose()
         ImprimeTexto(DatosEmpresa(0).Item("OBSERVACIONES"), 200, 120, sAlineacion.Izquierda, e, 12)
 
 
@@ -106,11 +112,11 @@ Partial Public Class frmConsultas2
             ' the page where the loop runs out of rows. If a note has exactly 30 lines, the next
             ' page gets no rows and shows only the header and total.
             If cuenta = 30 Then
+                ImprimeTexto("Partidas: " & cuenta, 400, 700, sAlineacion.Derecha, e, 12)
                 cuenta = 0
 
                 e.HasMorePages = True
                 'Seteas esto si quieres qu ese imprima las siguientes paginas
-                ImprimeTexto("Partidas: " & cuenta, 400, 700, sAlineacion.Derecha, e, 12)
                 Exit Sub
             End If
 
@@ -123,8 +129,8 @@ Partial Public Class frmConsultas2
 
     ''' <summary>
     ''' Loads the selected document into the panel and sets which buttons are enabled. Any
-    ''' exception, such as CurrentRow being Nothing while the grid rebinds, is swallowed and leaves
-    ''' the panel partly updated.
+    ''' exception, such as CurrentRow being Nothing while the grid rebinds, is caught and disables
+    ''' the action buttons, so a partly updated panel cannot act on the note.
     ''' </summary>
     Private Sub GridListado_SelectionChanged(sender As Object, e As EventArgs) Handles GridListado.SelectionChanged
         Try
@@ -151,8 +157,9 @@ Partial Public Class frmConsultas2
 
 
             lblNota.Text = NotaActual
-            ' Status codes: A active, F invoiced, C cancelled, P paid, M (print disabled). Any
-            ' other code changes no buttons.
+            ' Status codes: A active, F invoiced, C cancelled, P paid, M (print disabled). Print is
+            ' enabled for every other code, which changes no other buttons.
+            btnImprimir.Enabled = True
             Select Case Status
 
                 Case "A"
@@ -228,7 +235,10 @@ Partial Public Class frmConsultas2
             btnCFDI.Visible = True
 
         Catch Exc As Exception
-
+            btnImprimir.Enabled = False
+            btnCFDI.Enabled = False
+            btnCancelar.Enabled = False
+            btnDevolucion.Enabled = False
         End Try
 
     End Sub
