@@ -36,10 +36,9 @@ Partial Public Class frmConsultasGartevik
             .Fecha = Tabla(0)("FECHA")
             .Total = Tabla(0)("TOTAL")
             .Pago = Tabla(0)("PAGO")
-            ' Int rounds down, so Saldo is the whole-unit balance with cents dropped: TOTAL 150.75
-            ' and PAGO 100 give 50.75, stored as 50. An overpayment of 0.5 gives -1 before the
-            ' clamp below.
-            .Saldo = Int(Tabla(0)("TOTAL") - Tabla(0)("PAGO"))
+            ' Saldo keeps the cents, rounded to them: TOTAL 150.75 and PAGO 100 give 50.75. An
+            ' overpayment of 0.5 gives -0.5 before the clamp below.
+            .Saldo = Math.Round(Tabla(0)("TOTAL") - Tabla(0)("PAGO"), 2)
             .FormaPago = Tabla(0)("FORMA_PAGO")
             .CorteZ = Tabla(0)("CORTEZ")
             ' Overpayment leaves a negative difference, so Saldo is never below 0 and change owed
