@@ -42,7 +42,7 @@ Partial Public Class frmConsultasGartevik
                 "WHERE     dbo.CABEZAS.FECHA BETWEEN '" & fecha1 & "' AND '" & fechaFin & "'"
         Else
             If Len(txtDescripción.Texto) > 0 And Len(txtNombre.Texto) = 0 Then
-                cadena = "SELECT     dbo.CABEZAS.USUARIO,   dbo.CABEZAS.FOLIO,  " & _
+                cadena = "SELECT DISTINCT    dbo.CABEZAS.USUARIO,   dbo.CABEZAS.FOLIO,  " & _
                     "dbo.CABEZAS.CLIENTE, dbo.CLIENTES.NOMBRE, dbo.CABEZAS.STATUS, dbo.CABEZAS.TIPO, dbo.CABEZAS.ID, dbo.CABEZAS.FECHA, dbo.CABEZAS.HORA,  " & _
                     "CABEZAS.SUBTOTAL_ANTES_DESC, CABEZAS.DESCUENTO_MONTO, CABEZAS.IVA, CABEZAS.IEPS, dbo.CABEZAS.TOTAL, dbo.CABEZAS.FORMA_PAGO,  " & _
                     "dbo.CABEZAS.OBSERVACIONES FROM dbo.CABEZAS INNER JOIN  " & _
@@ -60,7 +60,7 @@ Partial Public Class frmConsultasGartevik
                         "WHERE     dbo.CABEZAS.FECHA BETWEEN '" & fecha1 & "' AND '" & fechaFin & "'  AND CLIENTES.NOMBRE LIKE '%" & Replace(txtNombre.Texto, "'", "''") & "%'"
                 Else
                     If Len(txtDescripción.Texto) > 0 And Len(txtNombre.Texto) > 0 Then
-                        cadena = "SELECT     dbo.CABEZAS.USUARIO,   dbo.CABEZAS.FOLIO,  " & _
+                        cadena = "SELECT DISTINCT    dbo.CABEZAS.USUARIO,   dbo.CABEZAS.FOLIO,  " & _
                             "dbo.CABEZAS.CLIENTE, dbo.CLIENTES.NOMBRE, dbo.CABEZAS.STATUS, dbo.CABEZAS.TIPO, dbo.CABEZAS.ID, dbo.CABEZAS.FECHA, dbo.CABEZAS.HORA,  " & _
                             "CABEZAS.SUBTOTAL_ANTES_DESC, CABEZAS.DESCUENTO_MONTO, CABEZAS.IVA, CABEZAS.IEPS, dbo.CABEZAS.TOTAL, dbo.CABEZAS.FORMA_PAGO,  " & _
                             "dbo.CABEZAS.OBSERVACIONES FROM dbo.CABEZAS INNER JOIN  " & _
@@ -97,7 +97,8 @@ Partial Public Class frmConsultasGartevik
         Cnnx.Close()
 
         GridListado.DataSource = dt : GridListado.Refresh()
-        GridListado.Columns("ID").Visible = False : GridListado.Columns("CLAVE").Visible = False
+        GridListado.Columns("ID").Visible = False
+        If GridListado.Columns.Contains("CLAVE") Then GridListado.Columns("CLAVE").Visible = False
 
         GridListado.Columns("TOTAL").DefaultCellStyle.Format = "#,##0.00" : GridListado.Columns("TOTAL").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
 
@@ -117,6 +118,7 @@ Partial Public Class frmConsultasGartevik
         Cnn.Conexion(Cnnx)
 
 
+        Try
         Dim txt As String, Tabla As String, TablaE As String
 
         If TIPOCAJA = "COBROS" Then
@@ -133,7 +135,7 @@ Partial Public Class frmConsultasGartevik
 
         Dim dt As New DataTable : dt = Cnn.LeerSQL(txt, Cnnx)
 
-        txtPartidas.Texto = dt(0)(0) : txtArticulos.Texto = dt(0)(1)
+        txtPartidas.Texto = dt(0)(0) : txtArticulos.Texto = If(IsDBNull(dt(0)(1)), 0, dt(0)(1))
 
         Dim ComodinPOS As Boolean
         ComodinPOS = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "COMODINPOS", False)
@@ -161,7 +163,7 @@ Partial Public Class frmConsultasGartevik
         Else '-- Para Comodin
             Cadena = "SELECT        TOP (100) PERCENT  dbo." & Tabla & ".CANTIDAD - dbo." & Tabla & ".DEVOLUCIONES AS CANTIDAD, " & _
  " dbo." & Tabla & ".DEVOLUCIONES, dbo." & Tabla & ".ID, dbo." & Tabla & ".COSTO, " & _
- " dbo." & Tabla & ".PRECIO_POLITICA, dbo." & Tabla & ".CODIGO, dbo.PARTIDAS.OBSERVACIONES AS DESCRIPCION, dbo." & Tabla & ".PRECIO_LISTA AS PRECIO, " & _
+ " dbo." & Tabla & ".PRECIO_POLITICA, dbo." & Tabla & ".CODIGO, dbo." & Tabla & ".OBSERVACIONES AS DESCRIPCION, dbo." & Tabla & ".PRECIO_LISTA AS PRECIO, " & _
  " dbo." & Tabla & ".IEPS_PORC AS [%IEPS], " & _
  " dbo." & Tabla & ".IVA_PORC AS [%IVA], dbo." & Tabla & ".DESCUENTO_PORC AS [%DESCTO], dbo." & Tabla & ".IVA, dbo." & Tabla & ".IEPS, dbo." & Tabla & ".SUBTOTAL_ANTES_DESC AS SUBTOTAL, " & _
  " dbo." & Tabla & ".DESCUENTO, dbo." & Tabla & ".TOTAL, dbo." & Tabla & ".UMEDIDA AS UMED " & _
@@ -189,6 +191,9 @@ Partial Public Class frmConsultasGartevik
         GridDetalle.Columns("PRECIO").DefaultCellStyle.Format = "#,##0.00" : GridDetalle.Columns("PRECIO").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
 
         GridDetalle.Columns("TOTAL").DefaultCellStyle.Format = "#,##0.00" : GridDetalle.Columns("TOTAL").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+        Finally
+            Cnnx.Close()
+        End Try
 
     End Sub
 
