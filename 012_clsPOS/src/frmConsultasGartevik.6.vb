@@ -20,6 +20,7 @@ Partial Public Class frmConsultasGartevik
         Dim cnn As New SqlClient.SqlConnection
 
         If Not Con.Conexion(cnn) Then
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
 
@@ -67,7 +68,14 @@ Partial Public Class frmConsultasGartevik
         Sql = Sql & Order
 
         adapterCabezas = New SqlClient.SqlDataAdapter(Sql, cnn)
-        adapterCabezas.Fill(DSCXC)
+        Try
+            adapterCabezas.Fill(DSCXC)
+        Catch
+            Me.Cursor = Cursors.Default
+            Throw
+        Finally
+            cnn.Close()
+        End Try
 
         ' Fill names the results Table and Table1 in statement order. The XML and the report
         ' expect these names.
@@ -121,6 +129,7 @@ Partial Public Class frmConsultasGartevik
         Dim cnn As New SqlClient.SqlConnection
 
         If Not Con.Conexion(cnn) Then
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
 
@@ -161,7 +170,14 @@ Partial Public Class frmConsultasGartevik
         Sql = Sql & Order
 
         adapterCabezas = New SqlClient.SqlDataAdapter(Sql, cnn)
-        adapterCabezas.Fill(DSCXC)
+        Try
+            adapterCabezas.Fill(DSCXC)
+        Catch
+            Me.Cursor = Cursors.Default
+            Throw
+        Finally
+            cnn.Close()
+        End Try
 
         DSCXC.Tables(0).TableName = "CABEZA"
         DSCXC.Tables(1).TableName = "PARTIDAS"
