@@ -56,6 +56,7 @@ Partial Public Class frmConsultasGartevik
         ' This is the date of printing, not the date of the sale.
         Fecha = Format(Date.Now, "dd/MMM/yy")
         e.Graphics.DrawString(Fecha, sFont, Brushes.Black, 540, 80)
+        sFont.Dispose()
 
         'Razon Social
         ImprimeTexto(dt(0).Item("NOMBRE"), 200, 70, sAlineacion.Izquierda, e, 12)
@@ -70,6 +71,7 @@ Partial Public Class frmConsultasGartevik
         Dim bCDB As Bitmap
 
         bCDB = clsCodigo.Codigo128(IDNota, False, Alto)
+        If Not IsNothing(bCDB) Then bCDB.Dispose()
 
         ImprimeTexto(dt(0).Item("OBSERVACIONES"), 200, 120, sAlineacion.Izquierda, e, 12)
 
@@ -101,11 +103,11 @@ Partial Public Class frmConsultasGartevik
 
             cont = cont + 1
             If CBool(cont = 30) Then
-                cont = 0
                 ' Returning here skips the total, so the total appears only on the page where the
                 ' remaining lines run out.
                 e.HasMorePages = True
                 ImprimeTexto("Partidas: " & cont, 400, 700, sAlineacion.Derecha, e, 12)
+                cont = 0
                 Return
             End If
 
@@ -117,18 +119,20 @@ Partial Public Class frmConsultasGartevik
 
     Private Sub GridListado_SelectionChanged(sender As Object, e As EventArgs) Handles GridListado.SelectionChanged
         Try
-            ' CurrentRow is Nothing when the grid has no current row. The catch below then ends
-            ' the handler, leaving every later control as it was.
+            ' CurrentRow is Nothing when the grid has no current row. The catch below then
+            ' disables the action buttons, so a partly updated panel cannot act on the note.
             PosicionC = GridListado.CurrentRow.Index
             IDNota = GridListado.Item("ID", PosicionC).Value
             Dim StatusActual As String = GridListado.Item("STATUS", PosicionC).Value
             txtFolio.Texto = GridListado.Item("FOLIO", PosicionC).Value
-            Area = GridListado.Item("AREA", PosicionC).Value
+            ' The description searches return CLIENTE but no AREA or CLAVE column.
+            Area = If(GridListado.Columns.Contains("AREA"), GridListado.Item("AREA", PosicionC).Value, "")
             txtTotal.Valor = GridListado.Item("TOTAL", PosicionC).Value
-            Cliente = GridListado.Item("CLAVE", PosicionC).Value
+            Cliente = GridListado.Item(If(GridListado.Columns.Contains("CLAVE"), "CLAVE", "CLIENTE"), PosicionC).Value
             txtCliente.Texto = Cliente
             lblNota.Text = NotaActual
 
+            btnImprimir.Enabled = True
             Select Case StatusActual
                 Case "A"
                     lblStatus.Visible = False
@@ -210,7 +214,10 @@ Partial Public Class frmConsultasGartevik
             btnCFDI.Visible = True
 
         Catch ex As Exception
-            Exit Sub
+            btnImprimir.Enabled = False
+            btnCFDI.Enabled = False
+            btnCancelar.Enabled = False
+            btnDevolucion.Enabled = False
         End Try
     End Sub
 
