@@ -391,6 +391,7 @@ Public Class frmCorteAltalix
             ' Any sale of the day and box still at IDCORTEZ 0 counts as pending, whatever its
             ' status.
             DetalleCortez = obj.LeerSQL("SELECT * FROM CABEZAS WHERE IDCORTEZ=0 AND FECHA='" & FechaCorteString & "' AND CAJA=" & NumeroSQL(txtCaja.Text), cnn)
+            cnn.Close()
             If DetalleCortez.Rows.Count > 0 Then
                 If CortesPendTab = True Then
                     If MsgBox("Quedan cortes de Usuario pendientes" & vbCrLf & _
@@ -472,6 +473,7 @@ Public Class frmCorteAltalix
         Me.Cursor = Cursors.WaitCursor
         lstImprimir.Items.Clear()
 MOSTRAR: TotalVentas = 0
+        btnImprimir.Enabled = True
 
         CadenaMeter = Space(40)
         Añade("# # # # # # # # # # # # # # # #", True)
@@ -910,7 +912,9 @@ MOSTRAR: TotalVentas = 0
             Añade("# # # DETALLE DE LINEAS # # #", True)
             For Each Fila In DetalleCortez.Rows
                 CadenaMeter = Space(40)
-                CadenaMeter = Inserta(CadenaMeter, Fila("LINEA"), 1, Alineacion.Izquierda)
+                If Fila("LINEA") IsNot DBNull.Value Then
+                    CadenaMeter = Inserta(CadenaMeter, Fila("LINEA"), 1, Alineacion.Izquierda)
+                End If
                 STATUS = Format(Fila("MONTO"), "#,##0.00")
                 CadenaMeter = Inserta(CadenaMeter, STATUS, 30, Alineacion.Derecha)
                 Añade(CadenaMeter)
@@ -1130,13 +1134,12 @@ MOSTRAR: TotalVentas = 0
             Detalle = obj.LeerSQL(StrCadena, cnn)
 
             ' The user list counts every status, but this range skips 'C'. A user with only 'C'
-            ' sales lands here and ends the whole procedure, so later users get no cut.
+            ' sales lands here and is skipped, so later users still get their cut.
             If Detalle(0)(0) Is DBNull.Value Then
                 Añade("*** NO EXISTEN VENTAS ***", True)
                 Me.Cursor = Cursors.Default
                 TotalVentas = 0
-                cnn.Close()
-                Exit Sub
+                Continue For
             Else
                 FolioIni = Detalle(0)(0)
                 FolioFin = Detalle(0)(1)
@@ -1181,6 +1184,8 @@ MOSTRAR: TotalVentas = 0
                 StrCondicion = " STATUS IN('A','F') "
             ElseIf chkActivos.Checked = False And chkPagados.Checked = True Then
                 StrCondicion = " STATUS IN('P','F') "
+            Else
+                StrCondicion = " 1=1 "
             End If
             If txtCaja.Text <> "" Then
                 StrCondicion &= " AND CAJA=" & NumeroSQL(txtCaja.Text)
@@ -1255,6 +1260,7 @@ MOSTRAR: TotalVentas = 0
                 StrCadena = "SELECT SUM(TOTAL) FROM CABEZAS WHERE FECHA='" & FechaCorteString _
                             & "' AND STATUS<>'C' AND IDCORTEZ>0 AND CAJA=" & NumeroSQL(txtCaja.Text)
                 Totales = objcn.LeerSQL(StrCadena, cnn)
+                cnn.Close()
 
                 If Totales(0)(0) Is DBNull.Value Then
                     Añade("*** NO EXISTEN VENTAS ***", True)
@@ -1341,6 +1347,8 @@ IMP:
             StrCondicion = " STATUS IN('A','F') "
         ElseIf chkActivos.Checked = False And chkPagados.Checked = True Then
             StrCondicion = " STATUS IN('P','F') "
+        Else
+            StrCondicion = " 1=1 "
         End If
         If txtCaja.Text <> "" Then
             StrCondicion &= " AND CAJA=" & NumeroSQL(txtCaja.Text)
@@ -1434,6 +1442,8 @@ IMP:
                 StrCondicion = " STATUS IN('A','F') "
             ElseIf chkActivos.Checked = False And chkPagados.Checked = True Then
                 StrCondicion = " STATUS IN('P','F') "
+            Else
+                StrCondicion = " 1=1 "
             End If
             If txtCaja.Text <> "" Then
                 StrCondicion &= " AND CAJA=" & NumeroSQL(txtCaja.Text)
@@ -1494,14 +1504,11 @@ IMP:
                         & "'  AND STATUS<>'C' AND CAJA=" & NumeroSQL(txtCaja.Text) & CondicionCortePend _
                         & " AND USUARIO='" & TextoSQL(Row2(0)) & "'"
             Detalle = objcn.LeerSQL(StrCadena, cnn)
-            ' A user with only 'C' sales ends the listing here, before the totals and the
-            ' FOLIOCORTEZ update.
+            ' A user with only 'C' sales is listed with no sales and skipped, so later users are
+            ' still listed.
             If Detalle(0)(0) Is DBNull.Value Then
                 Añade("*** NO EXISTEN VENTAS ***", True)
-                Me.Cursor = Cursors.Default
-                TotalVentas = 0
-                cnn.Close()
-                Exit Sub
+                Continue For
             Else
                 Añade("FOLIOS DEL: " & Detalle(0)(0) & " AL " & Detalle(0)(1))
                 FolioIni = Detalle(0)(0)
@@ -1524,6 +1531,7 @@ IMP:
             Añade(" - - - - - - - - - - - ", True)
 
         Next
+        cnn.Close()
 
         Añade("")
         Añade(" - - - - - - - - - - - ", True)
