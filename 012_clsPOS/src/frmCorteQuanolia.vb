@@ -64,8 +64,8 @@ Public Class frmCorteQuanolia
         'ingresos por forma de pago
         Dim Sqlstring1 = ""
         Dim Filtro As String = " dbo.CABEZAS_PAGOS.STATUS IN('A','F') "
-        ' CAJA is concatenated without quotes, so txtCaja must hold a number or the query fails.
-        If VB.Len(txtCaja.Text) > 0 Then Filtro += " AND dbo.CABEZAS_PAGOS.CAJA=" & txtCaja.Text
+        ' Val keeps only the leading number of the till box, so non-numeric text filters on 0.
+        If VB.Len(txtCaja.Text) > 0 Then Filtro += " AND dbo.CABEZAS_PAGOS.CAJA=" & VB.Val(txtCaja.Text)
         ' Doubling the quotes keeps a user name containing an apostrophe inside the SQL literal.
         If VB.Len(txtUsuario.Texto) > 0 Then Filtro += " AND dbo.CABEZAS_PAGOS.USUARIO='" & Replace(txtUsuario.Texto, "'", "''") & "' "
         Sqlstring1 = "SELECT        dbo.INGRESOS_EGRESOS.CONCEPTO, SUM(dbo.INGRESOS_EGRESOS.IMPORTE) AS MONTO, dbo.FORMAS_PAGO.DESCRIPCION " & _
@@ -94,7 +94,7 @@ Public Class frmCorteQuanolia
             End If
         Next
         Filtro = ""
-        If VB.Len(txtCaja.Text) > 0 Then Filtro += " AND dbo.INGRESOS_EGRESOS.CAJA=" & txtCaja.Text
+        If VB.Len(txtCaja.Text) > 0 Then Filtro += " AND dbo.INGRESOS_EGRESOS.CAJA=" & VB.Val(txtCaja.Text)
         If VB.Len(txtUsuario.Texto) > 0 Then Filtro += " AND dbo.INGRESOS_EGRESOS.USUARIO='" & Replace(txtUsuario.Texto, "'", "''") & "' "
         ' These are movements with an empty REFERENCIA and no join to a sale. They add to
         ' TotalIngresos only, so TOTAL EN CAJA includes them but Total does not.
@@ -349,9 +349,9 @@ Public Class frmCorteQuanolia
             txtCaja.Visible = True
             txtCaja.Text = GlobalCaja
         End If
-        ' This runs after both branches, so the payment queries filter by GlobalCaja even when the
-        ' till box is hidden.
-        txtCaja.Text = GlobalCaja
+        ' This runs after both branches. When the cut covers all tills the hidden till box is left
+        ' empty, so the payment queries do not filter by till.
+        If GloCorteZTodas Then txtCaja.Text = "" Else txtCaja.Text = GlobalCaja
         vTodas = ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "TODAS", False)
         If vTodas Then
             chkActivos.Checked = True
