@@ -47,9 +47,9 @@ Partial Public Class frmCorteY2020
         cnn.Close()
         ' SUM over no matching rows still returns one row, but with NULL. In that case GranCosto
         ' and GranPrecio keep whatever values they already had and are not reset to zero.
-        If Not Rs(0)(0) Is DBNull.Value Then
-            GranCosto = Rs(0)(0)
-            GranPrecio = Rs(0)(1)
+        If Not Rs.Rows(0)(0) Is DBNull.Value Then
+            GranCosto = Rs.Rows(0)(0)
+            GranPrecio = Rs.Rows(0)(1)
         End If
     End Sub
 
