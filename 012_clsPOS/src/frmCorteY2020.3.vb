@@ -63,7 +63,7 @@ Partial Public Class frmCorteY2020
         REG = Renglonmail
         REG = Replace(REG, "CONCEPTO", "% UTILIDAD")
         ' Example: sales 1,000.00 and cost 650.00 give UTILIDAD 350.00 and % UTILIDAD 35.00.
-        REG = Replace(REG, "MONTO", Format((mailTotalVentas - GranCosto) / mailTotalVentas * 100, "#,##0.00"))
+        REG = Replace(REG, "MONTO", Format(If(mailTotalVentas = 0, 0, (mailTotalVentas - GranCosto) / mailTotalVentas * 100), "#,##0.00"))
         mailContenido &= REG & "<br><br>"
 
 
