@@ -77,9 +77,9 @@ Partial Public Class frmCorteY2020
         Dim CadenaTermica As String
         Lineas.Conexion(Conn)
         I = 0
-        ' Shrinks the array to one element before refilling. With no rows, that single element is
-        ' left as it was.
-        ReDim Preserve mailLineas(0)
+        ' Resets the array to one empty element before refilling; rows below overwrite it from
+        ' index 0.
+        ReDim mailLineas(0)
         StrSQL = " SELECT     dbo.INVENTARIO.LINEA, SUM(dbo." & TablaPartidas & ".TOTAL) AS MONTO FROM         dbo.INVENTARIO INNER JOIN " & _
  " dbo." & TablaPartidas & " ON dbo.INVENTARIO.CODIGO = dbo." & TablaPartidas & ".CODIGO INNER JOIN " & _
  "dbo." & TablaCabezas & " ON dbo." & TablaPartidas & ".IDVENTA = dbo." & TablaCabezas & ".ID " & Condicion(IDCorte, False) & " GROUP BY dbo.INVENTARIO.LINEA"
@@ -168,10 +168,11 @@ Partial Public Class frmCorteY2020
         Try
             Notas.GrabaIngresoEgresoAtomico(t, txtFecha.Fecha, Conn, TransX, 0L, False, "")
             TransX.Commit()
+            HuboRetiroFinal = True
         Catch ex As Exception
             MsgBox(ex.Message)
+            HuboRetiroFinal = False
         End Try
-        HuboRetiroFinal = True
         Conn.Close()
     End Sub
     Private Sub btnRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -203,7 +204,7 @@ Partial Public Class frmCorteY2020
         ' withdrawal is recorded.
         StrSQL = "SELECT MIN(FOLIO), MAX(FOLIO) FROM " & TablaCabezas & " " & Condicion(IDCorte, False)
         Tabla = Datos.LeerSQL(StrSQL, Conn)
-        If Tabla(0)(0) Is DBNull.Value Then
+        If Tabla.Rows(0)(0) Is DBNull.Value Then
             Cursor = Cursors.Default
             TotalVentas = 0
             Conn.Close()
@@ -214,6 +215,7 @@ Partial Public Class frmCorteY2020
         Conn.Close()
 
         RetiroFinal()
+        If Not HuboRetiroFinal Then Exit Sub
 
         MetePend = False
 
