@@ -472,7 +472,7 @@ Partial Public Class frmCorteY2020
                 If dTable2.Rows.Count = 0 Then
                     nomCte = "CLIENTE ELIMINADO:" & row("CLIENTE")
                 Else
-                    nomCte = dTable2(0)("NOMBRE")
+                    nomCte = dTable2.Rows(0)("NOMBRE")
                 End If
                 nomCte = Mid(nomCte, 1, 25)
                 strLinea = Space(40)
@@ -567,6 +567,12 @@ Partial Public Class frmCorteY2020
             strTXT = Format(SumaConcepto, "#,##0.00")
             strLinea = Inserta(strLinea, strTXT, 19, Alineacion.Derecha)
             Añade(strLinea, clsTermica40.eTipo.NormalNegrita, False, "SUMA " & ConceptoAnterior, SumaConcepto)
+
+            ReDim Preserve mailMovsCajas(MovCajas)
+            mailMovsCajas(MovCajas).Total = True
+            mailMovsCajas(MovCajas).Observaciones = "TOTAL " & ConceptoAnterior
+            mailMovsCajas(MovCajas).Monto = SumaConcepto
+            MovCajas += 1
         End If
         '######################
         If HuboRetiroFinal Then
@@ -668,9 +674,8 @@ Salir:
 
         mailMovsCajas(MovCajas).Titulo = True
         mailMovsCajas(MovCajas).Observaciones = "TICKETS CANCELADOS"
-        ' TotalVentas is overwritten by each sales section. Here it holds the credit-sales total
-        ' from above, or 0 when there were none.
-        mailMovsCajas(MovCajas).Monto = TotalVentas
+        ' The header amount is the sum of the cancelled tickets listed below.
+        mailMovsCajas(MovCajas).Monto = CDbl(dTable.Compute("SUM(TOTAL)", ""))
         MovCajas += 1
         Dim NomCute As String
         For Each row In dTable.Rows
@@ -714,8 +719,8 @@ NoCan:
         ReDim Preserve mailMovsCajas(MovCajas)
         mailMovsCajas(MovCajas).Titulo = True
         mailMovsCajas(MovCajas).Observaciones = "DEVOLUCIONES"
-        ' As with the cancelled header, Monto here is whatever TotalVentas last held.
-        mailMovsCajas(MovCajas).Monto = TotalVentas
+        ' As with the cancelled header, Monto here is the sum of the returned items listed below.
+        mailMovsCajas(MovCajas).Monto = Math.Abs(CDbl(dTable.Compute("SUM(TOTAL)", "")))
         MovCajas += 1
         Dim NomCute2 As String
         ' The join to PARTIDAS gives one row per returned item. A return with several items prints
@@ -757,10 +762,10 @@ NoDev:
         Me.Cursor = Cursors.Default
 
         ' This check runs only for the cut in progress (IDCorte = 0). TotalPedidos is the sum of
-        ' order tickets and AbonosPedidos the sum of their payment lines; for example, 1,000.00 in
-        ' orders against 600.00 paid shows the message. The method still finishes the report
-        ' either way.
-        If IDCorte = 0 And Not TotalPedidos = AbonosPedidos Then
+        ' order tickets and AbonosPedidos the sum of their payment lines, compared rounded to
+        ' cents; for example, 1,000.00 in orders against 600.00 paid shows the message. The method
+        ' still finishes the report either way.
+        If IDCorte = 0 And Math.Round(TotalPedidos, 2) <> Math.Round(AbonosPedidos, 2) Then
             Mensaje.Mensaje("No puedes realizar el corte, pendiente meter pago de pedidos.", "", True, False, True)
         End If
 
@@ -772,6 +777,8 @@ NoDev:
         Else
             Añade("RenreRo, punto de venta", clsTermica40.eTipo.Pequeña, True, "", 0)
         End If
+        dbcon.Close()
+        dbcon.Dispose()
 
 
     End Sub
