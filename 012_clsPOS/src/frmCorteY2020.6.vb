@@ -308,6 +308,9 @@ Partial Public Class frmCorteY2020
         ElseIf Not chkActivos.Checked And chkPagados.Checked Then
 
             Concadoras = " STATUS IN('P','F','C') "
+        Else
+
+            Concadoras = " 1=1 "
         End If
 
         If txtCaja.Text <> "" Then Concadoras += " AND CAJA=" & Val(txtCaja.Text)
@@ -394,7 +397,7 @@ Partial Public Class frmCorteY2020
         Tabla = cnn.LeerSQL(Consulta, ConecMain)
 
         ConecMain.Close()
-        If Tabla(0)(0) Is DBNull.Value Then
+        If Tabla.Rows(0)(0) Is DBNull.Value Then
             Cursor = Cursors.Default
             TotalVentas = 0
             btnImprimir.Enabled = False
@@ -410,6 +413,7 @@ Partial Public Class frmCorteY2020
                 ' The final withdrawal is taken first, then the report is rebuilt and the cut is
                 ' recorded, so both come after it.
                 RetiroFinal()
+                If Not HuboRetiroFinal Then Exit Sub
 
                 CorteY()
                 RelizarCorteY()
