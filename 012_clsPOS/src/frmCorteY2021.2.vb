@@ -94,7 +94,7 @@ Partial Public Class frmCorteY2021
 
         intI = 0
         ' This resets the mail list. With no rows it keeps a single element.
-        ReDim Preserve mailLineas(0)
+        ReDim mailLineas(0)
         StrSQL = " SELECT     INVENTARIO.LINEA, SUM(" & TablaPartidas & ".TOTAL) AS MONTO FROM         INVENTARIO INNER JOIN  " & TablaPartidas & " ON INVENTARIO.CODIGO = " & TablaPartidas & ".CODIGO INNER JOIN " _
          & TablaCabezas & " ON " & TablaPartidas & ".IDVENTA = " & TablaCabezas & ".ID " & Condicion(IDCorte, False) & " GROUP BY INVENTARIO.LINEA"
 
@@ -209,6 +209,12 @@ Partial Public Class frmCorteY2021
             Trx.Commit()
         Catch ex As Exception
             MsgBox(ex.Message)
+            Try
+                Trx.Rollback()
+            Catch
+            End Try
+            Cnx.Close()
+            Exit Sub
         End Try
 
         HuboRetiroFinal = True
@@ -265,6 +271,7 @@ Partial Public Class frmCorteY2021
 
         ' The withdrawal is recorded before the report is rebuilt.
         RetiroFinal()
+        If Not HuboRetiroFinal Then Exit Sub
 
         MetePend = False
         lstImprimir.Items.Clear()
