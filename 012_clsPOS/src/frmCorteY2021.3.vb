@@ -534,7 +534,7 @@ Partial Public Class frmCorteY2021
         Next
 
         ' The loop prints a subtotal only on a change of concept, so the last group's sum is
-        ' printed here. Unlike the sums inside the loop, this one is not added to mailMovsCajas.
+        ' printed here. Like the sums inside the loop, this one is also added to mailMovsCajas.
         If ConceptoX <> "" Then
             St2 = Space(40)
             St2 = Inserta(St2, "#######", 1, Alineacion.Izquierda)
@@ -543,6 +543,12 @@ Partial Public Class frmCorteY2021
             Msg = Format(TotPCon, "#,##0.00")
             St2 = Inserta(St2, Msg, 19, Alineacion.Derecha)
             Añade(St2, clsTermica40.eTipo.NormalNegrita, False, "SUMA " & ConceptoX, TotPCon)
+
+            ReDim Preserve mailMovsCajas(Ind)
+            mailMovsCajas(Ind).Total = True
+            mailMovsCajas(Ind).Observaciones = "TOTAL " & ConceptoX
+            mailMovsCajas(Ind).Monto = TotPCon
+            Ind += 1
         End If
 
 
@@ -665,7 +671,7 @@ Partial Public Class frmCorteY2021
             ReDim Preserve mailMovsCajas(Ind)
             mailMovsCajas(Ind).Titulo = True
             mailMovsCajas(Ind).Observaciones = "TICKETS CANCELADOS"
-            mailMovsCajas(Ind).Monto = TotalVentas
+            mailMovsCajas(Ind).Monto = CDbl(Dt.Compute("SUM(TOTAL)", ""))
             Ind += 1
 
             For Each Dr1 In Dt.Rows
@@ -704,7 +710,7 @@ Partial Public Class frmCorteY2021
             ReDim Preserve mailMovsCajas(Ind)
             mailMovsCajas(Ind).Titulo = True
             mailMovsCajas(Ind).Observaciones = "DEVOLUCIONES"
-            mailMovsCajas(Ind).Monto = TotalVentas
+            mailMovsCajas(Ind).Monto = Math.Abs(CDbl(Dt.Compute("SUM(TOTAL)", "")))
             Ind += 1
 
             For Each Dr1 In Dt.Rows
@@ -740,12 +746,13 @@ Partial Public Class frmCorteY2021
         End If
 
         Cursor = Cursors.Default
+        Cnn.Close()
 
         ' This check runs only for a new cut (IDCorte = 0), never on a reprint. It runs after
         ' every ticket line has been added, so on a mismatch the ticket is already built but the
-        ' footer is not appended. Both values are exact Double sums, so a payment total that
-        ' differs by a cent still blocks the cut.
-        If IDCorte = 0 And TotalPedidos <> AbonosPedidos Then
+        ' footer is not appended. Both values are compared rounded to cents, so a payment total
+        ' that differs by a cent still blocks the cut.
+        If IDCorte = 0 And Math.Round(TotalPedidos, 2) <> Math.Round(AbonosPedidos, 2) Then
             Mensaje.Mensaje("No puedes realizar el corte, pendiente meter pago de pedidos.", "", True, False, True)
             Exit Sub
         End If
