@@ -52,6 +52,7 @@ Public Class frmCreditazo
                 ErrorProvider1.SetError(txtCliente, "El cliente con la clave " & txtCliente.Texto & " no se encontró.")
                 btnCliente.Enabled = False
                 txtNombreCliente.Texto = ""
+                Grid.DataSource = Nothing
             Else
 
                 Dim row As DataRow = tbl.Rows(0)
@@ -83,8 +84,12 @@ Public Class frmCreditazo
             End If
 
         Catch ex As Exception
-
-
+            SaldoTickets = 0
+            txtNombreCliente.Texto = ""
+            btnCliente.Enabled = False
+            Grid.DataSource = Nothing
+            ErrorProvider1.SetError(txtCliente, ex.Message)
+            Mensaje.Mensaje("No se pudieron leer los datos del cliente " & txtCliente.Texto & ": " & ex.Message, "", True, False, True)
         End Try
         ' This runs even when the lookup fails or the key is empty, so the balance shows 0 in
         ' those cases.
