@@ -204,7 +204,7 @@ Public Class frmCreditos
     Private Sub Abonar()
         Dim clave As String
 
-        If gridCredito.CurrentRow.Index < 0 Then Exit Sub
+        If gridCredito.CurrentRow Is Nothing OrElse gridCredito.CurrentRow.Index < 0 Then Exit Sub
 
         clave = gridCredito.Item(gridCredito.Columns("CLAVE").Index, gridCredito.CurrentRow.Index).Value
         Dim Frm As New frmAbonoTickets
@@ -322,7 +322,7 @@ Public Class frmCreditos
             ' Rows whose ID directly follows the previous one are merged into one grid line. For
             ' example, IDs 10, 11 and 13 give two lines, 10+11 and 13. IDVENTA values build a
             ' comma list for the merged line.
-            If Id + 1 = Dr("ID") Then
+            If Cont >= 0 AndAlso Id + 1 = Dr("ID") Then
                 gridA.Item("ABONO", Cont).Value = gridA.Item("ABONO", Cont).Value + Dr("IMPORTE")
                 Suma = Suma + Dr("IMPORTE")
                 Idventa = Idventa & Dr("IDVENTA") & ","
@@ -411,10 +411,10 @@ Public Class frmCreditos
             Dim dtS As DataTable = clC.LeerSQL("SELECT SUM(dbo.CABEZAS.TOTAL) - SUM(dbo.CABEZAS.PAGO) AS SALDO FROM CABEZAS where CLIENTE='" & Replace(drC(0).ToString, "'", "''") & "' AND FORMA_PAGO='CRED' AND STATUS='A' AND PAGO<TOTAL", cnC)
             ' SUM returns NULL when the customer has no matching tickets, so the stored balance
             ' becomes 0.
-            If dtS(0)(0) Is System.DBNull.Value Then
+            If dtS.Rows(0)(0) Is System.DBNull.Value Then
                 clC.EjecutaSQL("UPDATE CLIENTES SET SALDO=0 WHERE CLAVE='" & Replace(drC(0).ToString, "'", "''") & "'", cnC)
             Else
-                clC.EjecutaSQL("UPDATE CLIENTES SET SALDO=" & dtS(0)(0) & " WHERE CLAVE='" & Replace(drC(0).ToString, "'", "''") & "'", cnC)
+                clC.EjecutaSQL("UPDATE CLIENTES SET SALDO=" & dtS.Rows(0)(0) & " WHERE CLAVE='" & Replace(drC(0).ToString, "'", "''") & "'", cnC)
             End If
         Next drC
         cnC.Close()
