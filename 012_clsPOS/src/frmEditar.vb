@@ -28,13 +28,13 @@ Public Class frmEditar
 
     Private Sub btnMenos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMenos.Click
         ' The minus button stops at 1.
-        If Val(txtCantidad.Text) > 1 Then
-            txtCantidad.Text = Val(txtCantidad.Text) - 1
+        If CDbl(txtCantidad.Text) > 1 Then
+            txtCantidad.Text = CDbl(txtCantidad.Text) - 1
         End If
     End Sub
 
     Private Sub btnMas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMas.Click
-        txtCantidad.Text = Val(txtCantidad.Text) + 1
+        txtCantidad.Text = CDbl(txtCantidad.Text) + 1
     End Sub
 
     Private Sub btnQuitar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnQuitar.Click
@@ -49,12 +49,14 @@ Public Class frmEditar
         f.Descripcion = Descripcion
         f.Precio = Precio
         f.ShowDialog()
-        ' Ok here leaves Cantidad at its loaded value, so a quantity changed with the buttons
-        ' before opening prices is not copied back.
+        ' Ok here also copies back the quantity shown, including one changed with the buttons
+        ' before opening prices.
         If f.Ok Then
             Precio = f.Precio
+            Cantidad = txtCantidad.Text
             Ok = True
             Me.Close()
         End If
+        f.Dispose()
     End Sub
 End Class
