@@ -72,6 +72,7 @@ Public Class frmExtrasBebidas
         Dim cnCAMBIOLEY As New clsConexiones.clsConexiones
         Dim cn As New SqlClient.SqlConnection
         cnCAMBIOLEY.Conexion(cn)
+        Try
 
         Dim Reader As DataRow
         Dim dt As New DataTable
@@ -93,7 +94,7 @@ Public Class frmExtrasBebidas
             Dim ImagenPath As String
             ' The IMAGEN column names a .png under the Imagen folder. An empty name or a missing
             ' file falls back to none.png, so every button gets an image path.
-            If Reader("IMAGEN") <> "" Then
+            If Reader("IMAGEN").ToString() <> "" Then
                 ImagenPath = (modPOS.AppPath & "\Imagen\" & Reader("IMAGEN") & ".png").Replace("\", IO.Path.DirectorySeparatorChar)
                 ' Dir returns an empty string when the file does not exist.
                 If Dir(ImagenPath) = "" Then
@@ -151,9 +152,11 @@ Public Class frmExtrasBebidas
             End Select
 
         Next
+        Finally
         ' The rows are already held in dt, so the connection is closed here before any pick is
         ' made.
         cn.Close()
+        End Try
 
     End Sub
 
@@ -279,7 +282,9 @@ Public Class frmExtrasBebidas
                         lblExtra1.Text = Codigos(Cual).Descripcion
                         lblExtra1.Visible = True
                         btnDelExtra1.Visible = True
+                        Dim Anterior As Image = btnExtra1.Image
                         btnExtra1.Image = Image.FromFile(Codigos(Cual).Imagen)
+                        If Anterior IsNot Nothing Then Anterior.Dispose()
                     Else
                         btnExtra1.Visible = False
                         lblExtra1.Text = ""
@@ -295,7 +300,9 @@ Public Class frmExtrasBebidas
                         lblExtra2.Text = Codigos(Cual).Descripcion
                         lblExtra2.Visible = True
                         btnDelExtra2.Visible = True
+                        Dim Anterior As Image = btnExtra2.Image
                         btnExtra2.Image = Image.FromFile(Codigos(Cual).Imagen)
+                        If Anterior IsNot Nothing Then Anterior.Dispose()
                     Else
                         btnExtra2.Visible = False
                         lblExtra2.Text = ""
@@ -311,7 +318,9 @@ Public Class frmExtrasBebidas
                         lblExtra3.Text = Codigos(Cual).Descripcion
                         lblExtra3.Visible = True
                         btnDelExtra3.Visible = True
+                        Dim Anterior As Image = btnExtra3.Image
                         btnExtra3.Image = Image.FromFile(Codigos(Cual).Imagen)
+                        If Anterior IsNot Nothing Then Anterior.Dispose()
                     Else
                         btnExtra3.Visible = False
                         lblExtra3.Text = ""
@@ -327,7 +336,9 @@ Public Class frmExtrasBebidas
                         lblExtra4.Text = Codigos(Cual).Descripcion
                         lblExtra4.Visible = True
                         btnDelExtra4.Visible = True
+                        Dim Anterior As Image = btnExtra4.Image
                         btnExtra4.Image = Image.FromFile(Codigos(Cual).Imagen)
+                        If Anterior IsNot Nothing Then Anterior.Dispose()
                     Else
                         btnExtra4.Visible = False
                         lblExtra4.Text = ""
@@ -343,7 +354,9 @@ Public Class frmExtrasBebidas
                         lblExtra5.Text = Codigos(Cual).Descripcion
                         lblExtra5.Visible = True
                         btnDelExtra5.Visible = True
+                        Dim Anterior As Image = btnExtra5.Image
                         btnExtra5.Image = Image.FromFile(Codigos(Cual).Imagen)
+                        If Anterior IsNot Nothing Then Anterior.Dispose()
                     Else
                         btnExtra5.Visible = False
                         lblExtra5.Text = ""
@@ -359,7 +372,9 @@ Public Class frmExtrasBebidas
                         lblExtra6.Text = Codigos(Cual).Descripcion
                         lblExtra6.Visible = True
                         btnDelExtra6.Visible = True
+                        Dim Anterior As Image = btnExtra6.Image
                         btnExtra6.Image = Image.FromFile(Codigos(Cual).Imagen)
+                        If Anterior IsNot Nothing Then Anterior.Dispose()
                     Else
                         btnExtra6.Visible = False
                         lblExtra6.Text = ""
@@ -374,7 +389,9 @@ Public Class frmExtrasBebidas
                         lblExtra7.Text = Codigos(Cual).Descripcion
                         lblExtra7.Visible = True
                         btnDelExtra7.Visible = True
+                        Dim Anterior As Image = btnExtra7.Image
                         btnExtra7.Image = Image.FromFile(Codigos(Cual).Imagen)
+                        If Anterior IsNot Nothing Then Anterior.Dispose()
                     Else
                         btnExtra7.Visible = False
                         lblExtra7.Text = ""
@@ -389,7 +406,9 @@ Public Class frmExtrasBebidas
                         lblExtra8.Text = Codigos(Cual).Descripcion
                         lblExtra8.Visible = True
                         btnDelExtra8.Visible = True
+                        Dim Anterior As Image = btnExtra8.Image
                         btnExtra8.Image = Image.FromFile(Codigos(Cual).Imagen)
+                        If Anterior IsNot Nothing Then Anterior.Dispose()
                     Else
                         btnExtra8.Visible = False
                         lblExtra8.Text = ""
@@ -404,7 +423,9 @@ Public Class frmExtrasBebidas
                         lblExtra9.Text = Codigos(Cual).Descripcion
                         lblExtra9.Visible = True
                         btnDelExtra9.Visible = True
+                        Dim Anterior As Image = btnExtra9.Image
                         btnExtra9.Image = Image.FromFile(Codigos(Cual).Imagen)
+                        If Anterior IsNot Nothing Then Anterior.Dispose()
                     Else
                         btnExtra9.Visible = False
                         lblExtra9.Text = ""
@@ -419,7 +440,9 @@ Public Class frmExtrasBebidas
                         lblExtra10.Text = Codigos(Cual).Descripcion
                         lblExtra10.Visible = True
                         btnDelExtra10.Visible = True
+                        Dim Anterior As Image = btnExtra10.Image
                         btnExtra10.Image = Image.FromFile(Codigos(Cual).Imagen)
+                        If Anterior IsNot Nothing Then Anterior.Dispose()
                     Else
                         btnExtra10.Visible = False
                         lblExtra10.Text = ""
