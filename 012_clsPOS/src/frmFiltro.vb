@@ -124,6 +124,7 @@ Public Class frmFiltro
             Sql = "SELECT NOMBRE, CREDITO, DIAS_CREDITO, DESCTO_CONTADO, SALDO, LIM_CREDITO, PRECIO " &
              "FROM CLIENTES WHERE CLAVE='" & Replace(txtCliente.Texto, "'", "''") & "'"
             dt = oCon.LeerSQL(Sql, cnn)
+            cnn.Close()
 
             ' An unknown code clears the description, which also turns off the code filter.
             If dt.Rows.Count = 0 Then
@@ -135,6 +136,7 @@ Public Class frmFiltro
                 End With
             End If
         Catch ex As Exception
+            txtNombre.Texto = ""
 
         End Try
 
@@ -154,6 +156,7 @@ Public Class frmFiltro
             Sql = "SELECT DESCRIPCION " &
              "FROM INVENTARIO WHERE CODIGO='" & Replace(txtCodigo.Texto, "'", "''") & "'"
             dt = oCon.LeerSQL(Sql, cnn)
+            cnn.Close()
 
             If dt.Rows.Count = 0 Then
                 txtDescripcionCodigo.Texto = ""
@@ -164,6 +167,7 @@ Public Class frmFiltro
                 End With
             End If
         Catch ex As Exception
+            txtDescripcionCodigo.Texto = ""
 
         End Try
     End Sub
