@@ -30,11 +30,11 @@ Public Class frmHistorico
 
     Private Sub btnRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefresh.Click
         Dim Tabla As New DataTable
-        Dim Sql As String = "SELECT * FROM ABONOS "
+        Dim Sql As String = "SELECT * FROM ABONOS WHERE FECHA >= '" & Format(CDate(txtFechaIni.Fecha).Date, "yyyyMMdd") & "' AND FECHA < '" & Format(CDate(txtFechaFin.Fecha).Date.AddDays(1), "yyyyMMdd") & "'"
 
         ' Index 0 is the blank entry and means all collectors. Quotes in the key are doubled so it
         ' stays inside the SQL literal.
-        If cboCobrador.SelectedIndex > 0 Then Sql += " WHERE VENDEDOR='" & Replace(Clave(cboCobrador.SelectedIndex), "'", "''") & "'"
+        If cboCobrador.SelectedIndex > 0 Then Sql += " AND VENDEDOR='" & Replace(Clave(cboCobrador.SelectedIndex), "'", "''") & "'"
 
         Sql += " ORDER BY ID DESC"
         Dim cc As New clsConexiones.clsConexiones
@@ -65,7 +65,7 @@ Public Class frmHistorico
 
         Dim frmDetalle As New frmVerDetalle
         frmDetalle.ID = StrID
-        frmDetalle.StrFecha = Format(Grid.Item("FECHA", Grid.CurrentRow.Index).Value, "ddd/MM/yyyy")
+        frmDetalle.StrFecha = Format(Grid.Item("FECHA", Grid.CurrentRow.Index).Value, "dd/MM/yyyy")
         frmDetalle.ShowDialog()
 
     End Sub
