@@ -37,10 +37,11 @@ Public Class frmHistoricoSoldelin
         Dim Tabla As New DataTable
 
         Dim Consulta As String = "SELECT * FROM ABONOS "
+        Consulta = Consulta & " WHERE FECHA >= '" & Format(CDate(txtFechaIni.Fecha), "yyyyMMdd") & "' AND FECHA < '" & Format(DateAdd(DateInterval.Day, 1, CDate(txtFechaFin.Fecha)), "yyyyMMdd") & "'"
         ' With no zones loaded Clave stays Nothing, but it is never read because only index 0
         ' exists.
         If cboZona.SelectedIndex > 0 Then
-            Consulta = Consulta & " WHERE VENDEDOR='" & Replace(Clave(cboZona.SelectedIndex), "'", "''") & "'"
+            Consulta = Consulta & " AND VENDEDOR='" & Replace(Clave(cboZona.SelectedIndex), "'", "''") & "'"
         End If
 
         Consulta = Consulta & " ORDER BY ID DESC"
@@ -74,7 +75,7 @@ Public Class frmHistoricoSoldelin
         Dim ID As String = Grid.Item("ID", Grid.CurrentRow.Index).Value
         Dim fr As New frmVerDetalle
         fr.ID = ID
-        fr.StrFecha = Format(Grid.Item("FECHA", Grid.CurrentRow.Index).Value, "ddd/MM/yyyy")
+        fr.StrFecha = Format(Grid.Item("FECHA", Grid.CurrentRow.Index).Value, "dd/MM/yyyy")
         fr.ShowDialog()
     End Sub
 
