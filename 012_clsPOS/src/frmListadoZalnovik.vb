@@ -18,11 +18,14 @@ Public Class frmListadoZalnovik
                 " WHERE FECHA='" & sFecha & "' ORDER BY ID"
         Dim objConsulta As New clsConexiones.clsConexiones
         Dim cn As New SqlClient.SqlConnection
-        objConsulta.Conexion(cn)
-        dt = objConsulta.LeerSQL(sSQL, cn)
-        Me.Grid.DataSource = dt
-        Me.Grid.Refresh()
-        cn.Close()
+        Try
+            objConsulta.Conexion(cn)
+            dt = objConsulta.LeerSQL(sSQL, cn)
+            Me.Grid.DataSource = dt
+            Me.Grid.Refresh()
+        Finally
+            cn.Close()
+        End Try
     End Sub
 
     Private Sub frmListadoZalnovik_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
