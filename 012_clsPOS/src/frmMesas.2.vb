@@ -10,6 +10,7 @@ Partial Public Class frmMesas
         Dim conA As SqlClient.SqlConnection
         Dim Conexion As New clsConexiones.clsConexiones
         Conexion.Conexion(conA)
+        Try
 
         Dim Renglon As DataRow
         Dim Tabla As DataTable
@@ -22,10 +23,9 @@ Partial Public Class frmMesas
         For Each Renglon In Tabla.Rows
             Mesas(CInt(Renglon("SUCURSAL"))).IDNota = CLng(Renglon("ID"))
             Mesas(CInt(Renglon("SUCURSAL"))).Ocupada = True
-            ' CStr requires OBSERVACIONES to be non-null. A DBNull value raises
-            ' InvalidCastException and stops the loop partway through.
-            Mesas(CInt(Renglon("SUCURSAL"))).Observaciones = CStr(Renglon("OBSERVACIONES"))
-            OcuparMesa(CInt(Renglon("SUCURSAL")), CStr(Renglon("OBSERVACIONES")))
+            ' A DBNull OBSERVACIONES value is read as an empty string.
+            Mesas(CInt(Renglon("SUCURSAL"))).Observaciones = Renglon("OBSERVACIONES").ToString()
+            OcuparMesa(CInt(Renglon("SUCURSAL")), Renglon("OBSERVACIONES").ToString())
         Next
 
         ' The bar query reuses the same open connection. It is closed only after both loops have
@@ -35,11 +35,13 @@ Partial Public Class frmMesas
         For Each Renglon In Tabla.Rows
             Barra(CInt(Renglon("SUCURSAL"))).IDNota = CLng(Renglon("ID"))
             Barra(CInt(Renglon("SUCURSAL"))).Ocupada = True
-            Barra(CInt(Renglon("SUCURSAL"))).Observaciones = CStr(Renglon("OBSERVACIONES"))
-            OcuparBarra(CInt(Renglon("SUCURSAL")), CStr(Renglon("OBSERVACIONES")))
+            Barra(CInt(Renglon("SUCURSAL"))).Observaciones = Renglon("OBSERVACIONES").ToString()
+            OcuparBarra(CInt(Renglon("SUCURSAL")), Renglon("OBSERVACIONES").ToString())
         Next
 
-        conA.Close()
+        Finally
+            conA.Close()
+        End Try
     End Sub
 
     Private Sub frmMesas_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
