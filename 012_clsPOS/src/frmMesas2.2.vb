@@ -15,6 +15,7 @@ Partial Public Class frmMesas2
         Dim CONN As SqlConnection
         Dim Con As New clsConexiones.clsConexiones
         Con.Conexion(CONN)
+        Try
         Dim R As DataRow
         Dim T As New DataTable
         ' FORMA_PAGO 'M' selects dining tables. The SUCURSAL value is used directly as the index
@@ -24,8 +25,8 @@ Partial Public Class frmMesas2
             ' An index outside the Mesas bounds throws here and stops the whole refresh.
             Mesas(R.Item("SUCURSAL")).IDNota = R.Item("ID")
             Mesas(R.Item("SUCURSAL")).Ocupada = True
-            Mesas(R.Item("SUCURSAL")).Observaciones = R.Item("Observaciones")
-            OcuparMesa(R.Item("SUCURSAL"), R.Item("Observaciones"))
+            Mesas(R.Item("SUCURSAL")).Observaciones = R.Item("Observaciones").ToString()
+            OcuparMesa(R.Item("SUCURSAL"), R.Item("Observaciones").ToString())
         Next
 
         ' Same pass for bar seats: FORMA_PAGO 'B', with SUCURSAL indexing Barra. The connection
@@ -34,12 +35,14 @@ Partial Public Class frmMesas2
         For Each R In T.Rows
             Barra(R.Item("SUCURSAL")).IDNota = R.Item("ID")
             Barra(R.Item("SUCURSAL")).Ocupada = True
-            Barra(R.Item("SUCURSAL")).Observaciones = R.Item("Observaciones")
-            OcuparBarra(R.Item("SUCURSAL"), R.Item("Observaciones"))
+            Barra(R.Item("SUCURSAL")).Observaciones = R.Item("Observaciones").ToString()
+            OcuparBarra(R.Item("SUCURSAL"), R.Item("Observaciones").ToString())
         Next
 
-        ' Closed only after both queries finish.
+        Finally
+        ' Closed after both queries finish, or as soon as either pass fails.
         CONN.Close()
+        End Try
 
     End Sub
 
