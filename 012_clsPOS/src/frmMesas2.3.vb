@@ -680,7 +680,7 @@ Partial Public Class frmMesas2
         End If
     End Sub
     ''' <summary>
-    ''' Returns True whenever a CABEZAS row with this ID exists, whatever its STATUS. Only the row
+    ''' Returns True only when a CABEZAS row with this ID exists with STATUS 'M'. Only the row
     ''' count matters, and the FOLIO value is never read.
     ''' </summary>
     Private Function EstaOcupada(ByVal IDNota As Integer) As Boolean
@@ -696,12 +696,12 @@ Partial Public Class frmMesas2
         dtLibre = New DataTable
         Dim strSQL As String
 
-        strSQL = "SELECT FOLIO FROM CABEZAS WHERE ID=" & IDNota
+        strSQL = "SELECT FOLIO FROM CABEZAS WHERE STATUS='M' AND ID=" & IDNota
 
         dtLibre = clsC.LeerSQL(strSQL, cnn)
         cnn.Close()
 
-        ' No row means the order is gone. The user is told, StatusMesas runs, and the False result
+        ' No open row means the order is closed or gone. The user is told, StatusMesas runs, and the False result
         ' lets the caller reset its own button and Mesas entry. The caller must still do that
         ' reset itself.
         If dtLibre.Rows.Count = 0 Then
