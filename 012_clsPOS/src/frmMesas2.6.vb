@@ -377,7 +377,11 @@ Partial Public Class frmMesas2
         If Len(I) > 0 Then
             ' Image.FromFile keeps the file locked while the image is in use. That file cannot be
             ' replaced or deleted while it is the panel's background.
-            If File.Exists(I) = True Then Panel3.BackgroundImage = Image.FromFile(I)
+            If File.Exists(I) = True Then
+                Dim Anterior As Image = Panel3.BackgroundImage
+                Panel3.BackgroundImage = Image.FromFile(I)
+                If Anterior IsNot Nothing Then Anterior.Dispose()
+            End If
         End If
     End Sub
 End Class
