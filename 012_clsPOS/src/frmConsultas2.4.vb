@@ -82,13 +82,16 @@ Partial Public Class frmConsultas2
         If rw("STATUS") = "C" Then
 
             Dim msg = Mensaje.Mensaje("No puedes cancelar una nota que ya cancelado.", "", True, False, True)
+            trans.Rollback()
+            cnx.Close()
             Exit Sub
         End If
 
         If rw("STATUS") = "P" Then
 
             Dim msg = Mensaje.Mensaje("No puedes cancelar una nota que ya fue pagada.", "", True, False, True)
-
+            trans.Rollback()
+            cnx.Close()
             Exit Sub
         End If
 
