@@ -95,10 +95,14 @@ Partial Public Class frmConsultasGartevik
         ' "C" means already cancelled and "P" means already paid. Neither may be cancelled again.
         If oRow.Item("STATUS") = "C" Then
             modPOS.Mensaje.Mensaje("No puedes cancelar una nota que ya cancelado.")
+            transaction.Rollback()
+            cn.Close()
             Exit Sub
         End If
         If oRow.Item("STATUS") = "P" Then
             modPOS.Mensaje.Mensaje("No puedes cancelar una nota que ya fue pagada.")
+            transaction.Rollback()
+            cn.Close()
             Exit Sub
         End If
         Dim tipo As String = oRow.Item("FORMA_PAGO")
