@@ -30,7 +30,7 @@ Partial Public Class frmConsultas2
         cnx.Close()
 
         ' When no configuration is found, FolioDev keeps its previous value and only the accept
-        ' button is disabled. The caller still goes on with that folio.
+        ' button is disabled. Devolucion checks that button and stops.
         If dt.Rows.Count = 0 Then
             MsgBox("No se encontro la configuración del documento " & Documento, MsgBoxStyle.Information)
             btnAceptar.Enabled = False
@@ -99,6 +99,7 @@ Partial Public Class frmConsultas2
         Dim Usuario As String
         Dim CostEnt As Double
         CargaDocto(DocumentoClave)
+        If btnAceptar.Enabled = False Then Exit Sub
 
         If DevolucionAUsuario = True Then
             Usuario = UsuarioElaboro
@@ -109,8 +110,8 @@ Partial Public Class frmConsultas2
 
         Me.Cursor = Cursors.WaitCursor
         Dim cls As New clsConexiones.clsConexiones, cnx As New SqlConnection, myTrans As SqlTransaction
-        ' A failed connection ends the return silently, with the wait cursor still showing.
-        If cls.Conexion(cnx) = False Then Exit Sub
+        ' A failed connection ends the return silently, with the cursor set back.
+        If cls.Conexion(cnx) = False Then Me.Cursor = Cursors.Default : Exit Sub
 
 
         myTrans = cnx.BeginTransaction("DEVOLUCION")
@@ -236,7 +237,7 @@ Partial Public Class frmConsultas2
                         drg.Item("PRECIO1") = precioreg
                         drg.Item("APLICO_POLITICA") = False
                         drg.Item("PRECIO_POLITICA") = PrecioSINIVA(precioreg, 0, GridDetalle(GridDetalle.Columns("%IVA").Index, g).Value)
-                        drg.Item("COSTO") = CostEnt
+                        drg.Item("COSTO") = GridDetalle(GridDetalle.Columns("COSTO").Index, g).Value
 
                         dtDetalle.Rows.Add(drg)
                     End If
@@ -297,6 +298,7 @@ Partial Public Class frmConsultas2
                 cnx.Close()
 
 
+                Me.Cursor = Cursors.Default
                 Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & ex.Message, "", True, False, True)
 
 
@@ -306,6 +308,7 @@ Partial Public Class frmConsultas2
                 Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                 Console.WriteLine("  Message: {0}", ex2.Message)
                 cnx.Close()
+                Me.Cursor = Cursors.Default
                 Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & ex.Message, "", True, False, True)
                 Exit Sub
             End Try
@@ -462,7 +465,7 @@ Partial Public Class frmConsultas2
                     drg.Item("PRECIO1") = precioreg
                     drg.Item("APLICO_POLITICA") = False
                     drg.Item("PRECIO_POLITICA") = PrecioSINIVA(precioreg, 0, GridDetalle(GridDetalle.Columns("%IVA").Index, g).Value)
-                    drg.Item("COSTO") = CostEnt
+                    drg.Item("COSTO") = GridDetalle(GridDetalle.Columns("COSTO").Index, g).Value
 
                     dtDetalle.Rows.Add(drg)
                 End If
@@ -556,8 +559,8 @@ Partial Public Class frmConsultas2
 
             End If
         ElseIf Auxt.FormaPago = "CRED" Then
-            ' For credit sales, the customer's SALDO is lowered and the sale's PAGO raised by the
-            ' refund whatever Saldo holds. Only the concept depends on the balance.
+            ' For credit sales with a balance, the customer's SALDO is lowered and the sale's PAGO
+            ' raised by the refund. A settled sale is refunded through the cash movement only.
             If Auxt.Saldo = 0 Then
                 ' With a settled credit sale, the concept is the first cell of the first income
                 ' row, or EFECTIVO when the grid is empty.
@@ -568,11 +571,10 @@ Partial Public Class frmConsultas2
                 End If
             Else
                 drr.Item("CONCEPTO") = "CREDITO"
-
+                'Modificamos el saldo del cliente
+                cls.EjecutaSQLAtomico("UPDATE CLIENTES SET SALDO = SALDO - " & txtMontoDevolucion.Valor & " WHERE CLAVE='" & Replace(txtCliente.Texto, "'", "''") & "'", cnx, myTrans)
+                cls.EjecutaSQLAtomico("UPDATE CABEZAS SET PAGO = PAGO + " & txtMontoDevolucion.Valor & " WHERE ID=" & IDNota, cnx, myTrans)
             End If
-            'Modificamos el saldo del cliente
-            cls.EjecutaSQLAtomico("UPDATE CLIENTES SET SALDO = SALDO - " & txtMontoDevolucion.Valor & " WHERE CLAVE='" & Replace(txtCliente.Texto, "'", "''") & "'", cnx, myTrans)
-            cls.EjecutaSQLAtomico("UPDATE CABEZAS SET PAGO = PAGO + " & txtMontoDevolucion.Valor & " WHERE ID=" & IDNota, cnx, myTrans)
 
 
         Else
