@@ -58,6 +58,7 @@ Partial Public Class frmConsultas2
         ' *** Obtiene el folio ***
         Dim Con As New SqlConnection
         If Cx.Conexion(Con) = False Then
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
 
@@ -65,6 +66,7 @@ Partial Public Class frmConsultas2
         ' The folio read, header, lines and the ticket's STATUS='F' all go through this
         ' transaction. They become permanent together at TRAN.Commit().
         TRAN = Con.BeginTransaction("COMPRA")
+        Try
 
         Dim Leyenda As String = ""
 
@@ -178,7 +180,7 @@ Partial Public Class frmConsultas2
                 drMov("IVA") = GridDetalle.Item(GridDetalle.Columns("IVA").Index, X).Value
                 drMov("IEPS") = GridDetalle.Item(GridDetalle.Columns("IEPS").Index, X).Value
                 drMov("DESCUENTO") = GridDetalle.Item(GridDetalle.Columns("DESCUENTO").Index, X).Value
-                drMov("PRECIO_CON_DESC") = PrecioMENOSIVA(GridDetalle.Item(GridDetalle.Columns("PRECIO").Index, X).Value, drMov("IEPS_PORC"), drMov("IVA_PORC"))
+                drMov("PRECIO_CON_DESC") = PrecioMENOSIVA(GridDetalle.Item(GridDetalle.Columns("PRECIO").Index, X).Value, drMov("IEPS_PORC"), drMov("IVA_PORC")) * (1 - drMov("DESCUENTO_PORC") / 100)
                 drMov("SUBTOTAL_ANTES_DESC") = GridDetalle.Item(GridDetalle.Columns("SUBTOTAL").Index, X).Value
                 drMov("SUBTOTAL_DESP_DESC") = GridDetalle.Item(GridDetalle.Columns("SUBTOTAL").Index, X).Value
                 drMov("TOTAL") = GridDetalle.Item(GridDetalle.Columns("TOTAL").Index, X).Value
@@ -216,17 +218,9 @@ Partial Public Class frmConsultas2
 
         ' *** Actualizar los datos de las observaciones de BD local ***
         If TIPOCAJA = "COBROS" Then
-            Dim CxLocal As New clsConexiones.clsConexiones
-            Dim ConLocal As New SqlConnection
-            CxLocal.Conexion(ConLocal)
-            Cx.EjecutaSQL("Update CABEZAS_PAGOS set OBSERVACIONES='" & Serie & "-" & Folio & "' where TIPO='" & Replace(NotaActual, "'", "''") & "' and folio=" & IDCab, ConLocal)
-            ConLocal.Close()
+            Cx.EjecutaSQLAtomico("Update CABEZAS_PAGOS set OBSERVACIONES='" & Serie & "-" & Folio & "' where TIPO='" & Replace(NotaActual, "'", "''") & "' and folio=" & IDCab, Con, TRAN)
         Else
-            Dim CxLocal As New clsConexiones.clsConexiones
-            Dim ConLocal As New SqlConnection
-            CxLocal.Conexion(ConLocal)
-            Cx.EjecutaSQL("Update CABEZAS set OBSERVACIONES='" & Serie & "-" & Folio & "' where TIPO='" & Replace(NotaActual, "'", "''") & "' and folio=" & IDCab, ConLocal)
-            ConLocal.Close()
+            Cx.EjecutaSQLAtomico("Update CABEZAS set OBSERVACIONES='" & Serie & "-" & Folio & "' where TIPO='" & Replace(NotaActual, "'", "''") & "' and folio=" & IDCab, Con, TRAN)
         End If
         Dim cmd2 As New SqlCommand
         Dim bErrorAct As Boolean
@@ -242,6 +236,12 @@ Partial Public Class frmConsultas2
             Cx.EjecutaSQLAtomico("UPDATE CABEZAS SET STATUS='F' WHERE ID=" & IDNota, Con, TRAN)
         End If
         TRAN.Commit()
+        Catch
+            TRAN.Rollback()
+            Con.Close()
+            Me.Cursor = Cursors.Default
+            Throw
+        End Try
 
         btnCFDI.Enabled = True
         ' The list row at PosicionC is updated in place to match the database, so no reload is
@@ -278,19 +278,19 @@ Partial Public Class frmConsultas2
 
         Dim drTimbre As DataRow
 
-        ' Unlike the loop above, this loop stops at the first row with a null or empty quantity.
-        ' Rows after it are not sent to stamping. Rows with quantity zero or less are skipped.
+        ' This loop skips rows with a null or empty quantity, rows with quantity zero or less and rows
+        ' with an empty description, as the loop above does.
         For X = 0 To GridDetalle.Rows.Count - 1
 
             If GridDetalle.Item(GridDetalle.Columns("CANTIDAD").Index, X).Value Is DBNull.Value Then
-                Exit For
+                Continue For
             End If
 
             If Len(GridDetalle.Item(GridDetalle.Columns("CANTIDAD").Index, X).Value) = 0 Then
-                Exit For
+                Continue For
             End If
 
-            If GridDetalle.Item(GridDetalle.Columns("CANTIDAD").Index, X).Value > 0 Then
+            If GridDetalle.Item(GridDetalle.Columns("CANTIDAD").Index, X).Value > 0 And GridDetalle.Item(GridDetalle.Columns("DESCRIPCION").Index, X).Value & "" <> "" Then
 
 
                 drTimbre = dtTimbre.NewRow
