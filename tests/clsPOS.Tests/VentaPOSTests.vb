@@ -14,6 +14,7 @@ Public Class VentaPOSTests
         BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", CStr(Base.Escalar("SELECT ACCESOS FROM USUARIOS WHERE LOGIN='ADMIN'")))
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PROMOCIONES", "0")
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "IMPRESORAPOS", "TICKETS")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CONSULTAID", "False")
         Ejecuta("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, P_IVA, P_IEPS, STATUS, EXISTENCIA, TIPO) VALUES ('CAFE01', 'CAFE MOLIDO 500G', 'PZA', 116, 16, 0, 'A', 50, 'P')")
         Ejecuta("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, P_IVA, P_IEPS, STATUS, EXISTENCIA, TIPO) VALUES ('AZUC02', 'AZUCAR ESTANDAR 1KG', 'PZA', 35, 0, 0, 'A', 80, 'P')")
     End Sub
@@ -184,6 +185,21 @@ Public Class VentaPOSTests
         Dim Texto As String = TextoImpreso(Sub() Dispara(f, "btnImprimir_Click", Nothing, EventArgs.Empty))
         Assert.Contains("CAFE MOLIDO 500G", Texto)
         Assert.Contains("337.00", Texto)
+    End Sub
+    ' Consultar ticket by ID (CONSULTAID) before the first sale: there is no highest ID to offer, and the dialog opens
+    ' with the box empty.
+    <Fact>
+    Public Sub TicketConsultadoPorID_SinVentas_AbreConLaCajaVacia()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CONSULTAID", "True")
+        Dim f = NotaConLineas()
+        Dim ID As String = Nothing
+        Atendiendo(Of Global.clsPOS.frmConsultaTicket)(Sub() Dispara(f, "btnConsultaTicket_Click", Nothing, EventArgs.Empty),
+                                                       Function(d)
+                                                           ID = Control(Of ClassLibrary1.UserControl1)(d, "txtID").Texto
+                                                           Pulsa(d, "btnCerrar")
+                                                           Return True
+                                                       End Function)
+        Assert.Equal("", ID)
     End Sub
     ' F4 on a line's price opens the product's eight price levels; Enter on one puts it on the line and closes the list.
     <Fact>
