@@ -103,10 +103,12 @@ Public Class frmImprimeTallaColor
         ' CreaBarraCodigos reads ID, so the image shows ID as it stands before this call.
         CreaBarraCodigos()
         ID = Me.Codigo & "/" & Me.grid.Item(grid.Columns(Tabla).Index, Renglon).Value
-        e.Graphics.DrawImage(Me.pbCodigos.Image, 200, 20)
-        e.Graphics.DrawString(ID, MyFont1, Brushes.Black, 400, 20)
-        e.Graphics.DrawString(Descripcion, MyFont8, Brushes.Black, 400, 40)
-        Cuantas = Cuantas - 1
+        If Cuantas > 0 Then
+            e.Graphics.DrawImage(Me.pbCodigos.Image, 200, 20)
+            e.Graphics.DrawString(ID, MyFont1, Brushes.Black, 400, 20)
+            e.Graphics.DrawString(Descripcion, MyFont8, Brushes.Black, 400, 40)
+            Cuantas = Cuantas - 1
+        End If
         If Cuantas > 0 Then
             e.Graphics.DrawImage(Me.pbCodigos.Image, 200, 170)
             e.Graphics.DrawString(ID, MyFont1, Brushes.Black, 400, 170)
@@ -118,11 +120,13 @@ Public Class frmImprimeTallaColor
             ID = Me.Codigo & "/" & Me.grid.Item(grid.Columns(Tabla).Index, Renglon).Value
             Cuantas = Me.grid.Item(grid.Columns("EXISTENCIA").Index, Renglon).Value
             CreaBarraCodigos()
-            e.Graphics.DrawImage(Me.pbCodigos.Image, 200, 170)
-            e.Graphics.DrawString(ID, MyFont1, Brushes.Black, 400, 170)
-            e.Graphics.DrawString(Descripcion, MyFont8, Brushes.Black, 400, 190)
-            e.Graphics.DrawString(strPrecio, MyFont, Brushes.Black, 400, 250)
-            Cuantas = Cuantas - 1
+            If Cuantas > 0 Then
+                e.Graphics.DrawImage(Me.pbCodigos.Image, 200, 170)
+                e.Graphics.DrawString(ID, MyFont1, Brushes.Black, 400, 170)
+                e.Graphics.DrawString(Descripcion, MyFont8, Brushes.Black, 400, 190)
+                e.Graphics.DrawString(strPrecio, MyFont, Brushes.Black, 400, 250)
+                Cuantas = Cuantas - 1
+            End If
         End If
         If Cuantas > 0 Then
             e.Graphics.DrawImage(Me.pbCodigos.Image, 200, 320)
@@ -135,11 +139,13 @@ Public Class frmImprimeTallaColor
             ID = Me.Codigo & "/" & Me.grid.Item(grid.Columns(Tabla).Index, Renglon).Value
             Cuantas = Me.grid.Item(grid.Columns("EXISTENCIA").Index, Renglon).Value
             CreaBarraCodigos()
-            e.Graphics.DrawImage(Me.pbCodigos.Image, 200, 320)
-            e.Graphics.DrawString(ID, MyFont1, Brushes.Black, 400, 320)
-            e.Graphics.DrawString(Descripcion, MyFont8, Brushes.Black, 400, 340)
-            e.Graphics.DrawString(strPrecio, MyFont, Brushes.Black, 400, 400)
-            Cuantas = Cuantas - 1
+            If Cuantas > 0 Then
+                e.Graphics.DrawImage(Me.pbCodigos.Image, 200, 320)
+                e.Graphics.DrawString(ID, MyFont1, Brushes.Black, 400, 320)
+                e.Graphics.DrawString(Descripcion, MyFont8, Brushes.Black, 400, 340)
+                e.Graphics.DrawString(strPrecio, MyFont, Brushes.Black, 400, 400)
+                Cuantas = Cuantas - 1
+            End If
         End If
 
 
@@ -154,17 +160,19 @@ Public Class frmImprimeTallaColor
             ID = Me.Codigo & "/" & Me.grid.Item(grid.Columns(Tabla).Index, Renglon).Value
             Cuantas = Me.grid.Item(grid.Columns("EXISTENCIA").Index, Renglon).Value
             CreaBarraCodigos()
-            e.Graphics.DrawImage(Me.pbCodigos.Image, 200, 470)
-            e.Graphics.DrawString(ID, MyFont1, Brushes.Black, 400, 470)
-            e.Graphics.DrawString(Descripcion, MyFont8, Brushes.Black, 400, 490)
-            e.Graphics.DrawString(strPrecio, MyFont, Brushes.Black, 400, 550)
-            Cuantas = Cuantas - 1
+            If Cuantas > 0 Then
+                e.Graphics.DrawImage(Me.pbCodigos.Image, 200, 470)
+                e.Graphics.DrawString(ID, MyFont1, Brushes.Black, 400, 470)
+                e.Graphics.DrawString(Descripcion, MyFont8, Brushes.Black, 400, 490)
+                e.Graphics.DrawString(strPrecio, MyFont, Brushes.Black, 400, 550)
+                Cuantas = Cuantas - 1
+            End If
         End If
         ' Another page is requested while units remain for the current row, or while a further row
         ' exists. Otherwise HasMorePages stays False and the job ends.
         If Cuantas > 0 Then
             e.HasMorePages = True
-        ElseIf Cuantas = 0 Then
+        ElseIf Cuantas <= 0 Then
             If Renglon < Me.grid.Rows.Count - 1 Then
                 Renglon = Renglon + 1
                 ID = Me.Codigo & "/" & Me.grid.Item(grid.Columns(Tabla).Index, Renglon).Value
@@ -174,12 +182,15 @@ Public Class frmImprimeTallaColor
 
         End If
 
-
+        MyFont.Dispose()
+        MyFont1.Dispose()
+        MyFont8.Dispose()
+        MyFont7.Dispose()
 
     End Sub
     ''' <summary>
     ''' Draws ID as a Code 39 barcode into a 500x50 bitmap and puts it in pbCodigos.Image. Any
-    ''' character other than digits, A-Z, - . space $ / + % leaves the image Nothing.
+    ''' character other than digits, A-Z, - . space $ / + % leaves the image blank.
     ''' </summary>
     Private Sub CreaBarraCodigos()
         Dim bmpCodigo As Bitmap = New Bitmap(500, 50)
@@ -241,7 +252,11 @@ Public Class frmImprimeTallaColor
         Dim strData, strCodigo As String
         Dim intLoop1, intLoop2, intLoop3 As Integer
         Dim intValue, intTotalAcum As Long
-        Me.pbCodigos.Image = Nothing
+        If Me.pbCodigos.Image IsNot Nothing Then
+            Dim imgAnterior As Image = Me.pbCodigos.Image
+            Me.pbCodigos.Image = Nothing
+            imgAnterior.Dispose()
+        End If
         ' Uppercasing lets lowercase letters map into the A-Z range.
         strCodigo = UCase(ID)
         For intLoop1 = 1 To Len(strCodigo)
@@ -260,7 +275,8 @@ Public Class frmImprimeTallaColor
                 Case "+" : intValue = 41
                 Case "%" : intValue = 42
                 Case Else
-                    Me.pbCodigos.Image = Nothing
+                    grfx.Dispose()
+                    Me.pbCodigos.Image = bmpCodigo
                     Exit Sub
             End Select
             intTotalAcum = intTotalAcum + intValue
@@ -306,6 +322,8 @@ Public Class frmImprimeTallaColor
             ' This leaves a 2 px gap between characters.
             intPosX = intPosX + 1 + 1
         Next
+        newPen.Dispose()
+        grfx.Dispose()
         Me.pbCodigos.Image = bmpCodigo
     End Sub
 
