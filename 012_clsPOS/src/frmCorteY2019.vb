@@ -378,7 +378,7 @@ Public Class frmCorteY2019
     Indice = 0
 
     ' Rows below overwrite mailLineas from index 0.
-    ReDim Preserve mailLineas(0)
+    ReDim mailLineas(0)
     SQLLeer = " SELECT     dbo.INVENTARIO.LINEA, SUM(dbo." & TablaPartidas & ".TOTAL) AS MONTO FROM         dbo.INVENTARIO INNER JOIN  dbo." & TablaPartidas & " ON dbo.INVENTARIO.CODIGO = dbo." & TablaPartidas & ".CODIGO INNER JOIN dbo." & TablaCabezas & " ON dbo." & TablaPartidas & ".IDVENTA = dbo." & TablaCabezas & ".ID " & Condicion(IDCorte) & " GROUP BY dbo.INVENTARIO.LINEA"
     TablaTurnos = myConn.LeerSQL(SQLLeer, myConexion)
     myConexion.Close()
@@ -495,11 +495,17 @@ Public Class frmCorteY2019
     Try
       myNotas.GrabaIngresoEgresoAtomico(TablaRet, txtFecha.Fecha, myConexion, myTrans, 0, False, "")
       myTrans.Commit()
+      ' CorteY prints the RETIRO FINAL section only when this flag is set.
+      HuboRetiroFinal = True
     Catch ex As Exception
       MsgBox(ex.Message)
+      Try
+        myTrans.Rollback()
+      Catch
+      End Try
+      myConexion.Close()
+      Exit Sub
     End Try
-    ' CorteY prints the RETIRO FINAL section only when this flag is set.
-    HuboRetiroFinal = True
 
     ' ------------------------------------
     ' Cerrar conexiones
@@ -1121,6 +1127,8 @@ Public Class frmCorteY2019
       Condicion = " STATUS IN('A','F') "
     ElseIf chkActivos.Checked = False And chkPagados.Checked = True Then
       Condicion = " STATUS IN('P','F') "
+    Else
+      Condicion = " 1=1 "
     End If
 
     If txtCaja.Text <> "" Then
@@ -1232,6 +1240,7 @@ Public Class frmCorteY2019
       ' reduces CajaVentas, it sets HuboRetiroFinal for the ticket section, and, still carrying
       ' IDCORTEZ 0, it gets stamped when the blind cut is made.
       Call RetiroFinal()
+      If Not HuboRetiroFinal Then Exit Sub
       Call CorteY()
       btnAplicar.Enabled = False
       tabControl.ShowTabPage(tabImpresión)
@@ -1339,12 +1348,12 @@ Public Class frmCorteY2019
     Row = Fila
     Row = Replace(Row, "CONCEPTO", "UTILIDAD")
     ' For example, 10,000.00 in sales with 7,500.00 cost gives 2,500.00 profit and 25.00 %. With
-    ' zero sales the Double division yields NaN or Infinity rather than an error.
+    ' zero sales the percentage shows 0.00.
     Row = Replace(Row, "MONTO", Format(mailTotalVentas - GranCosto, "#,##0.00"))
     Mensaje = Mensaje & Row
     Row = Fila
     Row = Replace(Row, "CONCEPTO", "% UTILIDAD")
-    Row = Replace(Row, "MONTO", Format((mailTotalVentas - GranCosto) / mailTotalVentas * 100, "#,##0.00"))
+    Row = Replace(Row, "MONTO", Format(If(mailTotalVentas = 0, 0, (mailTotalVentas - GranCosto) / mailTotalVentas * 100), "#,##0.00"))
     Mensaje = Mensaje & Row & "<br><br>"
     Mensaje = Mensaje & "</tbody></table><br>"
     Fila = LeerArchivo(AppPath() & "\Renglon.html")  'Plantilla para el mail
