@@ -101,9 +101,9 @@ Module modClientes
             Mes = "0" & Mes
         End If
 
-        ' The text is converted to Date under the current culture, so day and month are read in
-        ' that culture's order.
-        DameFecha = Dia & "/" & Mes & "/" & Anio
+        ' The Date is built from the day, the month and the full year, so the culture's date order
+        ' plays no part.
+        DameFecha = New Date(s.Year, CInt(Mes), CInt(Dia))
     End Function
 
 
