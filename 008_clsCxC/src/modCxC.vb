@@ -45,8 +45,8 @@ Module modCxC
 
 #Region "Funciones/Sub"
     ''' <summary>
-    ''' Builds day/month/two-digit-year text with zero padding. The return converts it to DateTime
-    ''' using the current culture's date parsing.
+    ''' Returns today, built from its day, month and full year, so the current culture's date
+    ''' order plays no part.
     ''' </summary>
     Public Function DameFecha() As DateTime
 
@@ -70,7 +70,7 @@ Module modCxC
 
         End If
 
-        Return dia & "/" & mes & "/" & acorto
+        Return New DateTime(fecha.Year, CInt(mes), CInt(dia))
     End Function
 
     ''' <summary>
