@@ -81,9 +81,8 @@ Public Class frmExtras
     End Sub
 
     ''' <summary>
-    ''' Builds today's date as dd/MM/yy and returns it through an implicit conversion to Date. That
-    ''' conversion parses the text using the current culture's date order. For example, day 5 and
-    ''' month 3 become 05/03, and year 2024 adds 24.
+    ''' Returns today's date, built from its day, month and full year, so the current culture's
+    ''' date order plays no part.
     ''' </summary>
     Public Function DameFecha() As Date
         Dim lFecha As Date
@@ -105,8 +104,7 @@ Public Class frmExtras
             lMes = "0" & lMes
         End If
 
-        wFecha = lDia & "/" & lMes & "/" & lAno
-        Return wFecha
+        Return New Date(lFecha.Year, CInt(lMes), CInt(lDia))
     End Function
 
     ''' <summary>
