@@ -148,9 +148,8 @@ Module modPOS
         If dia.Length = 1 Then dia = "0" & dia
         If mes.Length = 1 Then mes = "0" & mes
 
-        ' The date is rebuilt as a dd/MM/yy string, which drops the time of day. CDate parses it
-        ' with the current culture's date order and two-digit-year rules.
-        Return CDate(dia & "/" & mes & "/" & year)
+        ' The date is rebuilt from its day, month and full year, which drops the time of day.
+        Return New Date(Fecha.Year, CInt(mes), CInt(dia))
 
 
     End Function
