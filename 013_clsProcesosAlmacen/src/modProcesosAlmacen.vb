@@ -60,8 +60,8 @@ Module modProcesosAlmacen
         objIniFile = Nothing
     End Sub
     ''' <summary>
-    ''' Builds today as dd/MM/yy text, e.g. day 5 and month 3 give "05/03/..", then converts it to
-    ''' Date under the current culture.
+    ''' Returns today, built from its day, month and full year, so the current culture's date
+    ''' order plays no part.
     ''' </summary>
     Function DameFecha() As Date
         'Metodo para grabar en DataTime
@@ -75,7 +75,7 @@ Module modProcesosAlmacen
         If fMes.Length = 1 Then fMes = "0" & fMes
 
 
-        Return fDia & "/" & fMes & "/" & fA    'Pasa a DataTime
+        Return New Date(f.Year, CInt(fMes), CInt(fDia))
     End Function
     Sub DatosINI()
         Usuario = ObtenerDatosIni(AppPath() & "\Sesion.ini", "SESION", "USUARIO", "")
