@@ -36,8 +36,9 @@ Module modGlobal
         If M.Length = 1 Then
             M = "0" & M
         End If
-        ' Assigning the text to the Date result parses it with the current culture's date format.
-        DameFecha = D & "/" & M & "/" & a
+        ' The Date is built from the day, the month and the full year, so the culture's date order
+        ' plays no part.
+        DameFecha = New Date(FECHA_.Year, CInt(M), CInt(D))
     End Function
     Public Sub DatosINI()
         ' The default False goes in as the text "False", and the value read is converted to
