@@ -11,8 +11,8 @@ Module modCxC
     Public GlobalUsuario As String
     Public GlobalCaja As String
     ''' <summary>
-    ''' Builds today as "dd/MM/yy" (5 March 2024 gives "05/03/24"), which is then converted
-    ''' implicitly back to Date, so the day and month order follows the current culture.
+    ''' Returns today, built from its day, month and full year, so the current culture's date
+    ''' order plays no part.
     ''' </summary>
     Public Function DameFecha() As Date
 		Dim Fecha As Date
@@ -24,7 +24,7 @@ Module modCxC
 		Anio = Anio.Substring(2, 2)
 		If Dia.Length = 1 Then Dia = "0" & Dia
 		If Mes.Length = 1 Then Mes = "0" & Mes
-		DameFecha = Dia & "/" & Mes & "/" & Anio
+		DameFecha = New Date(Fecha.Year, CInt(Mes), CInt(Dia))
 	End Function
 	''' <summary>
 	''' Accepts "#RRGGBB" or "RRGGBB". HexString holds red and Red holds green; "#FF8000" gives
