@@ -92,6 +92,6 @@ Module modCxP
         ' Pads to two digits so 7 becomes "07", giving dd/MM/yy.
         If DIA.Length = 1 Then DIA = "0" & DIA
         If MES.Length = 1 Then MES = "0" & MES
-        Return DIA & "/" & MES & "/" & ANO
+        Return New Date(FS.Year, CInt(MES), CInt(DIA))
     End Function
 End Module
