@@ -1,7 +1,7 @@
 Module modGlobal
     ''' <summary>
-    ''' Builds today's date from a two-digit day, month and year string; day 5 of month 3 gives
-    ''' "05/03/yy" before CDate.
+    ''' Returns today's date, built from its day, month and full year, so the current culture's
+    ''' date order plays no part.
     ''' </summary>
     Public Function DameFecha() As Date
         Dim d As Date = Date.Today
@@ -11,7 +11,7 @@ Module modGlobal
         AnioN = AnioN.Substring(2, 2)
         If DiaN.Length = 1 Then DiaN = "0" + DiaN
         If MesN.Length = 1 Then MesN = "0" + MesN
-        Return CDate(DiaN & "/" & MesN & "/" & AnioN)
+        Return New Date(d.Year, CInt(MesN), CInt(DiaN))
     End Function
 
     ''' <summary>
