@@ -454,11 +454,8 @@ Public Class clsCrearTablas
     End Function
 
     ''' <summary>
-    ''' Builds today's date as two-digit day, month and year joined by slashes, then returns it
-    ''' through the Date-typed result. Visual Basic parses that text with the current culture.
-    ''' Example: day 7 and month 9 give "07/09/" plus the year's last two digits. A day-first
-    ''' culture reads that as the seventh of the ninth month; a month-first culture reads it as the
-    ''' ninth of the seventh. The time part is always midnight.
+    ''' Returns today's date, built from its day, month and full year, so the current culture's
+    ''' date order plays no part. The time part is always midnight.
     ''' </summary>
     Public Function DameFecha() As Date
 
@@ -485,9 +482,7 @@ Public Class clsCrearTablas
             Mes = "0" & Mes
         End If
 
-        ' The string is converted to the Date return type here. Text the current culture cannot
-        ' read as a date raises InvalidCastException at this point, not in the caller.
-        DameFecha = Dia & "/" & Mes & "/" & Ano
+        DameFecha = New Date(Fecha.Year, CInt(Mes), CInt(Dia))
 
     End Function
 
