@@ -1015,8 +1015,8 @@ Public Class clsMinv
 
     End Sub
     ''' <summary>
-    ''' Takes FECHA from Conf.ini, today when absent, rebuilds it as dd/MM/yy and parses it back,
-    ''' dropping the time of day. CDate reads that text in the current culture's date order.
+    ''' Takes FECHA from Conf.ini, today when absent, and rebuilds it from its day, month and full
+    ''' year, dropping the time of day.
     ''' </summary>
     Public Function DameFechaPOS() As Date
 
@@ -1034,7 +1034,7 @@ Public Class clsMinv
             Mes = "0" & Mes
         End If
 
-        Return CDate(Dia & "/" & Mes & "/" & Anio)
+        Return New Date(Fecha.Year, CInt(Mes), CInt(Dia))
 
     End Function
     ''' <summary>
