@@ -231,4 +231,43 @@ Public Class VentaPOSTests
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AUTORETIRO", "False")
         Assert.Single(Application.OpenForms.OfType(Of Global.clsPOS.frmAutoretiro)())
     End Sub
+
+    ' Credit payments (frmAbonoTickets, ticket mode): a card payment on the ticket is booked as TARJETA and the
+    ' customer's stored balance drops by it.
+    <Fact>
+    Public Sub AbonoATicket_ConTarjeta_GrabaElMetodoYBajaElSaldo()
+        Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, CREDITO, SALDO, LIM_CREDITO) VALUES ('C001', 'ABARROTES LUPITA', 1, 300, 5000)")
+        Ejecuta("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, PAGO, FORMA_PAGO, TIPO, USUARIO, CLIENTE) VALUES (7, '20260105', 1, 'A', 300, 0, 'CRED', 'POS', 'ADMIN', 'C001')")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CAJA", "1")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ABONO", "ATICKET")
+        Dim POS As New Global.clsPOS.clsPOS ' loads Conf.ini (CAJA) into the POS globals
+        Dim f As New Global.clsPOS.frmAbonoTickets With {.Cliente = "C001"}
+        f.Show()
+        Dim Metodo As ComboBox = Control(Of ComboBox)(f, "cboConcepto")
+        Metodo.SelectedIndex = Metodo.Items.IndexOf("TARJETA")
+        Control(Of ClassLibrary1.UserControl1)(f, "txtAbono").Valor = 100
+        CortesTests.Contestando(Sub() Control(Of Button)(f, "btnAceptar").PerformClick())
+
+        Assert.Equal(100.0, CDbl(Base.Escalar("SELECT SUM(IMPORTE) FROM INGRESOS_EGRESOS WHERE CONCEPTO='TARJETA' AND REFERENCIA='ABONO'")), 2)
+        Assert.Equal(200.0, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='C001'")), 2)
+    End Sub
+
+    ' Cancelling a credit ticket that holds payments moves them to the customer's other ticket, whose balance drops.
+    <Fact>
+    Public Sub CancelarTicketConAbonos_LosPasaAlOtroTicket()
+        Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, CREDITO, SALDO, LIM_CREDITO) VALUES ('C001', 'ABARROTES LUPITA', 1, 400, 5000)")
+        Ejecuta("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, PAGO, FORMA_PAGO, TIPO, USUARIO, CLIENTE) VALUES (7, '20260105', 1, 'A', 300, 100, 'CRED', 'POS', 'ADMIN', 'C001')")
+        Ejecuta("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, PAGO, FORMA_PAGO, TIPO, USUARIO, CLIENTE) VALUES (8, '20260106', 1, 'A', 200, 0, 'CRED', 'POS', 'ADMIN', 'C001')")
+        Ejecuta("INSERT INTO INGRESOS_EGRESOS (IDVENTA, TIPO, CONCEPTO, CANTIDAD, IMPORTE, REFERENCIA, OBSERVACIONES, FECHA, USUARIO, CAJA, STATUS) SELECT ID, 'I', 'EFECT', 100, 100, 'ABONO', '', '20260106', 'ADMIN', 1, 'A' FROM CABEZAS WHERE FOLIO=7")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AFECTA_INV", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CREDITOPOS", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CXCPOS", "False")
+        Dim POS As New Global.clsPOS.clsPOS
+        Dim f As New Global.clsPOS.frmAbonoTickets With {.Cliente = "C001"}
+        f.Show()
+        CortesTests.Contestando(Sub() Control(Of Button)(f, "btnCancelar").PerformClick())
+
+        Assert.Equal(100.0, CDbl(Base.Escalar("SELECT SUM(I.IMPORTE) FROM INGRESOS_EGRESOS I INNER JOIN CABEZAS C ON C.ID=I.IDVENTA WHERE C.FOLIO=8 AND I.STATUS='A'")), 2)
+        Assert.Equal(100.0, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='C001'")), 2)
+    End Sub
 End Class
