@@ -119,7 +119,7 @@ Public Class frmReporteNotas
 
     ''' <summary>
     ''' Sums the lines of notes in the statuses chosen on screen: only A in COBROS mode, otherwise F
-    ''' plus either A or P, filtered by caja and optionally by user.
+    ''' plus A or P when one is checked, filtered by caja and optionally by user.
     ''' </summary>
     Private Function DameMonto() As Montos
         Dim Estatus As String
@@ -141,6 +141,8 @@ Public Class frmReporteNotas
                 Estatus = " IN ('A','F')"
             ElseIf chkPagados.Checked = True Then
                 Estatus = " IN ('P','F')"
+            Else
+                Estatus = " ='F'"
             End If
         End If
 
@@ -180,7 +182,7 @@ Public Class frmReporteNotas
     End Function
     ''' <summary>
     ''' Same totals as DameMonto but for invoiced notes: status P in COBROS mode, otherwise F
-    ''' whichever box is checked. No user filter is applied here.
+    ''' whichever boxes are checked. No user filter is applied here.
     ''' </summary>
     Private Function DameFacturado() As Montos
         Dim Estatus As String
@@ -199,7 +201,7 @@ Public Class frmReporteNotas
         Else
             If chkActivos.Checked = True Then
                 Estatus = " IN ('F')"
-            ElseIf chkPagados.Checked = True Then
+            Else
                 Estatus = " IN ('F')"
             End If
         End If
