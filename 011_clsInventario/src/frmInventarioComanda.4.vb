@@ -113,7 +113,7 @@ Partial Public Class frmInventarioComanda
                 ' Days of stock is stock divided by daily sales, rounded to one decimal. For
                 ' example, 45 / 4 = 11.25 gives 11.2, because Math.Round rounds halves to even. If
                 ' VENTAS_DIARIAS is null, the divisor is whatever txtVtasDiarias already held.
-                txtDiasStock.Valor = System.Math.Round(txtExistencia.Valor / txtVtasDiarias.Valor, 1)
+                If txtVtasDiarias.Valor <> 0 Then txtDiasStock.Valor = System.Math.Round(txtExistencia.Valor / txtVtasDiarias.Valor, 1)
                 If DR.Item("STATUS") = "A" Then cboStatus.SelectedIndex = 0 Else cboStatus.SelectedIndex = 1
                 txtVtasAcumCant.Valor = DR.Item("VTAS_ACUMULADAS_CANT")
                 txtVtasAcumMonto.Valor = DR.Item("VTAS_ACUMULADAS_MONTO")
@@ -207,7 +207,9 @@ Partial Public Class frmInventarioComanda
                         Dim photoBitmapX As System.Drawing.Image
                         Using mstreamX As New System.IO.MemoryStream(photoDataX, 0, photoDataX.Length)
                             mstreamX.Write(photoDataX, 0, photoDataX.Length)
-                            photoBitmapX = System.Drawing.Bitmap.FromStream(mstreamX, True)
+                            Using tmpImg As System.Drawing.Image = System.Drawing.Bitmap.FromStream(mstreamX, True)
+                                photoBitmapX = New System.Drawing.Bitmap(tmpImg)
+                            End Using
                         End Using
                         Img1.Image = photoBitmapX
                     Catch ex As Exception
