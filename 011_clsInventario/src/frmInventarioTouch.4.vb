@@ -154,7 +154,7 @@ Partial Public Class frmInventarioTouch
                 ' 45 / 4 = 11.25, shown as 11.2 (Math.Round rounds halves to even). It has to
                 ' follow the stock and daily sales boxes. When VENTAS_DIARIAS is null, the box
                 ' keeps its previous value.
-                txtDiasStock.Valor = Math.Round(txtExistencia.Valor / txtVtasDiarias.Valor, 1)
+                If txtVtasDiarias.Valor <> 0 Then txtDiasStock.Valor = Math.Round(txtExistencia.Valor / txtVtasDiarias.Valor, 1)
 
                 ' Any status other than "A" maps to the second entry.
                 If dr("STATUS") = "A" Then
@@ -259,7 +259,9 @@ Partial Public Class frmInventarioTouch
                         Dim Bin() As Byte = dr("IMAGEN")
                         Using MS As New IO.MemoryStream(Bin, 0, Bin.Length)
                             MS.Write(Bin, 0, Bin.Length)
-                            ImgIn = Image.FromStream(MS, True)
+                            Using tmpImg As Image = Image.FromStream(MS, True)
+                                ImgIn = New Bitmap(tmpImg)
+                            End Using
                         End Using
                         Img1.Image = ImgIn
                     Catch ex As Exception
