@@ -529,17 +529,21 @@ Partial Public Class frmInventarioComanda
             Con = New clsConexiones.clsConexiones
             Cnn = New SqlConnection
             Con.Conexion(Cnn)
-            With Con
-                ' Every KITTS row with this parent and component pair is deleted, while only the
-                ' selected grid row is removed.
-                .EjecutaSQL("DELETE FROM KITTS WHERE CODIGOPADRE='" & Replace(txtCodigo.Texto, "'", "''") & "' AND CODIGO='" & Replace(CodigoKitt, "'", "''") & "'", Cnn)
-            End With
-            Cnn.Close()
+            Try
+                With Con
+                    ' Every KITTS row with this parent and component pair is deleted, while only the
+                    ' selected grid row is removed.
+                    .EjecutaSQL("DELETE FROM KITTS WHERE CODIGOPADRE='" & Replace(txtCodigo.Texto, "'", "''") & "' AND CODIGO='" & Replace(CodigoKitt, "'", "''") & "'", Cnn)
+                End With
+            Finally
+                Cnn.Close()
+            End Try
 
             ' The grid row is removed only after the DELETE has run. Any exception, such as having
-            ' no current row, is caught and ignored without a message.
+            ' no current row, is caught and shown to the user.
             gridKitt.Rows.Remove(gridKitt.CurrentRow)
         Catch ex As Exception
+            MsgBox("No se pudo eliminar el componente: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -583,6 +587,7 @@ Partial Public Class frmInventarioComanda
                 gridKitt("CANTIDAD", gridKitt.CurrentRow.Index).Value = frm.Cantidad
             End If
         Catch ex As Exception
+            MsgBox("No se pudo actualizar la cantidad: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -626,9 +631,13 @@ Partial Public Class frmInventarioComanda
 
         If Dialogo.FileName <> "" Then
             Dim Archivo As String = Dialogo.FileName
-            ' Image.FromFile keeps the file open while the image is in use. A name that does not
-            ' exist throws here, because the dialog does not check for it.
-            Img1.Image = Image.FromFile(Archivo.Replace("\", IO.Path.DirectorySeparatorChar))
+            ' The picture is copied, so the file is not kept open. A name that does not exist
+            ' throws here, because the dialog does not check for it.
+            Dim imgAnterior As Image = Img1.Image
+            Using imgArchivo As Image = Image.FromFile(Archivo.Replace("\", IO.Path.DirectorySeparatorChar))
+                Img1.Image = New Bitmap(imgArchivo)
+            End Using
+            If imgAnterior IsNot Nothing AndAlso imgAnterior IsNot imgNot.Image Then imgAnterior.Dispose()
             Archivo = Path.GetFileName(Archivo)
             Archivo = Mid(Archivo, 1, Len(Archivo) - 4)
             txtTxt1.Texto = Archivo
@@ -648,9 +657,10 @@ Partial Public Class frmInventarioComanda
             Dim Largo As Integer
             Dim Inicio As Integer = InStr(Descripcion, "L-")
 
-            ' The description must contain "C-" after "L-". If "C-" is missing, InStr returns 0,
-            ' the length comes out negative and Mid throws.
+            ' The description must contain "C-" after "L-". If "C-" is missing or comes first,
+            ' the length is not positive and the click ends without saving.
             Largo = InStr(Descripcion, "C-") - Inicio
+            If Largo <= 0 Then Exit Sub
             ' Mid starts at the "L-" itself, so the stored lot keeps that prefix.
             Dim Lote As String = Trim(Mid(Descripcion, Inicio, Largo))
 
