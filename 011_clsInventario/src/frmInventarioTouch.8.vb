@@ -396,8 +396,8 @@ Partial Public Class frmInventarioTouch
 
     Private Sub btnKittDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnKittDel.Click
         Try
-            ' Any error here, including having no current row, is swallowed and the grid is left
-            ' as it was.
+            ' Any error here, including having no current row, is shown to the user and the grid
+            ' is left as it was.
             If gridKitt.CurrentRow.Index < 0 Then Exit Sub
             Dim Codigo As String = gridKitt.Item("CODIGO", gridKitt.CurrentRow.Index).Value
             Dim Descripcion As String = gridKitt.Item("DESCRIPCION", gridKitt.CurrentRow.Index).Value
@@ -405,12 +405,15 @@ Partial Public Class frmInventarioTouch
             Dim Conexión = New clsConexiones.clsConexiones()
             Dim Cnn = New SqlConnection()
             Conexión.Conexion(Cnn)
-            Conexión.EjecutaSQL("DELETE FROM KITTS WHERE CODIGOPADRE='" & Replace(txtCodigo.Texto, "'", "''") & "' AND CODIGO='" & Replace(Codigo, "'", "''") & "'", Cnn)
-            Cnn.Close()
+            Try
+                Conexión.EjecutaSQL("DELETE FROM KITTS WHERE CODIGOPADRE='" & Replace(txtCodigo.Texto, "'", "''") & "' AND CODIGO='" & Replace(Codigo, "'", "''") & "'", Cnn)
+            Finally
+                Cnn.Close()
+            End Try
             ' The row leaves the grid only after the DELETE call returns without throwing.
             gridKitt.Rows.Remove(gridKitt.CurrentRow)
         Catch ex As Exception
-
+            MsgBox("No se pudo eliminar el componente: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -438,7 +441,7 @@ Partial Public Class frmInventarioTouch
                 gridKitt.Item("CANTIDAD", gridKitt.CurrentRow.Index).Value = frmEditarKitt.Cantidad
             End If
         Catch ex As Exception
-
+            MsgBox("No se pudo actualizar la cantidad: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -479,8 +482,12 @@ Partial Public Class frmInventarioTouch
         buscar.ShowDialog()
         If buscar.FileName <> "" Then
             Dim Archivo As String = buscar.FileName
-            ' Image.FromFile keeps the file open for as long as the Image lives.
-            Img1.Image = Image.FromFile(Archivo.Replace("\", IO.Path.DirectorySeparatorChar))
+            ' The picture is copied, so the file is not kept open.
+            Dim imgAnterior As Image = Img1.Image
+            Using imgArchivo As Image = Image.FromFile(Archivo.Replace("\", IO.Path.DirectorySeparatorChar))
+                Img1.Image = New Bitmap(imgArchivo)
+            End Using
+            If imgAnterior IsNot Nothing AndAlso imgAnterior IsNot imgNot.Image Then imgAnterior.Dispose()
             Archivo = IO.Path.GetFileName(Archivo)
             Archivo = Mid(Archivo, 1, Len(Archivo) - 4)
             txtTxt1.Texto = Archivo
@@ -501,6 +508,8 @@ Partial Public Class frmInventarioTouch
 
         Dim Primer As Integer = InStr(1, Descripcion, "L-")
         Dim Cuantos As Integer = InStr(1, Descripcion, "C-") - Primer
+        ' Without "C-" after "L-" the length is not positive and nothing is recorded.
+        If Cuantos <= 0 Then Exit Sub
         ' Mid starts at "L-", so the stored lot includes the "L-" prefix.
         Dim Lote As String = Trim(Mid(Descripcion, Primer, Cuantos))
         Dim Caducidad As Date
