@@ -912,6 +912,8 @@ Public Class frmCorteZ2019
             Else
                 If chkActivos.Checked = False And chkPagados.Checked = True Then
                     strCondicionIDCORTE = " STATUS IN('P','F') "
+                Else
+                    strCondicionIDCORTE = " 1=1 "
                 End If
             End If
         End If
