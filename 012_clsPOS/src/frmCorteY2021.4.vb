@@ -178,6 +178,8 @@ Partial Public Class frmCorteY2021
             Where = " STATUS IN('A','F','C') "
         ElseIf chkActivos.Checked = False And chkPagados.Checked Then
             Where = " STATUS IN('P','F','C') "
+        Else
+            Where = " 1=1 "
         End If
         If txtCaja.Text <> "" Then
             Where += " AND CAJA=" & Val(txtCaja.Text)
@@ -287,6 +289,7 @@ Partial Public Class frmCorteY2021
         ' The withdrawal is applied before the ticket prints, and reprinting is enabled only after
         ' both succeed.
         RetiroFinal()
+        If Not HuboRetiroFinal Then Exit Sub
         btnAplicar.Enabled = False
         ImpresionFinal()
         btnImprimir.Enabled = True
