@@ -283,11 +283,11 @@ Public Class frmFiltroInventario
    ' The code range starts out covering the whole table, from the lowest to the highest code.
    strSQL = "Select MIN(CODIGO) from INVENTARIO"
    Tabla = Conexiones.LeerSQL(strSQL, Cnt)
-   txtCodigoI.Texto = Tabla.Rows(0).Item(0)
+   txtCodigoI.Texto = Tabla.Rows(0).Item(0).ToString()
 
    strSQL = "Select MAX(CODIGO) from INVENTARIO"
    Tabla = Conexiones.LeerSQL(strSQL, Cnt)
-   txtCodigoF.Texto = Tabla.Rows(0).Item(0)
+   txtCodigoF.Texto = Tabla.Rows(0).Item(0).ToString()
 
    Cnt.Close()
   End If
