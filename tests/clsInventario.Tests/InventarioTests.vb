@@ -277,4 +277,40 @@ Public Class InventarioTests
             Assert.Contains("MAYOREO", C(Of DataGridView)(L, "Grid").Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("ESQUEMA").Value)))
         End Using
     End Sub
+
+    ' Catalogue update from the second database (here the same one): a product whose numeric cell
+    ' is emptied in the grid does not stop the rows after it from being updated.
+    <Fact>
+    Public Sub ActualizaInve_CeldaNumericaVaciaNoDetieneLasDemasFilas()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CADENACONEXION2", Base.Cadena)
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, NUMLIBRE1) VALUES ('AI-1', 'UNO', 5)")
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION) VALUES ('AI-2', 'DOS')")
+        Using F As New frmActualizaInve
+            F.Show()
+            C(Of Button)(F, "btnCargar").PerformClick()
+            Dim Tabla = DirectCast(C(Of DataGridView)(F, "grid").DataSource, DataTable)
+            Tabla.Select("CODIGO='AI-1'")(0)("NUMLIBRE1") = DBNull.Value
+            Tabla.Select("CODIGO='AI-2'")(0)("PRECIO1") = 25
+            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        End Using
+        Assert.Equal(25.0, CDbl(Valor("SELECT PRECIO1 FROM INVENTARIO WHERE CODIGO='AI-2'")))
+    End Sub
+
+    ' FIFO costing of one code: a sale of 10.5 takes the 10 of the older layer at 10 and 0.5 of
+    ' the next at 20, so it costs (100 + 10) / 10.5 and the next layer keeps 9.5 pending.
+    <Fact>
+    Public Sub Peps_VentaFraccionariaConsumeLasCapasConDecimales()
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION) VALUES ('PE-1', 'CABLE POR METRO')")
+        For Each Mov As String In {"'CM', 10, 10", "'CM', 10, 20", "'PUBLICO', -10.5, 0"}
+            Base.Escalar("INSERT INTO MINV (TIPO_DOCTO, CANTIDAD, COSTO, CODIGO, FECHA) VALUES (" & Mov & ", 'PE-1', '2026-01-02')")
+        Next
+        Using F As New frmPeps
+            F.Show()
+            C(Of RadioButton)(F, "rad1").Checked = True
+            C(Of TextBox)(F, "txtCodigo").Text = "PE-1"
+            Contestando("", Sub() C(Of Button)(F, "Button1").PerformClick())
+        End Using
+        Assert.Equal(10.48, CDbl(Valor("SELECT COSTO FROM MINV WHERE CODIGO='PE-1' AND TIPO_DOCTO='PUBLICO'")))
+        Assert.Equal(9.5, CDbl(Valor("SELECT PENDXCOSTEAR FROM MINV WHERE CODIGO='PE-1' AND COSTO=20")))
+    End Sub
 End Class
