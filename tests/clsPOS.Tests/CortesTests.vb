@@ -144,6 +144,28 @@ Public Class CortesTests
         Assert.Matches("TOTAL DE VENTAS.*300\.00", Cuerpo)
     End Sub
 
+    ' Y cut 2020 of a cashier without the blind cut (access 670), with Conf.ini ACTIVOS and PAGADOS both False (no status
+    ' box checked): Imprimir, answered Si, records the cut and stamps the day's sales of the till with it.
+    <Fact>
+    Public Sub CorteY2020_SinActivosNiPagadosMarcaLasVentasConElCorte()
+        For Each Clave In {"Conf.ini|DATOS|ACTIVOS|False", "Conf.ini|DATOS|PAGADOS|False", "Conf.ini|DATOS|CORTECIEGO|False", "Conf.ini|CORREOCORTE|ENVIARA|", "Sesion.ini|SESION|ACCESO|"}
+            Dim v = Clave.Split("|"c)
+            BaseDePrueba.EscribeIni(v(0), v(1), v(2), v(3))
+        Next
+        Base.Escalar("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, IDCORTEZ, TIPO, USUARIO) VALUES (7, '" & Hoy & "', 1, 'A', 300, 0, 'POS', 'ADMIN')")
+        Try
+            Dim POS As New Global.clsPOS.clsPOS ' loads Conf.ini (ACTIVOS, PAGADOS) into the POS globals
+            Dim f As New Global.clsPOS.frmCorteY2020
+            f.Show()
+            Control(Of Button)(f, "btnMostrar").PerformClick()
+            Contestando(Sub() Control(Of Button)(f, "btnImprimir").PerformClick())
+        Finally
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "True")
+            BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", CStr(Base.Escalar("SELECT ACCESOS FROM USUARIOS WHERE LOGIN='ADMIN'")))
+        End Try
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM CABEZAS WHERE IDCORTEZ=(SELECT ID FROM CORTEZ WHERE TIPO='Y')")))
+    End Sub
+
     ' Y cut 2021 (frmPOS2024's Corte Y with Conf.ini CORTE2021): the cut shows as the form loads and its mail button
     ' sends the lines to [CORREOCORTE] ENVIARA through the SMTP server of [DATOS] SMTP/SMTPPUERTO (the mail stand-in
     ' tests/run.sh starts).
