@@ -27,9 +27,10 @@ Public Class frmListadoIngresos
         End Select
     End Sub
     ''' <summary>
-    ''' dt is only set by btnMostrar_Click, so the list must be shown before it can be exported.
+    ''' dt is only set by btnMostrar_Click, so the export does nothing until the list is shown.
     ''' </summary>
     Private Sub ExportaExcel()
+        If dt Is Nothing Then Exit Sub
         Me.Cursor = Cursors.WaitCursor
         Dim Countper As Integer = dt.Rows.Count - 1
         ' The rows pass through the hidden gridAux so the sheet uses the grid's HeaderText values
@@ -140,7 +141,13 @@ Public Class frmListadoIngresos
         cmd.Parameters("@FechaF").Value = FechaF
 
         DtAdapter = New SqlDataAdapter(cmd)
-        DtAdapter.Fill(dt)
+        Try
+            DtAdapter.Fill(dt)
+        Catch
+            CnnStr.Close()
+            Me.Cursor = Cursors.Default
+            Throw
+        End Try
 
         txtTotal.Text = dt.Rows.Count
 
@@ -366,7 +373,7 @@ Public Class frmListadoIngresos
         End If
 
         ' With 250 rows, page 3 would end at 299, so fin is clamped to 249, the last row index.
-        If fin > dt.Rows.Count() Then
+        If fin >= dt.Rows.Count() Then
             fin = dt.Rows.Count() - 1
         End If
 
