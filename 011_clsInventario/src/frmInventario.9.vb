@@ -544,7 +544,8 @@ Partial Public Class frmInventario
                 ' back as one row.
                 SQLtxt = "SELECT DISTINCT(MARCA) FROM INVENTARIO ORDER BY MARCA"
                 Comando = New SqlCommand(SQLtxt, Conny)
-                Dim mDR As SqlDataReader
+                Dim mDR As SqlDataReader = Nothing
+                Try
                 mDR = Comando.ExecuteReader
                 ' The typed text is captured before Clear, because setting SelectedIndex below
                 ' replaces the combo's Text with the first item.
@@ -561,12 +562,14 @@ Partial Public Class frmInventario
                 Loop
                 ' Receives the text the user had before the list was rebuilt.
                 BuscaEnCombo(cboMarca, Acr)
+                DDM = True
+                Finally
                 ' The reader is closed before its connection.
-                mDR.Close()
+                If mDR IsNot Nothing Then mDR.Close()
                 Conny.Close()
+                End Try
             End If
         End If
-        DDM = True
 
     End Sub
 
@@ -588,7 +591,8 @@ Partial Public Class frmInventario
                 Dim Comando As SqlCommand
                 SQLtxt = "SELECT DISTINCT(UBICACION) FROM INVENTARIO ORDER BY UBICACION"
                 Comando = New SqlCommand(SQLtxt, Conny)
-                Dim mDR As SqlDataReader
+                Dim mDR As SqlDataReader = Nothing
+                Try
                 mDR = Comando.ExecuteReader
                 ' Captured before Clear for the same reason as in the brand list.
                 Dim Acr As String = cboUbicacion.Text
@@ -600,11 +604,13 @@ Partial Public Class frmInventario
                     End If
                 Loop
                 BuscaEnCombo(cboUbicacion, Acr)
-                mDR.Close()
+                DDU = True
+                Finally
+                If mDR IsNot Nothing Then mDR.Close()
                 Conny.Close()
+                End Try
             End If
         End If
-        DDU = True
 
     End Sub
 
@@ -652,7 +658,8 @@ Partial Public Class frmInventario
                 Dim Comando As SqlCommand
                 SQLtxt = "SELECT DISTINCT(LINEA) FROM INVENTARIO ORDER BY LINEA"
                 Comando = New SqlCommand(SQLtxt, Conny)
-                Dim mDR As SqlDataReader
+                Dim mDR As SqlDataReader = Nothing
+                Try
                 mDR = Comando.ExecuteReader
                 Dim Acr As String = cboLinea.Text
                 cboLinea.Items.Clear()
@@ -663,11 +670,13 @@ Partial Public Class frmInventario
                     End If
                 Loop
                 BuscaEnCombo(cboLinea, Acr)
-                mDR.Close()
+                DDLinea = True
+                Finally
+                If mDR IsNot Nothing Then mDR.Close()
                 Conny.Close()
+                End Try
             End If
         End If
-        DDLinea = True
 
     End Sub
 
