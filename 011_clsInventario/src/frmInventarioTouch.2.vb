@@ -101,6 +101,7 @@ Partial Public Class frmInventarioTouch
         ' DISTINCT lists each brand once, and ORDER BY keeps the drop-down sorted.
         sSQL = "SELECT DISTINCT(MARCA) FROM INVENTARIO ORDER BY MARCA"
         Dim COMM As New SqlCommand(sSQL, CONN)
+        Try
         rs = COMM.ExecuteReader
 
         With cboMarca
@@ -123,8 +124,10 @@ Partial Public Class frmInventarioTouch
             BuscaEnCombo(cboMarca, ComboSave)
 
         End With
-        rs.Close()
+        Finally
+        If rs IsNot Nothing Then rs.Close()
         CONN.Close()
+        End Try
         ''------------------------------------------------------
         ''----------------- LA ASIGNACION DEBE IR AQUI
         ''------------------
@@ -159,6 +162,7 @@ Partial Public Class frmInventarioTouch
 
         sSQL = "SELECT DISTINCT(UBICACION) FROM INVENTARIO ORDER BY UBICACION"
         Dim COMM As New SqlCommand(sSQL, CONN)
+        Try
         rs = COMM.ExecuteReader
 
         With cboUbicacion
@@ -177,8 +181,10 @@ Partial Public Class frmInventarioTouch
             BuscaEnCombo(cboUbicacion, ComboSave)
         End With
 
-        rs.Close()
+        Finally
+        If rs IsNot Nothing Then rs.Close()
         CONN.Close()
+        End Try
         ''------------------------------------------------------
         ''----------------- LA ASIGNACION DEBE IR AQUI
         ''------------------
