@@ -177,6 +177,7 @@ Public Class frmPedidos2
         Dim c As Integer = 0
         For c = 0 To UBound(ImagenLinea)
             If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(c) & "bn.png") Then
+                If oBoton(c).Image IsNot Nothing Then oBoton(c).Image.Dispose()
                 oBoton(c).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(c) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         Next
@@ -223,9 +224,9 @@ Public Class frmPedidos2
             Catalogo(Indice).Preguntar = r("BOOLLIBRE2")
             Indice += 1
         Next
-        ' The first page built here takes at most 112 products. If the loop runs to the end, c is
-        ' left at 113, and c < Indice then means more products remain for btnSig.
-        For c = 1 To 112 ' Total de la pagina
+        ' The first page built here takes at most 113 products. If the loop runs to the end, c is
+        ' left at 114, and c < Indice then means more products remain for btnSig.
+        For c = 1 To 113 ' Total de la pagina
 
             If c >= Indice Then
                 Exit For
@@ -366,32 +367,32 @@ Public Class frmPedidos2
         Cont = intIndice
         Dim NomBoton As String
         ' Folds a catalog index into a position on the current page, so the row and column checks
-        ' below work on every page. For example, 113 becomes 1 and 226 becomes 1.
-        If Cont >= 452 Then
-            Cont = Cont - (451)
+        ' below work on every page. For example, 114 becomes 1 and 226 becomes 113.
+        If Cont >= 453 Then
+            Cont = Cont - (452)
         Else
-            If Cont >= 339 Then
-                Cont = Cont - 328
+            If Cont >= 340 Then
+                Cont = Cont - 339
             Else
-                If Cont >= 226 Then
-                    Cont = Cont - 225
+                If Cont >= 227 Then
+                    Cont = Cont - 226
                 Else
-                    If Cont >= 113 Then
-                        Cont = Cont - 112
+                    If Cont >= 114 Then
+                        Cont = Cont - 113
                     End If
                 End If
             End If
 
         End If
 
-        ' Positions 1 to 7 form the first row. At positions 8, 15, 22, … 50 the next row starts
-        ' 102 px lower at the left margin. With a button height of 92 this leaves a 10 px gap
-        ' between rows.
+        ' Positions 1 to 7 form the first row. At positions 8, 15, 22 and every seventh after, the
+        ' next row starts 102 px lower at the left margin. With a button height of 92 this leaves
+        ' a 10 px gap between rows.
         If Cont <= 7 Then
             intTop = 0 + Inc
 
         Else
-            If Cont = 8 Or Cont = 15 Or Cont = 22 Or Cont = 29 Or Cont = 36 Or Cont = 43 Or Cont = 50 Then
+            If (Cont - 1) Mod 7 = 0 Then
                 intTop = intTop + 102
                 intLeft = 0 + Inc
             End If
@@ -423,9 +424,9 @@ Public Class frmPedidos2
         Else
             'Poner color a lo que se vende por kilo
 
-            If Mid(Catalogo(intIndice).Descripción, Len(Catalogo(intIndice).Descripción) - 1) = "KG" Then
+            If Microsoft.VisualBasic.Right(Catalogo(intIndice).Descripción, 2) = "KG" Then
                 oBotonInv(intIndice).BackColor = Color.FromArgb(255, 209, 179)
-            ElseIf Mid(Catalogo(intIndice).Descripción, Len(Catalogo(intIndice).Descripción) - 1) = "CJ" Then
+            ElseIf Microsoft.VisualBasic.Right(Catalogo(intIndice).Descripción, 2) = "CJ" Then
                 oBotonInv(intIndice).BackColor = Color.FromArgb(230, 242, 255)
             End If
 
