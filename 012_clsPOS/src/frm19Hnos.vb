@@ -168,7 +168,9 @@ Public Class frm19Hnos
     Private Sub TodosBN()
         Dim I As Integer
         For I = 0 To UBound(ImagenLinea)
+            Dim Anterior As Image = oBoton(I).Image
             oBoton(I).Image = Image.FromFile((AppPath() & "\Imagen\" & ImagenLinea(I) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
+            If Anterior IsNot Nothing Then Anterior.Dispose()
         Next
     End Sub
 
@@ -342,7 +344,7 @@ Public Class frm19Hnos
         If Ver Then
             oBotonInv(intIndice).BackColor = Color.FromArgb(216, 214, 217)
         Else
-            If Mid(Catalogo(intIndice).Descripción, Len(Catalogo(intIndice).Descripción) - 1) = "KG" Then
+            If Microsoft.VisualBasic.Right(Catalogo(intIndice).Descripción, 2) = "KG" Then
                 oBotonInv(intIndice).BackColor = Color.FromArgb(255, 209, 179)
             End If
 
