@@ -287,6 +287,7 @@ Public Class frmAlmacenTouch
     Private Sub TodosBN()
         For i = 0 To UBound(ImagenLinea)
             If IO.File.Exists(modPOS.AppPath() & "\Imagen\Lineas\" & ImagenLinea(i) & "bn.png") Then
+                If oBoton(i).Image IsNot Nothing Then oBoton(i).Image.Dispose()
                 oBoton(i).Image = Image.FromFile((modPOS.AppPath() & "\Imagen\Lineas\" & ImagenLinea(i) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         Next
@@ -461,9 +462,9 @@ Public Class frmAlmacenTouch
         Else
             ' Only products with their own picture are tinted, by the last two letters of the
             ' description ("KG" or "CJ").
-            If Mid(Catalogo(intIndice).Descripción, Len(Catalogo(intIndice).Descripción) - 1) = "KG" Then
+            If Microsoft.VisualBasic.Right(Catalogo(intIndice).Descripción, 2) = "KG" Then
                 oBotonInv(intIndice).BackColor = Color.FromArgb(255, 209, 179)
-            ElseIf Mid(Catalogo(intIndice).Descripción, Len(Catalogo(intIndice).Descripción) - 1) = "CJ" Then
+            ElseIf Microsoft.VisualBasic.Right(Catalogo(intIndice).Descripción, 2) = "CJ" Then
                 oBotonInv(intIndice).BackColor = Color.FromArgb(230, 242, 255)
             End If
         End If
@@ -824,7 +825,7 @@ Public Class frmAlmacenTouch
         Dim Descripcion As String
         Dim CABEZAS, PARTIDAS As String
         If TIPOCAJA = "COBROS" Then
-            CABEZAS = "CABEZAS_PAGO"
+            CABEZAS = "CABEZAS_PAGOS"
             PARTIDAS = "PARTIDAS_PAGOS"
         Else
             CABEZAS = "CABEZAS"
