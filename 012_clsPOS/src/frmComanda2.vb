@@ -341,6 +341,7 @@ Public Class frmComanda2
     Private Sub TodosBN()
         For x = 0 To UBound(ImagenLinea)
             If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(x) & "bn.png") Then
+                If oBoton(x).Image IsNot Nothing Then oBoton(x).Image.Dispose()
                 oBoton(x).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(x) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         Next
@@ -459,8 +460,6 @@ Public Class frmComanda2
         Dim dt As New DataTable
         Dim Rs As DataRow
         dt = clsC.LeerSQL("SELECT CODIGO, DESCRIPCION, PRECIO1 AS PRECIO,  TXTLIBRE3, TXTLIBRE4,  TXTLIBRE1, BOOLLIBRE1, BOOLLIBRE2 FROM INVENTARIO WHERE LINEA='" & Replace(Linea, "'", "''") & "' ORDER BY NUMLIBRE1, DESCRIPCION", ConN)
-        ' Only presentations are looked up here; Extras and LLegarA keep the False and 0 left by
-        ' ReDim.
         Dim dtPresentaciones As New DataTable
         ReDim oBotonInv(dt.Rows.Count)
         ReDim lblPrecios(dt.Rows.Count)
@@ -483,6 +482,17 @@ Public Class frmComanda2
                 Catalogo(Indice).Presentaciones = True
             Else
                 Catalogo(Indice).Presentaciones = False
+            End If
+            dtPresentaciones = clsC.LeerSQL("SELECT  dbo.EXTRAS.CODIGO, dbo.INVENTARIO.DESCRIPCION, dbo.INVENTARIO.PRECIO1, dbo.INVENTARIO.LLEGARA" & _
+                            " FROM            dbo.INVENTARIO INNER JOIN " & _
+                            " dbo.EXTRAS ON dbo.INVENTARIO.CODIGO = dbo.EXTRAS.CODIGOPADRE " & _
+                            " WHERE dbo.EXTRAS.CODIGOPADRE = '" & Replace(Rs("CODIGO"), "'", "''") & "'", ConN)
+            If dtPresentaciones.Rows.Count > 0 Then
+                Catalogo(Indice).Extras = True
+                Catalogo(Indice).LLegarA = dtPresentaciones(0).Item("LLEGARA")
+            Else
+                Catalogo(Indice).Extras = False
+                Catalogo(Indice).LLegarA = 0
             End If
 
             Indice += 1
@@ -564,11 +574,10 @@ Public Class frmComanda2
         oBotonInv(intIndice).Visible = True
         If NoImagen Then
         Else
-            ' The last two characters choose the tint: KG peach, CJ light blue. A description
-            ' shorter than two characters gives Mid a start below 1, which raises an error.
-            If Mid(Catalogo(intIndice).Descripción, Len(Catalogo(intIndice).Descripción) - 1) = "KG" Then
+            ' The last two characters choose the tint: KG peach, CJ light blue.
+            If Microsoft.VisualBasic.Right(Catalogo(intIndice).Descripción, 2) = "KG" Then
                 oBotonInv(intIndice).BackColor = Color.FromArgb(255, 209, 179)
-            ElseIf Mid(Catalogo(intIndice).Descripción, Len(Catalogo(intIndice).Descripción) - 1) = "CJ" Then
+            ElseIf Microsoft.VisualBasic.Right(Catalogo(intIndice).Descripción, 2) = "CJ" Then
                 oBotonInv(intIndice).BackColor = Color.FromArgb(230, 242, 255)
             End If
         End If
@@ -714,8 +723,11 @@ Public Class frmComanda2
     End Sub
     Private Sub GrabaFolio()
         Dim Archivo As String = AppPath() & "\Folios.fol"
-        ' Stores the shown folio plus one; a non-numeric folio reads as 0 and stores 1.
-        EscribirDatosIni(Archivo, "DATOS", "FOLIO", CStr(Val(txtFolio.Texto) + 1))
+        ' Stores the shown folio plus one, unless the file already holds a higher folio; a
+        ' non-numeric folio reads as 0 and stores 1.
+        If Val(txtFolio.Texto) + 1 > Val(ObtenerDatosIni(Archivo, "DATOS", "FOLIO", "1")) Then
+            EscribirDatosIni(Archivo, "DATOS", "FOLIO", CStr(Val(txtFolio.Texto) + 1))
+        End If
     End Sub
 
     ''' <summary>
@@ -866,9 +878,8 @@ Public Class frmComanda2
                 Fpago = "CONT"
             End If
         End If
-        ' Whatever branch ran above, CLIENTE is stored as MOSTR; ClienteCredito is used only for
-        ' the balance update below.
-        Row("CLIENTE") = "MOSTR"
+        ' A cash sale stores CLIENTE as MOSTR; a credit sale keeps ClienteCredito set above.
+        If Not (VentaCredito Or HayCredito Or CreditoCxC) Then Row("CLIENTE") = "MOSTR"
         Row("FORMA_PAGO") = Fpago
         Row("OBSERVACIONES") = Observaciones
         Row("VENDEDOR") = ""
@@ -912,6 +923,7 @@ Public Class frmComanda2
             Rs("OBSERVACIONES") = grid.Item("OBSERVACIONES", x).Value
             Rs("PRECIO_POLITICA") = grid.Item("PRECIO", x).Value
             dtPartidas2.Rows.Add(Rs)
+            TotalCosto = TotalCosto + CDbl(grid.Item("PRECIO", x).Value) * Cant
         Next
 
         dt.Rows(0)("TOTALPRECIO1") = TotalCosto
@@ -968,9 +980,9 @@ Public Class frmComanda2
         Dim Archivo2 As String
         Dim TP As String
         Dim TotalAntesdeDescuento As Double = 0
-        ' With TIPOCAJA COBROS the open order goes to CABEZAS_PAGO and PARTIDAS_PAGOS.
+        ' With TIPOCAJA COBROS the open order goes to CABEZAS_PAGOS and PARTIDAS_PAGOS.
         If TIPOCAJA = "COBROS" Then
-            Archivo2 = "CABEZAS_PAGO"
+            Archivo2 = "CABEZAS_PAGOS"
             TP = "PARTIDAS_PAGOS"
         Else
             Archivo2 = "CABEZAS"
@@ -1351,7 +1363,7 @@ Public Class frmComanda2
     ''' sets a new quantity, after which TOTAL and the order total are recomputed.
     ''' </summary>
     Private Sub GridListado_CellContentClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles grid.CellContentClick
-        If grid.CurrentRow.Index < 0 Or grid.Rows.Count = 0 Then
+        If grid.Rows.Count = 0 OrElse grid.CurrentRow Is Nothing OrElse grid.CurrentRow.Index < 0 Then
             Exit Sub
         End If
         Dim row As Integer = grid.CurrentRow.Index
@@ -1445,16 +1457,24 @@ Public Class frmComanda2
         dtMov.Rows.Add(rsMov)
         Dim clsC As New clsConexiones.clsConexiones
         Dim CON As New SqlClient.SqlConnection
+        Dim IDAnterior As Long = IDNota
+        IDNota = Grabar(dtMov, "CONT")
+        If IDNota = 0 Then
+            IDNota = IDAnterior
+            Cursor = Cursors.Default
+            Mensaje.Mensaje("No se pudo grabar la venta.", "", True, False, True)
+            txtCodigo.Enfoca()
+            Exit Sub
+        End If
 
         clsC.Conexion(CON)
 
-        ' An edited open order is removed first, so Grabar writes the paid sale as a new record.
+        ' An edited open order is removed once Grabar has written the paid sale as a new record.
         If AbiertaCargada Then
-            clsC.EjecutaSQL("DELETE FROM CABEZAS WHERE ID=" & IDNota, CON)
-            clsC.EjecutaSQL("DELETE FROM PARTIDAS WHERE IDVENTA=" & IDNota, CON)
+            clsC.EjecutaSQL("DELETE FROM CABEZAS WHERE ID=" & IDAnterior, CON)
+            clsC.EjecutaSQL("DELETE FROM PARTIDAS WHERE IDVENTA=" & IDAnterior, CON)
             CON.Close()
         End If
-        IDNota = Grabar(dtMov, "CONT")
         Dim tic As New LibPrintTicketMatriz.Class1.CreaTicket
         Dim Impresora As String = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "IMPRESORAPOS", "")
         tic.impresora = Impresora
