@@ -161,7 +161,7 @@ Partial Public Class frmPOS2024
 
         If SinImagen = True Then
             oBotonInv(intIndice).BackColor = Color.FromArgb(216, 214, 217)
-        ElseIf Mid(Catalogo(intIndice).Descripción, Len(Catalogo(intIndice).Descripción) - 1) = "KG" Then
+        ElseIf Microsoft.VisualBasic.Right(Catalogo(intIndice).Descripción, 2) = "KG" Then
             oBotonInv(intIndice).BackColor = Color.FromArgb(255, 209, 179)
         End If
 
@@ -377,12 +377,20 @@ Partial Public Class frmPOS2024
 
         imagen = ObtenerDatosIni(AppPath() & "\Tema.ini", "DATOS", "IMAGEN", "")
         If Len(imagen) > 0 Then
-            If File.Exists(imagen) Then picLogo.Image = Image.FromFile(imagen)
+            If File.Exists(imagen) Then
+                Dim Anterior As Image = picLogo.Image
+                picLogo.Image = Image.FromFile(imagen)
+                If Anterior IsNot Nothing Then Anterior.Dispose()
+            End If
         End If
 
         imagen = ObtenerDatosIni(AppPath() & "\Tema.ini", "DATOS", "IMAGENTOP", "")
         If Len(imagen) > 0 Then
-            If File.Exists(imagen) Then picTop.Image = Image.FromFile(imagen)
+            If File.Exists(imagen) Then
+                Dim Anterior As Image = picTop.Image
+                picTop.Image = Image.FromFile(imagen)
+                If Anterior IsNot Nothing Then Anterior.Dispose()
+            End If
         End If
 
         ' Color.FromArgb takes a signed 32-bit ARGB value. A default of 0 gives a fully
