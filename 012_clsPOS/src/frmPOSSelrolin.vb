@@ -354,6 +354,7 @@ Public Class frmPOSSelrolin
         Dim A As Integer
         For A = 0 To UBound(ImagenLinea)
             If IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(A) & "bn.png") = True Then
+                If oBoton(A).Image IsNot Nothing Then oBoton(A).Image.Dispose()
                 oBoton(A).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(A) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         Next
@@ -573,9 +574,8 @@ Public Class frmPOSSelrolin
         If NoImagen Then
 
         Else
-            ' Takes the last two characters of the description. Mid needs a start of at least 1,
-            ' so descriptions shorter than two characters fail here.
-            Select Case Mid(Catalogo(intIndice).Descripción, Len(Catalogo(intIndice).Descripción) - 1)
+            ' Takes the last two characters of the description.
+            Select Case Microsoft.VisualBasic.Right(Catalogo(intIndice).Descripción, 2)
                 Case "KG"
                     oBotonInv(intIndice).BackColor = Color.FromArgb(255, 209, 179)
                 Case "CJ"
@@ -997,7 +997,7 @@ Public Class frmPOSSelrolin
 
         ' The "COBROS" till writes to the payment tables, and those notes are saved as paid.
         If TIPOCAJA = "COBROS" Then
-            CABEZAS = "CABEZAS_PAGO"
+            CABEZAS = "CABEZAS_PAGOS"
             TablaPartidas = "PARTIDAS_PAGOS"
         Else
             CABEZAS = "CABEZAS"
