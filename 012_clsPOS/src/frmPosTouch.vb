@@ -286,6 +286,7 @@ Public Class frmPosTouch
     Private Sub TodosBN()
         For D As Integer = 0 To UBound(ImagenLinea)
             If IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(D) & "bn.png") Then
+                If oBoton(D).Image IsNot Nothing Then oBoton(D).Image.Dispose()
                 oBoton(D).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(D) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         Next
@@ -465,7 +466,7 @@ Public Class frmPosTouch
         oBotonInv(intIndice).Font = New Font("Microsoft Sans Serif", 8, FontStyle.Bold)
         If SinImagen Then
             oBotonInv(intIndice).BackColor = Color.FromArgb(216, 214, 217)
-        ElseIf Mid(Catalogo(intIndice).Descripción, Len(Catalogo(intIndice).Descripción) - 1) = "KG" Then
+        ElseIf Microsoft.VisualBasic.Right(Catalogo(intIndice).Descripción, 2) = "KG" Then
             oBotonInv(intIndice).BackColor = Color.FromArgb(255, 209, 179)
         End If
 
@@ -743,8 +744,8 @@ Public Class frmPosTouch
         If AbiertaCargada = True Then
             ' A resumed pending sale is deleted in the same transaction, so it is replaced by the
             ' final sale rather than kept beside it.
-            Conx.EjecutaSQLAtomico("DELETE FROM CABEZAS WHERE ID=" & ID, sqlcon, SQLTran)
-            Conx.EjecutaSQLAtomico("DELETE FROM PARTIDAS WHERE IDVENTA=" & ID, sqlcon, SQLTran)
+            Conx.EjecutaSQLAtomico("DELETE FROM " & If(TIPOCAJA = "COBROS", "CABEZAS_PAGOS", "CABEZAS") & " WHERE ID=" & ID, sqlcon, SQLTran)
+            Conx.EjecutaSQLAtomico("DELETE FROM " & If(TIPOCAJA = "COBROS", "PARTIDAS_PAGOS", "PARTIDAS") & " WHERE IDVENTA=" & ID, sqlcon, SQLTran)
         End If
         AbiertaCargada = False
         ' An order loaded through btnApp_Click is marked with status 'S' together with this sale.
@@ -1395,9 +1396,9 @@ Public Class frmPosTouch
         Dim Referencia As String = ""
         Dim TablaCab As String
         Dim TablaPar As String
-        ' The COBROS box keeps its documents in CABEZAS_PAGO and PARTIDAS_PAGOS.
+        ' The COBROS box keeps its documents in CABEZAS_PAGOS and PARTIDAS_PAGOS.
         If TIPOCAJA = "COBROS" Then
-            TablaCab = "CABEZAS_PAGO"
+            TablaCab = "CABEZAS_PAGOS"
             TablaPar = "PARTIDAS_PAGOS"
         Else
             TablaCab = "CABEZAS"
@@ -1545,7 +1546,7 @@ Public Class frmPosTouch
                            "PARTIDAS.IVA_PORC AS [%IVA], PARTIDAS.IEPS_PORC AS [%IEPS],  " & _
                            " PARTIDAS.SUBTOTAL_ANTES_DESC AS [SUBTOTAL], PARTIDAS.DESCUENTO AS [DESCUENTO], " & _
                            "PARTIDAS.SUBTOTAL_DESP_DESC AS [SUB_DESC], PARTIDAS.IVA, PARTIDAS.IEPS,  PARTIDAS.OBSERVACIONES, " & _
-                           " PARTIDAS.TOTAL, PARTIDAS.TIPO_PROCTO AS [TIPO] FROM PARTIDAS INNER JOIN  " & _
+                           " PARTIDAS.TOTAL, PARTIDAS.TIPO_PROCTO AS [TIPO] FROM " & If(TIPOCAJA = "COBROS", "PARTIDAS_PAGOS", "PARTIDAS") & " AS PARTIDAS INNER JOIN  " & _
                            "INVENTARIO ON PARTIDAS.CODIGO = INVENTARIO.CODIGO  WHERE PARTIDAS.IDVENTA = " & Me.ID & " ORDER BY PARTIDAS.ID")
 
         For Each N As DataRow In dt.Rows
