@@ -268,7 +268,10 @@ Final:
     ''' </summary>
     Private Sub TodosBN()
         For Contador As Integer = 0 To UBound(ImagenLinea)
-            If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(Contador) & "bn.png") Then oBoton(Contador).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(Contador) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
+            If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(Contador) & "bn.png") Then
+                If oBoton(Contador).Image IsNot Nothing Then oBoton(Contador).Image.Dispose()
+                oBoton(Contador).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(Contador) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
+            End If
         Next
     End Sub
     ''' <summary>
@@ -452,9 +455,9 @@ Final:
         If bNone Then
             oBotonInv(intIndice).BackColor = Color.FromArgb(216, 214, 217)
         Else
-            ' Mid from Len-1 takes the last two characters, so descriptions ending in "KG" get a
-            ' peach background.
-            If Mid(Catalogo(intIndice).Descripción, Len(Catalogo(intIndice).Descripción) - 1) = "KG" Then oBotonInv(intIndice).BackColor = Color.FromArgb(255, 209, 179)
+            ' Right takes the last two characters, so descriptions ending in "KG" get a peach
+            ' background.
+            If Microsoft.VisualBasic.Right(Catalogo(intIndice).Descripción, 2) = "KG" Then oBotonInv(intIndice).BackColor = Color.FromArgb(255, 209, 179)
         End If
         Me.PanelTodos.Controls.Add(oBotonInv(intIndice))
         If oBotonInv(intIndice).Text = "SALIR" Then oBotonInv(intIndice).BackColor = Color.Coral
@@ -1377,7 +1380,9 @@ Final:
         Archivo = ObtenerDatosIni(AppPath() & "\Tema.ini", "DATOS", "IMAGENTOP", "")
         If Len(Archivo) > 0 Then
             If System.IO.File.Exists(Archivo) = True Then
+                Dim Anterior As Image = Me.panelTop.BackgroundImage
                 Me.panelTop.BackgroundImage = Image.FromFile(Archivo)
+                If Anterior IsNot Nothing Then Anterior.Dispose()
             End If
         End If
         Dim ColorTema As Long = ObtenerDatosIni(AppPath() & "\Tema.ini", "DATOS", "COLORP", 0)
