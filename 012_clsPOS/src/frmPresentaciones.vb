@@ -136,7 +136,7 @@ Public Class frmPresentaciones
         oBotonInv(intIndice).Font = New Font("Microsoft Sans Serif", 8, FontStyle.Bold)
         If blnBlanco = True Then
             oBotonInv(intIndice).BackColor = Color.FromArgb(216, 214, 217)
-        ElseIf Mid(Catalogo(intIndice).Descripción, Len(Catalogo(intIndice).Descripción) - 1) = "KG" Then
+        ElseIf Microsoft.VisualBasic.Right(Catalogo(intIndice).Descripción, 2) = "KG" Then
             oBotonInv(intIndice).BackColor = Color.FromArgb(255, 209, 179)
         End If
         '--------------------------------------------------------------------
