@@ -206,6 +206,7 @@ Public Class frmSysalor2
     Private Sub TodosBN()
         For i As Integer = 0 To UBound(ImagenLinea)
             If File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(i) & "bn.png") Then
+                If oBoton(i).Image IsNot Nothing Then oBoton(i).Image.Dispose()
                 oBoton(i).Image = System.Drawing.Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(i) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         Next
@@ -406,7 +407,7 @@ Public Class frmSysalor2
         If bEstaButton Then
             oBotonInv(intIndice).BackColor = Color.FromArgb(216, 214, 217)
         Else
-            If Mid(Catalogo(intIndice).Descripción, Len(Catalogo(intIndice).Descripción) - 1) = "KG" Then
+            If Microsoft.VisualBasic.Right(Catalogo(intIndice).Descripción, 2) = "KG" Then
                 oBotonInv(intIndice).BackColor = Color.FromArgb(255, 209, 179)
             End If
         End If
