@@ -209,7 +209,9 @@ Public Class frmZalnovik
     ''' </summary>
     Private Sub TodosBN()
         For I = 0 To UBound(ImagenLinea)
+            Dim Anterior As Image = oBoton(I).Image
             oBoton(I).Image = Image.FromFile((AppPath() & "\Imagen\" + ImagenLinea(I) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
+            If Anterior IsNot Nothing Then Anterior.Dispose()
         Next
     End Sub
 
@@ -381,7 +383,7 @@ Public Class frmZalnovik
             oBotonInv(intIndice).BackColor = Color.FromArgb(216, 214, 217)
         Else
             ' Descriptions whose last two characters are "KG" get a peach background.
-            If Mid(Catalogo(intIndice).Descripción, Len(Catalogo(intIndice).Descripción) - 1) = "KG" Then
+            If Microsoft.VisualBasic.Right(Catalogo(intIndice).Descripción, 2) = "KG" Then
                 oBotonInv(intIndice).BackColor = Color.FromArgb(255, 209, 179)
             End If
         End If
