@@ -301,7 +301,7 @@ Public Class frmRutasSoldelin
         dr("CARGO") = txtTotal.Valor
         dr("SALDO") = txtTotal.Valor
         dr("ABONO") = 0
-        dr("FECHA") = Format(Date.Now, "dd/MM/yyyy")
+        dr("FECHA") = Date.Today
         dt.Rows.Add(dr)
 
         Dim cnn As New clsConexiones.clsConexiones
