@@ -75,6 +75,7 @@ Public Class frmListadoAlmacen
         f = Nothing
     End Sub
     Private Sub ExportaExcel()
+        If dt Is Nothing Then Exit Sub
         Dim REC As Integer = dt.Rows.Count - 1
 
         gridAux.DataSource = dt
@@ -185,8 +186,8 @@ Public Class frmListadoAlmacen
             fin = ini + VistaDefault - 1
         End If
 
-        ' fin is pulled back to the last row index only when it goes past Rows.Count.
-        If fin > dt.Rows.Count Then
+        ' fin is pulled back to the last row index when it reaches Rows.Count.
+        If fin >= dt.Rows.Count Then
             fin = dt.Rows.Count - 1
         End If
     End Sub
