@@ -106,6 +106,7 @@ Partial Public Class frmPOS2024
 
         For i = 0 To UBound(ImagenLinea)
             If IO.File.Exists(modPOS.AppPath() & "\Imagen\Lineas\" + ImagenLinea(i) + "bn.png") Then
+                If oBoton(i).Image IsNot Nothing Then oBoton(i).Image.Dispose()
                 oBoton(i).Image = Image.FromFile((modPOS.AppPath() & "\Imagen\Lineas\" + ImagenLinea(i) + "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         Next
