@@ -299,6 +299,7 @@ Public Class frmPosTouch2
     Private Sub TodosBN()
         For i As Integer = 0 To UBound(ImagenLinea)
             If File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(i) & "bn.png") Then
+                If oBoton(i).Image IsNot Nothing Then oBoton(i).Image.Dispose()
                 oBoton(i).Image = Drawing.Image.FromFile((AppPath() & "\Imagen\Lineas\" & ImagenLinea(i) & "bn.png").Replace("\", IO.Path.DirectorySeparatorChar))
             End If
         Next
@@ -789,8 +790,8 @@ hayboton:
         ' A resumed pending note keeps its ID. Its header and items are deleted in the same
         ' transaction, so the sale replaces it instead of duplicating it.
         If AbiertaCargada Then
-            ClsC.EjecutaSQLAtomico("DELETE FROM CABEZAS WHERE ID=" & ID, cn1, TransaccionSQL)
-            ClsC.EjecutaSQLAtomico("DELETE FROM PARTIDAS WHERE IDVENTA=" & ID, cn1, TransaccionSQL)
+            ClsC.EjecutaSQLAtomico("DELETE FROM " & If(TIPOCAJA = "COBROS", "CABEZAS_PAGOS", "CABEZAS") & " WHERE ID=" & ID, cn1, TransaccionSQL)
+            ClsC.EjecutaSQLAtomico("DELETE FROM " & If(TIPOCAJA = "COBROS", "PARTIDAS_PAGOS", "PARTIDAS") & " WHERE IDVENTA=" & ID, cn1, TransaccionSQL)
         End If
         AbiertaCargada = False
         ' IDCargado is set when an app order was loaded; marking it S here ties the status change
@@ -1430,9 +1431,9 @@ resolver:
         Dim ActualizaPrecio As Double = 0
 
         Dim CabezasTABLA, PartidasTABLA As String
-        ' A register of type COBROS keeps these notes in CABEZAS_PAGO and PARTIDAS_PAGOS.
+        ' A register of type COBROS keeps these notes in CABEZAS_PAGOS and PARTIDAS_PAGOS.
         If TIPOCAJA = "COBROS" Then
-            CabezasTABLA = "CABEZAS_PAGO"
+            CabezasTABLA = "CABEZAS_PAGOS"
             PartidasTABLA = "PARTIDAS_PAGOS"
         Else
             CabezasTABLA = "CABEZAS"
@@ -1573,7 +1574,7 @@ resolver:
         Dt7 = cls.LeerSQL("SELECT PARTIDAS.NUM_PARTIDA AS RENGLON, INVENTARIO.UMEDIDA AS [UMED], PARTIDAS.CANTIDAD, PARTIDAS.CODIGO, INVENTARIO.DESCRIPCION, " &
                                                 " INVENTARIO.EXISTENCIA,  PARTIDAS.PRECIO_LISTA AS [PRECIO], PARTIDAS.DESCUENTO_PORC AS [%DESCTO], PARTIDAS.IVA_PORC AS [%IVA], PARTIDAS.IEPS_PORC AS [%IEPS],  " &
                                                 " PARTIDAS.SUBTOTAL_ANTES_DESC AS [SUBTOTAL], PARTIDAS.DESCUENTO AS [DESCUENTO], PARTIDAS.SUBTOTAL_DESP_DESC AS [SUB_DESC], PARTIDAS.IVA, PARTIDAS.IEPS, " &
-                                                " PARTIDAS.OBSERVACIONES,  PARTIDAS.TOTAL, PARTIDAS.TIPO_PROCTO AS [TIPO] FROM PARTIDAS INNER JOIN  INVENTARIO ON PARTIDAS.CODIGO = INVENTARIO.CODIGO " &
+                                                " PARTIDAS.OBSERVACIONES,  PARTIDAS.TOTAL, PARTIDAS.TIPO_PROCTO AS [TIPO] FROM " & If(TIPOCAJA = "COBROS", "PARTIDAS_PAGOS", "PARTIDAS") & " AS PARTIDAS INNER JOIN  INVENTARIO ON PARTIDAS.CODIGO = INVENTARIO.CODIGO " &
                                                 " WHERE PARTIDAS.IDVENTA = " & ID & " ORDER BY PARTIDAS.ID")
         For Each Re As DataRow In Dt7.Rows
             Mete(Re!CODIGO, Re!DESCRIPCION, CDbl(Math.Round(Re!CANTIDAD, 2)), Re!PRECIO)
