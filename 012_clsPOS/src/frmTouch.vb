@@ -190,6 +190,7 @@ Public Class frmTouch
     Private Sub TodosBN()
         For IND = 0 To UBound(ImagenLinea)
             If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & ImagenLinea(IND) & "bn.png") Then
+                If oBoton(IND).Image IsNot Nothing Then oBoton(IND).Image.Dispose()
                 oBoton(IND).Image = System.Drawing.Bitmap.FromFile(AppPath() & "\Imagen\Lineas\" & ImagenLinea(IND) & "bn.png")
             End If
         Next
