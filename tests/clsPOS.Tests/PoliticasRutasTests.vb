@@ -59,4 +59,29 @@ Public Class PoliticasRutasTests
         Dim Grid As DataGridView = DirectCast(Lista.Controls.Find("Grid", True)(0), DataGridView)
         Assert.Equal("P2021", CStr(Grid("CLAVE", 0).Value))
     End Sub
+
+    ' Soldelin's collection assignment (frmAsignarCobranzaSoldelin): a note taken off the list with Supr before saving
+    ' is not charged to the route (the total kept its amount).
+    <Fact>
+    Public Sub AsignarCobranza_LaNotaQuitadaNoSeCarga()
+        For Each Sql As String In {"INSERT INTO ZONA (ZONA) VALUES ('RUTA NORTE')",
+                                   "INSERT INTO CLIENTES (CLAVE, NOMBRE) VALUES ('C001', 'JUAN PEREZ')",
+                                   "INSERT INTO CXC (FECHA, CLIENTE, REFERENCIA, SALDO) VALUES ('20260301', 'C001', 'R-7', 500)",
+                                   "INSERT INTO CXC (FECHA, CLIENTE, REFERENCIA, SALDO) VALUES ('20260302', 'C001', 'R-8', 300)"}
+            Base.Escalar(Sql)
+        Next
+        Dim f As New Global.clsPOS.frmAsignarCobranzaSoldelin
+        f.Show()
+        Dim Llama = Sub(Metodo As String, Args() As Object) f.GetType().GetMethod(Metodo, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Args)
+        DirectCast(f.Controls.Find("cboRuta", True)(0), ComboBox).SelectedIndex = 1
+        For Each Ref As String In {"R-7", "R-8"}
+            DirectCast(f.Controls.Find("txtID", True)(0), ClassLibrary1.UserControl1).Texto = Ref
+            Llama("txtID_Avanza", Nothing)
+        Next
+        Dim Grid As DataGridView = DirectCast(f.Controls.Find("Grid", True)(0), DataGridView)
+        Grid.CurrentCell = Grid("REFERENCIA", 0)
+        Llama("Grid_KeyDown", {Grid, New KeyEventArgs(Keys.Delete)})
+        BaseDePrueba.CerrandoMensajes(Sub() DirectCast(f.Controls.Find("btnAceptar", True)(0), Button).PerformClick())
+        Assert.Equal(300.0, CDbl(Base.Escalar("SELECT CARGO FROM ASIGNACIONES")), 2)
+    End Sub
 End Class
