@@ -240,6 +240,17 @@ Public Class MovCajaYMenuTests
         Assert.Contains("CAFE", Texto)
         Assert.Contains("SIN AZUCAR", Texto)
     End Sub
+    ' 012.4: the tables screen (frmMesas) marks the tables and bar seats with an open order, also those opened without
+    ' notes (a NULL OBSERVACIONES stopped the load, so no bar seat was marked).
+    <Fact>
+    Public Sub Mesas_MarcaLaBarraAbiertaTrasUnaMesaSinNotas()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "COMANDAPAGAR", "False")
+        Base.Escalar("INSERT INTO CABEZAS (STATUS, FORMA_PAGO, SUCURSAL) VALUES ('M', 'M', '3')")
+        Base.Escalar("INSERT INTO CABEZAS (STATUS, FORMA_PAGO, SUCURSAL) VALUES ('M', 'B', '2')")
+        Dim f As New Global.clsPOS.frmMesas
+        f.Show()
+        Assert.Same(Control(Of PictureBox)(f, "picBarraOcupada").Image, Control(Of Button)(f, "btnBarra2").Image)
+    End Sub
     ' 012.4: with COMANDA2, the lines chosen for the first printer in the printer setup (frmConfImpresoras, from the POS
     ' parameters) are the ones frmComanda2's Grabar prints on it.
     <Fact>
