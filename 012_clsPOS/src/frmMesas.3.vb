@@ -664,8 +664,8 @@ Partial Public Class frmMesas
     End Sub
 
     ''' <summary>
-    ''' Reports whether the order IDNota still exists in CABEZAS. Only a missing row counts as free.
-    ''' The query does not filter on STATUS, so a row in any status counts as occupied.
+    ''' Reports whether the order IDNota is still open in CABEZAS (STATUS 'M'). A missing or closed
+    ''' row counts as free.
     ''' </summary>
     Private Function EstaOcupada(IDNota As Integer) As Boolean
         ' Starts True so that only an empty result marks the table free.
@@ -675,7 +675,7 @@ Partial Public Class frmMesas
         C.Conexion(Cn)
         Dim Dt As New DataTable
         Dim Sql As String
-        Sql = "SELECT FOLIO FROM CABEZAS WHERE ID=" & IDNota
+        Sql = "SELECT FOLIO FROM CABEZAS WHERE STATUS='M' AND ID=" & IDNota
         Dt = C.LeerSQL(Sql, Cn)
         Cn.Close()
         If Dt.Rows.Count = 0 Then
