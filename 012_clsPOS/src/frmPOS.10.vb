@@ -42,11 +42,19 @@ Partial Public Class frmPOS
         Dim Ruta As String = ObtenerDatosIni(AppPath() & "\" & "Tema.ini", "DATOS", "IMAGEN", "")
         If Len(Ruta) > 0 Then
             ' Image.FromFile keeps the file locked while the image is in use.
-            If File.Exists(Ruta) Then picLogo.Image = Image.FromFile(Ruta)
+            If File.Exists(Ruta) Then
+                Dim Anterior As Image = picLogo.Image
+                picLogo.Image = Image.FromFile(Ruta)
+                If Anterior IsNot Nothing Then Anterior.Dispose()
+            End If
         End If
         Ruta = ObtenerDatosIni(AppPath() & "\" & "Tema.ini", "DATOS", "IMAGENTOP", "")
         If Len(Ruta) > 0 Then
-            If File.Exists(Ruta) Then picTop.Image = Image.FromFile(Ruta)
+            If File.Exists(Ruta) Then
+                Dim Anterior As Image = picTop.Image
+                picTop.Image = Image.FromFile(Ruta)
+                If Anterior IsNot Nothing Then Anterior.Dispose()
+            End If
         End If
         ' Colours are signed 32-bit ARGB values. A value above Int32.MaxValue overflows when
         ' passed to FromArgb. The COLORP default of 0 has alpha 0, so the panel becomes
