@@ -54,6 +54,7 @@ Partial Public Class clsTermica
 
                 ' Size is in points even though the page unit is millimetres, so 8 here means an 8
                 ' pt font.
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
                 Dim tamano As System.Drawing.SizeF = e.Graphics.MeasureString(Cadena, FuenteImpresa)
@@ -122,6 +123,7 @@ Partial Public Class clsTermica
                 ' The description is drawn in Arial Black at the row's size on its own line,
                 ' whatever font the type picked. NombreLetra only applies to the numeric row
                 ' below.
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font("Arial Black", TamanoLetra, FontStyle.Regular)
 
                 gfx.DrawString(txt40(j).Descripcion, FuenteImpresa, Brushes.Black, 1, MargenSuperior, New StringFormat)
@@ -132,6 +134,7 @@ Partial Public Class clsTermica
 
                 ' Rebuilt from the type's font so quantity, price and total use the font chosen
                 ' for this type.
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
 
@@ -209,6 +212,7 @@ Partial Public Class clsTermica
                     NombreLetra = "Arial Unicode"
                     TamanoLetra = 8
                 End If
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
                 Dim tamano As System.Drawing.SizeF = e.Graphics.MeasureString(Cadena, FuenteImpresa)
@@ -276,11 +280,13 @@ Partial Public Class clsTermica
 
                 ' As in Almacen_PrintPage, the description line is always Arial Black, and the
                 ' type's font is rebuilt after the advance.
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font("Arial Black", TamanoLetra, FontStyle.Regular)
 
                 gfx.DrawString(txt40(j).Descripcion, FuenteImpresa, Brushes.Black, 1, MargenSuperior, New StringFormat)
                 MargenSuperior = MargenSuperior + FuenteImpresa.GetHeight(gfx)
 
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
                 Cadena2 = Format(txt40(j).Cantidad, "#,##0.0")
 
@@ -352,6 +358,7 @@ Partial Public Class clsTermica
                     NombreLetra = "Arial Unicode"
                     TamanoLetra = 8
                 End If
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
                 Dim tamano As System.Drawing.SizeF = e.Graphics.MeasureString(Cadena, FuenteImpresa)
@@ -407,6 +414,7 @@ Partial Public Class clsTermica
                 End If
                 ' Unlike the other receipts, the description is not given its own Arial Black
                 ' line. It uses the type's font on the same row as the numbers.
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
 
@@ -480,6 +488,7 @@ Partial Public Class clsTermica
                     TamanoLetra = 8
                 End If
 
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
                 Dim tamano As System.Drawing.SizeF = e.Graphics.MeasureString(Cadena, FuenteImpresa)
@@ -531,6 +540,7 @@ Partial Public Class clsTermica
                     TamanoLetra = 8
                 End If
 
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
                 ' The 31 limit counts characters, not measured width. Up to 31 characters the
