@@ -51,6 +51,7 @@ Partial Public Class clsTermica
                     NombreLetra = "Arial Unicode"
                     TamanoLetra = 8
                 End If
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
                 Area = e.Graphics.MeasureString(Txt, FuenteImpresa)
@@ -112,6 +113,7 @@ Partial Public Class clsTermica
                     NombreLetra = "Arial Unicode"
                     TamanoLetra = 8
                 End If
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
                 gfx.DrawString(txt40(Uind).Descripcion, FuenteImpresa, Brushes.Black, 1, MargenSuperior, New System.Drawing.StringFormat)
                 Leyenda = Format(txt40(Uind).Cantidad, "#,##0.0")
@@ -172,6 +174,7 @@ Partial Public Class clsTermica
                     NombreLetra = "Arial Unicode"
                     TamanoLetra = 8
                 End If
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
                 Area = e.Graphics.MeasureString(Txt, FuenteImpresa)
@@ -221,6 +224,7 @@ Partial Public Class clsTermica
                     NombreLetra = "Arial Unicode"
                     TamanoLetra = 8
                 End If
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
                 ' Item columns start at fixed offsets: code at 1 mm, description at 10 mm and
@@ -284,6 +288,7 @@ Partial Public Class clsTermica
                     NombreLetra = "Arial Unicode"
                     TamanoLetra = 8
                 End If
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
                 Area = e.Graphics.MeasureString(Txt, FuenteImpresa)
@@ -333,6 +338,7 @@ Partial Public Class clsTermica
                     NombreLetra = "Arial Unicode"
                     TamanoLetra = 8
                 End If
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
                 ' Code at 1 mm and description at 20 mm, so a code longer than about 19 mm runs
@@ -419,6 +425,7 @@ Partial Public Class clsTermica
                     NombreLetra = "Arial Unicode"
                     TamanoLetra = 8
                 End If
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
                 Area = e.Graphics.MeasureString(Txt, FuenteImpresa)
@@ -468,6 +475,7 @@ Partial Public Class clsTermica
                     NombreLetra = "Arial Unicode"
                     TamanoLetra = 8
                 End If
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
                 ' DobleRenglon selects the item layout. False puts quantity, description, price
                 ' and total on one line. True puts the description on its own line, with quantity,
