@@ -62,6 +62,7 @@ Partial Public Class clsTermica
                     NombreLetra = "Arial Unicode"
                     TamanoLetra = 8
                 End If
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New System.Drawing.Font(NombreLetra, TamanoLetra, FontStyle.Regular)
                 SF = e.Graphics.MeasureString(Record, FuenteImpresa)
                 'Conocer el ancho del record
@@ -149,6 +150,7 @@ Partial Public Class clsTermica
                         MargenSuperior += 5
 
                     End If
+                    If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                     FuenteImpresa = New System.Drawing.Font(NombreLetra, TamanoLetra, FontStyle.Regular)
                     'imprimir la cantidad
                     gfx.DrawString(Format(Me.txt40(i).Cantidad, "#,##0.00"), FuenteImpresa, Brushes.Black, 1, MargenSuperior, New System.Drawing.StringFormat())
@@ -255,6 +257,7 @@ Partial Public Class clsTermica
                     TamanoLetra = 8
                 End If
 
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New System.Drawing.Font(NombreLetra, TamanoLetra, FontStyle.Regular)
                 SF = e.Graphics.MeasureString(Record, FuenteImpresa)
                 'Conocer el ancho del record
@@ -327,6 +330,7 @@ Partial Public Class clsTermica
                         TamanoLetra = 8
                     End If
 
+                    If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                     FuenteImpresa = New System.Drawing.Font(NombreLetra, TamanoLetra, FontStyle.Regular)
                     ' Single-line layout: quantity at 1 mm, description at 8 mm, unit price
                     ' ending at 50 mm and total ending at 64 mm.
@@ -498,6 +502,7 @@ Partial Public Class clsTermica
                     TamanoLetra = 8
                 End If
 
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New System.Drawing.Font(NombreLetra, TamanoLetra, FontStyle.Regular)
                 SF = e.Graphics.MeasureString(Record, FuenteImpresa)
                 'Conocer el ancho del record
@@ -570,6 +575,7 @@ Partial Public Class clsTermica
                         TamanoLetra = 8
                     End If
 
+                    If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                     FuenteImpresa = New System.Drawing.Font(NombreLetra, TamanoLetra, FontStyle.Regular)
                     ' Single-line layout: quantity at 1 mm, description at 8 mm, unit price
                     ' ending at 40 mm and total ending at 48 mm.
