@@ -62,6 +62,7 @@ Partial Public Class clsTermica
 
                 ' Sizes are in points. The line height added to MargenSuperior comes from
                 ' GetHeight, which returns millimetres once PageUnit is set.
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, CSng(TamanoLetra), System.Drawing.FontStyle.Regular)
 
                 Dim myStringSize As SizeF
@@ -150,6 +151,7 @@ Partial Public Class clsTermica
                         TamanoLetra = 8
                     End If
 
+                    If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                     FuenteImpresa = New Font(NombreLetra, CSng(TamanoLetra), System.Drawing.FontStyle.Regular)
 
                     DobleRenglon = False
@@ -274,6 +276,7 @@ Partial Public Class clsTermica
                     TamanoLetra = 8
                 End If
 
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, CSng(TamanoLetra), System.Drawing.FontStyle.Regular)
 
                 Dim myStringSize As SizeF
@@ -351,6 +354,7 @@ Partial Public Class clsTermica
                         TamanoLetra = 8
                     End If
 
+                    If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                     FuenteImpresa = New Font(NombreLetra, CSng(TamanoLetra), System.Drawing.FontStyle.Regular)
 
                     DobleRenglon = False
@@ -475,6 +479,7 @@ Partial Public Class clsTermica
                     TamanoLetra = 8
                 End If
 
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, CSng(TamanoLetra), System.Drawing.FontStyle.Regular)
 
                 Dim myStringSize As SizeF
@@ -550,6 +555,7 @@ Partial Public Class clsTermica
                         TamanoLetra = 8
                     End If
 
+                    If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                     FuenteImpresa = New Font(NombreLetra, CSng(TamanoLetra), System.Drawing.FontStyle.Regular)
 
                     DobleRenglon = False
