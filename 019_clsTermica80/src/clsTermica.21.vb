@@ -51,6 +51,7 @@ Partial Public Class clsTermica
                 End If
                 ' The name and size live in fields. A row whose Tipo matches none of the branches
                 ' reuses the previous row's font.
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
                 Dim L1 As String = Linea
@@ -116,6 +117,7 @@ Partial Public Class clsTermica
                     NombreLetra = "Arial Unicode"
                     TamanoLetra = 8
                 End If
+                If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
 
