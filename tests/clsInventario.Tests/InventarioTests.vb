@@ -107,6 +107,23 @@ Public Class InventarioTests
         Assert.Equal("PC-1", Valor("SELECT CODALTERNO FROM ALTERNOS WHERE CODIGO='P-100'"))
     End Sub
 
+    ' A product's presentation is removed by clearing its code and quantity and saving (the empty quantity
+    ' boxes, compared with the loaded quantities, ended the save).
+    <Fact>
+    Public Sub Presentaciones_QuitarLaUnicaPresentacion()
+        Valor("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA) VALUES ('PR-1', 'REFRESCO', 'PZA')")
+        Valor("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA) VALUES ('PR-6', 'REFRESCO SIX', 'PAQ')")
+        Valor("INSERT INTO PRESENTACIONES (CODIGO, UMEDIDA, CODIGOCOMP, CONTENIDO) VALUES ('PR-6', 'PZA', 'PR-1', 6)")
+        Using F As New frmPresentaciones With {.Codigo = "PR-6", .Descripcion = "REFRESCO SIX"}
+            F.Show()
+            C(Of UserControl1)(F, "txtCodigoAlt1").Texto = ""
+            C(Of UserControl1)(F, "txtCantidad1").Texto = ""
+            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+            Assert.True(F.Ok)
+        End Using
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PRESENTACIONES WHERE CODIGO='PR-6'")))
+    End Sub
+
     ' The card refuses a product without a code and saves nothing.
     <Fact>
     Public Sub Producto_SinCodigoNoGraba()
