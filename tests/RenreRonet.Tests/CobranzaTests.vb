@@ -79,6 +79,22 @@ Public Class CobranzaTests
         Assert.Equal("V02", CStr(Base.Escalar("SELECT VENDEDOR FROM CXC WHERE REFERENCIA='R-8'")))
     End Sub
 
+    ' A note listed and then taken off with the Delete key leaves the assignment's charge (the total box kept its amount).
+    <Fact>
+    Public Sub Asignacion_LaNotaQuitadaNoSeCarga()
+        Dim f = DelMenu("mnuPOSAsignacion", "frmAsignación")
+        C(Of ComboBox)(f, "cboCobrador").SelectedIndex = 1
+        For Each Ref As String In {"R-7", "R-8"}
+            C(Of ClassLibrary1.UserControl1)(f, "txtID").Texto = Ref
+            f.GetType().GetMethod("txtID_Avanza", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+        Next
+        Dim Grid = C(Of DataGridView)(f, "Grid")
+        Grid.CurrentCell = Grid.Item("REFERENCIA", 0)
+        f.GetType().GetMethod("Grid_KeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {Grid, New KeyEventArgs(Keys.Delete)})
+        Acepta(f)
+        Assert.Equal(300.0, CDbl(Base.Escalar("SELECT CARGO FROM ASIGNACIONES")), 2)
+    End Sub
+
     ' 012.37: Cobranza por vendedor posts the payments typed on the seller's charges as cash (EFE); the second, with
     ' cents, is typed after the first has set its cell to 0.
     <Fact>
