@@ -10,6 +10,7 @@ Public Class MovCajaYMenuTests
     Public Sub New()
         BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "USUARIO", "ADMIN")
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "IMPRESORAPOS", "TICKETS")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "COMANDAPAGAR", "False")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -250,6 +251,40 @@ Public Class MovCajaYMenuTests
         Dim f As New Global.clsPOS.frmMesas
         f.Show()
         Assert.Same(Control(Of PictureBox)(f, "picBarraOcupada").Image, Control(Of Button)(f, "btnBarra2").Image)
+    End Sub
+    ' 012.4: paying a table's ticket reopened after later folios were issued leaves Folios.fol ahead, and the paid
+    ' sale keeps its lines' total in TOTALPRECIO1 (the file went back to the old folio plus one; TOTALPRECIO1 was 0).
+    <Fact>
+    Public Sub Comanda_PagarUnaMesaReabiertaNoRegresaElFolio()
+        BaseDePrueba.EscribeIni("Folios.fol", "DATOS", "FOLIO", "3")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "COMANDAPAGAR", "True")
+        For Each Sql As String In {"INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('BEBIDAS', 1, 'bebidas', 'BEBIDAS')",
+                                   "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO, LINEA, TXTLIBRE1, TXTLIBRE3, TXTLIBRE4) VALUES ('CAFE01', 'CAFE AMERICANO', 'PZA', 35, 'A', 'P', 'BEBIDAS', '', '', '')",
+                                   "INSERT INTO CABEZAS (TIPO, FECHA, FOLIO, STATUS, TOTAL, FORMA_PAGO, SUCURSAL, VENDEDOR) VALUES ('PUBLICO', '20260301', 1, 'M', 70, 'M', '1', '1')"}
+            Base.Escalar(Sql)
+        Next
+        Dim Id As Long = CLng(Base.Escalar("SELECT ID FROM CABEZAS"))
+        Base.Escalar("INSERT INTO PARTIDAS (IDVENTA, CODIGO, CANTIDAD, PRECIO_LISTA, OBSERVACIONES) VALUES (" & Id & ", 'CAFE01', 2, 35, '')")
+        IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen"))
+        Using Bmp As New Bitmap(8, 8)
+            Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", "none.png"), Imaging.ImageFormat.Png)
+        End Using
+        ' The POS entry (clsPOS) reads the till and user the sale is saved under.
+        Dim Pos As New Global.clsPOS.clsPOS()
+        Dim f As New Global.clsPOS.frmComanda With {.Mesa = 1, .Tipo = "M", .Editar = True, .IDNota = Id}
+        f.Show()
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each P As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmPagoSysalor)().ToList()
+                                           P.AcceptButton.PerformClick()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Control(Of Button)(f, "btnPagar").PerformClick()
+        End Using
+        Dim Ini As New ClsIni With {.FileName = IO.Path.Combine(BaseDePrueba.Carpeta, "Folios.fol")}
+        Assert.Equal("3", Ini.GetString("DATOS", "FOLIO", ""))
+        Assert.Equal(70.0, CDbl(Base.Escalar("SELECT TOTALPRECIO1 FROM CABEZAS WHERE STATUS='A'")), 2)
     End Sub
     ' 012.4: with COMANDA2, the lines chosen for the first printer in the printer setup (frmConfImpresoras, from the POS
     ' parameters) are the ones frmComanda2's Grabar prints on it.
