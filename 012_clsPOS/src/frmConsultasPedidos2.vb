@@ -48,14 +48,12 @@ Public Class frmConsultasPedidos2
         DatosTicket.Fecha = Tabla(0)("FECHA")
         DatosTicket.Total = Tabla(0)("TOTAL")
         DatosTicket.Pago = Tabla(0)("PAGO")
-        ' Int rounds down, so the balance keeps only whole units. For example, TOTAL 150.75 and
-        ' PAGO 100 give 50.75, stored as 50.
-        DatosTicket.Saldo = Int(Tabla(0)("TOTAL") - Tabla(0)("PAGO"))
+        ' The balance keeps the cents: TOTAL 150.75 and PAGO 100 give 50.75.
+        DatosTicket.Saldo = Math.Round(CDbl(Tabla(0)("TOTAL") - Tabla(0)("PAGO")), 2)
         DatosTicket.FormaPago = Tabla(0)("FORMA_PAGO")
         DatosTicket.CorteZ = Tabla(0)("CORTEZ")
 
-        ' Overpayment gives a negative difference, and this clamps it to 0. Int also turns -0.5
-        ' into -1, which ends up as 0 here.
+        ' Overpayment gives a negative difference, and this clamps it to 0.
         If DatosTicket.Saldo < 0 Then DatosTicket.Saldo = 0
 
     End Function
@@ -128,7 +126,7 @@ Public Class frmConsultasPedidos2
         Tabla = cls.LeerSQL(SqlStr, cnn)
 
         txtPartidas.Texto = Tabla(0)(0)
-        txtArticulos.Texto = Tabla(0)(1)
+        txtArticulos.Texto = If(Tabla(0)(1) Is DBNull.Value, 0, Tabla(0)(1))
 
         'muestra detalle del pedido
 
@@ -242,9 +240,9 @@ Public Class frmConsultasPedidos2
         Dim Referencia As String = ""
         ' COBROS tickets live in CABEZAS_PAGOS. All other ticket types use CABEZAS.
         If TIPOCAJA = "COBROS" Then
-            Tabla = cls.LeerSQLAtomico("SELECT STATUS, FORMA_PAGO, REFERENCIA FROM CABEZAS_PAGOS WHERE ID=" & IDNota, cnn, myTrans)
+            Tabla = cls.LeerSQLAtomico("SELECT STATUS, FORMA_PAGO, REFERENCIA, CLIENTE FROM CABEZAS_PAGOS WHERE ID=" & IDNota, cnn, myTrans)
         Else
-            Tabla = cls.LeerSQLAtomico("SELECT STATUS, FORMA_PAGO, REFERENCIA FROM CABEZAS WHERE ID=" & IDNota, cnn, myTrans)
+            Tabla = cls.LeerSQLAtomico("SELECT STATUS, FORMA_PAGO, REFERENCIA, CLIENTE FROM CABEZAS WHERE ID=" & IDNota, cnn, myTrans)
         End If
 
 
@@ -253,11 +251,15 @@ Public Class frmConsultasPedidos2
         ' change is made.
         If Rw("STATUS") = "C" Then
             Mensaje.Mensaje("No puedes cancelar una nota que ya cancelado.", "", True, False, True)
+            myTrans.Rollback()
+            cnn.Close()
             Exit Sub
         End If
 
         If Rw("STATUS") = "P" Then
             Mensaje.Mensaje("No puedes cancelar una nota que ya fue pagada.", "", True, False, True)
+            myTrans.Rollback()
+            cnn.Close()
             Exit Sub
         End If
 
@@ -267,6 +269,7 @@ Public Class frmConsultasPedidos2
         Dim MsgCXC As String = ""
 
         Try
+            Cliente = Rw("CLIENTE").ToString
             'primero cancela el documento origen
 
             If TIPOCAJA = "COBROS" Then
@@ -938,9 +941,9 @@ Public Class frmConsultasPedidos2
             ' After 30 lines the page ends and HasMorePages asks for another PrintPage call. The
             ' total below is only reached on the last page.
             If Lineas = 30 Then
+                ImprimeTexto("Partidas: " & Lineas, 400, 700, sAlineacion.Derecha, e, 12)
                 Lineas = 0
                 e.HasMorePages = True
-                ImprimeTexto("Partidas: " & Lineas, 400, 700, sAlineacion.Derecha, e, 12)
                 Exit Sub
             End If
 
