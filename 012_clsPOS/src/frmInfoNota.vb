@@ -282,11 +282,14 @@ Public Class frmInfoNota
             SQLTransit.Commit()
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            SQLTransit.Rollback()
+            Cnn.Close()
 
             MsgBox(ex.Message)
+            Exit Sub
         End Try
         Dim TableClientes As DataTable = cn.LeerSQL("SELECT SUM(TOTAL-PAGO) FROM CABEZAS WHERE CLIENTE='" & Replace(txtCliente.Texto, "'", "''") & "'", Cnn)
-        cn.EjecutaSQLAtomico("UPDATE CLIENTES SET SALDO = " & TableClientes(0)(0) & " WHERE CLAVE='" & Replace(txtCliente.Texto, "'", "''") & "'", Cnn, SQLTransit)
+        cn.EjecutaSQL("UPDATE CLIENTES SET SALDO = " & TableClientes(0)(0) & " WHERE CLAVE='" & Replace(txtCliente.Texto, "'", "''") & "'", Cnn)
         Cnn.Close()
         Cursor = Cursors.Default
         Mensaje.Mensaje("Abono registrado con éxito.", "", True, False, True)
@@ -420,10 +423,14 @@ Public Class frmInfoNota
             End If
             DR = tabla3.Rows(0)
             If DR.Item("STATUS") = "C" Then
+                SQLTransit.Rollback()
+                Cnn.Close()
                 Mensaje.Mensaje("No puedes cancelar una nota que ya cancelado.", "", True, False, True)
                 Exit Sub
             End If
             If DR.Item("STATUS") = "P" Then
+                SQLTransit.Rollback()
+                Cnn.Close()
                 Mensaje.Mensaje("No puedes cancelar una nota que ya fue pagada.", "", True, False, True)
                 Exit Sub
             End If
@@ -528,7 +535,7 @@ Public Class frmInfoNota
     End Sub
     Private Sub validar_Keypress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim elIndiceDeLaColumna As Integer = Me.GridDetalle.CurrentCell.ColumnIndex
-        If elIndiceDeLaColumna = Me.GridDetalle.Columns("CANTIDAD").Index Then
+        If elIndiceDeLaColumna = Me.GridDetalle.Columns("DEVOLUCION").Index Then
             Select Case True
                 Case Char.IsNumber(e.KeyChar) Or e.KeyChar = ChrW(Keys.Back) Or e.KeyChar = "." And DirectCast(sender, TextBox).Text.Contains(".") = False
                 Case Else
@@ -544,7 +551,7 @@ Public Class frmInfoNota
     Private Sub GridDetalle_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GridDetalle.CellEndEdit
         Dim TDevoluciones As Double = 0
         Dim vend As Double = GridDetalle("CANTIDAD", e.RowIndex).Value
-        Dim devo As Double = GridDetalle("DEVOLUCION", e.RowIndex).Value
+        Dim devo As Double = If(GridDetalle("DEVOLUCION", e.RowIndex).Value Is DBNull.Value, 0, GridDetalle("DEVOLUCION", e.RowIndex).Value)
         If devo > vend Then
             Mensaje.Mensaje("La cantidad de la devolución no puede ser mayor que la cantidad vendida", "", True, False, True)
             GridDetalle(GridDetalle.Columns("DEVOLUCION").Index, e.RowIndex).Value = GridDetalle(GridDetalle.Columns("CANTIDAD").Index, e.RowIndex).Value
@@ -845,6 +852,11 @@ Public Class frmInfoNota
         Dim cn As New clsConexiones.clsConexiones
         Dim Cnn As New SqlClient.SqlConnection
         cn.Conexion(Cnn)
+        Dim tStatus As DataTable = cn.LeerSQL("SELECT STATUS FROM INGRESOS_EGRESOS WHERE ID=" & IDpago, Cnn)
+        If tStatus.Rows.Count = 0 OrElse tStatus(0)("STATUS") = "C" Then
+            Cnn.Close()
+            Exit Sub
+        End If
         cn.EjecutaSQL("UPDATE INGRESOS_EGRESOS SET STATUS='C', CANTIDAD=0, IMPORTE=0 WHERE ID=" & IDpago, Cnn)
         cn.EjecutaSQL("UPDATE CABEZAS SET PAGO=PAGO - " & Importe & " WHERE ID=" & ID, Cnn)
         cn.EjecutaSQL("UPDATE CLIENTES SET SALDO=SALDO + " & Importe & " WHERE CLAVE='" & Replace(txtCliente.Texto, "'", "''") & "'", Cnn)
