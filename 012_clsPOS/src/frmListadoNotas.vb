@@ -192,9 +192,9 @@ Public Class frmListadoNotas
             fin = ini + VistaDefault - 1
         End If
 
-        ' fin is clamped only when it is past Count; with 250 rows the last page of 100 gives fin
+        ' fin is clamped when it reaches Count; with 250 rows the last page of 100 gives fin
         ' 299, which becomes 249.
-        If fin > dt.Rows.Count Then
+        If fin >= dt.Rows.Count Then
             fin = dt.Rows.Count - 1
         End If
     End Sub
@@ -343,10 +343,16 @@ Public Class frmListadoNotas
             Comando.Parameters("@FOLIOFIN").Value = txtFolioFin.Texto
         End If
 
-        sdtClientes = New SqlDataAdapter(Comando)
-        dtsCliente = New DataSet
-        sdtClientes.Fill(dt)
-        cnn.Close()
+        Try
+            sdtClientes = New SqlDataAdapter(Comando)
+            dtsCliente = New DataSet
+            sdtClientes.Fill(dt)
+        Catch
+            Cursor = Cursors.Default
+            Throw
+        Finally
+            cnn.Close()
+        End Try
 
         RefrescaGrid()
 
