@@ -325,8 +325,8 @@ Public Class frmCatalogoProveedores
             ini = (Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault
             fin = ini + VistaDefault - 1
         End If
-        ' fin is only clamped when it is strictly greater than the row count.
-        If fin > dt.Rows.Count Then
+        ' fin is clamped when it reaches the row count.
+        If fin >= dt.Rows.Count Then
             fin = dt.Rows.Count - 1
         End If
     End Sub
