@@ -30,7 +30,7 @@ Public Class frmAyudaProveedores
             fin = ini + VistaDefault - 1
         End If
         ' Keeps fin within the rows that were loaded.
-        If fin > dt.Rows.Count Then
+        If fin >= dt.Rows.Count Then
             fin = dt.Rows.Count - 1
         End If
     End Sub
