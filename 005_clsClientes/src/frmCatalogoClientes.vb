@@ -472,7 +472,7 @@ Public Class frmCatalogoClientes
   ''' <summary>
   ''' Maps the page number in cbxPaginas to ini and fin. With 100 per page, page 1 gives 0 to 99,
   ''' page 2 gives 100 to 199 and page 3 gives 200 to 299. fin is capped to the last row index once
-  ''' it exceeds the row count.
+  ''' it reaches the row count.
   ''' </summary>
   Private Sub cambiar_pagina()
     ini = 0 : fin = 0
@@ -482,7 +482,7 @@ Public Class frmCatalogoClientes
       ini = ((Convert.ToInt32(cbxPaginas.Text) - 1) * (VistaDefault))
       fin = ini + VistaDefault - 1
     End If
-    If fin > dt.Rows.Count Then
+    If fin >= dt.Rows.Count Then
       fin = dt.Rows.Count - 1
     End If
   End Sub
