@@ -24,8 +24,8 @@ Public Class frmAyudaClientes
             ini = (Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault
             fin = ini + VistaDefault - 1
         End If
-        ' The bound is cut back to the last row index only when fin is greater than the row count.
-        If (fin > dt.Rows.Count) Then
+        ' The bound is cut back to the last row index when fin reaches the row count.
+        If (fin >= dt.Rows.Count) Then
             fin = (dt.Rows.Count - 1)
         End If
     End Sub
