@@ -296,7 +296,7 @@ Public Class frmReporteTA
         End If
 
         ' fin is clamped to the last row index when the last page is short.
-        If fin > dt.Rows.Count Then
+        If fin >= dt.Rows.Count Then
             fin = dt.Rows.Count - 1
         End If
     End Sub
