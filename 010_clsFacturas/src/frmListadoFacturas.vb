@@ -430,9 +430,9 @@ Public Class frmListadoFacturas
             fin = ini + VistaDefault - 1
         End If
 
-        ' When fin exceeds the row count, it becomes the last row index. For 250 rows, page 3 ends
+        ' When fin reaches the row count, it becomes the last row index. For 250 rows, page 3 ends
         ' at 249.
-        If fin > dtTemp.Rows.Count Then
+        If fin >= dtTemp.Rows.Count Then
             fin = dtTemp.Rows.Count - 1
         End If
     End Sub
