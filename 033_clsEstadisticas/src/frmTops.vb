@@ -47,7 +47,7 @@ Public Class frmTops
                 & "' value='" & gridDatos.Item(gridDatos.Columns("VENTAS").Index, i).Value & "'/>"
             End If
         Next
-        s = s + "</chart>'"
+        s = s + "</chart>"
         ' Data.xml is overwritten on every call and closed before the movie is loaded.
         w = New StreamWriter(Ruta)
         w.WriteLine(s)
