@@ -655,6 +655,30 @@ Public Class VentasTests
         Assert.Equal(50.0, CDbl(Base.Escalar("SELECT CARGO FROM CXC WHERE CONCEPTO='FACT' AND REFERENCIA='A-1'")), 2)
     End Sub
 
+    ' 010.18: loading the folder twice lists the order once, so it is invoiced once, and the invoice stays open (not
+    ' settled) as its receivable charge is.
+    <Fact>
+    Public Sub Visor_CargarDosVeces_UnaFacturaSinSaldar()
+        Dim Carpeta As String = IO.Path.Combine(IO.Path.GetTempPath(), "edi" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        IO.Directory.CreateDirectory(Carpeta)
+        IO.File.WriteAllText(IO.Path.Combine(Carpeta, "pedido1.edi"), "UNH+1+ORDERS:D:96A:UN'BGM+220+PED-78+9'DTM+4:20261210:102'DTM+2:20261212:102'" &
+            "DTM+61:20261230:102'NAD+BY+OC01++COMPRADORA DEL BAJIO'NAD+SU+PRV9++MI EMPRESA'NAD+ST+C100++TIENDA CENTRO+AV JUAREZ 10:LEON++GTO+37000'" &
+            "LIN+1++TOR-01:SRV'PIA+1+ART-5:IN'IMD+F++:::TORNILLO 1/4'PRI+AAA:12.5'MOA+66:50'CNT+1:4'UNT+25+CTL-9'")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "RUTAEDI", Carpeta)
+        Try
+            Dim v As New Global.clsFacturas.frmVisor
+            v.Show()
+            Control(Of Button)(v, "btnCargar").PerformClick()
+            Control(Of Button)(v, "btnCargar").PerformClick()
+            BaseDePrueba.CerrandoMensajes(Sub() Control(Of Button)(v, "btnAceptar").PerformClick())
+        Finally
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "RUTAEDI", "")
+            IO.Directory.Delete(Carpeta, True)
+        End Try
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM FACTURAS_CAB WHERE DOCUMENTO='FACT'")))
+        Assert.False(CBool(Base.Escalar("SELECT SALDADO FROM FACTURAS_CAB WHERE DOCUMENTO='FACT'")))
+    End Sub
+
     ' 010.15: customers given a billing group on the branch card list it, and their delivery notes of the period
     ' become one invoice to the customer named after the group.
     <Fact>
