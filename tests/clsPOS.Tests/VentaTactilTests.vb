@@ -124,4 +124,29 @@ Public Class VentaTactilTests
         Assert.Equal("CALLE 5 NUM 10", CStr(Base.Escalar("SELECT DIRECCION FROM CABEZAS WHERE TOTAL=110")))
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM INGRESOS_EGRESOS WHERE IDVENTA=(SELECT ID FROM CABEZAS) AND CONCEPTO='EFECT' AND IMPORTE=110")))
     End Sub
+
+    ' Sysalor2's Pedidos (frmPedidos) opens an order's note (frmInfoNota): a payment lowers the customer's balance, and
+    ' cancelling that payment twice (double-click on it) gives it back only once.
+    <Fact>
+    Public Sub Sysalor2_AbonoDelPedidoYSuCancelacionMuevenElSaldoUnaVez()
+        Base.Escalar("INSERT INTO CLIENTES (CLAVE, NOMBRE, SALDO) VALUES ('C1', 'ANA RUIZ', 100)")
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO) VALUES ('TACO01', 'TACO PASTOR', 'PZA', 20, 'A', 'P')")
+        Base.Escalar("INSERT INTO CABEZAS (FOLIO, TIPO, FECHA, USUARIO, STATUS, TOTAL, PAGO, CLIENTE, OBSERVACIONES, FORMA_PAGO) VALUES (1, 'T', '20260301', 'ADMIN', 'A', 100, 0, 'C1', '', 'PED')")
+        Base.Escalar("INSERT INTO PARTIDAS (IDVENTA, CODIGO, CANTIDAD, PRECIO_LISTA, TOTAL) VALUES (1, 'TACO01', 5, 20, 100)")
+        Dim POS As New Global.clsPOS.clsPOS()
+        Dim Nota As New Global.clsPOS.frmInfoNota With {.ID = 1}
+        Nota.Show()
+        Control(Of ClassLibrary1.UserControl1)(Nota, "txtAbono").Valor = 40
+        CortesTests.Contestando(Sub() Control(Of Button)(Nota, "btnAceptar").PerformClick())
+        Assert.Equal(60.0, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='C1'")), 2)
+        Nota = New Global.clsPOS.frmInfoNota With {.ID = 1}
+        Nota.Show()
+        Dim Abonos As DataGridView = Control(Of DataGridView)(Nota, "gridAbonos")
+        Abonos.CurrentCell = Abonos(0, 0)
+        For Vez As Integer = 1 To 2
+            CortesTests.Contestando(Sub() Nota.GetType().GetMethod("gridAbonos_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Nota, {Abonos, New DataGridViewCellEventArgs(0, 0)}))
+        Next
+        Assert.Equal(100.0, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='C1'")), 2)
+        Assert.Equal(0.0, CDbl(Base.Escalar("SELECT PAGO FROM CABEZAS")), 2)
+    End Sub
 End Class
