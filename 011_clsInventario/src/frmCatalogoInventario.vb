@@ -138,9 +138,11 @@ Public Class frmCatalogoInventario
             Dim ConexionODBC As New SqlConnection
             objConexion.Conexion(ConexionODBC)
 
-            objConexion.EjecutaSQL("UPDATE INVENTARIO SET CODIGO='" & Replace(Cod0, "'", "''") & "' WHERE CODIGO='" & Replace(Codigo, "'", "''") & "'", ConexionODBC)
-
-            ConexionODBC.Close()
+            Try
+                objConexion.EjecutaSQL("UPDATE INVENTARIO SET CODIGO='" & Replace(Cod0, "'", "''") & "' WHERE CODIGO='" & Replace(Codigo, "'", "''") & "'", ConexionODBC)
+            Finally
+                ConexionODBC.Close()
+            End Try
             Grid.Item("CODIGO", Contador).Value = Cod0
 
         Catch ex As Exception
@@ -170,6 +172,7 @@ Public Class frmCatalogoInventario
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -219,7 +222,7 @@ Public Class frmCatalogoInventario
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -527,7 +530,7 @@ Public Class frmCatalogoInventario
             ini = (Convert.ToInt32(cbxPaginas.Text) - 1) * VistaDefault
             fin = ini + VistaDefault - 1
         End If
-        If fin > dt.Rows.Count Then
+        If fin >= dt.Rows.Count Then
             fin = dt.Rows.Count - 1
         End If
 
@@ -751,8 +754,14 @@ Public Class frmCatalogoInventario
 
 
         Dim da As New SqlDataAdapter(Cmd)
-        da.Fill(dt)
-        ConexionODBC.Close()
+        Try
+            da.Fill(dt)
+        Catch
+            Me.Cursor = Cursors.Default
+            Throw
+        Finally
+            ConexionODBC.Close()
+        End Try
 
         RefrescaGrid()
     End Sub
