@@ -6,6 +6,7 @@ Partial Public Class frmConsultasGartevik
     Inherits System.Windows.Forms.Form
 
 #Region "Variables"
+    Private DoctoEncontrado As Boolean
 #End Region
 
 #Region "Devolucion"
@@ -23,6 +24,7 @@ Partial Public Class frmConsultasGartevik
         ' Single quotes are doubled so the key stays one SQL string literal.
         oData = Bd.LeerSQL("Select * from Def_Doctos where CLAVE='" + Replace(Documento, "'", "''") + "'", cnx)
         cnx.Close()
+        DoctoEncontrado = oData.Rows.Count > 0
         If oData.Rows.Count = 0 Then
             MsgBox("No se encontro la configuración del documento " & Documento, MsgBoxStyle.Information)
             btnAceptar.Enabled = False
@@ -89,6 +91,7 @@ Partial Public Class frmConsultasGartevik
     Private Sub Devolucion()
         Dim Usuario As String = "DEVPOS"
         CargaDocto(Usuario)
+        If Not DoctoEncontrado Then Exit Sub
         Dim myTrans As SqlTransaction
         Dim Elaboro As String
         If DevolucionAUsuario Then
@@ -103,7 +106,8 @@ Partial Public Class frmConsultasGartevik
         Dim Bd As clsConexiones.clsConexiones = New clsConexiones.clsConexiones
         Dim cnx As SqlConnection = New SqlConnection
         If Not Bd.Conexion(cnx) Then
-
+            Me.Cursor = Cursors.Default
+            modPOS.Mensaje.Mensaje("No se pudo conectar a la base de datos.", "", True, False, True)
         Else
             ' Everything from here to Commit runs in this one transaction: the stock entry, the
             ' DEVOLUCIONES updates and the DEVPOS document are saved together or all rolled back.
@@ -277,12 +281,14 @@ Partial Public Class frmConsultasGartevik
                     ' push, so the return can be retried.
                     myTrans.Rollback()
                     cnx.Close()
+                    Me.Cursor = Cursors.Default
                     modPOS.Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & ex.Message, "", True, False, True)
                     Exit Sub
                 Catch ex2 As Exception
                     Console.WriteLine("Rollback Exception Type: {0}", ex2.GetType())
                     Console.WriteLine("  Message: {0}", ex2.Message)
                     cnx.Close()
+                    Me.Cursor = Cursors.Default
                     modPOS.Mensaje.Mensaje("Error al registrar el documento." & vbNewLine & ex.Message, "", True, False, True)
                     Exit Sub
                 End Try
