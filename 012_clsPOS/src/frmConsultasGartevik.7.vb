@@ -45,11 +45,15 @@ Partial Public Class frmConsultasGartevik
         Dim objConex As New clsConexiones.clsConexiones
         Dim ConexCxP As New SqlClient.SqlConnection
 
-        If objConex.Conexion(ConexCxP) = False Then Exit Sub
+        If objConex.Conexion(ConexCxP) = False Then
+            Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         ' Header, lines and the ticket's STATUS change all run on ConexCxP under Tran, so none of
         ' them is kept unless Tran.Commit is reached.
         Tran = ConexCxP.BeginTransaction("COMPRA")
+        Try
         TRANSP = ""
         Dim Inv As New clsMinv.clsMinv
 
@@ -176,7 +180,7 @@ Partial Public Class frmConsultasGartevik
             RenglonDocto("IVA") = Me.GridDetalle(GridDetalle.Columns("IVA").Index, renglon).Value
             RenglonDocto("IEPS") = Me.GridDetalle(GridDetalle.Columns("IEPS").Index, renglon).Value
             RenglonDocto("DESCUENTO") = Me.GridDetalle(GridDetalle.Columns("DESCUENTO").Index, renglon).Value
-            RenglonDocto("PRECIO_CON_DESC") = PrecioMENOSIVA(Me.GridDetalle(GridDetalle.Columns("PRECIO").Index, renglon).Value, RenglonDocto("IEPS_PORC"), RenglonDocto("IVA_PORC"))
+            RenglonDocto("PRECIO_CON_DESC") = PrecioMENOSIVA(Me.GridDetalle(GridDetalle.Columns("PRECIO").Index, renglon).Value, RenglonDocto("IEPS_PORC"), RenglonDocto("IVA_PORC")) * (1 - RenglonDocto("DESCUENTO_PORC") / 100)
 
             RenglonDocto("SUBTOTAL_ANTES_DESC") = Me.GridDetalle(GridDetalle.Columns("SUBTOTAL").Index, renglon).Value
             RenglonDocto("SUBTOTAL_DESP_DESC") = Me.GridDetalle(GridDetalle.Columns("SUBTOTAL").Index, renglon).Value
@@ -220,24 +224,13 @@ Partial Public Class frmConsultasGartevik
 
         Observaciones = Serie_OC & "-" & FolioOc
 
-        ' This OBSERVACIONES write uses its own connection and not Tran. It is not part of the
-        ' transaction and does not wait for the commit.
+        ' This OBSERVACIONES write runs inside Tran, so it is rolled back with the invoice.
         If TIPOCAJA = "COBROS" Then
-            Dim DevConex As New clsConexiones.clsConexiones
-            Dim DevCon As New SqlClient.SqlConnection
-
-            DevConex.Conexion(DevCon)
             ' Quotes in NotaActual are doubled so they stay inside the SQL literal. The ticket is
             ' found by TIPO plus the folio read from txtFolio.
-            objConex.EjecutaSQL("Update CABEZAS_PAGOS set OBSERVACIONES='" & Serie_OC & "-" & FolioOc & "' where TIPO='" & Replace(NotaActual, "'", "''") & "' and folio=" & foliocab, DevCon)
-            DevCon.Close()
+            objConex.EjecutaSQLAtomico("Update CABEZAS_PAGOS set OBSERVACIONES='" & Serie_OC & "-" & FolioOc & "' where TIPO='" & Replace(NotaActual, "'", "''") & "' and folio=" & foliocab, ConexCxP, Tran)
         Else
-            Dim DevConex As New clsConexiones.clsConexiones
-            Dim DevCon As New SqlClient.SqlConnection
-
-            DevConex.Conexion(DevCon)
-            objConex.EjecutaSQL("Update CABEZAS set OBSERVACIONES='" & Serie_OC & "-" & FolioOc & "' where TIPO='" & Replace(NotaActual, "'", "''") & "' and folio=" & foliocab, DevCon)
-            DevCon.Close()
+            objConex.EjecutaSQLAtomico("Update CABEZAS set OBSERVACIONES='" & Serie_OC & "-" & FolioOc & "' where TIPO='" & Replace(NotaActual, "'", "''") & "' and folio=" & foliocab, ConexCxP, Tran)
         End If
 
         '*** ACTUALIZAMOS EL FOLIO COMO FACTURA PARA QUE YA NO SE PUEDA VOLVER A MODIFICAR ***
@@ -253,6 +246,12 @@ Partial Public Class frmConsultasGartevik
             objConex.EjecutaSQLAtomico("UPDATE CABEZAS SET STATUS='F' WHERE ID=" & Me.IDNota, ConexCxP, Tran)
         End If
         Tran.Commit()
+        Catch
+            Cursor = Cursors.Default
+            Tran.Rollback()
+            ConexCxP.Close()
+            Throw
+        End Try
         btnCFDI.Enabled = True
 
         ' This updates the list row at PosicionC to match the database, so the list needs no
@@ -291,11 +290,12 @@ Partial Public Class frmConsultasGartevik
         DTPARTIDAS.Columns.Add("PRECIOCONDESC")
 
         Dim drPartidas As DataRow
-        For renglon = 0 To Me.GridDetalle.Rows.Count - 1
-            ' This loop rebuilds the lines for stamping. It stops at the first null or empty
-            ' CANTIDAD, and description is not checked here.
+        For renglon As Integer = 0 To Me.GridDetalle.Rows.Count - 1
+            ' This loop rebuilds the lines for stamping. It stops at the first null, empty or zero
+            ' CANTIDAD, or empty description, as the line loop above does.
             If Me.GridDetalle(Me.GridDetalle.Columns("CANTIDAD").Index, renglon).Value Is System.DBNull.Value Then Exit For
             If Len(Me.GridDetalle(Me.GridDetalle.Columns("CANTIDAD").Index, renglon).Value) = 0 Then Exit For
+            If Val(Me.GridDetalle(Me.GridDetalle.Columns("CANTIDAD").Index, renglon).Value) = 0 Or Me.GridDetalle(Me.GridDetalle.Columns("DESCRIPCION").Index, renglon).Value & "" = "" Then Exit For
             drPartidas = DTPARTIDAS.NewRow
 
             drPartidas("CODIGO") = Me.GridDetalle(Me.GridDetalle.Columns("CODIGO").Index, renglon).Value
@@ -344,6 +344,7 @@ Partial Public Class frmConsultasGartevik
             descuento = Me.txtDescuento.Valor
             IVA2 = Me.txtIVA.Valor
             IEPS2 = Me.txtIEPS.Valor
+            Subtotal = Me.txtSubtotal.Valor
             total2 = Subtotal - descuento + IVA2 + IEPS2
 
             .Subtotal = Subtotal.ToString
