@@ -171,4 +171,27 @@ Public Class BotonesPOSTests
         Assert.Equal(10.0, CDbl(Grid("%DESCTO", 0).Value))
         Assert.Equal(104.4, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor, 2)
     End Sub
+
+    ' A return on a fully paid credit ticket (Gartevik's return, clsDevolucionesGartevik) is paid back in cash only:
+    ' the customer's balance and the ticket's payment are left as they were (they were lowered and raised as well).
+    <Fact>
+    Public Sub DevolucionDeCreditoPagado_SoloDevuelveEfectivo()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CAJA", "1")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TIPOCAJA", "VENTASCOBRO")
+        Dim POS As New Global.clsPOS.clsPOS ' its New reads the till and its kind from Conf.ini
+        Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, CREDITO, SALDO) VALUES ('C002', 'TIENDA ROSY', 1, 0)")
+        Ejecuta("INSERT INTO CABEZAS (TIPO, FECHA, FOLIO, CLIENTE, STATUS, FORMA_PAGO, TOTAL, PAGO, CORTEZ, VENDEDOR) VALUES ('POS', '20240105', 7, 'C002', 'A', 'CRED', 116, 116, 0, 'ADMIN')")
+        Dim ID As Long = CLng(Base.Escalar("SELECT ID FROM CABEZAS"))
+        Ejecuta("INSERT INTO PARTIDAS (IDVENTA, CODIGO, CANTIDAD, DEVOLUCIONES) VALUES (" & ID & ", 'CAFE01', 1, 0)")
+        Dim Lineas As New DataTable
+        For Each Columna As String In {"ID", "CODIGO", "CANTIDAD", "COSTO", "PRECIO", "IVA_PORC"}
+            Lineas.Columns.Add(Columna, GetType(Object))
+        Next
+        Lineas.Rows.Add(Base.Escalar("SELECT ID FROM PARTIDAS"), "CAFE01", 1.0, 60.0, 100.0, 16.0)
+
+        BaseDePrueba.CerrandoMensajes(Sub() Call New Global.clsPOS.clsDevolucionesGartevik().Devolucion(ID, 7, "", "C002", 116, Lineas))
+
+        Assert.Equal(0.0, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='C002'")), 2)
+        Assert.Equal(116.0, CDbl(Base.Escalar("SELECT PAGO FROM CABEZAS WHERE ID=" & ID)), 2)
+    End Sub
 End Class
