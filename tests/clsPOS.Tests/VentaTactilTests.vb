@@ -149,4 +149,45 @@ Public Class VentaTactilTests
         Assert.Equal(100.0, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='C1'")), 2)
         Assert.Equal(0.0, CDbl(Base.Escalar("SELECT PAGO FROM CABEZAS")), 2)
     End Sub
+
+    ' On a payments till (TIPOCAJA COBROS) a paused note goes to CABEZAS_PAGOS: Play lists it (the list read CABEZAS),
+    ' and the sale that resumes it deletes it there, not the sale of CABEZAS that has the same ID.
+    <Fact>
+    Public Sub Touch2018_EnCajaDeCobrosLaNotaPausadaSeRetoma()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TOUCH2018", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TIPOCAJA", "COBROS")
+        Try
+            Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN) VALUES ('FRUTAS', 1, 'frutas')")
+            Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO) VALUES ('PLATKG', 'PLATANO KG', 'KG', 25, 'A', 'P')")
+            Base.Escalar("INSERT INTO CABEZAS (TIPO, FOLIO, STATUS, TOTAL) VALUES ('POS', 1, 'A', 99)")
+            Call New Global.clsPOS.clsPOS().PosTouch()
+            Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmPosTouch2)().Single()
+            f.Mete("PLATKG", "PLATANO KG", 3, 25)
+            Using Reloj As New Timer With {.Interval = 200}
+                AddHandler Reloj.Tick, Sub()
+                                           For Each P In Application.OpenForms.OfType(Of Global.clsPOS.frmTecladoComanda)().ToList()
+                                               P.Texto = "MESA 4" : P.Ok = True : P.Close()
+                                           Next
+                                           For Each P In Application.OpenForms.OfType(Of Global.clsPOS.frmAbiertasTouch)().ToList()
+                                               Dim Lista = Control(Of DataGridView)(P, "grid")
+                                               If Lista.Rows.Count > 0 Then Control(Of Button)(P, "btnAceptar").PerformClick() Else If Lista.DataSource IsNot Nothing Then P.Close()
+                                           Next
+                                           For Each P In Application.OpenForms.OfType(Of Global.clsPOS.frmPagoTouch2)().ToList()
+                                               P.Controls.OfType(Of TextBox)().First().Text = "100"
+                                               DirectCast(P.AcceptButton, Button).PerformClick()
+                                           Next
+                                       End Sub
+                Reloj.Start()
+                Control(Of Button)(f, "btnPausa").PerformClick()
+                Control(Of Button)(f, "btnPlay").PerformClick()
+                Control(Of Button)(f, "btnCobrar").PerformClick()
+            End Using
+            Assert.Equal(0, CInt(Base.Escalar("SELECT COUNT(*) FROM CABEZAS_PAGOS")))
+            Assert.Equal(99.0, CDbl(Base.Escalar("SELECT TOTAL FROM CABEZAS WHERE ID=1")), 2)
+            Assert.Equal(75.0, CDbl(Base.Escalar("SELECT TOTAL FROM CABEZAS WHERE ID>1")), 2)
+        Finally
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TIPOCAJA", "VENTASCOBRO")
+            Dim POS As New Global.clsPOS.clsPOS ' its New reads the till kind back from Conf.ini
+        End Try
+    End Sub
 End Class
