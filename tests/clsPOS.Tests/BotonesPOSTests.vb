@@ -194,4 +194,27 @@ Public Class BotonesPOSTests
         Assert.Equal(0.0, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='C002'")), 2)
         Assert.Equal(116.0, CDbl(Base.Escalar("SELECT PAGO FROM CABEZAS WHERE ID=" & ID)), 2)
     End Sub
+
+    ' A return on a credit ticket still owing cents (clsDevoluciones) goes to the customer's credit, not out of the
+    ' till: the balance was floored to whole units, so 0.50 owing counted as paid and the 116 was paid back in cash.
+    <Fact>
+    Public Sub DevolucionDeCreditoQueDebeCentavos_VaAlSaldo()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CAJA", "1")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TIPOCAJA", "VENTASCOBRO")
+        Dim POS As New Global.clsPOS.clsPOS ' its New reads the till and its kind from Conf.ini
+        Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, CREDITO, SALDO) VALUES ('C003', 'ABARROTES LUPE', 1, 0.5)")
+        Ejecuta("INSERT INTO CABEZAS (TIPO, FECHA, FOLIO, CLIENTE, STATUS, FORMA_PAGO, TOTAL, PAGO, CORTEZ, VENDEDOR) VALUES ('POS', '20240105', 8, 'C003', 'A', 'CRED', 116, 115.5, 0, 'ADMIN')")
+        Dim ID As Long = CLng(Base.Escalar("SELECT ID FROM CABEZAS"))
+        Ejecuta("INSERT INTO PARTIDAS (IDVENTA, CODIGO, CANTIDAD, DEVOLUCIONES) VALUES (" & ID & ", 'CAFE01', 1, 0)")
+        Dim Lineas As New DataTable
+        For Each Columna As String In {"ID", "CODIGO", "CANTIDAD", "COSTO", "PRECIO", "IVA_PORC"}
+            Lineas.Columns.Add(Columna, GetType(Object))
+        Next
+        Lineas.Rows.Add(Base.Escalar("SELECT ID FROM PARTIDAS"), "CAFE01", 1.0, 60.0, 100.0, 16.0)
+
+        BaseDePrueba.CerrandoMensajes(Sub() Call New Global.clsPOS.clsDevoluciones().Devolucion(ID, "C003", 116, Lineas))
+
+        Assert.Equal("CREDITO", CStr(Base.Escalar("SELECT CONCEPTO FROM INGRESOS_EGRESOS WHERE IDVENTA=" & ID)))
+        Assert.Equal(-115.5, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='C003'")), 2)
+    End Sub
 End Class
