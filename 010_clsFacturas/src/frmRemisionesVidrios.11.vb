@@ -342,6 +342,7 @@ Partial Public Class frmRemisionesVidrios
                     Exit Sub
                 End If
 
+                Try
                 Dim tabla As New DataTable
                 ' Grid.Tag keeps the source type ("C" or "P") alongside strTipo.
                 Grid.Tag = Modal.TD
@@ -365,6 +366,7 @@ Partial Public Class frmRemisionesVidrios
 
                     ' Only the quote path replaces the customer name, taking it from the first
                     ' returned row.
+                    If tabla.Rows.Count = 0 Then Exit Sub
                     txtNombreCliente.Texto = tabla(0)("TXTLIBRE1")
 
                 ElseIf Modal.TD = "P" Then
@@ -387,7 +389,9 @@ Partial Public Class frmRemisionesVidrios
                 LLenaGrid(tabla, Modal.TD)
 
                 Modal = Nothing
-                cnn.Close()
+                Finally
+                    cnn.Close()
+                End Try
             End If
         End If
     End Sub
