@@ -158,7 +158,7 @@ Partial Public Class frmPOS
                                                 ' The discount row is created here and Diferencia is
                                                 ' zeroed, so the creation after the row loop adds
                                                 ' nothing a second time. Continue For also skips the
-                                                ' PrecioPromedio overwrite below.
+                                                ' PrecioPromedio line below.
                                                 If x1 < UBound(PromoPart) Then
                                                     RestaTodasPromociones(cod, PromoPart(x1).Cantidad * Acum, CDbl(Grid(Grid.Columns("PRECIO").Index, cont).Value))
                                                     If Diferencia > 0 Then
@@ -184,7 +184,7 @@ Partial Public Class frmPOS
                                                 End If
 
                                             End If
-                                            PromoPart(x1).PrecioPromedio = PromoPart(x1).PrecioOferta / PromoPart(x1).Acumulados
+                                            PromoPart(x1).PrecioPromedio = Promedio
                                         End If
 
                                         ''AQUI SE CALCULAN LAS DIFERENCIAS EN LOS CASOS EN QUE LA CANTIDAD SE PASÓ
