@@ -188,9 +188,9 @@ Partial Public Class frmPOS2024
                                                             Continue Do
                                                         End If
                                                     End If
-                                                    ' This replaces the PrecioPromedio set above for
-                                                    ' every matching row that reaches this point.
-                                                    PromoPart(i).PrecioPromedio = PromoPart(i).PrecioOferta / PromoPart(i).Acumulados
+                                                    ' Keeps the discounted average set above for all
+                                                    ' accumulated pieces.
+                                                    PromoPart(i).PrecioPromedio = PrecioPromedio
                                                 End If
                                             ElseIf PromoPart(i).SeAplica = "MAYOR" Then
                                                 If (Cliente = PromoPart(i).Codigos(x)) Then
