@@ -223,7 +223,7 @@ Calcula:
                     End If
                     'Articulos de la KITT
                     For X As Long = 1 To UBound(PromoKitt)
-                        If PromoKitt(X).HayPromocion Then
+                        If X = I AndAlso PromoKitt(X).HayPromocion Then
                             For J As Integer = 1 To UBound(PromoKitt(X).Contenido)
                                 If CodigoPromo = PromoKitt(X).Contenido(J).Codigo Then
                                     ' The tax rates keep their decimals.
