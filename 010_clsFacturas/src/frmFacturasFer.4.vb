@@ -156,7 +156,7 @@ Partial Public Class frmFacturasFer
                         Codigo = Grid.Item(Grid.Columns("CODIGO").Index, z).Value
                      End If
                      For x = 1 To UBound(PromoKitt)
-                        If PromoKitt(x).HayPromocion Then
+                        If x = i AndAlso PromoKitt(x).HayPromocion Then
                            For y = 1 To UBound(PromoKitt(x).Contenido)
                               If Codigo = PromoKitt(x).Contenido(y).Codigo Then
                                  ' The rates are stored in Integer variables, so a fractional
