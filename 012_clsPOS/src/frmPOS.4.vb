@@ -50,6 +50,8 @@ Partial Public Class frmPOS
                     PromoKitt(j).Contenido(i).Encontrado = False
                 Next
             Next
+            ' Kit rows from an earlier pass are removed before they are built again.
+            LimpiaRenglones("K")
 
             'Separamos articulos de promociones
             For j = 0 To Grid.Rows.Count - 1
@@ -200,7 +202,7 @@ AplicaKitt:
                             Codigo = Grid.Item(Grid.Columns("CODIGO").Index, j).Value
                         End If
                         For p = 1 To UBound(PromoKitt)
-                            If PromoKitt(p).HayPromocion Then
+                            If p = i AndAlso PromoKitt(p).HayPromocion Then
                                 For k = 1 To UBound(PromoKitt(p).Contenido)
                                     If Codigo = PromoKitt(p).Contenido(k).Codigo Then
                                         ' These are Integer, so fractional tax rates from the grid
@@ -229,7 +231,7 @@ SigKIt:
                 Continue For
             Next
 
-            ' The K marks are cleared only when no kit produced any discount in this pass.
+            ' With no kit discount in this pass, the K rows are cleared once more.
             If TotalDescuento = 0 Then
                 LimpiaRenglones("K")
             End If
