@@ -228,7 +228,7 @@ Partial Public Class frmRemisionesVidrios
                                         SubtotalRenglon = (Grid.Item(Grid.Columns("CUANTOS").Index, D).Value * Grid.Item(Grid.Columns("PRECIO").Index, D).Value) - (Grid.Item(Grid.Columns("CUANTOS").Index, D).Value * Grid.Item(Grid.Columns("PP").Index, D).Value)
 
                                         ' A discount row is added for every grid row whose code
-                                        ' belongs to a promoted kit. This path does not merge rows
+                                        ' belongs to the current kit. This path does not merge rows
                                         ' by concept.
                                         CreaDescuentoKitt(PromoKitt(X).Clave, IEPS, IVA, SubtotalRenglon)
 
