@@ -148,6 +148,7 @@ Partial Public Class frmRemisionesVidrios
             Exit Sub
         End If
         Conex.Conexion(Conn)
+        Try
         SQL = ""
         SQL = SQL & "SELECT POLITICAS.CLAVE, POLITICAS.STATUS, POLITICAS.VIGENCIA, POLITICAS.FECHAI, POLITICAS.FECHAF, POLITICAS.SEAPLICA, " &
                     "POLITICAS.CUANTO, POLITICAS.CANTIDAD,  POLITICAS.TIPOOFERTA, POLITICAS.PORC_DESCTO, POLITICAS.PRECIO_OFERTA, " &
@@ -191,7 +192,9 @@ Partial Public Class frmRemisionesVidrios
                 Next
             Next
         End If
-        Conn.Close()
+        Finally
+            Conn.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' Fills PromoPart (offer price), PromoPrecio (price list) and PromoDescto (percent discount)
@@ -221,6 +224,7 @@ Partial Public Class frmRemisionesVidrios
         End If
 
         Conex.Conexion(Conn)
+        Try
         I = 0
         ' The INNER JOIN drops policies with no POL_DOCTOS link. A policy with several links
         ' returns one row per link, so it becomes one entry per link. Rows come largest CANTIDAD
@@ -374,6 +378,8 @@ Partial Public Class frmRemisionesVidrios
                 Next
             Next
         End If
-        Conn.Close()
+        Finally
+            Conn.Close()
+        End Try
     End Sub
 End Class
