@@ -17,6 +17,7 @@ Partial Public Class frmRemisionesVidrios
         
         Dim Tabla As New DataTable
         Call cx.Conexion(cn)
+        Try
 
         Dim Reng As DataRow
         Dim TD As New DataTable, toP As DataTable
@@ -103,7 +104,9 @@ Partial Public Class frmRemisionesVidrios
                 End If
             Next
         End If
-        cn.Close()
+        Finally
+            cn.Close()
+        End Try
 
     End Sub
 
