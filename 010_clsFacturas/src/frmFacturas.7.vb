@@ -26,6 +26,7 @@ Partial Public Class frmFacturas
         End If
 
         Call Leer.Conexion(Conexion)
+        Try
         Dts = New DataTable
         DtsTKitt = New DataTable
         AuxKitt = 0
@@ -94,7 +95,9 @@ Partial Public Class frmFacturas
 Continuar_Con_Siguiente:
             Next
         End If
-        Conexion.Close()
+        Finally
+            Conexion.Close()
+        End Try
     End Sub
 
     Private Sub cellTextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cellTextBox.KeyPress
