@@ -569,6 +569,7 @@ Saltar:
         End If
 
         Call Leer.Conexion(Conexion)
+        Try
         Dts = New DataTable
         DtsTKitt = New DataTable
         AuxKitt = 0
@@ -637,7 +638,9 @@ Saltar:
 Continuar_Con_Siguiente:
             Next
         End If
-        Conexion.Close()
+        Finally
+            Conexion.Close()
+        End Try
     End Sub
 
     Private Sub cellTextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cellTextBox.KeyPress
