@@ -60,6 +60,7 @@ Partial Public Class frmRemisionesVidrios
             frmFP.Total = txtTotal.Valor
             frmFP.lblDocumento.Text = cboDocumento.Text
             frmFP.ShowDialog()
+            frmFP.Dispose()
             If frmFP.Credito = True Then
                 AfectaCxC = True
                 FormaDatosPagos = "CREDITO"
@@ -77,6 +78,7 @@ Partial Public Class frmRemisionesVidrios
             frmFP.DesctoContado = 0
             frmFP.Total = txtTotal.Valor
             frmFP.ShowDialog()
+            frmFP.Dispose()
             If frmFP.Credito = True Then
             ElseIf frmFP.Contado = True Then
                 AfectaCxC = False
@@ -145,7 +147,7 @@ Limpiar:
                     End If
                     ' From here on Precio is the price without IEPS and IVA. That tax-free value
                     ' is what the stock movement records.
-                    Precio = PrecioMENOSIVA(Precio, Grid.Item(Grid.Columns("%IEPS").Index, i).Value, Grid.Item(Grid.Columns("%IVA").Index, i).Value)
+                    If chkIVA.Visible = False Then Precio = PrecioMENOSIVA(Precio, Grid.Item(Grid.Columns("%IEPS").Index, i).Value, Grid.Item(Grid.Columns("%IVA").Index, i).Value)
                     ' For types V and T, stock leaves in meters rather than pieces, for example
                     ' MTS 1.5 x CANTIDAD 4 = 6. Other types post CANTIDAD as it is.
                     If Grid.Item(Grid.Columns("TIPO").Index, i).Value = "V" Or Grid.Item(Grid.Columns("TIPO").Index, i).Value = "T" Then
