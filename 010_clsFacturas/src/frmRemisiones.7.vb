@@ -103,6 +103,7 @@ Partial Public Class frmRemisiones
             fpr.Total = txtTotal.Valor
             fpr.lblDocumento.Text = cboDocumento.Text
             fpr.ShowDialog()
+            fpr.Dispose()
             If fpr.Credito = True Then
                 AfectaCxC = True
                 Contado = "CREDITO"
@@ -141,6 +142,7 @@ Partial Public Class frmRemisiones
             fpr.DesctoContado = 0
             fpr.Total = txtTotal.Valor
             fpr.ShowDialog()
+            fpr.Dispose()
             If fpr.Credito = True Then
             ElseIf fpr.Contado Then
                 Contado = "CONTADO"
@@ -278,7 +280,7 @@ Partial Public Class frmRemisiones
                     End If
 
                     ' Stock movements are stored at the price without IEPS and IVA.
-                    precio_venta_neto = PrecioMENOSIVA(precio_venta_neto, Grid.Item(Grid.Columns("%IEPS").Index, i).Value, Grid.Item(Grid.Columns("%IVA").Index, i).Value)
+                    If chkIVA.Visible = False Then precio_venta_neto = PrecioMENOSIVA(precio_venta_neto, Grid.Item(Grid.Columns("%IEPS").Index, i).Value, Grid.Item(Grid.Columns("%IVA").Index, i).Value)
 
                     ' AddPartida only queues the line. Stock actually leaves at SalidaAtomica,
                     ' after the document is stored.
