@@ -77,6 +77,7 @@ HayPartidas:
 
                 FP.lblDocumento.Text = cboDocumento.Text
                 FP.ShowDialog()
+                FP.Dispose()
 
                 If FP.Credito = True Then
                     AfectaCxC = True
@@ -98,6 +99,7 @@ HayPartidas:
                 FP.Total = txtTotal.Valor
 
                 FP.ShowDialog()
+                FP.Dispose()
 
                 ' For a customer not on credit the result is always CONTADO. A credit answer here
                 ' leaves AfectaCxC as it was.
