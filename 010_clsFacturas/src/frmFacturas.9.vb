@@ -98,6 +98,7 @@ continuar:
                 frmCon.Total = txtTotal.Valor
                 frmCon.lblDocumento.Text = cboDocumento.Text
                 frmCon.ShowDialog()
+                frmCon.Dispose()
 
                 If frmCon.Credito = True Then
                     AfectaCxC = True
@@ -117,6 +118,7 @@ continuar:
                 frmCon.DesctoContado = 0
                 frmCon.Total = txtTotal.Valor
                 frmCon.ShowDialog()
+                frmCon.Dispose()
 
                 If frmCon.Credito = True Then
                 ElseIf frmCon.Contado = True Then
