@@ -79,6 +79,7 @@ HayPartidas:
             frmF.lblDocumento.Text = cboDocumento.Text
 
             frmF.ShowDialog()
+            frmF.Dispose()
             If frmF.Credito = True Then
                 AfectaCxC = True
                 strForma = "CREDITO"
@@ -129,6 +130,7 @@ HayPartidas:
             frmF.DesctoContado = 0
             frmF.Total = txtTotal.Valor
             frmF.ShowDialog()
+            frmF.Dispose()
             If frmF.Credito = True Then
             Else
                 If frmF.Contado = True Then
