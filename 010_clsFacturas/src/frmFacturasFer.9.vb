@@ -114,6 +114,7 @@ SGTE:
 
                 frmDoctoCta6.lblDocumento.Text = cboDocumento.Text
                 frmDoctoCta6.ShowDialog()
+                frmDoctoCta6.Dispose()
                 If frmDoctoCta6.Credito = True Then
                     AfectaCxC = True
                     TipoVenta = "CREDITO"
@@ -131,6 +132,7 @@ SGTE:
                 frmDoctoCta6.DesctoContado = 0
                 frmDoctoCta6.Total = txtTotal.Valor
                 frmDoctoCta6.ShowDialog()
+                frmDoctoCta6.Dispose()
                 If frmDoctoCta6.Credito = True Then
 
                 ElseIf frmDoctoCta6.Contado = True Then
