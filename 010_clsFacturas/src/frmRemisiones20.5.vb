@@ -86,6 +86,7 @@ Partial Public Class frmRemisiones20
             formaPago.lblDocumento.Text = cboDocumento.Text
 
             formaPago.ShowDialog()
+            formaPago.Dispose()
 
             If formaPago.Credito = True Then
                 'Si contesta que a Credito
@@ -133,6 +134,7 @@ Partial Public Class frmRemisiones20
             formaPago2.DesctoContado = 0
             formaPago2.Total = txtTotal.Valor
             formaPago2.ShowDialog()
+            formaPago2.Dispose()
             If formaPago2.Credito = True Then
                 'Aqui no entra por lo de que AfectaCxC = False
             ElseIf formaPago2.Contado = True Then
