@@ -177,7 +177,7 @@ Partial Public Class frmRemisionesVidrios
     End Sub
     ''' <summary>
     ''' Reprices each captured line from the list whose column name is cboPrecio.Text, then
-    ''' recalculates that line. Any exception ends the loop without a message, and lines already
+    ''' recalculates that line. Any exception ends the loop with a message, and lines already
     ''' processed keep their new price.
     ''' </summary>
     Private Sub CambiaPrecios(Optional ByVal CambiarDescto As Boolean = False)
@@ -212,6 +212,7 @@ Partial Public Class frmRemisionesVidrios
             Next
             CnSAE.Close()
         Catch ex As Exception
+            MsgBox(ex.Message)
         Finally
             If CnSAE IsNot Nothing Then CnSAE.Close()
         End Try
@@ -476,6 +477,7 @@ Partial Public Class frmRemisionesVidrios
         Else
             e.Graphics.DrawString(Texto, Fuente, Brushes.Black, X, Y)
         End If
+        sf.Dispose()
         Fuente.Dispose()
     End Sub
     Private Sub Grid_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles Grid.CellContentClick
