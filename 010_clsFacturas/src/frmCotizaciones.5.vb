@@ -332,7 +332,7 @@ Partial Public Class frmCotizaciones
                 If Grid.Item(Grid.Columns("CANTIDAD").Index, X).Value Is DBNull.Value Then Exit For
                 Codigo = Grid.Item(Grid.Columns("CODIGO").Index, X).Value
                 ' A row without a code stops repricing for every row after it. Any exception is
-                ' swallowed by the Catch below, which leaves the later rows at their old prices.
+                ' shown by the Catch below, and the later rows keep their old prices.
                 If Codigo Is Nothing Then Exit Sub
                 ' The combo texts PRECIO1 to PRECIO8 are used directly as inventory column names,
                 ' so renaming an item breaks the lookup.
@@ -362,7 +362,7 @@ Partial Public Class frmCotizaciones
             cn.Close()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         Finally
             cn.Close()
         End Try
