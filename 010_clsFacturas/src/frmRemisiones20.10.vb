@@ -477,6 +477,7 @@ Partial Public Class frmRemisiones20
             conn.Close()
         Catch ex As Exception
             conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
