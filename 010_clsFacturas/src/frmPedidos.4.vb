@@ -214,6 +214,7 @@ ByVal PIVA As Double, ByVal Observaciones As String)
             e.Graphics.DrawString(Texto, fuente, Brushes.Black, X, Y)
         End If
         fuente.Dispose()
+        format.Dispose()
     End Sub
 #End Region
 
