@@ -52,12 +52,14 @@ Public Class frmMensaje
 
         Dim theRectangle As Rectangle = e.ClipRectangle
 
-        Dim TheBrush As New System.Drawing.Drawing2D.LinearGradientBrush(theRectangle, StartColor, EndColor, System.Drawing.Drawing2D.LinearGradientMode.Horizontal)
-        e.Graphics.FillRectangle(TheBrush, theRectangle)
+        If theRectangle.Width <= 0 OrElse theRectangle.Height <= 0 Then Exit Sub
+        Using TheBrush As New System.Drawing.Drawing2D.LinearGradientBrush(theRectangle, StartColor, EndColor, System.Drawing.Drawing2D.LinearGradientMode.Horizontal)
+            e.Graphics.FillRectangle(TheBrush, theRectangle)
+        End Using
     End Sub
 
     Private Sub Panel1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel1.Paint
-        PintarFondo(e)
+        PintarFondo(New PaintEventArgs(e.Graphics, Panel1.ClientRectangle))
     End Sub
 
     Private Sub btnAux_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
