@@ -84,12 +84,14 @@ Public Class frmCambioUsuario
         Dim InitialColor2 As Color = Color.FromArgb(48, 128, 165)
         Dim FinalColor As Color = Color.Black
         Dim FormRectangle As Rectangle = e.ClipRectangle
-        Dim GradientFill As New Drawing2D.LinearGradientBrush(FormRectangle, InitialColor2, FinalColor, Drawing2D.LinearGradientMode.Horizontal)
-        e.Graphics.FillRectangle(GradientFill, FormRectangle)
+        If FormRectangle.Width <= 0 OrElse FormRectangle.Height <= 0 Then Exit Sub
+        Using GradientFill As New Drawing2D.LinearGradientBrush(FormRectangle, InitialColor2, FinalColor, Drawing2D.LinearGradientMode.Horizontal)
+            e.Graphics.FillRectangle(GradientFill, FormRectangle)
+        End Using
     End Sub
 
     Private Sub Panel1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel1.Paint
-        PintarFondo(e)
+        PintarFondo(New PaintEventArgs(e.Graphics, Panel1.ClientRectangle))
     End Sub
 
 End Class
