@@ -270,4 +270,26 @@ Public Class VentaPOSTests
         Assert.Equal(100.0, CDbl(Base.Escalar("SELECT SUM(I.IMPORTE) FROM INGRESOS_EGRESOS I INNER JOIN CABEZAS C ON C.ID=I.IDVENTA WHERE C.FOLIO=8 AND I.STATUS='A'")), 2)
         Assert.Equal(100.0, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='C001'")), 2)
     End Sub
+
+    ' With the POS open, the return of a fully paid credit ticket is refunded in cash: the customer's balance and
+    ' the ticket's payment stay as they were.
+    <Fact>
+    Public Sub DevolucionDeTicketACreditoPagado_NoTocaSaldoNiPago()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TIPOCAJA", "VENTASCOBRO")
+        NotaConLineas()
+        Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, SALDO) VALUES ('C1', 'CLIENTE UNO', 0)")
+        Ejecuta("INSERT INTO CABEZAS (FOLIO, FECHA, STATUS, CLIENTE, TOTAL, PAGO, FORMA_PAGO, VENDEDOR) VALUES (1, '20240105', 'A', 'C1', 116, 116, 'CRED', '')")
+        Ejecuta("INSERT INTO PARTIDAS (IDVENTA, CODIGO, CANTIDAD, PRECIO_SIVA, IVA_PORC) SELECT ID, 'CAFE01', 1, 100, 16 FROM CABEZAS")
+        Dim Lineas As New DataTable
+        Lineas.Columns.Add("CODIGO")
+        For Each Columna As String In {"CANTIDAD", "COSTO", "PRECIO", "IVA_PORC", "ID"}
+            Lineas.Columns.Add(Columna, GetType(Double))
+        Next
+        Lineas.Rows.Add("CAFE01", 1, 50, 100, 16, CDbl(Base.Escalar("SELECT ID FROM PARTIDAS")))
+        BaseDePrueba.CerrandoMensajes(Sub() Call New Global.clsPOS.clsDevoluciones().Devolucion(CLng(Base.Escalar("SELECT ID FROM CABEZAS WHERE FOLIO=1")), "C1", 116, Lineas))
+
+        Assert.Equal(0.0, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='C1'")), 2)
+        Assert.Equal(116.0, CDbl(Base.Escalar("SELECT PAGO FROM CABEZAS WHERE FOLIO=1 AND FORMA_PAGO='CRED'")), 2)
+        Assert.Equal(51.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='CAFE01'")), 2)
+    End Sub
 End Class
