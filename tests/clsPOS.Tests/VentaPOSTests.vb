@@ -292,4 +292,23 @@ Public Class VentaPOSTests
         Assert.Equal(116.0, CDbl(Base.Escalar("SELECT PAGO FROM CABEZAS WHERE FOLIO=1 AND FORMA_PAGO='CRED'")), 2)
         Assert.Equal(51.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='CAFE01'")), 2)
     End Sub
+
+    ' Two one-product kits (POLITICAS KITTS for the POS note) met on the same note: each kit's discount comes from
+    ' its own product's line only, 116 - 100 for the coffee and 35 - 30 for the sugar.
+    <Fact>
+    Public Sub DosKitsEnLaNota_CadaDescuentoSaleUnaVez()
+        Ejecuta("INSERT INTO POLITICAS (CLAVE, DESCRIPCION, STATUS, TIPOPOLITICA, VIGENCIA, FECHAI, FECHAF, PRECIO_OFERTA) VALUES ('K1', 'KIT CAFE', 'A', 'KITTS', 0, '20000101', '20991231', 100)")
+        Ejecuta("INSERT INTO POLITICAS (CLAVE, DESCRIPCION, STATUS, TIPOPOLITICA, VIGENCIA, FECHAI, FECHAF, PRECIO_OFERTA) VALUES ('K2', 'KIT AZUCAR', 'A', 'KITTS', 0, '20000101', '20991231', 30)")
+        Ejecuta("INSERT INTO POL_INVENTARIO (CLAVE, CODIGO, CANTIDAD, PRECIO) VALUES ('K1', 'CAFE01', 1, 100)")
+        Ejecuta("INSERT INTO POL_INVENTARIO (CLAVE, CODIGO, CANTIDAD, PRECIO) VALUES ('K2', 'AZUC02', 1, 30)")
+        Ejecuta("INSERT INTO POL_DOCTOS (CLAVE_POL, CLAVE_DOCTO) SELECT CLAVE, 'POS' FROM POLITICAS")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PROMOCIONES", "True")
+        Try
+            Dim f = NotaConLineas(1, "CAFE01", 1, "AZUC02")
+            Dim Descuentos As DataGridView = Control(Of DataGridView)(f, "gridDescuento")
+            Assert.Equal(-21.0, Descuentos.Rows.Cast(Of DataGridViewRow).Sum(Function(r) CDbl(r.Cells("TOTAL").Value)), 2)
+        Finally
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PROMOCIONES", "0")
+        End Try
+    End Sub
 End Class
