@@ -633,9 +633,9 @@ Public Class VentasTests
         Assert.Contains("CEX", Control(Of ComboBox)(x, "cboCargo").Items.Cast(Of Object).Select(Function(i) CStr(i)))
     End Sub
 
-    ' 010.18: an EDI order file read by the viewer becomes an invoice with its receivable charge (concept FACT).
-    <Fact>
-    Public Sub Visor_ArchivoEDI_GrabaFacturaConSuCargoEnCxC()
+    ' The viewer (frmVisor) with one EDI order in its folder (RUTAEDI): the folder is loaded Cargas times, then Aceptar
+    ' saves what is listed.
+    Private Sub VisorGrabaElPedidoEDI(ByVal Cargas As Integer)
         Dim Carpeta As String = IO.Path.Combine(IO.Path.GetTempPath(), "edi" & Guid.NewGuid().ToString("N").Substring(0, 8))
         IO.Directory.CreateDirectory(Carpeta)
         IO.File.WriteAllText(IO.Path.Combine(Carpeta, "pedido1.edi"), "UNH+1+ORDERS:D:96A:UN'BGM+220+PED-77+9'DTM+4:20261210:102'DTM+2:20261212:102'" &
@@ -645,12 +645,20 @@ Public Class VentasTests
         Try
             Dim v As New Global.clsFacturas.frmVisor
             v.Show()
-            Control(Of Button)(v, "btnCargar").PerformClick()
+            For Vez As Integer = 1 To Cargas
+                Control(Of Button)(v, "btnCargar").PerformClick()
+            Next
             BaseDePrueba.CerrandoMensajes(Sub() Control(Of Button)(v, "btnAceptar").PerformClick())
         Finally
             BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "RUTAEDI", "")
             IO.Directory.Delete(Carpeta, True)
         End Try
+    End Sub
+
+    ' 010.18: an EDI order file read by the viewer becomes an invoice with its receivable charge (concept FACT).
+    <Fact>
+    Public Sub Visor_ArchivoEDI_GrabaFacturaConSuCargoEnCxC()
+        VisorGrabaElPedidoEDI(1)
         Assert.Equal(50.0, CDbl(Base.Escalar("SELECT TOTAL FROM FACTURAS_CAB WHERE DOCUMENTO='FACT' AND CLIENTE='C100'")), 2)
         Assert.Equal(50.0, CDbl(Base.Escalar("SELECT CARGO FROM CXC WHERE CONCEPTO='FACT' AND REFERENCIA='A-1'")), 2)
     End Sub
@@ -659,22 +667,7 @@ Public Class VentasTests
     ' settled) as its receivable charge is.
     <Fact>
     Public Sub Visor_CargarDosVeces_UnaFacturaSinSaldar()
-        Dim Carpeta As String = IO.Path.Combine(IO.Path.GetTempPath(), "edi" & Guid.NewGuid().ToString("N").Substring(0, 8))
-        IO.Directory.CreateDirectory(Carpeta)
-        IO.File.WriteAllText(IO.Path.Combine(Carpeta, "pedido1.edi"), "UNH+1+ORDERS:D:96A:UN'BGM+220+PED-78+9'DTM+4:20261210:102'DTM+2:20261212:102'" &
-            "DTM+61:20261230:102'NAD+BY+OC01++COMPRADORA DEL BAJIO'NAD+SU+PRV9++MI EMPRESA'NAD+ST+C100++TIENDA CENTRO+AV JUAREZ 10:LEON++GTO+37000'" &
-            "LIN+1++TOR-01:SRV'PIA+1+ART-5:IN'IMD+F++:::TORNILLO 1/4'PRI+AAA:12.5'MOA+66:50'CNT+1:4'UNT+25+CTL-9'")
-        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "RUTAEDI", Carpeta)
-        Try
-            Dim v As New Global.clsFacturas.frmVisor
-            v.Show()
-            Control(Of Button)(v, "btnCargar").PerformClick()
-            Control(Of Button)(v, "btnCargar").PerformClick()
-            BaseDePrueba.CerrandoMensajes(Sub() Control(Of Button)(v, "btnAceptar").PerformClick())
-        Finally
-            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "RUTAEDI", "")
-            IO.Directory.Delete(Carpeta, True)
-        End Try
+        VisorGrabaElPedidoEDI(2)
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM FACTURAS_CAB WHERE DOCUMENTO='FACT'")))
         Assert.False(CBool(Base.Escalar("SELECT SALDADO FROM FACTURAS_CAB WHERE DOCUMENTO='FACT'")))
     End Sub

@@ -172,22 +172,29 @@ Public Class BotonesPOSTests
         Assert.Equal(104.4, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor, 2)
     End Sub
 
-    ' A return on a fully paid credit ticket (Gartevik's return, clsDevolucionesGartevik) is paid back in cash only:
-    ' the customer's balance and the ticket's payment are left as they were (they were lowered and raised as well).
-    <Fact>
-    Public Sub DevolucionDeCreditoPagado_SoloDevuelveEfectivo()
+    ' With the POS open on till 1, a credit ticket (folio 7) of 116 to customer Cliente, who owes Saldo, with Pago paid
+    ' and one line of CAFE01; returns that line as the return screens hand it on.
+    Private Function TicketDeCreditoDevuelto(ByVal Cliente As String, ByVal Saldo As Double, ByVal Pago As Double) As DataTable
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CAJA", "1")
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TIPOCAJA", "VENTASCOBRO")
         Dim POS As New Global.clsPOS.clsPOS ' its New reads the till and its kind from Conf.ini
-        Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, CREDITO, SALDO) VALUES ('C002', 'TIENDA ROSY', 1, 0)")
-        Ejecuta("INSERT INTO CABEZAS (TIPO, FECHA, FOLIO, CLIENTE, STATUS, FORMA_PAGO, TOTAL, PAGO, CORTEZ, VENDEDOR) VALUES ('POS', '20240105', 7, 'C002', 'A', 'CRED', 116, 116, 0, 'ADMIN')")
-        Dim ID As Long = CLng(Base.Escalar("SELECT ID FROM CABEZAS"))
-        Ejecuta("INSERT INTO PARTIDAS (IDVENTA, CODIGO, CANTIDAD, DEVOLUCIONES) VALUES (" & ID & ", 'CAFE01', 1, 0)")
+        Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, CREDITO, SALDO) VALUES ('" & Cliente & "', 'TIENDA ROSY', 1, " & Saldo.ToString(Globalization.CultureInfo.InvariantCulture) & ")")
+        Ejecuta("INSERT INTO CABEZAS (TIPO, FECHA, FOLIO, CLIENTE, STATUS, FORMA_PAGO, TOTAL, PAGO, CORTEZ, VENDEDOR) VALUES ('POS', '20240105', 7, '" & Cliente & "', 'A', 'CRED', 116, " & Pago.ToString(Globalization.CultureInfo.InvariantCulture) & ", 0, 'ADMIN')")
+        Ejecuta("INSERT INTO PARTIDAS (IDVENTA, CODIGO, CANTIDAD, DEVOLUCIONES) SELECT ID, 'CAFE01', 1, 0 FROM CABEZAS")
         Dim Lineas As New DataTable
         For Each Columna As String In {"ID", "CODIGO", "CANTIDAD", "COSTO", "PRECIO", "IVA_PORC"}
             Lineas.Columns.Add(Columna, GetType(Object))
         Next
         Lineas.Rows.Add(Base.Escalar("SELECT ID FROM PARTIDAS"), "CAFE01", 1.0, 60.0, 100.0, 16.0)
+        Return Lineas
+    End Function
+
+    ' A return on a fully paid credit ticket (Gartevik's return, clsDevolucionesGartevik) is paid back in cash only:
+    ' the customer's balance and the ticket's payment are left as they were (they were lowered and raised as well).
+    <Fact>
+    Public Sub DevolucionDeCreditoPagado_SoloDevuelveEfectivo()
+        Dim Lineas As DataTable = TicketDeCreditoDevuelto("C002", 0, 116)
+        Dim ID As Long = CLng(Base.Escalar("SELECT ID FROM CABEZAS"))
 
         BaseDePrueba.CerrandoMensajes(Sub() Call New Global.clsPOS.clsDevolucionesGartevik().Devolucion(ID, 7, "", "C002", 116, Lineas))
 
@@ -199,18 +206,8 @@ Public Class BotonesPOSTests
     ' till: the balance was floored to whole units, so 0.50 owing counted as paid and the 116 was paid back in cash.
     <Fact>
     Public Sub DevolucionDeCreditoQueDebeCentavos_VaAlSaldo()
-        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CAJA", "1")
-        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TIPOCAJA", "VENTASCOBRO")
-        Dim POS As New Global.clsPOS.clsPOS ' its New reads the till and its kind from Conf.ini
-        Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, CREDITO, SALDO) VALUES ('C003', 'ABARROTES LUPE', 1, 0.5)")
-        Ejecuta("INSERT INTO CABEZAS (TIPO, FECHA, FOLIO, CLIENTE, STATUS, FORMA_PAGO, TOTAL, PAGO, CORTEZ, VENDEDOR) VALUES ('POS', '20240105', 8, 'C003', 'A', 'CRED', 116, 115.5, 0, 'ADMIN')")
+        Dim Lineas As DataTable = TicketDeCreditoDevuelto("C003", 0.5, 115.5)
         Dim ID As Long = CLng(Base.Escalar("SELECT ID FROM CABEZAS"))
-        Ejecuta("INSERT INTO PARTIDAS (IDVENTA, CODIGO, CANTIDAD, DEVOLUCIONES) VALUES (" & ID & ", 'CAFE01', 1, 0)")
-        Dim Lineas As New DataTable
-        For Each Columna As String In {"ID", "CODIGO", "CANTIDAD", "COSTO", "PRECIO", "IVA_PORC"}
-            Lineas.Columns.Add(Columna, GetType(Object))
-        Next
-        Lineas.Rows.Add(Base.Escalar("SELECT ID FROM PARTIDAS"), "CAFE01", 1.0, 60.0, 100.0, 16.0)
 
         BaseDePrueba.CerrandoMensajes(Sub() Call New Global.clsPOS.clsDevoluciones().Devolucion(ID, "C003", 116, Lineas))
 
