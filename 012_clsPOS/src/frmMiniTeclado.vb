@@ -10,12 +10,21 @@ Public Class frmMiniTeclado
     Public Ok As Boolean = False
     Public Imprimir As Boolean = False
     Private Boton As Button
+    Private Anterior As Button
     ''' <summary>
     ''' Grows the pressed button by 2 pixels on each side and starts the timer. tmrColor_Tick
     ''' shrinks it by the same amounts, so any change here must be mirrored there.
     ''' </summary>
     Private Sub Colorea()
 
+        If tmrColor.Enabled AndAlso Anterior IsNot Nothing Then
+            Anterior.Left = (Anterior.Left + 2)
+            Anterior.Top = (Anterior.Top + 2)
+            Anterior.Width = (Anterior.Width - 4)
+            Anterior.Height = (Anterior.Height - 4)
+            Anterior.BackColor = Control.DefaultBackColor
+        End If
+        Anterior = Boton
         Boton.Left = (Boton.Left - 2)
         Boton.Top = (Boton.Top - 2)
         Boton.Width = (Boton.Width + 4)
@@ -193,7 +202,11 @@ Public Class frmMiniTeclado
         Else
             Ultimo = "."
         End If
-        ' Allows only one decimal point. The point key neither clears the box nor sets Pres.
+        ' Allows only one decimal point. Like a digit, the first key press clears the box and sets Pres.
+        If Pres = False Then
+            txtPago.Text = ""
+            Pres = True
+        End If
         If InStr(txtPago.Text, ".") <> 0 Then
             Exit Sub
         End If
