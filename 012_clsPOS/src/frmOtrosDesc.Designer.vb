@@ -91,7 +91,7 @@ Partial Class frmOtrosDesc
         '
         'btnAceptar
         '
-        Me.btnAceptar.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnAceptar.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnAceptar.Dock = System.Windows.Forms.DockStyle.Right
         Me.btnAceptar.Image = My.Resources.Resources._1358293822_accept
         Me.btnAceptar.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
