@@ -55,6 +55,7 @@ Public Class frmOtrosPrecios
     End Sub
 
     Private Sub RegresaPrecio()
+        If gridPrecios.CurrentRow Is Nothing OrElse gridPrecios.Columns("PRECIO") Is Nothing Then Me.Close() : Exit Sub
         Precio = gridPrecios(gridPrecios.Columns("PRECIO").Index, gridPrecios.CurrentRow.Index).Value
         Ok = True
         Me.Close()
