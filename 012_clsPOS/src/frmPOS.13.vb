@@ -42,6 +42,7 @@ Partial Public Class frmPOS
             ' Single quotes are doubled so the size stays a valid SQL string literal.
             tbl = cnnTC.LeerSQL("SELECT * FROM TALLAS WHERE TALLA='" & Replace(strTalla, "'", "''") & "'", cnlTC)
             If tbl.Rows.Count = 0 Then
+                If strTalla = Mid(strTallaColor, 1, 2) Then Exit Do
                 strTalla = Mid(strTallaColor, 1, 2)
             Else
                 Exit Do
@@ -132,6 +133,7 @@ ReGenera:
 
             'TRANSACCION
             trans = cnlConta.BeginTransaction("ABIERTA")
+            Try
 
             ' A held note that was loaded is replaced, not updated. Its old header and lines are
             ' deleted inside the same transaction before the new ones are inserted.
@@ -259,7 +261,7 @@ ReGenera:
                         If Grid.Item(Grid.Columns("CANTIDAD").Index, n).Value >= Grid.Item(Grid.Columns("CUANTOS").Index, n).Value Then
                             dblPrecioPolitica = ((Grid.Item(Grid.Columns("CANTIDAD").Index, n).Value - Grid.Item(Grid.Columns("CUANTOS").Index, n).Value) * Grid.Item(Grid.Columns("PRECIO").Index, n).Value + Grid.Item(Grid.Columns("CUANTOS").Index, n).Value * Grid.Item(Grid.Columns("PP").Index, n).Value) / Grid.Item(Grid.Columns("CANTIDAD").Index, n).Value
                         Else
-                            dblPrecioPolitica = ((Grid.Item(Grid.Columns("CANTIDAD").Index, n).Value - Grid.Item(Grid.Columns("CUANTOS").Index, n).Value) * Grid.Item(Grid.Columns("PRECIO").Index, n).Value + Grid.Item(Grid.Columns("CUANTOS").Index, n).Value * Grid.Item(Grid.Columns("PP").Index, n).Value) / Grid.Item(Grid.Columns("CANTIDAD").Index, n).Value
+                            dblPrecioPolitica = Grid.Item(Grid.Columns("PP").Index, n).Value
                         End If
 
                         rng("APLICO_POLITICA") = True
@@ -295,6 +297,14 @@ ReGenera:
             trans.Commit()
 
             cnlConta.Close()
+            Catch
+                Try
+                    trans.Rollback()
+                Finally
+                    cnlConta.Close()
+                End Try
+                Throw
+            End Try
 
 
             Me.Cursor = Cursors.Default
@@ -549,7 +559,7 @@ ReGenera:
             Else
                 strCodigo = Grid.Item(Grid.Columns("CODIGO").Index, n).Value
 
-                If strCodigo = "" Then Exit Sub
+                If strCodigo = "" Then Exit For
                 r = oConsulta.BuscaCodigo(strCodigo, cboPrecio.Text, cnlClases)
 
 
