@@ -110,7 +110,10 @@ Partial Public Class frmPOS
 
             ' If Grabar returns 0, processing stops here. The customer balance, printing, folio
             ' and receipt are all skipped.
-            If Grabar(INGRESOS) = 0 Then Exit Sub
+            If Grabar(INGRESOS) = 0 Then
+                Me.Cursor = Cursors.Default
+                Exit Sub
+            End If
 
             Con = New clsConexiones.clsConexiones
             cn2 = New SqlConnection
@@ -159,10 +162,10 @@ Partial Public Class frmPOS
         Imp.TextoCentro(Linea)
         Linea = gloLOCALIDAD & ", " & gloESTADO
         Imp.TextoCentro(Linea)
-        Linea = "FECHA: " & Now.ToString
+        Linea = "FECHA DE IMPRESION: " & Now.ToString
         Imp.TextoCentro(Linea)
         Linea = txtFecha.Fecha
-        Imp.TextoCentro("FECHA DE IMPRESION: " & Linea)
+        Imp.TextoCentro("FECHA: " & Linea)
         Imp.Separador()
         Linea = "REFERENCIA: " & Referencia
         Imp.TextoIzquierda(Linea)
@@ -314,6 +317,7 @@ Partial Public Class frmPOS
         Grid.Columns.Add("SUB_DESC", "SUB_DESC")
         Con.Conexion(CN)
         For i = 0 To Grid.Rows.Count - 1
+            If Grid.Rows(i).IsNewRow Then Continue For
             Dim CODIGO As String
             CODIGO = Grid.Item(Grid.Columns("CODIGO").Index, i).Value
             RST = Con.LeerSQL("SELECT P_IVA FROM INVENTARIO WHERE CODIGO='" & Replace(CODIGO, "'", "''") & "'", CN)
@@ -335,6 +339,7 @@ Partial Public Class frmPOS
 
         Dim PrecioFinal As Double
         For i = 0 To Grid.Rows.Count - 1
+            If Grid.Rows(i).IsNewRow Then Continue For
             ' PrecioFinal is the pre-tax price less the line discount, rounded to 4 decimals. For
             ' example, 100 with 15% gives 85.0000.
             PrecioFinal = PrecioSINIVA(Grid.Item(Grid.Columns("PRECIO").Index, i).Value, Grid.Item(Grid.Columns("%IEPS").Index, i).Value, Grid.Item(Grid.Columns("%IVA").Index, i).Value) * (1 - (Val(Grid.Item(Grid.Columns("%DESCTO").Index, i).Value) / 100))
