@@ -65,9 +65,9 @@ Partial Public Class frmPOS
         Next
         Totales()
 
-        ' After the loop the counter I (the same variable as i, since VB ignores case) is one past
-        ' the last index, so Renglon becomes tabla.Rows.Count.
-        Renglon = I
+        ' After the loop Renglones is the grid row that follows the appended lines, so Renglon
+        ' points there.
+        Renglon = Renglones
         Columna = Grid.Columns.Item("CANTIDAD").Index
         ' Renglon and Columna are set first so they are in place when tmrPosicionar fires and
         ' moves the cursor.
@@ -304,8 +304,8 @@ Partial Public Class frmPOS
     End Sub
 
     ''' <summary>
-    ''' Requires permission 657. The CORTE2018 branch does not return, so the open-sale check and
-    ''' the cuts below still run after the dialog closes.
+    ''' Requires permission 657. When CORTE2018 is set in Conf.ini, frmCorteAltalix performs the
+    ''' cut and the rest of this method is skipped.
     ''' </summary>
     Private Sub btnCorteZ_Click(sender As System.Object, e As System.EventArgs) Handles btnCorteZ.Click
 
@@ -333,6 +333,7 @@ Partial Public Class frmPOS
                 btnGrabar.Enabled = False
 
             End If
+            Exit Sub
         End If
 
 
