@@ -196,6 +196,7 @@ Partial Public Class frmPOS
             End If
         Next
         txtArticulos.Texto = Acum
+        Con.Close()
 
         Dim Quanolia As Boolean = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "QUANOLIA", False)
         If Quanolia = True Then
