@@ -125,7 +125,7 @@ Partial Public Class frmPOS
 
                             'REPARTO LOS DESCUENTOS CALCULADOS A TODAS LAS FILAS DEL PEDIDO QUE SEAN DE LA PROMOCIÓN
                             'PARA ENVIÁRLAS COMO DESCUENTO
-                            Total = PromoPart(x1).Cantidad
+                            Total = PromoPart(x1).Cantidad * Acum
                             For cont = 0 To Grid.Rows.Count - 1
                                 cod = Grid(Grid.Columns("CODIGO").Index, cont).Value
                                 cantidad = Grid(Grid.Columns("CANTIDAD").Index, cont).Value
@@ -290,7 +290,7 @@ sigue:
                                             ' unmarked and at its current price.
                                             If Tabla.Rows.Count > 0 Then
                                                 Grid(Grid.Columns("POLITICA").Index, cont).Value = "P"
-                                                Grid(Grid.Columns("PRECIO").Index, cont).Value = Tabla(0)(0)
+                                                Grid(Grid.Columns("PRECIO").Index, cont).Value = Tabla.Rows(0)(0)
                                                 CalculosXPrecio(cont)
                                             End If
                                             Conn1.Close()
@@ -317,7 +317,7 @@ sigue:
 
                                             If Tabla.Rows.Count > 0 Then
                                                 Grid(Grid.Columns("POLITICA").Index, cont).Value = ""
-                                                Grid(Grid.Columns("PRECIO").Index, cont).Value = Tabla(0)(0)
+                                                Grid(Grid.Columns("PRECIO").Index, cont).Value = Tabla.Rows(0)(0)
                                                 CalculosXPrecio(cont)
                                             End If
                                             Conn1.Close()
