@@ -68,7 +68,7 @@ Partial Public Class frmPOS
             Try
                 ' For a product row, only stock is re-read and control jumps to the stock check.
                 ' Skipping the lookup keeps the line's current price.
-                If Len(Grid.Item(e.ColumnIndex, e.RowIndex).Value) > 1 Then
+                If Len(Grid.Item(e.ColumnIndex, e.RowIndex).Value) > 0 Then
                     If Grid.Item(Grid.Columns("DESCRIPCION").Index, e.RowIndex).Value <> Nothing Then
 
                         Existencia = DameExistencia(Grid.Item(Grid.Columns("CODIGO").Index, e.RowIndex).Value)
@@ -140,7 +140,7 @@ CONSULTAR:
                         GoTo SALTARSE
                     End If
 
-                    strCodigo = Mid(Codigo, CodigoI, CodigoF - (CodigoF - CodigoI) - 2)
+                    strCodigo = Mid(Codigo, CodigoI, CodigoF - CodigoI + 1)
 
                     ' The embedded weight or price is characters DigitoI through DigitoF. For
                     ' example, DigitoI 8 and DigitoF 12 give the five characters at positions 8 to
@@ -253,7 +253,7 @@ ENEX:
                     tmrPosicionar.Enabled = True
                 End If
 
-                If HayTallayColor Then
+                If HayTallayColor AndAlso dr IsNot Nothing Then
 
                     ' A hyphen means a size or colour is already appended. Skipping avoids adding
                     ' a second suffix when the line is edited again.
@@ -323,17 +323,17 @@ NOHAY:
         Dim I As Integer
         Agrupamelo = False
 
-        ' Code and quantity come from the row held in the Renglon field; when that is 0 nothing is
+        ' Code and quantity come from the row at aRenglon; when that is 0 nothing is
         ' merged.
-        If Renglon = 0 Then Exit Function
+        If aRenglon = 0 Then Exit Function
 
-        Codigo = Grid.Item(Grid.Columns("CODIGO").Index, Renglon).Value
-        Cantidad = Val(Grid.Item(Grid.Columns("CANTIDAD").Index, Renglon).Value)
+        Codigo = Grid.Item(Grid.Columns("CODIGO").Index, aRenglon).Value
+        Cantidad = Val(Grid.Item(Grid.Columns("CANTIDAD").Index, aRenglon).Value)
 
         ' The last two grid rows are never compared, and only the first match receives the
         ' quantity.
         For I = 0 To Grid.Rows.Count - 3
-            If I <> Renglon Then
+            If I <> aRenglon Then
                 If Grid.Item(Grid.Columns("CODIGO").Index, I).Value Is System.DBNull.Value Then
 
                 Else
@@ -421,7 +421,7 @@ NOHAY:
             Calculos(Renglon)
         End If
         ' The cursor moves to the next row's quantity whether or not the dialog was confirmed.
-        Renglon = Grid.CurrentRow.Index + 1
+        Renglon = Math.Min(Grid.CurrentRow.Index + 1, Grid.Rows.Count - 1)
         Columna = Grid.Columns("CANTIDAD").Index
         Grid.CurrentCell = Grid.Item(Columna, Renglon)
         Grid.Focus()
@@ -591,12 +591,13 @@ NOHAY:
 
         ' The date is stored as yyyyMMdd text.
         Fecha = Format(Date.Now, "yyyyMMdd")
-        Hora = Now.ToString("hh:mm:ss")
+        Hora = Now.ToString("HH:mm:ss")
 
 
         ' Values are passed as parameters, so quotes in codes or descriptions need no escaping.
         Q = "INSERT INTO CANCELADOS (FECHA, HORA, CAJA, USUARIO, CODIGO, DESCRIPCION, CANTIDAD, PRECIO, TOTAL) VALUES (@FECHA, @HORA, @CAJA, @USUARIO, @CODIGO, @DESCRIPCION, @CANTIDAD, @PRECIO, @TOTAL)"
 
+        Try
         Using Cmd As New SqlCommand(Q, Sqlconn)
             Cmd.Parameters.AddWithValue("@FECHA", Fecha)
             Cmd.Parameters.AddWithValue("@HORA", Hora)
@@ -610,7 +611,9 @@ NOHAY:
             Cmd.Parameters.AddWithValue("@TOTAL", Cantidad * Precio)
             Cmd.ExecuteNonQuery()
         End Using
-        Sqlconn.Close()
+        Finally
+            Sqlconn.Close()
+        End Try
     End Sub
 
 End Class
