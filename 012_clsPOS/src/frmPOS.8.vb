@@ -29,6 +29,7 @@ Partial Public Class frmPOS
                 RegistroCancelados(Me.Grid.Item(Me.Grid.Columns.Item("CANTIDAD").Index, Me.Grid.CurrentRow.Index).Value, Me.Grid.Item(Me.Grid.Columns.Item("CODIGO").Index, Me.Grid.CurrentRow.Index).Value, Me.Grid.Item(Me.Grid.Columns.Item("DESCRIPCION").Index, Me.Grid.CurrentRow.Index).Value, Me.Grid.Item(Me.Grid.Columns.Item("PRECIO").Index, Me.Grid.CurrentRow.Index).Value)
             End If
             ' The shared form reference is cleared, so the next call starts with a new instance.
+            modPOS.FEl.Dispose()
             modPOS.FEl = Nothing
         End If
         Return Resp
@@ -54,6 +55,7 @@ Partial Public Class frmPOS
             modPOS.FEl.Editar = True
             modPOS.FEl.ShowDialog()
             Resp = modPOS.FEl.Ok
+            modPOS.FEl.Dispose()
             modPOS.FEl = Nothing
         End If
         Return Resp
