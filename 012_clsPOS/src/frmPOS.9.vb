@@ -77,6 +77,7 @@ Partial Public Class frmPOS
         Dim Clase As New clsConexiones.clsConexiones
         Dim Conexion As New SqlConnection
         Call Clase.Conexion(Conexion)
+        Try
 
         Dim Codigo As String
         Dim Precio As Double
@@ -112,7 +113,9 @@ Partial Public Class frmPOS
             End If
         Next renglon
 
-        Conexion.Close()
+        Finally
+            Conexion.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' Builds one negative discount row of type "K". LimpiaRenglones("K") removes these rows.
