@@ -21,6 +21,7 @@ Partial Public Class frmPOS2024
         Dim cnn As New clsConexiones.clsConexiones
         Dim CON As New SqlConnection
         If Not cnn.Conexion(CON) Then
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
 
@@ -72,7 +73,13 @@ Partial Public Class frmPOS2024
 
         DA = New SqlClient.SqlDataAdapter(SQL, CON)
 
-        DA.Fill(DS)
+        Try
+            DA.Fill(DS)
+        Catch
+            CON.Close()
+            Me.Cursor = Cursors.Default
+            Throw
+        End Try
         DS.Tables(0).TableName = "CABEZA"
         DS.Tables(1).TableName = "PARTIDAS"
         CON.Close()
