@@ -238,7 +238,7 @@ Partial Public Class frmPOS2024
         Conexion.Conexion(cnn)
 
         Dim Fecha As String = Format(Date.Now, ("yyyyMMdd"))
-        Dim Hora As String = Now.ToString("hh:mm:ss")
+        Dim Hora As String = Now.ToString("HH:mm:ss")
 
         ' Both values are rounded to 3 decimals before TOTAL is multiplied. For example, 2.0004 ×
         ' 9.9996 is stored as 2.000 × 10.000 = 20.
@@ -247,6 +247,7 @@ Partial Public Class frmPOS2024
 
         Dim SQL As String
         SQL = "INSERT INTO CANCELADOS (FECHA, HORA, CAJA, USUARIO, CODIGO, DESCRIPCION, CANTIDAD, PRECIO, TOTAL) VALUES (@FECHA, @HORA, @CAJA, @USUARIO, @CODIGO, @DESCRIPCION, @CANTIDAD, @PRECIO, @TOTAL)"
+        Try
         Using cmd As New System.Data.SqlClient.SqlCommand(SQL, cnn)
             cmd.Parameters.AddWithValue("@FECHA", Fecha)
             cmd.Parameters.AddWithValue("@HORA", Hora)
@@ -264,7 +265,9 @@ Partial Public Class frmPOS2024
             End If
             cmd.ExecuteNonQuery()
         End Using
-        cnn.Close()
+        Finally
+            cnn.Close()
+        End Try
 
     End Sub
 
@@ -296,6 +299,7 @@ Partial Public Class frmPOS2024
                 RegistroCancelados(Grid(Grid.Columns("CANTIDAD").Index, Grid.CurrentRow.Index).Value, Grid(Grid.Columns("CODIGO").Index, Grid.CurrentRow.Index).Value, Grid(Grid.Columns("DESCRIPCION").Index, Grid.CurrentRow.Index).Value, Grid(Grid.Columns("PRECIO").Index, Grid.CurrentRow.Index).Value)
             End If
 
+            FEl.Dispose()
             FEl = Nothing
         End If
     End Function
