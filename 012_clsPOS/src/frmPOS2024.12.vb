@@ -186,6 +186,7 @@ Partial Public Class frmPOS2024
                 Exit Sub
             End If
 
+            If Grid.CurrentCell Is Nothing Then Exit Sub
 
             If Grid.Item("POLITICA", Grid.CurrentCell.RowIndex).Value = "X" Or Grid.Item("POLITICA", Grid.CurrentCell.RowIndex).Value = "K" Then
                 Exit Sub
@@ -227,6 +228,7 @@ Partial Public Class frmPOS2024
             Dim ComodinPOS As Boolean = ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "COMODINPOS", False)
 
             If ComodinPOS = False Then Exit Sub
+            If Grid.CurrentRow Is Nothing Then Exit Sub
 
             ' Only the wildcard code "*" may have its description rewritten, and only when
             ' COMODINPOS is set.
