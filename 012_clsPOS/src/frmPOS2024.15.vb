@@ -108,6 +108,6 @@ SalirKitt:
         Dim Adaptador As New SqlDataAdapter(Comando)
         Adaptador.Fill(Dt)
         Conexion.Close()
-        Return Dt(0)(0)
+        Return Dt.Rows(0)(0)
     End Function
 End Class
