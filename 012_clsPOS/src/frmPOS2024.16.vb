@@ -51,10 +51,11 @@ Partial Public Class frmPOS2024
                     Grid.Item(Grid.Columns("PP").Index, i).Value = 0
                 ElseIf Grid("POLITICA", i).Value = "P" Then
                     Grid.Item(Grid.Columns("PRECIO").Index, i).Value = DamePrecio(Grid.Item(Grid.Columns("CODIGO").Index, i).Value)
+                    Grid.Item(Grid.Columns("%DESCTO").Index, i).Value = 0
+                    Grid.Rows(i).DefaultCellStyle.ForeColor = Color.Black
                     Calculos(i, False)
                     Grid.Item(Grid.Columns("POLITICA").Index, i).Value = ""
                     Grid.Item(Grid.Columns("PP").Index, i).Value = 0
-                    Grid.Item(Grid.Columns("%DESCTO").Index, i).Value = 0
                 End If
 
                 ' Only the inner loop is left on a match, so one row can count toward several
@@ -83,6 +84,7 @@ Partial Public Class frmPOS2024
                     If PromoPart(i).Doctos(z) = NotaActual Then
                         Dim Promos As Double
                         Dim Descto As Double
+                        Dim YaDescontado As Boolean = False
                         ' The loop body runs once and leaves through the Exit Do at its end. Only
                         ' Continue Do sends it round again. That pass recomputes Promos and Descto
                         ' from scratch and skips rows already marked "$".
@@ -121,7 +123,7 @@ Partial Public Class frmPOS2024
                                 PrecioPromedio = (PromoPart(i).MontoReal - Descto) / PromoPart(i).Acumulados
                                 PromoPart(i).PrecioPromedio = PrecioPromedio
                                 PromoPart(i).HayPromocion = True
-                                Dim CopiaCantidad As Double = PromoPart(i).Cantidad
+                                Dim CopiaCantidad As Double = PromoPart(i).Cantidad * Promos
 
                                 For a = 0 To Grid.Rows.Count - 1
                                     Dim Cliente As String = Grid.Item(Grid.Columns("CODIGO").Index, a).Value
@@ -135,7 +137,7 @@ Partial Public Class frmPOS2024
                                         For x = 1 To UBound(PromoPart(i).Codigos)
                                             If PromoPart(i).SeAplica = "MINPZAS" Then
                                                 If (Cliente = PromoPart(i).Codigos(x)) And (PromoPart(i).Acumulados >= PromoPart(i).Cantidad) Then
-                                                    ' CopiaCantidad hands out one bundle of Cantidad
+                                                    ' CopiaCantidad hands out the Promos bundles of Cantidad
                                                     ' pieces across matching rows in grid order. A row
                                                     ' larger than what remains gets only the remainder
                                                     ' in CUANTOS. Once it reaches zero, no later row is
@@ -160,13 +162,14 @@ Partial Public Class frmPOS2024
                                                         ' after the loop.
                                                         If i < UBound(PromoPart) Then
                                                             RestaTodasPromociones(Cliente, (PromoPart(i).Cantidad * Promos), Grid.Item(Grid.Columns("PRECIO").Index, a).Value)
-                                                            If Descto > 0 Then
-                                                                ' Descto is split evenly per promotion and then
-                                                                ' zeroed, so the check after the loop does not
-                                                                ' create the same discount line again. Example:
+                                                            If Descto > 0 AndAlso Not YaDescontado Then
+                                                                ' Descto is split evenly per promotion, and the
+                                                                ' discount line is created only once for this
+                                                                ' entry across all passes. Example:
                                                                 ' Descto 10 over 2 promotions gives 5 each.
                                                                 Descto = Descto / PromoPart(i).CuantasPromos
                                                                 CreaDescuento(PromoPart(i).CuantasPromos, PromoPart(i).Clave, PromoPart(i).Descripcion, PromoPart(i).PIEPS, PromoPart(i).PIVA, Descto, PromoPart(i).Renglon)
+                                                                YaDescontado = True
                                                                 Descto = 0
                                                             End If
                                                             Continue Do
@@ -180,9 +183,10 @@ Partial Public Class frmPOS2024
                                                         CopiaCantidad = 0
                                                         If i < UBound(PromoPart) Then
                                                             RestaTodasPromociones(Cliente, (PromoPart(i).Cantidad * Promos), Grid.Item(Grid.Columns("PRECIO").Index, a).Value)
-                                                            If Descto > 0 Then
+                                                            If Descto > 0 AndAlso Not YaDescontado Then
                                                                 Descto = Descto / PromoPart(i).CuantasPromos
                                                                 CreaDescuento(PromoPart(i).CuantasPromos, PromoPart(i).Clave, PromoPart(i).Descripcion, PromoPart(i).PIEPS, PromoPart(i).PIVA, Descto, PromoPart(i).Renglon)
+                                                                YaDescontado = True
                                                                 Descto = 0
                                                             End If
                                                             Continue Do
@@ -223,7 +227,7 @@ Partial Public Class frmPOS2024
                             Exit Do
                         Loop
                         MDescto = MDescto + Descto
-                        If Descto > 0 Then
+                        If Descto > 0 AndAlso Not YaDescontado Then
                             Descto = Descto / PromoPart(i).CuantasPromos
                             CreaDescuento(PromoPart(i).CuantasPromos, PromoPart(i).Clave, PromoPart(i).Descripcion, PromoPart(i).PIEPS, PromoPart(i).PIVA, Descto, PromoPart(i).Renglon)
                         End If
