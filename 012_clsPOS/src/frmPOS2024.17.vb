@@ -91,7 +91,7 @@ Partial Public Class frmPOS2024
 
             Dim CuantosKitts, CuantosEncontrados As Integer
             Dim PrecioTotalKitts, ElDsctoKitts As Double
-            Dim PorcIvaKitt, PorcIepsKitt As Integer
+            Dim PorcIvaKitt, PorcIepsKitt As Double
             'Recorremos el arreglo buscando Politicas que apliquen para la Nota
             PrecioTotalKitts = 0
             For I = 1 To UBound(PromoKitt)
@@ -164,7 +164,7 @@ Partial Public Class frmPOS2024
                             For X = 0 To Grid.Rows.Count - 1
                                 CodigoBuscar = Grid.Item(Grid.Columns("CODIGO").Index, X).Value
                                 For J = 1 To UBound(PromoKitt)
-                                    If PromoKitt(J).HayPromocion Then
+                                    If J = I AndAlso PromoKitt(J).HayPromocion Then
                                         For g = 1 To UBound(PromoKitt(J).Contenido)
                                             If CodigoBuscar = PromoKitt(J).Contenido(g).Codigo And
                                                 PromoKitt(J).Contenido(g).Cantidad > 0 Then
@@ -219,8 +219,8 @@ Partial Public Class frmPOS2024
                                     If PromoKitt(J).HayPromocion Then
                                         For g = 1 To UBound(PromoKitt(J).Contenido)
                                             If CodigoBuscar = PromoKitt(J).Contenido(g).Codigo Then
-                                                ' PorcIvaKitt and PorcIepsKitt are Integers, so
-                                                ' fractional rates from the grid are rounded.
+                                                ' PorcIvaKitt and PorcIepsKitt are Doubles, so
+                                                ' fractional rates from the grid are kept.
                                                 PorcIvaKitt = Grid.Item(Grid.Columns("%IVA").Index, X).Value
                                                 PorcIepsKitt = Grid.Item(Grid.Columns("%IEPS").Index, X).Value
                                                 Dim Descuento As Double
@@ -332,6 +332,7 @@ Partial Public Class frmPOS2024
         ' the customer can be edited.
         If TNotas(Nota).CapturarCliente = True Then
             txtCliente.Enabled = True
+            btnCliente.Enabled = True
             txtCliente.Texto = "MOSTR"
             txtNombreCliente.Texto = "VENTAS MOSTRADOR"
         Else
@@ -405,7 +406,7 @@ Partial Public Class frmPOS2024
         Grid.Item(Grid.Columns("PRECIO").Index, Renglon).Value = Monto * (-1)
         Grid.Item(Grid.Columns("%IEPS").Index, Renglon).Value = PIEPS
         Grid.Item(Grid.Columns("%IVA").Index, Renglon).Value = PIVA
-        Grid.Item(Grid.Columns("TOTAL").Index, Renglon).Value = Monto * (-1)
+        Grid.Item(Grid.Columns("TOTAL").Index, Renglon).Value = Cantidad * Monto * (-1)
         ' The "K" mark keeps this line out of BorraPoliticas, which removes only "X".
         Grid.Item(Grid.Columns("POLITICA").Index, Renglon).Value = "K"
 
