@@ -141,7 +141,7 @@ Partial Public Class frmPOS2024
                         End If
                     End If
                 End If
-                txtCodigo.Enfoca()
+                If Len(G) < LongitudDigitos Or (Avanzo <> 0 And Avanzo <> 1 And Avanzo <> 2) Then txtCodigo.Enfoca()
             End If
         End If
     End Sub
@@ -160,6 +160,7 @@ Partial Public Class frmPOS2024
 
             Dim I, C, index As Integer
 
+            If Grid.Rows.Count = 0 Then Exit Sub
             C = Grid.Columns("CANTIDAD").Index
             I = Grid.Rows.Count - 1
 
@@ -179,7 +180,7 @@ Partial Public Class frmPOS2024
                 F.ShowDialog()
                 If F.Ok = True Then
                     Grid.Item(Grid.Columns("CANTIDAD").Index, RenglonPromo()).Value = F.Cantidad
-                    Calculos(Grid.CurrentCell.RowIndex, True)
+                    Calculos(RenglonPromo(), True)
                     ' Only lowering the quantity removes the applied policies for that code.
                     ' Raising it leaves them in place.
                     If Cantidad > F.Cantidad Then
@@ -391,9 +392,9 @@ Partial Public Class frmPOS2024
                 + " ORDER BY PARTIDAS.ID"
         End If
 
+        Dim CnMy As New SqlConnection
         Try
             Dim Con As New clsConexiones.clsConexiones
-            Dim CnMy As New SqlConnection
 
             ' If no connection can be made, the method returns without a message.
             If Con.Conexion(CnMy) = False Then Exit Sub
@@ -449,6 +450,8 @@ Partial Public Class frmPOS2024
             btnNuevo.Visible = True
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            CnMy.Close()
         End Try
 
     End Sub
