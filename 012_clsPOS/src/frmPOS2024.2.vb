@@ -36,8 +36,8 @@ Partial Public Class frmPOS2024
         End If
 
         ' The first line by ORDEN is the one whose catalogue is shown on opening.
-        strLinea = dtTabla(0).Item("LINEA")
-        strImagen = dtTabla(0).Item("IMAGEN")
+        strLinea = dtTabla.Rows(0).Item("LINEA")
+        strImagen = dtTabla.Rows(0).Item("IMAGEN")
 
         intIndice = 0
 
@@ -140,6 +140,7 @@ Partial Public Class frmPOS2024
         ' Quotes in the line name are doubled to keep them inside the SQL literal; only products
         ' with NUMLIBRE1 above zero are listed, in that order.
         dtConsulta = oConx.LeerSQL("SELECT CODIGO, DESCRIPCION, PRECIO1, PRECIO2, PRECIO3, PRECIO4, PRECIO5, TXTLIBRE1, BOOLLIBRE1, BOOLLIBRE2 FROM INVENTARIO WHERE LINEA='" & Replace(Linea, "'", "''") & "' AND NUMLIBRE1>0 ORDER BY NUMLIBRE1", cnConecta)
+        cnConecta.Close()
 
         ReDim oBotonInv(dtConsulta.Rows.Count)
         ReDim lblPrecios(dtConsulta.Rows.Count)
