@@ -21,6 +21,7 @@ Partial Public Class frmPOS2024
                 Dim OKS As Boolean
                 FCC.ShowDialog()
                 OKS = FCC.Ok
+                FCC.Dispose()
                 If OKS Then
                     If AbiertaCargada Then
                         CancelaAbierta()
@@ -67,6 +68,7 @@ Partial Public Class frmPOS2024
             DT = cnn.LeerSQLAtomico("SELECT STATUS, FORMA_PAGO, REFERENCIA FROM CABEZAS WHERE ID=" & ID, cnx, TRAN)
         End If
 
+        Try
         DR = DT.Rows.Item(0)
         If DR("STATUS") = "C" Then
             Mensaje.Mensaje("No puedes cancelar una nota que ya cancelado.", "", True, False, True)
@@ -82,6 +84,12 @@ Partial Public Class frmPOS2024
         End If
         Forma_pago = DR("FORMA_PAGO")
         ClaveDetalle = DR("REFERENCIA")
+        Catch ex As Exception
+            TRAN.Rollback()
+            cnx.Close()
+            Mensaje.Mensaje("Error al cancelar la nota." & vbNewLine & ex.Message, "", True, False, True)
+            Exit Sub
+        End Try
         Dim Cxc As Long
         Dim DetalleCancelacion As String
         DetalleCancelacion = ""
@@ -147,7 +155,7 @@ Partial Public Class frmPOS2024
                             Precio = Grid.Item(Grid.Columns("PRECIO_POLITICA").Index, Bandera).Value
                             Precio = PrecioSINIVA(Precio, Grid.Item(Grid.Columns("%IEPS").Index, Bandera).Value, Grid.Item(Grid.Columns("%IVA").Index, Bandera).Value)
                             If Peps Then
-                                Costo = CostoPEPS(Grid.Item("CODIGO", Bandera).Value, Grid.Item("CANTIDAD", Bandera).Value, ID, cnn, cnx)
+                                Costo = CostoPEPSAtomico(Grid.Item("CODIGO", Bandera).Value, Grid.Item("CANTIDAD", Bandera).Value, ID, cnn, cnx, TRAN)
                             End If
 
                             Min.AddPartidaCancelación("V", Grid.Item(Grid.Columns("CODIGO").Index, Bandera).Value, Grid.Item(Grid.Columns("CANTIDAD").Index, Bandera).Value, Costo, Precio, txtFecha.Fecha, txtCliente.Texto, "", txtUsuario.Texto, "", "C_" & NotaActual, txtFolio.Texto, True, False, "MATRIZ", "", False, "")
@@ -186,7 +194,14 @@ Partial Public Class frmPOS2024
 
         Dim CantidadSQL As String = CDbl(Cantidad).ToString("R", System.Globalization.CultureInfo.InvariantCulture)
         dt = cls.LeerSQL("SELECT COSTO FROM PARTIDAS WHERE CODIGO='" & Replace(Codigo, "'", "''") & "' AND CANTIDAD=" & CantidadSQL & " AND IDVENTA=" & IDVenta, cnx)
-        Return dt(0)(0)
+        Return dt.Rows(0)(0)
+
+    End Function
+    Private Function CostoPEPSAtomico(Codigo As String, Cantidad As String, IDVenta As Long, cls As clsConexiones.clsConexiones, cnx As SqlClient.SqlConnection, TRAN As SqlClient.SqlTransaction) As Double
+
+        Dim CantidadSQL As String = CDbl(Cantidad).ToString("R", System.Globalization.CultureInfo.InvariantCulture)
+        Dim dt As DataTable = cls.LeerSQLAtomico("SELECT COSTO FROM PARTIDAS WHERE CODIGO='" & Replace(Codigo, "'", "''") & "' AND CANTIDAD=" & CantidadSQL & " AND IDVENTA=" & IDVenta, cnx, TRAN)
+        Return dt.Rows(0)(0)
 
     End Function
     Private Function PrecioSINIVA(ByVal Precio As Double, ByVal IEPS As Double, ByVal IVA As Double) As Double
