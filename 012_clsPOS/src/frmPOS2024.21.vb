@@ -54,14 +54,16 @@ Partial Public Class frmPOS2024
 
         'Obtiene el ID maximo para obtener la ultima nota generada
         If TIPOCAJA = "COBROS" Then
-            ' This needs at least one ticket for this user. With none, MAX returns NULL and ID
-            ' cannot take it.
+            ' This needs at least one ticket for this user. With none, MAX returns NULL and
+            ' the screen goes back to a new sale.
             tabla = L.LeerSQL("SELECT MAX(ID) FROM CABEZAS_PAGOS WHERE USUARIO='" & Replace(txtUsuario.Texto, "'", "''") & "'")
+            If IsDBNull(tabla(0)(0)) Then btnNuevo_Click(Nothing, EventArgs.Empty) : Exit Sub
             ID = tabla(0)(0) 'Este ID es el que le voy a mandar al usp para sacar los datos del ultimo ticket
         Else
-            ' This needs at least one ticket for this user. With none, MAX returns NULL and ID
-            ' cannot take it.
+            ' This needs at least one ticket for this user. With none, MAX returns NULL and
+            ' the screen goes back to a new sale.
             tabla = L.LeerSQL("SELECT MAX(ID) FROM CABEZAS WHERE USUARIO='" & Replace(txtUsuario.Texto, "'", "''") & "'")
+            If IsDBNull(tabla(0)(0)) Then btnNuevo_Click(Nothing, EventArgs.Empty) : Exit Sub
             ID = tabla(0)(0) 'Este ID es el que le voy a mandar al usp para sacar los datos del ultimo ticket
         End If
 
@@ -319,7 +321,7 @@ Partial Public Class frmPOS2024
 
         AjustaGrid()
 
-        For i As Integer = 1 To Grid.Rows.Count - 1
+        For i As Integer = 0 To Grid.Rows.Count - 1
             Calculos(i, True)
         Next
 
@@ -362,7 +364,7 @@ Partial Public Class frmPOS2024
         dtIng.Rows(0)("REFERENCIA") = NotaActual & "-" & txtFolio.Texto
         Dim TOTALNOTA As Double = txtTotal.Valor
 
-        lblCambio.Text = Format(Cambio, "#,##.00")
+        lblCambio.Text = Format(Cambio, "#,##0.00")
         lblPago.Text = Format(Pagado, "#,##0.00")
 
         Cursor = Cursors.WaitCursor
