@@ -30,12 +30,15 @@ Partial Public Class frmPOS2024
         Co.Conexion(sqlcon)
         Dim Dt As New DataTable
         ' The last sale is the one with the highest ID, not the latest FECHA.
-        Dt = Co.LeerSQL("SELECT TOP 1 FECHA FROM CABEZAS ORDER BY ID DESC", sqlcon)
-        sqlcon.Close()
+        Try
+            Dt = Co.LeerSQL("SELECT TOP 1 FECHA FROM CABEZAS ORDER BY ID DESC", sqlcon)
+        Finally
+            sqlcon.Close()
+        End Try
 
         ' With no recorded sales, any date is accepted.
         If Dt.Rows.Count = 1 Then
-            If txtFecha.Fecha < CDate(Dt(0).Item(0)) Then
+            If txtFecha.Fecha < CDate(Dt.Rows(0).Item(0)) Then
                 ErrorFecha = True
             End If
         End If
