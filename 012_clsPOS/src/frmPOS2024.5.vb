@@ -587,7 +587,7 @@ NotaAsignada:
                     ' INVENTARIO, and OBSERVACIONES is not selected.
                     DTDetalle = Data.LeerSQL("SELECT PARTIDAS" & Tpago & ".NUM_PARTIDA, INVENTARIO.UMEDIDA AS [UMED], " _
                                              & "PARTIDAS" & Tpago & ".CANTIDAD, " _
-                                             & "PARTIDAS" & Tpago & ".CODIGO, PARTIDAS.DESCRIPCION, " _
+                                             & "PARTIDAS" & Tpago & ".CODIGO, PARTIDAS" & Tpago & ".DESCRIPCION, " _
                                              & "  PARTIDAS" & Tpago & ".PRECIO_LISTA AS [PRECIO], " _
                                              & "PARTIDAS" & Tpago & ".DESCUENTO_PORC AS [%DESCTO], " _
                                              & "PARTIDAS" & Tpago & ".IVA_PORC AS [%IVA], " _
