@@ -378,7 +378,7 @@ Partial Public Class frmPOS2024
                     ' is used as PRECIO.
                     Dim r As DataRow = c.BuscaCodigo(codigo, cboPrecio.Text, cnn)
 
-                    If codigo = "" Then Exit Sub
+                    If codigo = "" Then cnn.Close() : Exit Sub
                     Grid(Grid.Columns("PRECIO").Index, i).Value = r(0)
                 End If
 
