@@ -52,8 +52,8 @@ Partial Public Class frmPOS2024
 
         Bool2 = False
 
-        ' This tests the whole text, not Codigo.
-        If Len(txtCodigo.Texto) = 0 Then Exit Sub
+        ' This tests Codigo, not the whole text.
+        If Len(Codigo) = 0 Then Exit Sub
 
         ' A service payment is added as a line. Its commission becomes a separate line only when
         ' it is positive.
@@ -86,9 +86,9 @@ Partial Public Class frmPOS2024
                     dt = Con.LeerSQL("SELECT DESCRIPCION, P_IEPS, P_IVA, UMEDIDA, " & cboPrecio.Text & ", BOOLLIBRE1, CODIGO, EXISTENCIA, BOOLLIBRE2, STATUS, NUMLIBRE1 AS MULTIPLO  FROM INVENTARIO WHERE CODIGO='" & Replace(Codigo, "'", "''") & "' or CODIGO2='" & Replace(Codigo, "'", "''") & "'", Conn)
                 End If
 
-                ' A row counts only when STATUS is "A". An inactive product falls through to the
+                ' A row counts only when STATUS is "A" or "D". An inactive product falls through to the
                 ' alternate lookup.
-                If dt.Rows.Count > 0 AndAlso Not (dt.AsEnumerable(0)("STATUS") <> "A") Then
+                If dt.Rows.Count > 0 AndAlso Not (dt.AsEnumerable(0)("STATUS") <> "A" And dt.AsEnumerable(0)("STATUS") <> "D") Then
                     Encontrado = True
                     Exit Do
                 End If
@@ -114,7 +114,7 @@ Partial Public Class frmPOS2024
                                 End If
                                 ' This keeps the same first five columns as the main query, so the
                                 ' positional reads below work on this row too.
-                                dt = Con.LeerSQL("SELECT DESCRIPCION, P_IEPS, P_IVA, UMEDIDA, " & cboPrecio.Text & ", BOOLLIBRE1, BOOLLIBRE2, EXISTENCIA, STATUS, PRECIO1 AS PRECIOBASE FROM INVENTARIO WHERE CODIGO='" & Replace(Codigo, "'", "''") & "'", Conn)
+                                dt = Con.LeerSQL("SELECT DESCRIPCION, P_IEPS, P_IVA, UMEDIDA, " & cboPrecio.Text & ", BOOLLIBRE1, BOOLLIBRE2, EXISTENCIA, STATUS, PRECIO1 AS PRECIOBASE, NUMLIBRE1 AS MULTIPLO FROM INVENTARIO WHERE CODIGO='" & Replace(Codigo, "'", "''") & "'", Conn)
                                 Conn.Close()
                                 If dt.Rows.Count > 0 Then
                                     If PrecioBascula Then
@@ -155,6 +155,7 @@ Partial Public Class frmPOS2024
             Loop
 
             If Not Encontrado And Not PorBascula Then
+                Conn.Close()
                 Mensaje.Desconocido()
                 ' Focus returns to the field where entry starts.
                 If PrimeroCantidad Then
