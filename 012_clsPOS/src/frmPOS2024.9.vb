@@ -190,7 +190,7 @@ Partial Public Class frmPOS2024
 L1:
         'Añadir
         PrecioNeto = (100 - PDescto) / 100 * Precio
-        PrecioNeto = Math.Round(PrecioNeto, 2)
+        PrecioNeto = Math.Round(PrecioNeto, 4)
         ' Only price, net price, quantity and total are rewritten on merge. The row keeps the
         ' %DESCTO, %IVA and %IEPS it was first added with.
         Cantidad = Grid(J, U).Value + Cantidad
