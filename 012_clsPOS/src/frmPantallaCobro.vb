@@ -17,11 +17,21 @@ Public Class frmPantallaCobro
     Dim Boton As Button
     Dim Pres As Boolean = False
     Dim Ultimo As String
+    Dim Anterior As Button
     ''' <summary>
     ''' Boton must be assigned before this call. tmrColor_Tick undoes exactly this 2-pixel grow on
     ''' the same Boton and restores the default colour.
     ''' </summary>
     Private Sub Colorea()
+        If tmrColor.Enabled AndAlso Anterior IsNot Nothing Then
+            Anterior.Left = Anterior.Left + 2
+            Anterior.Top = Anterior.Top + 2
+            Anterior.Width = Anterior.Width - 4
+            Anterior.Height = Anterior.Height - 4
+            Anterior.BackColor = Control.DefaultBackColor
+            tmrColor.Enabled = False
+        End If
+        Anterior = Boton
         Boton.Left = Boton.Left - 2
         Boton.Top = Boton.Top - 2
         Boton.Width = Boton.Width + 4
@@ -156,8 +166,12 @@ Public Class frmPantallaCobro
     Private Sub btnD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnD.Click
         If Ultimo = "." Then Exit Sub
         Ultimo = "."
-        ' A second decimal point is refused. Unlike the digits, the point does not clear the
-        ' preloaded total.
+        ' A second decimal point is refused. Like a digit, the first key press clears the
+        ' preloaded total and sets Pres.
+        If Not Pres Then
+            txtPago.Text = ""
+            Pres = True
+        End If
         If InStr(txtPago.Text, ".") Then Exit Sub
         txtPago.Text &= "."
         Boton = btnD
@@ -214,7 +228,7 @@ Public Class frmPantallaCobro
             btnOkis.Enabled = False
             btnOkisPrint.Enabled = False
         Else
-            lblFalta.Text = Format(Total - CantidadPago, "#,##0.00")
+            lblFalta.Text = Format(0, "#,##0.00")
             btnOkis.Enabled = True
             btnOkisPrint.Enabled = True
         End If
@@ -283,5 +297,6 @@ Public Class frmPantallaCobro
     Private Sub btnCredito_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCredito.Click
         Dim Ayuda As New frmQWERTY
         Ayuda.ShowDialog()
+        Ayuda.Dispose()
     End Sub
 End Class
