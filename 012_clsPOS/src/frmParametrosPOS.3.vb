@@ -119,17 +119,17 @@ Partial Public Class frmParametrosPOS
             BuscaEnCombo(cboImpresora, Defecto)
         Else
             ' With no saved printer the first installed one is chosen. If no printers are
-            ' installed the list is empty and index 0 throws.
-            cboImpresora.SelectedIndex = 0
+            ' installed the list is empty and nothing is selected.
+            If cboImpresora.Items.Count > 0 Then cboImpresora.SelectedIndex = 0
         End If
 
         Dim dtfDocumentos As New DataTable
         Dim ConSQL As New clsConexiones.clsConexiones
         Dim CnSQL As New SqlConnection
-        ' If the connection fails the load returns here. The document slots, layout paths,
-        ' shortcut keys, cut-off mode, promotions, character width, cloud and auto-withdrawal
-        ' settings then keep their designer values.
-        If Not ConSQL.Conexion(CnSQL) Then Exit Sub
+        ' If the connection fails the document slots stay hidden, and the remaining settings
+        ' are still loaded.
+        If ConSQL.Conexion(CnSQL) Then
+        Try
         dtfDocumentos = ConSQL.LeerSQL("SELECT * FROM DEF_DOCTOS WHERE FAMILIA='POS' ORDER By folio", CnSQL)
 
         ' Only the first eight rows fill a slot, in folio order. Any later rows are skipped, and
@@ -180,6 +180,10 @@ Partial Public Class frmParametrosPOS
             End Select
             i = i + 1
         Next
+        Finally
+            CnSQL.Close()
+        End Try
+        End If
         Dim ArchivoIni As String = AppPath()
         ArchivoIni = ArchivoIni & "\Ticket.ini"
         ' Each key is the CLAVE that the loop above stored in the label's Tag, so these reads must
@@ -213,7 +217,6 @@ Partial Public Class frmParametrosPOS
         chkPromociones.Checked = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "PROMOCIONES", False)
         ' Receipt width in characters per line defaults to 40.
         txtCaracteres.Texto = ObtenerDatosIni(ArchivoIni, "TICKET", "CARACTERES", "40")
-        CnSQL.Close()
 
         ' Cloud.ini decides whether the box is shown, but its state comes from Conf.ini and is
         ' loaded even when hidden.
