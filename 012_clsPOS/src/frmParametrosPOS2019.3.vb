@@ -116,12 +116,12 @@ Partial Public Class frmParametrosPOS2019
             cboImpresora.Items.Add(sPrinter)
         Next
 
-        ' With no saved printer the first installed one is selected, which needs at least one
-        ' installed printer.
+        ' With no saved printer the first installed one is selected, when at least one printer
+        ' is installed.
         sClave = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "IMPRESORAPOS", "")
         If Len(sClave) > 0 Then
             BuscaEnCombo(cboImpresora, sClave)
-        Else
+        ElseIf cboImpresora.Items.Count > 0 Then
             cboImpresora.SelectedIndex = 0
         End If
 
@@ -130,13 +130,14 @@ Partial Public Class frmParametrosPOS2019
         dt = New DataTable
         cConn = New clsConexiones.clsConexiones
         cnn = New SqlConnection
-        ' When no connection can be opened the rest of the load is skipped, so ticket formats,
-        ' cut-off mode, promotions, cloud and auto-withdrawal settings keep their designer values.
-        If Not cConn.Conexion(cnn) Then Exit Sub
+        ' When no connection can be opened the document slots stay hidden, and the remaining
+        ' settings are still loaded.
+        Dim Conectado As Boolean = cConn.Conexion(cnn)
 
         ' Only the first eight POS document types get a slot, in folio order. Extra rows are read
         ' but ignored, and with fewer rows the remaining slots stay hidden.
-        dt = cConn.LeerSQL("SELECT * FROM DEF_DOCTOS WHERE FAMILIA='POS' ORDER By folio", cnn)
+        Try
+        If Conectado Then dt = cConn.LeerSQL("SELECT * FROM DEF_DOCTOS WHERE FAMILIA='POS' ORDER By folio", cnn)
         i = 1
         For Each dr In dt.Rows
             Select Case i
@@ -218,7 +219,9 @@ Partial Public Class frmParametrosPOS2019
         chkPromociones.Checked = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "PROMOCIONES", False))
         txtCaracteres.Texto = ObtenerDatosIni(strArchivo, "TICKET", "CARACTERES", "40")
 
-        cnn.Close()
+        Finally
+            cnn.Close()
+        End Try
 
         ' Cloud.ini only controls whether the option is shown. Its value is still loaded from
         ' Conf.ini when hidden.
