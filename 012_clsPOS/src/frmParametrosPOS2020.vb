@@ -386,7 +386,7 @@ Public Class frmParametrosPOS2020
         ' refuses to save until one is picked.
         If Len(strPOSPrinter) > 0 Then
             Call BuscaEnCombo(cboImpresora, strPOSPrinter)
-        Else
+        ElseIf cboImpresora.Items.Count > 0 Then
             cboImpresora.SelectedIndex = 0
         End If
 
