@@ -33,6 +33,7 @@ Public Class frmPartida
             ' Focus moves on to quantity only when the code is found.
             txtCantidad.Enfoca()
         Else
+            lblDescripcion.Text = ""
             modPOS.Mensaje.Mensaje("Código no encontrado", "", True, False, True)
         End If
     End Sub
