@@ -26,12 +26,14 @@ Public Class frmPedido
 
         Dim Datos As New DataTable
         Datos = ocnPOS3.LeerSQL("SELECT ID, OBSERVACIONES, TOTAL FROM PEDIDOS WHERE STATUS='A'", cnPOS)
+        cnPOS.Close()
 
         GridMontos.DataSource = Datos
         GridMontos.Refresh()
     End Sub
 
     Private Sub Regresa()
+        Dim cnPOS As New SqlConnection
         Try
             If GridMontos.CurrentRow.Index < 0 Then
                 Exit Sub
@@ -40,15 +42,14 @@ Public Class frmPedido
             Observaciones = GridMontos.Item(GridMontos.Columns("OBSERVACIONES").Index, GridMontos.CurrentRow.Index).Value
 
             Dim ocnPOS As New clsConexiones.clsConexiones
-            Dim cnPOS As New SqlConnection
             ocnPOS.Conexion(cnPOS)
 
             Dim Datos As New DataTable
             Datos = ocnPOS.LeerSQL("SELECT STATUS FROM PEDIDOS WHERE ID=" & ID, cnPOS)
             ' The status is read again from the database rather than the grid, because the grid
-            ' was filled when the form opened. If no row comes back, Datos(0)(0) throws, and the
+            ' was filled when the form opened. If no row comes back, Datos.Rows(0)(0) throws, and the
             ' Catch leaves the form open with Ok still False.
-            If Datos(0)(0) = "P" Then
+            If Datos.Rows(0)(0) = "P" Then
                 cnPOS.Close()
                 Mensaje.Mensaje("Este pedido ya fue cargado", "", True, False, True)
                 Exit Sub
@@ -61,7 +62,8 @@ Public Class frmPedido
             Me.Close()
 
         Catch ex As Exception
-
+            cnPOS.Close()
+            Mensaje.Mensaje(ex.Message, "", True, False, True)
         End Try
     End Sub
 
