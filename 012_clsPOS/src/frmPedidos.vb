@@ -21,16 +21,16 @@ Public Class frmPedidos
         Dim FormaPago As String
     End Structure
     ''' <summary>
-    ''' The first fill runs before the saved status is applied, so SelectedIndex is still -1 here
-    ''' and no status clause is added. Setting it afterwards also fires SelectedIndexChanged, which
+    ''' The first fill runs after the saved status is applied, so its status clause is included.
+    ''' Setting the status also fires SelectedIndexChanged, which
     ''' writes the same value back to Conf.ini.
     ''' </summary>
     Private Sub frmPedidos_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         txtFecha.Fecha = DameFechaPOS()
-        Llenado()
 
         'Status
         cboStatus.SelectedIndex = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "INDEXPEDIDOS", 0)
+        Llenado()
 
         txtCaja.Texto = GlobalCaja
     End Sub
@@ -59,7 +59,7 @@ Public Class frmPedidos
         Dim DATOS As New DataTable
         'Status
 
-        If Len(txtNombreCliente.Texto) > 0 Then
+        If Len(txtCliente.Texto) > 0 Then
             ClausulaCliente = " AND CABEZAS.CLIENTE='" & Replace(txtCliente.Texto, "'", "''") & "'"
         End If
         Select Case cboStatus.SelectedIndex
@@ -94,7 +94,7 @@ Public Class frmPedidos
         ReDim Catalogo(DATOS.Rows.Count)
 
 
-        panelP.Controls.Clear()
+        LimpiarPanel()
         Indice = 1
 
         Pagina = 0
@@ -145,8 +145,8 @@ Public Class frmPedidos
     Private Sub BotonProductos(ByVal intIndice As Integer)
 
         ' Reduces the global index to a 1-42 position within its page. For example, 50 becomes 8
-        ' and 130 becomes 4. This only works up to index 210.
-        Cont = intIndice
+        ' and 130 becomes 4.
+        Cont = ((intIndice - 1) Mod 42) + 1
         If Cont >= 169 Then
             Cont -= 168
         ElseIf Cont >= 127 Then
@@ -205,7 +205,7 @@ Public Class frmPedidos
     Private Sub EventoClick(ByVal Tag As Long)
         Dim oFrm As New frmInfoNota
         oFrm.ID = Tag
-        oFrm.Show()
+        oFrm.ShowDialog()
 
         'Llenar de nuevo
         If oFrm.Ok Then
@@ -314,7 +314,7 @@ Public Class frmPedidos
     Private Sub btnSig_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSig.Click
         Pagina += 1
         intLeft = 0 + Inc
-        panelP.Controls.Clear()
+        LimpiarPanel()
         Dim IndiceLoop As Integer
         IndiceLoop = ((42 * Pagina) + 1)
         ' Both bounds are needed because the last page may hold fewer than 42 entries.
@@ -337,7 +337,7 @@ Public Class frmPedidos
         Dim IndiceLoop As Integer
         IndiceLoop = ((42 * Pagina) + 1)
         intLeft = 0 + Inc
-        panelP.Controls.Clear()
+        LimpiarPanel()
         ' No check against Indice is needed here, since any page before the current one is always
         ' full.
         For IndiceLoop = IndiceLoop To ((42 * Pagina) + 42)
@@ -348,6 +348,17 @@ Public Class frmPedidos
             btnAnt.Enabled = False
         End If
         btnSig.Enabled = True
+    End Sub
+
+    Private Sub LimpiarPanel()
+        Dim Controles(panelP.Controls.Count - 1) As Control
+        panelP.Controls.CopyTo(Controles, 0)
+        panelP.Controls.Clear()
+        For Each c As Control In Controles
+            If TypeOf c Is btnPedidos.UserControl1 AndAlso c IsNot btnMuestra Then
+                c.Dispose()
+            End If
+        Next
     End Sub
 
     Private Sub btnMuestra_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMuestra.Load
