@@ -43,6 +43,7 @@ Public Class frmPedidos19Hnos
         Dim dt As New DataTable
 
         dt = oConn.LeerSQL("SELECT CLAVE, NOMBRE FROM CLIENTES ORDER BY NOMBRE", cnn)
+        cnn.Close()
 
         Dim i As Integer = 1
 
@@ -113,7 +114,7 @@ Public Class frmPedidos19Hnos
         ReDim oBotonInv(dt.Rows.Count)
         ReDim Catalogo(dt.Rows.Count)
 
-        panelP.Controls.Clear()
+        LimpiarPanel()
         Indice = 0
         Pagina = 0
 
@@ -158,10 +159,11 @@ Public Class frmPedidos19Hnos
 
     Private Sub BotonProductos(ByVal intIndice As Integer)
         Cont = intIndice
-        ' Tiles go in rows of five. Indexes 0-4 sit at the top, and every multiple of 5 drops 120
-        ' px and returns to the left edge. For example, index 5 gets top 126.
-        If Cont >= 42 Then
-            Cont = Cont - 42
+        ' Tiles go in rows of five, counted from the first tile of the page. Positions 0-4 sit at
+        ' the top, and every multiple of 5 drops 120 px and returns to the left edge. For example,
+        ' position 5 gets top 126.
+        If Pagina > 0 Then
+            Cont = Cont - (24 * Pagina + 1)
         End If
 
         If Cont <= 4 Then
@@ -201,10 +203,23 @@ Public Class frmPedidos19Hnos
         intLeft = intLeft + btnMuestra.Width + 6
     End Sub
 
+    Private Sub LimpiarPanel()
+        Dim lista As New System.Collections.Generic.List(Of Control)
+        For Each c As Control In panelP.Controls
+            If c IsNot btnMuestra Then lista.Add(c)
+        Next
+        panelP.Controls.Clear()
+        For Each c As Control In lista
+            Dim f As Font = c.Font
+            c.Dispose()
+            If TypeOf c Is btnPedidos19.UserControl1 Then f.Dispose()
+        Next
+    End Sub
+
     Private Sub EventoClick(ByVal Tag As Long)
         Dim oFrmInfoNota As New frmInfoNota
         oFrmInfoNota.ID = Tag
-        oFrmInfoNota.Show()
+        oFrmInfoNota.ShowDialog()
         If oFrmInfoNota.Ok Then
             Llenado()
         End If
@@ -245,9 +260,9 @@ Public Class frmPedidos19Hnos
         Dim i As Integer
 
         intTop = 0
-        intLeft = 0
+        intLeft = 0 + Inc
 
-        panelP.Controls.Clear()
+        LimpiarPanel()
 
 
         ' For Pagina 1 this draws indexes 25 to 48.
@@ -273,9 +288,9 @@ Public Class frmPedidos19Hnos
 
         intLeft = 0 + Inc
 
-        panelP.Controls.Clear()
+        LimpiarPanel()
 
-        For i = 24 * Pagina To 24 * Pagina + 24
+        For i = If(Pagina = 0, 0, 24 * Pagina + 1) To 24 * Pagina + 24
             BotonProductos(i)
         Next
         If Pagina = 0 Then
