@@ -19,10 +19,13 @@ Public Class frmPendientesCxC
                             "AND IDASIGNACION=0 AND CXC.CABEZA=1"
         Dim cnn As New clsConexiones.clsConexiones
         Dim Conn As New SqlClient.SqlConnection
-        cnn.Conexion(Conn)
         Dim dta As New DataTable
-        dta = cnn.LeerSQL(sql, Conn)
-        Conn.Close()
+        Try
+            cnn.Conexion(Conn)
+            dta = cnn.LeerSQL(sql, Conn)
+        Finally
+            Conn.Close()
+        End Try
         Grid.DataSource = dta
         Grid.Refresh()
         ' The grid creates its columns when DataSource is set, so styling must come after binding.
