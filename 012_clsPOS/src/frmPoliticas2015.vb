@@ -47,13 +47,17 @@ Public Class frmPoliticas2015
             v.TD = 1
             v.Mostrar("", False)
             If v.Ok Then
-                Index = grid.CurrentRow.Index
-                grid.Rows.Add()
-                ' The code goes into the row that was current before Rows.Add. BeginEdit then lets
-                ' CellEndEdit look up the description.
-                grid.Item(grid.Columns("CODIGO").Index, Index).Value = v.Codigo
-                grid.CurrentCell = grid.Item(0, Index)
-                grid.BeginEdit(True)
+                Try
+                    Index = grid.CurrentRow.Index
+                    grid.Rows.Add()
+                    ' The code goes into the row that was current before Rows.Add. BeginEdit then lets
+                    ' CellEndEdit look up the description.
+                    grid.Item(grid.Columns("CODIGO").Index, Index).Value = v.Codigo
+                    grid.CurrentCell = grid.Item(0, Index)
+                    grid.BeginEdit(True)
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                End Try
             End If
             v = Nothing
             e.Handled = True
@@ -241,9 +245,8 @@ Public Class frmPoliticas2015
             End If
         Else
             If Me.radPartidas.Checked Then
-                ' These checks run only for Siempre or Por cada. When optMayor is chosen, the
-                ' block is passed over.
-                If Me.optSiempre.Checked Or Me.optMinimoPzas.Checked Then
+                ' These checks run for Siempre, Por cada and Igual o Mayor a.
+                If Me.optSiempre.Checked Or Me.optMinimoPzas.Checked Or Me.optMayor.Checked Then
                     If Not Me.optSiempre.Checked Then
                         If Me.txtMinPzas.Valor = 0 Then
                             Mensaje.Mensaje("Debes especificar la cantidad de piezas para cumplir la política.", "", True, False, True)
@@ -407,6 +410,11 @@ Public Class frmPoliticas2015
         ' replace them instead of adding to them.
         If Editar Then
             Rs = Conn.Modificar(TBL, "POLITICAS", "CLAVE", Me.txtClave.Texto, myConn, True, False)
+            If Rs <> 1 Then
+                myConn.Close()
+                Mensaje.Mensaje("No se pudo grabar la politica.", "", True, False, True)
+                Exit Sub
+            End If
             Conn.EjecutaSQL("DELETE FROM POL_DOCTOS WHERE CLAVE_POL='" & SqlTexto(Me.txtClave.Texto) & "'", myConn)
             Conn.EjecutaSQL("DELETE FROM POL_INVENTARIO WHERE CLAVE='" & SqlTexto(Me.txtClave.Texto) & "'", myConn)
             Conn.EjecutaSQL("UPDATE INVENTARIO SET DESCRIPCION='" & SqlTexto(Me.txtDescripcion.Texto) & "' WHERE CODIGO='" & SqlTexto(Me.txtClave.Texto) & "'", myConn)
@@ -415,6 +423,11 @@ Public Class frmPoliticas2015
             ' created if that code doesn't exist yet. If it does exist, only its description is
             ' updated.
             Rs = Conn.Grabar("POLITICAS", TBL, myConn)
+            If Rs <> 1 Then
+                myConn.Close()
+                Mensaje.Mensaje("No se pudo grabar la politica.", "", True, False, True)
+                Exit Sub
+            End If
             Articulos = New DataTable
             Articulos = Conn.LeerSQL("SELECT CODIGO FROM INVENTARIO WHERE CODIGO='" & SqlTexto(Me.txtClave.Texto) & "'", myConn)
             If Articulos.Rows.Count = 0 Then
@@ -644,7 +657,9 @@ Public Class frmPoliticas2015
 
                 TBLD = Conn.LeerSQL(SQL, myConn)
                 ' Adds all rows at once, then fills them in the order of the query.
-                Me.grid.Rows.Add(TBLD.Rows.Count)
+                If TBLD.Rows.Count > 0 Then
+                    Me.grid.Rows.Add(TBLD.Rows.Count)
+                End If
                 i = 0
                 For Each Temporal In TBLD.Rows
                     Me.grid.Item(Me.grid.Columns("CODIGO").Index, i).Value = Temporal("CODIGO")
@@ -811,7 +826,7 @@ Public Class frmPoliticas2015
             Me.ErrorProvider1.SetError(Me.txtClave, "La Clave " & Me.txtClave.Texto & " para la politica ya había sido de alta en catálogo y pertenece a " & Registro.Item("DESCRIPCION"))
         Else
             Me.ErrorProvider1.Clear()
-            btnAceptar.Enabled = True
+            If TBLD.Rows.Count = 0 Then btnAceptar.Enabled = True
         End If
         objProc = Nothing
     End Sub
