@@ -38,7 +38,7 @@ Public Class frmPoliticasOferta
         Dim open As New OpenFileDialog()
 
         open.Filter = "Importación de modelo documento Almácen (*.Pol)|*.Pol"
-        open.CheckFileExists = False
+        open.CheckFileExists = True
         open.Title = "Selección del archivo"
         open.ShowDialog()
 
@@ -69,15 +69,17 @@ Public Class frmPoliticasOferta
 
             ' All three tables are emptied before any insert, so the file replaces the whole set
             ' rather than merging into it.
-            Con.EjecutaSQL("Delete from Politicas", cnn)
-            Con.EjecutaSQL("Delete from Pol_Inventario", cnn)
-            Con.EjecutaSQL("Delete from Pol_Doctos", cnn)
+            Try
+                Con.EjecutaSQL("Delete from Politicas", cnn)
+                Con.EjecutaSQL("Delete from Pol_Inventario", cnn)
+                Con.EjecutaSQL("Delete from Pol_Doctos", cnn)
 
-            Con.GrabarVarios("POLITICAS", dtDocumento, cnn)
-            Con.GrabarVarios("POL_INVENTARIO", dtTraspasos, cnn)
-            Con.GrabarVarios("POL_DOCTOS", dtDoctos, cnn)
-
-            cnn.Close()
+                Con.GrabarVarios("POLITICAS", dtDocumento, cnn)
+                Con.GrabarVarios("POL_INVENTARIO", dtTraspasos, cnn)
+                Con.GrabarVarios("POL_DOCTOS", dtDoctos, cnn)
+            Finally
+                cnn.Close()
+            End Try
 
             Refrescar()
 
@@ -123,6 +125,7 @@ Public Class frmPoliticasOferta
         ds.Tables(1).TableName = "DOCUMENTOS"
         ds.Tables(2).TableName = "INVENTARIO"
 
+        cnn.Close()
         cnn = Nothing
         ' Writing the schema lets ReadXml in Cargar rebuild the same tables, columns and types.
         ds.WriteXml(Archivo, XmlWriteMode.WriteSchema)
@@ -179,13 +182,18 @@ Public Class frmPoliticasOferta
 
             ' Single quotes are doubled so the key can sit inside the SQL string literals below.
             Dim cveSql As String = Replace(cve, "'", "''")
-            Con.EjecutaSQL("Delete from Politicas where Clave = '" & cveSql & "'", cnn)
-            Con.EjecutaSQL("Delete from Pol_Inventario where Clave ='" & cveSql & "'", cnn)
-            Con.EjecutaSQL("Delete from Pol_Doctos where Clave_pol='" & cveSql & "'", cnn)
-            ' This also removes the Inventario row whose Codigo equals the policy key.
-            Con.EjecutaSQL("Delete from Inventario where Codigo='" & cveSql & "'", cnn)
-
-            cnn.Close()
+            Try
+                Con.EjecutaSQL("Delete from Politicas where Clave = '" & cveSql & "'", cnn)
+                Con.EjecutaSQL("Delete from Pol_Inventario where Clave ='" & cveSql & "'", cnn)
+                Con.EjecutaSQL("Delete from Pol_Doctos where Clave_pol='" & cveSql & "'", cnn)
+                ' This also removes the Inventario row whose Codigo equals the policy key.
+                Con.EjecutaSQL("Delete from Inventario where Codigo='" & cveSql & "'", cnn)
+            Catch ex As Exception
+                modPOS.Mensaje.Mensaje(ex.Message, "", True, False, True)
+                Exit Sub
+            Finally
+                cnn.Close()
+            End Try
 
             Refrescar()
 
