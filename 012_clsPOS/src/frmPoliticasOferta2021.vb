@@ -41,7 +41,7 @@ Public Class frmPoliticasOferta2021
         Dim dtDoctos As DataTable
 
         Dialogo.Filter = "Importación de modelo documento Almácen (*.Pol)|*.Pol"
-        Dialogo.CheckFileExists = False
+        Dialogo.CheckFileExists = True
         Dialogo.Title = "Selección del archivo"
         Dialogo.ShowDialog()
         ' Cancelling leaves FileName empty, so nothing is imported.
@@ -71,16 +71,18 @@ Public Class frmPoliticasOferta2021
             Exit Sub
         Else
             ' Importing replaces every policy in this database rather than merging.
-            Cnn.EjecutaSQL("Delete from Politicas", Conexion)
-            Cnn.EjecutaSQL("Delete from Pol_Inventario", Conexion)
-            Cnn.EjecutaSQL("Delete from Pol_Doctos", Conexion)
+            Try
+                Cnn.EjecutaSQL("Delete from Politicas", Conexion)
+                Cnn.EjecutaSQL("Delete from Pol_Inventario", Conexion)
+                Cnn.EjecutaSQL("Delete from Pol_Doctos", Conexion)
 
 
-            Cnn.GrabarVarios("POLITICAS", dtPolitica, Conexion)
-            Cnn.GrabarVarios("POL_INVENTARIO", dtInventario, Conexion)
-            Cnn.GrabarVarios("POL_DOCTOS", dtDoctos, Conexion)
-
-            Conexion.Close()
+                Cnn.GrabarVarios("POLITICAS", dtPolitica, Conexion)
+                Cnn.GrabarVarios("POL_INVENTARIO", dtInventario, Conexion)
+                Cnn.GrabarVarios("POL_DOCTOS", dtDoctos, Conexion)
+            Finally
+                Conexion.Close()
+            End Try
 
             Refrescar()
             Mensaje.Mensaje("Politicas de Oferta cargadas con éxito.", "", True, False, True)
@@ -121,6 +123,7 @@ Public Class frmPoliticasOferta2021
         DS.Tables(0).TableName = "CABEZA"
         DS.Tables(1).TableName = "DOCUMENTOS"
         DS.Tables(2).TableName = "INVENTARIO"
+        Conexion.Close()
         Conexion = Nothing
         ' The inline schema lets ReadXml in Cargar restore the column types along with the data.
         DS.WriteXml(Ruta, XmlWriteMode.WriteSchema)
@@ -191,22 +194,26 @@ Public Class frmPoliticasOferta2021
                 Dim Tabla As DataTable
 
                 Tabla = New DataTable
-                ' The grid row's ID is matched against POLITICAS.LINEA. The policies must be read
-                ' before they are deleted, because their CLAVE values are the keys for removing
-                ' the child inventory and document rows.
-                Tabla = cnn.LeerSQL("SELECT * FROM POLITICAS WHERE LINEA='" & Replace(Clave, "'", "''") & "'", Conexion)
-                For Each Dr As DataRow In Tabla.Rows
-                    cnn.EjecutaSQL("Delete from Pol_Inventario where Clave ='" & Replace(Dr("CLAVE").ToString(), "'", "''") & "'", Conexion)
-                    cnn.EjecutaSQL("Delete from Pol_Doctos where Clave_pol='" & Replace(Dr("Clave").ToString(), "'", "''") & "'", Conexion)
-                Next
-                ' Val turns the ID text into a number and gives 0 for non-numeric text.
-                cnn.EjecutaSQL("Delete from Promos where ID = " & Val(Clave), Conexion)
-                ' The policies are deleted last. Deleting them earlier would leave the lookup
-                ' above with no keys, and their child rows would stay behind.
-                cnn.EjecutaSQL("Delete from Politicas where LINEA = '" & Replace(Clave, "'", "''") & "'", Conexion)
-
-
-                Conexion.Close()
+                Try
+                    ' The grid row's ID is matched against POLITICAS.LINEA. The policies must be read
+                    ' before they are deleted, because their CLAVE values are the keys for removing
+                    ' the child inventory and document rows.
+                    Tabla = cnn.LeerSQL("SELECT * FROM POLITICAS WHERE LINEA='" & Replace(Clave, "'", "''") & "'", Conexion)
+                    For Each Dr As DataRow In Tabla.Rows
+                        cnn.EjecutaSQL("Delete from Pol_Inventario where Clave ='" & Replace(Dr("CLAVE").ToString(), "'", "''") & "'", Conexion)
+                        cnn.EjecutaSQL("Delete from Pol_Doctos where Clave_pol='" & Replace(Dr("Clave").ToString(), "'", "''") & "'", Conexion)
+                    Next
+                    ' Val turns the ID text into a number and gives 0 for non-numeric text.
+                    cnn.EjecutaSQL("Delete from Promos where ID = " & Val(Clave), Conexion)
+                    ' The policies are deleted last. Deleting them earlier would leave the lookup
+                    ' above with no keys, and their child rows would stay behind.
+                    cnn.EjecutaSQL("Delete from Politicas where LINEA = '" & Replace(Clave, "'", "''") & "'", Conexion)
+                Catch ex As Exception
+                    Mensaje.Mensaje(ex.Message, "", True, False, True)
+                    Exit Sub
+                Finally
+                    Conexion.Close()
+                End Try
 
                 Refrescar()
 
