@@ -296,6 +296,7 @@ Final:
         ' Only products with NUMLIBRE1 > 0 get a button, ordered by NUMLIBRE1. Quotes in the line
         ' name are doubled for the SQL literal.
         t1 = cnn.LeerSQL("SELECT CODIGO, DESCRIPCION, PRECIO1, PRECIO2, PRECIO3, PRECIO4, PRECIO5, TXTLIBRE1, BOOLLIBRE1, BOOLLIBRE2 FROM INVENTARIO WHERE LINEA='" & Replace(Linea, "'", "''") & "' AND NUMLIBRE1>0 ORDER BY NUMLIBRE1", Cmd)
+        Cmd.Close()
 
         ReDim oBotonInv(t1.Rows.Count)
         ReDim Catalogo(t1.Rows.Count)
@@ -351,6 +352,7 @@ Final:
         For Contador As Integer = 0 To UBound(ImagenLinea)
             If Linea = strTag(Contador) Then
                 Imagen = ImagenLinea(Contador)
+                IconoLinea = Imagen
                 If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then oBoton(Contador).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
                 Exit For
             End If
@@ -366,7 +368,7 @@ Final:
         Cmd.Close()
         ReDim oBotonInv(t1.Rows.Count)
         ReDim Catalogo(t1.Rows.Count)
-        PanelTodos.Controls.Clear()
+        LimpiaPanel()
         Indice = 1
         Pagina = 0
         For Each Dr As DataRow In t1.Rows
@@ -405,17 +407,9 @@ Final:
     ''' </summary>
     Private Sub BotonProductos(ByVal intIndice As Integer)
         Cont = intIndice
-        ' Folds the index into its 1..42 position on the page, for indexes up to 210. For example,
-        ' index 50 is position 8 and index 85 is position 1.
-        If Cont > 6 * 28 Then
-            Cont -= 6 * 28
-        ElseIf Cont > 6 * 21 Then
-            Cont -= 6 * 21
-        ElseIf Cont > 6 * 14 Then
-            Cont -= 6 * 14
-        ElseIf Cont > 6 * 7 Then
-            Cont -= 6 * 7
-        End If
+        ' Folds the index into its 1..42 position on the page. For example, index 50 is position 8
+        ' and index 85 is position 1.
+        Cont = ((Cont - 1) Mod 42) + 1
         ' Positions 1 to 8 form the first row. Positions 9, 17, 25, 33 and 41 start a new row 92
         ' px lower, which is the button height. Example with btnMuestra 96 wide: position 10 sits
         ' at top 6 + 92 = 98 and left 6 + 102 = 108.
@@ -473,15 +467,15 @@ Final:
     ''' </summary>
     Private Sub EventoInv(ByVal sender As System.Object, ByVal e As System.EventArgs, ByVal Indice As Integer)
         Dim bPrecioPrimero As Boolean = False
-        If Catalogo(Val(sender.tag)).SePesa = True Then bPrecioPrimero = True
+        If Catalogo(Indice).SePesa = True Then bPrecioPrimero = True
         Dim Valor As Double = 0, sFile As String
         Dim PedirPeso As Boolean = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "BASCULA", False)
         ' The image used in the dialog and the grid falls back to the line icon when the product
         ' has none.
-        If Catalogo(Val(sender.tag)).Imagen <> "" Then
+        If Catalogo(Indice).Imagen <> "" Then
             sFile = AppPath() & "\Imagen\" & Catalogo(Indice).Imagen & ".png"
             If Dir(sFile) = "" Then
-                sFile = AppPath() & "\Imagen\" & IconoLinea & ".png"
+                sFile = AppPath() & "\Imagen\Lineas\" & IconoLinea & ".png"
             End If
         Else
             sFile = AppPath() & "\Imagen\Lineas\" & IconoLinea & ".png"
@@ -609,7 +603,14 @@ Final:
 
         Me.Cursor = Cursors.WaitCursor
         lblCuantos.Text = 0
+        Dim Imagenes As New List(Of Image)
+        For Each Rw As DataGridViewRow In grid.Rows
+            If TypeOf Rw.Cells(1).Value Is Image Then Imagenes.Add(CType(Rw.Cells(1).Value, Image))
+        Next
         grid.Rows.Clear()
+        For Each Img As Image In Imagenes
+            Img.Dispose()
+        Next
         ContPart = 0 : ReDim Partidas(0) : txtTotal.Text = "0"
         Me.Cursor = Cursors.Default
 
@@ -824,6 +825,7 @@ Final:
             rPartidas.Item("COSTO") = Costo
             rPartidas.Item("PRECIO_POLITICA") = Partidas(ciclos).Precio
             tPartidas.Rows.Add(rPartidas)
+            TotalPrecio1 += Partidas(ciclos).Precio * Cantidad
 
         Next
 
@@ -1016,14 +1018,26 @@ Final:
         txtCodigo.Enfoca()
     End Sub
 
+    Private Sub LimpiaPanel()
+        Dim Controles(PanelTodos.Controls.Count - 1) As Control
+        PanelTodos.Controls.CopyTo(Controles, 0)
+        PanelTodos.Controls.Clear()
+        For Each C As Control In Controles
+            For Each B As Control In C.Controls
+                If TypeOf B Is Button AndAlso CType(B, Button).Image IsNot Nothing Then CType(B, Button).Image.Dispose()
+            Next
+            C.Dispose()
+        Next
+    End Sub
+
     Private Sub btnAnt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnt.Click
         ' Earlier pages are always full, so 42 buttons are drawn without checking Indice. Layout
-        ' restarts at left 0, not Inc.
+        ' restarts at the left margin Inc.
         Pagina -= 1
         Dim Contador As Integer
         Contador = (42 * Pagina) + 1
-        intLeft = 0
-        PanelTodos.Controls.Clear()
+        intLeft = Inc
+        LimpiaPanel()
         Do While Contador <= (42 * Pagina) + 42
             BotonProductos(Contador)
             Contador += 1
@@ -1036,8 +1050,8 @@ Final:
         ' Example: 100 products leave Indice = 101. Page 1 shows 43 to 84 and keeps Next on; page
         ' 2 shows 85 to 100 and turns it off.
         Pagina += 1
-        intLeft = 0
-        PanelTodos.Controls.Clear()
+        intLeft = Inc
+        LimpiaPanel()
         Dim Contador As Integer
         Contador = (42 * Pagina) + 1
         Do While Contador <= (42 * Pagina) + 42 And Contador < Indice
@@ -1208,6 +1222,7 @@ Final:
             ContPart -= 1
             For Indice = Extra1 To ContPart - 1
                 Partidas(Indice) = Partidas(Indice + 1)
+                Partidas(Indice).Renglon = 2 * Indice + 1
             Next
             Partidas(ContPart).Cantidad = 0 : Partidas(ContPart).Precio = 0 : Partidas(ContPart).Codigo = ""
             grid.Rows.RemoveAt(indice2)
