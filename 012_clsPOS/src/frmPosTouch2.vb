@@ -352,9 +352,9 @@ Public Class frmPosTouch2
         Next
         cn1.Close()
         Dim Columnas As Integer = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "COLUMNAS", 8)
-        ' When RENGLONES is missing from Conf.ini, this uses 8 rows, while Evento and the paging
-        ' buttons use 5.
-        Dim Renglones As Integer = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "RENGLONES", 8)
+        ' When RENGLONES is missing from Conf.ini, this uses 5 rows, the same as Evento and the
+        ' paging buttons.
+        Dim Renglones As Integer = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "RENGLONES", 5)
         Dim Total As Integer = Columnas * Renglones
         Dim i As Integer = 1
         ' Draws at most one page, items 1 to Columnas*Renglones. Example: 8 columns by 8 rows
@@ -384,6 +384,7 @@ Public Class frmPosTouch2
         For j As Integer = 0 To UBound(ImagenLinea)
             If Linea = strTag(j) Then
                 Dim Imagen As String = ImagenLinea(j)
+                IconoLinea = Imagen
                 If File.Exists(AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then oBoton(j).Image = Drawing.Image.FromFile((AppPath() & "\Imagen\Lineas\" & Imagen & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
                 GoTo hayboton
             End If
@@ -399,7 +400,7 @@ hayboton:
         ReDim oBotonInv(Dt.Rows.Count)
         ReDim lblPrecios(Dt.Rows.Count)
         ReDim Catalogo(Dt.Rows.Count)
-        PanelTodos.Controls.Clear()
+        LimpiaPanel()
         Indice = 1
         ' Switching lines always returns to the first page.
         Pagina = 0
@@ -445,31 +446,12 @@ hayboton:
     ''' </summary>
     Private Sub BotonProductos(ByVal intIndice As Integer)
         Dim Columnas As Integer = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "COLUMNAS", 8)
-        Dim Renglones As Integer = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "RENGLONES", 8)
+        Dim Renglones As Integer = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "RENGLONES", 5)
 
         Cont = intIndice
-        ' Subtracting the largest whole-page offset maps a global index to its page position.
-        ' Example with 8x5, which is 40 per page: index 45 is at least 41, so Cont = 45 - 40 = 5.
-        ' The largest offset handled is four pages.
-        Dim Comparador4 As Integer = Columnas * Renglones * 4 + 1
-        Dim Comparador3 As Integer = Columnas * Renglones * 3 + 1
-        Dim Comparador2 As Integer = Columnas * Renglones * 2 + 1
-        Dim Comparador1 As Integer = Columnas * Renglones * 1 + 1
-        If Cont >= Comparador4 Then
-            Cont = Cont - (Comparador4 - 1)
-        Else
-            If Cont >= Comparador3 Then
-                Cont = Cont - (Comparador3 - 1)
-            Else
-                If Cont >= Comparador2 Then
-                    Cont = Cont - (Comparador2 - 1)
-                Else
-                    If Cont >= Comparador1 Then
-                        Cont = Cont - (Comparador1 - 1)
-                    End If
-                End If
-            End If
-        End If
+        ' Subtracting the whole pages before it maps a global index to its page position.
+        ' Example with 8x5, which is 40 per page: index 45 is on page 1, so Cont = 45 - 40 = 5.
+        Cont = ((Cont - 1) Mod (Columnas * Renglones)) + 1
         ' Positions 1 to Columnas form the first row at top Inc; intLeft for that row is whatever
         ' the caller reset it to.
         If Cont <= Columnas Then
@@ -578,7 +560,7 @@ hayboton:
             If Catalogo(Val(sender.tag)).Imagen <> "" Then
                 RutaImagen = AppPath() & "\Imagen\" & Catalogo(Val(sender.tag)).Imagen & ".png"
                 If Dir(RutaImagen) = "" Then
-                    RutaImagen = AppPath() & "\Imagen\" & IconoLinea & ".png"
+                    RutaImagen = AppPath() & "\Imagen\Lineas\" & IconoLinea & ".png"
                 End If
             Else
                 RutaImagen = AppPath() & "\Imagen\Lineas\" & IconoLinea & ".png"
@@ -907,7 +889,7 @@ hayboton:
             Ren2!PRECIO_POLITICA = Partidas(I).Precio
             DtP.Rows.Add(Ren2)
         Next
-        dtCabeza(0)!TOTALPRECIO1 = SumaDevolver
+        dtCabeza(0)!TOTALPRECIO1 = TotalVenta
         Dim Ding2 As New clsNotas
         Dim Antes As Long = ID
         ' ID now holds the new sale; the ticket printing and the credit print handler read it.
@@ -1097,6 +1079,17 @@ resolver:
         txtCodigo.Enfoca()
     End Sub
 
+    Private Sub LimpiaPanel()
+        Dim Controles(PanelTodos.Controls.Count - 1) As Control
+        PanelTodos.Controls.CopyTo(Controles, 0)
+        PanelTodos.Controls.Clear()
+        For Each C As Control In Controles
+            For Each B As Control In C.Controls
+                If TypeOf B Is Button AndAlso CType(B, Button).Image IsNot Nothing Then CType(B, Button).Image.Dispose()
+            Next
+            C.Dispose()
+        Next
+    End Sub
     ''' <summary>
     ''' Shows the previous page of products. Page p covers indices p*Total+1 to p*Total+Total; with
     ''' 8x5, page 1 covers 41 to 80.
@@ -1108,8 +1101,8 @@ resolver:
         Dim Renglones As Integer = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "RENGLONES", 5)
         Dim Total As Integer = Columnas * Renglones
         i = (Total * Pagina) + 1
-        intLeft = 0
-        PanelTodos.Controls.Clear()
+        intLeft = Inc
+        LimpiaPanel()
         Do While i <= (Total * Pagina) + Total
             BotonProductos((i))
             i = i + 1
@@ -1124,8 +1117,8 @@ resolver:
     Private Sub btnSig_Click(sender As Object, e As EventArgs) Handles btnSig.Click
         Dim i As Integer
         Pagina = Pagina + 1
-        intLeft = 0
-        PanelTodos.Controls.Clear()
+        intLeft = Inc
+        LimpiaPanel()
         Dim Columnas As Integer = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "COLUMNAS", 8)
         Dim Renglones As Integer = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "RENGLONES", 5)
         Dim Total As Integer = Columnas * Renglones
