@@ -26,10 +26,11 @@ Public Class frmPresentacionBebida
         ' NUMLIBRE1 sets which slot each row fills.
         dt = Conexiones.LeerSQL("SELECT        dbo.PRESENTACIONES.CODIGOCOMP, dbo.INVENTARIO.DESCRIPCION, dbo.INVENTARIO.PRECIO1, dbo.INVENTARIO.TXTLIBRE1 AS IMAGEN FROM dbo.INVENTARIO INNER JOIN dbo.PRESENTACIONES ON dbo.INVENTARIO.CODIGO = dbo.PRESENTACIONES.CODIGOCOMP  WHERE dbo.PRESENTACIONES.CODIGO = '" & Replace(CodigoPadre, "'", "''") & "'  ORDER BY NUMLIBRE1", cn)
         Dim I As Integer = 0
+        Try
         For Each R As DataRow In dt.Rows
             ' Slots count from 1. Rows after the sixth match no Case and are not shown.
             I += 1
-            If R.Item("IMAGEN") <> "" Then
+            If Not IsDBNull(R.Item("IMAGEN")) AndAlso R.Item("IMAGEN") <> "" Then
                 file = (AppPath() & "\Imagen\" & R.Item("IMAGEN") & ".png").Replace("\", IO.Path.DirectorySeparatorChar)
                 ' Dir returns an empty string when the file does not exist, so a missing picture
                 ' falls back to none.png.
@@ -84,11 +85,22 @@ Public Class frmPresentacionBebida
                     lbl6.Tag = R.Item("PRECIO1")
             End Select
         Next
-        cn.Close()
+        Finally
+            cn.Close()
+        End Try
     End Sub
 
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
         Me.Close()
+    End Sub
+
+    Private Sub frmPresentacionBebida_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If btn1.Image IsNot Nothing Then btn1.Image.Dispose()
+        If btn2.Image IsNot Nothing Then btn2.Image.Dispose()
+        If btn3.Image IsNot Nothing Then btn3.Image.Dispose()
+        If btn4.Image IsNot Nothing Then btn4.Image.Dispose()
+        If btn5.Image IsNot Nothing Then btn5.Image.Dispose()
+        If btn6.Image IsNot Nothing Then btn6.Image.Dispose()
     End Sub
 
     Private Sub btn1_Click(sender As Object, e As EventArgs) Handles btn1.Click
