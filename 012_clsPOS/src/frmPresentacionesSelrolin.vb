@@ -17,6 +17,7 @@ Public Class frmPresentacionesSelrolin
         Dim ClassConexiones As New clsConexiones.clsConexiones
         Dim ConexionL As New SqlClient.SqlConnection
         ClassConexiones.Conexion(ConexionL)
+        Try
         Dim Dt As New DataTable
         Dim row As DataRow
 
@@ -33,14 +34,14 @@ Public Class frmPresentacionesSelrolin
             If x > 6 Then Exit For
             ' A zero content is stored as 1, so Contenido is never 0 for a shown slot. For
             ' example, CONTENIDO 12 gives 12, and 0 gives 1.
-            If row("CONTENIDO") <> 0 Then
+            If Not IsDBNull(row("CONTENIDO")) AndAlso row("CONTENIDO") <> 0 Then
                 Arreglo(x) = row("CONTENIDO")
             Else
                 Arreglo(x) = 1
             End If
 
             Dim Imagen As String
-            If row("IMAGEN") <> "" Then
+            If Not IsDBNull(row("IMAGEN")) AndAlso row("IMAGEN") <> "" Then
                 Imagen = (AppPath() & "\Imagen\" & row("IMAGEN") & ".png").Replace("\", IO.Path.DirectorySeparatorChar)
                 ' A name with no matching file falls back to none.png.
                 If Dir(Imagen) = "" Then Imagen = (AppPath() & "\Imagen\none.png").Replace("\", IO.Path.DirectorySeparatorChar)
@@ -126,7 +127,17 @@ Public Class frmPresentacionesSelrolin
 
         Next
 
-        ConexionL.Close()
+        Finally
+            ConexionL.Close()
+        End Try
+    End Sub
+    Private Sub frmPresentacionesSelrolin_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If btn1.Image IsNot Nothing Then btn1.Image.Dispose()
+        If btn2.Image IsNot Nothing Then btn2.Image.Dispose()
+        If btn3.Image IsNot Nothing Then btn3.Image.Dispose()
+        If btn4.Image IsNot Nothing Then btn4.Image.Dispose()
+        If btn5.Image IsNot Nothing Then btn5.Image.Dispose()
+        If btn6.Image IsNot Nothing Then btn6.Image.Dispose()
     End Sub
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
         Close()
