@@ -44,11 +44,12 @@ Public Class frmPresentacionesVerdura
         ' This counts every row returned, not only the six shown, so it can go above 6.
         Dim Registro As Integer = 0
         Dim Imagen As String
+        Try
         For Each Dc In Dt.Rows
             Registro += 1
             ' A missing image name or a missing file both fall back to none.png. If none.png is
             ' also absent, Image.FromFile throws and the form does not finish loading.
-            If Dc("IMAGEN") <> "" Then
+            If Not IsDBNull(Dc("IMAGEN")) AndAlso Dc("IMAGEN") <> "" Then
                 Imagen = (AppPath() & "\Imagen\" & Dc("IMAGEN") & ".png").Replace("\", IO.Path.DirectorySeparatorChar)
                 If Dir(Imagen) = "" Then
                     Imagen = (AppPath() & "\Imagen\" & "none.png").Replace("\", IO.Path.DirectorySeparatorChar)
@@ -140,7 +141,9 @@ Public Class frmPresentacionesVerdura
             End Select
 
         Next
-        Cnx.Close()
+        Finally
+            Cnx.Close()
+        End Try
         ' Buttons are spaced 90 pixels apart, so the height grows by 90 per row: 2 rows give 275,
         ' and 5 rows give 275 + 3 × 90 = 545. With 1 row, or more than 5, the designer height of
         ' the form is kept.
@@ -153,6 +156,15 @@ Public Class frmPresentacionesVerdura
         ElseIf Registro = 5 Then
             Me.Height = 545
         End If
+    End Sub
+
+    Private Sub frmPresentacionesVerdura_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If btn1.Image IsNot Nothing Then btn1.Image.Dispose()
+        If btn2.Image IsNot Nothing Then btn2.Image.Dispose()
+        If btn3.Image IsNot Nothing Then btn3.Image.Dispose()
+        If btn4.Image IsNot Nothing Then btn4.Image.Dispose()
+        If btn5.Image IsNot Nothing Then btn5.Image.Dispose()
+        If btn6.Image IsNot Nothing Then btn6.Image.Dispose()
     End Sub
 
     ''' <summary>
