@@ -9,7 +9,7 @@ Public Class frmQWERTY
     ''' Boton is the one key whose highlight TmrColor will undo. Ultimo holds that key's letter
     ''' until the tick clears it.
     ''' </summary>
-    Private Boton As Button, Ultimo As String
+    Private Boton As Button, Ultimo As String, Crecido As Button
     Private Nombres() As sNombres
     ''' <summary>
     ''' While True, changes to txtBuscar do not refilter the name list.
@@ -245,11 +245,13 @@ Public Class frmQWERTY
     ''' Same growth as Colorea but red, so backspace looks different from typing.
     ''' </summary>
     Private Sub ColoreaBack()
+        If TmrColor.Enabled Then Encoge(Crecido)
         Boton.Left = Boton.Left - 2
         Boton.Top = Boton.Top - 2
         Boton.Width = Boton.Width + 4
         Boton.Height = Boton.Height + 4
         Boton.BackColor = Color.IndianRed
+        Crecido = Boton
         TmrColor.Enabled = True
     End Sub
 
@@ -259,12 +261,22 @@ Public Class frmQWERTY
     ''' that moment.
     ''' </summary>
     Private Sub Colorea()
+        If TmrColor.Enabled Then Encoge(Crecido)
         Boton.Left = Boton.Left - 2
         Boton.Top = Boton.Top - 2
         Boton.Width = Boton.Width + 4
         Boton.Height = Boton.Height + 4
         Boton.BackColor = Color.LightGreen
+        Crecido = Boton
         TmrColor.Enabled = True
+    End Sub
+
+    Private Sub Encoge(ByVal Tecla As Button)
+        Tecla.Left = Tecla.Left + 2
+        Tecla.Top = Tecla.Top + 2
+        Tecla.Width = Tecla.Width - 4
+        Tecla.Height = Tecla.Height - 4
+        Tecla.BackColor = Button.DefaultBackColor
     End Sub
 
 #End Region
@@ -322,7 +334,6 @@ Public Class frmQWERTY
     ''' Cnn is closed as soon as the names are in dt.
     ''' </summary>
     Private Sub frmQWERTY_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        txtBuscar.Text = Texto
         Dim ADO As New clsConexiones.clsConexiones
         Dim Cnn As New SqlClient.SqlConnection
         ADO.Conexion(Cnn)
@@ -330,8 +341,11 @@ Public Class frmQWERTY
         Dim dt As New DataTable
         Dim Cont As Integer
         Dim Valores As New AutoCompleteStringCollection
-        dt = ADO.LeerSQL("SELECT NOMBRE FROM CLIENTES ORDER BY NOMBRE", Cnn)
-        Cnn.Close()
+        Try
+            dt = ADO.LeerSQL("SELECT NOMBRE FROM CLIENTES ORDER BY NOMBRE", Cnn)
+        Finally
+            Cnn.Close()
+        End Try
         ' Nombres always has at least one slot, even with no customers, so UBound in
         ' txtBuscar_TextChanged has an array to read.
         ReDim Preserve Nombres(0)
@@ -346,6 +360,7 @@ Public Class frmQWERTY
                 Cont += 1
             End If
         Next
+        txtBuscar.Text = Texto
     End Sub
 
     Private Sub txtBuscar_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtBuscar.TextChanged
