@@ -49,14 +49,14 @@ Partial Public Class frmRapida
         Dim cnn As New SqlConnection
         Dim Inv As New DataTable
         c.Conexion(cnn)
-        ' Looks up the code as CODIGO or CODIGO2 and only accepts a row with STATUS "A". Otherwise
+        ' Looks up the code as CODIGO or CODIGO2 and only accepts a row with STATUS "A" or "D". Otherwise
         ' it tries the code as an alternate, swaps in the base code with its EQUIVALENCIA as the
         ' quantity, and searches again.
         Do While True
             Inv = c.LeerSQL("SELECT DESCRIPCION, P_IEPS, P_IVA, UMEDIDA,  ULT_COSTO , BOOLLIBRE1, CODIGO,EXISTENCIA, BOOLLIBRE2, TXTLIBRE1, PRECIO1, STATUS " & _
                             " FROM INVENTARIO WHERE CODIGO='" & Replace(s, "'", "''") & "' or CODIGO2='" & Replace(s, "'", "''") & "'", cnn)
             If Inv.Rows.Count > 0 Then
-                If Inv(0).Item("STATUS") = "A" Then Exit Do
+                If Inv(0).Item("STATUS") = "A" Or Inv(0).Item("STATUS") = "D" Then Exit Do
             End If
             Inv = c.LeerSQL("SELECT CODIGO, EQUIVALENCIA FROM ALTERNOS WHERE CODALTERNO='" & Replace(s, "'", "''") & "'", cnn)
             ' An inactive product with no alternate also ends here with an empty table, so it is
@@ -71,7 +71,7 @@ Partial Public Class frmRapida
         cnn.Close()
 
 
-        ' After the loop, a non-empty table can only be the INVENTARIO row with STATUS "A".
+        ' After the loop, a non-empty table can only be the INVENTARIO row with STATUS "A" or "D".
         If Inv.Rows.Count = 0 Then
             Mensaje.Desconocido()
             Exit Sub
@@ -122,7 +122,7 @@ Partial Public Class frmRapida
                 txtCosto.Enfoca()
 
             Else
-                Meter(s, Inv(0).Item("DESCRIPCION"), Inv(0).Item("UMEDIDA"), CantAlterno, Inv(0).Item("ULT_COSTO"), Inv(0).Item("P_IEPS"), Inv(0).Item("P_IVA"), 0)
+                Meter(s, Inv(0).Item("DESCRIPCION"), Inv(0).Item("UMEDIDA"), IIf(CantAlterno = 0, 1, CantAlterno), Inv(0).Item("ULT_COSTO"), Inv(0).Item("P_IEPS"), Inv(0).Item("P_IVA"), 0)
             End If
         ElseIf PrimeroCantidad Then
             If txtCosto.Visible = True Then
@@ -137,7 +137,7 @@ Partial Public Class frmRapida
                 txtCodigo.Texto = s
                 txtCosto.Enfoca()
             Else
-                Meter(s, Inv(0).Item("DESCRIPCION"), Inv(0).Item("UMEDIDA"), CantAlterno, Inv(0).Item("ULT_COSTO"), Inv(0).Item("P_IEPS"), Inv(0).Item("P_IVA"), 0)
+                Meter(s, Inv(0).Item("DESCRIPCION"), Inv(0).Item("UMEDIDA"), IIf(CantAlterno = 0, 1, CantAlterno), Inv(0).Item("ULT_COSTO"), Inv(0).Item("P_IEPS"), Inv(0).Item("P_IVA"), 0)
             End If
         End If
     End Sub
@@ -194,7 +194,7 @@ Partial Public Class frmRapida
 
                 'calculamos los precios
                 Dim PreUnitario As Double = (100 - PDescto) / 100 * Precio
-                PreUnitario = Math.Round(PreUnitario, 2)
+                PreUnitario = Math.Round(PreUnitario, 4)
 
                 'actualizamos el grid
                 Cantidad = Grid(ColCantidad, RowExiste).Value + Cantidad
