@@ -52,16 +52,16 @@ Partial Public Class frmRapida20
             Dim eConexion As New SqlConnection
             Dim Existe As New DataTable
             Con.Conexion(eConexion)
-            ' The loop ends only when an INVENTARIO row with STATUS "A" is found by CODIGO or
+            ' The loop ends only when an INVENTARIO row with STATUS "A" or "D" is found by CODIGO or
             ' CODIGO2. Otherwise the code is looked up in ALTERNOS, replaced by its main code, and
             ' the search runs again. An unknown alternate shows the message and leaves the sub.
             Do While True
                 ' Quotes are doubled so a code containing ' stays inside the SQL string literal.
                 Existe = Con.LeerSQL("SELECT DESCRIPCION, P_IEPS, P_IVA, UMEDIDA,  ULT_COSTO , BOOLLIBRE1, CODIGO,EXISTENCIA, BOOLLIBRE2, TXTLIBRE1, PRECIO1, PRECIO2, PRECIO3, PRECIO4, STATUS  FROM INVENTARIO WHERE CODIGO='" & Replace(Codigo, "'", "''") & "' or CODIGO2='" & Replace(Codigo, "'", "''") & "'", eConexion)
                 If Existe.Rows.Count > 0 Then
-                    ' An inactive item is handled like a missing code, so its alternate mapping is
-                    ' tried.
-                    If Existe(0)("STATUS") <> "A" Then
+                    ' An inactive item (neither "A" nor "D") is handled like a missing code, so its
+                    ' alternate mapping is tried.
+                    If Existe(0)("STATUS") <> "A" And Existe(0)("STATUS") <> "D" Then
                         GoTo Estatus
                     End If
                 End If
@@ -127,6 +127,9 @@ Estatus:
                     Else
                         ' No quantity or cost box is shown, so the line is added at the last cost
                         ' with no discount.
+                        If Cantidad = 0 Then
+                            Cantidad = 1
+                        End If
                         Meter(Codigo, Existe(0)("DESCRIPCION"), Existe(0)("UMEDIDA"), Cantidad, Existe(0)(4), Existe(0)("P_IEPS"), Existe(0)("P_IVA"), 0)
                     End If
                 End If
@@ -241,9 +244,9 @@ Estatus:
         Grid.CurrentCell = Grid.Rows(Line).Cells(0)
         GoTo cont
 Move:
-        ' On an existing line the discounted cost is rounded to 2 decimals.
+        ' On an existing line the discounted cost is kept to 4 decimals, as on a new line.
         Cant = ((100 - PDescto) / 100) * Precio
-        Cant = Math.Round(Cant, 2)
+        Cant = Math.Round(Cant, 4)
         ' Quantities accumulate and the latest cost replaces the old one for the whole line.
         ' Example: 3 in the grid plus 2 at cost 10 gives 5 and a total of 50.
         Cantidad = Grid.Item(coCantidad, Line).Value + Cantidad
