@@ -288,7 +288,7 @@ Partial Public Class frmRapida20
             If txtCosto.Visible = False Then
                 ' A zero or negative quantity adds nothing. It beeps and keeps focus on the
                 ' quantity so it can be re-entered.
-                If CDbl(txtCantidad.Texto) > 0 Then
+                If Val(txtCantidad.Texto) > 0 Then
                     Meter(txtCodigo.Texto, lblDescripcion.Text, UMEDIDA, Val(txtCantidad.Texto), txtCosto.Valor, IEPS_PORC, IVA_PORC, 0)
                     lblDescripcion.Text = ""
                     ' Resets to a quantity of one and clears the code, ready for the next item.
