@@ -119,6 +119,7 @@ Public Class frmReferencias
             End If
 
         Catch ex As Exception
+            modPOS.Mensaje.Mensaje(ex.Message, "", True, False, True)
         End Try
     End Sub
 
@@ -149,7 +150,7 @@ Public Class frmReferencias
 
     Private Sub DatosCliente()
         Dim fn As clsConexiones.clsConexiones
-        Dim cn As SqlConnection
+        Dim cn As SqlConnection = Nothing
         Dim Dt As DataTable
         Dim dr As DataRow
 
@@ -162,7 +163,10 @@ Public Class frmReferencias
 
             fn = New clsConexiones.clsConexiones
             cn = New SqlConnection
-            fn.Conexion(cn)
+            If Not fn.Conexion(cn) Then
+                txtNombreCliente.Texto = ""
+                Exit Sub
+            End If
 
             Dt = fn.LeerSQL("SELECT NOMBRE, CREDITO, DIAS_CREDITO, DESCTO_CONTADO, SALDO, LIM_CREDITO, PRECIO FROM CLIENTES WHERE CLAVE='" & Replace(txtCliente.Texto, "'", "''") & "'", cn)
 
@@ -174,6 +178,12 @@ Public Class frmReferencias
                 txtNombreCliente.Texto = dr("NOMBRE")
             End If
         Catch ex As Exception
+            txtNombreCliente.Texto = ""
+            modPOS.Mensaje.Mensaje(ex.Message, "", True, False, True)
+        Finally
+            If cn IsNot Nothing Then
+                cn.Close()
+            End If
         End Try
     End Sub
 
