@@ -26,10 +26,10 @@ Public Class frmRutasAbiertas
     Private Indice As Integer = 0
     Private Sub frmPedidos_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         txtFecha.Fecha = modPOS.DameFechaPOS()
-        Llenado()
         ' Setting the index raises SelectedIndexChanged, which writes the same value back to
         ' Conf.ini but does not reload the tiles.
         cboStatus.SelectedIndex = ObtenerDatosIni(modPOS.AppPath & "\Conf.ini", "DATOS", "INDEXPEDIDOS", 0)
+        Llenado()
 
         txtCaja.Texto = GlobalCaja
     End Sub
@@ -63,12 +63,13 @@ Public Class frmRutasAbiertas
         fga = txtFecha.Fecha.ToString("yyyyMMdd")
 
 
-        strSQL = "SELECT ID, FECHA, CHOFER, HORA_SALIDA, RUTAS.HORA_LLEGADA, STATUS, TOTAL, SALDO, RUTA  FROM RUTAS WHERE FECHA='" & fga & "' ORDER BY ID"
+        strSQL = "SELECT ID, FECHA, CHOFER, HORA_SALIDA, RUTAS.HORA_LLEGADA, STATUS, TOTAL, SALDO, RUTA  FROM RUTAS WHERE FECHA='" & fga & "'" & strCondicion & " ORDER BY ID"
         dtTickets = ConexionAdmin.LeerSQL(strSQL, conn_Admin)
         conn_Admin.Close()
         ' ReDim takes an upper bound, so both arrays hold one slot more than there are rows.
         ReDim oBotonInv(dtTickets.Rows.Count)
         ReDim Catalogo(dtTickets.Rows.Count)
+        LimpiarPanel()
         panelP.Controls.Clear()
         ' Indice counts the loaded routes. The paging buttons check against it.
         Indice = 0
@@ -109,13 +110,13 @@ Public Class frmRutasAbiertas
 
     ''' <summary>
     ''' Lays tiles out in rows of seven, each 98 pixels below the last, so 42 tiles fill six rows.
-    ''' Cont is the index less 42 once. For example, index 9 gives Cont 9, which is the third tile
+    ''' Cont is the position of the tile on the current page. For example, index 9 gives Cont 9, which is the third tile
     ''' of the second row.
     ''' </summary>
     Private Sub BotonProductos(ByVal intIndice As Integer)
         Cont = intIndice
         If Cont >= 42 Then
-            Cont = Cont - 42
+            Cont = Cont - 41 * Pagina - 1
         End If
         If Cont <= 6 Then
             intTop = 0 + Inc
@@ -177,6 +178,7 @@ Public Class frmRutasAbiertas
         Dim frmVer As New frmVerRuta
         frmVer.ID = Tag
         frmVer.ShowDialog()
+        frmVer.Dispose()
     End Sub
     Private Sub EventoLbl(ByVal Tag As Long, ByVal Indice As Long)
 
@@ -243,6 +245,7 @@ Public Class frmRutasAbiertas
             Exit Sub
         End If
         drCliente = dtCliente.Rows(0)
+        conn_Admin.Close()
         txtNombreCliente.Texto = drCliente("NOMBRE")
 
 
@@ -259,6 +262,7 @@ Public Class frmRutasAbiertas
     Private Sub btnSig_Click(sender As Object, e As EventArgs) Handles btnSig.Click
         Pagina += 1
         intLeft = 0 + Inc
+        LimpiarPanel()
         panelP.Controls.Clear()
         Dim intIndice As Integer
         ' Page p covers indices 41p+1 through 41p+41. Page 1 is 42 to 82.
@@ -283,8 +287,10 @@ Public Class frmRutasAbiertas
         Dim intIndice As Integer
 
         intIndice = 41 * (Pagina)
+        If Pagina > 0 Then intIndice += 1
         intLeft = 0 + Inc
 
+        LimpiarPanel()
         panelP.Controls.Clear()
         ' Page 0 rebuilds indices 0 to 41, the same tiles Llenado shows.
         For intIndice = intIndice To 41 * (Pagina) + 41
@@ -296,6 +302,15 @@ Public Class frmRutasAbiertas
         End If
         btnSig.Enabled = True
 
+    End Sub
+    Private Sub LimpiarPanel()
+        For i As Integer = panelP.Controls.Count - 1 To 0 Step -1
+            Dim ctl As Control = panelP.Controls(i)
+            If ctl Is btnMuestra Then Continue For
+            Dim fnt As Font = ctl.Font
+            ctl.Dispose()
+            If fnt IsNot panelP.Font Then fnt.Dispose()
+        Next
     End Sub
     Private Sub btnMuestra_Load(sender As Object, e As EventArgs) Handles btnMuestra.Load
 
