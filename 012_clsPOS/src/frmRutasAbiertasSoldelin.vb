@@ -8,6 +8,7 @@ Public Class frmRutasAbiertasSoldelin
     Private Catalogo() As sCatalogo
     Dim UltIndice As Integer
     Dim Indice As Integer = 0
+    Private fntBoton As New Font("Microsoft Sans Serif", 8, FontStyle.Bold)
     Private Structure sCatalogo
         Dim ID As Long
         Dim Fecha As Date
@@ -22,10 +23,10 @@ Public Class frmRutasAbiertasSoldelin
 
     Private Sub frmRutasABiertasSoldelin_Load(sender As Object, e As EventArgs) Handles Me.Load
         txtFecha.Fecha = DameFechaPOS()
-        Llenado()
-        ' The saved status index is applied after the first fill. Setting SelectedIndex raises
+        ' The saved status index is applied before the first fill. Setting SelectedIndex raises
         ' SelectedIndexChanged, which writes the same value back to Conf.ini.
         cboStatus.SelectedIndex = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "INDEXPEDIDOS", 0)
+        Llenado()
         txtCaja.Texto = GlobalCaja
     End Sub
 
@@ -59,7 +60,7 @@ Public Class frmRutasAbiertasSoldelin
         Fecha = txtFecha.Fecha.ToString("yyyyMMdd")
         Query = "SELECT ID, FECHA, CHOFER, HORA_SALIDA, RUTAS.HORA_LLEGADA, STATUS, TOTAL, SALDO, RUTA " & _
                 " FROM RUTAS" & _
-                " WHERE FECHA='" & Fecha & "'" & _
+                " WHERE FECHA='" & Fecha & "'" & strStatus & _
                 " ORDER BY ID"
 
 
@@ -71,7 +72,7 @@ Public Class frmRutasAbiertasSoldelin
         ReDim oBotonInv(odatos.Rows.Count)
         ReDim Catalogo(odatos.Rows.Count)
 
-        panelP.Controls.Clear()
+        LimpiarPanel()
         Indice = 0
         Pagina = 0
         For Each obj In odatos.Rows
@@ -107,8 +108,8 @@ Public Class frmRutasAbiertasSoldelin
     Private Sub BotonProductos(ByVal intIndice As Integer)
 
         Cont = intIndice
-        If Cont >= 42 Then
-            Cont = Cont - 42
+        If Pagina > 0 Then
+            Cont = Cont - (41 * Pagina + 1)
         End If
         If Cont <= 6 Then
             intTop = 0 + Inc
@@ -144,7 +145,7 @@ Public Class frmRutasAbiertasSoldelin
         End If
 
         oBotonInv(intIndice).Visible = True
-        oBotonInv(intIndice).Font = New Font("Microsoft Sans Serif", 8, FontStyle.Bold)
+        oBotonInv(intIndice).Font = fntBoton
 
         ' A darker tile marks a route whose shown balance is above zero.
         If oBotonInv(intIndice).Saldo > 0 Then
@@ -172,6 +173,7 @@ Public Class frmRutasAbiertasSoldelin
         frm.ID = Tag
         ' The detail form opens modally for the route ID carried by the tile.
         frm.ShowDialog()
+        frm.Dispose()
 
 
     End Sub
@@ -249,6 +251,7 @@ Public Class frmRutasAbiertasSoldelin
         End If
         rowDatos = dtDatos.Rows(0)
         txtNombreCliente.Texto = rowDatos!NOMBRE
+        ConView.Close()
 
 
     End Sub
@@ -268,7 +271,7 @@ Public Class frmRutasAbiertasSoldelin
         Pagina = Pagina + 1
         intLeft = 0 + Inc
 
-        panelP.Controls.Clear()
+        LimpiarPanel()
         ' Later pages start at 41 * Pagina + 1, so page 1 covers indexes 42 to 82 and page 2
         ' covers 83 to 123.
         ord = 41 * Pagina + 1
@@ -292,8 +295,9 @@ Public Class frmRutasAbiertasSoldelin
 
         Pagina = Pagina - 1
         ord = 41 * Pagina
+        If Pagina > 0 Then ord = ord + 1
         intLeft = 0 + Inc
-        panelP.Controls.Clear()
+        LimpiarPanel()
         For ord = ord To 41 * Pagina + 41
 
 
@@ -306,6 +310,15 @@ Public Class frmRutasAbiertasSoldelin
         End If
         btnSig.Enabled = True
 
+    End Sub
+
+    Private Sub LimpiarPanel()
+        Dim ctl As Control
+        Do While panelP.Controls.Count > 0
+            ctl = panelP.Controls(0)
+            panelP.Controls.RemoveAt(0)
+            If ctl IsNot btnMuestra Then ctl.Dispose()
+        Loop
     End Sub
 
     Private Sub btnMuestra_Load(sender As Object, e As EventArgs) Handles btnMuestra.Load
