@@ -31,14 +31,14 @@ Public Class frmRutasSoldelin
 
         If chkNocturno.Checked Then
             If cboRuta.Text = "" Then
-                Tabla = cnn.LeerSQL("SELECT        TOP (100) PERCENT dbo.CABEZAS_PAGOS.FOLIO, dbo.CABEZAS_PAGOS.CLIENTE, " & _
+                Tabla = cnn.LeerSQL("SELECT        TOP (100) PERCENT dbo.CABEZAS_PAGOS.FOLIO AS REFERENCIA, dbo.CABEZAS_PAGOS.CLIENTE, " & _
                         " dbo.CLIENTES.NOMBRE, dbo.CABEZAS_PAGOS.TOTAL, dbo.CABEZAS_PAGOS.OBSERVACIONES, dbo.CABEZAS_PAGOS.ID " & _
                         " FROM            dbo.CABEZAS_PAGOS INNER JOIN " & _
                          " dbo.CLIENTES ON dbo.CABEZAS_PAGOS.CLIENTE = dbo.CLIENTES.CLAVE WHERE CLIENTES.CREDITO=1 " & _
                         " AND CABEZAS_PAGOS.CFDI=0 AND CABEZAS_PAGOS.FORMA_PAGO='CRED' " & _
                         " ORDER BY dbo.CABEZAS_PAGOS.ID", cnnLocal)
             Else
-                Tabla = cnn.LeerSQL("SELECT        TOP (100) PERCENT dbo.CABEZAS_PAGOS.FOLIO, dbo.CABEZAS_PAGOS.CLIENTE, " & _
+                Tabla = cnn.LeerSQL("SELECT        TOP (100) PERCENT dbo.CABEZAS_PAGOS.FOLIO AS REFERENCIA, dbo.CABEZAS_PAGOS.CLIENTE, " & _
                                 " dbo.CLIENTES.NOMBRE, dbo.CABEZAS_PAGOS.TOTAL, dbo.CABEZAS_PAGOS.OBSERVACIONES, dbo.CABEZAS_PAGOS.ID " & _
                                 " FROM            dbo.CABEZAS_PAGOS INNER JOIN " & _
                                  " dbo.CLIENTES ON dbo.CABEZAS_PAGOS.CLIENTE = dbo.CLIENTES.CLAVE WHERE " & _
@@ -48,7 +48,7 @@ Public Class frmRutasSoldelin
             End If
         Else
             If cboRuta.Text = "" Then
-                Tabla = cnn.LeerSQL("SELECT        TOP (100) PERCENT dbo.CABEZAS_PAGOS.FOLIO, dbo.CABEZAS_PAGOS.CLIENTE, " & _
+                Tabla = cnn.LeerSQL("SELECT        TOP (100) PERCENT dbo.CABEZAS_PAGOS.FOLIO AS REFERENCIA, dbo.CABEZAS_PAGOS.CLIENTE, " & _
                         " dbo.CLIENTES.NOMBRE, dbo.CABEZAS_PAGOS.TOTAL, dbo.CABEZAS_PAGOS.OBSERVACIONES, dbo.CABEZAS_PAGOS.ID " & _
                         " FROM            dbo.CABEZAS_PAGOS INNER JOIN " & _
                          " dbo.CLIENTES ON dbo.CABEZAS_PAGOS.CLIENTE = dbo.CLIENTES.CLAVE WHERE  " & _
@@ -57,7 +57,7 @@ Public Class frmRutasSoldelin
                         " AND CABEZAS_PAGOS.CFDI=0 AND CABEZAS_PAGOS.FORMA_PAGO='CRED' " & _
                         " ORDER BY dbo.CABEZAS_PAGOS.ID", cnnLocal)
             Else
-                Tabla = cnn.LeerSQL("SELECT        TOP (100) PERCENT dbo.CABEZAS_PAGOS.FOLIO, dbo.CABEZAS_PAGOS.CLIENTE, " & _
+                Tabla = cnn.LeerSQL("SELECT        TOP (100) PERCENT dbo.CABEZAS_PAGOS.FOLIO AS REFERENCIA, dbo.CABEZAS_PAGOS.CLIENTE, " & _
                                 " dbo.CLIENTES.NOMBRE, dbo.CABEZAS_PAGOS.TOTAL, dbo.CABEZAS_PAGOS.OBSERVACIONES, dbo.CABEZAS_PAGOS.ID " & _
                                 " FROM            dbo.CABEZAS_PAGOS INNER JOIN " & _
                                  " dbo.CLIENTES ON dbo.CABEZAS_PAGOS.CLIENTE = dbo.CLIENTES.CLAVE WHERE  " & _
@@ -68,6 +68,7 @@ Public Class frmRutasSoldelin
             End If
         End If
         cnnLocal.Close()
+        Grid.Columns.Clear()
         Dim checkmark As New DataGridViewCheckBoxColumn
         Grid.Columns.Add(checkmark)
         checkmark.HeaderText = "SEL"
@@ -228,10 +229,10 @@ Public Class frmRutasSoldelin
         dr("HORA_SALIDA") = Format(Date.Now, "HH:mm")
         dr("HORA_LLEGADA") = Format(Date.Now, "HH:mm")
         dr("RUTA") = cboRuta.Text
-        ' TOTAL and SALDO come from txtTotal, the sum of the checked rows in Grid. The check above
-        ' uses txtGranTotal, the sum of gridTotal.
-        dr("TOTAL") = txtTotal.Valor
-        dr("SALDO") = txtTotal.Valor
+        ' TOTAL and SALDO come from txtGranTotal, the sum of gridTotal, which the check above
+        ' also uses.
+        dr("TOTAL") = txtGranTotal.Valor
+        dr("SALDO") = txtGranTotal.Valor
         dt.Rows.Add(dr)
 
         Dim conn As New clsConexiones.clsConexiones
@@ -298,8 +299,8 @@ Public Class frmRutasSoldelin
         ' COBRADOR is the zone ID at the combo's index. This relies on IDZona and the combo items
         ' staying aligned as built in Load.
         dr("COBRADOR") = IDZona(cboRuta.SelectedIndex)
-        dr("CARGO") = txtTotal.Valor
-        dr("SALDO") = txtTotal.Valor
+        dr("CARGO") = txtGranTotal.Valor
+        dr("SALDO") = txtGranTotal.Valor
         dr("ABONO") = 0
         dr("FECHA") = Date.Today
         dt.Rows.Add(dr)
