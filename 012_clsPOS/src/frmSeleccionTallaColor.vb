@@ -49,9 +49,12 @@ Public Class frmSeleccionTallaColor
             Tabla = "TALLA"
         End If
 
-        Dt = Cn.LeerSQL(Sql, cnn)
-        ' The rows are already in the DataTable, so the grid does not need the open connection.
-        cnn.Close()
+        Try
+            Dt = Cn.LeerSQL(Sql, cnn)
+        Finally
+            ' The rows are already in the DataTable, so the grid does not need the open connection.
+            cnn.Close()
+        End Try
         grid.DataSource = Dt
         grid.Refresh()
         ' The query must return a column named exactly TALLA or COLOR, or this lookup throws.
