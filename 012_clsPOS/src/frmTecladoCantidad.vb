@@ -7,6 +7,7 @@ Public Class frmTecladoCantidad
     Public Ok As Boolean = False
     Public Imprimir As Boolean = False
     Private Boton As Button
+    Private Anterior As Button
     Private Pres As Boolean = False
     Private Ultimo As String
     ''' <summary>
@@ -14,6 +15,14 @@ Public Class frmTecladoCantidad
     ''' exactly these amounts, so the two must stay equal.
     ''' </summary>
     Private Sub Colorea()
+        If tmrColor.Enabled AndAlso Anterior IsNot Nothing Then
+            Anterior.Left += 2
+            Anterior.Top += 2
+            Anterior.Width -= 4
+            Anterior.Height -= 4
+            Anterior.BackColor = Button.DefaultBackColor
+        End If
+        Anterior = Boton
         Boton.Left -= 2
         Boton.Top -= 2
         Boton.Width += 4
@@ -141,6 +150,10 @@ Public Class frmTecladoCantidad
         ' InStr returns a position, so any nonzero result means a point is already present, and
         ' only one is allowed. Ultimo is set before this check, so a rejected point is also
         ' debounced.
+        If Pres = False Then
+            txtPago.Text = ""
+            Pres = True
+        End If
         If InStr(txtPago.Text, ".") Then Exit Sub
         txtPago.Text += "."
         Boton = btnD
