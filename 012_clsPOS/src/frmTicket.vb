@@ -102,16 +102,15 @@ Public Class frmTicket
 
     Private Sub btnCargar_Click(sender As System.Object, e As System.EventArgs) Handles btnCargar.Click
         'This code can be used to display the OpenFileDialog.
-        Dim OpenFileDlg As New OpenFileDialog()
+        Using OpenFileDlg As New OpenFileDialog()
         OpenFileDlg.Filter = "Archivo de logotipo de 300 x 300 pixeles aprox (*.jpg)|*.jpg"
         OpenFileDlg.Multiselect = False
-        OpenFileDlg.CheckFileExists = False
+        OpenFileDlg.CheckFileExists = True
         OpenFileDlg.Title = "Archivo de logotipo de 300 x 300 pixeles aprox"
         OpenFileDlg.ShowDialog()
         Dim logo As String
         If OpenFileDlg.FileName <> "" Then
             logo = OpenFileDlg.FileName
-            img1.Image = Image.FromFile(logo)
         End If
 
         ' If the dialog is cancelled, logo is still Nothing. In VB, Nothing = "" is True, so the
@@ -119,6 +118,11 @@ Public Class frmTicket
         If logo = "" Then Exit Sub
 
         Try
+            Using logoNuevo As Image = Image.FromFile(logo)
+                Dim logoAnterior As Image = img1.Image
+                img1.Image = New Bitmap(logoNuevo)
+                If logoAnterior IsNot Nothing Then logoAnterior.Dispose()
+            End Using
 
             ' File.Copy without the overwrite flag throws if the target exists, so any old logo is
             ' deleted first.
@@ -131,6 +135,7 @@ Public Class frmTicket
         Catch ex As Exception
             Mensaje.Mensaje(ex.Message, "", True, False, True)
         End Try
+        End Using
 
     End Sub
 
