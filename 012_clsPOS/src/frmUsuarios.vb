@@ -78,13 +78,13 @@ Public Class frmUsuarios
       iError = Conxn.Modificar(Tabla, "VENDEDORES", "CLAVE", txtClave.Texto, SqlConn, True, True)
     End If
 
+    SqlConn.Close()
     cClases = Nothing
 
-    btnAceptar.Enabled = False
-
-    ' Only a positive result from Grabar or Modificar gets a message; Aceptar stays disabled
-    ' either way.
+    ' Only a positive result from Grabar or Modificar gets a message and disables Aceptar;
+    ' otherwise Aceptar stays enabled.
     If iError > 0 Then
+      btnAceptar.Enabled = False
       If Editar Then
         MsgBox("Vendedor editado con éxito")
       Else
