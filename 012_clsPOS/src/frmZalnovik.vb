@@ -215,6 +215,16 @@ Public Class frmZalnovik
         Next
     End Sub
 
+    Private Sub LiberaPanel()
+        For I As Integer = PanelTodos.Controls.Count - 1 To 0 Step -1
+            Dim ctl As Control = PanelTodos.Controls(I)
+            Dim img As Image = Nothing
+            If TypeOf ctl Is ButtonBase Then img = CType(ctl, ButtonBase).Image
+            ctl.Dispose()
+            If img IsNot Nothing Then img.Dispose()
+        Next
+    End Sub
+
     ''' <summary>
     ''' Loads the products of a line into Catalogo and draws the first page, up to 42 buttons.
     ''' </summary>
@@ -237,11 +247,13 @@ Public Class frmZalnovik
         ' keep the line code inside the SQL literal.
         strVerdura = "SELECT CODIGO, DESCRIPCION, PRECIO1, PRECIO2, TXTLIBRE1, BOOLLIBRE1, BOOLLIBRE2 FROM INVENTARIO WHERE LINEA='" + Replace(Linea, "'", "''") + "' AND NUMLIBRE1>0 ORDER BY NUMLIBRE1"
         dtVerdura = clsVerdura.LeerSQL(strVerdura, cnVerdura)
+        cnVerdura.Close()
         ' Sized Rows.Count, one slot more than the products loaded.
         ReDim oBotonInv(dtVerdura.Rows.Count)
         ReDim lblPrecios(dtVerdura.Rows.Count)
         ReDim Catalogo(dtVerdura.Rows.Count)
 
+        LiberaPanel()
         PanelTodos.Controls.Clear()
         Indice = 0
 
@@ -302,6 +314,7 @@ Public Class frmZalnovik
         ReDim lblPrecios(dtVerdura.Rows.Count)
         ReDim Catalogo(dtVerdura.Rows.Count)
 
+        LiberaPanel()
         PanelTodos.Controls.Clear()
 
         Indice = 0
@@ -342,7 +355,7 @@ Public Class frmZalnovik
 
         ' Maps the index to its slot within the page, so position 0 of a page goes to the
         ' top-left.
-        If Cont >= 42 Then Cont = Cont - 42
+        Cont = Cont Mod 42
 
         ' Example with Inc = 6 and width 135: index 6 starts row 2 at (6, 88), and index 7 goes to
         ' (147, 88).
@@ -705,7 +718,7 @@ Public Class frmZalnovik
             dtPartidas.Rows.Add(rwD)
         Next
 
-        dtCabeza(0).Item("TOTALPRECIO1") = ImporteDesc
+        dtCabeza(0).Item("TOTALPRECIO1") = txtTotal.Text
 
         Dim clsN As New clsNotas
         Dim IDAnt As Long = ID
@@ -729,12 +742,13 @@ Public Class frmZalnovik
 
         Pagina = Pagina + 1
         ' Resets intLeft because BotonProductos resets it only at row starts.
-        intLeft = 0
+        intLeft = Inc
+        LiberaPanel()
         PanelTodos.Controls.Clear()
         Dim intContador As Integer
 
-        ' For Pagina = 1 this draws catalogue indices 42 to 82.
-        For intContador = 41 * Pagina + 1 To 41 * Pagina + 41
+        ' For Pagina = 1 this draws catalogue indices 42 to 83.
+        For intContador = 42 * Pagina To 42 * Pagina + 41
             If intContador < Indice Then BotonProductos(intContador)
         Next
 
@@ -745,10 +759,11 @@ Public Class frmZalnovik
 
     Private Sub btnAnt_Click(sender As System.Object, e As System.EventArgs) Handles btnAnt.Click
         Pagina = Pagina - 1
-        Dim intContador As Integer = 41 * Pagina
-        intLeft = 0
+        Dim intContador As Integer = 42 * Pagina
+        intLeft = Inc
+        LiberaPanel()
         PanelTodos.Controls.Clear()
-        For intContador = intContador To 41 * Pagina + 41
+        For intContador = intContador To 42 * Pagina + 41
             BotonProductos(intContador)
         Next
 
@@ -890,7 +905,7 @@ Public Class frmZalnovik
             Contador = Contador + 1
             ' After 30 lines the page ends and HasMorePages makes the framework call this handler
             ' again for the rest.
-            If Contador = 30 Then Contador = 0 : e.HasMorePages = True : ImprimeTexto("Partidas: " & Contador, 400, 760, sAlineacion.Derecha, e) : Exit Sub
+            If Contador = 30 Then e.HasMorePages = True : ImprimeTexto("Partidas: " & Contador, 400, 760, sAlineacion.Derecha, e) : Contador = 0 : Exit Sub
         Next
 
         ImprimeTexto("Partidas: " & Contador, 400, 760, sAlineacion.Izquierda, e)
