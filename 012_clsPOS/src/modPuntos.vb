@@ -11,6 +11,7 @@ Module modPuntos
         Dim Puntos2 As Double
         Dim Puntos3 As Double
 
+        Try
         Puntos2 = 0
         For Each oDR In dtPuntos.Rows
             ' Points per row are quantity times price times the item's percentage over 100: 2
@@ -33,7 +34,9 @@ Module modPuntos
             cls.EjecutaSQL("UPDATE CLIENTES SET PUNTOS=PUNTOS + " & Puntos3 & " WHERE CLAVE='" & Replace(Cliente, "'", "''") & "'", cnl)
             cls.EjecutaSQL("UPDATE CABEZAS SET PUNTOS=PUNTOS + " & Puntos3 & " WHERE ID=" & IDNota, cnl)
         End If
-        cnl.Close()
+        Finally
+            cnl.Close()
+        End Try
 
         If Puntos3 > 0 Then
             Mensaje.Mensaje("Puntos ganados en esta compra o liquidación de nota " & Puntos3, "", True, False, True)
