@@ -82,6 +82,7 @@ Public Class frmESAlmacen20
             If Dt.Rows.Count = 0 Then
                 MsgBox("No se encontro la configuración del documento " & Documento, vbInformation)
                 btnAceptar.Enabled = False
+                Cnn.Close()
                 Exit Sub
             End If
 
@@ -449,6 +450,7 @@ Public Class frmESAlmacen20
                 If Dt.Rows.Count = 0 Then
                     Dt = LeerSQLSeguro("SELECT CODIGO, EQUIVALENCIA FROM ALTERNOS WHERE CODALTERNO=@p0", Cnn, Buscar)
                     If Dt.Rows.Count = 0 Then
+                        Cnn.Close()
                         Dim Desconocido As New frmDesconocido
                         Desconocido.ShowDialog()
                         txtCodigo.Enfoca()
@@ -476,6 +478,7 @@ Public Class frmESAlmacen20
             lblDescripcion.Visible = True
             lblDescripcion.Text = Dt(0)("DESCRIPCION")
             lblDescripcion.Tag = Buscar
+            UMEDIDA = Dt(0)("UMEDIDA").ToString
             If lblExistencia.Visible Then lblExistencia.Text = Dt(0)("EXISTENCIA")
             ' Iva receives P_IEPS and PIEPS receives P_IVA. The net cost is the same either way
             ' because both factors divide. Example: ULT_COSTO 116 with P_IVA 16 and P_IEPS 0 gives
@@ -685,6 +688,11 @@ Public Class frmESAlmacen20
     '
     Private Sub Calculos(ByVal Renglon As Integer, Optional ByVal Totalizar As Boolean = True)
         '
+        ' The capture grid has no price or tax columns; only the totals are refreshed.
+        If Not Grid.Columns.Contains("PRECIO") Then
+            If Totalizar Then Totales()
+            Exit Sub
+        End If
         Dim Lleno As RenglonLLeno
         Lleno = Variables(Renglon)
         Dim Codigo As String
@@ -781,7 +789,7 @@ Public Class frmESAlmacen20
         ElseIf e.KeyCode = Keys.F8 Then
 
             Try
-                If Grid.Rows.Count > 0 Then
+                If Grid.Rows.Count > 0 And Not Editar Then
                     Grid.Rows.Remove(Grid.CurrentRow)
                     Numerar()
                     Renglon = Renglon - 1
@@ -794,7 +802,7 @@ Public Class frmESAlmacen20
         ElseIf e.KeyCode = Keys.Delete Then
 
             Try
-                If Grid.Rows.Count > 0 Then
+                If Grid.Rows.Count > 0 And Not Editar Then
                     Grid.Rows.Remove(Grid.CurrentRow)
                     Numerar()
                     Renglon = Renglon - 1
@@ -971,6 +979,7 @@ Public Class frmESAlmacen20
         Trans = Cnn.BeginTransaction("COMPRA")
 
         Folio = Val(txtFolio.Texto)
+        Dim FolioMostrado As Long = Folio
 
         Try
             Dim Mvto As clsMinv.clsMinv
@@ -990,7 +999,7 @@ Public Class frmESAlmacen20
 
             ' Exits are checked against stock inside the transaction unless negatives are allowed.
             ' A failed check rolls back and stops.
-            If Resta And Not PermitirNegativos Then If Not Mvto.ValidaInventarioAtomica(Cnn, Trans) Then Trans.Rollback() : Cnn.Close() : Exit Sub
+            If Resta And Not PermitirNegativos Then If Not Mvto.ValidaInventarioAtomica(Cnn, Trans) Then Trans.Rollback() : Cnn.Close() : Me.Cursor = Cursors.Default : Exit Sub
 
             Dim numPart As Integer = 0
             Dim numRen As Integer = Grid.Rows.Count - 1
@@ -1053,6 +1062,7 @@ Public Class frmESAlmacen20
             Trans.Commit()
 
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             Try
                 Trans.Rollback()
                 Cnn.Close()
@@ -1073,7 +1083,7 @@ Public Class frmESAlmacen20
         Cnn.Close()
 
         Msg = ""
-        If Folio <> Val(txtFolio.Texto) Then Msg = "Por actualización el Folio a cambiado a " & txtFolio.Texto
+        If FolioMostrado <> Val(txtFolio.Texto) Then Msg = "Por actualización el Folio a cambiado a " & txtFolio.Texto
         Mensaje.Mensaje("Documento de almácen registrado con éxito.", Msg, True, False, True)
 
         ' Marks the imported template "P" and rewrites its file, so importing it again is refused
@@ -1355,9 +1365,9 @@ Public Class frmESAlmacen20
         Status = row("STATUS")
         txtObservaciones.Text = row("OBSERVACIONES")
 
-        ' Rows are written from index 0 while Rows.Add appends, so the grid is expected to be
-        ' empty when importing.
-        Renglon = 0
+        ' Rows are written from the first appended index, so imported lines follow any lines
+        ' already captured.
+        Renglon = Grid.Rows.Count
 
         For Each row In DtPartidas.Rows
 
@@ -1374,6 +1384,7 @@ Public Class frmESAlmacen20
         Next
 
         Totales()
+        Cnn.Close()
 
         Grid.Columns("RENGLON").Width = 20
         Grid.Columns("UMED").Width = 35
