@@ -13,6 +13,7 @@ Public Class frmEligePresentacion
     Dim clsD As New clsConexiones.clsConexiones
     Dim tbl As New DataTable
     Dim cnn As New SqlClient.SqlConnection
+    Try
     clsD.Conexion(cnn)
     ' Quotes are doubled so the code stays inside the SQL string literal. Column names here are
     ' looked up by Regresa.
@@ -20,7 +21,10 @@ Public Class frmEligePresentacion
                        "  FROM   dbo.PRESENTACIONES INNER JOIN " & _
                        "  dbo.INVENTARIO ON dbo.PRESENTACIONES.CODIGOCOMP = dbo.INVENTARIO.CODIGO" & _
                        "  WHERE dbo.PRESENTACIONES.CODIGO = '" & Replace(Codigo, "'", "''") & "'", cnn)
-    cnn.Close()
+    Finally
+      cnn.Close()
+      cnn.Dispose()
+    End Try
     Grid.DataSource = tbl
     Grid.Refresh()
   End Sub
