@@ -96,11 +96,11 @@ Public Class frmFiltroInventarioFisico
             ' MIN and MAX of Codigo default the range to cover every product.
             strSQL = "Select MIN(Codigo) from Inventario"
             tS = CC.LeerSQL(strSQL, Cnn)
-            txtCodigoI.Texto = tS.Rows(0).Item(0).ToString()
+            If Not tS.Rows(0).IsNull(0) Then txtCodigoI.Texto = tS.Rows(0).Item(0).ToString()
 
             strSQL = "Select MAX(Codigo) from Inventario"
             tS = CC.LeerSQL(strSQL, Cnn)
-            txtCodigoF.Texto = tS.Rows(0).Item(0).ToString()
+            If Not tS.Rows(0).IsNull(0) Then txtCodigoF.Texto = tS.Rows(0).Item(0).ToString()
             Cnn.Close()
         End If
     End Sub
