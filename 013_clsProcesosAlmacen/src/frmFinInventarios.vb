@@ -6,6 +6,9 @@ Imports clsCalculos
 
 Public Class frmFinInventarios
 
+    ' Document type and folio pairs whose adjustment document could not be saved.
+    Private mFallidos As New List(Of String)
+
     Private Sub btnCerrar_Click(sender As System.Object, e As System.EventArgs) Handles btnCerrar.Click
         Me.Close()
     End Sub
@@ -109,6 +112,7 @@ Public Class frmFinInventarios
         Dim vDocto As String
         Dim vFolio As Long
         Dim Tabla As New DataTable
+        mFallidos.Clear()
 
         For x = 0 To Me.gridFoliosSelectivos.Rows.Count - 1
             vDocto = Me.gridFoliosSelectivos.Item("DOCUMENTO", x).Value
@@ -150,13 +154,19 @@ Public Class frmFinInventarios
         For x = 0 To Me.GridConFolio.Rows.Count - 1
             ' AFECTA_INV=1 keeps these movements out of the next listing. COSTO is the average
             ' cost read when the list was loaded.
-            cnn.EjecutaSQL("UPDATE MINV SET COSTO = " & Me.GridConFolio.Item("COSTO", x).Value & ", AFECTA_INV=1, CLIENTE='', PROVEEDOR='' WHERE ID=" & Me.GridConFolio.Item("ID", x).Value, cnnConexion)
+            If Not mFallidos.Contains(Convert.ToString(Me.GridConFolio.Item("DOCUMENTO", x).Value) & "|" & Convert.ToString(Me.GridConFolio.Item("FOLIO", x).Value)) Then
+                cnn.EjecutaSQL("UPDATE MINV SET COSTO = " & Me.GridConFolio.Item("COSTO", x).Value & ", AFECTA_INV=1, CLIENTE='', PROVEEDOR='' WHERE ID=" & Me.GridConFolio.Item("ID", x).Value, cnnConexion)
+            End If
         Next
 
         For x = 0 To Me.gridSinFolio.Rows.Count - 1
             ' DOCUMENTO is stored as type and folio joined by a hyphen, for example ENTAJUS-42.
-            cnn.EjecutaSQL("UPDATE MINV SET COSTO = " & Me.gridSinFolio.Item("COSTO", x).Value & ", FOLIO_DOCTO=" & Me.gridSinFolio.Item("FOLIO", x).Value & ", DOCUMENTO='" & Replace(Convert.ToString(Me.gridSinFolio.Item("DOCUMENTO", x).Value), "'", "''") & "-" & Me.gridSinFolio.Item("FOLIO", x).Value & "', AFECTA_INV=1, CLIENTE='', PROVEEDOR='' WHERE ID=" & Me.gridSinFolio.Item("ID", x).Value, cnnConexion)
+            If Not mFallidos.Contains(Convert.ToString(Me.gridSinFolio.Item("DOCUMENTO", x).Value) & "|" & Convert.ToString(Me.gridSinFolio.Item("FOLIO", x).Value)) Then
+                cnn.EjecutaSQL("UPDATE MINV SET COSTO = " & Me.gridSinFolio.Item("COSTO", x).Value & ", FOLIO_DOCTO=" & Me.gridSinFolio.Item("FOLIO", x).Value & ", DOCUMENTO='" & Replace(Convert.ToString(Me.gridSinFolio.Item("DOCUMENTO", x).Value), "'", "''") & "-" & Me.gridSinFolio.Item("FOLIO", x).Value & "', AFECTA_INV=1, CLIENTE='', PROVEEDOR='' WHERE ID=" & Me.gridSinFolio.Item("ID", x).Value, cnnConexion)
+            End If
         Next
+
+        cnnConexion.Close()
 
         Me.Cursor = Cursors.Default
         Mensaje.Mensaje("Proceso realizado con éxito", , True)
@@ -226,6 +236,7 @@ Public Class frmFinInventarios
 
         'Abre la conexión
         If Not cnn.Conexion(conn) Then
+            mFallidos.Add(Documento & "|" & Convert.ToString(Folio))
             Exit Sub
         End If
         'Inicializa la transacción actual
@@ -286,8 +297,9 @@ Public Class frmFinInventarios
 
 
         Catch ex As Exception
-            ' A failure is only shown to the user. The caller still goes on to the next document
-            ' and to the MINV updates.
+            ' A failure is shown to the user. The caller still goes on to the next document, but
+            ' leaves this document's movements unapplied.
+            mFallidos.Add(Documento & "|" & Convert.ToString(Folio))
             Try
                 tran.Rollback()
                 conn.Close()
