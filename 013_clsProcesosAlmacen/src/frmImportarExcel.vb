@@ -32,7 +32,7 @@ Public Class frmImportarExcel
     End Sub
 
     Private Sub ImportarArhivoDeExcel(ByVal ruta As String)
-        Dim cn As OleDb.OleDbConnection
+        Dim cn As OleDb.OleDbConnection = Nothing
         Dim cQuery As String
         Dim da As OleDb.OleDbDataAdapter
         Dim ds As DataSet
@@ -42,7 +42,7 @@ Public Class frmImportarExcel
             ' The file path is wrapped in single quotes inside the connection string, and the ACE
             ' provider reads the sheet's first row as column headers by default. Those headers
             ' become the grid column names looked up later.
-            cn = New OleDb.OleDbConnection("provider=Microsoft.ACE.OLEDB.12.0;Data Source='" & ruta & "';Extended Properties=Excel 12.0;")
+            cn = New OleDb.OleDbConnection("provider=Microsoft.ACE.OLEDB.12.0;Data Source='" & Replace(ruta, "'", "''") & "';Extended Properties=Excel 12.0;")
             cn.Open()
             ' ACE addresses a whole worksheet as [name$], so the tab name is typed without the
             ' trailing dollar sign.
@@ -59,6 +59,7 @@ Public Class frmImportarExcel
             Grid.DataSource = BindingSource1
             cn.Close()
         Catch ex As Exception
+            If cn IsNot Nothing Then cn.Close()
             Mensaje.Mensaje(ex.Message, "", True, False, True)
         End Try
     End Sub
@@ -98,6 +99,7 @@ Public Class frmImportarExcel
             bDescargaUltCosto = True
         End If
 
+        Dim cn As New SqlConnection
         Try
             Me.Cursor = Cursors.WaitCursor
             Dim CLL_ As String = txtCantidad.Texto
@@ -127,8 +129,8 @@ Public Class frmImportarExcel
             End If
 
             Dim Conec As New clsConexiones.clsConexiones
-            Dim cn As New SqlConnection
             If Not Conec.Conexion(cn) Then
+                Me.Cursor = Cursors.Default
                 Exit Sub
             End If
 
@@ -166,18 +168,18 @@ Public Class frmImportarExcel
 
             If TipoDocto = famCompras.Compras Then
             ElseIf TipoDocto = famCompras.Almacen Then
-                ' Rows are added and then written from index 0, so the copied rows line up only
-                ' when FormaESAlmacen.Grid starts with no rows. Aceptar is enabled only when the
+                ' Rows are added and then written from the first added index, so existing rows
+                ' in FormaESAlmacen.Grid are kept. Aceptar is enabled only when the
                 ' preview has rows, so the count here is at least 1.
-                FormaESAlmacen.Grid.Rows.Add(Grid.Rows.Count)
+                Dim iIni As Integer = FormaESAlmacen.Grid.Rows.Add(Grid.Rows.Count) - Grid.Rows.Count + 1
                 For i = 0 To Grid.RowCount - 1
                     With FormaESAlmacen
-                        .Grid.Item(.Grid.Columns("CANTIDAD").Index, i).Value = Grid.Item(Grid.Columns(CLL_).Index, i).Value
-                        .Grid.Item(.Grid.Columns("CODIGO").Index, i).Value = Grid.Item(Grid.Columns(SKU_).Index, i).Value
-                        If optColCosto.Checked = True Then .Grid.Item(.Grid.Columns("COSTO").Index, i).Value = Grid.Item(Grid.Columns(COS_).Index, i).Value
+                        .Grid.Item(.Grid.Columns("CANTIDAD").Index, iIni + i).Value = Grid.Item(Grid.Columns(CLL_).Index, i).Value
+                        .Grid.Item(.Grid.Columns("CODIGO").Index, iIni + i).Value = Grid.Item(Grid.Columns(SKU_).Index, i).Value
+                        If optColCosto.Checked = True Then .Grid.Item(.Grid.Columns("COSTO").Index, iIni + i).Value = Grid.Item(Grid.Columns(COS_).Index, i).Value
                         ' Runs after the cells are set, so it sees the copied quantity, code and
                         ' optional cost.
-                        .LLenaRenglon(i, bDescargaUltCosto)
+                        .LLenaRenglon(iIni + i, bDescargaUltCosto)
                     End With
                 Next
             End If
@@ -185,6 +187,7 @@ Public Class frmImportarExcel
             Mensaje.Mensaje("Productos descargados con éxito.", "", True, False, True)
             Me.Close()
         Catch ex As Exception
+            cn.Close()
             Me.Cursor = Cursors.Default
             Mensaje.Mensaje(ex.Message, "", True, False, True)
         End Try
