@@ -219,7 +219,7 @@ Partial Class frmImportarExcel20
         Me.TxtRutaDelArchivo.Fecha = New Date(CType(0, Long))
         Me.TxtRutaDelArchivo.Hora = Nothing
         Me.TxtRutaDelArchivo.Location = New System.Drawing.Point(12, 28)
-        Me.TxtRutaDelArchivo.MaxCaracteres = 16
+        Me.TxtRutaDelArchivo.MaxCaracteres = 0
         Me.TxtRutaDelArchivo.Name = "TxtRutaDelArchivo"
         Me.TxtRutaDelArchivo.Oracion = True
         Me.TxtRutaDelArchivo.Password = False
