@@ -35,14 +35,14 @@ Partial Public Class frmImportarExcel20
     ''' so the caller keeps running.
     ''' </summary>
     Private Sub ImportarArhivoDeExcel(ByVal ruta As String)
+        Dim oleDbConnection As System.Data.OleDb.OleDbConnection = Nothing
         Try
             Dim strConexionExcel As String = ""
-            Dim oleDbConnection As System.Data.OleDb.OleDbConnection
             Dim consulta As String = ""
 
             ' The path is wrapped in single quotes so spaces in it do not break the connection
             ' string.
-            strConexionExcel = "provider=Microsoft.ACE.OLEDB.12.0;Data Source='" + ruta + "';Extended Properties=Excel 12.0;"
+            strConexionExcel = "provider=Microsoft.ACE.OLEDB.12.0;Data Source='" + Replace(ruta, "'", "''") + "';Extended Properties=Excel 12.0;"
 
             oleDbConnection = New System.Data.OleDb.OleDbConnection(strConexionExcel)
             oleDbConnection.Open()
@@ -67,6 +67,8 @@ Partial Public Class frmImportarExcel20
         Catch ex As Exception
             Mensaje.Mensaje(ex.Message, "", True, False, True)
 
+        Finally
+            If oleDbConnection IsNot Nothing Then oleDbConnection.Close()
         End Try
     End Sub
 
@@ -148,6 +150,7 @@ Partial Public Class frmImportarExcel20
         cnxLocal = New SqlClient.SqlConnection
 
         If Not ConexionLocal.Conexion(cnxLocal) Then
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
 
@@ -161,8 +164,9 @@ Partial Public Class frmImportarExcel20
 
         ' Every row's code is checked before any line is filled, so a single unknown code stops
         ' the whole import and nothing reaches the document.
+        Try
         For I As Integer = 0 To Grid.RowCount - 1
-            Codigo = Grid.Item(Grid.Columns(NomColCodigo).Index, I).Value
+            Codigo = Convert.ToString(Grid.Item(Grid.Columns(NomColCodigo).Index, I).Value)
             ' Single quotes in the code are doubled so a code containing an apostrophe still forms
             ' a valid SQL string literal. One query runs per grid row.
             dtProd = ConexionLocal.LeerSQL("Select Descripcion from EXIS where codigo='" & Replace(Codigo, "'", "''") & "'", cnxLocal)
@@ -173,8 +177,10 @@ Partial Public Class frmImportarExcel20
                 dtNohay.Rows.Add(Fila)
             End If
         Next
+        Finally
+            cnxLocal.Close()
+        End Try
 
-        cnxLocal.Close()
         cnxLocal = Nothing
         ' Unknown codes are listed in frmNoEncontrado and this form stays open, so the sheet can
         ' be corrected and previewed again.
@@ -200,7 +206,7 @@ Partial Public Class frmImportarExcel20
                 Costo = 0
                 frma = FormaESAlmacen20
                 If optColCosto.Checked Then
-                    Costo = Grid.Item(Grid.Columns(NomColCosto).Index, I).Value
+                    If Not IsDBNull(Grid.Item(Grid.Columns(NomColCosto).Index, I).Value) Then Costo = Grid.Item(Grid.Columns(NomColCosto).Index, I).Value
                 End If
 
                 frma.LLenaRenglon(Grid.Item(NomColCodigo, I).Value, Grid.Item(NomColQty, I).Value, I, Costo, CostoInventario)
