@@ -72,13 +72,13 @@ Public Class frmInventarioFisico
 
         ElseIf Existencia < Cantidad Then
             'entonces se sume la cantidad
-            Grid.Item(AjustePOS, e.RowIndex).Value = ""
-            Grid.Item(AjusteNEG, e.RowIndex).Value = Cantidad - Existencia
+            Grid.Item(AjustePOS, e.RowIndex).Value = Cantidad - Existencia
+            Grid.Item(AjusteNEG, e.RowIndex).Value = ""
 
         ElseIf Existencia > Cantidad Then
             'entonces se resta la cantidad
-            Grid.Item(AjustePOS, e.RowIndex).Value = Existencia - Cantidad
-            Grid.Item(AjusteNEG, e.RowIndex).Value = ""
+            Grid.Item(AjustePOS, e.RowIndex).Value = ""
+            Grid.Item(AjusteNEG, e.RowIndex).Value = Existencia - Cantidad
 
         End If
 
@@ -182,6 +182,13 @@ Public Class frmInventarioFisico
             ' Excel is shown only after every cell is written, and the workbook is left open for
             ' the user.
             app.Visible = True
+            If System.Runtime.InteropServices.Marshal.IsComObject(app) Then
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(ws)
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(wb)
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(app)
+                GC.Collect()
+                GC.WaitForPendingFinalizers()
+            End If
 
         Catch ex As Exception
 
