@@ -63,6 +63,13 @@ Public Class frmNoEncontrado
             resultado = False
         End Try
         exApp.Visible = True
+        If System.Runtime.InteropServices.Marshal.IsComObject(exApp) Then
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(exHoja)
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(exLibro)
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(exApp)
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
+        End If
     End Sub
     Private Sub btnExportar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExportar.Click
         ExportaExcel()
