@@ -28,6 +28,7 @@ Public Class frmTraspaso
         If Tabla.Rows.Count = 0 Then
             Mensaje.Mensaje("No se encontro la configuración del documento " & Documento & ".", "", True, False, True)
             btnAceptar.Enabled = False
+            cnSQL.Close()
             Exit Sub
         End If
         Row = Tabla(0)
@@ -37,6 +38,7 @@ Public Class frmTraspaso
 
         Tabla = New DataTable
         Tabla = con.LeerSQL("Select Bodega from Bodegas order by Prioridad", cnSQL)
+        cnSQL.Close()
         For Each Row In Tabla.Rows
             cboOrigen.Items.Add(Row(0))
             cboDestino.Items.Add(Row(0))
@@ -48,8 +50,6 @@ Public Class frmTraspaso
         ' be typed in.
         cboOrigen.DropDownStyle = ComboBoxStyle.DropDownList
         cboDestino.DropDownStyle = ComboBoxStyle.DropDownList
-
-        cnSQL.Close()
 
         txtFecha.Fecha = DameFecha()
         ColumnasGrid()
@@ -210,7 +210,7 @@ Public Class frmTraspaso
             Else
                 Codigo = Grid.Item(ColCodigo, e.RowIndex - 1).Value
             End If
-            If Grid.Item(ColCodigo, e.RowIndex - 1).Value Is DBNull.Value Then
+            If Grid.Item(ColDesCodigo, e.RowIndex - 1).Value Is DBNull.Value Then
                 Descripcion = ""
             Else
                 Descripcion = Grid.Item(ColDesCodigo, e.RowIndex - 1).Value
@@ -378,6 +378,7 @@ q:
             .DataSource = Nothing
 
             .Rows.Clear()
+            .Columns.Clear()
             ColumnasGrid()
             .AllowUserToAddRows = True
             .AllowUserToDeleteRows = True
@@ -421,7 +422,10 @@ q:
         Dim con As New clsConexiones.clsConexiones
         Dim CnSQL As New SqlConnection
 
-        If con.Conexion(CnSQL) = False Then Exit Sub
+        If con.Conexion(CnSQL) = False Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         M = New clsMinv.clsMinv
         M.Inicializa(Suma, Resta)
@@ -458,6 +462,11 @@ INICIO:
             End If
         Next
 
+        ' The folio this call returns is the one shown, used in the partidas and saved in the header.
+        folio = con.IncrementaFolio(clsConexiones.clsConexiones.TipoDoctos.Administrativos, Documento, CInt(txtFolio.Texto), CnSQL)
+
+        txtFolio.Texto = folio
+
         ' Each valid line is passed as an "ES" partida with both warehouses. It is then moved with
         ' Traspasa after the folio is advanced.
         For i As Integer = 0 To Grid.Rows.Count - 2
@@ -465,12 +474,6 @@ INICIO:
                                  Grid.Item(Grid.Columns("COSTO").Index, i).Value, 0, txtFecha.Fecha, "", "", "", "", Documento,
                                  CLng(txtFolio.Texto), Suma, Resta, cboOrigen.Text, cboDestino.Text, False, "", 0)
         Next
-
-        ' The partidas above were built with the folio shown before this call. The folio this call
-        ' returns is the one shown and saved in the header.
-        folio = con.IncrementaFolio(clsConexiones.clsConexiones.TipoDoctos.Administrativos, Documento, CInt(txtFolio.Texto), CnSQL)
-
-        txtFolio.Texto = folio
 
         For i As Integer = 0 To Grid.Rows.Count - 2
             M.Traspasa(Grid.Item(Grid.Columns("CODIGO").Index, i).Value, Grid.Item(Grid.Columns("CANTIDAD").Index, i).Value, cboOrigen.Text, cboDestino.Text)
