@@ -55,6 +55,9 @@ Public Class frmVistas
                 End If
             End If
         Next
+        If lstNotas.Items.Count = 0 Then
+            Mensaje.Mensaje("No se han configurado vistar para el Modulo de Almácen (Notas).", , True)
+        End If
         lstNotas.Refresh()
     End Sub
     Private Sub btnCerrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCerrar.Click
