@@ -34,7 +34,7 @@ Public Class frmPlantilla
             ' With MultiSimple selection, setting SelectedIndex adds the item to the selection
             ' instead of replacing it. FindString matches by prefix, and since the list is sorted,
             ' CODIGO finds CODIGO before CODIGO2.
-            ListBox.SelectedIndex = ListBox.FindString(Entrada)
+            If ListBox.FindString(Entrada) >= 0 Then ListBox.SelectedIndex = ListBox.FindString(Entrada)
             IND = IND + 1
             Entrada = ObtenerDatosIni(ARCHIVO, "DATOS", "COLUMNA" & IND, "")
         Loop
@@ -189,6 +189,8 @@ Public Class frmPlantilla
                 Let_Renamed = "Y"
             Case 26
                 Let_Renamed = "Z"
+            Case Is > 26
+                Let_Renamed = DameColumna((Columna - 1) \ 26) & Chr(65 + (Columna - 1) Mod 26)
         End Select
 
         Return Let_Renamed
