@@ -87,7 +87,7 @@ Partial Public Class frmPOS
                     Codigo = Grid.Item(ColIndxCODIGO, e.RowIndex).Value
                 End If
 
-                If Grid.Item(ColIndxCODIGO, e.RowIndex).Value Is DBNull.Value Or Grid.Item(ColIndxCODIGO, e.RowIndex).Value Is Nothing Then
+                If Grid.Item(ColIndxDESCRIPCION, e.RowIndex).Value Is DBNull.Value Or Grid.Item(ColIndxDESCRIPCION, e.RowIndex).Value Is Nothing Then
                     Descripcion = ""
                 Else
                     Descripcion = Grid.Item(ColIndxDESCRIPCION, e.RowIndex).Value
@@ -436,11 +436,13 @@ Partial Public Class frmPOS
             Exit Function
         End If
 
-        dtExistencia = clsConexion.LeerSQL("Select existencia,Tipo from Inventario where Codigo='" & Replace(Codigo, "'", "''") & "'", Conn)
+        Try
+            dtExistencia = clsConexion.LeerSQL("Select existencia,Tipo from Inventario where Codigo='" & Replace(Codigo, "'", "''") & "'", Conn)
 
-        DameExistencia = dtExistencia(0).Item(0)
-
-        Conn.Close()
+            DameExistencia = dtExistencia(0).Item(0)
+        Finally
+            Conn.Close()
+        End Try
 
     End Function
 
