@@ -63,14 +63,14 @@ Partial Public Class frmPOS
       dt3 = New DataTable
 
       Registros = 0
-      ' The inner join keeps only rules that have at least one POL_DOCTOS row, and it returns one
-      ' row per document type. A rule linked to 2 document types therefore comes back twice.
+      ' The inner join keeps only rules that have at least one POL_DOCTOS row, and it returns each
+      ' rule once, however many document types it is linked to.
       Query3 = "SELECT " & _
                     "    dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION, dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF, " & _
                     "  dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO_OFERTA, dbo.POLITICAS.SEAPLICA " & _
                     " FROM " & _
                     "        dbo.POLITICAS INNER JOIN " & _
-                    " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL " & _
+                    " (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL " & _
                     "WHERE dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' AND dbo.POLITICAS.TIPOOFERTA = 'PRECIOOFERTA' AND dbo.POLITICAS.STATUS = 'A' " & _
                     "ORDER BY dbo.POLITICAS.CANTIDAD DESC"
       dt = conx.LeerSQL(Query3, conn)
@@ -144,7 +144,7 @@ Partial Public Class frmPOS
                     "  dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO, dbo.POLITICAS.SUSTITUTIVA " & _
                     " FROM " & _
                     "        dbo.POLITICAS INNER JOIN " & _
-                    " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL " & _
+                    " (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL " & _
                     "WHERE dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' AND dbo.POLITICAS.TIPOOFERTA = 'PRECIO' AND dbo.POLITICAS.STATUS = 'A' " & _
                     "ORDER BY dbo.POLITICAS.CANTIDAD DESC"
       dt = conx.LeerSQL(Query3, conn)
@@ -243,7 +243,7 @@ Partial Public Class frmPOS
                     "  dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PORC_DESCTO " & _
                     " FROM " & _
                     "        dbo.POLITICAS INNER JOIN " & _
-                    " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL " & _
+                    " (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL " & _
                     "WHERE dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' AND dbo.POLITICAS.TIPOOFERTA = 'DESCUENTO' AND dbo.POLITICAS.STATUS = 'A' " & _
                     "ORDER BY dbo.POLITICAS.CANTIDAD DESC"
       dt = conx.LeerSQL(Query3, conn)
@@ -339,7 +339,7 @@ Partial Public Class frmPOS
                     "  dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO_OFERTA " & _
                     " FROM " & _
                     "        dbo.POLITICAS INNER JOIN " & _
-                    " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL " & _
+                    " (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL " & _
                     "WHERE dbo.POLITICAS.TIPOPOLITICA='KITTS'  AND dbo.POLITICAS.STATUS = 'A'"
       dt = conx.LeerSQL(Query3, conn)
       ReDim PromoKitt(0)
