@@ -69,11 +69,11 @@ Partial Public Class frmPOS
                     For k = 1 To UBound(PromoKitt(i).Contenido)
                         If Codigo = PromoKitt(i).Contenido(k).Codigo Then
                             If PromoKitt(i).Contenido(k).Cantidad = 0 Then
-                                ' A product's amount enters MontoReal only while its accumulated
-                                ' Cantidad is still 0, so only the first grid row with that code
-                                ' counts toward it. Two rows of an item priced at 10, with 2 and 3
-                                ' units, add 20 rather than 50, while Cantidad ends at 5.
-                                PromoKitt(i).MontoReal = PromoKitt(i).MontoReal + (Precio * Cantidad)
+                                ' A product's unit price enters MontoReal only while its accumulated
+                                ' Cantidad is still 0, so MontoReal is the full price of one kit.
+                                ' Two rows of an item priced at 10, with 2 and 3 units, add 10,
+                                ' while Cantidad ends at 5.
+                                PromoKitt(i).MontoReal = PromoKitt(i).MontoReal + Precio
                             End If
                             PromoKitt(i).Contenido(k).Cantidad = PromoKitt(i).Contenido(k).Cantidad + Cantidad
                             PromoKitt(i).Acumulados = PromoKitt(i).Acumulados + Cantidad
@@ -108,12 +108,12 @@ AplicaKitt:
                     CantidadPromos = 0
                     For k = 1 To UBound(PromoKitt(p).Contenido)
                         If k = 1 Then
-                            CantidadPromos = PromoKitt(p).Contenido(k).Cantidad
+                            CantidadPromos = Int(PromoKitt(p).Contenido(k).Cantidad)
                         Else
                             ' CantidadKitts is the smallest quantity among the kit's items, which
                             ' is how many complete kits fit on the ticket. Items holding 3, 2 and
                             ' 5 units give 2 kits, and any item that is absent gives 0.
-                            If CantidadPromos > PromoKitt(p).Contenido(k).Cantidad Then CantidadPromos = PromoKitt(p).Contenido(k).Cantidad
+                            If CantidadPromos > PromoKitt(p).Contenido(k).Cantidad Then CantidadPromos = Int(PromoKitt(p).Contenido(k).Cantidad)
                         End If
                     Next
 
@@ -205,10 +205,10 @@ AplicaKitt:
                             If p = i AndAlso PromoKitt(p).HayPromocion Then
                                 For k = 1 To UBound(PromoKitt(p).Contenido)
                                     If Codigo = PromoKitt(p).Contenido(k).Codigo Then
-                                        ' These are Integer, so fractional tax rates from the grid
-                                        ' are rounded on assignment, with 8.5 becoming 8.
-                                        Dim iva As Integer
-                                        Dim ieps As Integer
+                                        ' These are Double, so fractional tax rates from the grid
+                                        ' are kept on assignment, with 8.5 staying 8.5.
+                                        Dim iva As Double
+                                        Dim ieps As Double
                                         Dim descuento As Double
                                         iva = Grid.Item(Grid.Columns("%IVA").Index, j).Value
                                         ieps = Grid.Item(Grid.Columns("%IEPS").Index, j).Value
@@ -218,7 +218,7 @@ AplicaKitt:
                                         ' discount line.
                                         descuento = (Grid.Item(Grid.Columns("CUANTOS").Index, j).Value * Grid.Item(Grid.Columns("PRECIO").Index, j).Value) - (Grid.Item(Grid.Columns("CUANTOS").Index, j).Value * Grid.Item(Grid.Columns("PP").Index, j).Value)
                                         If descuento > 0 Then
-                                            CreaDescuentoKitt(PromoKitt(i).Clave, iva, ieps, descuento)
+                                            CreaDescuentoKitt(PromoKitt(i).Clave, ieps, iva, descuento)
                                         End If
                                     End If
                                 Next
