@@ -28,6 +28,7 @@ Public Class frmPago19Hnos
     ''' this same button back.
     ''' </summary>
     Private Boton As Button
+    Private Anterior As Button
     ''' <summary>
     ''' Becomes True on the first digit key so that only the first digit clears the cash box. It is
     ''' never reset, so later digits append.
@@ -52,6 +53,14 @@ Public Class frmPago19Hnos
     ''' offsets, so the two must change together.
     ''' </summary>
     Private Sub Colorea()
+        If tmrColor.Enabled AndAlso Anterior IsNot Nothing Then
+            Anterior.Left = Anterior.Left + 2
+            Anterior.Top = Anterior.Top + 2
+            Anterior.Width = Anterior.Width - 4
+            Anterior.Height = Anterior.Height - 4
+            Anterior.BackColor = DefaultBackColor
+        End If
+        Anterior = Boton
         Boton.Left = Boton.Left - 2
         Boton.Top = Boton.Top - 2
         Boton.Width = Boton.Width + 4
@@ -196,12 +205,16 @@ Public Class frmPago19Hnos
     End Sub
 
     ''' <summary>
-    ''' Refuses a second decimal point. It does not check Pres, so the dot is appended to whatever
-    ''' the box already holds.
+    ''' Refuses a second decimal point. Like a digit, the first key press clears the box and sets
+    ''' Pres.
     ''' </summary>
     Private Sub btnD_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnD.Click
         If Ultimo = "." Then Exit Sub
         Ultimo = "."
+        If Pres = False Then
+            txtEfectivo.Text = ""
+            Pres = True
+        End If
         If InStr(txtEfectivo.Text, ".") <> 0 Then Exit Sub
         txtEfectivo.Text &= "."
         Boton = btnD
