@@ -311,4 +311,63 @@ Public Class VentaPOSTests
             BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PROMOCIONES", "0")
         End Try
     End Sub
+
+    ' A kit linked to two document types (POS and FAC) is loaded once, so the coffee's kit discount of 116 - 100
+    ' is given once, not once per document type.
+    <Fact>
+    Public Sub KitLigadoADosDocumentos_ElDescuentoSaleUnaVez()
+        Ejecuta("INSERT INTO POLITICAS (CLAVE, DESCRIPCION, STATUS, TIPOPOLITICA, VIGENCIA, FECHAI, FECHAF, PRECIO_OFERTA) VALUES ('K1', 'KIT CAFE', 'A', 'KITTS', 0, '20000101', '20991231', 100)")
+        Ejecuta("INSERT INTO POL_INVENTARIO (CLAVE, CODIGO, CANTIDAD, PRECIO) VALUES ('K1', 'CAFE01', 1, 100)")
+        Ejecuta("INSERT INTO POL_DOCTOS (CLAVE_POL, CLAVE_DOCTO) VALUES ('K1', 'POS')")
+        Ejecuta("INSERT INTO POL_DOCTOS (CLAVE_POL, CLAVE_DOCTO) VALUES ('K1', 'FAC')")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PROMOCIONES", "True")
+        Try
+            Dim f = NotaConLineas(1, "CAFE01")
+            Dim Descuentos As DataGridView = Control(Of DataGridView)(f, "gridDescuento")
+            Assert.Equal(-16.0, Descuentos.Rows.Cast(Of DataGridViewRow).Sum(Function(r) CDbl(r.Cells("TOTAL").Value)), 2)
+        Finally
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PROMOCIONES", "0")
+        End Try
+    End Sub
+
+    ' 3.5 weighed units of a one-product kit make 3 complete kits: the discount is 3 x (116 - 100), not the
+    ' 4 kits that rounding 3.5 gave.
+    <Fact>
+    Public Sub KitConCantidadFraccionaria_CuentaSoloKitsCompletos()
+        Ejecuta("INSERT INTO POLITICAS (CLAVE, DESCRIPCION, STATUS, TIPOPOLITICA, VIGENCIA, FECHAI, FECHAF, PRECIO_OFERTA) VALUES ('K1', 'KIT CAFE', 'A', 'KITTS', 0, '20000101', '20991231', 100)")
+        Ejecuta("INSERT INTO POL_INVENTARIO (CLAVE, CODIGO, CANTIDAD, PRECIO) VALUES ('K1', 'CAFE01', 1, 100)")
+        Ejecuta("INSERT INTO POL_DOCTOS (CLAVE_POL, CLAVE_DOCTO) VALUES ('K1', 'POS')")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PROMOCIONES", "True")
+        Try
+            Dim f = NotaConLineas(3.5, "CAFE01")
+            Dim Descuentos As DataGridView = Control(Of DataGridView)(f, "gridDescuento")
+            Assert.Equal(-48.0, Descuentos.Rows.Cast(Of DataGridViewRow).Sum(Function(r) CDbl(r.Cells("TOTAL").Value)), 2)
+        Finally
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PROMOCIONES", "0")
+        End Try
+    End Sub
+
+    ' With each sale moving stock, no negative stock and no automatic conversions, a one-digit quantity typed over a
+    ' line (9 with 5 in stock) is refused like a longer one: the stock message is shown and the line keeps its amount.
+    <Fact>
+    Public Sub CantidadDeUnDigitoMayorALaExistencia_SeRechaza()
+        Ejecuta("UPDATE INVENTARIO SET EXISTENCIA=5 WHERE CODIGO='CAFE01'")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AFECTA_INV", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CADAVENTA", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PERMITIR_NEGATIVOS", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AUTOCONVERSIONES", "False")
+        Try
+            Dim f = NotaConLineas(2, "CAFE01")
+            ' The cursor move left pending by the line's entry is long done when the cashier retypes the quantity.
+            DirectCast(f.GetType().GetProperty("tmrPosicionar", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), Timer).Enabled = False
+            Dim Grid As DataGridView = Control(Of DataGridView)(f, "Grid")
+            Grid("CANTIDAD", 0).Value = "9"
+            CortesTests.Contestando(Sub() Dispara(f, "Grid_CellEndEdit", Grid, New DataGridViewCellEventArgs(Grid.Columns("CANTIDAD").Index, 0)))
+            Assert.Equal(232.0, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor, 2)
+        Finally
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AFECTA_INV", "False")
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CADAVENTA", "False")
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AUTOCONVERSIONES", "True")
+        End Try
+    End Sub
 End Class
