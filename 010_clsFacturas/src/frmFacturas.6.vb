@@ -137,12 +137,12 @@ Partial Public Class frmFacturas
         Dim Contador As Integer = 0
 
         ' The inner join on POL_DOCTOS drops policies with no linked document. It yields one row,
-        ' and so one array entry, per linked document. Sorting by CANTIDAD descending puts the
+        ' and so one array entry, per policy. Sorting by CANTIDAD descending puts the
         ' largest quantity threshold at index 1.
         SQL = "SELECT     dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION, dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF,  " & _
         " dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO_OFERTA, dbo.POLITICAS.SEAPLICA " & _
         " FROM         dbo.POLITICAS INNER JOIN " & _
-        " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL" & _
+        " (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL" & _
         " WHERE dbo.POLITICAS.TIPOPOLITICA='PARTIDAS'" & _
         " AND dbo.POLITICAS.TIPOOFERTA = 'PRECIOOFERTA'" & _
         " AND dbo.POLITICAS.STATUS = 'A'" & _
@@ -189,7 +189,7 @@ Partial Public Class frmFacturas
         SQL2 = "SELECT     dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION, dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF,  " & _
         " dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO " & _
         " FROM         dbo.POLITICAS INNER JOIN " & _
-        " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL" & _
+        " (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL" & _
         " WHERE dbo.POLITICAS.TIPOPOLITICA='PARTIDAS'" & _
         " AND dbo.POLITICAS.TIPOOFERTA = 'PRECIO'" & _
         " AND dbo.POLITICAS.STATUS = 'A'" & _
@@ -230,7 +230,7 @@ Partial Public Class frmFacturas
         SQL2 = "SELECT     dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION, dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF,  " & _
         " dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PORC_DESCTO " & _
         " FROM         dbo.POLITICAS INNER JOIN " & _
-        " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL" & _
+        " (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL" & _
         " WHERE dbo.POLITICAS.TIPOPOLITICA='PARTIDAS'" & _
         " AND dbo.POLITICAS.TIPOOFERTA = 'DESCUENTO'" & _
         " AND dbo.POLITICAS.STATUS = 'A'" & _
