@@ -286,7 +286,7 @@ Partial Public Class frmFacturasFer
                     "dbo.POLITICAS.SEAPLICA " & _
                     " FROM " & _
                     "        dbo.POLITICAS " & _
-                    "INNER JOIN  dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL" &
+                    "INNER JOIN  (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL" &
                     " WHERE " & _
                     "dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' " & _
                     "AND dbo.POLITICAS.TIPOOFERTA = 'PRECIOOFERTA' " & _
@@ -382,7 +382,7 @@ Partial Public Class frmFacturasFer
                 "dbo.POLITICAS.PRECIO " & _
                 " FROM " & _
                 "        dbo.POLITICAS " & _
-                "INNER JOIN  dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL" &
+                "INNER JOIN  (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL" &
                 " WHERE " & _
                 "dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' " & _
                 "AND dbo.POLITICAS.TIPOOFERTA = 'PRECIO' " & _
@@ -464,7 +464,7 @@ Partial Public Class frmFacturasFer
                     "dbo.POLITICAS.PORC_DESCTO " & _
                     " FROM " & _
                     "        dbo.POLITICAS " & _
-                    "INNER JOIN  dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL" &
+                    "INNER JOIN  (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL" &
                     " WHERE " & _
                     "dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' " & _
                     "AND dbo.POLITICAS.TIPOOFERTA = 'DESCUENTO' " & _
