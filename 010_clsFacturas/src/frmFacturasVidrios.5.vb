@@ -289,12 +289,12 @@ Partial Public Class frmFacturasVidrios
 
 
             ' The INNER JOIN with POL_DOCTOS leaves out policies linked to no document. A policy
-            ' linked to several documents comes back once per link, and each copy becomes its own
-            ' entry. Rows are ordered by CANTIDAD, highest first.
+            ' linked to several documents comes back once, as one entry. Rows are ordered by
+            ' CANTIDAD, highest first.
             SQL = "SELECT     dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION, dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF, " &
                   "  dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO_OFERTA, dbo.POLITICAS.SEAPLICA " &
                   " FROM         dbo.POLITICAS INNER JOIN " &
-                  " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL " &
+                  " (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL " &
                   "WHERE dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' " &
                   "AND dbo.POLITICAS.TIPOOFERTA = 'PRECIOOFERTA' AND dbo.POLITICAS.STATUS = 'A' ORDER BY dbo.POLITICAS.CANTIDAD DESC"
 
@@ -371,7 +371,7 @@ Partial Public Class frmFacturasVidrios
             SQL = "SELECT     dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION, dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF, " &
                   "  dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO " &
                   " FROM         dbo.POLITICAS INNER JOIN " &
-                  " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL " &
+                  " (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL " &
                   "WHERE dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' " &
                   "AND dbo.POLITICAS.TIPOOFERTA = 'PRECIO' AND dbo.POLITICAS.STATUS = 'A' ORDER BY dbo.POLITICAS.CANTIDAD DESC"
 
@@ -425,7 +425,7 @@ Partial Public Class frmFacturasVidrios
             SQL = "SELECT     dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION, dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF, " &
                   "  dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PORC_DESCTO " &
                   " FROM         dbo.POLITICAS INNER JOIN " &
-                  " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL " &
+                  " (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL " &
                   "WHERE dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' " &
                   "AND dbo.POLITICAS.TIPOOFERTA = 'DESCUENTO' AND dbo.POLITICAS.STATUS = 'A' ORDER BY dbo.POLITICAS.CANTIDAD DESC"
 
