@@ -334,12 +334,11 @@ Partial Public Class frmRemisiones
 
 
         ' Because of the inner join, only policies linked to at least one document are returned. A
-        ' policy linked to several documents comes back once per link, so it gets one entry per
-        ' link.
+        ' policy linked to several documents comes back once, so it gets one entry.
         SqlPoliticas = "SELECT     dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION, dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF, " & _
           " dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO_OFERTA, dbo.POLITICAS.SEAPLICA " & _
           " FROM         dbo.POLITICAS INNER JOIN " & _
-          " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL " & _
+          " (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL " & _
           "WHERE dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' AND dbo.POLITICAS.TIPOOFERTA = 'PRECIOOFERTA' AND dbo.POLITICAS.STATUS = 'A' ORDER BY dbo.POLITICAS.CANTIDAD DESC"
 
         DTPoliticas = clsCnx.LeerSQL(SqlPoliticas, Conexion)
@@ -434,7 +433,7 @@ Partial Public Class frmRemisiones
         SqlPoliticas = "SELECT     dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION, dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF, " & _
           " dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO " & _
           " FROM         dbo.POLITICAS INNER JOIN " & _
-          " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL " & _
+          " (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL " & _
           "WHERE dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' AND dbo.POLITICAS.TIPOOFERTA = 'PRECIO' AND dbo.POLITICAS.STATUS = 'A' ORDER BY dbo.POLITICAS.CANTIDAD DESC"
 
         DTPoliticas = clsCnx.LeerSQL(SqlPoliticas, Conexion)
@@ -502,7 +501,7 @@ Partial Public Class frmRemisiones
         SqlPoliticas = "SELECT     dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION, dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF, " & _
        " dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PORC_DESCTO " & _
        " FROM         dbo.POLITICAS INNER JOIN " & _
-       " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL " & _
+       " (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL " & _
        "WHERE dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' AND dbo.POLITICAS.TIPOOFERTA = 'DESCUENTO' AND dbo.POLITICAS.STATUS = 'A' ORDER BY dbo.POLITICAS.CANTIDAD DESC"
 
 
