@@ -227,13 +227,13 @@ Partial Public Class frmRemisionesVidrios
         Try
         I = 0
         ' The INNER JOIN drops policies with no POL_DOCTOS link. A policy with several links
-        ' returns one row per link, so it becomes one entry per link. Rows come largest CANTIDAD
+        ' returns one row, so it becomes one entry. Rows come largest CANTIDAD
         ' first, so a scan from index 1 meets the highest quantity tier first.
         SQL = "SELECT     dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION," & _
 " dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF,  " & _
 " dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO_OFERTA, dbo.POLITICAS.SEAPLICA " & _
 " FROM         dbo.POLITICAS INNER JOIN " & _
-" dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL" & _
+" (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL" & _
 " WHERE dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' AND dbo.POLITICAS.TIPOOFERTA = 'PRECIOOFERTA' AND dbo.POLITICAS.STATUS = 'A'" & _
 " ORDER BY dbo.POLITICAS.CANTIDAD DESC"
         Dt1 = Conex.LeerSQL(SQL, Conn)
@@ -292,7 +292,7 @@ Partial Public Class frmRemisionesVidrios
 " dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF,  " & _
 " dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO " & _
 " FROM         dbo.POLITICAS INNER JOIN " & _
-" dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL" & _
+" (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL" & _
 " WHERE dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' AND dbo.POLITICAS.TIPOOFERTA = 'PRECIO' AND dbo.POLITICAS.STATUS = 'A'" & _
 " ORDER BY dbo.POLITICAS.CANTIDAD DESC"
         Dt1 = Conex.LeerSQL(SQL, Conn)
@@ -339,7 +339,7 @@ Partial Public Class frmRemisionesVidrios
 " dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF,  " & _
 " dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PORC_DESCTO " & _
 " FROM         dbo.POLITICAS INNER JOIN " & _
-" dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL" & _
+" (SELECT DISTINCT CLAVE_POL FROM dbo.POL_DOCTOS) AS PD ON dbo.POLITICAS.CLAVE = PD.CLAVE_POL" & _
 " WHERE dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' AND dbo.POLITICAS.TIPOOFERTA = 'DESCUENTO' AND dbo.POLITICAS.STATUS = 'A'" & _
 " ORDER BY dbo.POLITICAS.CANTIDAD DESC"
         Dt1 = Conex.LeerSQL(SQL, Conn)
