@@ -47,6 +47,23 @@ Partial Public Class frmPOS2024
         cnn.Close()
 
 
+        If oBotonInv IsNot Nothing Then
+            For Each bOld As Button In oBotonInv
+                If bOld IsNot Nothing Then
+                    Dim imgOld As Image = bOld.Image
+                    Dim fntOld As Font = bOld.Font
+                    bOld.Dispose()
+                    If imgOld IsNot Nothing Then imgOld.Dispose()
+                    fntOld.Dispose()
+                End If
+            Next
+        End If
+        If lblPrecios IsNot Nothing Then
+            For Each lOld As Label In lblPrecios
+                If lOld IsNot Nothing Then lOld.Dispose()
+            Next
+        End If
+
         ' The arrays are sized Count + 1 because slot 0 is never filled; products run from 1 to
         ' Count, so Indice ends at Count + 1.
         ReDim oBotonInv(dt.Rows.Count)
@@ -96,25 +113,12 @@ Partial Public Class frmPOS2024
 
     Private Sub BotonProductos(ByVal intIndice As Integer)
 
-        Dim J As Integer = 3, K As Integer = 8, l4, L3, L2, L1 As Integer
+        Dim J As Integer = 3, K As Integer = 8
         Cont = intIndice
 
-        ' These are the first indexes of pages 2 to 5 (25, 49, 73 and 97). They map a catalogue
-        ' index to a position 1 to 24 within its page. For example, index 30 becomes 30 - 24 = 6.
-        l4 = J * K * 4 + 1
-        L3 = J * K * 3 + 1
-        L2 = J * K * 2 + 1
-        L1 = J * K + 1
-
-        If Cont >= l4 Then
-            Cont = Cont - (l4 - 1)
-        ElseIf Cont >= L3 Then
-            Cont = Cont - (L3 - 1)
-        ElseIf Cont >= L2 Then
-            Cont = Cont - (L2 - 1)
-        ElseIf Cont >= L1 Then
-            Cont = Cont - (L1 - 1)
-        End If
+        ' Maps a catalogue index to a position 1 to 24 within its page, on any page. For example,
+        ' index 30 becomes 6.
+        Cont = ((Cont - 1) Mod (J * K)) + 1
 
         ' Positions 1 to 3 sit on the first row. Each position of the form 3n + 1 starts a new row
         ' 82 pixels lower with the left edge reset. intTop and intLeft carry over between calls,
@@ -267,6 +271,7 @@ Partial Public Class frmPOS2024
             Else
                 txtCodigo.Enfoca()
             End If
+            CANTIDAD.Dispose()
             CANTIDAD = Nothing
 
         End If
@@ -313,6 +318,7 @@ Partial Public Class frmPOS2024
         ' repainted.
         lgbrush = New System.Drawing.Drawing2D.LinearGradientBrush(rf, c1, c2, System.Drawing.Drawing2D.LinearGradientMode.ForwardDiagonal)
         e.Graphics.FillRectangle(lgbrush, rf)
+        lgbrush.Dispose()
     End Sub
 
 
@@ -333,8 +339,12 @@ Partial Public Class frmPOS2024
 
         ' The window may cross midnight. With the defaults 23 and 1, hour 23 passes because 23 <=
         ' 1 + 23, and hour 0 passes because 0 + 23 >= 23. Hour 2 fails because 2 > 1. Hours 0 to
-        ' 12 take the second branch.
-        If Hora <= 23 And Hora > 12 Then
+        ' 12 take the last branch.
+        If Inicial <= Final Then
+            If Hora >= Inicial And Hora <= Final Then
+                IncrementoPrecios = True
+            End If
+        ElseIf Hora <= 23 And Hora > 12 Then
             If Hora >= Inicial And Hora <= Final + 23 Then
                 IncrementoPrecios = True
             End If
@@ -448,7 +458,10 @@ Partial Public Class frmPOS2024
         If Not Editar Then
             'Lunes, 21 de Agosto de 2017
             If txtTotal.Valor > 0 Then
-                If Not Mensaje.Mensaje("¿Deseas cerrar la ventana de elaboración de la nota?", "", True, True, True) Then Exit Sub
+                If Not Mensaje.Mensaje("¿Deseas cerrar la ventana de elaboración de la nota?", "", True, True, True) Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
             End If
         End If
 
