@@ -201,6 +201,7 @@ Public Class frmPedidos2
         dt = New DataTable
 
         dt = Datos.LeerSQL("SELECT CODIGO, DESCRIPCION, TXTLIBRE2,  TXTLIBRE3, TXTLIBRE4,  TXTLIBRE1, BOOLLIBRE1, BOOLLIBRE2 FROM INVENTARIO WHERE LINEA='" & Replace(Linea, "'", "''") & "' ORDER BY DESCRIPCION", Conex)
+        Conex.Close()
 
         ReDim oBotonInv(dt.Rows.Count)
         ReDim lblPrecios(dt.Rows.Count)
@@ -368,22 +369,7 @@ Public Class frmPedidos2
         Dim NomBoton As String
         ' Folds a catalog index into a position on the current page, so the row and column checks
         ' below work on every page. For example, 114 becomes 1 and 226 becomes 113.
-        If Cont >= 453 Then
-            Cont = Cont - (452)
-        Else
-            If Cont >= 340 Then
-                Cont = Cont - 339
-            Else
-                If Cont >= 227 Then
-                    Cont = Cont - 226
-                Else
-                    If Cont >= 114 Then
-                        Cont = Cont - 113
-                    End If
-                End If
-            End If
-
-        End If
+        Cont = ((Cont - 1) Mod 113) + 1
 
         ' Positions 1 to 7 form the first row. At positions 8, 15, 22 and every seventh after, the
         ' next row starts 102 px lower at the left margin. With a button height of 92 this leaves
@@ -782,6 +768,7 @@ Public Class frmPedidos2
             dr("IEPS") = 0
             dr("TOTAL") = Partidas(J).Precio * Cant
             dr("PRECIO1") = Partidas(J).Precio
+            Subt += Partidas(J).Precio * Cant
 
             Costo = Datos.DameCosto(Codigo, Conex, Tran)
 
@@ -855,7 +842,7 @@ Public Class frmPedidos2
                 ' quantity from the lookup. Weighed ones open the quantity dialog and are added
                 ' only if it is confirmed.
                 If dt(0)("BOOLLIBRE1") = False Then
-                    Mete(TempCodigo, dt(0)("DESCRIPCION"), Cantidad, dt(0)("PRECIO1"), dt(0)("TXTLIBRE2"), dt(0)("TXTLIBRE3"), dt(0)("TXTLIBRE4"))
+                    Mete(TempCodigo, dt(0)("DESCRIPCION"), Cantidad, dt(0)("TXTLIBRE2"), dt(0)("TXTLIBRE2"), dt(0)("TXTLIBRE3"), dt(0)("TXTLIBRE4"))
                 Else
                     Dim F As New frmPreciosJalviro
                     F.U1 = dt(0)("TXTLIBRE2")
@@ -867,7 +854,7 @@ Public Class frmPedidos2
                     F.ShowDialog()
 
                     If F.Ok Then
-                        Mete(TempCodigo, dt(0)("DESCRIPCION"), F.Cantidad, 0, dt(0)("TXTLIBRE2"), dt(0)("TXTLIBRE3"), dt(0)("TXTLIBRE4"))
+                        Mete(TempCodigo, dt(0)("DESCRIPCION"), F.Cantidad, F.UMed, dt(0)("TXTLIBRE2"), dt(0)("TXTLIBRE3"), dt(0)("TXTLIBRE4"))
                     End If
                 End If
 
@@ -997,7 +984,7 @@ Public Class frmPedidos2
         ' Page p covers indices 113·p + 1 to 113·p + 113.
         i = 113 * Pagina + 1
 
-        intLeft = 0
+        intLeft = Inc
         PanelTodos.Controls.Clear()
         For i = i To 113 * Pagina + 113 ' Total de la pagina
 
@@ -1012,7 +999,7 @@ Public Class frmPedidos2
     End Sub
     Private Sub btnSig_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSig.Click
         Pagina += 1
-        intLeft = 0
+        intLeft = Inc
         PanelTodos.Controls.Clear()
         Dim i As Integer
         i = 113 * Pagina + 1
@@ -1129,20 +1116,20 @@ Public Class frmPedidos2
             ImprimeTexto("_____________", Contador + 280, Linea, 3, e, 12)
             Linea += 20 'gap linea
             Cuantos += 1
-            ' Each sheet holds two columns of Renglones rows. After Renglones, 3×Renglones and
-            ' 5×Renglones rows, printing moves to the right column at x=400. After 2×Renglones and
-            ' 4×Renglones rows it sets HasMorePages and returns, so the next call starts a new
+            ' Each sheet holds two columns of Renglones rows. After each odd multiple of Renglones
+            ' rows, printing moves to the right column at x=400. After each even multiple it
+            ' returns, setting HasMorePages while rows remain, so the next call starts a new
             ' sheet. With Renglones = 20, rows 1–20 go left and 21–40 go right on page 1, and row
             ' 41 starts page 2.
-            If Cuantos = Renglones Or Cuantos = (Renglones * 3) Or Cuantos = (Renglones * 5) Then
+            If Cuantos Mod (Renglones * 2) = Renglones Then
                 Linea = 100
                 Contador = 400
             Else
-                If Cuantos = Renglones * 2 Or Cuantos = Renglones * 4 Then
+                If Cuantos Mod (Renglones * 2) = 0 Then
                     ContadorPaginas += 1
                     Linea = 100
                     Contador = 10
-                    e.HasMorePages = True
+                    e.HasMorePages = dr IsNot dtPartidas.Rows(dtPartidas.Rows.Count - 1)
                     Exit Sub
                 End If
             End If
