@@ -40,7 +40,11 @@ Partial Public Class frmPOS
         Dim Final As Integer = CInt(ObtenerDatosIni(AppPath() + "\PromosInc.ini", "DATOS", "FINAL", 1))
         Dim HoraActual As Integer = Date.Now.Hour
 
-        If HoraActual <= 23 And HoraActual > 12 Then
+        If Inicial <= Final Then
+            If HoraActual >= Inicial And HoraActual <= Final Then
+                IncrementoPrecios = True
+            End If
+        ElseIf HoraActual <= 23 And HoraActual > 12 Then
             ' With the defaults 23 and 1, hour 23 passes here (23 <= 24), and hours 0 and 1 pass
             ' in the morning branch.
             If HoraActual >= Inicial And HoraActual <= (Final + 23) Then
