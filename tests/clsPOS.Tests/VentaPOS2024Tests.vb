@@ -135,4 +135,61 @@ Public Class VentaPOS2024Tests
         Assert.Equal(15.1, CDbl(Base.Escalar("SELECT PUNTOS FROM CABEZAS WHERE STATUS='A'")), 2)
         Assert.Equal(20.1, CDbl(Base.Escalar("SELECT PUNTOS FROM CLIENTES WHERE CLAVE='C001'")), 2)
     End Sub
+
+    ' With lines grouped (AGRUPAR), a code scanned again joins its line: ten CAFE01 at 116 less 3.3% (net 112.172 each)
+    ' come to 1,121.72, as when added at once; the joined line took its net price rounded to 2 decimals (1,121.70).
+    <Fact>
+    Public Sub CodigoRepetidoConDescuento_TotalComoUnaSolaPartida()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AGRUPAR", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PARTIDANETA", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "REDONDEO50", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "REDONDEO100", "False")
+        Dim POS As New Global.clsPOS.clsPOS
+        BaseDePrueba.CerrandoMensajes(Sub() POS.Mostrar2018())
+        Application.DoEvents()
+        Dim f As Form = Application.OpenForms.OfType(Of Global.clsPOS.frmPOS2024)().Last()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtDescuentoGeneral").Valor = 3.3
+        Dim Avanza As MethodInfo = f.GetType().GetMethod("txtCodigo_Avanza", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Try
+            For i As Integer = 1 To 10
+                Control(Of BigText.UserControl1)(f, "txtCodigo").Texto = "CAFE01"
+                Avanza.Invoke(f, Nothing)
+            Next
+
+            Assert.Equal(1, Control(Of DataGridView)(f, "Grid").Rows.Cast(Of DataGridViewRow).Count(Function(r) CStr(r.Cells("CODIGO").Value) = "CAFE01"))
+            Assert.Equal(1121.72, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor, 2)
+        Finally
+            ' The sale is left unpaid; with no total the screen closes without asking.
+            Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor = 0
+        End Try
+    End Sub
+
+    ' A price increase window within one day (PromosInc.ini INICIAL to FINAL) that leaves out the current hour raises
+    ' no price: CAFE01 goes in at its 116, not 10% more (the hours before or after the window counted as inside).
+    <Fact>
+    Public Sub IncrementoFueraDeSuHorario_NoSubeElPrecio()
+        Dim Hora As Integer = Date.Now.Hour
+        Dim Inicial As Integer = If(Hora <= 12, Hora + 2, 1)
+        Dim PromosInc As String = IO.Path.Combine(BaseDePrueba.Carpeta, "PromosInc.ini")
+        BaseDePrueba.EscribeIni("PromosInc.ini", "DATOS", "INICIAL", CStr(Inicial))
+        BaseDePrueba.EscribeIni("PromosInc.ini", "DATOS", "FINAL", CStr(Inicial + 1))
+        BaseDePrueba.EscribeIni("PromosInc.ini", "DATOS", "PORCINC", "10")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "REDONDEO50", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "REDONDEO100", "False")
+        Dim f As Form = Nothing
+        Try
+            Dim POS As New Global.clsPOS.clsPOS
+            BaseDePrueba.CerrandoMensajes(Sub() POS.Mostrar2018())
+            Application.DoEvents()
+            f = Application.OpenForms.OfType(Of Global.clsPOS.frmPOS2024)().Last()
+            Control(Of BigText.UserControl1)(f, "txtCodigo").Texto = "CAFE01"
+            f.GetType().GetMethod("txtCodigo_Avanza", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)
+
+            Assert.Equal(116.0, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor, 2)
+        Finally
+            IO.File.Delete(PromosInc)
+            ' The sale is left unpaid; with no total the screen closes without asking.
+            If f IsNot Nothing Then Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor = 0
+        End Try
+    End Sub
 End Class
