@@ -175,6 +175,29 @@ Public Class MovCajaYMenuTests
         Assert.Contains("12.00", Texto)
         Assert.Contains("24.00", Texto)
     End Sub
+    ' Pedidos takes the typed code of a product that is not weighed (BOOLLIBRE1 off) as a line with its first unit
+    ' (TXTLIBRE2); the look-up read PRECIO1, which it does not select, so the product never went in.
+    <Fact>
+    Public Sub Pedidos_ElCodigoDeUnProductoNoPesadoEntraConSuUnidad()
+        Using Cn As New SqlClient.SqlConnection(Base.Cadena)
+            Cn.Open()
+            For Each Sql As String In {"INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION, IMAGENSTR) VALUES ('BEBIDAS', 1, '', 'BEBIDAS', 'bebidas')",
+                                       "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, STATUS, TIPO, LINEA, BOOLLIBRE1, TXTLIBRE1, TXTLIBRE2, TXTLIBRE3, TXTLIBRE4) VALUES ('AGUA1', 'AGUA 1L', 'PZA', 'A', 'P', 'BEBIDAS', 0, '', 'CJ', 'PZ', '')"}
+                Call New SqlClient.SqlCommand(Sql, Cn).ExecuteNonQuery()
+            Next
+        End Using
+        IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen"))
+        Using Bmp As New Bitmap(8, 8)
+            Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", "none.png"), Imaging.ImageFormat.Png)
+        End Using
+        Call New Global.clsPOS.clsPOS().Pedidos()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmPedidos2)().Single()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCodigo").Texto = "AGUA1"
+        f.GetType().GetMethod("txtCodigo_Avanza", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+        Dim Linea As DataGridViewRow = Control(Of DataGridView)(f, "grid").Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("CODIGO").Value) = "AGUA1")
+        Assert.Equal("CJ", CStr(Linea.Cells("UMED").Value))
+        Assert.Equal(1.0, CDbl(Linea.Cells("CANTIDAD").Value))
+    End Sub
     ' A line coded SALIR shows salir.png beside the program on Pedidos' line bar (its path with "\" ended the Load).
     <Fact>
     Public Sub Pedidos_LaLineaSalirMuestraSuImagen()
