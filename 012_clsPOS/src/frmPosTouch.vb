@@ -310,6 +310,7 @@ Public Class frmPosTouch
         ' Single quotes are doubled so that a line name with an apostrophe stays inside the SQL
         ' literal.
         dtCarga = Conx.LeerSQL("SELECT CODIGO, DESCRIPCION, PRECIO1, PRECIO2, PRECIO3, PRECIO4, PRECIO5, TXTLIBRE1, BOOLLIBRE1, BOOLLIBRE2 FROM INVENTARIO WHERE LINEA='" & Replace(Linea, "'", "''") & "' AND NUMLIBRE1>0 ORDER BY NUMLIBRE1", Sqlcon)
+        Sqlcon.Close()
 
         ReDim oBotonInv(dtCarga.Rows.Count)
         ReDim lblPrecios(dtCarga.Rows.Count)
@@ -362,6 +363,7 @@ Public Class frmPosTouch
         For Ind As Integer = 0 To UBound(ImagenLinea)
             If Linea = strTag(Ind) Then
                 IconoLineaNueva = ImagenLinea(Ind)
+                IconoLinea = IconoLineaNueva
                 If IO.File.Exists(AppPath() & "\Imagen\Lineas\" & IconoLineaNueva & ".png") Then
                     oBoton(Ind).Image = Image.FromFile((AppPath() & "\Imagen\Lineas\" & IconoLineaNueva & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
                 End If
@@ -380,7 +382,7 @@ Public Class frmPosTouch
         ReDim oBotonInv(dtCarga.Rows.Count)
         ReDim lblPrecios(dtCarga.Rows.Count)
         ReDim Catalogo(dtCarga.Rows.Count)
-        PanelTodos.Controls.Clear()
+        LimpiaPanel()
         Indice = 1
         ' Pagina is reset before drawing, so the loop bound 42 * Pagina + 42 is 42.
         Pagina = 0
@@ -418,17 +420,8 @@ Public Class frmPosTouch
         Cont = intIndice
         Dim SinImagen As Boolean
         Dim RutaImagen As String
-        ' Maps the index to its position 1 to 42 within its page, so 50 becomes 8. Only indexes up
-        ' to 210, which is five pages, are mapped.
-        If Cont >= 169 Then
-            Cont = Cont - 168
-        ElseIf Cont >= 127 Then
-            Cont = Cont - 126
-        ElseIf Cont >= 85 Then
-            Cont = Cont - 84
-        ElseIf Cont >= 43 Then
-            Cont = Cont - 42
-        End If
+        ' Maps the index to its position 1 to 42 within its page, so 50 becomes 8.
+        Cont = ((Cont - 1) Mod 42) + 1
 
         ' Positions 1 to 6 form the first row. Positions 7, 13, ..., 37 start a new row 82 pixels
         ' lower at the left margin. Other positions stay on the row and use the intLeft left by
@@ -502,7 +495,7 @@ Public Class frmPosTouch
         Bascula = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "BASCULA", False)
         If Catalogo(Val(sender.tag)).Imagen <> "" Then
             RutaImagen = AppPath() & "\Imagen\" & Catalogo(Val(sender.tag)).Imagen & ".png"
-            If Dir(RutaImagen, FileAttribute.Normal) = "" Then RutaImagen = AppPath() & "\Imagen\" & IconoLinea & ".png"
+            If Dir(RutaImagen, FileAttribute.Normal) = "" Then RutaImagen = AppPath() & "\Imagen\Lineas\" & IconoLinea & ".png"
         Else
             RutaImagen = AppPath() & "\Imagen\Lineas\" & IconoLinea & ".png"
         End If
@@ -844,6 +837,7 @@ Public Class frmPosTouch
             ParRow.Item("TIPO_PROCTO") = "I"
             ' NUM_PARTIDA is 1-based.
             ParRow.Item("NUM_PARTIDA") = Cont + 1
+            TotalPrecio1 = TotalPrecio1 + (Partidas(Cont).Precio * PartCantidad)
             ParRow.Item("CODIGO") = CodProducto
             ParRow.Item("PRECIO_LISTA") = Partidas(Cont).Precio
             ParRow.Item("PRECIO_SIVA") = Partidas(Cont).Precio
@@ -1045,10 +1039,19 @@ Public Class frmPosTouch
         End If
         txtCodigo.Enfoca()
     End Sub
+    Private Sub LimpiaPanel()
+        Dim Controles(PanelTodos.Controls.Count - 1) As Control
+        PanelTodos.Controls.CopyTo(Controles, 0)
+        PanelTodos.Controls.Clear()
+        For Each C As Control In Controles
+            If TypeOf C Is Button AndAlso CType(C, Button).Image IsNot Nothing Then CType(C, Button).Image.Dispose()
+            C.Dispose()
+        Next
+    End Sub
     Private Sub btnAnt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnt.Click
         Pagina = Pagina - 1
-        intLeft = 0
-        PanelTodos.Controls.Clear()
+        intLeft = Inc
+        LimpiaPanel()
 
         For Intdos = ((42 * Pagina) + 1) To ((42 * Pagina) + 42)
             BotonProductos(Intdos)
@@ -1058,8 +1061,8 @@ Public Class frmPosTouch
     End Sub
     Private Sub btnSig_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSig.Click
         Pagina = Pagina + 1
-        intLeft = 0
-        PanelTodos.Controls.Clear()
+        intLeft = Inc
+        LimpiaPanel()
         Dim Intdos As Integer = (42 * Pagina) + 1
         Do While Intdos <= ((42 * Pagina) + 42) And Intdos < Indice
             BotonProductos(Intdos)
@@ -1447,6 +1450,9 @@ Public Class frmPosTouch
         CabeRow.Item("IEPS") = 0
         CabeRow.Item("TOTAL") = TotalVenta
         'Nuevo
+        For Each P As sPartidas In Partidas
+            TotalAntesDesc = TotalAntesDesc + (P.Precio * P.Cantidad)
+        Next
         CabeRow.Item("TOTALANTESDESC") = TotalAntesDesc
         CabeRow.Item("TOTALPRECIO1") = TotalVenta
         CabeRow.Item("OBSERVACIONES") = ReferenciaJP
