@@ -65,6 +65,71 @@ Public Class VentaTactilTests
         Assert.Equal(14.0, CDbl(Base.Escalar("SELECT CAMBIO FROM CABEZAS")), 2)
     End Sub
 
+    ' With TOUCH1366 a product whose own picture (Imagen\<TXTLIBRE1>.png) is missing shows Imagen\none.png and is
+    ' sold with its line's picture Imagen\Lineas\<IMAGEN>.png (Mete read Imagen\<IMAGEN>.png, which is not there, and the sale could
+    ' not go on); the sale saves its total at price 1 in TOTALPRECIO1 (was 0).
+    <Fact>
+    Public Sub Touch1366_ElProductoSinSuImagenSeVendeConLaDeSuLinea()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TOUCH1366", "True")
+        Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN) VALUES ('VERDURAS', 1, 'verduras')")
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO, LINEA, NUMLIBRE1, TXTLIBRE1) VALUES ('CEBO01', 'CEBOLLA BLANCA', 'PZA', 18, 'A', 'P', 'VERDURAS', 1, 'cebollasinfoto')")
+        IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", "Lineas"))
+        For Each Nombre As String In {"none", "Lineas/verduras", "Lineas/verdurasbn"}
+            Using Bmp As New Bitmap(8, 8)
+                Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", Nombre & ".png"), Imaging.ImageFormat.Png)
+            End Using
+        Next
+        Call New Global.clsPOS.clsPOS().PosTouch()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmPosTouch1366)().Single()
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each P As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmPrecioSimple)().ToList()
+                                           Control(Of TextBox)(P, "txtNumeros").Text = "2"
+                                           Control(Of Button)(P, "btnPrecio1").PerformClick()
+                                       Next
+                                       For Each P As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmPagoSysalor)().ToList()
+                                           P.Controls.OfType(Of TextBox)().First().Text = "50"
+                                           DirectCast(P.AcceptButton, Button).PerformClick()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Dim Producto = Control(Of Panel)(f, "PanelTodos").Controls.OfType(Of Global.btnPedidos2.btnPedidos2)().Single()
+            Producto.Controls.OfType(Of Button)().Single().PerformClick()
+            Control(Of Button)(f, "btnCobrar").PerformClick()
+        End Using
+        Assert.Equal(36.0, CDbl(Base.Escalar("SELECT TOTAL FROM CABEZAS")), 2)
+        Assert.Equal(36.0, CDbl(Base.Escalar("SELECT TOTALPRECIO1 FROM CABEZAS")), 2)
+    End Sub
+
+    ' With no touch flag (frmPosTouch), a paused note saves the sum of its lines as TOTALANTESDESC and a charged
+    ' sale saves it as TOTALPRECIO1 (both were saved as 0).
+    <Fact>
+    Public Sub Touch_LaNotaPausadaYLaVentaGrabanSusTotales()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TIPOCAJA", "VENTASCOBRO")
+        Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN) VALUES ('FRUTAS', 1, 'frutas')")
+        Call New Global.clsPOS.clsPOS().PosTouch()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmPosTouch)().Single()
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each P In Application.OpenForms.OfType(Of Global.clsPOS.frmTecladoComanda)().ToList()
+                                           P.Texto = "MESA 4" : P.Ok = True : P.Close()
+                                       Next
+                                       For Each P As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmPagoSysalor)().ToList()
+                                           P.Controls.OfType(Of TextBox)().First().Text = "150"
+                                           DirectCast(P.AcceptButton, Button).PerformClick()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            f.Mete("PLATKG", "PLATANO KG", 3, 25)
+            f.Mete("LECH01", "LECHE ENTERA", 2, 30)
+            Control(Of Button)(f, "btnPausa").PerformClick()
+            f.Mete("PLATKG", "PLATANO KG", 2, 25)
+            Control(Of Button)(f, "btnCobrar").PerformClick()
+        End Using
+        Assert.Equal(135.0, CDbl(Base.Escalar("SELECT TOTALANTESDESC FROM CABEZAS WHERE STATUS='M'")), 2)
+        Assert.Equal(50.0, CDbl(Base.Escalar("SELECT TOTALPRECIO1 FROM CABEZAS WHERE STATUS='A'")), 2)
+    End Sub
+
     ' With TOUCH2018 the payment window (frmPagoTouch2) gives the change, which the sale saves (it
     ' never set Cambio, so a sale of 135 paid with 150 saved 0).
     <Fact>
