@@ -60,6 +60,16 @@ Public Class PoliticasRutasTests
         Assert.Equal("P2021", CStr(Grid("CLAVE", 0).Value))
     End Sub
 
+    ' A line-item policy with no linked products opens for editing (adding zero rows to its grid threw in Load).
+    <Fact>
+    Public Sub Politicas2015_LaPoliticaSinProductosSeAbreParaEditar()
+        Base.Escalar("INSERT INTO POLITICAS (CLAVE, DESCRIPCION, STATUS, TIPOPOLITICA, TIPOOFERTA, SEAPLICA, PORC_DESCTO, CANTIDAD, VIGENCIA, ACUMULATIVA, SUSTITUTIVA, FECHAI, FECHAF) VALUES ('POL1', 'DESCUENTO FRUTA', 'A', 'PARTIDAS', 'DESCUENTO', 'SIEMPRE', 10, 1, 0, 1, 0, '20260301', '20260301')")
+        Dim f As New Global.clsPOS.frmPoliticas2015 With {.Editar = True, .Clave = "POL1"}
+        BaseDePrueba.CerrandoMensajes(Sub() f.Show())
+        Assert.Equal("DESCUENTO FRUTA", DirectCast(f.Controls.Find("txtDescripcion", True)(0), ClassLibrary1.UserControl1).Texto)
+        Assert.Equal(1, DirectCast(f.Controls.Find("grid", True)(0), DataGridView).Rows.Count)
+    End Sub
+
     ' Soldelin's collection assignment (frmAsignarCobranzaSoldelin): a note taken off the list with Supr before saving
     ' is not charged to the route (the total kept its amount).
     <Fact>
