@@ -228,6 +228,7 @@ Public Class frmSysalor2
         obj.Conexion(cn)
         oTabla = New DataTable
         oTabla = obj.LeerSQL("SELECT CODIGO, DESCRIPCION, PRECIO1, PRECIO2, PRECIO3, PRECIO4, PRECIO5, TXTLIBRE1, BOOLLIBRE1, BOOLLIBRE2 FROM INVENTARIO WHERE LINEA='" & Replace(Linea, "'", "''") & "' ORDER BY DESCRIPCION", cn)
+        cn.Close()
 
         ' These arrays are sized to the row count and filled from index 1. Index 0 stays empty,
         ' and the valid range is 1..Rows.Count.
@@ -311,7 +312,7 @@ Public Class frmSysalor2
         ReDim oBotonInv(oTabla.Rows.Count)
         ReDim lblPrecios(oTabla.Rows.Count)
         ReDim Catalogo(oTabla.Rows.Count)
-        PanelTodos.Controls.Clear()
+        LimpiaPanel()
 
         Indice = 1
         Pagina = 0
@@ -351,18 +352,9 @@ Public Class frmSysalor2
     Private Sub BotonProductos(ByVal intIndice As Integer)
 
 
-        ' Maps the global index to its slot 1..42 on the current page, for indexes up to 210.
+        ' Maps the global index to its slot 1..42 on the current page.
         ' Example: index 50 becomes slot 8, which is the second row, second column.
-        Cont = intIndice
-        If Cont >= 169 Then
-            Cont = Cont - 168
-        ElseIf Cont >= 127 Then
-            Cont = Cont - 126
-        ElseIf Cont >= 85 Then
-            Cont = Cont - 84
-        ElseIf Cont >= 43 Then
-            Cont = Cont - 42
-        End If
+        Cont = ((intIndice - 1) Mod 42) + 1
 
         ' There are six buttons per row and seven rows. Slots 1 to 6 share the first row. Slots 7,
         ' 13, ... 37 each start a new row 82 px lower. intLeft for the first row is not set here,
@@ -1062,16 +1054,26 @@ Public Class frmSysalor2
 
     End Sub
 
+    Private Sub LimpiaPanel()
+        Dim Controles(PanelTodos.Controls.Count - 1) As Control
+        PanelTodos.Controls.CopyTo(Controles, 0)
+        PanelTodos.Controls.Clear()
+        For Each C As Control In Controles
+            If TypeOf C Is Button AndAlso CType(C, Button).Image IsNot Nothing Then CType(C, Button).Image.Dispose()
+            C.Dispose()
+        Next
+    End Sub
+
     Private Sub btnAnt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnt.Click
         Pagina -= 1
 
         Dim i As Integer
 
         i = 1 + 42 * Pagina
-        intLeft = 0
+        intLeft = Inc
 
 
-        PanelTodos.Controls.Clear()
+        LimpiaPanel()
         ' There is no bound check against Indice here. Only the last page can be partial, and
         ' going back always lands on an earlier, full page.
         Do While i <= 42 * Pagina + 42
@@ -1089,13 +1091,13 @@ Public Class frmSysalor2
 
         Dim i As Integer
 
-        ' Paged views start at x = 0, while a freshly loaded line starts at Inc.
-        intLeft = 0
+        ' Paged views start at Inc, like a freshly loaded line.
+        intLeft = Inc
 
 
         i = 42 * Pagina + 1
 
-        PanelTodos.Controls.Clear()
+        LimpiaPanel()
         ' The loop stops at Indice, so the last page may be partial. If i ends below Indice, more
         ' pages remain.
         Do While i <= 42 * Pagina + 42 And i < Indice
