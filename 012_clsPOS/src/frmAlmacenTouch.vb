@@ -416,17 +416,9 @@ Public Class frmAlmacenTouch
     ''' </summary>
     Private Sub BotonProductos(ByVal intIndice As Integer)
         Cont = intIndice
-        ' Maps the catalogue slot to a position 1 to 36 within its page, covering slots 1 to 180.
+        ' Maps the catalogue slot to a position 1 to 36 within its page.
         ' Example: slot 40 is position 4 of the second page.
-        If Cont >= 145 Then
-            Cont = Cont - (36 * 4)
-        ElseIf Cont >= 109 Then
-            Cont = Cont - (36 * 3)
-        ElseIf Cont >= 73 Then
-            Cont = Cont - (36 * 2)
-        ElseIf Cont >= 37 Then
-            Cont = Cont - 36
-        End If
+        Cont = ((Cont - 1) Mod 36) + 1
 
         ' Six buttons per row. Positions 7, 13, 19, 25 and 31 start a new row 124 pixels lower,
         ' back at the left margin.
@@ -1035,7 +1027,7 @@ Public Class frmAlmacenTouch
     Private Sub btnAnt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnt.Click
         Pagina -= 1
         Dim i As Integer = 36 * Pagina + 1
-        intLeft = 0
+        intLeft = Inc
         PanelTodos.Controls.Clear()
         While i <= 36 * Pagina + 36
             BotonProductos(i)
@@ -1053,7 +1045,7 @@ Public Class frmAlmacenTouch
     ''' </summary>
     Private Sub btnSig_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSig.Click
         Pagina += 1
-        intLeft = 0
+        intLeft = Inc
         PanelTodos.Controls.Clear()
         Dim i As Integer = 36 * Pagina + 1
         While i <= 36 * Pagina + 36 And i < Indice
