@@ -239,15 +239,7 @@ Public Class frmAdd2
         Cont = intIndice
         ' Turns the global product index into a position within its page. For example, 114 becomes
         ' 1 and 226 becomes 113.
-        If Cont >= 339 + 114 Then
-            Cont -= 113 + 113 + 113 + 113
-        ElseIf Cont >= 340 Then
-            Cont -= 113 + 113 + 113
-        ElseIf Cont >= 227 Then
-            Cont -= 113 + 113
-        ElseIf Cont >= 114 Then
-            Cont -= 113
-        End If
+        Cont = ((Cont - 1) Mod 113) + 1
         ' Seven buttons per row. Positions up to 7 sit in the top row at y = 6. Positions 8, 15,
         ' 22 and every seventh after start a row 102 px lower with intLeft back at 6.
         If Cont <= 7 Then
@@ -342,7 +334,7 @@ Public Class frmAdd2
     Private Sub btnAnt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnt.Click
         Pagina -= 1
         Dim Inicio As Integer = 113 * Pagina + 1
-        intLeft = 0
+        intLeft = Inc
         PanelTodos.Controls.Clear()
         For i = Inicio To 113 * Pagina + 113
             BotonProductos(i)
@@ -352,7 +344,7 @@ Public Class frmAdd2
     End Sub
     Private Sub btnSig_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSig.Click
         Pagina += 1
-        intLeft = 0
+        intLeft = Inc
         PanelTodos.Controls.Clear()
         Dim Inicio As Integer = 113 * Pagina + 1
         Dim i As Integer = Inicio
