@@ -511,22 +511,8 @@ Public Class frmComanda
         Cont = intIndice
 
         ' Reduces the 1-based product index to its slot 1..36 on the current page. For example,
-        ' index 40 gives slot 4 on page 2. Indexes above 180 are not reduced.
-        If Cont >= 145 Then
-            Cont = Cont - 144
-        Else
-            If Cont >= 109 Then
-                Cont = Cont - 108
-            Else
-                If Cont >= 73 Then
-                    Cont = Cont - 72
-                Else
-                    If Cont >= 37 Then
-                        Cont = Cont - 36
-                    End If
-                End If
-            End If
-        End If
+        ' index 40 gives slot 4 on page 2.
+        Cont = ((Cont - 1) Mod 36) + 1
         ' Slots 1 to 6 form the first row at top 6. Slots 7, 13, 19, 25 and 31 start a new row 94
         ' px lower and reset left to 6, so a page is 6 by 6. Other slots keep intTop from the
         ' previous call, so buttons must be built in index order.
@@ -1264,7 +1250,7 @@ Public Class frmComanda
 
         ' Earlier pages are always full, so 36 buttons are drawn without checking Indice.
         Ix = 36 * Pagina + 1
-        intLeft = 0
+        intLeft = Inc
         PanelTodos.Controls.Clear()
         Do
 
@@ -1284,7 +1270,7 @@ Public Class frmComanda
         Pagina += 1
 
         Dim Ix As Integer
-        intLeft = 0
+        intLeft = Inc
 
         PanelTodos.Controls.Clear()
 
