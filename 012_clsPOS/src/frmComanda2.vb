@@ -521,25 +521,12 @@ Public Class frmComanda2
     Private Sub BotonProductos(ByVal intIndice As Integer)
         Dim Cuantos As Integer = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "COLUMNAS", 8)
         Dim NoImagen As Boolean
-        Dim Inicio2, Inicio3, Inicio4, Inicio5 As Integer
         Dim Limite As Integer = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "RENGLONES", 8)
         Cont = intIndice
-        ' Reduces the index to its position within its page, for up to five pages. With 8 by 8,
-        ' index 70 is past Inicio2 = 65 and becomes 70 - 64 = 6.
-        Inicio5 = Cuantos * Limite * 4 + 1
-        Inicio4 = Cuantos * Limite * 3 + 1
-        Inicio3 = Cuantos * Limite * 2 + 1
-        Inicio2 = Cuantos * Limite * 1 + 1
+        ' Reduces the index to its position within its page. With 8 by 8, index 70 is on the
+        ' second page and becomes 70 - 64 = 6.
         Dim strImagen As String
-        If Cont >= Inicio5 Then
-            Cont = Cont - (Inicio5 - 1)
-        ElseIf Cont >= Inicio4 Then
-            Cont = Cont - (Inicio4 - 1)
-        ElseIf Cont >= Inicio3 Then
-            Cont = Cont - (Inicio3 - 1)
-        ElseIf Cont >= Inicio2 Then
-            Cont = Cont - (Inicio2 - 1)
-        End If
+        Cont = ((Cont - 1) Mod (Cuantos * Limite)) + 1
 
         ' Positions 1 to Cuantos form the top row; each position Cuantos*k + 1, for k up to 9,
         ' starts a new row 120 pixels lower at the left margin.
@@ -1208,7 +1195,7 @@ Public Class frmComanda2
         contI = TotalRegistros * Pagina + 1
 
 
-        intLeft = 0
+        intLeft = Inc
         PanelTodos.Controls.Clear()
 
         For x = contI To TotalRegistros * Pagina + TotalRegistros
@@ -1230,7 +1217,7 @@ Public Class frmComanda2
         Dim Cuantos As Integer
         Dim TotalRegistros As Integer
         Pagina += 1
-        intLeft = 0
+        intLeft = Inc
         PanelTodos.Controls.Clear()
         Cuantos = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "COLUMNAS", 8)
         Limite = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "RENGLONES", 8)
