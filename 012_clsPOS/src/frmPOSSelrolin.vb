@@ -526,16 +526,8 @@ Public Class frmPOSSelrolin
         Cont = intIndice
 
         ' Maps a catalogue index to its slot 1..36 on its page. For example, 40 becomes 4 and 145
-        ' becomes 1. Only indexes up to 180 land in that range.
-        If Cont >= 145 Then
-            Cont = Cont - 144
-        ElseIf Cont >= 109 Then
-            Cont = Cont - 108
-        ElseIf Cont >= 73 Then
-            Cont = Cont - 72
-        ElseIf Cont >= 37 Then
-            Cont = Cont - 36
-        End If
+        ' becomes 1.
+        Cont = ((Cont - 1) Mod 36) + 1
 
         ' Slots 1 to 6 form the top row. Slots 7, 13, 19, 25 and 31 start a new row 124 pixels
         ' lower: 118 of button height plus a 6-pixel gap. For example, slot 8 is row 2, column 2.
@@ -1206,7 +1198,7 @@ Public Class frmPOSSelrolin
     Private Sub btnAnt_Click(sender As Object, e As EventArgs) Handles btnAnt.Click
         Pagina -= 1
         Dim A As Integer = 36 * Pagina + 1
-        intLeft = 0
+        intLeft = Inc
         PanelTodos.Controls.Clear()
         Do While A <= 36 * Pagina + 36
             BotonProductos(A)
@@ -1224,7 +1216,7 @@ Public Class frmPOSSelrolin
     Private Sub btnSig_Click(sender As Object, e As EventArgs) Handles btnSig.Click
 
         Pagina += 1
-        intLeft = 0
+        intLeft = Inc
         PanelTodos.Controls.Clear()
         Dim A As Integer = 36 * Pagina + 1
         Do While A <= 36 * Pagina + 36 And A < Indice
