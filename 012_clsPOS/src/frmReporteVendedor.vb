@@ -83,6 +83,7 @@ Public Class frmReporteVendedor
         For Each R As DataRow In Tabla.Rows
             Grid.Rows.Add()
             Renglon = Grid.Rows.Count - 1
+            Dim RenglonCargo As Integer = Renglon
             ' The customer name is written only when it changes from the previous row, so later
             ' charges of the same customer leave CLIENTE empty. The rows arrive ordered by NOMBRE
             ' for this grouping.
@@ -152,9 +153,10 @@ Public Class frmReporteVendedor
             Next
             ' This is rounded to cents for display only, while TCargo keeps the unrounded value.
             ' For example, a charge of 1500 with payments of 500 and 250.5 shows 749.50.
-            Grid.Item("SALDO", Renglon).Value = Math.Round(R("CARGO") - Suma, 2)
+            Grid.Item("SALDO", RenglonCargo).Value = Math.Round(R("CARGO") - Suma, 2)
             TCargo = TCargo + R("CARGO") - Suma
         Next
+        cnx.Close()
         txtSaldo.Valor = TCargo
         btnAbonar.Enabled = True
     End Sub
@@ -172,7 +174,7 @@ Public Class frmReporteVendedor
         Grid.Columns.Add("CLAVE", "CLAVE")
 
         Dim colFECHA As New DataGridViewTextBoxColumn
-        colFECHA.ValueType = Type.GetType("System.Date")
+        colFECHA.ValueType = GetType(Date)
         colFECHA.HeaderText = "FECHA"
         colFECHA.Name = "FECHA"
         Grid.Columns.Add(colFECHA)
@@ -309,7 +311,7 @@ Public Class frmReporteVendedor
         End If
     End Sub
     ''' <summary>
-    ''' A payment above the row's balance is reset to 0. Otherwise, blank cells become 0, so the sum
+    ''' A payment above the row's balance is reset to 0. Then blank cells become 0, so the sum
     ''' and later posting always see a number, and the total is recalculated over all rows.
     ''' </summary>
     Private Sub Grid_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles Grid.CellEndEdit
@@ -318,15 +320,14 @@ Public Class frmReporteVendedor
             ' A Double 0: Mono parses a cell's new text to the type of the value it holds, and an Integer 0 refused 450.50.
             Grid.Item("ABONO", e.RowIndex).Value = 0.0
             Mensaje.Mensaje("El abono no puede ser mayor que el saldo", "", True, False, True)
-        Else
-            For I = 0 To Grid.Rows.Count - 1
-                If Val(Grid.Item("ABONO", I).Value) = 0 Then
-                    Grid.Item("ABONO", I).Value = 0.0
-                End If
-                Suma = Suma + Grid.Item("ABONO", I).Value
-            Next
-            txtAbonos.Valor = Suma
         End If
+        For I = 0 To Grid.Rows.Count - 1
+            If Val(Grid.Item("ABONO", I).Value) = 0 Then
+                Grid.Item("ABONO", I).Value = 0.0
+            End If
+            Suma = Suma + Grid.Item("ABONO", I).Value
+        Next
+        txtAbonos.Valor = Suma
     End Sub
 #End Region
     ''' <summary>
@@ -405,12 +406,13 @@ Public Class frmReporteVendedor
 
         ' Setting this makes later prints show the posting time. Before posting it is empty, and
         ' each print handler fills it with the current date.
-        strFecha = Date.Now.ToString("ddd/MM/yyyy")
+        strFecha = Date.Now.ToString("ddd dd/MMM/yyyy HH:mm")
 
         Dim clsConexiones As New clsConexiones.clsConexiones
         Dim cnx As New SqlConnection
         clsConexiones.Conexion(cnx)
         Dim ctx As SqlTransaction = cnx.BeginTransaction("COMPRA")
+        Try
 
         Dim TablaCXC As New Data.DataTable
         Dim IDABONO As New DataColumn("IDABONO")
@@ -479,7 +481,7 @@ Public Class frmReporteVendedor
                 RenglonABono("IDCXC") = Grid.Item("ID", I).Value
                 RenglonABono("CLAVE") = Grid.Item("CLAVE", I).Value
                 RenglonABono("CLIENTE") = Grid.Item("CLIENTE", I).Value
-                If Grid.Item("CLIENTE", I).Value <> "" Then
+                If Val(Grid.Item("ID", I).Value) > 0 Then
                     RenglonABono("FECHA") = Grid.Item("FECHA", I).Value
                     RenglonABono("CARGO") = Grid.Item("CARGO", I).Value
                     RenglonABono("SALDO") = Grid.Item("SALDO", I).Value
@@ -548,9 +550,22 @@ Public Class frmReporteVendedor
                 btnAceptar.Enabled = False
                 btnImprimir.Enabled = True
             Catch ex As Exception
+                DeshacerTransaccion(ctx, cnx)
                 Mensaje.Mensaje(ex.Message, "", True, False, True)
             End Try
         End If
+        Catch ex As Exception
+            DeshacerTransaccion(ctx, cnx)
+            Mensaje.Mensaje(ex.Message, "", True, False, True)
+        End Try
+    End Sub
+
+    Private Sub DeshacerTransaccion(ctx As SqlTransaction, cnx As SqlConnection)
+        Try
+            ctx.Rollback()
+        Catch
+        End Try
+        cnx.Close()
     End Sub
 
     Private Sub Grid_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles Grid.EditingControlShowing
