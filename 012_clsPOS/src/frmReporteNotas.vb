@@ -269,15 +269,14 @@ Public Class frmReporteNotas
             impresora.TextoIzquierda(Texto)
 
             For Contador = 0 To Grid.Rows.Count - 1
-                ' Printing stops at the first row with a null or zero total, and no later row is
-                ' printed even if it has an amount.
+                ' Rows with a null or zero total are skipped, and later rows are still printed.
                 If Grid.Item(Grid.Columns("TOTAL").Index, Contador).Value Is DBNull.Value Then
-                    Exit For
+                    Continue For
                 End If
                 Renglon = Space(29)
                 Suma = Val(Grid.Item(Grid.Columns("TOTAL").Index, Contador).Value)
                 If Suma = 0 Then
-                    Exit For
+                    Continue For
                 End If
 
                 Texto = Grid.Item(Grid.Columns("STATUS").Index, Contador).Value
@@ -402,15 +401,15 @@ Public Class frmReporteNotas
             impresora.TextoIzquierda(Texto)
 
             For Contador = 0 To Grid.Rows.Count - 1
-                ' Same stop rule as the 30-column layout: the first null or zero total ends the
-                ' list.
+                ' Same skip rule as the 30-column layout: rows with a null or zero total are left
+                ' out.
                 If Grid.Item(Grid.Columns("TOTAL").Index, Contador).Value Is DBNull.Value Then
-                    Exit For
+                    Continue For
                 End If
                 Renglon = Space(39)
                 Suma = Val(Grid.Item(Grid.Columns("TOTAL").Index, Contador).Value)
                 If Suma = 0 Then
-                    Exit For
+                    Continue For
                 End If
 
                 Texto = Grid.Item(Grid.Columns("STATUS").Index, Contador).Value
