@@ -198,8 +198,12 @@ Public Class frmReporteTA
             Cm.Parameters("@FechaF").Value = ff
 
             Dim da As New SqlDataAdapter(Cm)
-            da.Fill(dt)
-            CnGlobal.Close()
+            Try
+                da.Fill(dt)
+            Finally
+                CnGlobal.Close()
+                Me.Cursor = Cursors.Default
+            End Try
             RefrescaGrid()
         End If
     End Sub
