@@ -107,6 +107,36 @@ Public Class RecepcionTests
         Assert.Equal(0, CInt(Base.Escalar("SELECT COUNT(*) FROM COMPRAS_CAB")))
     End Sub
 
+    ' The same code captured twice at a cost with more than two decimals: the merged line keeps the cost to 4
+    ' decimals, as a new line does, so its total is 2 x 10.1234 (not 2 x 10.12).
+    <Fact>
+    Public Sub MismoCodigoDosVeces_ElRenglonConservaElCostoA4Decimales()
+        Dim f As Form = AbreRecepcion(Of Global.clsPOS.frmRapida)()
+        Captura(f, "CAFE01", "1", "10.1234")
+        Captura(f, "CAFE01", "1", "10.1234")
+
+        Dim Grid As DataGridView = Control(Of DataGridView)(f, "Grid")
+        Assert.Equal(2.0, CDbl(Grid("CANTIDAD", 0).Value), 2)
+        Assert.Equal(20.2468, CDbl(Grid("TOTAL", 0).Value), 4)
+    End Sub
+
+    ' The same merge in the receipt with price columns (frmRapida20, HASTAPRECIO 2).
+    <Fact>
+    Public Sub RecepcionConPrecios_MismoCodigoDosVeces_ElRenglonConservaElCostoA4Decimales()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "HASTAPRECIO", "2")
+        Try
+            Dim f As Form = AbreRecepcion(Of Global.clsPOS.frmRapida20)()
+            Captura(f, "CAFE01", "1", "10.1234")
+            Captura(f, "CAFE01", "1", "10.1234")
+
+            Dim Grid As DataGridView = Control(Of DataGridView)(f, "Grid")
+            Assert.Equal(2.0, CDbl(Grid("CANTIDAD", 0).Value), 2)
+            Assert.Equal(20.2468, CDbl(Grid("TOTAL", 0).Value), 4)
+        Finally
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "HASTAPRECIO", "1")
+        End Try
+    End Sub
+
     ' With the price columns (HASTAPRECIO 2) a line's prices are typed in the grid and F9 stores them in the
     ' product, where the next sale reads them.
     <Fact>
