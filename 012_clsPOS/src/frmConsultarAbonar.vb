@@ -165,6 +165,7 @@ Evaluar:
             Grid.Item("SALDO", FilaCargo).Value = Math.Round(dr!CARGO - Abonos, 2)
             TCargo = TCargo + dr!CARGO - Abonos
         Next
+        cnx.Close()
         txtSaldo.Valor = TCargo
         btnAbonar.Enabled = True
 
@@ -181,7 +182,7 @@ Evaluar:
         Grid.Columns.Add("CLAVE", "CLAVE")
 
         Dim colFecha As New DataGridViewTextBoxColumn
-        colFecha.ValueType = System.Type.GetType("System.Date")
+        colFecha.ValueType = GetType(Date)
         colFecha.HeaderText = "FECHA"
         colFecha.Name = "FECHA"
         Grid.Columns.Add(colFecha)
@@ -366,13 +367,11 @@ Evaluar:
 
         Dim suma As Double = 0
 
-        ' A payment larger than the row's SALDO is reset to 0, and the method returns before the
-        ' total is recalculated.
+        ' A payment larger than the row's SALDO is reset to 0, and the total is then recalculated.
         If Val(Grid.Item("ABONO", e.RowIndex).Value) > Val(Grid.Item("SALDO", e.RowIndex).Value) Then
             ' A Double 0: Mono parses a cell's new text to the type of the value it holds, and an Integer 0 refused 450.50.
             Grid.Item("ABONO", e.RowIndex).Value = 0.0
             Mensaje.Mensaje("El abono no puede ser mayor que el saldo", "", True, False, True)
-            Return
         End If
 
         x = Grid.Rows.Count - 1
@@ -482,7 +481,7 @@ Evaluar:
         dt.Rows.Add(dr)
 
 
-        strFecha = DateTime.Now.ToString("ddd/MM/yyyy")
+        strFecha = DateTime.Now.ToString("ddd dd/MMM/yyyy HH:mm")
 
 
         Dim cls As New clsConexiones.clsConexiones
@@ -492,6 +491,7 @@ Evaluar:
         Dim cTran As SqlClient.SqlTransaction
         ' Every write below takes cTran, so nothing is kept unless the Commit further down runs.
         cTran = cnx.BeginTransaction("COMPRA")
+        Try
 
         Dim dtMovimientos As New DataTable
         Dim drMovimientos As DataRow
@@ -568,8 +568,8 @@ Evaluar:
             drMovimientos("CLIENTE") = Grid.Item("CLIENTE", i).Value
 
 
-            ' Rows without a customer name get today's date and zero CARGO and SALDO.
-            If Grid.Item("CLIENTE", i).Value <> "" Then
+            ' Continuation rows (ID 0) get today's date and zero CARGO and SALDO.
+            If Val(Grid.Item("ID", i).Value) > 0 Then
                 drMovimientos("FECHA") = Grid.Item("FECHA", i).Value
                 drMovimientos("CARGO") = Grid.Item("CARGO", i).Value
                 drMovimientos("SALDO") = Grid.Item("SALDO", i).Value
@@ -686,9 +686,22 @@ Evaluar:
             btnImprimir.Enabled = True
 
         Catch ex As Exception
+            DeshacerTransaccion(cTran, cnx)
             Mensaje.Mensaje(ex.Message, "", True, False, True)
         End Try
 
+        Catch ex As Exception
+            DeshacerTransaccion(cTran, cnx)
+            Mensaje.Mensaje(ex.Message, "", True, False, True)
+        End Try
+    End Sub
+
+    Private Sub DeshacerTransaccion(ByVal cTran As SqlClient.SqlTransaction, ByVal cnx As SqlClient.SqlConnection)
+        Try
+            cTran.Rollback()
+        Catch
+        End Try
+        cnx.Close()
     End Sub
 
     Private WithEvents cellTextBox As System.Windows.Forms.DataGridViewTextBoxEditingControl
