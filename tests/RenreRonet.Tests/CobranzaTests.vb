@@ -112,6 +112,20 @@ Public Class CobranzaTests
         Assert.Equal(500.5, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='C001'")), 2)
     End Sub
 
+    ' 012.37: the posting's detail (ABONOS_DET) keeps the charge and balance of every charge listed, also of the
+    ' customer's second charge, whose name cell is blank (800 = 500 + 300).
+    <Fact>
+    Public Sub CobranzaPorVendedor_ElDetalleGuardaElCargoDeCadaNota()
+        Dim f = DelMenu("mnuPOSReporteVendedor", "frmReporteVendedor")
+        C(Of ComboBox)(f, "cboCobrador").SelectedIndex = 1
+        C(Of Button)(f, "btnMostrar").PerformClick()
+        C(Of Button)(f, "btnAbonar").PerformClick()
+        TecleaAbono(C(Of DataGridView)(f, "Grid"), "R-7", "200")
+        Acepta(f)
+        Assert.Equal(800.0, CDbl(Base.Escalar("SELECT SUM(CARGO) FROM ABONOS_DET")), 2)
+        Assert.Equal(800.0, CDbl(Base.Escalar("SELECT SUM(SALDO) FROM ABONOS_DET")), 2)
+    End Sub
+
     ' 012.38: Soldelin's Consultas/Abonar posts each payment under the form chosen in its row, here a transfer (TRANS)
     ' and cash (EFE), books each as income, and both under the signed-in user.
     <Fact>
@@ -130,5 +144,19 @@ Public Class CobranzaTests
         Assert.Equal(249.75, CDbl(Base.Escalar("SELECT SALDO FROM CXC WHERE CABEZA=1 AND REFERENCIA='R-8'")), 2)
         Assert.Equal(50.25, CDbl(Base.Escalar("SELECT SUM(IMPORTE) FROM INGRESOS_EGRESOS WHERE CONCEPTO='EFE'")), 2)
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM CXC WHERE TABONO=1 AND USUARIO='COBRADOR1'")))
+    End Sub
+
+    ' 012.38: the same detail of Soldelin's Consultas/Abonar keeps the charge and balance of every charge listed.
+    <Fact>
+    Public Sub Soldelin_ConsultarAbonar_ElDetalleGuardaElCargoDeCadaNota()
+        C(Of Button)(DelMenu("mnuPOSSoldelin", "frmMenuSoldelin"), "Button1").PerformClick()
+        Dim f = Application.OpenForms.Cast(Of Form).Last(Function(x) x.Name = "frmConsultarAbonar")
+        C(Of ComboBox)(f, "cboRuta").SelectedIndex = 1
+        C(Of Button)(f, "btnMostrar").PerformClick()
+        C(Of Button)(f, "btnAbonar").PerformClick()
+        TecleaAbono(C(Of DataGridView)(f, "Grid"), "R-7", "150")
+        Acepta(f)
+        Assert.Equal(800.0, CDbl(Base.Escalar("SELECT SUM(CARGO) FROM ABONOS_DET")), 2)
+        Assert.Equal(800.0, CDbl(Base.Escalar("SELECT SUM(SALDO) FROM ABONOS_DET")), 2)
     End Sub
 End Class
