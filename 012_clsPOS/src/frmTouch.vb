@@ -78,7 +78,7 @@ Public Class frmTouch
         grid.Rows(grid.Rows.Count - 1).DefaultCellStyle.ForeColor = Color.Black
 
         grid.Rows.Add()
-        grid.Item(0, grid.Rows.Count - 1).Value = CStr(Cant) & " x " & Strings.Format(Precio, "#,##.00") & " = " & Strings.Format(Cant * Precio, "#,##0.00")
+        grid.Item(0, grid.Rows.Count - 1).Value = CStr(Cant) & " x " & Strings.Format(Precio, "#,##0.00") & " = " & Strings.Format(Cant * Precio, "#,##0.00")
         grid.Rows(grid.Rows.Count - 1).DefaultCellStyle.ForeColor = Color.Red
         ReDim Preserve Partidas(ContPart)
         Partidas(ContPart).Codigo = Codigo
@@ -200,6 +200,7 @@ Public Class frmTouch
         ' EventoInv uses this name as the fallback image for products with no picture.
         IconoLinea = "1a"
         If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then
+            If oBoton(0).Image IsNot Nothing Then oBoton(0).Image.Dispose()
             oBoton(0).Image = System.Drawing.Bitmap.FromFile(AppPath() & "\Imagen\Lineas\" & Imagen & ".png")
         End If
 
@@ -219,11 +220,13 @@ Public Class frmTouch
         ' category name are doubled before it goes into the SQL text.
         DT = oConn.LeerSQL("SELECT CODIGO, DESCRIPCION, PRECIO1, PRECIO2, PRECIO3, PRECIO4, PRECIO5, TXTLIBRE1, BOOLLIBRE1, BOOLLIBRE2 " &
              " FROM INVENTARIO WHERE LINEA='" & Replace(Linea, "'", "''") & "' AND NUMLIBRE1>0 ORDER BY NUMLIBRE1", CnTemp)
+        CnTemp.Close()
 
         ' ReDim takes an upper bound, so these arrays get one spare slot past the row count.
         ReDim oBotonInv(DT.Rows.Count) '2020
         ReDim lblPrecios(DT.Rows.Count) '2022
         ReDim Catalogo(DT.Rows.Count)
+        LiberaPanel()
         PanelTodos.Controls.Clear()
 
         Indice = 0
@@ -277,6 +280,7 @@ Public Class frmTouch
             If Linea = strTag(IND) Then
                 Dim Imagen = ImagenLinea(IND)
                 If System.IO.File.Exists(AppPath() & "\Imagen\Lineas\" & Imagen & ".png") Then
+                    If oBoton(IND).Image IsNot Nothing Then oBoton(IND).Image.Dispose()
                     oBoton(IND).Image = System.Drawing.Bitmap.FromFile(AppPath() & "\Imagen\Lineas\" & Imagen & ".png")
                 End If
                 Exit For
@@ -298,6 +302,7 @@ Public Class frmTouch
         ReDim oBotonInv(DT.Rows.Count) '2020
         ReDim lblPrecios(DT.Rows.Count) '2022
         ReDim Catalogo(DT.Rows.Count)
+        LiberaPanel()
         PanelTodos.Controls.Clear()
 
         Indice = 0
@@ -344,7 +349,7 @@ Public Class frmTouch
         Cont = intIndice
 
         If Cont >= 42 Then
-            Cont = Cont - 42
+            Cont = Cont Mod 42
         End If
 
         ' The page is six buttons across and seven rows down (42 per page). Indexes 0 to 5 set the
@@ -506,6 +511,7 @@ Public Class frmTouch
             Mete(Catalogo(Val(sender.tag)).Codigo, Catalogo(Val(sender.tag)).Descripción, tecladonormal.ValorNuero, tecladonormal.Precio)
         End If
 
+        tecladonormal.Dispose()
         tecladonormal = Nothing
 
     End Sub
@@ -522,12 +528,13 @@ Public Class frmTouch
 
     Private Sub btnSig_Click(sender As Object, e As EventArgs) Handles btnSig.Click
         Pagina = Pagina + 1
-        intLeft = 0
+        intLeft = Inc
 
+        LiberaPanel()
         PanelTodos.Controls.Clear()
 
-        Dim i As Integer = (41 * Pagina) + 1
-        Do While i <= (41 * Pagina) + 41 And i < (Indice)
+        Dim i As Integer = (42 * Pagina)
+        Do While i <= (42 * Pagina) + 41 And i < (Indice)
             BotonProductos(i)
             i = i + 1
         Loop
@@ -544,12 +551,13 @@ Public Class frmTouch
     Private Sub btnAnt_Click(sender As Object, e As EventArgs) Handles btnAnt.Click
         Pagina = Pagina - 1
 
-        Dim I As Integer = (41 * Pagina)
-        intLeft = 0
+        Dim I As Integer = (42 * Pagina)
+        intLeft = Inc
 
+        LiberaPanel()
         PanelTodos.Controls.Clear()
 
-        Do While I <= (41 * Pagina) + 41
+        Do While I <= (42 * Pagina) + 41
             BotonProductos(I)
             I = I + 1
         Loop
@@ -560,6 +568,16 @@ Public Class frmTouch
 
         btnSig.Enabled = True
 
+    End Sub
+
+    Private Sub LiberaPanel()
+        For k As Integer = PanelTodos.Controls.Count - 1 To 0 Step -1
+            Dim c As Control = PanelTodos.Controls(k)
+            If TypeOf c Is Button AndAlso CType(c, Button).Image IsNot Nothing Then
+                CType(c, Button).Image.Dispose()
+            End If
+            c.Dispose()
+        Next
     End Sub
 
     Private Sub grid_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles grid.CellContentClick
