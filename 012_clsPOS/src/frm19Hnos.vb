@@ -302,7 +302,7 @@ Public Class frm19Hnos
         Dim intWidth As Integer
         Cont = intIndice
         If Cont >= 42 Then
-            Cont = Cont - 42
+            Cont = Cont Mod 42
         End If
 
         If Cont <= 5 Then
@@ -1013,11 +1013,11 @@ Public Class frm19Hnos
 
     Private Sub btnAnt_Click(sender As System.Object, e As System.EventArgs) Handles btnAnt.Click
         Pagina -= 1
-        Dim I As Integer = 41 * Pagina
+        Dim I As Integer = 42 * Pagina
 
-        intLeft = 0
+        intLeft = Inc
         PanelTodos.Controls.Clear()
-        While I <= 41 * Pagina + 41
+        While I <= 42 * Pagina + 41
             BotonProductos(I)
             I += 1
         End While
@@ -1029,11 +1029,11 @@ Public Class frm19Hnos
 
     Private Sub btnSig_Click(sender As System.Object, e As System.EventArgs) Handles btnSig.Click
         Pagina += 1
-        intLeft = 0
+        intLeft = Inc
         PanelTodos.Controls.Clear()
-        Dim I As Integer = 41 * Pagina + 1
+        Dim I As Integer = 42 * Pagina
         ' Next stays enabled only while product indices remain beyond this page.
-        While I <= 41 * Pagina + 41 And I < Indice
+        While I <= 42 * Pagina + 41 And I < Indice
             BotonProductos(I)
             I += 1
         End While
