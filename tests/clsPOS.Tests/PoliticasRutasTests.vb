@@ -94,4 +94,35 @@ Public Class PoliticasRutasTests
         BaseDePrueba.CerrandoMensajes(Sub() DirectCast(f.Controls.Find("btnAceptar", True)(0), Button).PerformClick())
         Assert.Equal(300.0, CDbl(Base.Escalar("SELECT CARGO FROM ASIGNACIONES")), 2)
     End Sub
+
+    ' Soldelin's routes (frmRutasSoldelin): a ticket taken off the assigned list before saving is not charged to the route
+    ' (TOTAL, SALDO and the assignment's CARGO came from the checked rows, not from the assigned tickets).
+    <Fact>
+    Public Sub RutasSoldelin_LaNotaQuitadaNoSeCargaALaRuta()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FECHA", CStr(Date.Today))
+        Base.Escalar("INSERT INTO ZONA (ZONA) VALUES ('RUTA NORTE')")
+        Base.Escalar("INSERT INTO CLIENTES (CLAVE, NOMBRE, CREDITO, ZONA) VALUES ('C001', 'JUAN PEREZ', 1, 'RUTA NORTE')")
+        Dim f As New Global.clsPOS.frmRutasSoldelin
+        f.Show()
+        Dim Fecha As String = DirectCast(f.Controls.Find("txtFecha", True)(0), ClassLibrary1.UserControl1).Fecha.ToString("yyyyMMdd")
+        Base.Escalar("INSERT INTO CABEZAS_PAGOS (FOLIO, FECHA, CLIENTE, TOTAL, FORMA_PAGO, CFDI) VALUES (21, '" & Fecha & "', 'C001', 500, 'CRED', 0)")
+        Base.Escalar("INSERT INTO CABEZAS_PAGOS (FOLIO, FECHA, CLIENTE, TOTAL, FORMA_PAGO, CFDI) VALUES (22, '" & Fecha & "', 'C001', 300, 'CRED', 0)")
+        Dim Llama = Sub(Metodo As String, Args() As Object) f.GetType().GetMethod(Metodo, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Args)
+        DirectCast(f.Controls.Find("cboRuta", True)(0), ComboBox).SelectedIndex = 1
+        Dim Grid As DataGridView = DirectCast(f.Controls.Find("Grid", True)(0), DataGridView)
+        Grid("SEL", 0).Value = True
+        Grid("SEL", 1).Value = True
+        Llama("Grid_CellEndEdit", {Grid, New DataGridViewCellEventArgs(0, 1)})
+        BaseDePrueba.CerrandoMensajes(Sub() DirectCast(f.Controls.Find("btnMas", True)(0), Button).PerformClick())
+        Dim Total As DataGridView = DirectCast(f.Controls.Find("gridTotal", True)(0), DataGridView)
+        Total.CurrentCell = Total("REFERENCIA", 0)
+        DirectCast(f.Controls.Find("btnMenos", True)(0), Button).PerformClick()
+        For Each Caja As String In {"txtChofer", "txtVehiculo", "txtSupervisor"}
+            DirectCast(f.Controls.Find(Caja, True)(0), ClassLibrary1.UserControl1).Texto = "PEDRO"
+        Next
+        BaseDePrueba.CerrandoMensajes(Sub() DirectCast(f.Controls.Find("btnAceptar", True)(0), Button).PerformClick())
+        Assert.Equal(300.0, CDbl(Base.Escalar("SELECT TOTAL FROM RUTAS")), 2)
+        Assert.Equal(300.0, CDbl(Base.Escalar("SELECT SALDO FROM RUTAS")), 2)
+        Assert.Equal(300.0, CDbl(Base.Escalar("SELECT CARGO FROM ASIGNACIONES")), 2)
+    End Sub
 End Class
