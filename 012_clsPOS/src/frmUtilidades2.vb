@@ -52,9 +52,11 @@ Public Class frmUtilidades2
         ' the later row's prices win.
         Sql += " FROM   dbo.INVENTARIO INNER JOIN  dbo.COMPRAS_PART ON dbo.INVENTARIO.CODIGO = dbo.COMPRAS_PART.CODIGO  WHERE dbo.COMPRAS_PART.IDDOCTO = " & IDCompra & " ORDER BY dbo.COMPRAS_PART.ID"
 
-        Table = cFunciones.LeerSQL(Sql, rdoConexion)
-
-        rdoConexion.Close()
+        Try
+            Table = cFunciones.LeerSQL(Sql, rdoConexion)
+        Finally
+            rdoConexion.Close()
+        End Try
 
         grid.DataSource = Table
 
@@ -105,7 +107,7 @@ Public Class frmUtilidades2
             .AllowUserToDeleteRows = False
 
             .RowsDefaultCellStyle.BackColor = Color.White
-            .AlternatingRowsDefaultCellStyle.BackColor = Color.LightBlue
+            .AlternatingRowsDefaultCellStyle.BackColor = Color.FromArgb(valor)
             .Columns.Item("DESCRIPCION").Width = .Columns.Item("DESCRIPCION").Width * 2
         End With
 
@@ -222,18 +224,19 @@ Public Class frmUtilidades2
         Dim Sql As String
         ' Every row is written, edited or not, and each gets its own log entry. No transaction
         ' wraps the loop, so a failure partway keeps the rows already saved.
+        Try
         For i As Integer = 0 To grid.Rows.Count - 1
-            Sql = "UPDATE INVENTARIO SET PRECIO1=" & Val(grid.Item("PRECIO1", i).Value) & ",  UTIL1 =" & Val(grid.Item("%UTIL1", i).Value)
+            Sql = "UPDATE INVENTARIO SET PRECIO1=" & Val(grid.Item("PRECIO1", i).Value).ToString("R", System.Globalization.CultureInfo.InvariantCulture) & ",  UTIL1 =" & Val(grid.Item("%UTIL1", i).Value).ToString("R", System.Globalization.CultureInfo.InvariantCulture)
 
             If ExisteColumna("PRECIO2") Then
-                Sql += ", PRECIO2=" & Val(grid.Item("PRECIO2", i).Value) & ",  UTIL2 =" & Val(grid.Item("%UTIL2", i).Value)
+                Sql += ", PRECIO2=" & Val(grid.Item("PRECIO2", i).Value).ToString("R", System.Globalization.CultureInfo.InvariantCulture) & ",  UTIL2 =" & Val(grid.Item("%UTIL2", i).Value).ToString("R", System.Globalization.CultureInfo.InvariantCulture)
             End If
 
             If ExisteColumna("PRECIO3") Then
-                Sql += ", PRECIO3=" & Val(grid.Item("PRECIO3", i).Value) & ",  UTIL3 =" & Val(grid.Item("%UTIL3", i).Value)
+                Sql += ", PRECIO3=" & Val(grid.Item("PRECIO3", i).Value).ToString("R", System.Globalization.CultureInfo.InvariantCulture) & ",  UTIL3 =" & Val(grid.Item("%UTIL3", i).Value).ToString("R", System.Globalization.CultureInfo.InvariantCulture)
             End If
             If ExisteColumna("PRECIO4") Then
-                Sql += ", PRECIO4=" & Val(grid.Item("PRECIO4", i).Value) & ",  UTIL4 =" & Val(grid.Item("%UTIL4", i).Value)
+                Sql += ", PRECIO4=" & Val(grid.Item("PRECIO4", i).Value).ToString("R", System.Globalization.CultureInfo.InvariantCulture) & ",  UTIL4 =" & Val(grid.Item("%UTIL4", i).Value).ToString("R", System.Globalization.CultureInfo.InvariantCulture)
             End If
 
             ' Single quotes in the code are doubled so it stays inside the SQL literal.
@@ -244,7 +247,9 @@ Public Class frmUtilidades2
 
 
         Next
-        cn.Close()
+        Finally
+            cn.Close()
+        End Try
 
         Mensaje.Mensaje("Actualización realizada con éxito", "", True, False, True)
         ' Disabling both buttons allows only one save per opening of the form.
