@@ -37,7 +37,7 @@ Public Class frmVerDetalle
         Grid.Columns.Add("CLAVE", "CLAVE")
 
         Dim Columna As New DataGridViewTextBoxColumn
-        Columna.ValueType = System.Type.GetType("System.Date")
+        Columna.ValueType = GetType(Date)
         Columna.HeaderText = "FECHA"
         Columna.Name = "FECHA"
         Grid.Columns.Add(Columna)
@@ -138,15 +138,15 @@ Public Class frmVerDetalle
             ' Imp is rebuilt from the grid on every print, so its indexes match the grid rows that
             ' PrintPage loops over.
             ReDim Preserve Imp(Contador)
-            Imp(Contador).Nombre = Me.Grid.Item("CLIENTE", Contador).Value
-            Imp(Contador).Fecha = Me.Grid.Item("FECHA", Contador).Value
-            Imp(Contador).Ref = Me.Grid.Item("REF", Contador).Value
+            Imp(Contador).Nombre = If(IsDBNull(Me.Grid.Item("CLIENTE", Contador).Value), "", Me.Grid.Item("CLIENTE", Contador).Value)
+            Imp(Contador).Fecha = If(IsDBNull(Me.Grid.Item("FECHA", Contador).Value), Nothing, Me.Grid.Item("FECHA", Contador).Value)
+            Imp(Contador).Ref = If(IsDBNull(Me.Grid.Item("REF", Contador).Value), "", Me.Grid.Item("REF", Contador).Value)
 
-            Imp(Contador).Cargo = Me.Grid.Item("CARGO", Contador).Value
-            Imp(Contador).Abono1 = Me.Grid.Item("ABONO1", Contador).Value
-            Imp(Contador).Abono2 = Me.Grid.Item("ABONO2", Contador).Value
-            Imp(Contador).ABono3 = Me.Grid.Item("ABONO3", Contador).Value
-            Imp(Contador).Saldo = Me.Grid.Item("SALDO", Contador).Value
+            Imp(Contador).Cargo = If(IsDBNull(Me.Grid.Item("CARGO", Contador).Value), 0, Me.Grid.Item("CARGO", Contador).Value)
+            Imp(Contador).Abono1 = If(IsDBNull(Me.Grid.Item("ABONO1", Contador).Value), 0, Me.Grid.Item("ABONO1", Contador).Value)
+            Imp(Contador).Abono2 = If(IsDBNull(Me.Grid.Item("ABONO2", Contador).Value), 0, Me.Grid.Item("ABONO2", Contador).Value)
+            Imp(Contador).ABono3 = If(IsDBNull(Me.Grid.Item("ABONO3", Contador).Value), 0, Me.Grid.Item("ABONO3", Contador).Value)
+            Imp(Contador).Saldo = If(IsDBNull(Me.Grid.Item("SALDO", Contador).Value), 0, Me.Grid.Item("SALDO", Contador).Value)
 
         Next
         ' These must be reset before each Print. PrintPage resumes from ContadorI and adds to
