@@ -97,8 +97,6 @@ Public Class frmVerRutaSoldelin
         cboRuta.SelectedIndex = 0
         txtFecha.Fecha = Tabla(0)("FECHA")
         txtHora.Texto = Tabla(0)("HORA_SALIDA").ToString
-        cboRuta.Items.Add(Tabla(0)("RUTA"))
-        cboRuta.SelectedIndex = 0
         cboRuta.Enabled = False
         'Checamos el status
         If Tabla(0)("STATUS") = "P" Then
@@ -124,7 +122,7 @@ Public Class frmVerRutaSoldelin
 
             If Dev.Rows.Count > 0 Then
                 Tabla(i)("DEVOLUCIONES") = Dev(0)("ABONO")
-                Tabla(i)("SALDO") = Tabla(i)("SALDO") - Tabla(i)("ABONOS") - Tabla(i)("DEVOLUCIONES")
+                Tabla(i)("SALDO") = Tabla(i)("TOTAL") - Tabla(i)("ABONOS") - Tabla(i)("DEVOLUCIONES")
             End If
             i = i + 1
         Next
@@ -178,7 +176,7 @@ Public Class frmVerRutaSoldelin
 
     Private Sub Grid_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles Grid.CellBeginEdit
 
-        If btnAceptar.Enabled = False Then
+        If btnAceptar.Enabled = False And Me.Grid.EditMode = DataGridViewEditMode.EditProgrammatically Then
             e.Cancel = False
             Exit Sub
         End If
@@ -349,6 +347,7 @@ SiguienteRuta:
         Dim Con As New clsConexiones.clsConexiones
         Dim Cnn As New SqlClient.SqlConnection
         If Con.Conexion(Cnn) = False Then
+            Cursor = Cursors.Default
             Exit Sub
         End If
 
