@@ -508,9 +508,9 @@ Module modPOS
                 End Select
 
                 If Li_I = 4 Then
-                    ' This tests characters 4 to 6 counted from the left, not from the right.
+                    ' This tests positions 4 to 6 counted from the right, the thousands group.
                     ' "mil" is always added when the integer part has at most six characters.
-                    If (Mid(Wtemp_1, 6, 1) <> "0") Or (Mid(Wtemp_1, 5, 1) <> "0") Or (Mid(Wtemp_1, 4, 1) <> "0") Or ((Mid(Wtemp_1, 6, 1) = "0") And (Mid(Wtemp_1, 5, 1) = "0") And (Mid(Wtemp_1, 4, 1) = "0") And Len(Wtemp_1) <= 6) Then
+                    If Len(Wtemp_1) <= 6 OrElse Mid(Wtemp_1, Len(Wtemp_1) - 5, 1) <> "0" OrElse Mid(Wtemp_1, Len(Wtemp_1) - 4, 1) <> "0" OrElse Mid(Wtemp_1, Len(Wtemp_1) - 3, 1) <> "0" Then
                         Num_Letra = Num_Letra & "mil "
                     End If
                 End If
@@ -527,6 +527,7 @@ Module modPOS
                 End If
 
             Next Li_I
+            If Num_Letra = "" Then Num_Letra = "cero "
             Num_Letra = Num_Letra & " pesos "
             If Wtemp_2 <> "" Then
                 ' Negative amounts get the "menos ... con NN" form instead of the "NN/100 M.N"
