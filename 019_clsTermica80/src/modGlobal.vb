@@ -204,8 +204,7 @@ Module modGlobal
                             Case "0"
                                 cents = "N"
                         End Select
-                    ' A units digit of 0 adds nothing, so an amount of 0 produces no number word
-                    ' before "pesos".
+                    ' A units digit of 0 adds nothing; an amount of 0 gets "cero" after the loop.
                     Case 6, 3, 0
                         Select Case Mid(Pesos, VA, 1)
                             Case "1"
@@ -255,10 +254,10 @@ Module modGlobal
 
                 ' "mil " is checked only when there are at least four characters. Up to six
                 ' characters, it is always written. For longer amounts, it is skipped when
-                ' characters 4 to 6 are all "0", e.g. 100000000 gives "cien millones".
+                ' the thousands group (positions 4 to 6 from the right) is all "0", e.g.
+                ' 100000000 gives "cien millones".
                 If G = 4 Then
-                    If (Mid(Pesos, 6, 1) <> "0" Or Mid(Pesos, 5, 1) <> "0" Or Mid(Pesos, 4, 1) <> "0") Or
-                        (Mid(Pesos, 6, 1) = "0" And Mid(Pesos, 5, 1) = "0" And Mid(Pesos, 4, 1) = "0" And Len(Pesos) <= 6) Then
+                    If Len(Pesos) <= 6 OrElse Mid(Pesos, Len(Pesos) - 5, 3) <> "000" Then
                         Letras = Letras + "mil "
                     End If
                 End If
@@ -273,6 +272,7 @@ Module modGlobal
                     End If
                 End If
             Next
+            If Letras = "" Then Letras = "cero "
             Letras = Letras + " pesos "
             If Centa <> "" Then
                 ' A negative amount keeps "-" as the first character of Pesos. It is spoken as
