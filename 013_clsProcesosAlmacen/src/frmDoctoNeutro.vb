@@ -78,11 +78,10 @@ Public Class frmDoctoNeutro
 
             Try
                 'El código ya esta en el grid y ahora se modifico la cantidad
-                If Len(Grid.Item(e.ColumnIndex, e.RowIndex).Value) > 1 Then
+                If Len(Grid.Item(e.ColumnIndex, e.RowIndex).Value) > 0 Then
                     ' This applies when the quantity changes on a row that already has a
                     ' description. The stock is read again from Inventario and the product lookup
-                    ' is skipped. Only quantities whose text is two or more characters long come
-                    ' here: 12 re-checks stock, while 5 goes straight to Calculos.
+                    ' is skipped. Any non-empty quantity comes here, so 5 re-checks stock as 12 does.
                     If Grid.Item(Grid.Columns("DESCRIPCION").Index, e.RowIndex).Value <> Nothing Then
 
                         ' If the code is not in Inventario, DameExistencia throws on
@@ -690,7 +689,7 @@ CodigoSolo:
     End Sub
 
     ''' <summary>
-    ''' This reads saved widths from COMPRAS.ini, section DATOS, keyed by column name. A missing key
+    ''' This reads saved widths from ALMACEN.ini, section DATOS, keyed by column name. A missing key
     ''' gives -1 and the width is left as it is.
     ''' </summary>
     Private Sub AjustaGrid()
@@ -698,7 +697,7 @@ CodigoSolo:
         Dim NombreColumna As String
         For A = 0 To Grid.Columns.Count - 1
             NombreColumna = Grid.Columns(A).Name
-            Ancho = Val(ObtenerDatosIni(AppPath() & "\COMPRAS.ini", "DATOS", NombreColumna, "-1"))
+            Ancho = Val(ObtenerDatosIni(AppPath() & "\ALMACEN.ini", "DATOS", NombreColumna, "-1"))
             If Ancho <> -1 Then Grid.Columns(A).Width = Ancho
         Next
 
@@ -735,6 +734,7 @@ CodigoSolo:
             If Dt.Rows.Count = 0 Then
                 MsgBox("No se encontro la configuración del documento " & Documento, MsgBoxStyle.Information)
                 btnAceptar.Enabled = False
+                objConn.Close()
                 Exit Sub
             End If
 
@@ -913,11 +913,11 @@ CodigoSolo:
         Dim Cantidad As Double, Codigo As String, Descripcion As String
         Dim C As Integer = 0
 ' Rows with quantity 0 or less, an empty code or an empty description are removed. After each
-' removal the scan restarts from row 0, because RemoveAt shifts the later indexes. The last row is
-' the new-row placeholder and is never checked. For example, with 4 rows only indexes 0 to 2 are
-' scanned.
+' removal the scan restarts from row 0, because RemoveAt shifts the later indexes. When present, the
+' last row is the new-row placeholder and is never checked. For example, with 4 rows including the
+' placeholder only indexes 0 to 2 are scanned.
 Inicio:
-        For C = 0 To Grid.Rows.Count - 2
+        For C = 0 To Grid.Rows.Count - If(Grid.AllowUserToAddRows, 2, 1)
             If Grid.Item(Grid.Columns("CANTIDAD").Index, C).Value Is DBNull.Value Then
                 Cantidad = 0
             Else
@@ -964,7 +964,7 @@ Inicio:
             Mnv.Inicializa(Suma, Resta)
             Mnv.CostoPromedio = AfectaCtoPromedio
             Mnv.UltimoCosto = AfectaUltCosto
-            For C = 0 To Grid.Rows.Count - 2
+            For C = 0 To Grid.Rows.Count - If(Grid.AllowUserToAddRows, 2, 1)
                 Mnv.AddPartida("ES", Grid.Item(Grid.Columns("CODIGO").Index, C).Value, Grid.Item(Grid.Columns("CANTIDAD").Index, C).Value, Grid.Item(Grid.Columns("COSTO").Index, C).Value, 0, Me.txtFecha.Fecha, "", "", Usuario, "", Me.Documento, Me.txtFolio.Texto, Suma, Resta, cboBodega.Text, "", False, "", 0)
             Next
 
@@ -999,7 +999,7 @@ Inicio:
             DtCabeza.Rows.Add(Row)
 
             Dim DtPartidas As DataTable = Builder.DoctosPart
-            For C = 0 To Grid.Rows.Count - 2
+            For C = 0 To Grid.Rows.Count - If(Grid.AllowUserToAddRows, 2, 1)
                 Row = DtPartidas.NewRow
                 Row("IDDOCTO") = 0
                 Row("NUM_PARTIDA") = C + 1
