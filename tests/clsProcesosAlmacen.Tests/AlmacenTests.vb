@@ -185,4 +185,111 @@ Public Class AlmacenTests
         Assert.Equal(Antes1 - 2, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")))
         Assert.Equal(Antes2 + 24, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T2'")))
     End Sub
+
+    ''' <summary>Opens the capture screen of a new stock-moving document kind (its own, so the ENT/SAL counts stay).</summary>
+    Private Function AbreDocumento(ByVal Clave As String, ByVal AfectaInv As Integer) As Global.clsProcesosAlmacen.frmESAlmacen20
+        Base.Escalar("INSERT INTO DEF_DOCTOS (CLAVE, CONCEPTO, TIPO, FAMILIA, [DEFAULT], SERIE, FOLIO, AFECTA_INVENTARIO, COSTO_PROMEDIO, ULTIMO_COSTO, AFECTA_INV, CANCELABLE) VALUES ('" & Clave & "', 'PRUEBA " & Clave & "', 'ALMACEN', 'ALMACEN', 0, '', 1, 1, 0, 0, " & AfectaInv & ", 1)")
+        Dim Antes = Application.OpenForms.Cast(Of Form).ToList()
+        Contestando(Sub() Call New Global.clsProcesosAlmacen.clsProcesos().Proceso(Clave))
+        Return Application.OpenForms.OfType(Of Global.clsProcesosAlmacen.frmESAlmacen20).First(Function(x) Not Antes.Contains(x))
+    End Function
+
+    Private Shared Sub Invoca(ByVal F As Form, ByVal Metodo As String, ByVal ParamArray Argumentos() As Object)
+        F.GetType().GetMethod(Metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, Argumentos)
+    End Sub
+
+    ''' <summary>Writes a model document (.Alm: header table, then lines table) with the given lines of code and quantity.</summary>
+    Private Shared Function Modelo(ByVal Nombre As String, ByVal ParamArray Lineas()() As Object) As String
+        Dim Ds As New DataSet
+        Dim Cab As DataTable = Ds.Tables.Add("CABEZA")
+        For Each Col In {"ID", "FOLIO"}
+            Cab.Columns.Add(Col, GetType(Integer))
+        Next
+        Cab.Columns.Add("FECHA", GetType(Date))
+        Cab.Columns.Add("TOTAL", GetType(Double))
+        For Each Col In {"USUARIO", "STATUS", "OBSERVACIONES", "BODEGAORIGEN"}
+            Cab.Columns.Add(Col, GetType(String))
+        Next
+        Cab.Rows.Add(1, 1, New Date(2026, 3, 1), 0, "ADMIN", "A", "MODELO", "GENERAL")
+        Dim Part As DataTable = Ds.Tables.Add("PARTIDAS")
+        For Each Col In {"UMEDIDA", "CODIGO", "DESCRIPCION"}
+            Part.Columns.Add(Col, GetType(String))
+        Next
+        For Each Col In {"CANTIDAD", "COSTO", "TOTAL"}
+            Part.Columns.Add(Col, GetType(Double))
+        Next
+        For Each Linea In Lineas
+            Part.Rows.Add("PZA", Linea(0), "ARTICULO " & CStr(Linea(0)), Linea(1), 1, Linea(1))
+        Next
+        Dim Archivo As String = IO.Path.Combine(BaseDePrueba.Carpeta, Nombre & ".Alm")
+        Ds.WriteXml(Archivo, XmlWriteMode.WriteSchema)
+        Return Archivo
+    End Function
+
+    ' 013.2: a line captured by its code (code box, quantity, cost) is saved with the product's unit (the unit was
+    ' never taken from the lookup, so the line was saved without it).
+    <Fact>
+    Public Sub Entrada_PartidaPorCodigo_GrabaSuUnidad()
+        Dim f = AbreDocumento("EUM", 1)
+        Ctl(Of ClassLibrary1.UserControl1)(f, "txtCodigo").Texto = "T2"
+        Invoca(f, "txtCodigo_Avanza")
+        Ctl(Of ClassLibrary1.UserControl1)(f, "txtCantidad").Texto = "2"
+        Contestando(Sub()
+                        Invoca(f, "txtCosto_Avanza")
+                        Ctl(Of Button)(f, "btnAceptar").PerformClick()
+                    End Sub)
+        f.Close()
+        Assert.Equal("PZA", CStr(Base.Escalar("SELECT P.UMEDIDA FROM DOCTOS_PART P INNER JOIN DOCTOS_CAB C ON P.IDDOCTO=C.ID WHERE C.DOCUMENTO='EUM'")))
+    End Sub
+
+    ' 013.2: "+" with the code box empty adds one to the last line, which is saved with it (Calculos looked up price
+    ' columns the capture grid does not have and the key ended in an error).
+    <Fact>
+    Public Sub Entrada_MasSumaUnoALaUltimaPartida()
+        Dim Antes1 As Double = Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")
+        Dim f = AbreDocumento("EMA", 1)
+        Contestando(Sub()
+                        f.LLenaRenglon("T1", 5, 0, 10, False)
+                        Invoca(f, "txtCodigo_KeyPush", New KeyEventArgs(Keys.Add))
+                        Ctl(Of Button)(f, "btnAceptar").PerformClick()
+                    End Sub)
+        f.Close()
+        Assert.Equal(Antes1 + 6, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")))
+    End Sub
+
+    ' 013.2: a model imported after a line was captured is added after it, and the document saves both (the import
+    ' wrote over the captured line and left the appended row empty).
+    <Fact>
+    Public Sub Entrada_ModeloTrasUnaPartida_GrabaAmbas()
+        Dim f = AbreDocumento("EMO", 1)
+        Dim Archivo As String = Modelo("ModeloEMO", New Object() {"T2", 3})
+        ' The file Importar opens, as the Importar button's file dialog leaves it (saving marks it processed).
+        f.GetType().GetField("ficheroOpen", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, Archivo)
+        Contestando(Sub()
+                        f.LLenaRenglon("T1", 2, 0, 10, False)
+                        Invoca(f, "Importar", Archivo)
+                        Ctl(Of Button)(f, "btnAceptar").PerformClick()
+                    End Sub)
+        f.Close()
+        Dim Sql As String = "SELECT P.CANTIDAD FROM DOCTOS_PART P INNER JOIN DOCTOS_CAB C ON P.IDDOCTO=C.ID WHERE C.DOCUMENTO='EMO' AND P.CODIGO="
+        Assert.Equal(2.0, CDbl(Base.Escalar(Sql & "'T1'")))
+        Assert.Equal(3.0, CDbl(Base.Escalar(Sql & "'T2'")))
+    End Sub
+
+    ' 013.3: a model of two lines imported on the neutral screen saves both lines (with no new-row placeholder after
+    ' the import, the last line was left out).
+    <Fact>
+    Public Sub DocumentoNeutro_ModeloImportado_GrabaTodasLasPartidas()
+        Base.Escalar("INSERT INTO DEF_DOCTOS (CLAVE, CONCEPTO, TIPO, FAMILIA, [DEFAULT], SERIE, FOLIO, AFECTA_INVENTARIO, COSTO_PROMEDIO, ULTIMO_COSTO, AFECTA_INV, CANCELABLE) VALUES ('MUI', 'MUESTRAS IMPORTADAS', 'ALMACEN', 'ALMACEN', 0, '', 1, 0, 0, 0, 0, 1)")
+        Dim Archivo As String = Modelo("ModeloMUI", New Object() {"T1", 1}, New Object() {"T2", 1})
+        Dim Antes = Application.OpenForms.Cast(Of Form).ToList()
+        Contestando(Sub() Call New Global.clsProcesosAlmacen.clsProcesos().Proceso("MUI"))
+        Dim f As Global.clsProcesosAlmacen.frmDoctoNeutro = Application.OpenForms.OfType(Of Global.clsProcesosAlmacen.frmDoctoNeutro).First(Function(x) Not Antes.Contains(x))
+        Contestando(Sub()
+                        Invoca(f, "Importar", Archivo)
+                        Ctl(Of Button)(f, "btnAceptar").PerformClick()
+                    End Sub)
+        f.Close()
+        Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM DOCTOS_PART P INNER JOIN DOCTOS_CAB C ON P.IDDOCTO=C.ID WHERE C.DOCUMENTO='MUI'")))
+    End Sub
 End Class
