@@ -125,4 +125,23 @@ Public Class PoliticasRutasTests
         Assert.Equal(300.0, CDbl(Base.Escalar("SELECT SALDO FROM RUTAS")), 2)
         Assert.Equal(300.0, CDbl(Base.Escalar("SELECT CARGO FROM ASIGNACIONES")), 2)
     End Sub
+
+    ' Soldelin's route detail (frmVerRutaSoldelin, from the open routes' tiles): a settled route whose ticket had a
+    ' return shows the balance it was saved with, the ticket total less payments and returns (the saved balance,
+    ' already net of them, was reduced by them again).
+    <Fact>
+    Public Sub VerRuta_RutaLiquidadaConDevolucion_MuestraSuSaldo()
+        For Each Sql As String In {"INSERT INTO CLIENTES (CLAVE, NOMBRE) VALUES ('C001', 'JUAN PEREZ')",
+                                   "INSERT INTO CABEZAS_PAGOS (FOLIO, CLIENTE, TOTAL, STATUS) VALUES (7, 'C001', 500, 'A')",
+                                   "INSERT INTO RUTAS (FECHA, CHOFER, VEHICULO, RUTA, HORA_SALIDA, STATUS) VALUES ('20260301', 'PEDRO', 'CAMION 1', 'RUTA NORTE', '08:00', 'T')",
+                                   "INSERT INTO CXC (FECHA, CLIENTE, REFERENCIA, CONCEPTO, ABONO) VALUES ('20260301', 'C001', '7', 'DEV', 50)"}
+            Base.Escalar(Sql)
+        Next
+        Dim Ruta As String = CStr(Base.Escalar("SELECT ID FROM RUTAS"))
+        Base.Escalar("INSERT INTO DET_RUTAS (ID_RUTA, ID_VENTA, TOTAL, ABONOS, DEVOLUCIONES, SALDO, CLIENTE, STATUS) VALUES (" & Ruta & ", " & CStr(Base.Escalar("SELECT ID FROM CABEZAS_PAGOS")) & ", 500, 100, 50, 350, 'C001', 'P')")
+        Dim f As New Global.clsPOS.frmVerRutaSoldelin With {.ID = Ruta}
+        f.Show()
+        Dim Grid As DataGridView = DirectCast(f.Controls.Find("Grid", True)(0), DataGridView)
+        Assert.Equal(350.0, CDbl(Grid("SALDO", 0).Value), 2)
+    End Sub
 End Class
