@@ -389,4 +389,15 @@ Public Class MovCajaYMenuTests
         Assert.Equal(2, CInt(Base.Escalar("SELECT FOLIO FROM CABEZAS WHERE ID=(SELECT MAX(ID) FROM CABEZAS)")))
         Assert.Equal("3", Control(Of ClassLibrary1.UserControl1)(f, "txtFolio").Texto)
     End Sub
+    ' 012.38: the detail of a saved collection (frmVerDetalle, from the payments history) prints its lines also when a
+    ' line has no second or third payment stored (a NULL amount ended the print in an error).
+    <Fact>
+    Public Sub VerDetalle_ImprimeUnaLineaSinSegundoAbono()
+        Base.Escalar("INSERT INTO ABONOS_DET (IDABONO, CLAVE, CLIENTE, FECHA, REF, CARGO, ABONO1, ABONO2, ABONO3, SALDO, ABONO) VALUES (1, 'C001', 'JUAN PEREZ', '20260301', 'T-7', 500, 200, NULL, NULL, 300, 200)")
+        Dim f As New Global.clsPOS.frmVerDetalle With {.ID = 1, .StrFecha = "01/03/2026"}
+        f.Show()
+        Dim Texto As String = TextoImpreso(Sub() Control(Of Button)(f, "btnImprimir").PerformClick())
+        Assert.Contains("JUAN PEREZ", Texto)
+        Assert.Contains("200.00", Texto)
+    End Sub
 End Class
