@@ -144,6 +144,13 @@ Public Class frmListadoAlmacen
 
         ' Excel is shown only after every cell is written.
         objApp_Late.Visible = True
+        If System.Runtime.InteropServices.Marshal.IsComObject(objApp_Late) Then
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(objSheet_Late)
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(objBook_Late)
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(objApp_Late)
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
+        End If
     End Sub
 
     Private Sub Ver(Optional ByVal Cancelar As Boolean = False)
@@ -378,7 +385,10 @@ Public Class frmListadoAlmacen
         Dim f2 As Date
 
         Dim con As New clsConexiones.clsConexiones
-        If Not con.Conexion(cn) Then Exit Sub
+        If Not con.Conexion(cn) Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         ' strVista is joined in as text because a table or view name cannot be an SQL parameter.
         ' It comes from Vistas.ini, with VISTA_ALMACEN as the default.
@@ -609,7 +619,7 @@ Public Class frmListadoAlmacen
 
             ' The loop stops at the first menu entry with this tag whose permission is granted. If
             ' none matches, REC ends at UBound+1 and the check below exits. If no menu rows were
-            ' loaded, Perfil is Nothing, UBound throws, and the Catch ends the handler.
+            ' loaded, Perfil is Nothing, UBound throws, and the Catch shows the error.
             For REC = 0 To UBound(Perfil) Step 1
                 ' Node tags are trimmed when the tree is built and Perfil tags are not. A match
                 ' therefore needs the Menus tag to have no surrounding spaces.
@@ -648,7 +658,7 @@ Public Class frmListadoAlmacen
             Rep.Reporte(TreeView1.SelectedNode.Tag)
             Rep = Nothing
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
