@@ -123,6 +123,7 @@ Public Class frmAyudaProveedores
 
         End Select
 
+        Try
         Cmd = New SqlClient.SqlCommand(Query, Cnn)
         Cmd.Parameters.Add("@Cod", SqlDbType.VarChar)
         Cmd.Parameters("@Cod").Value = txtFiltro.Texto
@@ -164,10 +165,10 @@ Public Class frmAyudaProveedores
         paginar()
 
         BindingSource1.DataSource = dt
-        Cnn.Close()
-
-
-        Me.Cursor = Cursors.Default
+        Finally
+            Cnn.Close()
+            Me.Cursor = Cursors.Default
+        End Try
         Dim anchoGrid As Integer
         Dim Campos As String
         ' Widths are stored per column name, and "-1" means none has been saved yet. Setting Width
@@ -267,7 +268,7 @@ Public Class frmAyudaProveedores
         If e.KeyCode = Keys.Enter Then
             ' Marked handled so the grid does not move to the next row before the key is read.
             e.Handled = True
-            Clave = Grid.Item(Grid.Columns.Item("CLAVE").Index, Grid.CurrentRow.Index).Value
+            If Grid.CurrentRow IsNot Nothing Then Clave = Grid.Item(Grid.Columns.Item("CLAVE").Index, Grid.CurrentRow.Index).Value
             Regresa()
         End If
     End Sub
