@@ -166,6 +166,22 @@ Public Class AlmacenTests
         Assert.Equal({"P1=3", "P2=8"}, Hoja.ToArray())
     End Sub
 
+    ' 013.7: on the count sheet a count above the stock goes to AJUSTE POS, one below it to AJUSTE NEG.
+    <Fact>
+    Public Sub InventarioFisico_ConteoDaAjustePositivoONegativo()
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, LINEA, EXISTENCIA) VALUES ('F1', 'FOCO', 'FOCOS', 10)")
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, LINEA, EXISTENCIA) VALUES ('F2', 'FUSIBLE', 'FOCOS', 10)")
+        Dim f As New Global.clsProcesosAlmacen.frmInventarioFisico With {.strSQL = "SELECT LINEA, CODIGO, DESCRIPCION, EXISTENCIA FROM INVENTARIO WHERE LINEA = 'FOCOS' ORDER BY CODIGO"}
+        f.Show()
+        Dim G = Ctl(Of DataGridView)(f, "Grid")
+        For Each Linea In {New Object() {0, "13"}, New Object() {1, "6"}}
+            G.Item("CONTEO", Linea(0)).Value = Linea(1)
+            f.GetType().GetMethod("Grid_CellEndEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {G, New DataGridViewCellEventArgs(G.Columns("CONTEO").Index, Linea(0))})
+        Next
+        Assert.Equal({"F1 +3 -", "F2 + -4"}, G.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells("CODIGO").Value & " +" & Convert.ToString(r.Cells("AJUSTE POS").Value) & " -" & Convert.ToString(r.Cells("AJUSTE NEG").Value)).ToArray())
+        f.Close()
+    End Sub
+
     ' 013.6: a conversion of 2 packages of T1 holding 12 each takes 2 T1 out and puts 24 T2 in; an empty field is refused.
     <Fact>
     Public Sub Conversion_SacaPaquetesYMeteUnidades()
