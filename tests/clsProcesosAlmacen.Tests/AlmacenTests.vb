@@ -182,6 +182,35 @@ Public Class AlmacenTests
         f.Close()
     End Sub
 
+    ' 013.3: lines imported from a sheet into a neutral document are added after the lines it already has.
+    <Fact>
+    Public Sub ImportarExcel_AgregaTrasLasPartidasExistentes()
+        Base.Escalar("INSERT INTO DEF_DOCTOS (CLAVE, CONCEPTO, TIPO, FAMILIA, [DEFAULT], SERIE, FOLIO, AFECTA_INVENTARIO, COSTO_PROMEDIO, ULTIMO_COSTO, AFECTA_INV, CANCELABLE) VALUES ('MUX', 'MUESTRAS X', 'ALMACEN', 'ALMACEN', 0, '', 1, 0, 0, 0, 0, 1)")
+        Dim Antes = Application.OpenForms.Cast(Of Form).ToList()
+        Contestando(Sub() Call New Global.clsProcesosAlmacen.clsProcesos().Proceso("MUX"))
+        Dim f As Global.clsProcesosAlmacen.frmDoctoNeutro = Application.OpenForms.OfType(Of Global.clsProcesosAlmacen.frmDoctoNeutro).First(Function(x) Not Antes.Contains(x))
+        Dim Grid = Ctl(Of DataGridView)(f, "Grid")
+        Dim R = Grid.Rows.Add()
+        Grid("CODIGO", R).Value = "T1"
+        Grid("CANTIDAD", R).Value = 4
+        f.LLenaRenglon(R, True)
+        Dim Hoja As New DataTable
+        Hoja.Columns.Add("SKU")
+        Hoja.Columns.Add("CANT")
+        Hoja.Rows.Add("T2", "2")
+        Dim i As New Global.clsProcesosAlmacen.frmImportarExcel With {.TipoDocto = Global.clsProcesosAlmacen.frmImportarExcel.famCompras.Almacen}
+        i.Show()
+        Ctl(Of DataGridView)(i, "Grid").DataSource = Hoja
+        Ctl(Of ClassLibrary1.UserControl1)(i, "txtCantidad").Texto = "CANT"
+        Ctl(Of ClassLibrary1.UserControl1)(i, "txtCodigo").Texto = "SKU"
+        Ctl(Of RadioButton)(i, "optUltCosto").Checked = True
+        ' Validar enables Aceptar once the preview has rows; here the preview is set directly.
+        Ctl(Of Button)(i, "btnAceptar").Enabled = True
+        Contestando(Sub() Ctl(Of Button)(i, "btnAceptar").PerformClick())
+        Assert.Equal({"T1=4", "T2=2"}, Grid.Rows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow).Select(Function(x) x.Cells("CODIGO").Value & "=" & x.Cells("CANTIDAD").Value).ToArray())
+        f.Close()
+    End Sub
+
     ' 013.6: a conversion of 2 packages of T1 holding 12 each takes 2 T1 out and puts 24 T2 in; an empty field is refused.
     <Fact>
     Public Sub Conversion_SacaPaquetesYMeteUnidades()
