@@ -128,4 +128,20 @@ Public Class ProveedoresTests
             Assert.Equal("H2", Ayuda.Clave)
         End Using
     End Sub
+
+    ' 015.4: Enter in the lookup's grid after a search that found nothing leaves it open, with no key.
+    <Fact>
+    Public Sub Ayuda_EnterSinResultadosNoTruena()
+        Using F As New Global.clsProveedores.frmAyudaProveedores
+            F.Show()
+            C(Of ComboBox)(F, "cboFiltrarX").SelectedItem = "NOMBRE"
+            C(Of UserControl1)(F, "txtFiltro").Texto = "NINGUNO"
+            C(Of Button)(F, "btnMostrar").PerformClick()
+            Dim Grid = C(Of DataGridView)(F, "Grid")
+            Assert.Equal(0, Grid.Rows.Count)
+            F.GetType().GetMethod("Grid_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {Grid, New KeyEventArgs(Keys.Enter)})
+            Assert.False(F.Ok)
+            Assert.True(F.Visible)
+        End Using
+    End Sub
 End Class
