@@ -44,7 +44,7 @@ Public Class frmVistas
         cn.Close()
 
         ' This fires only when the database has no tables at all. If there are tables but no
-        ' matching views, the list stays empty with no message.
+        ' matching views, the check after the loop shows it.
         If dt.Rows.Count = 0 Then
             Mensaje.Mensaje("No se han configurado documentos para el Punto de Venta (Notas).", "", True)
             Exit Sub
@@ -66,6 +66,9 @@ Public Class frmVistas
                 End If
             End If
         Next
+        If lstNotas.Items.Count = 0 Then
+            Mensaje.Mensaje("No se han configurado documentos para el Punto de Venta (Notas).", "", True)
+        End If
 
         lstNotas.Refresh()
     End Sub
