@@ -86,6 +86,9 @@ Public Class frmVistas
                 End If
             End If
         Next
+        If lstNotas.Items.Count = 0 Then
+            modCompras.Mensaje.Mensaje("No se han configurado documentos para el Punto de Venta (Notas).", "", True, False, True)
+        End If
 
         lstNotas.Refresh()
 
