@@ -54,8 +54,8 @@ Public Class frmVistas
             ' are walked.
             objCnx.Close()
 
-            ' This only catches a database with no tables at all; if no view matches, the list is
-            ' simply left empty.
+            ' This only catches a database with no tables at all; if no view matches, the check
+            ' after the loop shows it.
             If Tablas.Rows.Count = 0 Then
                 modFacturas.Mensaje.Mensaje("No se han configurado documentos para el Punto de Venta (Notas).", "", True, False, True)
                 Exit Sub
@@ -111,6 +111,9 @@ Public Class frmVistas
                 End If
 
             Next
+            If lstNotas.Items.Count = 0 Then
+                modFacturas.Mensaje.Mensaje("No se han configurado documentos para el Punto de Venta (Notas).", "", True, False, True)
+            End If
             lstNotas.Refresh()
 
         End If
