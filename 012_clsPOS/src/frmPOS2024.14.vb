@@ -26,10 +26,10 @@ Partial Public Class frmPOS2024
                 'Invertir el orden para que las mas grandes queden primero y se entiendan las mas simples
                 Dim qPart As String = "SELECT     dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION, dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF, " &
                     "  dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO_OFERTA, dbo.POLITICAS.SEAPLICA " &
-                    " FROM         dbo.POLITICAS INNER JOIN " &
-                     " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL WHERE dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' AND dbo.POLITICAS.TIPOOFERTA = 'PRECIOOFERTA' AND dbo.POLITICAS.STATUS = 'A' ORDER BY dbo.POLITICAS.CANTIDAD DESC"
-                ' The join with POL_DOCTOS gives one row per linked document type, so a policy
-                ' appears once for each of its document types, and a policy with no document type
+                    " FROM         dbo.POLITICAS " &
+                     " WHERE EXISTS (SELECT 1 FROM dbo.POL_DOCTOS WHERE dbo.POL_DOCTOS.CLAVE_POL = dbo.POLITICAS.CLAVE) AND dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' AND dbo.POLITICAS.TIPOOFERTA = 'PRECIOOFERTA' AND dbo.POLITICAS.STATUS = 'A' ORDER BY dbo.POLITICAS.CANTIDAD DESC"
+                ' The EXISTS check on POL_DOCTOS returns each policy once, whatever the number
+                ' of its document types, and a policy with no document type
                 ' is not returned at all.
                 TablaSQL = Codigos.LeerSQL(qPart, CnnSql)
                 ' Resets the table to the empty slot 0 before refilling it.
@@ -111,8 +111,8 @@ SgtePolitica:
 
                 qPart = "SELECT     dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION, dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF, " &
                    "  dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO, dbo.POLITICAS.SUSTITUTIVA " &
-                   " FROM         dbo.POLITICAS INNER JOIN " &
-                    " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL WHERE dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' AND dbo.POLITICAS.TIPOOFERTA = 'PRECIO' AND dbo.POLITICAS.STATUS = 'A' ORDER BY dbo.POLITICAS.CANTIDAD DESC"
+                   " FROM         dbo.POLITICAS " &
+                    " WHERE EXISTS (SELECT 1 FROM dbo.POL_DOCTOS WHERE dbo.POL_DOCTOS.CLAVE_POL = dbo.POLITICAS.CLAVE) AND dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' AND dbo.POLITICAS.TIPOOFERTA = 'PRECIO' AND dbo.POLITICAS.STATUS = 'A' ORDER BY dbo.POLITICAS.CANTIDAD DESC"
                 ' Unlike the first pass, this pass and the discount pass load policies without
                 ' comparing FECHAI/FECHAF to the POS date.
                 TablaSQL = Codigos.LeerSQL(qPart, CnnSql)
@@ -207,8 +207,8 @@ SgtePolitica:
 
                 qPart = "SELECT     dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION, dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF, " &
                   "  dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PORC_DESCTO " &
-                  " FROM         dbo.POLITICAS INNER JOIN " &
-                   " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL WHERE dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' AND dbo.POLITICAS.TIPOOFERTA = 'DESCUENTO' AND dbo.POLITICAS.STATUS = 'A' ORDER BY dbo.POLITICAS.CANTIDAD DESC"
+                  " FROM         dbo.POLITICAS " &
+                   " WHERE EXISTS (SELECT 1 FROM dbo.POL_DOCTOS WHERE dbo.POL_DOCTOS.CLAVE_POL = dbo.POLITICAS.CLAVE) AND dbo.POLITICAS.TIPOPOLITICA='PARTIDAS' AND dbo.POLITICAS.TIPOOFERTA = 'DESCUENTO' AND dbo.POLITICAS.STATUS = 'A' ORDER BY dbo.POLITICAS.CANTIDAD DESC"
                 ' Rows come ordered by CANTIDAD descending, as in the first two passes.
                 TablaSQL = Codigos.LeerSQL(qPart, CnnSql)
                 ' Resets the table to the empty slot 0 before refilling it.
@@ -285,12 +285,12 @@ SgtePolitica:
                 Q = 0
 
                 ' No TIPOOFERTA filter and no ORDER BY here, so every active KITTS policy is read
-                ' in whatever order the database returns. The join again gives one row per linked
-                ' document type.
+                ' in whatever order the database returns. The EXISTS check returns each kit once,
+                ' whatever the number of its document types.
                 Dim qPart As String = "SELECT     dbo.POLITICAS.CLAVE, dbo.POLITICAS.DESCRIPCION, dbo.POLITICAS.VIGENCIA, dbo.POLITICAS.FECHAI, dbo.POLITICAS.FECHAF, " &
                     "  dbo.POLITICAS.CANTIDAD, dbo.POLITICAS.PRECIO_OFERTA " &
-                    " FROM         dbo.POLITICAS INNER JOIN " &
-                     " dbo.POL_DOCTOS ON dbo.POLITICAS.CLAVE = dbo.POL_DOCTOS.CLAVE_POL WHERE dbo.POLITICAS.TIPOPOLITICA='KITTS'  AND dbo.POLITICAS.STATUS = 'A'"
+                    " FROM         dbo.POLITICAS " &
+                     " WHERE EXISTS (SELECT 1 FROM dbo.POL_DOCTOS WHERE dbo.POL_DOCTOS.CLAVE_POL = dbo.POLITICAS.CLAVE) AND dbo.POLITICAS.TIPOPOLITICA='KITTS'  AND dbo.POLITICAS.STATUS = 'A'"
                 TablaSQL = Codigos.LeerSQL(qPart, CnnSql)
                 ' Resets the table to the empty slot 0 before refilling it.
                 ReDim PromoKitt(0)
