@@ -79,6 +79,7 @@ Partial Public Class frmPOS2024
             ' Single quotes in the key are doubled so the key stays a literal inside the quoted
             ' SQL string.
             TablaC = Cn.LeerSQL("SELECT NOMBRE, CREDITO, DIAS_CREDITO, DESCTO_CONTADO, SALDO, LIM_CREDITO, PRECIO FROM CLIENTES WHERE CLAVE='" & txtCliente.Texto.Replace("'", "''") & "'", CnA)
+            CnA.Close()
 
             If TablaC.Rows.Count = 0 Then
                 modPOS.Mensaje.Mensaje("El cliente con la clave " & txtCliente.Texto & " no se encontró.", "", True, False, True)
@@ -134,7 +135,7 @@ Partial Public Class frmPOS2024
                 If Len(txtNombreCliente.Texto) > 0 Then btnCliente.Enabled = True : ErrorProvider1.Clear()
             End If
         Catch ex As Exception
-
+            modPOS.Mensaje.Mensaje(ex.Message, "", True, False, True)
         End Try
     End Sub
 
@@ -191,7 +192,7 @@ Partial Public Class frmPOS2024
 
         Dim columna As Integer
         columna = Grid.CurrentCell.ColumnIndex
-        If columna = Grid.Columns("CANTIDAD").Index Or columna = Grid.Columns("PRECIO").Index _
+        If columna = Grid.Columns("CANTIDAD").Index Or (columna = Grid.Columns("PRECIO").Index And PrecioPOS) _
         Or columna = Grid.Columns("%DESCTO").Index Then
             Dim car As Char = e.KeyChar
 
