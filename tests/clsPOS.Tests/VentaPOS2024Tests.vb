@@ -192,4 +192,53 @@ Public Class VentaPOS2024Tests
             If f IsNot Nothing Then Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor = 0
         End Try
     End Sub
+
+    ' The last-ticket button for a user with no ticket yet (MAX(ID) is NULL) crashed; the screen goes back to a new
+    ' sale, where a code goes in as usual.
+    <Fact>
+    Public Sub UltimoTicket_SinNotasDelUsuario_VuelveAVentaNueva()
+        Dim POS As New Global.clsPOS.clsPOS
+        BaseDePrueba.CerrandoMensajes(Sub() POS.Mostrar2018())
+        Application.DoEvents()
+        Dim f As Form = Application.OpenForms.OfType(Of Global.clsPOS.frmPOS2024)().Last()
+        Try
+            f.GetType().GetMethod("btnUltimo_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {Nothing, EventArgs.Empty})
+            Control(Of BigText.UserControl1)(f, "txtCodigo").Texto = "CAFE01"
+            f.GetType().GetMethod("txtCodigo_Avanza", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)
+
+            Dim Grid As DataGridView = Control(Of DataGridView)(f, "Grid")
+            Assert.Equal("CAFE01", CStr(Grid("CODIGO", 0).Value))
+            Assert.Equal(116.0, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor, 2)
+        Finally
+            ' Nuevo empties the sale, so closing the screen asks nothing.
+            f.GetType().GetMethod("btnNuevo_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {Nothing, EventArgs.Empty})
+        End Try
+    End Sub
+
+    ' A kit (KITTS policy, one CAFE01 at 100 instead of 116) entered twice at once ("2*CAFE01") gets a discount line
+    ' of 2 x 16; its total was one kit's 16, so the sale came to 216 instead of 200.
+    <Fact>
+    Public Sub KitEntradoDosVeces_DescuentaLosDosKits()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PROMOCIONES", "1")
+        BaseDePrueba.EscribeIni("Promos.ini", "DATOS", "INICIAL", "-1")
+        BaseDePrueba.EscribeIni("Promos.ini", "DATOS", "FINAL", "25")
+        Base.Escalar("INSERT INTO POLITICAS (CLAVE, DESCRIPCION, STATUS, TIPOPOLITICA, VIGENCIA, FECHAI, FECHAF, PRECIO_OFERTA) VALUES ('KIT1', 'KIT CAFE', 'A', 'KITTS', 0, '20260101', '20261231', 100)")
+        Base.Escalar("INSERT INTO POL_DOCTOS (CLAVE_POL, CLAVE_DOCTO) VALUES ('KIT1', 'POS')")
+        Base.Escalar("INSERT INTO POL_INVENTARIO (CODIGO, CLAVE, CANTIDAD, PRECIO) VALUES ('CAFE01', 'KIT1', 1, 100)")
+        Dim POS As New Global.clsPOS.clsPOS
+        BaseDePrueba.CerrandoMensajes(Sub() POS.Mostrar2018())
+        Application.DoEvents()
+        Dim f As Form = Application.OpenForms.OfType(Of Global.clsPOS.frmPOS2024)().Last()
+        Try
+            Control(Of BigText.UserControl1)(f, "txtCodigo").Texto = "2*CAFE01"
+            f.GetType().GetMethod("txtCodigo_Avanza", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)
+
+            Dim Grid As DataGridView = Control(Of DataGridView)(f, "Grid")
+            Assert.Equal("KIT1", CStr(Grid("CODIGO", 1).Value))
+            Assert.Equal(-32.0, CDbl(Grid("TOTAL", 1).Value), 2)
+            Assert.Equal(200.0, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor, 2)
+        Finally
+            f.GetType().GetMethod("btnNuevo_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {Nothing, EventArgs.Empty})
+        End Try
+    End Sub
 End Class
