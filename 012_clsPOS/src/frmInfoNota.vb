@@ -387,6 +387,7 @@ Public Class frmInfoNota
             If Acceso.Acceso(654, False, "") = False Then
                 Dim FrmT As New frmClaveEliminar
                 FrmT.ShowDialog()
+                FrmT.Dispose()
                 If FrmT.Ok = True Then
                 Else
                     Exit Sub
