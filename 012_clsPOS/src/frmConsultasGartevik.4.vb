@@ -38,6 +38,7 @@ Partial Public Class frmConsultasGartevik
             Else
                 Dim cve As New frmClaveEliminar
                 cve.ShowDialog()
+                cve.Dispose()
                 If Not cve.Ok Then
                     Exit Sub
                 End If
