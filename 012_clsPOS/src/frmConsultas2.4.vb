@@ -30,6 +30,7 @@ Partial Public Class frmConsultas2
             If Not Acceso.Acceso(654, False) Then
                 Dim f As New frmClaveEliminar
                 f.ShowDialog()
+                f.Dispose()
                 If f.Ok = False Then Exit Sub
             End If
         End If
