@@ -195,6 +195,7 @@ Public Class frmConsultasPedidos2
                 Dim frm As New frmClaveEliminar
 
                 frm.ShowDialog()
+                frm.Dispose()
 
                 If frm.Ok Then
                 Else
