@@ -382,7 +382,7 @@ Public Class frmPosTouch
         ReDim oBotonInv(dtCarga.Rows.Count)
         ReDim lblPrecios(dtCarga.Rows.Count)
         ReDim Catalogo(dtCarga.Rows.Count)
-        LimpiaPanel()
+        LiberaPanel(PanelTodos)
         Indice = 1
         ' Pagina is reset before drawing, so the loop bound 42 * Pagina + 42 is 42.
         Pagina = 0
@@ -1039,19 +1039,10 @@ Public Class frmPosTouch
         End If
         txtCodigo.Enfoca()
     End Sub
-    Private Sub LimpiaPanel()
-        Dim Controles(PanelTodos.Controls.Count - 1) As Control
-        PanelTodos.Controls.CopyTo(Controles, 0)
-        PanelTodos.Controls.Clear()
-        For Each C As Control In Controles
-            If TypeOf C Is Button AndAlso CType(C, Button).Image IsNot Nothing Then CType(C, Button).Image.Dispose()
-            C.Dispose()
-        Next
-    End Sub
     Private Sub btnAnt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnt.Click
         Pagina = Pagina - 1
         intLeft = Inc
-        LimpiaPanel()
+        LiberaPanel(PanelTodos)
 
         For Intdos = ((42 * Pagina) + 1) To ((42 * Pagina) + 42)
             BotonProductos(Intdos)
@@ -1062,7 +1053,7 @@ Public Class frmPosTouch
     Private Sub btnSig_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSig.Click
         Pagina = Pagina + 1
         intLeft = Inc
-        LimpiaPanel()
+        LiberaPanel(PanelTodos)
         Dim Intdos As Integer = (42 * Pagina) + 1
         Do While Intdos <= ((42 * Pagina) + 42) And Intdos < Indice
             BotonProductos(Intdos)

@@ -368,7 +368,7 @@ Final:
         Cmd.Close()
         ReDim oBotonInv(t1.Rows.Count)
         ReDim Catalogo(t1.Rows.Count)
-        LimpiaPanel()
+        LiberaPanel(PanelTodos)
         Indice = 1
         Pagina = 0
         For Each Dr As DataRow In t1.Rows
@@ -1018,18 +1018,6 @@ Final:
         txtCodigo.Enfoca()
     End Sub
 
-    Private Sub LimpiaPanel()
-        Dim Controles(PanelTodos.Controls.Count - 1) As Control
-        PanelTodos.Controls.CopyTo(Controles, 0)
-        PanelTodos.Controls.Clear()
-        For Each C As Control In Controles
-            For Each B As Control In C.Controls
-                If TypeOf B Is Button AndAlso CType(B, Button).Image IsNot Nothing Then CType(B, Button).Image.Dispose()
-            Next
-            C.Dispose()
-        Next
-    End Sub
-
     Private Sub btnAnt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnt.Click
         ' Earlier pages are always full, so 42 buttons are drawn without checking Indice. Layout
         ' restarts at the left margin Inc.
@@ -1037,7 +1025,7 @@ Final:
         Dim Contador As Integer
         Contador = (42 * Pagina) + 1
         intLeft = Inc
-        LimpiaPanel()
+        LiberaPanel(PanelTodos)
         Do While Contador <= (42 * Pagina) + 42
             BotonProductos(Contador)
             Contador += 1
@@ -1051,7 +1039,7 @@ Final:
         ' 2 shows 85 to 100 and turns it off.
         Pagina += 1
         intLeft = Inc
-        LimpiaPanel()
+        LiberaPanel(PanelTodos)
         Dim Contador As Integer
         Contador = (42 * Pagina) + 1
         Do While Contador <= (42 * Pagina) + 42 And Contador < Indice

@@ -400,7 +400,7 @@ hayboton:
         ReDim oBotonInv(Dt.Rows.Count)
         ReDim lblPrecios(Dt.Rows.Count)
         ReDim Catalogo(Dt.Rows.Count)
-        LimpiaPanel()
+        LiberaPanel(PanelTodos)
         Indice = 1
         ' Switching lines always returns to the first page.
         Pagina = 0
@@ -1079,17 +1079,6 @@ resolver:
         txtCodigo.Enfoca()
     End Sub
 
-    Private Sub LimpiaPanel()
-        Dim Controles(PanelTodos.Controls.Count - 1) As Control
-        PanelTodos.Controls.CopyTo(Controles, 0)
-        PanelTodos.Controls.Clear()
-        For Each C As Control In Controles
-            For Each B As Control In C.Controls
-                If TypeOf B Is Button AndAlso CType(B, Button).Image IsNot Nothing Then CType(B, Button).Image.Dispose()
-            Next
-            C.Dispose()
-        Next
-    End Sub
     ''' <summary>
     ''' Shows the previous page of products. Page p covers indices p*Total+1 to p*Total+Total; with
     ''' 8x5, page 1 covers 41 to 80.
@@ -1102,7 +1091,7 @@ resolver:
         Dim Total As Integer = Columnas * Renglones
         i = (Total * Pagina) + 1
         intLeft = Inc
-        LimpiaPanel()
+        LiberaPanel(PanelTodos)
         Do While i <= (Total * Pagina) + Total
             BotonProductos((i))
             i = i + 1
@@ -1118,7 +1107,7 @@ resolver:
         Dim i As Integer
         Pagina = Pagina + 1
         intLeft = Inc
-        LimpiaPanel()
+        LiberaPanel(PanelTodos)
         Dim Columnas As Integer = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "COLUMNAS", 8)
         Dim Renglones As Integer = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "RENGLONES", 5)
         Dim Total As Integer = Columnas * Renglones

@@ -312,7 +312,7 @@ Public Class frmSysalor2
         ReDim oBotonInv(oTabla.Rows.Count)
         ReDim lblPrecios(oTabla.Rows.Count)
         ReDim Catalogo(oTabla.Rows.Count)
-        LimpiaPanel()
+        LiberaPanel(PanelTodos)
 
         Indice = 1
         Pagina = 0
@@ -1054,16 +1054,6 @@ Public Class frmSysalor2
 
     End Sub
 
-    Private Sub LimpiaPanel()
-        Dim Controles(PanelTodos.Controls.Count - 1) As Control
-        PanelTodos.Controls.CopyTo(Controles, 0)
-        PanelTodos.Controls.Clear()
-        For Each C As Control In Controles
-            If TypeOf C Is Button AndAlso CType(C, Button).Image IsNot Nothing Then CType(C, Button).Image.Dispose()
-            C.Dispose()
-        Next
-    End Sub
-
     Private Sub btnAnt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnt.Click
         Pagina -= 1
 
@@ -1073,7 +1063,7 @@ Public Class frmSysalor2
         intLeft = Inc
 
 
-        LimpiaPanel()
+        LiberaPanel(PanelTodos)
         ' There is no bound check against Indice here. Only the last page can be partial, and
         ' going back always lands on an earlier, full page.
         Do While i <= 42 * Pagina + 42
@@ -1097,7 +1087,7 @@ Public Class frmSysalor2
 
         i = 42 * Pagina + 1
 
-        LimpiaPanel()
+        LiberaPanel(PanelTodos)
         ' The loop stops at Indice, so the last page may be partial. If i ends below Indice, more
         ' pages remain.
         Do While i <= 42 * Pagina + 42 And i < Indice

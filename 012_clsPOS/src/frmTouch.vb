@@ -226,7 +226,7 @@ Public Class frmTouch
         ReDim oBotonInv(DT.Rows.Count) '2020
         ReDim lblPrecios(DT.Rows.Count) '2022
         ReDim Catalogo(DT.Rows.Count)
-        LiberaPanel()
+        LiberaPanel(PanelTodos)
         PanelTodos.Controls.Clear()
 
         Indice = 0
@@ -302,7 +302,7 @@ Public Class frmTouch
         ReDim oBotonInv(DT.Rows.Count) '2020
         ReDim lblPrecios(DT.Rows.Count) '2022
         ReDim Catalogo(DT.Rows.Count)
-        LiberaPanel()
+        LiberaPanel(PanelTodos)
         PanelTodos.Controls.Clear()
 
         Indice = 0
@@ -530,7 +530,7 @@ Public Class frmTouch
         Pagina = Pagina + 1
         intLeft = Inc
 
-        LiberaPanel()
+        LiberaPanel(PanelTodos)
         PanelTodos.Controls.Clear()
 
         Dim i As Integer = (42 * Pagina)
@@ -554,7 +554,7 @@ Public Class frmTouch
         Dim I As Integer = (42 * Pagina)
         intLeft = Inc
 
-        LiberaPanel()
+        LiberaPanel(PanelTodos)
         PanelTodos.Controls.Clear()
 
         Do While I <= (42 * Pagina) + 41
@@ -568,16 +568,6 @@ Public Class frmTouch
 
         btnSig.Enabled = True
 
-    End Sub
-
-    Private Sub LiberaPanel()
-        For k As Integer = PanelTodos.Controls.Count - 1 To 0 Step -1
-            Dim c As Control = PanelTodos.Controls(k)
-            If TypeOf c Is Button AndAlso CType(c, Button).Image IsNot Nothing Then
-                CType(c, Button).Image.Dispose()
-            End If
-            c.Dispose()
-        Next
     End Sub
 
     Private Sub grid_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles grid.CellContentClick

@@ -571,4 +571,21 @@ Module modPOS
         ConvertToRbg = Color.FromArgb(CInt(r), CInt(g), CInt(b))
     End Function
 
+    ''' <summary>
+    ''' Takes every tile off a touch screen's product panel and disposes it, with the picture of the
+    ''' tile's button or of the buttons inside it.
+    ''' </summary>
+    Public Sub LiberaPanel(ByVal Panel As Control)
+        Dim Controles(Panel.Controls.Count - 1) As Control
+        Panel.Controls.CopyTo(Controles, 0)
+        Panel.Controls.Clear()
+        For Each C As Control In Controles
+            If TypeOf C Is Button AndAlso CType(C, Button).Image IsNot Nothing Then CType(C, Button).Image.Dispose()
+            For Each B As Control In C.Controls
+                If TypeOf B Is Button AndAlso CType(B, Button).Image IsNot Nothing Then CType(B, Button).Image.Dispose()
+            Next
+            C.Dispose()
+        Next
+    End Sub
+
 End Module
