@@ -131,6 +131,7 @@ Public Class frmProveedores
                 txtColonia.Texto = Registro("COLONIA")
                 txtCP.Texto = Registro("CP")
                 txtNoExt.Texto = Registro("NO_EXT")
+                txtNoInt.Texto = Registro("NO_INT")
                 txtLocalidad.Texto = Registro("LOCALIDAD")
                 txtMunicipio.Texto = Registro("MUNICIPIO")
                 txtEstado.Texto = Registro("ESTADO")
@@ -299,6 +300,7 @@ Public Class frmProveedores
             Next
             conEx.GrabarVarios("CONTACTOS_PROV", rTablaContactos, Conn)
         End If
+        Conn.Close()
 
 
         ' Messages and the key lock depend on the main save; the contact save result is not
