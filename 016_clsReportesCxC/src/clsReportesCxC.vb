@@ -9,6 +9,7 @@ Partial Public Class clsReportesCxC
         Frm.Cliente = Cliente
         Frm.NombreCliente = Nombre
         Frm.ShowDialog()
+        Frm.Dispose()
         Frm = Nothing
     End Sub
 
