@@ -65,7 +65,7 @@ Public Class frmAnalisis
       ' The column title is set from N before Dias is multiplied; the date limit uses the
       ' multiplied value.
       Titulo = "Venc " & (Dias * 2 + 1) & " y más"
-      Dias = Dias * 3
+      Dias = Dias * 2 + 1
       FechaVencC = DateAdd(DateInterval.Day, -Dias, FechaHoyC)
       .Columns.Add(Titulo, Titulo)
       .Columns(Titulo).DefaultCellStyle.Format = "#,##0.00"
@@ -78,7 +78,7 @@ Public Class frmAnalisis
 
       Dias = Val(txtIntervalo.Texto)
       Titulo = "Venc " & (Dias + 1) & "-" & (Dias * 2)
-      Dias = Dias * 2
+      Dias = Dias + 1
       FechaVencC = DateAdd(DateInterval.Day, -Dias, FechaHoyC)
       .Columns.Add(Titulo, Titulo)
       .Columns(Titulo).DefaultCellStyle.Format = "#,##0.00"
@@ -233,9 +233,9 @@ Public Class frmAnalisis
         FechaVencP = CDate(D.Item("FECHA_VENC"))
 
         ' With interval N and chosen date F, the chain assigns each document to exactly one column
-        ' by FECHA_VENC: column 2 up to F-3N, column 3 up to F-2N, column 4 before F, column 5 on
+        ' by FECHA_VENC: column 2 up to F-(2N+1), column 3 up to F-(N+1), column 4 before F, column 5 on
         ' F, column 6 up to F+N, column 7 up to F+2N, column 8 beyond. For N=15 those limits are
-        ' F-45, F-30, F-1, F, F+15 and F+30. Branch order matters because each test relies on the
+        ' F-31, F-16, F-1, F, F+15 and F+30. Branch order matters because each test relies on the
         ' earlier ones having failed.
         If FechaVencP <= FechaVencC2 Then
           .Item(2, Renglon).Value += Saldo
