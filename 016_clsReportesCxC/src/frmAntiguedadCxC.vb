@@ -149,7 +149,7 @@ Public Class frmAntiguedadCxC
                 "          - ISNULL              (dbo.TraerAbonosFecha(CLIENTES_1.CLAVE, CXC.REFERENCIA, 'C', '" & PivoteStr & "  '), 0) - ISNULL " & _
                 "                             ((SELECT     ROUND(SUM(dbo.TraerDevolucionesPorAplicar(CUENTA, REFERENCIA)), 2) AS Expr1 " & _
                 "                                 FROM          CXC AS OT_1 " & _
-                "                                 WHERE      (CUENTA = CXC.CUENTA) AND (REFERENCIA = OT_1.REFERENCIA)), 0)) AS SALDO, CXC.REFERENCIA, CXC.FECHA_VENC " & _
+                "                                 WHERE      (CUENTA = CXC.CUENTA) AND (REFERENCIA = CXC.REFERENCIA)), 0)) AS SALDO, CXC.REFERENCIA, CXC.FECHA_VENC " & _
                 "FROM         CLIENTES INNER JOIN " & _
                 "                      CXC ON CLIENTES.CLAVE = CXC.CLIENTE " & _
                 "                      RIGHT OUTER JOIN CLIENTES AS CLIENTES_1 ON CXC.CLIENTE = CLIENTES_1.CLAVE   " & _
@@ -162,6 +162,7 @@ Public Class frmAntiguedadCxC
         Dim Conn As New clsConexiones.clsConexiones
         Dim Conexion As New SqlClient.SqlConnection
         If Not Conn.Conexion(Conexion) Then
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
 
@@ -259,12 +260,12 @@ Public Class frmAntiguedadCxC
     End Sub
 
     ''' <summary>
-    ''' Returns the whole number of days between the due date and the cut-off date, without a sign.
+    ''' Returns the whole number of days from the due date to the cut-off date; negative when not yet due.
     ''' </summary>
     Private Function DameDias(ByVal FechaVence As Date, ByVal Pivote As Date) As Long
         Dim Result As Long = 0
         Result = (FechaVence - Pivote).TotalDays
-        Result = Math.Abs(Result)
+        Result = -Result
         Return Result
     End Function
 
@@ -446,6 +447,11 @@ Public Class frmAntiguedadCxC
 
         '/ MOSTRAR DOCUMENTO EXCEL
         application.Visible = True
+        If System.Runtime.InteropServices.Marshal.IsComObject(application) Then
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(workSheet)
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(workBook)
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(application)
+        End If
     End Sub
 
     Private Sub btnImprimir_Click(sender As System.Object, e As System.EventArgs) Handles btnImprimir.Click
