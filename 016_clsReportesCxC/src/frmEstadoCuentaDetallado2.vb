@@ -145,6 +145,7 @@ Public Class frmEstadoCuentaDetallado2
                 ' handler has returned.
                 tmrClose.Enabled = True
             Catch ex As Exception
+                If cnl IsNot Nothing Then cnl.Close()
                 MsgBox(ex.Message)
             End Try
         End If
