@@ -144,6 +144,7 @@ Public Class frmFiltroCobranzaGeneralBis
                 dts.SelectCommand.Parameters.AddWithValue("@Empresa", cboEmpresa.Text)
             End If
             Row = 0
+            ds = New DataSet
             dts.Fill(ds)
             ' These table names become the element names in the XML that the report reads.
             ds.Tables(0).TableName = "CLIENTES"
@@ -194,6 +195,8 @@ Public Class frmFiltroCobranzaGeneralBis
             ' handler has returned.
             Me.tmrClose.Enabled = True
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
+            If cnl IsNot Nothing Then cnl.Close()
             MsgBox(ex.Message)
         End Try
     End Sub
@@ -298,7 +301,7 @@ Public Class frmFiltroCobranzaGeneralBis
     End Sub
 
     Private Sub frmFiltroCobranzaGeneralBis_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
-        ' Each resize checks radFechaElabora again, which sets CualFecha through its handler.
-        radFechaElabora.Checked = True
+        ' A resize checks radFechaElabora only when the due-date option is not chosen, which sets CualFecha through its handler.
+        If Not radFechaVenc.Checked Then radFechaElabora.Checked = True
     End Sub
 End Class
