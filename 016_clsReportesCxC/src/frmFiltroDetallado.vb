@@ -152,6 +152,8 @@ Public Class frmFiltroDetallado
             '////////////////////////////////////////////////////////////////////////////////////////////////////////////////
 
         Catch ex As Exception
+            If cnl IsNot Nothing Then cnl.Close()
+            Me.Cursor = Cursors.Default
             MsgBox(ex.Message)
         End Try
 
@@ -242,11 +244,11 @@ Public Class frmFiltroDetallado
                 lblNombre.Text = ""
             Else
                 lblNombre.Text = dr("NOMBRE")
+                ErrorProvider1.Clear()
             End If
-            ErrorProvider1.Clear()
             Procedure = Nothing
         Catch ex As Exception
-
+            lblNombre.Text = ""
         End Try
     End Sub
 
