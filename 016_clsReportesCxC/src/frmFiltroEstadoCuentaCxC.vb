@@ -82,6 +82,7 @@ Public Class frmFiltroEstadoCuentaCxC
         Dim Da As SqlClient.SqlDataAdapter
         Dim CnExterno As New SqlClient.SqlConnection
 
+        Try
         Cn.Conexion(CnExterno)
         Da = New SqlClient.SqlDataAdapter(Sql, CnExterno)
         Da.SelectCommand.Parameters.AddWithValue("@CLIENTE", txtCliente.Texto)
@@ -109,10 +110,12 @@ Public Class frmFiltroEstadoCuentaCxC
         StrArchivo = System.IO.Path.GetPathRoot(AppPath) & "XML\EdoCta.xml"
         Ds.WriteXml(StrArchivo, XmlWriteMode.WriteSchema)
 
+        Finally
         CnExterno.Close()
         CnExterno = Nothing
 
         Me.Cursor = Cursors.Default
+        End Try
 
         Me.Hide()
         Reporte = New ReportesImpresiones.clsReportesImpresiones
@@ -177,6 +180,7 @@ Public Class frmFiltroEstadoCuentaCxC
                 Dim rwCliente As DataRow
                 rwCliente = aux.BuscaCliente(txtCliente.Texto, "NOMBRE", "DIAS_CREDITO", "CREDITO", "DESCTO_CONTADO", "")
 
+                Me.ErrorProvider1.Clear()
                 If rwCliente("NOMBRE") = "" Then
                     Mensaje.Mensaje("El cliente con la clave " & txtCliente.Texto & " no se encontró.", "", True, False, True)
                     Me.ErrorProvider1.SetError(txtCliente, "El cliente con la clave " & txtCliente.Texto & " no se encontró.")
@@ -185,7 +189,6 @@ Public Class frmFiltroEstadoCuentaCxC
                     lblNombre.Text = rwCliente("NOMBRE")
                 End If
 
-                Me.ErrorProvider1.Clear()
                 aux = Nothing
             End If
 
