@@ -77,6 +77,7 @@ Public Class frmListadoNC
             Verfactura.ShowDialog()
             Verfactura = Nothing
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
 
         End Try
     End Sub
