@@ -125,6 +125,7 @@ Public Class frmProyeccionCxC
             Dim Conx As New clsConexiones.clsConexiones
             Dim Cx As New SqlClient.SqlConnection
             If Not Conx.Conexion(Cx) Then
+                Me.Cursor = Cursors.Default
                 Exit Sub
             End If
 
@@ -477,11 +478,11 @@ MetePartida:
                 .Modo = ReportesImpresiones.clsReportesImpresiones.ModoReporte.Pantalla
                 .Titulo = "PROYECCION DE COBRANZA"
                 .Periodo = "Al día: " & Format(txtFecha.Fecha, "dd/MMM/yy") & "  De los clientes: " & txtClienteIni.Texto & " al " & txtClienteFin.Texto
-                ' Headers for the four weekly columns. A cut date of 1 Mar gives "01-03 07-03".
-                .Var1 = Format(Fecha1, "dd-MM") & " " & Format(Fecha2.AddDays(-1), "dd-MM")
-                .Var2 = Format(Fecha2, "dd-MM") & " " & Format(Fecha3.AddDays(-1), "dd-MM")
-                .Var3 = Format(Fecha3, "dd-MM") & " " & Format(Fecha4.AddDays(-1), "dd-MM")
-                .Var4 = Format(Fecha4, "dd-MM") & " " & Format(Fecha5.AddDays(-1), "dd-MM")
+                ' Headers for the four weekly columns. A cut date of 1 Mar gives "01-03 08-03".
+                .Var1 = Format(Fecha1, "dd-MM") & " " & Format(Fecha2, "dd-MM")
+                .Var2 = Format(Fecha2.AddDays(1), "dd-MM") & " " & Format(Fecha3, "dd-MM")
+                .Var3 = Format(Fecha3.AddDays(1), "dd-MM") & " " & Format(Fecha4, "dd-MM")
+                .Var4 = Format(Fecha4.AddDays(1), "dd-MM") & " " & Format(Fecha5, "dd-MM")
 
                 Dim Formato As New frmRuta
                 Formato.Seccion = "PROYECCCIONCXC"
