@@ -247,6 +247,7 @@ Public Class frmProyeccionCxCDetallado
             .Mostrar()
             If .Ok Then
                 txtCliente.Texto = .Clave
+                Cliente = .Clave
             End If
         End With
         Ayuda = Nothing
@@ -326,6 +327,7 @@ Public Class frmProyeccionCxCDetallado
         Chart1.Series.Clear()
         Chart1.Series.Add("Cobranza")
 
+        If gridTotales.Rows.Count = 0 Then Exit Sub
         ' Only indexes 0 to 4 (REZAGADO to SEMANA4) are charted, and zero buckets are left out so
         ' the chart shows no empty slices. POSTERIORES and TOTAL are never drawn.
         For i As Integer = 0 To 4
@@ -344,6 +346,7 @@ Public Class frmProyeccionCxCDetallado
         Chart1.Series.Clear()
         Chart1.Series.Add("Cobranza")
 
+        If gridTotales.Rows.Count = 0 Then Exit Sub
         ' The column chart uses the same five buckets and zero filter as the pie chart.
         For i As Integer = 0 To 4
             If gridTotales.Item(i, gridTotales.Rows.Count - 1).Value <> 0 Then
@@ -399,8 +402,11 @@ Public Class frmProyeccionCxCDetallado
 
         Dim cone As New clsConexiones.clsConexiones()
         Dim cnnAutomatica As New SqlClient.SqlConnection
-        cone.Conexion(cnnAutomatica)
+        If Not cone.Conexion(cnnAutomatica) Then
+            Exit Sub
+        End If
         dt2 = cone.LeerSQL("SELECT * FROM CLIENTES WHERE CLAVE='" & Replace(Cliente, "'", "''") & "'", cnnAutomatica)
+        cnnAutomatica.Close()
 
         Dim DataSet As New DataSet
         dt2.TableName = "CLIENTE"
@@ -420,12 +426,12 @@ Public Class frmProyeccionCxCDetallado
         Ayuda.Modo = ReportesImpresiones.clsReportesImpresiones.ModoReporte.VariasFuentes
         Ayuda.Titulo = "PROYECCION DE COBRANZA DEL CLIENTE"
         Ayuda.Periodo = "Al dia: " & txtFecha.Texto
-        ' Each label ends the day before the next boundary. With Fecha1 = 1 Mar, Var1 is "01-03
-        ' 07-03".
-        Ayuda.Var1 = Format(Fecha1, "dd-MM") & " " & Format(Fecha2.AddDays(-1), "dd-MM")
-        Ayuda.Var2 = Format(Fecha2, "dd-MM") & " " & Format(Fecha3.AddDays(-1), "dd-MM")
-        Ayuda.Var3 = Format(Fecha3, "dd-MM") & " " & Format(Fecha4.AddDays(-1), "dd-MM")
-        Ayuda.Var4 = Format(Fecha4, "dd-MM") & " " & Format(Fecha5.AddDays(-1), "dd-MM")
+        ' Each label ends on its upper boundary, as DameColumna counts. With Fecha1 = 1 Mar, Var1 is
+        ' "01-03 08-03".
+        Ayuda.Var1 = Format(Fecha1, "dd-MM") & " " & Format(Fecha2, "dd-MM")
+        Ayuda.Var2 = Format(Fecha2.AddDays(1), "dd-MM") & " " & Format(Fecha3, "dd-MM")
+        Ayuda.Var3 = Format(Fecha3.AddDays(1), "dd-MM") & " " & Format(Fecha4, "dd-MM")
+        Ayuda.Var4 = Format(Fecha4.AddDays(1), "dd-MM") & " " & Format(Fecha5, "dd-MM")
         Dim Forma As New frmRuta
         Forma.Seccion = "PROYECCIONCXCCLIENTE"
         Forma.ShowDialog()
