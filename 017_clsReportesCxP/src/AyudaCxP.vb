@@ -24,7 +24,7 @@ Public Class frmRuta
             Mensaje.Mensaje("No has especifado la ruta del formato de Impresión", "", True, False, True)
             Me.txtFormato.Enfoca()
         Else
-            EscribirDatosIni(AppPath() & "\Conf.ini", "FORMATOS", Seccion, Me.txtFormato.Texto)
+            EscribirDatosIni(AppPath() & "\Formatos.ini", "FORMATOS", Seccion, Me.txtFormato.Texto)
             Me.RutaFormato = Me.txtFormato.Texto
             Me.Ok = True
             Me.Close()
