@@ -38,11 +38,11 @@ Public Class frmAnalisisDetalleCxP
             .Columns.Add("FECHA", "FECHA")
             .Columns.Add("FECHA_VENC", "FECHA_VENC")
 
-            ' Val gives 0 for text that is not a number. With 0, both overdue cutoffs equal the
-            ' report date, so everything due on or before it lands in column 3.
+            ' Val gives 0 for text that is not a number. With 0, both overdue cutoffs are the day
+            ' before the report date, so everything due before it lands in column 3.
             Days = CInt(Val(txtIntervalo.Texto))
             Titulo = "Venc " & (Days * 2) + 1
-            Days = Days * 3
+            Days = (Days * 2) + 1
             ' Each bucket step re-reads the interval before scaling it, because Days is
             ' overwritten with the multiplied value.
             FechaVencHasta = DateAdd(DateInterval.Day, -Days, FechaReporte)
@@ -57,7 +57,7 @@ Public Class frmAnalisisDetalleCxP
 
             Days = CInt(Val(txtIntervalo.Texto))
             Titulo = "Venc " & Days + 1 & "-" & Days * 2
-            Days = Days * 2
+            Days = Days + 1
             FechaVencHasta = DateAdd(DateInterval.Day, -Days, FechaReporte)
             .Columns.Add(Titulo, Titulo)
             .Columns(Titulo).DefaultCellStyle.Format = "#,##0.00"
@@ -194,7 +194,7 @@ Public Class frmAnalisisDetalleCxP
 
                 ' The ElseIf chain is ordered oldest to latest, so each branch only gets dates the
                 ' earlier ones did not take. With an interval of 15 and report date D: column 3
-                ' takes due dates up to D-45, column 4 up to D-30, column 5 before D, column 6
+                ' takes due dates up to D-31, column 4 up to D-16, column 5 before D, column 6
                 ' exactly D, column 7 up to D+15, column 8 up to D+30, and column 9 anything
                 ' later.
                 If FechaVenc <= VencHasta1 Then
@@ -411,6 +411,7 @@ Public Class frmAnalisisDetalleCxP
 
         DB.Conexion(Cnn)
         Tabla = DB.LeerSQL("SELECT * FROM PROVEEDORES WHERE CLAVE='" & Replace(Proveedor, "'", "''") & "'", Cnn)
+        Cnn.Close()
 
         Dim Ds As New DataSet
         Tabla.TableName = "PROVEEDOR"
@@ -458,6 +459,7 @@ Public Class frmAnalisisDetalleCxP
 
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        If gridTotales.Rows.Count = 0 Then Exit Sub
         Chart1.Series.Clear()
         Chart1.Series.Add("Pagos")
         For x As Integer = 0 To 6
@@ -477,6 +479,7 @@ Public Class frmAnalisisDetalleCxP
 
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        If gridTotales.Rows.Count = 0 Then Exit Sub
         Chart1.Series.Clear()
         Chart1.Series.Add("Pagos")
         For x As Integer = 0 To 6
