@@ -303,8 +303,9 @@ Public Class frmAntiguedadCxP
     Private Sub grid_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid.CellDoubleClick
 
         ' The detail screen gets the key and name of the current row and the interval as typed.
-        Dim Clave As String = grid.Item(grid.Columns("CLAVE").Index, grid.CurrentRow.Index).Value
-        Dim Nombre As String = grid.Item(grid.Columns("NOMBRE").Index, grid.CurrentRow.Index).Value
+        If e.RowIndex < 0 Then Exit Sub
+        Dim Clave As String = grid.Item(grid.Columns("CLAVE").Index, e.RowIndex).Value
+        Dim Nombre As String = grid.Item(grid.Columns("NOMBRE").Index, e.RowIndex).Value
         Dim o As New frmAntiguedadCxPDetallado
         o.Proveedor = Clave
         o.NombreProveedor = Nombre
