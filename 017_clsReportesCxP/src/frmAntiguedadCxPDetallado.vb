@@ -379,6 +379,7 @@ Public Class frmAntiguedadCxPDetallado
             Conn.Conexion(Cnn)
 
             DatCatalogo = Conn.LeerSQL("SELECT * FROM PROVEEDORES WHERE CLAVE='" & Replace(Proveedor, "'", "''") & "'", Cnn)
+            Cnn.Close()
 
             Dim DatosMultiples As New DataSet
 
