@@ -123,6 +123,7 @@ Public Class frmFiltroEstadoCuenta
         Dim SQLDA As New SqlClient.SqlDataAdapter(Qry, ConnSql)
         SQLDA.SelectCommand.Parameters.AddWithValue("@Proveedor", txtProveedor.Texto)
         Dim DS As New DataSet
+        Try
         SQLDA.Fill(DS)
 
         DS.Tables(0).TableName = "PROVEDORES"
@@ -136,9 +137,13 @@ Public Class frmFiltroEstadoCuenta
         Else
             DS.Tables(0)(0)("SALDO") = DS.Tables(2)(0)(1)
         End If
+        Catch
+            Cursor = Cursors.Default
+            Throw
+        Finally
+            ConnSql.Close()
+        End Try
 
-
-        ConnSql.Close()
         ConnSql = Nothing
 
         Dim Ruta As String
@@ -231,7 +236,8 @@ Public Class frmFiltroEstadoCuenta
             Procedimientos = Nothing
 
         Catch ex As Exception
-
+            lblNombre.Text = ""
+            ErrorProvider1.SetError(txtProveedor, ex.Message)
         End Try
 
     End Sub
