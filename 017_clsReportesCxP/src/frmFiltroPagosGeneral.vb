@@ -183,10 +183,10 @@ Public Class frmFiltroPagosGeneral
         strCadena = "Select MIN(clave) from Proveedores"
         dtDatos = clsG.LeerSQL(strCadena, cnl)
         ' By default the range covers every supplier, from the lowest key to the highest.
-        txtProveedorIni.Texto = dtDatos.Rows(0).Item(0)
+        txtProveedorIni.Texto = If(IsDBNull(dtDatos.Rows(0).Item(0)), "", dtDatos.Rows(0).Item(0))
         strCadena = "Select MAX(Clave) from Proveedores"
         dtDatos = clsG.LeerSQL(strCadena, cnl)
-        txtProveedorFin.Texto = dtDatos.Rows(0).Item(0)
+        txtProveedorFin.Texto = If(IsDBNull(dtDatos.Rows(0).Item(0)), "", dtDatos.Rows(0).Item(0))
         cnl.Close()
         txtFecha.Fecha = DameFecha()
 
