@@ -33,12 +33,12 @@ Public Class frmFiltroResumenCxP
 
         Rs = clsG.LeerSQL(strSQL, ConeccionSQLCliente)
         ' By default the range covers every supplier, from the lowest key to the highest.
-        txtProveedorIni.Texto = Rs.Rows(0)(0)
+        If Not Rs.Rows(0).IsNull(0) Then txtProveedorIni.Texto = Rs.Rows(0)(0)
 
         strSQL = "Select MAX(Clave) from PROVEEDORES"
 
         Rs = clsG.LeerSQL(strSQL, ConeccionSQLCliente)
-        txtProveedorFin.Texto = Rs.Rows(0)(0)
+        If Not Rs.Rows(0).IsNull(0) Then txtProveedorFin.Texto = Rs.Rows(0)(0)
 
         'busca los conceptos del negocio
         strSQL = "Select Concepto, Descripcion from conceptos_cxp order by Descripcion"
@@ -170,7 +170,13 @@ Public Class frmFiltroResumenCxP
         End If
 
         Dim ds As New DataSet
-        dscr.Fill(ds)
+        Try
+            dscr.Fill(ds)
+        Catch
+            cnl.Close()
+            Me.Cursor = Cursors.Default
+            Throw
+        End Try
         ds.Tables(0).TableName = "RESUMEN"
         ds.Tables(1).TableName = "ANTES"
 
