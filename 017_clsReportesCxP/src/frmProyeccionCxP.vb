@@ -117,6 +117,7 @@ Public Class frmProyeccionCxP
         Dim Cn As New SqlClient.SqlConnection
         If Not C.Conexion(Cn) Then
             MsgBox("Error de Conexión. Contacte a Soporte Técnico.")
+            Cursor = Cursors.Default
             Exit Sub
         End If
 
@@ -159,7 +160,7 @@ SiExiste:
             SaldoAnt = R("SALDOTE")
             SaldoAnt += modCxP.DameAbonos(C, Cn, R("CLAVE"), R("REFERENCIA"), Fech1)
 
-            ' A column of 0 means the due date falls after Fecha5. That document is left out of
+            ' A column of 0 means the due date falls on or after Fecha5. That document is left out of
             ' every bucket and out of TOTAL.
             If Col > 0 Then
                 grid.Item(Col, Cont).Value += SaldoAnt
@@ -192,30 +193,31 @@ SiExiste:
 
     ''' <summary>
     ''' Returns the grid column index for a due date. With Fecha1 = day 0, dates before day 0 return
-    ''' 2 (REZAGADO) and days 0..7 inclusive return 3. Days 8..14 return 4, 15..21 return 5 and
-    ''' 22..28 return 6. Anything later returns 0.
+    ''' 2 (REZAGADO) and days 0..6 inclusive return 3. Days 7..13 return 4, 14..20 return 5 and
+    ''' 21..27 return 6. Anything later returns 0.
     ''' </summary>
     Private Function DameColumna(ByVal Fecha As Date) As Integer
 
         If Fecha < Fecha1 Then
             Return 2
         End If
-        If Fecha1 <= Fecha And Fecha2 >= Fecha Then
+        If Fecha1 <= Fecha And Fecha2 > Fecha Then
             Return 3
         End If
-        If Fecha2 < Fecha And Fecha3 >= Fecha Then
+        If Fecha2 <= Fecha And Fecha3 > Fecha Then
             Return 4
         End If
-        If Fecha3 < Fecha And Fecha4 >= Fecha Then
+        If Fecha3 <= Fecha And Fecha4 > Fecha Then
             Return 5
         End If
-        If Fecha4 < Fecha And Fecha5 >= Fecha Then
+        If Fecha4 <= Fecha And Fecha5 > Fecha Then
             Return 6
         End If
         Return 0
     End Function
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        If gridTotales.Rows.Count = 0 Then Exit Sub
         Chart1.Series.Clear()
         Chart1.Series.Add("Cobranza")
         ' Columns 0..4 are REZAGADO..SEMANA4. TOTAL (column 5) is left out so it is not charted
@@ -235,6 +237,7 @@ SiExiste:
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        If gridTotales.Rows.Count = 0 Then Exit Sub
         Chart1.Series.Clear()
         Chart1.Series.Add("Cobranza")
         For I = 0 To 4
@@ -251,9 +254,10 @@ SiExiste:
 
     Private Sub grid_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid.CellDoubleClick
         Dim Cliente, Nombre As String
-        ' The row is taken from CurrentRow rather than from the event arguments.
-        Cliente = CStr(grid.Item(grid.Columns("CLAVE").Index, grid.CurrentRow.Index).Value)
-        Nombre = CStr(grid.Item(grid.Columns("NOMBRE").Index, grid.CurrentRow.Index).Value)
+        ' The row is taken from the event arguments.
+        If e.RowIndex < 0 Then Exit Sub
+        Cliente = CStr(grid.Item(grid.Columns("CLAVE").Index, e.RowIndex).Value)
+        Nombre = CStr(grid.Item(grid.Columns("NOMBRE").Index, e.RowIndex).Value)
         Dim F As New frmProyeccionCxPDetallado
         F.PROVEEDOR = Cliente
         F.NombreCliente = Nombre
