@@ -108,12 +108,13 @@ Public Class ReporteVentasUtilidad
         Do While Dr.Read()
             If Not Dr(0) Is System.DBNull.Value Then
                 cboMarca.Items.Add(Dr(0))
-                ' Once any brand is loaded the combo always holds a selection, so from then on
-                ' btnRefresh_Click filters by brand.
+                ' The first brand is selected while loading; the selection is cleared again below
+                ' when no brand was chosen before the reload.
                 cboMarca.SelectedIndex = 0
             End If
         Loop
         BuscaEnCombo(cboMarca, Marca)
+        If Len(Marca) = 0 Then cboMarca.SelectedIndex = -1
         Dr.Close()
         Cone.Close()
     End Sub
@@ -238,10 +239,10 @@ Public Class ReporteVentasUtilidad
                             "ABS(SUM(MINV.COSTO*CANTIDAD)) AS COSTO, " &
                             "ABS(SUM(MINV.CANTIDAD*MINV.PRECIO)) AS PRECIO  " &
                             "FROM         INVENTARIO INNER JOIN   MINV ON INVENTARIO.CODIGO = MINV.CODIGO " &
-                            Condicion + MeteLineas() & "GROUP BY INVENTARIO.CODIGO, INVENTARIO.DESCRIPCION"
+                            Condicion + MeteLineas() & "GROUP BY INVENTARIO.CODIGO, INVENTARIO.DESCRIPCION, INVENTARIO.LINEA, INVENTARIO.MARCA, INVENTARIO.PROVEEDOR"
         ' The selected item text goes straight into ORDER BY, so every entry in cboOrdenado must
         ' be a column the query can resolve.
-        sel += " ORDER BY " + cboOrdenado.Text
+        sel += " ORDER BY INVENTARIO." + cboOrdenado.Text
         Dim Con As New clsConexiones.clsConexiones
         Dim dt As New DataTable
         Dim cnn As New SqlConnection
@@ -350,7 +351,6 @@ Public Class ReporteVentasUtilidad
                 C = 0
                 For Each Col As DataColumn In .Columns
                     C += 1
-                    xlApp.Cells(F + 1, C) = Ren(Col.ColumnName)
                     ' Code columns are given text format so Excel does not handle them as numbers.
                     If Col.ColumnName = "CODIGO" Or Col.ColumnName = "CODIGO2" Or Col.ColumnName = "CLAVEPRODSERV" Or Col.ColumnName = "CLAVEUNIDAD" Then
                         Dim sColumna As String
@@ -358,6 +358,7 @@ Public Class ReporteVentasUtilidad
                         xlApp.Columns(sColumna & ":" & sColumna).Select()
                         xlApp.Selection.NumberFormat = "@"
                     End If
+                    xlApp.Cells(F + 1, C) = Ren(Col.ColumnName)
                 Next
             Next
         End With
