@@ -281,7 +281,11 @@ Public Class frmDiasSinVenta
         Dim _ff As Date
         Dim _Dias As Integer
 
-        cTabla.Conexion(_Cnn)
+        If cTabla.Conexion(_Cnn) = False Then
+            Me.Cursor = Cursors.Default
+            MsgBox("No se pudo establecer conexión")
+            Exit Sub
+        End If
         Tabla = cTabla.LeerSQL(_Where, _Cnn)
 
 
