@@ -240,7 +240,11 @@ Public Class frmExistenciasyCostos
         Dim clsCon As New clsConexiones.clsConexiones
         Dim mTabla As New DataTable
         Dim Cn As New SqlConnection
-        clsCon.Conexion(Cn)
+        If clsCon.Conexion(Cn) = False Then
+            MsgBox("No se pudo establecer conexión")
+            Cursor = Cursors.Default
+            Exit Sub
+        End If
         Dim newColumn As DataColumn
         Dim newColumnIVA As DataColumn
         Dim newColumnIEPS As DataColumn
@@ -532,6 +536,7 @@ Public Class frmExistenciasyCostos
         Da.Fill(DS)
         ' The XML table is named INVENTARIO instead of the adapter's default name.
         DS.Tables(0).TableName = "INVENTARIO"
+        Cnn.Close()
         Cnn = Nothing
         Dim A As String
         A = AppPath()
@@ -548,7 +553,7 @@ Public Class frmExistenciasyCostos
 
     Private Sub grid_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid.CellDoubleClick
         Try
-            If grid.CurrentRow.Index >= 0 Then
+            If e.RowIndex >= 0 AndAlso Not grid.Rows(e.RowIndex).IsNewRow Then
                 ' The code is read by column name, so it does not depend on the column order.
                 Dim Codigo As String = grid(grid.Columns("CODIGO").Index, grid.CurrentRow.Index).Value
                 Dim Frm As frmInventario
