@@ -252,8 +252,8 @@ Public Class frmExistenciasyCostosSysalor
             Dim SQL As String
             If PROMEDIO = True Then
                 ' The two EXISTENCIA aliases only give the grid columns with these names; the loop
-                ' below overwrites every row's value. The cost query has neither column, and the
-                ' formatting lines after the bind look both names up.
+                ' below overwrites every row's value. The cost query has neither column, so the
+                ' formatting lines and the loop after the bind use them only in this case.
                 SQL = "SELECT ROTACION, LINEA, CODIGO, DESCRIPCION, TXTLIBRE1,  EXISTENCIA, EXISTENCIA AS [VTA_PROM_MES], EXISTENCIA AS [VENTA_PERIODO] FROM INVENTARIO " & strCondiciones
             Else
                 SQL = "SELECT ROTACION, LINEA, CODIGO, DESCRIPCION, TXTLIBRE1,  EXISTENCIA, COSTO_PROM, ULT_COSTO, EXISTENCIA * COSTO_PROM AS [TOTAL] FROM INVENTARIO " & strCondiciones
@@ -299,16 +299,19 @@ Public Class frmExistenciasyCostosSysalor
                     End If
                 End If
             End If
-            grid.Columns("VTA_PROM_MES").DefaultCellStyle.Format = Formato
-            grid.Columns("VTA_PROM_MES").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            grid.Columns("VENTA_PERIODO").DefaultCellStyle.Format = Formato
-            grid.Columns("VENTA_PERIODO").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            If PROMEDIO = True Then
+                grid.Columns("VTA_PROM_MES").DefaultCellStyle.Format = Formato
+                grid.Columns("VTA_PROM_MES").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                grid.Columns("VENTA_PERIODO").DefaultCellStyle.Format = Formato
+                grid.Columns("VENTA_PERIODO").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            End If
 
             grid.Columns("EXISTENCIA").DefaultCellStyle.Format = "#,##0.00"
             grid.Columns("EXISTENCIA").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             Pbar.Value = 0
             ' Maximum equals the row count, so the one increment per row ends exactly at Maximum.
             Pbar.Maximum = grid.Rows.Count
+            If PROMEDIO = True Then
             For i As Integer = 0 To grid.Rows.Count - 1
                 ' This runs one query per grid row on the shared cnx, so cnx has to stay open
                 ' until the loop ends.
@@ -321,6 +324,7 @@ Public Class frmExistenciasyCostosSysalor
                 Pbar.Value += 1
                 Pbar.Refresh()
             Next
+            End If
             cnx.Close()
 
             btnExpExcel.Enabled = True
@@ -330,6 +334,9 @@ Public Class frmExistenciasyCostosSysalor
             Me.Cursor = Cursors.Default
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            If cnx IsNot Nothing Then cnx.Close()
+            Me.Cursor = Cursors.Default
         End Try
 
     End Sub
@@ -491,6 +498,7 @@ Public Class frmExistenciasyCostosSysalor
         dt = New SqlDataAdapter(SQL, cnn)
         dt.Fill(ds)
         ds.Tables(0).TableName = "INVENTARIO"
+        cnn.Close()
         cnn = Nothing
 
         Dim Ruta As String
