@@ -203,6 +203,7 @@ Public Class frmFiltroInventario
     Adaptador.Fill(DataSet)
     'El nombre de la tabla en el dataset debe ser el mismo que en el reporte
     DataSet.Tables(0).TableName = "INVENTARIO"
+    Cnt.Close()
     Cnt = Nothing
 
     FileXML = AppPath()
@@ -503,6 +504,8 @@ Public Class frmFiltroInventario
   Conexiones = New clsConexiones.clsConexiones
   Cnt = New SqlConnection
   If Not Conexiones.Conexion(Cnt) Then
+   Me.Cursor = Cursors.Default
+   MsgBox("No se pudo establecer conexión")
    Exit Sub
   Else
 
