@@ -188,7 +188,7 @@ Partial Public Class frmInventario
                     ' Days of stock is existence divided by daily sales, to one decimal. For
                     ' example, 100 / 3 gives 33.3. If VENTAS_DIARIAS is NULL, the box keeps
                     ' whatever value it held before.
-                    txtDiasStock.Valor = Math.Round(txtExistencia.Valor / txtVtasDiarias.Valor, 1)
+                    If txtVtasDiarias.Valor <> 0 Then txtDiasStock.Valor = Math.Round(txtExistencia.Valor / txtVtasDiarias.Valor, 1)
 
                     ' Any status other than "A" shows as the second entry.
                     If DRow("STATUS") = "A" Then
@@ -283,12 +283,11 @@ Partial Public Class frmInventario
                             ' in FromStream. Both land in the Catch and show the placeholder
                             ' image.
                             b = DirectCast(DRow("IMAGEN"), Byte())
-                            Using stream As New MemoryStream(b, 0, b.Length)
+                            Dim stream As New MemoryStream(b, 0, b.Length)
                                 ' The stream already holds b from its constructor. This rewrites
                                 ' the same bytes and leaves the position at the end.
                                 stream.Write(b, 0, b.Length)
                                 Img = Image.FromStream(stream, True)
-                            End Using
                             Me.Img1.Image = Img
                         Catch ex As Exception
                             Me.Img1.Image = Me.imgNot.Image
