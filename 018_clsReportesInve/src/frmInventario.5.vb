@@ -394,11 +394,11 @@ Partial Public Class frmInventario
         txtNum4.Valor = 0.0
         txtNum5.Valor = 0.0
 
-        txtTxt1.Texto = 0
-        txtTxt2.Texto = 0
-        txtTxt3.Texto = 0
-        txtTxt4.Texto = 0
-        txtTxt5.Texto = 0
+        txtTxt1.Texto = ""
+        txtTxt2.Texto = ""
+        txtTxt3.Texto = ""
+        txtTxt4.Texto = ""
+        txtTxt5.Texto = ""
 
         chkBool1.Checked = False
         chkBool2.Checked = False
@@ -442,7 +442,9 @@ Partial Public Class frmInventario
         Dim ID As Long
         Dim PromPonderado As Double
         Dim Existencia As Double
+        Dim cnNeg As New SqlClient.SqlConnection
 
+        If e.RowIndex < 0 Then Exit Sub
         Try
             Cto = gridKardex.Item(gridKardex.Columns.Item("COSTO").Index, e.RowIndex).Value
             ID = gridKardex.Item(gridKardex.Columns.Item("ID").Index, e.RowIndex).Value
@@ -456,9 +458,8 @@ Partial Public Class frmInventario
                 ' costs from the grid.
                 gridKardex.Item(gridKardex.Columns.Item("COSTO").Index, e.RowIndex).Value = Cto
                 Dim Conectar As New clsConexiones.clsConexiones
-                Dim cnNeg As New SqlClient.SqlConnection
                 Conectar.Conexion(cnNeg)
-                Conectar.EjecutaSQL("UPDATE MINV SET COSTO=" & Cto & " WHERE ID=" & ID, cnNeg)
+                Conectar.EjecutaSQL("UPDATE MINV SET COSTO=" & Cto.ToString(System.Globalization.CultureInfo.InvariantCulture) & " WHERE ID=" & ID, cnNeg)
 
                 'Actualizamos el costo promedio
                 PromPonderado = 0.0
@@ -485,6 +486,8 @@ Partial Public Class frmInventario
                 Mensaje.Mensaje("Actualización realizada con éxito", "", True, False, True)
             End If
         Catch ex As Exception
+            cnNeg.Close()
+            Mensaje.Mensaje(ex.Message, "", True, False, True)
         End Try
     End Sub
 
@@ -607,12 +610,20 @@ Partial Public Class frmInventario
             chkBase.Enabled = True
             chkBase.Checked = True
             chkUCompra.Enabled = True
-            chkUCompra.Enabled = True
+            chkUCompra.Checked = True
             chkUVenta.Enabled = True
             lblIVA.Enabled = True
             txtIVA.Enabled = True
             lblIEPS.Enabled = True
             txtIEPS.Enabled = True
+            txtPrecio1.Enabled = True
+            txtPrecio2.Enabled = True
+            txtPrecio3.Enabled = True
+            txtPrecio4.Enabled = True
+            txtPrecio5.Enabled = True
+            txtPrecio6.Enabled = True
+            txtPrecio7.Enabled = True
+            txtPrecio8.Enabled = True
             ' Unchecking puts the unit back to the first list entry and makes it the base unit
             ' again.
             cboUmedida.SelectedIndex = 0
