@@ -41,12 +41,16 @@ Partial Public Class frmInventario
 
         Call C.Conexion(CnSQL)
 
-        Sql = "SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO='" & Replace(txtCodigo2.Texto, "'", "''") & "' OR CODIGO='" & Replace(txtCodigo2.Texto, "'", "''") & "'"
+        Sql = "SELECT DESCRIPCION, CODIGO FROM INVENTARIO WHERE CODIGO='" & Replace(txtCodigo2.Texto, "'", "''") & "' OR CODIGO2='" & Replace(txtCodigo2.Texto, "'", "''") & "'"
         Tbl = C.LeerSQL(Sql, CnSQL)
 
         CnSQL.Close()
+        ' The product being edited already carries its own barcode; only other products count.
+        For Each Fila As DataRow In Tbl.Select()
+            If CStr(Fila("CODIGO")) = txtCodigo.Texto Then Tbl.Rows.Remove(Fila)
+        Next
 
-        ' A barcode already on any product disables Accept until the field is changed to an unused
+        ' A barcode already on another product disables Accept until the field is changed to an unused
         ' or empty code.
         If Tbl.Rows.Count > 0 Then
 
@@ -196,8 +200,8 @@ Partial Public Class frmInventario
 
     End Sub
     Private Sub cboClasificacion_KeyPress(sender As Object, e As KeyPressEventArgs) Handles cboClasificacion.KeyPress
-        ' The 16-character cap here applies to the length of cboLinea.Text.
-        If Len(cboLinea.Text) = 16 Then
+        ' The 16-character cap here applies to the length of cboClasificacion.Text.
+        If Len(cboClasificacion.Text) = 16 Then
 
             Select Case e.KeyChar
                 Case ControlChars.Back
@@ -294,14 +298,18 @@ Partial Public Class frmInventario
         D.Title = "Selección del archivo"
         D.ShowDialog()
 
-        If D.FileName = "" Then Exit Sub
+        If D.FileName = "" OrElse Not File.Exists(D.FileName) Then Exit Sub
 
         Dim ruta As String
         ruta = D.FileName
 
         ' The picture is shown before the database is written, so it appears on screen even if the
         ' UPDATE fails.
-        Img1.Image = Drawing.Image.FromFile(ruta)
+        Using Temp As Drawing.Image = Drawing.Image.FromFile(ruta)
+            Dim Anterior As Drawing.Image = Img1.Image
+            Img1.Image = New Bitmap(Temp)
+            If Anterior IsNot Nothing AndAlso Anterior IsNot imgNot.Image Then Anterior.Dispose()
+        End Using
 
 
         Dim ImgSql() As Byte
@@ -339,7 +347,7 @@ Partial Public Class frmInventario
         Dim EFechaCompra As String
         ' Reads the batch from the description: "L-" starts the batch text and "C-" starts
         ' month/year. The code expects "C-" to come after "L-".
-        If InStr(lote2, "L-") > 0 Then
+        If InStr(lote2, "L-") > 0 AndAlso InStr(lote2, "C-") > InStr(lote2, "L-") Then
 
             Dim Pos As Integer = InStr(lote2, "L-")
             Dim ACaracters As Integer = InStr(lote2, "C-") - Pos
