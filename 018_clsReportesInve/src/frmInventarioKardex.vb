@@ -54,8 +54,8 @@ Partial Public Class frmInventario
 
         'Agrego las columnas para calculo de Saldos
         con.Close()
-        ' No type is given, so EXIST holds text; the loop below reads it back into a Double.
-        dt.Columns.Add("EXIST")
+        ' EXIST is typed as Double, so the numeric grid formats apply to it.
+        dt.Columns.Add("EXIST", GetType(Double))
         Dim IndiceValor As Double
         ' The opening row is added whenever earlier movements exist, even if they sum to zero.
         If existeMov_anteriores > 0 Then
@@ -230,6 +230,10 @@ Partial Public Class frmInventario
             formato = "#,##0.00"
         ElseIf dec = 3 Then
             formato = "#,##0.000"
+        ElseIf dec = 4 Then
+            formato = "#,##0.0000"
+        Else
+            formato = "#,##0.00"
         End If
 
         ' This query's table has no EXIST, so the running total lives in an unbound grid column.
