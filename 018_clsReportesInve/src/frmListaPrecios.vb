@@ -335,6 +335,7 @@ Public Class frmListaPrecios
         Da.Fill(Ds)
         ' WriteXml uses the table name for the row element names.
         Ds.Tables(0).TableName = "INVENTARIO"
+        Conn.Close()
         Conn = Nothing
         Dim Archivo As String
         Archivo = AppPath()
