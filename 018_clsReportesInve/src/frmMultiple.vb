@@ -399,6 +399,7 @@ Public Class frmMultiple
         daMaestro.Fill(dsLista)
         ' Renamed so the written schema names the table INVENTARIO instead of the default "Table".
         dsLista.Tables(0).TableName = "INVENTARIO"
+        conex.Close()
         conex = Nothing
 
         Dim Ruta As String
