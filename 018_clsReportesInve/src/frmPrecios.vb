@@ -280,6 +280,10 @@ Public Class frmPrecios
         ' Same continuation rule as the 30-label layout: later pages start at slot 1, and Renglon
         ' carries the next row into the next PrintPage call.
         If Renglon <= Cuantas Then Inicial = 1 : e.HasMorePages = True
+        P2Font.Dispose()
+        P2Font2.Dispose()
+        P2Font3.Dispose()
+        P2Font4.Dispose()
     End Sub
 
     Private Structure rPOS
@@ -502,6 +506,7 @@ Public Class frmPrecios
         Dim coma As Boolean
         Dim Longitud As Long
         ' Each set prints one label for every grid row, in grid order.
+        Try
         For Linea = 1 To juegos
             For i = 0 To grid.Rows.Count - 1
                 Codigo = grid.Item(grid.Columns("CODIGO").Index, i).Value
@@ -549,6 +554,9 @@ Public Class frmPrecios
                 Delay()
             Next
         Next
+        Finally
+        cn.Close()
+        End Try
         Cursor = Cursors.Default
         MsgBox("Etiquetas enviadas con éxito a la impresora Zebra")
     End Sub
@@ -613,6 +621,8 @@ Public Class frmPrecios
             If dtPrecio.Rows.Count > 0 Then
                 Precio = "$ " & Format(dtPrecio(0)(0), "#,##0.00")
                 UMedida = CStr(dtPrecio(0)(2))
+            Else
+                Precio = ""
             End If
 
             ' Together the two replacements turn every slash into a hyphen and leave hyphens as
@@ -638,11 +648,13 @@ Public Class frmPrecios
             If I = 30 Then
                 Inicial = 1
                 e.HasMorePages = Renglon <= grid.Rows.Count - 1
+                cn.Close()
                 Exit Sub
 
             End If
 
         Loop
+        cn.Close()
 
     End Sub
 End Class
