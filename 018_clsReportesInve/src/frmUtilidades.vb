@@ -290,8 +290,8 @@ Public Class frmUtilidades
 
         'Lee archivo
         txtMenor.Valor = ObtenerDatosIni(AppPath() & "\Margen.ini", "DATOS", "MENOR", 10)
-        ' The defaults match the designer values. txtEntreMin keeps its designer value until
-        ' txtMenor loses focus.
+        txtEntreMin.Valor = txtMenor.Valor
+        ' The defaults match the designer values. txtEntreMin takes the value read for txtMenor.
         txtEntreMax.Valor = ObtenerDatosIni(AppPath() & "\Margen.ini", "DATOS", "ENTRE", 20)
         txtMayor.Valor = ObtenerDatosIni(AppPath() & "\Margen.ini", "DATOS", "MAYOR", 20)
     End Sub
