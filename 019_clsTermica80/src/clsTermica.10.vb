@@ -105,8 +105,8 @@ Partial Public Class clsTermica
 
         blnComodinPOS = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "COMODINPOS", False)
 
-        ' Only this query selects DESCRIPCIONBIS, which the item loop reads when the same flag is
-        ' set.
+        ' This query, and the return query below, select DESCRIPCIONBIS, which the item loop reads
+        ' when the same flag is set.
         If blnComodinPOS Then
             strConsultaPartidas = "SELECT        TOP (100) PERCENT dbo.PARTIDAS.CODIGO, dbo.PARTIDAS.CANTIDAD, dbo.PARTIDAS.PRECIO_LISTA AS PRECIO, " &
                     "dbo.PARTIDAS.TOTAL, dbo.INVENTARIO.DESCRIPCION, " &
@@ -122,6 +122,7 @@ Partial Public Class clsTermica
         If lngDevolucion > 0 Then
             strConsultaPartidas = "SELECT        TOP (100) PERCENT dbo.PARTIDAS.CODIGO, dbo.PARTIDAS.CANTIDAD, dbo.PARTIDAS.PRECIO_LISTA AS PRECIO, " &
                     "dbo.PARTIDAS.TOTAL, dbo.INVENTARIO.DESCRIPCION, " &
+                    If(blnComodinPOS, " dbo.PARTIDAS.DESCRIPCION AS DESCRIPCIONBIS,", "") &
                     " dbo.PARTIDAS.OBSERVACIONES  FROM  dbo.INVENTARIO INNER JOIN dbo.PARTIDAS ON dbo.INVENTARIO.CODIGO = dbo.PARTIDAS.CODIGO INNER JOIN " &
                     " dbo.CABEZAS ON dbo.PARTIDAS.IDVENTA = dbo.CABEZAS.ID " &
                     " WHERE dbo.CABEZAS.ID IN (" & varID & "," & lngDevolucion & ")" & " ORDER BY dbo.PARTIDAS.ID"
@@ -290,11 +291,11 @@ LeeReversa:
                         strTemporal = Trim(strTemporal)
                         ' Keeps text up to and including the last space. Repeating via LeeReversa
                         ' drops one more trailing word each pass until the chunk is 35 characters
-                        ' or fewer.
-                        strTemporal = Mid(strTemporal, 1, InStrRev(strTemporal, " "))
+                        ' or fewer, or is a single word.
+                        If InStrRev(strTemporal, " ") > 0 Then strTemporal = Mid(strTemporal, 1, InStrRev(strTemporal, " ")) Else strTemporal = strTemporal & " "
 Codigo:
 
-                        If Len(strTemporal) > 35 Then GoTo LeeReversa
+                        If Len(strTemporal) > 35 And InStr(Trim(strTemporal), " ") > 0 Then GoTo LeeReversa
 
                         Añade(strTemporal, eTipo.Normal, True, "", 0, False, 40)
                         ' strTemporal ends in a space, so Mid starts at that space, and LTrim then
