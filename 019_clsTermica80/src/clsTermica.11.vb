@@ -49,6 +49,7 @@ Partial Public Class clsTermica
         Dim cls As New clsConexiones.clsConexiones
         Dim cnx As New SqlConnection
         cls.Conexion(cnx)
+        Try
 
         Dim Dts As New DataTable
         Dim Dts2 As New DataTable
@@ -95,7 +96,7 @@ Partial Public Class clsTermica
         ' listed together in PARTIDAS.ID order. This query replaces the ModoComodin one.
         Dim DevID As Long = Devolucion(varID, cls, cnx)
         If DevID > 0 Then
-            SqlPartidas = "SELECT        TOP (100) PERCENT dbo.PARTIDAS.CODIGO, dbo.PARTIDAS.CANTIDAD, dbo.PARTIDAS.PRECIO_LISTA AS PRECIO, dbo.PARTIDAS.TOTAL, dbo.INVENTARIO.DESCRIPCION,  dbo.PARTIDAS.OBSERVACIONES  FROM  dbo.INVENTARIO INNER JOIN dbo.PARTIDAS ON dbo.INVENTARIO.CODIGO = dbo.PARTIDAS.CODIGO INNER JOIN  dbo.CABEZAS ON dbo.PARTIDAS.IDVENTA = dbo.CABEZAS.ID  WHERE dbo.CABEZAS.ID IN (" & varID & "," & DevID & ") ORDER BY dbo.PARTIDAS.ID"
+            SqlPartidas = "SELECT        TOP (100) PERCENT dbo.PARTIDAS.CODIGO, dbo.PARTIDAS.CANTIDAD, dbo.PARTIDAS.PRECIO_LISTA AS PRECIO, dbo.PARTIDAS.TOTAL, dbo.INVENTARIO.DESCRIPCION,  dbo.PARTIDAS.DESCRIPCION AS DESCRIPCIONBIS, dbo.PARTIDAS.OBSERVACIONES  FROM  dbo.INVENTARIO INNER JOIN dbo.PARTIDAS ON dbo.INVENTARIO.CODIGO = dbo.PARTIDAS.CODIGO INNER JOIN  dbo.CABEZAS ON dbo.PARTIDAS.IDVENTA = dbo.CABEZAS.ID  WHERE dbo.CABEZAS.ID IN (" & varID & "," & DevID & ") ORDER BY dbo.PARTIDAS.ID"
         End If
 
         Dts2 = cls.LeerSQL(Extratxt(SqlPartidas), cnx)
@@ -205,7 +206,11 @@ lagente:
                         UnaFrase = Trim(UnaFrase)
                         ' Cuts back to the last space, so the line keeps that trailing space. For
                         ' "ABC DEF " the length is 8.
-                        UnaFrase = Mid(UnaFrase, 1, InStrRev(UnaFrase, " "))
+                        If InStrRev(UnaFrase, " ") > 0 Then
+                            UnaFrase = Mid(UnaFrase, 1, InStrRev(UnaFrase, " "))
+                        Else
+                            UnaFrase = Mid(UnaFrase, 1, 34) & " "
+                        End If
 nofunciona:
                         ' One cut may still leave more than 35 characters, so it repeats until the
                         ' line fits.
@@ -236,6 +241,9 @@ nofunciona:
         Dim Impresora As String = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "IMPRESORAPOS", "")
         printPrimo.PrinterSettings.PrinterName = Impresora
         printPrimo.Print()
+        Finally
+            cnx.Close()
+        End Try
     End Sub
 
 
@@ -250,9 +258,10 @@ nofunciona:
         If Dts.Rows.Count > 0 Then
             ' Single quotes are doubled so the reference stays one SQL string literal.
             Dts = cls.LeerSQL("SELECT ID FROM CABEZAS WHERE REFERENCIA='" & Replace(Dts(0)(0).ToString(), "'", "''") & "'", cnx)
-            ' Only the first match is used. If no header has that reference, indexing row 0
-            ' throws.
-            ClvRetorno = Dts(0)(0)
+            ' Only the first match is used. If no header has that reference, 0 is returned.
+            If Dts.Rows.Count > 0 Then
+                ClvRetorno = Dts(0)(0)
+            End If
         End If
         Return ClvRetorno
     End Function
