@@ -59,7 +59,9 @@ Partial Public Class clsTermica
         Dim Dt2 As DataTable
 
         Dim Dt3 As DataTable
+        Dim Part As sPartidas
         Con.Conexion(cn)
+        Try
         Dt3 = New DataTable
         Dt1 = New DataTable
         Dt2 = New DataTable
@@ -85,7 +87,6 @@ Partial Public Class clsTermica
             End If
         End If
 
-        Dim Part As sPartidas
         ' Runs before cn is closed at the end of the queries.
         Part = DamePartidas(Con, cn)
         Añade("CANT   DESCRIPCION       PRECIO   TOTAL", eTipo.NormalNegrita, False)
@@ -115,7 +116,9 @@ Partial Public Class clsTermica
                      "INGRESOS_EGRESOS.IDVENTA = " & varID & " ORDER BY CABEZAS" & t & ".ID"
 
         Dt2 = Con.LeerSQL(strsql, cn)
-        cn.Close()
+        Finally
+            cn.Close()
+        End Try
         For Each dr In Dt3.Rows
             AñadePartida(CStr(dr("CODIGO")), CDbl(dr("CANTIDAD")), CStr(dr("DESCRIPCION")), CDbl(dr("PRECIO")), CDbl(dr("TOTAL")), eTipo.Normal)
         Next 'recorre las partidas
@@ -213,7 +216,9 @@ Partial Public Class clsTermica
         Dim Dt2 As DataTable
 
         Dim Dt3 As DataTable
+        Dim Part As sPartidas
         Con.Conexion(cn)
+        Try
         Dt3 = New DataTable
         Dt1 = New DataTable
         Dt2 = New DataTable
@@ -235,7 +240,6 @@ Partial Public Class clsTermica
             End If
         End If
 
-        Dim Part As sPartidas
         Part = DamePartidas(Con, cn)
         Añade("CANT   DESCRIPCION       PRECIO   TOTAL", eTipo.NormalNegrita, False)
         Añade("------------------------------------------------------------------------------", eTipo.NormalNegrita, True)
@@ -259,7 +263,9 @@ Partial Public Class clsTermica
                      "INGRESOS_EGRESOS.IDVENTA = " & varID & " ORDER BY CABEZAS" & t & ".ID"
 
         Dt2 = Con.LeerSQL(strsql, cn)
-        cn.Close()
+        Finally
+            cn.Close()
+        End Try
         For Each dr In Dt3.Rows
             ' Only the first 20 characters of each description are printed. Shorter descriptions
             ' are kept whole.
