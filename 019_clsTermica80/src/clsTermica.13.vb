@@ -127,7 +127,7 @@ Partial Public Class clsTermica
             If CuentaPunto Then
                 PA = Datos("DESCRIPCIONBIS")
             End If
-            If Datos("OBSERVACIONES") IsNot DBNull.Value Then MP = Datos("OBSERVACIONES")
+            If Datos("OBSERVACIONES") IsNot DBNull.Value Then MP = Datos("OBSERVACIONES") Else MP = ""
             ' Lines with zero quantity are left off the ticket.
             If Datos("CANTIDAD") <> 0 Then
                 ' The description is cut to its first 23 characters to fit the item column.
@@ -180,6 +180,7 @@ Partial Public Class clsTermica
         Separador = ObtenerDatosIni(AppPath() + "\DatosTicket.ini", "DATOS", "SSLOGAN", "")
 
         If Len(Separador) > 0 Then
+            Separador = Separador & " "
             While True
                 ST = ""
                 I = 0
@@ -193,11 +194,12 @@ Partial Public Class clsTermica
                         ST = ST & " "
                         I = I + 1
                         If Len(ST) > 28 Then
-                            ' The line is cut back to its last space until it fits. For example,
+                            ' The line is cut back to its last space, or to 27 characters when it has
+                            ' none, until it fits. For example,
                             ' "AAAA BBBB " trims to "AAAA BBBB", then cuts to "AAAA ".
                             While Len(ST) > 28
                                 ST = Trim(ST)
-                                ST = Mid(ST, 1, InStrRev(ST, " "))
+                                If InStrRev(ST, " ") > 0 Then ST = Mid(ST, 1, InStrRev(ST, " ")) Else ST = Mid(ST, 1, 27) & " "
                             End While
                             Añade(ST, eTipo.Normal, True,)
                             ' Because the kept line ends in a space, Mid starts at that space and
@@ -206,7 +208,7 @@ Partial Public Class clsTermica
                             Separador = LTrim(Separador)
                             ' Jumping to the end of the While body restarts the scan on the
                             ' shortened text.
-                            If Len(Separador) > 0 Then GoTo SeguirDividiendo
+                            If Len(Separador) > 0 Then GoTo SeguirDividiendo Else Exit While
                         End If
                     End If
                 Next
