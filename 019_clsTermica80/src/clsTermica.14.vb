@@ -25,6 +25,7 @@ Partial Public Class clsTermica
         Dim Conn As New clsConexiones.clsConexiones
         Dim SQLConn As New System.Data.SqlClient.SqlConnection
         Conn.Conexion(SQLConn)
+        Try
         Dim dr As DataRow
         Dim Productos As New DataTable
         Dim Cabezas As New DataTable
@@ -134,6 +135,9 @@ Partial Public Class clsTermica
         DocumentoAImprimir.PrinterSettings.PrinterName = ImP
         DocumentoAImprimir.Print()
 
+        Finally
+            SQLConn.Dispose()
+        End Try
     End Sub
 
 End Class
