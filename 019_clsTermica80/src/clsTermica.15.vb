@@ -63,7 +63,9 @@ Partial Public Class clsTermica
         Dim Cabezas As New DataTable
         Dim Ingresos As New DataTable
         Dim SQL As String
+        Dim Totales As sPartidas
 
+        Try
         Cabezas = objConexion.LeerSQL("SELECT FOLIO, TOTAL, PAGO, CAMBIO, CLIENTE, USUARIO, DIRECCION FROM CABEZAS WHERE ID=" & varID, connWS)
         ' This assumes the sale ID has exactly one header row. If no row is found, Cabezas(0)
         ' throws before anything is printed.
@@ -97,7 +99,6 @@ Partial Public Class clsTermica
             End If
         End If
 
-        Dim Totales As sPartidas
         ' Line and piece totals are read here, while the connection is still open.
         Totales = DamePartidas(objConexion, connWS)
 
@@ -121,6 +122,10 @@ Partial Public Class clsTermica
 
 
         connWS.Close()
+        Catch
+            connWS.Dispose()
+            Throw
+        End Try
 
         For Each dr In Detalle.Rows
             ' On a normal receipt (No) the real price and line total are printed. On a gift
