@@ -138,7 +138,7 @@ Partial Public Class clsTermica
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
 
 
-                Cadena1 = Format(txt40(j).Cantidad, "#,##0.0")
+                Cadena1 = Format(txt40(j).Cantidad, "#,##0.00")
 
                 Dim tamano2 As System.Drawing.SizeF = e.Graphics.MeasureString(Cadena1, FuenteImpresa)
                 Dim despl1 As Double = tamano2.Width
@@ -149,14 +149,14 @@ Partial Public Class clsTermica
                 ' The code starts at 1 mm on the same row as the quantity, so a code longer than
                 ' the space left of the quantity overlaps it.
                 gfx.DrawString(txt40(j).Codigo, FuenteImpresa, Brushes.Black, 1, MargenSuperior, New StringFormat())
-                Cadena1 = Format(txt40(j).Precio, "#,##0.0")
+                Cadena1 = Format(txt40(j).Precio, "#,##0.00")
 
                 Dim tamano3 As System.Drawing.SizeF = e.Graphics.MeasureString(Cadena1, FuenteImpresa)
                 Dim despl2 As Double = tamano3.Width
                 Dim DesplazamientoHorizontal2 As Double = 50 - despl2
                 gfx.DrawString(Format(txt40(j).Precio, "#,##0.00"), FuenteImpresa, Brushes.Black, DesplazamientoHorizontal2, MargenSuperior, New StringFormat)
 
-                Cadena1 = Format(txt40(j).Total, "#,##0.0")
+                Cadena1 = Format(txt40(j).Total, "#,##0.00")
 
                 Dim tamano4 As System.Drawing.SizeF = e.Graphics.MeasureString(Cadena1, FuenteImpresa)
                 Dim despl3 As Double = tamano4.Width
@@ -288,7 +288,7 @@ Partial Public Class clsTermica
 
                 If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
-                Cadena2 = Format(txt40(j).Cantidad, "#,##0.0")
+                Cadena2 = Format(txt40(j).Cantidad, "#,##0.00")
 
                 Dim tamano45 As System.Drawing.SizeF = e.Graphics.MeasureString(Cadena2, FuenteImpresa)
                 Dim despl45 As Double = tamano45.Width
@@ -296,7 +296,7 @@ Partial Public Class clsTermica
 
                 gfx.DrawString(Format(txt40(j).Cantidad, "#,##0.00"), FuenteImpresa, Brushes.Black, DesplazamientoHorizontal45, MargenSuperior, New StringFormat)
                 gfx.DrawString(txt40(j).Codigo, FuenteImpresa, Brushes.Black, 1, MargenSuperior, New StringFormat()) 'codigo de producto
-                Cadena2 = Format(txt40(j).Precio, "#,##0.0")
+                Cadena2 = Format(txt40(j).Precio, "#,##0.00")
 
                 Dim tamano50 As System.Drawing.SizeF = e.Graphics.MeasureString(Cadena2, FuenteImpresa)
                 Dim despl50 As Double = tamano50.Width
@@ -304,7 +304,7 @@ Partial Public Class clsTermica
 
 
                 gfx.DrawString(Format(txt40(j).Precio, "#,##0.00"), FuenteImpresa, Brushes.Black, DesplazamientoHorizontal50, MargenSuperior, New StringFormat)
-                Cadena2 = Format(txt40(j).Total, "#,##0.0")
+                Cadena2 = Format(txt40(j).Total, "#,##0.00")
 
                 Dim tamano49 As System.Drawing.SizeF = e.Graphics.MeasureString(Cadena2, FuenteImpresa)
                 Dim despl49 As Double = tamano49.Width
@@ -422,7 +422,7 @@ Partial Public Class clsTermica
                 ' A code wider than 19 mm runs into the description, and a long description runs
                 ' under the quantity and price.
                 gfx.DrawString(txt40(j).Descripcion, FuenteImpresa, Brushes.Black, 20, MargenSuperior, New StringFormat())
-                Cadena2 = Format(txt40(j).Cantidad, "#,##0.0")
+                Cadena2 = Format(txt40(j).Cantidad, "#,##0.00")
 
                 Dim tamano45 As System.Drawing.SizeF = e.Graphics.MeasureString(Cadena2, FuenteImpresa)
                 Dim despl45 As Double = tamano45.Width
@@ -430,7 +430,7 @@ Partial Public Class clsTermica
 
                 gfx.DrawString(Format(txt40(j).Cantidad, "#,##0.00"), FuenteImpresa, Brushes.Black, DesplazamientoHorizontal45, MargenSuperior, New StringFormat)
 
-                Cadena2 = Format(txt40(j).Precio, "#,##0.0")
+                Cadena2 = Format(txt40(j).Precio, "#,##0.00")
 
                 Dim tamano50 As System.Drawing.SizeF = e.Graphics.MeasureString(Cadena2, FuenteImpresa)
                 Dim despl50 As Double = tamano50.Width
@@ -548,7 +548,7 @@ Partial Public Class clsTermica
                 ' line.
                 If Len(txt40(j).Descripcion) <= 31 Then
                     gfx.DrawString(txt40(j).Descripcion, FuenteImpresa, Brushes.Black, 1, MargenSuperior, New StringFormat)
-                    Cadena1 = Format(txt40(j).Cantidad, "#,##0.0")
+                    Cadena1 = Format(txt40(j).Cantidad, "#,##0.00")
 
                     Dim tamano49 As System.Drawing.SizeF = e.Graphics.MeasureString(Cadena1, FuenteImpresa)
                     Dim despl49 As Double = tamano49.Width
@@ -564,7 +564,7 @@ Partial Public Class clsTermica
                     ' The separate description line gets a 2 mm gap, one more than the usual 1 mm
                     ' between entries, before the quantity row.
                     MargenSuperior = MargenSuperior + FuenteImpresa.GetHeight(gfx) + 2
-                    Cadena1 = Format(txt40(j).Cantidad, "#,##0.0")
+                    Cadena1 = Format(txt40(j).Cantidad, "#,##0.00")
 
                     Dim tamano49 As System.Drawing.SizeF = e.Graphics.MeasureString(Cadena1, FuenteImpresa)
                     Dim despl49 As Double = tamano49.Width
