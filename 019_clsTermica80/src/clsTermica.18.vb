@@ -116,7 +116,7 @@ Partial Public Class clsTermica
                 If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
                 FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
                 gfx.DrawString(txt40(Uind).Descripcion, FuenteImpresa, Brushes.Black, 1, MargenSuperior, New System.Drawing.StringFormat)
-                Leyenda = Format(txt40(Uind).Cantidad, "#,##0.0")
+                Leyenda = Format(txt40(Uind).Cantidad, "#,##0.00")
                 Area = e.Graphics.MeasureString(Leyenda, FuenteImpresa)
                 WidthValor = Area.Width
                 WidthValor = 65 - WidthValor
@@ -233,7 +233,7 @@ Partial Public Class clsTermica
 
                 gfx.DrawString(txt40(Uind).Descripcion, FuenteImpresa, Brushes.Black, 10, MargenSuperior, New System.Drawing.StringFormat)
                 gfx.DrawString(txt40(Uind).Observaciones, FuenteImpresa, Brushes.Black, 26, MargenSuperior, New System.Drawing.StringFormat)
-                Leyenda = Format(txt40(Uind).Total, "#,##0.0")
+                Leyenda = Format(txt40(Uind).Total, "#,##0.00")
                 Area = e.Graphics.MeasureString(Leyenda, FuenteImpresa)
                 WidthValor = Area.Width
                 WidthValor = 70 - WidthValor
@@ -347,7 +347,7 @@ Partial Public Class clsTermica
 
                 gfx.DrawString(txt40(Uind).Descripcion, FuenteImpresa, Brushes.Black, 20, MargenSuperior, New System.Drawing.StringFormat)
 
-                Leyenda = Format(txt40(Uind).Cantidad, "#,##0.0")
+                Leyenda = Format(txt40(Uind).Cantidad, "#,##0.00")
                 Area = e.Graphics.MeasureString(Leyenda, FuenteImpresa)
                 WidthValor = Area.Width
                 WidthValor = 75 - WidthValor
