@@ -178,7 +178,7 @@ Partial Public Class clsTermica
         ' The connection is closed before printing starts. The ID is the only value kept from the
         ' query.
         cn.Close()
-        If dt.Rows.Count = 0 Then
+        If dt.Rows.Count = 0 OrElse IsDBNull(dt.Rows(0)(0)) Then
             MsgBox("No se puede hacer la prueba de impresión ya que no hay tickets elaborados aun")
             Exit Sub
         End If
