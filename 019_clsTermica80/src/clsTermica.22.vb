@@ -67,6 +67,7 @@ Partial Public Class clsTermica
         Dim sCentroPar2 As String
         Dim MuestraTotalPiezas As Boolean
         Con.Conexion(cnn)
+        Try
 
         p = DamePartidas(Con, cnn)
 
@@ -95,10 +96,12 @@ Partial Public Class clsTermica
 
         ' The rows are already held in the DataTable, so the connection can close before the lines
         ' are built.
-        cnn.Close()
+        Finally
+            cnn.Close()
+        End Try
         For Each Info In Monedero.Rows
             ' Notes are cut to their first 35 characters.
-            AñadePartida(CStr(Info("DESCRIPCION")), CDbl(Info("CANTIDAD")), Mid(CStr(Info("OBSERVACIONES")), 1, 35), CDbl(Info("PIEZAS")), 0, eTipo.Normal, "", "")
+            AñadePartida(CStr(Info("DESCRIPCION")), CDbl(Info("CANTIDAD")), Mid(Info("OBSERVACIONES").ToString(), 1, 35), CDbl(Info("PIEZAS")), 0, eTipo.Normal, "", "")
         Next
         Añade("-----------------------------------------------", eTipo.NormalNegrita, True, "", 0, False, 40)
         Añade("", eTipo.Pequeña, True, "", 0, False, 40)
