@@ -80,7 +80,7 @@ Partial Public Class clsTermica
         Dim IdDevolucion As Long = Devolucion(varID, clsConn, Conn)
         If IdDevolucion > 0 Then
             SQLMovimientos = "SELECT        TOP (100) PERCENT dbo.PARTIDAS.CODIGO, dbo.PARTIDAS.CANTIDAD, dbo.PARTIDAS.PRECIO_LISTA AS PRECIO, dbo.PARTIDAS.TOTAL, dbo.INVENTARIO.DESCRIPCION, " & _
-             " dbo.PARTIDAS.OBSERVACIONES " & _
+             " dbo.PARTIDAS.DESCRIPCION AS DESCRIPCIONBIS, dbo.PARTIDAS.OBSERVACIONES " & _
              " FROM  dbo.INVENTARIO INNER JOIN dbo.PARTIDAS ON dbo.INVENTARIO.CODIGO = dbo.PARTIDAS.CODIGO INNER JOIN " & _
              " dbo.CABEZAS ON dbo.PARTIDAS.IDVENTA = dbo.CABEZAS.ID  WHERE dbo.CABEZAS.ID IN (" & varID & "," & IdDevolucion & ") ORDER BY dbo.PARTIDAS.ID"
         End If
@@ -104,8 +104,8 @@ Partial Public Class clsTermica
         For Each D As DataRow In dttMovimientos.Rows
 
             If Producto Then Concepto = D.Item("DESCRIPCIONBIS")
-            ' Obser is declared outside the loop and is only overwritten when the column is not
-            ' null.
+            ' Obser is declared outside the loop and is reset on every row before it is read.
+            Obser = ""
             If Not D.Item("OBSERVACIONES") Is DBNull.Value Then Obser = D.Item("OBSERVACIONES")
 
             ' Rows with zero quantity are not printed. The description is cut to 23 characters to
@@ -149,7 +149,8 @@ Partial Public Class clsTermica
 
         Dim Str As String = ObtenerDatosIni(AppPath() & "\DatosTicket.ini", "DATOS", "SSLOGAN", "")
         If Len(Str) > 0 Then
-            ' Wraps SSLOGAN into centred lines of at most 35 characters, breaking only at spaces.
+            ' Wraps SSLOGAN into centred lines of at most 35 characters (a longer single word stays
+            ' whole), breaking only at spaces.
             ' Length is checked only when a space is reached. Once a line is printed, the
             ' remaining text is rescanned from the start via siguiente.
             Do
@@ -164,6 +165,7 @@ Partial Public Class clsTermica
                         Num += 1
                         If Len(Cuenta) > 35 Then
                             Do While Len(Cuenta) > 35
+                                If InStrRev(Trim(Cuenta), " ") = 0 Then Exit Do
                                 Cuenta = Trim(Cuenta)
                                 Cuenta = Mid(Cuenta, 1, InStrRev(Cuenta, " "))
                             Loop
