@@ -45,7 +45,7 @@ Partial Public Class clsTermica
         Next
         Añade("Total: " & Format(DtEnc(0).Item("TOTAL"), "#,##0.00"), eTipo.Grande, True)
         Añade("___________________", eTipo.Extra, True)
-        If Len(DtEnc(0).Item("OBSERVACIONES")) > 0 Then
+        If Not DtEnc(0).Item("OBSERVACIONES") Is DBNull.Value AndAlso Len(DtEnc(0).Item("OBSERVACIONES")) > 0 Then
             Añade(DtEnc(0).Item("OBSERVACIONES"), eTipo.Normal, True)
             Añade("___________________", eTipo.Extra, True)
         End If
