@@ -30,8 +30,12 @@ Partial Public Class clsTermica
         dtCab = New DataTable
         dtPart = New DataTable
 
-        dtCab = Con.LeerSQL(strSQL, cn)
-        dtPart = Con.LeerSQL(strSQL2, cn)
+        Try
+            dtCab = Con.LeerSQL(strSQL, cn)
+            dtPart = Con.LeerSQL(strSQL2, cn)
+        Finally
+            cn.Close()
+        End Try
 
         Añade("Impresión de compra", eTipo.Grande, True)
         ' Assumes the header query found a row; an unknown ID fails here before anything prints.
