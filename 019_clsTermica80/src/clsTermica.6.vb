@@ -205,26 +205,32 @@ Partial Public Class clsTermica
                 Dim Auxiliar1 As String = ""
                 Dim Contador As Integer = 0
                 Dim Auxiliar As String
-                For X = 1 To Len(sSlogan)
-                    Auxiliar = Mid(sSlogan, X, 1)
+                For X = 1 To Len(sSlogan) + 1
+                    Auxiliar = Mid(sSlogan & " ", X, 1)
                     If Auxiliar <> " " Then
                         Auxiliar1 += Auxiliar
                     Else
                         Auxiliar1 += " "
                         Contador += 1
-                        ' The length is checked only when a space is reached, so a line is cut
-                        ' back to its last space until it fits in 35 characters.
+                        ' The length is checked when a space or the end of the text is reached, so a
+                        ' line is cut back to its last space until it fits in 35 characters; a word
+                        ' longer than that is cut at 35 characters.
                         If Len(Auxiliar1) > 35 Then
                             While Len(Auxiliar1) > 35
                                 Auxiliar1 = Trim(Auxiliar1)
+                                If InStrRev(Auxiliar1, " ") = 0 Then
+                                    Auxiliar1 = Mid(Auxiliar1, 1, 35)
+                                    Exit While
+                                End If
                                 Auxiliar1 = Mid(Auxiliar1, 1, InStrRev(Auxiliar1, " "))
                             End While
                             Añade(Auxiliar1, eTipo.Normal, True)
-                            sSlogan = Mid(sSlogan, Len(Auxiliar1))
+                            sSlogan = Mid(sSlogan, Len(Auxiliar1) + 1)
                             sSlogan = LTrim(sSlogan)
                             If Len(sSlogan) > 0 Then
                                 Continue Do
                             End If
+                            Exit Do
                         End If
                     End If
                 Next
