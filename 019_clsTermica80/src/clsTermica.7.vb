@@ -33,6 +33,7 @@ Partial Public Class clsTermica
         Dim Conex As New clsConexiones.clsConexiones
         Dim CnConsulta As New SqlConnection
         Conex.Conexion(CnConsulta)
+        Try
         Dim dr As DataRow
         Dim DTDetalles As New DataTable  'Detalles de las partidas
         Dim DTVenta As New DataTable 'datos generales de la venta
@@ -113,6 +114,8 @@ Partial Public Class clsTermica
             End If
             If dr.Item("OBSERVACIONES") IsNot DBNull.Value Then
                 SurtidoDesc = dr.Item("OBSERVACIONES")
+            Else
+                SurtidoDesc = ""
             End If
             ' Zero-quantity lines are not printed. Negative quantities are returns: they are still
             ' printed and are also added to the return total below.
@@ -203,6 +206,9 @@ FormatMensaje:
         Dim ImpresoraPOS As String = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "IMPRESORAPOS", "")
         DocumentoSelrolin.PrinterSettings.PrinterName = ImpresoraPOS
         DocumentoSelrolin.Print()
+        Finally
+            CnConsulta.Close()
+        End Try
     End Sub
 #End Region
 
