@@ -148,7 +148,7 @@ Partial Public Class clsTermica
             'RECALCULAMOS PARA QUE ME SALGA TODO EN EL COBRO
             'ASI NADA JODIDO
             sSQL = "SELECT        TOP (100) PERCENT dbo.PARTIDAS.CODIGO, dbo.PARTIDAS.CANTIDAD, dbo.PARTIDAS.PRECIO_LISTA AS PRECIO, dbo.PARTIDAS.TOTAL, dbo.INVENTARIO.DESCRIPCION, " & _
-        " dbo.PARTIDAS.OBSERVACIONES " & _
+        " dbo.PARTIDAS.DESCRIPCION AS DESCRIPCIONBIS, dbo.PARTIDAS.OBSERVACIONES " & _
         " FROM  dbo.INVENTARIO INNER JOIN dbo.PARTIDAS ON dbo.INVENTARIO.CODIGO = dbo.PARTIDAS.CODIGO INNER JOIN " & _
         " dbo.CABEZAS ON dbo.PARTIDAS.IDVENTA = dbo.CABEZAS.ID " & _
        " WHERE dbo.CABEZAS.ID IN (" & varID & "," & IDsCambios & ")" & _
@@ -238,7 +238,7 @@ AgregaEvnovio:
             contsin = 0
 
             ' Wraps the slogan at 35 characters. On each space, once the text gathered so far is
-            ' over 35, it is cut back to its last space until it fits. That line is printed, the
+            ' over 35, it is cut back to its last space until it fits or holds a single word. That line is printed, the
             ' printed text is dropped from the slogan, and the scan restarts at AgregaEvnovio.
             For sin = 1 To Len(Sinverpa)
                 pito = Mid(Sinverpa, sin, 1)
@@ -256,7 +256,7 @@ AcomodadorExit:
                         nuevo = Mid(nuevo, 1, InStrRev(nuevo, " "))
 
 acomodador:
-                        If Len(nuevo) > 35 Then
+                        If Len(nuevo) > 35 AndAlso InStr(Trim(nuevo), " ") > 0 Then
                             GoTo AcomodadorExit
                         End If
                         Añade(nuevo, eTipo.Normal, True)
