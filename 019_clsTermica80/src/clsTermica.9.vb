@@ -53,6 +53,7 @@ Partial Public Class clsTermica
         clase = New clsConexiones.clsConexiones
         laConexion = New SqlClient.SqlConnection
         clase.Conexion(laConexion)
+        Try
 
         Dim DatosVenta As DataTable
         Dim DatosVentab As DataTable
@@ -128,7 +129,7 @@ Partial Public Class clsTermica
         ' both the sale and the return, ordered by line ID.
         If idDevolucion > 0 Then
             elQuery = "SELECT        TOP (100) PERCENT dbo.PARTIDAS.CODIGO, dbo.PARTIDAS.CANTIDAD, dbo.PARTIDAS.PRECIO_LISTA AS PRECIO, dbo.PARTIDAS.TOTAL, dbo." _
-             & "INVENTARIO.DESCRIPCION,  dbo.PARTIDAS.OBSERVACIONES  FROM  dbo.INVENTARIO INNER JOIN dbo.PARTIDAS ON dbo.INVENTARIO.CODIGO = dbo.PARTIDAS.CODIGO " _
+             & "INVENTARIO.DESCRIPCION, " & If(comodinPos, " dbo.PARTIDAS.DESCRIPCION AS DESCRIPCIONBIS,", "") & " dbo.PARTIDAS.OBSERVACIONES  FROM  dbo.INVENTARIO INNER JOIN dbo.PARTIDAS ON dbo.INVENTARIO.CODIGO = dbo.PARTIDAS.CODIGO " _
              & "INNER JOIN  dbo.CABEZAS ON dbo.PARTIDAS.IDVENTA = dbo.CABEZAS.ID  WHERE dbo.CABEZAS.ID IN (" & varID & "," & idDevolucion & ") ORDER BY dbo.PARTIDAS.ID"
 
         End If
@@ -282,6 +283,7 @@ Partial Public Class clsTermica
 
                         If Len(PalabrasCompletas) > 35 Then
                             Do While Len(PalabrasCompletas) > 35
+                                If InStrRev(Trim(PalabrasCompletas), " ") = 0 Then Exit Do
                                 PalabrasCompletas = Trim(PalabrasCompletas)
                                 PalabrasCompletas = Mid(PalabrasCompletas, 1, InStrRev(PalabrasCompletas, " "))
                             Loop
@@ -324,6 +326,10 @@ Partial Public Class clsTermica
 
         ' Print raises the document's print events, handled through WithEvents.
         DocumentoAImprimir.Print()
+
+        Finally
+            laConexion.Close()
+        End Try
 
     End Sub
 
