@@ -127,10 +127,11 @@ Public Class frmCalculadora
                 Else
                     ' Drops the trailing operator and applies the pending one, e.g. Val1 = 12, cmd
                     ' = 1, text "5+" gives Val1 = 17, cmd stays 1, and the box shows "17".
+                    If Len(txtTotal.Text) = 0 Then chtext = 0 : Exit Sub
                     Val2 = Val(Strings.Left(txtTotal.Text, Len(txtTotal.Text) - 1))
-                    ' A second operand of 0 or less resets the running value to 0 instead of
-                    ' applying the operator, so a division by 0 never runs here.
-                    If Val2 > 0 Then
+                    ' For multiply and divide, a second operand of 0 or less resets the running value
+                    ' to 0 instead of applying the operator, so a division by 0 never runs here.
+                    If Val2 > 0 Or cmd = 1 Or cmd = 2 Then
                         If cmd = 1 Then Val1 = Val1 + Val2
                         If cmd = 2 Then Val1 = Val1 - Val2
                         If cmd = 3 Then Val1 = Val1 * Val2
@@ -253,11 +254,11 @@ Public Class frmCalculadora
         Try
             Dim resultado As String
             resultado = txtTotal.Text
-            ' If the text does not convert, the error is ignored and auxValorDbl keeps its
-            ' previous value, but OK is still True.
+            ' If the text does not convert, auxValorDbl keeps its
+            ' previous value and OK is set to False.
             modulo.auxValorDbl = CDbl(resultado)
         Catch ex As Exception
-
+            OK = False
         End Try
         Me.Close()
     End Sub
