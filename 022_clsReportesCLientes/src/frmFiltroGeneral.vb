@@ -21,10 +21,10 @@ Public Class frmFiltroGeneral
         ' The lowest and highest codes pre-fill the range as "all customers".
         qry = "Select MIN(clave) from CLIENTES"
         dt = Conexiones.LeerSQL(qry, cnn)
-        txtClienteIni.Texto = dt.Rows(0).Item(0)
+        txtClienteIni.Texto = dt.Rows(0).Item(0).ToString()
         qry = "Select MAX(Clave) from CLIENTES"
         dt = Conexiones.LeerSQL(qry, cnn)
-        txtClienteFin.Texto = dt.Rows(0).Item(0)
+        txtClienteFin.Texto = dt.Rows(0).Item(0).ToString()
         cnn.Close()
         ' Restores the template path that btnAceptar saves under CLIENTES/GENERAL in Formatos.ini.
         txtFormato.Texto = ObtenerDatosIni(AppPath() & "\Formatos.ini", "CLIENTES", "GENERAL", txtFormato.Texto)
@@ -141,7 +141,11 @@ Public Class frmFiltroGeneral
         'ABRIMOS NUESTRA CONEXION
         Dim Conexiones As New clsConexiones.clsConexiones
         Dim ConBd As New SqlConnection
-        Conexiones.Conexion(ConBd)
+        If Conexiones.Conexion(ConBd) = False Then
+            Me.Cursor = Cursors.Default
+            Mensaje.Mensaje("No se pudo establecer conexión", "", True, False, True)
+            Exit Sub
+        End If
         Dim Dt As New DataSet
         Dim da As New SqlClient.SqlDataAdapter(strQry, ConBd)
         ' These conditions must match the ones that built qryGlobal, or the command would name a
@@ -156,7 +160,13 @@ Public Class frmFiltroGeneral
         If Len(cboZona.Text) > 0 Then
             da.SelectCommand.Parameters.AddWithValue("@ZONA", UCase(cboZona.Text))
         End If
-        da.Fill(Dt)
+        Try
+            da.Fill(Dt)
+        Catch ex As Exception
+            ConBd.Close()
+            Me.Cursor = Cursors.Default
+            Throw
+        End Try
         ' The table is renamed so the XML always uses CLIENTES as the table name.
         Dt.Tables(0).TableName = "CLIENTES"
         ConBd.Close()
