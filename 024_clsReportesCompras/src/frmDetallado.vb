@@ -84,7 +84,7 @@ Public Class frmDetallado
             Cserie = " AND SERIE=@Serie "
             Cmd.Parameters.AddWithValue("@Serie", txtSerie.Texto)
         End If
-        If Len(txtFolioIni.Texto) > 0 Then
+        If Val(txtFolioIni.Texto) > 0 Then
             Cserie = Cserie & " AND FOLIO BETWEEN @FolioIni AND @FolioFin "
             Cmd.Parameters.AddWithValue("@FolioIni", Val(txtFolioIni.Texto))
             Cmd.Parameters.AddWithValue("@FolioFin", Val(txtFolioFin.Texto))
@@ -152,7 +152,11 @@ Public Class frmDetallado
         Cmd.Connection = Cnn
         Da = New SqlDataAdapter(Cmd)
 
-        Da.Fill(Ds)
+        Try
+            Da.Fill(Ds)
+        Finally
+            Cnn.Close()
+        End Try
         ' These names are what the XML file carries for the two tables.
         Ds.Tables(0).TableName = "CABEZAS"
         Ds.Tables(1).TableName = "DETALLES"
@@ -216,10 +220,10 @@ Public Class frmDetallado
         Dt = Dbs.LeerSQL(Cs, Cnn)
         ' Defaults the supplier range to the lowest and highest keys, so the default filter covers
         ' every supplier.
-        txtProveedorIni.Texto = Dt.Rows(0).Item(0)
+        txtProveedorIni.Texto = Dt.Rows(0).Item(0).ToString()
         Cs = "Select MAX(Clave) from PROVEEDORES"
         Dt = Dbs.LeerSQL(Cs, Cnn)
-        txtProveedorFin.Texto = Dt.Rows(0).Item(0)
+        txtProveedorFin.Texto = Dt.Rows(0).Item(0).ToString()
 
         If TipoDocumento = famCompras.Compras Then
             Cs = "Select Clave, Concepto from Def_Doctos where tipo='COMPRAS' AND FAMILIA='COMPRAS'"
