@@ -110,7 +110,10 @@ Public Class frmFiltroAlmacen
 
         Dim cls As New clsConexiones.clsConexiones
         Dim cnn As New SqlClient.SqlConnection                                                                                     'Conexion para consultas
-        cls.Conexion(cnn)
+        If cls.Conexion(cnn) = False Then
+            MsgBox("No se pudo establecer conexión")
+            Exit Sub
+        End If
         Dim ds As New DataSet
 
         ' The yyyyMMdd text form is read by SQL Server the same way under any language setting.
@@ -151,6 +154,7 @@ Public Class frmFiltroAlmacen
         da1.Fill(ds)
         ' The table name becomes the element name for each row in the XML.
         ds.Tables(0).TableName = "ALMACEN"
+        cnn.Close()
         cnn = Nothing
 
         Dim Ruta As String = AppPath()
