@@ -153,6 +153,7 @@ Public Class frmFiltroDetallado
         da.SelectCommand.Parameters.AddRange(Parametros.ToArray())
         da.Fill(dr)
         dr.Tables(0).TableName = "ALMACEN"
+        Conx.Close()
         Conx = Nothing
 
         Dim DirXml As String = AppPath()
