@@ -80,9 +80,9 @@ Public Class frmFormasPago
         ' to return.
         Cambio = Math.Abs(Cambio)
         lblCambio.Text = Cambio.ToString("#,##0.00")
-        ' An exact payment leaves Cambio at 0, so the underpayment warning keeps its current
-        ' visibility.
-        If Cambio > 0 Then
+        ' The underpayment warning is hidden once the amount is covered, including an exact
+        ' payment.
+        If Total >= Me.TotalaPagar Then
             Me.lblPiojo.Visible = False
         End If
 
@@ -139,9 +139,9 @@ Public Class frmFormasPago
                 Reng("TIPO") = "I"
                 Reng("REFERENCIA") = Referencia
                 Reng("CONCEPTO") = Me.Grid.Item(Grid.Columns("CLAVE").Index, I).Value
-                ' Both columns hold the amount as entered, before the exchange rate is applied.
+                ' CANTIDAD holds the amount as entered; IMPORTE holds it after the exchange rate is applied.
                 Reng("CANTIDAD") = Importe
-                Reng("IMPORTE") = Importe
+                Reng("IMPORTE") = Importe * Val(Me.Grid.Item(Grid.Columns("EQUIVALENCIA").Index, I).Value)
 
                 Reng("STATUS") = "A"
                 dtIng.Rows.Add(Reng)

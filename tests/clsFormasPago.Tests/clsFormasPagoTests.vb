@@ -9,7 +9,7 @@ Public Class clsFormasPagoTests
     End Sub
 
     ' 100 to pay: 50 cash leaves it short (blocked); 3 dollars at 20 more make 110, so the income
-    ' rows are the two amounts as typed plus a 10 change-back EFECT egress.
+    ' rows are the two amounts converted (50 and 60) plus a 10 change-back EFECT egress.
     <Fact>
     Public Sub FormasPago_VariasFormasDanIngresosYCambio()
         Dim formas As New DataTable
@@ -30,7 +30,7 @@ Public Class clsFormasPagoTests
             aceptar.PerformClick()
             Assert.True(frm.Ok)
             Assert.Equal(10.0, frm.Cambio)
-            Assert.Equal({"I EFECT 50", "I USD 3", "E EFECT -10"},
+            Assert.Equal({"I EFECT 50", "I USD 60", "E EFECT -10"},
                          frm.dtIng.Rows.Cast(Of DataRow).Select(Function(r) r("TIPO") & " " & r("CONCEPTO") & " " & r("IMPORTE")).ToArray())
             Assert.Equal("A-7", frm.dtIng.Rows(0)("REFERENCIA"))
         End Using
