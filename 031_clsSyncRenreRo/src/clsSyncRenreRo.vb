@@ -62,14 +62,13 @@ Public Class clsSyncRenreRo
 #Region "PROVEEDORES"
 
     Public Function RecibeProveedores(ByVal Sucursal As String, ByVal ds As DataSet) As DataSet
-        Dim ws As New wsInventario.wsInventario
+        Dim ws As New wsProveedores.wsProveedores
         Dim res As DataSet
         Dim Resp As String
         Dim StrJson As String
 
         StrJson = JsonConvert.SerializeObject(ds, Newtonsoft.Json.Formatting.Indented)
-        Resp = ws.RecibeInventario(Sucursal, RFC, StrJson)
-        res = JsonConvert.DeserializeObject(Of DataSet)(Resp)
+        res = ws.RecibeProveedores(Sucursal, ds)
         ws = Nothing
         Return res
     End Function
@@ -97,14 +96,13 @@ Public Class clsSyncRenreRo
 #Region "CLIENTES"
 
     Public Function RecibeClientes(ByVal Sucursal As String, ByVal ds As DataSet) As DataSet
-        Dim ws As New wsInventario.wsInventario
+        Dim ws As New wsClientes.wsClientes
         Dim res As DataSet
         Dim Resp As String
         Dim StrJson As String
 
         StrJson = JsonConvert.SerializeObject(ds, Newtonsoft.Json.Formatting.Indented)
-        Resp = ws.RecibeInventario(Sucursal, RFC, StrJson)
-        res = JsonConvert.DeserializeObject(Of DataSet)(Resp)
+        res = ws.RecibeClientes(Sucursal, ds)
         ws = Nothing
         Return res
     End Function
@@ -299,7 +297,8 @@ Public Class clsSyncRenreRo
             DatAux = New clsConexiones.clsConexiones
             ConAux = New SqlClient.SqlConnection
             If Not DatAux.Conexion(ConAux) Then
-                Exit Function
+                frmEnviando.Close()
+                Return Res
             End If
 
             'Rellenar DataTable
@@ -327,6 +326,7 @@ Public Class clsSyncRenreRo
             ws = Nothing
             dtRepl = Nothing
         Catch ex As Exception
+            If ConAux IsNot Nothing Then ConAux.Close()
             Res.Mensaje = ex.Message
             Res.ID = 0
         End Try
@@ -424,7 +424,7 @@ Public Class clsSyncRenreRo
                     " dbo.CXP ON dbo.PROVEEDORES.CLAVE = dbo.CXP.PROVEEDOR INNER JOIN " & _
                     " dbo.CONCEPTOS_CXP ON dbo.CXP.CONCEPTO = dbo.CONCEPTOS_CXP.CONCEPTO " & _
                     " WHERE dbo.CXP.REFERENCIA = '" & Replace(Referencia, "'", "''") & "' AND dbo.CXP.DOCUMENTO='" & Replace(Documento, "'", "''") & "' AND dbo.CXP.TABONO = 1 AND dbo.CXP.SINCRONIZADO=0 AND dbo.CXP.DESCARGADO=0 "
-            ElseIf Len(Documento) > 0 Then
+            ElseIf Len(Documento) > 0 Or Len(Referencia) > 0 Then
                 SqlQuery = "SELECT     dbo.CXP.ID, dbo.CXP.PROVEEDOR, dbo.PROVEEDORES.NOMBRE, dbo.CXP.SUCURSAL, dbo.CXP.EMPRESA, dbo.CXP.FECHA, dbo.CXP.FECHA_VENC, " & _
                        "dbo.CXP.CONCEPTO, " & _
                        " dbo.CXP.REFERENCIA, dbo.CXP.DOCUMENTO, dbo.CXP.FOLIO_CONCEPTO, dbo.CXP.CARGO, dbo.CXP.ABONO, dbo.CXP.MOVIMIENTO, dbo.CXP.USUARIO, " & _
@@ -433,7 +433,7 @@ Public Class clsSyncRenreRo
                        " FROM         dbo.PROVEEDORES INNER JOIN " & _
                        " dbo.CXP ON dbo.PROVEEDORES.CLAVE = dbo.CXP.PROVEEDOR INNER JOIN " & _
                        " dbo.CONCEPTOS_CXP ON dbo.CXP.CONCEPTO = dbo.CONCEPTOS_CXP.CONCEPTO " & _
-                       " WHERE dbo.CXP.DOCUMENTO='" & Replace(Documento, "'", "''") & "' AND dbo.CXP.TABONO = 1 AND dbo.CXP.SINCRONIZADO=0 AND dbo.CXP.DESCARGADO=0 "
+                       " WHERE dbo.CXP." & IIf(Len(Documento) > 0, "DOCUMENTO='" & Replace(Documento, "'", "''"), "REFERENCIA='" & Replace(Referencia, "'", "''")) & "' AND dbo.CXP.TABONO = 1 AND dbo.CXP.SINCRONIZADO=0 AND dbo.CXP.DESCARGADO=0 "
             End If
             DatAux = New clsConexiones.clsConexiones
             ConAux = New SqlClient.SqlConnection
@@ -497,7 +497,7 @@ Public Class clsSyncRenreRo
                     " dbo.CXC ON dbo.CLIENTES.CLAVE = dbo.CXC.CLIENTE INNER JOIN " & _
                     " dbo.CONCEPTOS_CXC ON dbo.CXC.CONCEPTO = dbo.CONCEPTOS_CXC.CONCEPTO " & _
                     " WHERE dbo.CXC.REFERENCIA = '" & Replace(Referencia, "'", "''") & "' AND dbo.CXC.DOCUMENTO='" & Replace(Documento, "'", "''") & "' AND dbo.CXC.TABONO = 1 AND dbo.CXC.SINCRONIZADO=0 AND dbo.CXC.DESCARGADO=0 "
-            ElseIf Len(Documento) > 0 Then
+            ElseIf Len(Documento) > 0 Or Len(Referencia) > 0 Then
                 SqlQuery = "SELECT     dbo.CXC.ID, dbo.CXC.CLIENTE, dbo.CLIENTES.NOMBRE, dbo.CXC.SUCURSAL, dbo.CXC.EMPRESA, dbo.CXC.FECHA, dbo.CXC.FECHA_VENC, " & _
                    "dbo.CXC.CONCEPTO, " & _
                    " dbo.CXC.REFERENCIA, dbo.CXC.DOCUMENTO, dbo.CXC.FOLIO_CONCEPTO, dbo.CXC.CARGO, dbo.CXC.ABONO, dbo.CXC.MOVIMIENTO, dbo.CXC.USUARIO, " & _
@@ -505,7 +505,7 @@ Public Class clsSyncRenreRo
                    " FROM         dbo.CLIENTES INNER JOIN " & _
                    " dbo.CXC ON dbo.CLIENTES.CLAVE = dbo.CXC.CLIENTE INNER JOIN " & _
                    " dbo.CONCEPTOS_CXC ON dbo.CXC.CONCEPTO = dbo.CONCEPTOS_CXC.CONCEPTO " & _
-                   " WHERE dbo.CXC.DOCUMENTO='" & Replace(Documento, "'", "''") & "' AND dbo.CXC.TABONO = 1 AND dbo.CXC.SINCRONIZADO=0 AND dbo.CXC.DESCARGADO=0 "
+                   " WHERE dbo.CXC." & IIf(Len(Documento) > 0, "DOCUMENTO='" & Replace(Documento, "'", "''"), "REFERENCIA='" & Replace(Referencia, "'", "''")) & "' AND dbo.CXC.TABONO = 1 AND dbo.CXC.SINCRONIZADO=0 AND dbo.CXC.DESCARGADO=0 "
             End If
             DatAux = New clsConexiones.clsConexiones
             ConAux = New SqlClient.SqlConnection
@@ -572,9 +572,11 @@ Public Class clsSyncRenreRo
         DatAux = New clsConexiones.clsConexiones
         ConAux = New SqlClient.SqlConnection
         If Not DatAux.Conexion(ConAux) Then
-            Exit Function
+            frmEnviando.Close()
+            Return Res
         End If
 
+        Try
         'Rellenar DataTable
         dtRepl = DatAux.LeerSQL(SqlQuery, ConAux)
         Dim ds As New DataSet
@@ -592,6 +594,10 @@ Public Class clsSyncRenreRo
             Res.Mensaje = Rs("MENSAJE")
             Res.ID = Rs("ID")
         Next
+        Catch ex As Exception
+            Res.Mensaje = ex.Message
+            Res.ID = 0
+        End Try
 
         ConAux.Close()
         ws = Nothing
@@ -936,6 +942,7 @@ Public Class clsSyncRenreRo
             ws = Nothing
             dtRecibe = Nothing
         Catch ex As Exception
+            ConAux.Close()
             dtMsgErr = New DataTable("RECIBECXC")
             dtMsgErr.Columns.Add("ID")
             dtMsgErr.Columns.Add("MENSAJE")
@@ -1028,11 +1035,13 @@ Public Class clsSyncRenreRo
                 Dim xConx As New clsConexiones.clsConexiones
                 Dim Conn As New SqlClient.SqlConnection
                 If Not xConx.Conexion(Conn) Then
+                    NoWait()
                     Exit Function
 
                 End If
                 For Each Roll In dtAux.Rows
                     DatAux.EjecutaSQL("Update INVENTARIO set SINCRONIZAREXIST=0 WHERE CODIGO='" & Replace(Roll("CODIGO").ToString, "'", "''") & "'", Conn)
+                    Total = Total + 1
                 Next
 
                 Conn.Close()
@@ -1044,6 +1053,7 @@ Public Class clsSyncRenreRo
 
 
         NoWait()
+        Return Total
     End Function
 
     Public Function IsConnectionAvailable() As Boolean
