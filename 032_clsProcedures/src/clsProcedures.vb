@@ -69,6 +69,7 @@ Public Class clsProcedures
 
         Datos = New DataTable
         Datos = Acceso.LeerSQL("Select * from Clientes where Clave='" & Replace(Cliente, "'", "''") & "'", CnTemp)
+        CnTemp.Close()
         ' The client key must exist in Clientes; with no matching row, Rows(0) throws.
         DatosCte = Datos.Rows(0)
 
@@ -296,7 +297,7 @@ Public Class clsProcedures
 
         If Datos.Rows.Count > 0 Then
             DatosV = Datos.Rows(0)
-            BuscaEmail = DatosV(0)
+            BuscaEmail = DatosV(0).ToString()
         End If
 
         CnTemp.Close()
