@@ -62,13 +62,13 @@ Public Class frmABC
                       "MINV ON INVENTARIO.CODIGO = MINV.CODIGO " & _
                       "WHERE MINV." & where & " AND MINV.FECHA BETWEEN '" & fecha1 & "' AND '" & fecha2 & _
                       "'   GROUP BY INVENTARIO.STATUS, INVENTARIO.ROTACION, INVENTARIO.CODIGO, INVENTARIO.DESCRIPCION"
-        ' The sort is ascending, and the cumulative percentages add up in this row order.
+        ' The sort is descending, and the cumulative percentages add up in this row order.
         If radCantidad.Checked Then
-            sql += " ORDER BY CANTIDAD "
+            sql += " ORDER BY CANTIDAD DESC "
         ElseIf radCosto.Checked Then
-            sql += " ORDER BY COSTO "
+            sql += " ORDER BY COSTO DESC "
         ElseIf radPrecio.Checked Then
-            sql += " ORDER BY VENTAS "
+            sql += " ORDER BY VENTAS DESC "
         End If
         dt = Conn.LeerSQL(sql, Dconn)
 
@@ -101,8 +101,8 @@ Public Class frmABC
         grid.Columns("%VENTAS").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
 
 
-        ' For quantities 10, 30 and 60 out of 100, the cumulative mode gives 10, 40, 100 and the
-        ' share mode gives 10, 30, 60.
+        ' For quantities 60, 30 and 10 out of 100, the cumulative mode gives 60, 90, 100 and the
+        ' share mode gives 60, 30, 10.
         For I = 0 To grid.Rows.Count - 1
             cantidad = grid(grid.Columns("CANTIDAD").Index, I).Value
             importeD = grid(grid.Columns("COSTO").Index, I).Value
