@@ -50,10 +50,11 @@ Public Class clsConexiones
                 Comando.Parameters.AddWithValue("@p" & I, Dr(I).ToString)
             Else
                 If dt.Columns(I).DataType Is System.Type.GetType("System.DateTime") Then
-                    Valores = Valores & "'" & Date.Now.ToString("yyyMMdd HH:mm:ss") & "',"
+                    Valores = Valores & "@p" & I & ","
+                    Comando.Parameters.AddWithValue("@p" & I, If(IsDBNull(Dr(I)), CObj(Date.Now), Dr(I)))
                 Else
                     If dt.Columns(I).DataType Is System.Type.GetType("System.Boolean") Then
-                        If Dr(I) = True Then
+                        If Not IsDBNull(Dr(I)) AndAlso Dr(I) = True Then
                             Valores = Valores & "1 ,"
                         Else
                             Valores = Valores & "0 ,"
@@ -73,8 +74,11 @@ Public Class clsConexiones
 
         Comando.CommandText = Consulta
 
-        Registros = Comando.ExecuteNonQuery()
-        Cnl.Close()
+        Try
+            Registros = Comando.ExecuteNonQuery()
+        Finally
+            Cnl.Close()
+        End Try
         Return Registros
     End Function
 
@@ -111,8 +115,11 @@ Public Class clsConexiones
         Comando.Parameters.AddWithValue("@Valor", If(Valor, ""))
         DA = New SqlDataAdapter(Comando)
         Dim DT As New DataTable()
-        DA.Fill(DT)
-        Cnl.Close()
+        Try
+            DA.Fill(DT)
+        Finally
+            Cnl.Close()
+        End Try
         Return DT
 
     End Function
@@ -152,8 +159,11 @@ Public Class clsConexiones
         Comando = New SqlClient.SqlCommand(Query, Cnl)
         DA = New SqlDataAdapter(Comando)
         Dim DT As New DataTable()
-        DA.Fill(DT)
-        Cnl.Close()
+        Try
+            DA.Fill(DT)
+        Finally
+            Cnl.Close()
+        End Try
         Return DT
     End Function
 
@@ -166,8 +176,11 @@ Public Class clsConexiones
             Exit Function
         End If
         Comando = New SqlClient.SqlCommand(Query, Cnl)
-        Registros = Comando.ExecuteNonQuery()
-        Cnl.Close()
+        Try
+            Registros = Comando.ExecuteNonQuery()
+        Finally
+            Cnl.Close()
+        End Try
         Return Registros
     End Function
     Public Function Modificar(ByVal dt As DataTable, ByVal Tabla As String, ByVal CampoKey As String, ByVal Valor As String, Optional ByVal Cadena As Boolean = True, Optional ByVal Comenzar2doCampo As Boolean = False) As Integer
@@ -197,7 +210,8 @@ Public Class clsConexiones
                 Comando.Parameters.AddWithValue("@p" & I, Dr(I).ToString)
             Else
                 If dt.Columns(I).DataType Is System.Type.GetType("System.DateTime") Then
-                    Campo = dt.Columns(I).ColumnName & "='" & Date.Now.ToString("yyyMMdd HH:mm:ss") & "'"
+                    Campo = dt.Columns(I).ColumnName & "=@p" & I
+                    Comando.Parameters.AddWithValue("@p" & I, If(IsDBNull(Dr(I)), CObj(Date.Now), Dr(I)))
 
                 Else
                     If dt.Columns(I).DataType Is System.Type.GetType("System.Boolean") Then
@@ -248,6 +262,7 @@ Public Class clsConexiones
         Next
         Campos = Campos.Substring(0, Campos.Length - 1)
 
+        Try
         For Each Renglon As DataRow In dt.Rows
             Valores = ""
             Comando = New SqlClient.SqlCommand("", Cnl)
@@ -257,7 +272,8 @@ Public Class clsConexiones
                     Comando.Parameters.AddWithValue("@p" & I, Renglon(I).ToString)
                 Else
                     If dt.Columns(I).DataType Is System.Type.GetType("System.DateTime") Then
-                        Valores = Valores & "'" & Date.Now.ToString("yyyMMdd HH:mm:ss") & "',"
+                        Valores = Valores & "@p" & I & ","
+                        Comando.Parameters.AddWithValue("@p" & I, If(IsDBNull(Renglon(I)), CObj(Date.Now), Renglon(I)))
                     Else
                         If dt.Columns(I).DataType Is System.Type.GetType("System.Boolean") Then
                             If Renglon(I) = True Then
@@ -278,12 +294,14 @@ Public Class clsConexiones
 
             Dim Consulta As String = "Insert into " & Tabla & " (" & Campos & ") VALUES (" & Valores & ")"
             Comando.CommandText = Consulta
-            Registros = Comando.ExecuteNonQuery()
+            Registros += Comando.ExecuteNonQuery()
 
         Next
-        Cnl.Close()
+        Finally
+            Cnl.Close()
+        End Try
 
-        Return 0
+        Return Registros
     End Function
     Public Function BuscaDefault(ByVal Tipo As String, ByVal Familia As String) As String
         Dim Clave As String
