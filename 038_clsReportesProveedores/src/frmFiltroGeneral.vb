@@ -27,11 +27,11 @@ Public Class frmFiltroGeneral
         Dta = Obj.LeerSQL(Qry, Cnx)
         ' An aggregate with no GROUP BY always returns one row, so Rows(0) exists even when the
         ' table is empty.
-        txtProveedorIni.Texto = Dta.Rows(0).Item(0)
+        txtProveedorIni.Texto = Dta.Rows(0).Item(0).ToString()
 
         Qry = "Select MAX(Clave) from Proveedores"
         Dta = Obj.LeerSQL(Qry, Cnx)
-        txtProveedorFin.Texto = Dta.Rows(0).Item(0)
+        txtProveedorFin.Texto = Dta.Rows(0).Item(0).ToString()
         Cnx.Close()
 
         txtFormato.Texto = ObtenerDatosIni(AppPath() & "\Formatos.ini", "PROVEEDORES", "GENERAL", txtFormato.Texto)
@@ -163,7 +163,11 @@ Public Class frmFiltroGeneral
         Dim Obj As New clsConexiones.clsConexiones
 
         Dim Cnx As New SqlClient.SqlConnection
-        Obj.Conexion(Cnx)
+        If Not Obj.Conexion(Cnx) Then
+            Me.Cursor = Cursors.Default
+            MsgBox("No se pudo establecer conexión")
+            Exit Sub
+        End If
 
         Dim Dts As New DataSet
         Dim Da As New SqlClient.SqlDataAdapter(Qry, Cnx)
@@ -179,11 +183,17 @@ Public Class frmFiltroGeneral
         If Len(cboZona.Text) > 0 Then
             Da.SelectCommand.Parameters.AddWithValue("@ZONA", UCase(cboZona.Text))
         End If
-        Da.Fill(Dts)
+        Try
+            Da.Fill(Dts)
+        Catch
+            Me.Cursor = Cursors.Default
+            Throw
+        Finally
+            Cnx.Close()
+        End Try
         ' The DataSet names this table in the XML written below.
         Dts.Tables(0).TableName = "PROVEEDORES"
 
-        Cnx.Close()
         Cnx = Nothing
 
         Dim Arch As String
