@@ -21,7 +21,8 @@ Public Class clsCodigo
             ' The extra 14 pixels leave a white band under the bars for the 8-point text.
             Dim objImage As Image = New Bitmap(bm.Width, bm.Height + 14)
             Dim grafico As Graphics = Graphics.FromImage(objImage)
-            grafico.FillRectangle(New SolidBrush(Color.White), 0, 0, bm.Width, bm.Height + 14)
+            Dim miFondo As SolidBrush = New SolidBrush(Color.White)
+            grafico.FillRectangle(miFondo, 0, 0, bm.Width, bm.Height + 14)
 
             Dim memFont As Font = New Font("Arial", 8)
             Dim miBrocha As SolidBrush = New SolidBrush(Color.Black)
@@ -35,8 +36,14 @@ Public Class clsCodigo
             miFormato.FormatFlags = StringFormatFlags.NoWrap
 
             grafico.DrawImage(bm, 0, 0)
-            Dim Lectura As String = Codigo.Substring(1, Codigo.Length - 2)
+            Dim Lectura As String = If(Codigo.Length >= 2, Codigo.Substring(1, Codigo.Length - 2), "")
             grafico.DrawString(Codigo, memFont, miBrocha, sngX, sngY, miFormato)
+            miFormato.Dispose()
+            miBrocha.Dispose()
+            miFondo.Dispose()
+            memFont.Dispose()
+            grafico.Dispose()
+            bm.Dispose()
             Return objImage
 
         Catch ex As Exception
