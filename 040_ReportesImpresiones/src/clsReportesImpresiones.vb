@@ -87,6 +87,7 @@ Public Class clsReportesImpresiones
         Impresion.Codigo = Referencia
         Impresion.strContado = Tipo
         Impresion.ShowDialog()
+        Impresion.Dispose()
 
     End Sub
 
@@ -129,6 +130,7 @@ Public Class clsReportesImpresiones
         frmMenu.Ruta = RutaFormato
 
         frmMenu.ShowDialog()
+        frmMenu.Dispose()
         frmMenu = Nothing
     End Sub
 
