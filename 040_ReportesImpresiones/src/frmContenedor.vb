@@ -552,7 +552,7 @@ Public Class frmContenedor
                     Else
                         If psChar = ";" Then
                             psEmail = Trim(psEmail)
-                            message.To.Add(psEmail)
+                            If psEmail <> "" Then message.To.Add(psEmail)
                             psEmail = ""
                             psCadena = Mid(psCadena, pnPos + 1)
                             psCadena = Trim(psCadena)
@@ -581,7 +581,11 @@ Public Class frmContenedor
                 Mensaje.Mensaje("No se encontró el archivo " & RutaXML, "", True, False, True)
             End If
 
-            smtpClient.Send(message)
+            Try
+                smtpClient.Send(message)
+            Finally
+                message.Dispose()
+            End Try
 
             Mensaje.Mensaje("Correo enviado con éxito", "", True, False, True)
 
@@ -615,10 +619,15 @@ Public Class frmContenedor
             .Port = 587
             .EnableSsl = True
             .UseDefaultCredentials = False
-            .Credentials = New Net.NetworkCredential("usuario.correo", "CONTRASENA_GMAIL")
+            .Credentials = New Net.NetworkCredential(ObtenerDatosIni(AppPath() & "\Conf.ini", "GMAIL", "CUENTA", ""), ObtenerDatosIni(AppPath() & "\Conf.ini", "GMAIL", "PASSWORD", ""))
         End With
 
-        psm_Smtp_client.Send(a_mail)
+        Try
+            psm_Smtp_client.Send(a_mail)
+        Finally
+            a_mail.Dispose()
+            psm_Smtp_client.Dispose()
+        End Try
 
     End Sub
 
@@ -637,9 +646,15 @@ Public Class frmContenedor
             DT = New DataTable
             ' The first column of the first row is written. When no row matches, no file is
             ' created.
-            DT = LeerSQL("SELECT XML FROM CFDI WHERE FOLIO=" & Folio, Cnl)
-            ' The DataTable is already filled, so the connection can be closed before writing.
-            Cnl.Close()
+            Try
+                DT = LeerSQL("SELECT XML FROM CFDI WHERE FOLIO=" & Folio, Cnl)
+            Catch ex As Exception
+                Mensaje.Mensaje(ex.Message, "", True, False, True)
+                Exit Sub
+            Finally
+                ' The DataTable is already filled, so the connection can be closed before writing.
+                Cnl.Close()
+            End Try
             If DT.Rows.Count > 0 Then
                 Dim sFicheroXml As String = Archivo
                 Dim oWrite As StreamWriter
