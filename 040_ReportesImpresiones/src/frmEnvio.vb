@@ -68,12 +68,12 @@ Public Class frmEnvio
             If optAuto.Checked = True Then
                 ' To send this in the background
                 oMsg.Send()
+                MessageBox.Show("Mail Enviado", "Integración con OutLook", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Else
                 ' To allow the user to add text or customization
                 oMsg.Display()
             End If
 
-            MessageBox.Show("Mail Enviado", "Integración con OutLook", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Catch ex As Exception
             MessageBox.Show("Error enviando mail")
         Finally
