@@ -9,7 +9,7 @@ Public Class frmGmail
     ''' connection is made.
     ''' </summary>
     Sub enviar_mail(ByVal i_de As String, ByVal i_para As String, ByVal asunto As String, ByVal mensaje As String)
-        Dim correo As New MailMessage(New MailAddress(i_de), New MailAddress(i_para))
+        Using correo As New MailMessage(New MailAddress(i_de), New MailAddress(i_para))
         With correo
             .Subject = asunto
             .IsBodyHtml = True
@@ -18,7 +18,7 @@ Public Class frmGmail
 
         End With
         'Aqui es donde es enviado el email
-        Dim smtp As New SmtpClient
+        Using smtp As New SmtpClient
         Dim envio As MailMessage = correo
         With smtp
             .Host = "smtp.gmail.com" ' Indicamos cual es nuestro SMTP server
@@ -31,6 +31,8 @@ Public Class frmGmail
             ' Sends synchronously; exceptions are not caught here and reach the caller.
             .Send(envio)
         End With
+        End Using
+        End Using
 
     End Sub
 End Class
