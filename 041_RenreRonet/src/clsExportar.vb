@@ -37,14 +37,16 @@ Public Class clsExportar
         sqlStatement = sqlStatement & ";SELECT     dbo." & Tabla & "_PART.*, dbo.INVENTARIO.*  FROM         dbo." & Tabla & "_PART INNER JOIN dbo.INVENTARIO ON dbo." & Tabla & "_PART.CODIGO = dbo.INVENTARIO.CODIGO" & _
                         " WHERE     dbo." & Tabla & "_PART.IDDOCTO = " & IDART
 
-        daDatos = New SqlClient.SqlDataAdapter(sqlStatement, cn)
-        daDatos.Fill(dsDatos)
+        Try
+            daDatos = New SqlClient.SqlDataAdapter(sqlStatement, cn)
+            daDatos.Fill(dsDatos)
 
-        'Se cambia el nombre a la tabla
-        dsDatos.Tables(0).TableName = "CABEZA"
-        dsDatos.Tables(1).TableName = "PARTIDAS"
-
-        cn.Close()
+            'Se cambia el nombre a la tabla
+            dsDatos.Tables(0).TableName = "CABEZA"
+            dsDatos.Tables(1).TableName = "PARTIDAS"
+        Finally
+            cn.Close()
+        End Try
 
         'Exportar el archivo para crear la factura
         Dim sfd As New SaveFileDialog
