@@ -38,35 +38,41 @@ Public Class frmAplicarAbonosCxP
         Dim dblAbonos As Double
         Dim dr As DataRow
 
+        If dt.Rows.Count = 0 Then Exit Sub
+
         conn = New SqlClient.SqlConnection
         cls.Conexion(conn)
+        Try
 
         ' Uses the same filter and strAux as the listing, so every listed charge restarts at ABONO
         ' 0 and SALDO equal to CARGO. Only rows btnMostrar loaded are rebuilt afterwards.
         cls.EjecutaSQL("UPDATE CXC SET ABONO=0, SALDO=CARGO WHERE CABEZA=1 AND STATUS='A' AND TCARGO=1 " & strAux, conn)
 
+        PBar.Value = 0
         For Each dr In dt.Rows
             strRefe = CStr(dr("REFERENCIA")).Replace("'", "''")
-            strClie = dr("CLIENTE")
+            strClie = CStr(dr("CLIENTE")).Replace("'", "''")
             dblAbonos = 0
 
 
-            dtAbonos = cls.LeerSQL("SELECT SUM(MOVIMIENTO) FROM CXC WHERE REFERENCIA='" & strRefe & "'  AND DETALLE=1 AND TABONO=1", conn)
+            dtAbonos = cls.LeerSQL("SELECT SUM(MOVIMIENTO) FROM CXC WHERE REFERENCIA='" & strRefe & "' AND CLIENTE='" & strClie & "'  AND DETALLE=1 AND TABONO=1", conn)
             ' SUM gives NULL when a reference has no payments; the charge then keeps ABONO 0.
             If Not dtAbonos(0)(0) Is DBNull.Value Then
 
                 dblAbonos = dtAbonos(0)(0)
-                ' A sum of -150 adds 150 to ABONO and removes 150 from SALDO.
+                ' A sum of -150 gives ABONO 150 and SALDO equal to CARGO minus 150.
                 dblAbonos = Math.Abs(dblAbonos)
             End If
 
-            cls.EjecutaSQL("UPDATE CXC SET ABONO = ABONO + " & dblAbonos & ", SALDO=SALDO - " & dblAbonos & " WHERE REFERENCIA='" & strRefe & "'  AND CABEZA=1 AND TCARGO=1", conn)
+            cls.EjecutaSQL("UPDATE CXC SET ABONO = " & dblAbonos & ", SALDO=CARGO - " & dblAbonos & " WHERE REFERENCIA='" & strRefe & "' AND CLIENTE='" & strClie & "'  AND CABEZA=1 AND STATUS='A' AND TCARGO=1", conn)
 
             PBar.Value = PBar.Value + 1
             PBar.Refresh()
         Next
 
-        conn.Close()
+        Finally
+            conn.Close()
+        End Try
 
     End Sub
 End Class
