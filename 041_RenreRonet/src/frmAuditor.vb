@@ -98,7 +98,7 @@ Public Class frmAuditor
 
     ''' <summary>
     ''' Writes one EXISTENCIAS row per origin warehouse with the item's summed movements. Needs cnl
-    ''' already open and the table emptied first, or rows repeat.
+    ''' already open and the item's rows emptied first, or rows repeat.
     ''' </summary>
     Private Sub CuadraExistencias(ByVal Codigo As String)
         Dim dt As New DataTable
@@ -116,19 +116,19 @@ Public Class frmAuditor
     Private Sub btnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
         btnAceptar.Enabled = False
         Me.Cursor = Cursors.WaitCursor
+        Try
 
         ' This one connection serves the whole pass, including every CuadraExistencias call.
         cls.Conexion(cnl)
 
-        ' All per-warehouse rows go first; only items listed in the grid are rebuilt, so others
-        ' are left with none.
-        cls.EjecutaSQL("DELETE FROM EXISTENCIAS", cnl)
+        ' Each listed item's per-warehouse rows are cleared just before they are rebuilt; items
+        ' not in the grid keep theirs.
 
         Dim Codigo As String
         Dim iExist As Double
         Dim iMinv As Double
 
-        ' If Mostrar was never pressed the grid is empty and EXISTENCIAS ends up empty.
+        ' If Mostrar was never pressed the grid is empty and nothing is changed.
         For i = 0 To Grid.Rows.Count - 1
             Codigo = Grid.Item(Grid.Columns("CODIGO").Index, i).Value
             iMinv = Grid.Item(Grid.Columns("EXISTMINV").Index, i).Value
@@ -140,6 +140,7 @@ Public Class frmAuditor
                 cls.EjecutaSQL("UPDATE INVENTARIO SET EXISTENCIA=" & iMinv & " WHERE CODIGO='" & Replace(Codigo, "'", "''") & "'", cnl)
             End If
 
+            cls.EjecutaSQL("DELETE FROM EXISTENCIAS WHERE CODIGO='" & Replace(Codigo, "'", "''") & "'", cnl)
             CuadraExistencias(Codigo)
         Next
         cnl.Close()
@@ -147,6 +148,11 @@ Public Class frmAuditor
         Me.Cursor = Cursors.Default
 
         MsgBox("Actualización terminada con éxito.")
+        Finally
+            cnl.Close()
+            Me.Cursor = Cursors.Default
+            btnAceptar.Enabled = True
+        End Try
 
     End Sub
 
