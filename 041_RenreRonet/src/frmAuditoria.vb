@@ -60,6 +60,9 @@ Public Class frmAuditoria
         Dim myConn As clsConexiones.clsConexiones
         Dim Cnn As SqlConnection
         CODIGO = grid(grid.Columns("CODIGO").Index, grid.CurrentRow.Index).Value
+        If IsDBNull(grid(grid.Columns("MINV").Index, grid.CurrentRow.Index).Value) Then
+            Exit Sub
+        End If
         CANT = grid(grid.Columns("MINV").Index, grid.CurrentRow.Index).Value
         myConn = New clsConexiones.clsConexiones
         Cnn = New SqlConnection
@@ -68,7 +71,7 @@ Public Class frmAuditoria
         End If
         ' Sets recorded stock to the grid's movement total; the grid keeps showing the old
         ' EXISTENCIA until rebuilt.
-        myConn.EjecutaSQL("UPDATE INVENTARIO SET EXISTENCIA=" & CANT & " WHERE CODIGO='" & Replace(CODIGO, "'", "''") & "'", Cnn)
+        myConn.EjecutaSQL("UPDATE INVENTARIO SET EXISTENCIA=" & CANT.ToString(System.Globalization.CultureInfo.InvariantCulture) & " WHERE CODIGO='" & Replace(CODIGO, "'", "''") & "'", Cnn)
         Cnn.Close()
         MsgBox("Codigo Cuadrado")
     End Sub
