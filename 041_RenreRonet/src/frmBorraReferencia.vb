@@ -49,8 +49,9 @@ Public Class frmBorraReferencia
 
             ' The deleted payment returns to the head row (CABEZA=1): ABONO 300 and SALDO 200,
             ' deleting 100, give ABONO 200 and SALDO 300.
-            strSQL = "UPDATE CXC SET ABONO=ABONO - " & _Monto & ", SALDO = SALDO + " & _Monto & " WHERE CABEZA=1 AND REFERENCIA='" & Replace(_Referencia, "'", "''") & "'"
+            strSQL = "UPDATE CXC SET ABONO=ABONO - " & _Monto.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", SALDO = SALDO + " & _Monto.ToString(System.Globalization.CultureInfo.InvariantCulture) & " WHERE CABEZA=1 AND REFERENCIA='" & Replace(_Referencia, "'", "''") & "'"
             cn.EjecutaSQL(strSQL, ccn)
+            ccn.Close()
 
             ' The grid is not reloaded, so the head row on screen keeps its old ABONO and SALDO.
             gridDuplicados.Rows.Remove(gridDuplicados.CurrentRow)
