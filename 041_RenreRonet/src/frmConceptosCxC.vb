@@ -113,7 +113,7 @@ Public Class frmConceptosCxC
         ' Only credit concepts can reach here, since choosing Cargo clears chkCajon. The payment
         ' method shares the concept code as its CLAVE and is created only when none exists, so an
         ' existing one, description included, is left as it is.
-        If chkCajon.Checked = True Then 'Si afecta el cajón, debe crear una forma de pago
+        If res = 1 AndAlso chkCajon.Checked = True Then 'Si afecta el cajón, debe crear una forma de pago
             Dim sSql As String = "SELECT * FROM FORMAS_PAGO WHERE CLAVE='" & Replace(txtConcepto.Texto, "'", "''") & "'"
             Tabla = conn.LeerSQL(sSql, cn)
             If Tabla.Rows.Count = 0 Then
@@ -130,8 +130,8 @@ Public Class frmConceptosCxC
             modGlobal.Mensaje.Mensaje("Concepto Registrado/Editado con éxito", "", True, False, True)
         End If
 
-        ' After one save the button stays disabled, so the same row cannot be sent twice.
-        btnAceptar.Enabled = False
+        ' After a successful save the button stays disabled, so the same row cannot be sent twice.
+        btnAceptar.Enabled = (res <> 1)
     End Sub
 
     ''' <summary>
