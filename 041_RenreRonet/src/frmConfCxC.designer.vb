@@ -100,7 +100,7 @@ Partial Class frmConfCxC
         '
         'frmConfCxC
         '
-        Me.AcceptButton = Me.btnCerrar
+        Me.AcceptButton = Me.btnContinuar
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(456, 178)
