@@ -9,7 +9,7 @@ Public Class frmConfCxP
         Dim dt As New DataTable
 
         obj.Conexion(cnn)
-        Dim sql As String = "Select CXP FROM PARAMETROS"
+        Dim sql As String = "Select CXP, REFERENCIA FROM PARAMETROS"
 
         dt = obj.LeerSQL(sql, cnn)
         cnn.Close()
@@ -22,6 +22,7 @@ Public Class frmConfCxP
             Me.radNo.Checked = True
 
         End If
+        Me.radProveedor.Checked = (Convert.ToInt32(dt(0)(1)) = 1)
 
     End Sub
 
