@@ -20,7 +20,7 @@ Public Class frmConfiguracionPantallas
             Exit Sub
         End If
         dt = New DataTable
-        dt = obj.LeerSQL("SELECT * FROM INFORMATION_SCHEMA.TABLES", cnn)
+        dt = obj.LeerSQL("SELECT * FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_TYPE = 'VIEW'", cnn)
         ' The rows are already held in the DataTable, so the connection can be closed before they
         ' are read.
         cnn.Close()
