@@ -42,6 +42,7 @@ Public Class frmCuadraCxC
 
         ' Strictly less than, so movements on the chosen day are kept.
         con.EjecutaSQL("DELETE FROM CXC WHERE FECHA<'" & fin & "'", CON1)
+        CON1.Close()
 
         MsgBox("Movimientos de CxC Eliminados con éxito.")
 
