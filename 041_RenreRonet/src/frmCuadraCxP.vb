@@ -30,6 +30,7 @@ Public Class frmCuadraCxP
         ' strict "<" keeps movements on the chosen day itself.
         sfecha = Format(txtFecha.Fecha, "yyyyMMdd")
         cnn.EjecutaSQL("DELETE FROM CXP WHERE FECHA<'" & sfecha & "'", cnnAd)
+        cnnAd.Close()
         MsgBox("Movimientos de CXP Eliminados con éxito.")
     End Sub
 
