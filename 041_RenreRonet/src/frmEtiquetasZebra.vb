@@ -136,7 +136,10 @@ Public Class frmEtiquetasZebra
     Loop While Not dblDato Is Nothing
 
     PLANTILLA.Close()
-    myobjconn.Conexion(cn)
+    If Not myobjconn.Conexion(cn) Then
+      Me.Cursor = Cursors.Default
+      Exit Sub
+    End If
     TablaDatos = New DataTable
 
     If radLineas.Checked Then
