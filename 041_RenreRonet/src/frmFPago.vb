@@ -54,6 +54,7 @@ Public Class frmFPago
                 If Nuevo.Ok Then
                     Call Refresca()
                 End If
+                Nuevo.Dispose()
             ' The hidden ToolBarButton3 also carries the "EDITAR" tag, so showing it would open
             ' the edit dialog.
             Case "EDITAR"
@@ -67,6 +68,7 @@ Public Class frmFPago
                 If Editar.Ok Then
                     Call Refresca()
                 End If
+                Editar.Dispose()
         End Select
     End Sub
 End Class
