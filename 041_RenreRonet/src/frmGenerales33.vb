@@ -192,7 +192,7 @@ Public Class frmGenerales33
         Dim Regimen As DataTable
         Dim ItemRegimen As DataRow
         Dim Cual As String
-        If Conx.Conexion(Cnx) = False Then Exit Sub
+        If Conx.Conexion(Cnx) = True Then
 
 
         ' The combo must be filled before BuscaEnCombo runs further down. Items read "[code]
@@ -244,6 +244,7 @@ Public Class frmGenerales33
         ItemRegimen = Regimen.AsEnumerable(0)
 
         Cnx.Close()
+        End If
 
         ' First-run mode adds the step counter to the title and offers Siguiente in place of
         ' Aceptar.
@@ -314,13 +315,20 @@ Public Class frmGenerales33
 
     Private Sub btnValidar_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnValidar.Click
         If Len(Me.txtCertificado.Texto) = 0 Then
-            MsgBox("Debes especificar  la ruta del certificado.", MsgBoxStyle.RetryCancel)
+            MsgBox("Debes especificar  la ruta del certificado.", MsgBoxStyle.Exclamation)
             Me.txtCertificado.Focus()
             Return
         End If
-        ' The constructor reads the file now. A path that cannot be read as a certificate raises
-        ' an exception from this line.
-        Dim ComprobarCer As New X509Certificates.X509Certificate2(Me.txtCertificado.Texto)
+        ' The constructor reads the file now. A path that cannot be read as a certificate shows
+        ' a message and nothing is filled.
+        Dim ComprobarCer As X509Certificates.X509Certificate2
+        Try
+            ComprobarCer = New X509Certificates.X509Certificate2(Me.txtCertificado.Texto)
+        Catch ex As Exception When TypeOf ex Is CryptographicException OrElse TypeOf ex Is IO.IOException
+            MsgBox("No se pudo leer el certificado.", MsgBoxStyle.Critical)
+            Me.txtCertificado.Focus()
+            Return
+        End Try
 
         If Not ComprobarCer Is Nothing Then
             ' GetSerialNumber returns the bytes least significant first. Reversing restores the
