@@ -16,15 +16,19 @@ Public Class frmHerramientas
         Dim Datos As DataTable
         If oConexion.Conexion(Cnx) = False Then Exit Sub
 
-        SQL = "SELECT     CODIGO, SUM(CANTIDAD - ENLAZADOS) AS PEND " & _
-              "FROM   dbo.PEDIDOS_PART " & _
-              "GROUP BY CODIGO"
+        oConexion.EjecutaSQL("UPDATE INVENTARIO SET PENDXSURTIR=0", Cnx)
+
+        SQL = "SELECT     dbo.PEDIDOS_PART.CODIGO, SUM(dbo.PEDIDOS_PART.CANTIDAD - dbo.PEDIDOS_PART.ENLAZADOS) AS PEND " & _
+              "FROM   dbo.PEDIDOS_CAB INNER JOIN dbo.PEDIDOS_PART ON dbo.PEDIDOS_CAB.ID = dbo.PEDIDOS_PART.IDDOCTO " & _
+              "WHERE  (dbo.PEDIDOS_CAB.STATUS = N'A') " & _
+              "GROUP BY dbo.PEDIDOS_PART.CODIGO"
         Datos = New DataTable
         Datos = oConexion.LeerSQL(SQL, Cnx)
         For Each Registro In Datos.Rows
             Codigo = Trim(Registro("CODIGO"))
             oConexion.EjecutaSQL("UPDATE INVENTARIO SET PENDXSURTIR= " & Registro("PEND") & " WHERE CODIGO='" & TextoSQL(Codigo) & "'", Cnx)
         Next
+        Cnx.Close()
         Datos = Nothing
 
         MsgBox("Actualización de Pendientes por Surtir", MsgBoxStyle.OkOnly)
@@ -251,6 +255,7 @@ Public Class frmHerramientas
         For Each Dr In DT.Rows
             OConexion.EjecutaSQL("UPDATE INVENTARIO SET ULT_COSTO=" & Dr("COSTO") & ", COSTO_PROM=" & Dr("COSTO") & " WHERE CODIGO='" & TextoSQL(Dr("CODIGO")) & "'", Cnx)
         Next
+        Cnx.Close()
         MsgBox("lISTO")
     End Sub
 
@@ -275,6 +280,7 @@ Public Class frmHerramientas
             OConexion.EjecutaSQL("UPDATE FACTURAS_CAB SET CLIENTE='" & TextoSQL(Cliente) & "' WHERE FOLIO=" & Folio, Cnx)
             OConexion.EjecutaSQL("UPDATE CLIENTES SET CLAVE='" & TextoSQL(Cliente) & "', SALDO=0.5 WHERE RFC='" & TextoSQL(RFC) & "'", Cnx)
         Next
+        Cnx.Close()
     End Sub
 
     Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
@@ -298,6 +304,7 @@ Public Class frmHerramientas
             OConexion.EjecutaSQL("UPDATE FACTURAS_CAB SET CLIENTE='" & TextoSQL(Cliente) & "' WHERE FOLIO=" & Folio, Cnx)
             OConexion.EjecutaSQL("UPDATE CLIENTES SET CLAVE='" & TextoSQL(Cliente) & "', SALDO=0.5 WHERE NOMBRE='" & TextoSQL(Nombre) & "'", Cnx)
         Next
+        Cnx.Close()
     End Sub
 
     Private Sub btnRemision_Click(sender As Object, e As EventArgs) Handles btnRemision.Click
@@ -309,7 +316,10 @@ Public Class frmHerramientas
         Dim DTClte As DataTable
 
         DTClte = New DataTable
-        Folio = InputBox("NUMERO DE FOLIO")
+        If Not Long.TryParse(InputBox("NUMERO DE FOLIO"), Folio) Then
+            Cnx.Close()
+            Exit Sub
+        End If
         DTClte = oConexion.LeerSQL("SELECT CLIENTE FROM REMISIONES_CAB WHERE FOLIO=" & Folio, Cnx)
         If DTClte.Rows.Count > 0 Then
             MsgBox("Cliente:" & DTClte(0)(0))
@@ -330,7 +340,10 @@ Public Class frmHerramientas
         Dim Reng As Long
 
         DTClte = New DataTable
-        Folio = InputBox("NUMERO DE FOLIO")
+        If Not Long.TryParse(InputBox("NUMERO DE FOLIO"), Folio) Then
+            Cnx.Close()
+            Exit Sub
+        End If
         Cliente = InputBox("CLAVE DEL CLIENTE")
         Reng = oConexion.EjecutaSQL("UPDATE REMISIONES_CAB SET CLIENTE='" & Replace(Cliente, "'", "''") & "' WHERE FOLIO=" & Folio, Cnx)
         Cnx.Close()
@@ -389,6 +402,7 @@ Public Class frmHerramientas
             Else
             End If
         Next
+        Cnx.Close()
 
     End Sub
 
@@ -578,7 +592,8 @@ Public Class frmHerramientas
         bytes = CType(registro02(0), Byte())
         Using mifich As New MemoryStream(bytes, 0, bytes.Length)
             mifich.Write(bytes, 0, bytes.Length)
-            image1 = System.Drawing.Image.FromStream(mifich, True)
+            mifich.Position = 0
+            image1 = New System.Drawing.Bitmap(System.Drawing.Image.FromStream(mifich, True))
         End Using
         Img1.Image = image1
     End Sub
