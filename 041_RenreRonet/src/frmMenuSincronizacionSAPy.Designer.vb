@@ -107,7 +107,7 @@ Partial Class frmMenuSincronizacionSAPy
         '
         'btnExistencias
         '
-        Me.btnExistencias.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnExistencias.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnExistencias.Image = CType(resources.GetObject("btnExistencias.Image"), System.Drawing.Image)
         Me.btnExistencias.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.btnExistencias.Location = New System.Drawing.Point(208, 125)
