@@ -14,7 +14,7 @@ Public Class frmParametros
             Exit Sub
         End If
 
-        EscribirDatosIni(AppPath() & "\Conf.ini", "DATOS", "DESGLOZARIVA", chkAdicionales.Checked)
+        EscribirDatosIni(AppPath() & "\Conf.ini", "DATOS", "EXTRAS", chkAdicionales.Checked)
 
         Dim clsConexion As New clsConexiones.clsConexiones
         Dim cnRenreRo As New SqlClient.SqlConnection
@@ -373,8 +373,8 @@ Public Class frmParametros
 
         ' The grid's last row is the blank row for new entries, so it is skipped.
         For i As Integer = 0 To gridAlmacenes.Rows.Count - 2
-            bodega = gridAlmacenes(gridAlmacenes.Columns("BODEGA").Index, i).Value
-            prioridad = gridAlmacenes(gridAlmacenes.Columns("PRIORIDAD").Index, i).Value
+            bodega = Convert.ToString(gridAlmacenes(gridAlmacenes.Columns("BODEGA").Index, i).Value)
+            prioridad = CInt(Val(Convert.ToString(gridAlmacenes(gridAlmacenes.Columns("PRIORIDAD").Index, i).Value)))
 
             ' Rows with a priority of zero or less, or with an empty warehouse name, are not
             ' stored.
