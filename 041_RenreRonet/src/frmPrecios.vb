@@ -1,6 +1,7 @@
 Imports System.Data
 Imports System.Data.SqlClient
 Imports System.Data.OleDb
+Imports System.Globalization
 Imports clsConexiones.clsConexiones
 
 Public Class frmPrecios
@@ -44,6 +45,13 @@ Public Class frmPrecios
         Return Convert.ToString(valor).Replace("'", "''")
     End Function
 
+    Private Function NumeroSQL(ByVal valor As Object) As String
+        If valor Is Nothing OrElse IsDBNull(valor) Then
+            Return "NULL"
+        End If
+        Return Convert.ToString(valor, CultureInfo.InvariantCulture)
+    End Function
+
     Private Sub btnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
         If Len(txtRutaBDs.Texto) = 0 Then
             MsgBox("Debes especificar la ruta de la base de datos.")
@@ -55,6 +63,7 @@ Public Class frmPrecios
         conexion = New OleDbConnection(dataSource)
 
         conexion.Open()
+        Try
 
         tabla = New DataTable
 
@@ -93,7 +102,7 @@ Public Class frmPrecios
             Dim Descrip As String
             Dim STR As String
 
-            Descrip = CStr(renglon("DESRIPCION"))
+            Descrip = Convert.ToString(renglon("DESRIPCION"))
 
             ' Apostrophes become spaces instead of being doubled, so "O'Neil" is stored as "O
             ' Neil".
@@ -107,7 +116,7 @@ Public Class frmPrecios
 
                 ' Missing items go in with TIPO 'I' and SINCRONIZADO 0; prices and tax are written
                 ' unquoted, so their text form must read as SQL numbers.
-                cnx.EjecutaSQL("INSERT INTO INVENTARIO (TIPO, CODIGO, DESCRIPCION, LINEA, PRECIO1, PRECIO2, PRECIO3, PRECIO4, PRECIO5, P_IVA, CODIGO2, SINCRONIZADO) VALUES ('I','" & EscapaSQL(renglon("CODIGO")) & "', '" & Descrip & "', '" & EscapaSQL(renglon("LINEA")) & "', " & renglon("PRECIO1") & ", " & renglon("PRECIO2") & ", " & renglon("PRECIO3") & ", " & renglon("PRECIO4") & "," & renglon("PRECIO5") & ", " & renglon("IMPUESTO") & ", '" & EscapaSQL(renglon("CONTROL")) & "',0)", conn)
+                cnx.EjecutaSQL("INSERT INTO INVENTARIO (TIPO, CODIGO, DESCRIPCION, LINEA, PRECIO1, PRECIO2, PRECIO3, PRECIO4, PRECIO5, P_IVA, CODIGO2, SINCRONIZADO) VALUES ('I','" & EscapaSQL(renglon("CODIGO")) & "', '" & Descrip & "', '" & EscapaSQL(renglon("LINEA")) & "', " & NumeroSQL(renglon("PRECIO1")) & ", " & NumeroSQL(renglon("PRECIO2")) & ", " & NumeroSQL(renglon("PRECIO3")) & ", " & NumeroSQL(renglon("PRECIO4")) & "," & NumeroSQL(renglon("PRECIO5")) & ", " & NumeroSQL(renglon("IMPUESTO")) & ", '" & EscapaSQL(renglon("CONTROL")) & "',0)", conn)
                 Continue For
             End If
 
@@ -132,15 +141,15 @@ Public Class frmPrecios
 
             ' Any change in the five prices, the alternate code or the description rewrites the
             ' whole row, line and tax included; a change in line or tax alone is not sent.
-            If (rtemp("PRECIO1") <> renglon("PRECIO1") Or rtemp("PRECIO2") <> renglon("PRECIO2") Or rtemp("PRECIO3") <> renglon("PRECIO3") Or rtemp("PRECIO4") <> renglon("PRECIO4") Or rtemp("PRECIO5") <> renglon("PRECIO5") Or STR <> CodControl Or rtemp("DESCRIPCION") <> renglon("Desripcion")) Then
+            If (rtemp("PRECIO1") <> renglon("PRECIO1") Or rtemp("PRECIO2") <> renglon("PRECIO2") Or rtemp("PRECIO3") <> renglon("PRECIO3") Or rtemp("PRECIO4") <> renglon("PRECIO4") Or rtemp("PRECIO5") <> renglon("PRECIO5") Or STR <> CodControl Or Convert.ToString(rtemp("DESCRIPCION")) <> Descrip) Then
                 cnx.EjecutaSQL("UPDATE  INVENTARIO SET  DESCRIPCION='" & Descrip & "', " & _
                                     "LINEA='" & EscapaSQL(renglon("LINEA")) & "' ," _
-                                    & "PRECIO1=" & renglon("PRECIO1") & ", " _
-                                    & "PRECIO2=" & renglon("PRECIO2") & ", " _
-                                    & "PRECIO3=" & renglon("PRECIO3") & ", " _
-                                    & "PRECIO4=" & renglon("PRECIO4") & ", " _
-                                    & "PRECIO5=" & renglon("PRECIO5") & ", " _
-                                    & "P_IVA=" & renglon("IMPUESTO") & ", " _
+                                    & "PRECIO1=" & NumeroSQL(renglon("PRECIO1")) & ", " _
+                                    & "PRECIO2=" & NumeroSQL(renglon("PRECIO2")) & ", " _
+                                    & "PRECIO3=" & NumeroSQL(renglon("PRECIO3")) & ", " _
+                                    & "PRECIO4=" & NumeroSQL(renglon("PRECIO4")) & ", " _
+                                    & "PRECIO5=" & NumeroSQL(renglon("PRECIO5")) & ", " _
+                                    & "P_IVA=" & NumeroSQL(renglon("IMPUESTO")) & ", " _
                                     & "CODIGO2='" & EscapaSQL(CodControl) & "', " _
                                     & "SINCRONIZADO = 0 " _
                                     & " WHERE CODIGO='" & EscapaSQL(renglon("CODIGO")) & "'", conn)
@@ -148,7 +157,9 @@ Public Class frmPrecios
 
 
         Next
-        conexion.Close()
+        Finally
+            conexion.Close()
+        End Try
         MsgBox("Precios actualizados")
 
     End Sub
