@@ -373,6 +373,7 @@ Public Class frmRestauraSysalor
         csb.UserID = txtUsername.Texto
         csb.Password = txtPassword.Texto
         Dim conCrearTablas As New SqlConnection(csb.ConnectionString)
+        Try
         conCrearTablas.Open()
         Dim cmdTablas As New SqlCommand
         Dim sArchivo, consulta As String
@@ -383,6 +384,7 @@ Public Class frmRestauraSysalor
             sArchivo = Mid(sArchivo, 1, Len(sArchivo) - 4)
             consulta = "RESTORE DATABASE @Base FROM DISK = @Disco WITH FILE = 1,Move @Logico TO @Datos,Move @LogicoLog TO @Log,NOUNLOAD, STATS = 10"
             cmdTablas = New SqlCommand(consulta, conCrearTablas)
+            cmdTablas.CommandTimeout = 0
             cmdTablas.Parameters.AddWithValue("@Base", txtDB1.Texto)
             cmdTablas.Parameters.AddWithValue("@Disco", txtArchivo1.Texto)
             cmdTablas.Parameters.AddWithValue("@Logico", txtLogico1.Texto)
@@ -399,6 +401,7 @@ Public Class frmRestauraSysalor
             sArchivo = Mid(sArchivo, 1, Len(sArchivo) - 4)
             consulta = "RESTORE DATABASE @Base FROM DISK = @Disco WITH FILE = 1,Move @Logico TO @Datos,Move @LogicoLog TO @Log,NOUNLOAD, STATS = 10"
             cmdTablas = New SqlCommand(consulta, conCrearTablas)
+            cmdTablas.CommandTimeout = 0
             cmdTablas.Parameters.AddWithValue("@Base", txtDB2.Texto)
             cmdTablas.Parameters.AddWithValue("@Disco", txtArchivo2.Texto)
             cmdTablas.Parameters.AddWithValue("@Logico", txtLogico2.Texto)
@@ -415,6 +418,7 @@ Public Class frmRestauraSysalor
             sArchivo = Mid(sArchivo, 1, Len(sArchivo) - 4)
             consulta = "RESTORE DATABASE @Base FROM DISK = @Disco WITH FILE = 1,Move @Logico TO @Datos,Move @LogicoLog TO @Log,NOUNLOAD, STATS = 10"
             cmdTablas = New SqlCommand(consulta, conCrearTablas)
+            cmdTablas.CommandTimeout = 0
             cmdTablas.Parameters.AddWithValue("@Base", txtDB3.Texto)
             cmdTablas.Parameters.AddWithValue("@Disco", txtArchivo3.Texto)
             cmdTablas.Parameters.AddWithValue("@Logico", txtLogico3.Texto)
@@ -431,6 +435,7 @@ Public Class frmRestauraSysalor
             sArchivo = Mid(sArchivo, 1, Len(sArchivo) - 4)
             consulta = "RESTORE DATABASE @Base FROM DISK = @Disco WITH FILE = 1,Move @Logico TO @Datos,Move @LogicoLog TO @Log,NOUNLOAD, STATS = 10"
             cmdTablas = New SqlCommand(consulta, conCrearTablas)
+            cmdTablas.CommandTimeout = 0
             cmdTablas.Parameters.AddWithValue("@Base", txtDB4.Texto)
             cmdTablas.Parameters.AddWithValue("@Disco", txtArchivo4.Texto)
             cmdTablas.Parameters.AddWithValue("@Logico", txtLogico4.Texto)
@@ -447,6 +452,7 @@ Public Class frmRestauraSysalor
             sArchivo = Mid(sArchivo, 1, Len(sArchivo) - 4)
             consulta = "RESTORE DATABASE @Base FROM DISK = @Disco WITH FILE = 1,Move @Logico TO @Datos,Move @LogicoLog TO @Log,NOUNLOAD, STATS = 10"
             cmdTablas = New SqlCommand(consulta, conCrearTablas)
+            cmdTablas.CommandTimeout = 0
             cmdTablas.Parameters.AddWithValue("@Base", txtDB5.Texto)
             cmdTablas.Parameters.AddWithValue("@Disco", txtArchivo5.Texto)
             cmdTablas.Parameters.AddWithValue("@Logico", txtLogico5.Texto)
@@ -463,6 +469,7 @@ Public Class frmRestauraSysalor
             sArchivo = Mid(sArchivo, 1, Len(sArchivo) - 4)
             consulta = "RESTORE DATABASE @Base FROM DISK = @Disco WITH FILE = 1,Move @Logico TO @Datos,Move @LogicoLog TO @Log,NOUNLOAD, STATS = 10"
             cmdTablas = New SqlCommand(consulta, conCrearTablas)
+            cmdTablas.CommandTimeout = 0
             cmdTablas.Parameters.AddWithValue("@Base", txtDB6.Texto)
             cmdTablas.Parameters.AddWithValue("@Disco", txtArchivo6.Texto)
             cmdTablas.Parameters.AddWithValue("@Logico", txtLogico6.Texto)
@@ -479,6 +486,7 @@ Public Class frmRestauraSysalor
             sArchivo = Mid(sArchivo, 1, Len(sArchivo) - 4)
             consulta = "RESTORE DATABASE @Base FROM DISK = @Disco WITH FILE = 1,Move @Logico TO @Datos,Move @LogicoLog TO @Log,NOUNLOAD, STATS = 10"
             cmdTablas = New SqlCommand(consulta, conCrearTablas)
+            cmdTablas.CommandTimeout = 0
             cmdTablas.Parameters.AddWithValue("@Base", txtDB7.Texto)
             cmdTablas.Parameters.AddWithValue("@Disco", txtArchivo7.Texto)
             cmdTablas.Parameters.AddWithValue("@Logico", txtLogico7.Texto)
@@ -495,6 +503,7 @@ Public Class frmRestauraSysalor
             sArchivo = Mid(sArchivo, 1, Len(sArchivo) - 4)
             consulta = "RESTORE DATABASE @Base FROM DISK = @Disco WITH FILE = 1,Move @Logico TO @Datos,Move @LogicoLog TO @Log,NOUNLOAD, STATS = 10"
             cmdTablas = New SqlCommand(consulta, conCrearTablas)
+            cmdTablas.CommandTimeout = 0
             cmdTablas.Parameters.AddWithValue("@Base", txtDB8.Texto)
             cmdTablas.Parameters.AddWithValue("@Disco", txtArchivo8.Texto)
             cmdTablas.Parameters.AddWithValue("@Logico", txtLogico8.Texto)
@@ -511,6 +520,7 @@ Public Class frmRestauraSysalor
             sArchivo = Mid(sArchivo, 1, Len(sArchivo) - 4)
             consulta = "RESTORE DATABASE @Base FROM DISK = @Disco WITH FILE = 1,Move @Logico TO @Datos,Move @LogicoLog TO @Log,NOUNLOAD, STATS = 10"
             cmdTablas = New SqlCommand(consulta, conCrearTablas)
+            cmdTablas.CommandTimeout = 0
             cmdTablas.Parameters.AddWithValue("@Base", txtDB9.Texto)
             cmdTablas.Parameters.AddWithValue("@Disco", txtArchivo9.Texto)
             cmdTablas.Parameters.AddWithValue("@Logico", txtLogico9.Texto)
@@ -527,6 +537,7 @@ Public Class frmRestauraSysalor
             sArchivo = Mid(sArchivo, 1, Len(sArchivo) - 4)
             consulta = "RESTORE DATABASE @Base FROM DISK = @Disco WITH FILE = 1,Move @Logico TO @Datos,Move @LogicoLog TO @Log,NOUNLOAD, STATS = 10"
             cmdTablas = New SqlCommand(consulta, conCrearTablas)
+            cmdTablas.CommandTimeout = 0
             cmdTablas.Parameters.AddWithValue("@Base", txtDB10.Texto)
             cmdTablas.Parameters.AddWithValue("@Disco", txtArchivo10.Texto)
             cmdTablas.Parameters.AddWithValue("@Logico", txtLogico10.Texto)
@@ -543,6 +554,7 @@ Public Class frmRestauraSysalor
             sArchivo = Mid(sArchivo, 1, Len(sArchivo) - 4)
             consulta = "RESTORE DATABASE @Base FROM DISK = @Disco WITH FILE = 1,Move @Logico TO @Datos,Move @LogicoLog TO @Log,NOUNLOAD, STATS = 10"
             cmdTablas = New SqlCommand(consulta, conCrearTablas)
+            cmdTablas.CommandTimeout = 0
             cmdTablas.Parameters.AddWithValue("@Base", txtDB11.Texto)
             cmdTablas.Parameters.AddWithValue("@Disco", txtArchivo11.Texto)
             cmdTablas.Parameters.AddWithValue("@Logico", txtLogico11.Texto)
@@ -559,6 +571,7 @@ Public Class frmRestauraSysalor
             sArchivo = Mid(sArchivo, 1, Len(sArchivo) - 4)
             consulta = "RESTORE DATABASE @Base FROM DISK = @Disco WITH FILE = 1,Move @Logico TO @Datos,Move @LogicoLog TO @Log,NOUNLOAD, STATS = 10"
             cmdTablas = New SqlCommand(consulta, conCrearTablas)
+            cmdTablas.CommandTimeout = 0
             cmdTablas.Parameters.AddWithValue("@Base", txtDB12.Texto)
             cmdTablas.Parameters.AddWithValue("@Disco", txtArchivo12.Texto)
             cmdTablas.Parameters.AddWithValue("@Logico", txtLogico12.Texto)
@@ -575,6 +588,7 @@ Public Class frmRestauraSysalor
             sArchivo = Mid(sArchivo, 1, Len(sArchivo) - 4)
             consulta = "RESTORE DATABASE @Base FROM DISK = @Disco WITH FILE = 1,Move @Logico TO @Datos,Move @LogicoLog TO @Log,NOUNLOAD, STATS = 10"
             cmdTablas = New SqlCommand(consulta, conCrearTablas)
+            cmdTablas.CommandTimeout = 0
             cmdTablas.Parameters.AddWithValue("@Base", txtDB13.Texto)
             cmdTablas.Parameters.AddWithValue("@Disco", txtArchivo13.Texto)
             cmdTablas.Parameters.AddWithValue("@Logico", txtLogico13.Texto)
@@ -585,7 +599,11 @@ Public Class frmRestauraSysalor
             img13.Visible = True
         End If
 
-        conCrearTablas.Close()
-        Me.Cursor = Cursors.Default
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        Finally
+            conCrearTablas.Close()
+            Me.Cursor = Cursors.Default
+        End Try
     End Sub
 End Class
