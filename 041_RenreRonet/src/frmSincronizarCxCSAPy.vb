@@ -200,6 +200,7 @@ Public Class frmSincronizarCxCSAPy
         ' All rows share this one transaction, and it is committed only after the loop and after
         ' the remote update.
         transs = cnx.BeginTransaction("COMPRA")
+        Try
 
         For Each R As Object In dt.Rows
             If R("REFERENCIA") = "R-7173" Then
@@ -236,6 +237,13 @@ Public Class frmSincronizarCxCSAPy
 
             cont = cont + 1
         Next
+        Catch ex As Exception
+            transs.Rollback()
+            cnx.Close()
+            Me.Cursor = Cursors.Default
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
         dsProcesados.Tables.Add(dtProcesado)
         Dim cnnSS As clsSyncRenreRo.clsSyncRenreRo = New clsSyncRenreRo.clsSyncRenreRo
         ' The remote side learns of processed IDs before the local commit below, so a failed
@@ -248,6 +256,7 @@ Public Class frmSincronizarCxCSAPy
         Me.Cursor = Cursors.Default
         Mensaje.Mensaje("Creación de movimientos de CxC realizada con éxito.", "", True, False, True)
         btnProcesar.Enabled = False
+        btnProcesar2.Enabled = False
         btnExportar.Visible = True
         btnEliminarID.Enabled = True
     End Sub
@@ -354,13 +363,13 @@ Public Class frmSincronizarCxCSAPy
         If Not cnnl.Conexion(cnl) Then
             Exit Sub
         End If
+        ' bError is set once before the first page and kept across pages, so the closing message
+        ' reflects every page sent.
+        bError = False
         While True
             renglon = 0
             ds = New DataSet
             dsr = New DataSet
-            ' bError is reset on each page, so the closing message reflects only the last page
-            ' sent.
-            bError = False
 
             ' A DataTable can belong to only one DataSet. This works because dt is set to Nothing
             ' and re-read by MostrarCxC before the next pass adds it again.
@@ -462,7 +471,7 @@ Public Class frmSincronizarCxCSAPy
                     MsgBox("ID eliminados con éxito")
                 End If
                 grid.Rows.Remove(grid.CurrentRow)
-                dt.Rows(0).Delete()
+                dt.AcceptChanges()
             End If
         End If
     End Sub
@@ -535,8 +544,13 @@ Public Class frmSincronizarCxCSAPy
         Dim strSQL As String = "DELETE FROM DETALLE_CXC WHERE ID IN("
         Dim strLista As String
         For Each R As Object In dt.Rows
-            strLista = strLista & R("ID") & ","
+            If R("MENSAJE").ToString() = "Movimiento creado con éxito" Or R("MENSAJE").ToString() = "Movimiento cancelado con éxito." Then
+                strLista = strLista & R("ID") & ","
+            End If
         Next
+        If strLista = "" Then
+            Exit Sub
+        End If
         strSQL = strSQL & strLista
         ' Overwrites the trailing comma with the closing parenthesis. IDs 12 and 15 give "DELETE
         ' FROM DETALLE_CXC WHERE ID IN(12,15)".
@@ -647,6 +661,7 @@ Public Class frmSincronizarCxCSAPy
         btnProcesar.Enabled = False
         btnExportar.Visible = True
         btnEliminarID.Enabled = True
+        btnProcesar2.Enabled = False
 
     End Sub
 
