@@ -48,6 +48,7 @@ Public Class frmSincronizarExistSAPy
 
 
     Private Sub btnMostrarInventario_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMostrarInventario.Click
+        If Val(txtMostrar.Texto) <= 0 Then Exit Sub
         Dim conn As New clsConexiones.clsConexiones
         Dim ConnComPrime As New SqlConnection
         Dim sql As String
@@ -98,9 +99,12 @@ Public Class frmSincronizarExistSAPy
 
         ok = conn.Conexion(ConnComPrime)
         If Not ok Then
+            Me.Cursor = Cursors.Default
+            btnMostrarInventario.Enabled = True
             Exit Sub
         End If
 
+        Try
         Do
 
             DSt = New DataSet
@@ -117,6 +121,8 @@ Public Class frmSincronizarExistSAPy
                 Next
 
                 DSt = Nothing
+            Else
+                Exit Do
             End If
 
             Pag += 1
@@ -126,20 +132,26 @@ Public Class frmSincronizarExistSAPy
                 pBar.Value += 1
                 pBar.Refresh()
             End If
-            ' Pag started at 1, so the loop runs once per page, whether or not each page was
-            ' accepted.
+            ' Pag started at 1, so the loop runs once per page and stops early if a page is
+            ' rejected.
             If Pag > Pags Then
                 Exit Do
             End If
             MostrarInventario()
         Loop
-        ConnComPrime.Close()
+        Finally
+            ConnComPrime.Close()
+        End Try
         clase = Nothing
 
         Me.Cursor = Cursors.Default
         lblHoraFInal.Text = Now.ToString("hh:mm:ss")
 
-        Mensaje.Mensaje("Sincronización de Inventario Enviada con éxito.", "", True, False, True)
+        If envio Then
+            Mensaje.Mensaje("Sincronización de Inventario Enviada con éxito.", "", True, False, True)
+        Else
+            MsgBox("No se pudo enviar la sincronización de inventario.")
+        End If
         btnEnviar.Enabled = False
         btnCerrar.Enabled = True
 
