@@ -24,8 +24,14 @@ Public Class frmSincronizarInveSAPy
         Dim Conexion As SqlConnection
         Conexion = New SqlConnection
         If El_Control.Conexion(Conexion) = False Then
+            txtRegs.Enabled = True
+            btnMostrarInventario.Enabled = True
+            btnEnviar.Enabled = True
+            btnObtener.Enabled = True
+            Cursor = Cursors.Default
             Exit Sub
         End If
+        Try
         Do
             Dim ds As New DataSet
             ' A DataTable can belong to only one DataSet, so this works only because
@@ -57,7 +63,16 @@ Public Class frmSincronizarInveSAPy
             ' marked above drop out of that query.
             MostrarInventario()
         Loop
-        Conexion.Close()
+        Catch
+            txtRegs.Enabled = True
+            btnMostrarInventario.Enabled = True
+            btnEnviar.Enabled = True
+            btnObtener.Enabled = True
+            Throw
+        Finally
+            Conexion.Close()
+            Cursor = Cursors.Default
+        End Try
         clsSync = Nothing
         Cursor = Cursors.Default
         lblHoraFInal.Text = Now.ToString("hh:mm:ss")
@@ -103,6 +118,7 @@ Public Class frmSincronizarInveSAPy
         Dim comandoSQL As SqlCommand
         Conexion = New SqlConnection
         If Control.Conexion(Conexion) = False Then
+            Cursor = Cursors.Default
             Exit Sub
         End If
         Dim El_Sync As New clsSyncRenreRo.clsSyncRenreRo
@@ -111,6 +127,7 @@ Public Class frmSincronizarInveSAPy
         pBar.Maximum = dt.Rows.Count
         pBar.Value = 0
         ' Expects dt to be the downloaded table, which must hold CODIGO and SINCRONIZADO columns.
+        Try
         For Each row In dt.Rows
             pBar.Value += 1
             pBar.Refresh()
@@ -144,7 +161,9 @@ Public Class frmSincronizarInveSAPy
                 Res = Control.Modificar(Tabla, "INVENTARIO", "CODIGO", dr2("CODIGO"), Conexion, True, True)
             End If
         Next
-        Conexion.Close()
+        Finally
+            Conexion.Close()
+        End Try
         ' Runs once, after every row has been applied locally.
         Res = El_Sync.EliminaInventarioActualizado(txtSucursal.Text)
         El_Sync = Nothing
@@ -220,6 +239,7 @@ Public Class frmSincronizarInveSAPy
     End Sub
 
     Private Sub btnMostrarInventario_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMostrarInventario.Click
+        If Fix(Val(txtMostrar.Texto)) <= 0 Then Exit Sub
         Dim El_Control As New clsConexiones.clsConexiones
         Dim Conexion As SqlConnection
         Conexion = New SqlConnection
@@ -233,7 +253,7 @@ Public Class frmSincronizarInveSAPy
         Pag = 1
         ' Rounds the page count up, so 450 pending rows at 200 per page gives 2.25, which becomes
         ' 3 pages.
-        Pags = dt(0)(0) / Val(txtMostrar.Texto)
+        Pags = dt(0)(0) / Fix(Val(txtMostrar.Texto))
         If Pags > Int(Pags) Then Pags = Int(Pags) + 1
         pBar.Maximum = Pags
         pBar.Value = 0
