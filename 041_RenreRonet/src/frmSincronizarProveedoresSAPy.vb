@@ -95,6 +95,8 @@ Public Class frmSincronizarProveedoresSAPy
         Dim cnn As New SqlClient.SqlConnection
 
         If conn.Conexion(cnn) = False Then
+            Cursor = Cursors.Default
+            btnMostrarClientes.Enabled = True
             Exit Sub
         End If
 
@@ -105,6 +107,7 @@ Public Class frmSincronizarProveedoresSAPy
         Dim dRow As DataRow
         Dim cConn As clsConexiones.clsConexiones
 
+        Try
         Do
             ds = New DataSet
             ' Each page is the current dt, which MostrarProveedores reloads as the next TOP batch
@@ -154,9 +157,11 @@ Public Class frmSincronizarProveedoresSAPy
 
         Loop
 
-        cnn.Close()
+        Finally
+            cnn.Close()
 
-        Cursor = Cursors.Default
+            Cursor = Cursors.Default
+        End Try
 
 
         lblHoraFInal.Text = Now.ToString("hh:mm:ss")
@@ -221,6 +226,7 @@ Public Class frmSincronizarProveedoresSAPy
         pBar.Maximum = dt.Rows.Count
         pBar.Value = 0
 
+        Try
         For Each oReg In dt.Rows
 
             pBar.Value += 1
@@ -277,8 +283,10 @@ Public Class frmSincronizarProveedoresSAPy
 
         Next
 
-
-        cnn.Close()
+        Finally
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            cnn.Close()
+        End Try
 
         Dim Sync As New clsSyncRenreRo.clsSyncRenreRo
         ' Runs only after every row was stored, so an exception in the loop leaves the remote
