@@ -80,10 +80,9 @@ Public Class frmTools2018
             End If
         Next
 
-        TransFacturas.Commit()
 
         Try
-            TransFacturas.Rollback()
+            TransFacturas.Commit()
             cnn.Close()
 
             Cursor = System.Windows.Forms.Cursors.Default
@@ -91,6 +90,7 @@ Public Class frmTools2018
         Catch ex As Exception
             Console.WriteLine("Rollback Exception Type: {0}", ex.GetType())
             Console.WriteLine("  Message: {0}", ex.Message)
+            TransFacturas.Rollback()
             Exit Try
         End Try
 
@@ -181,6 +181,7 @@ Public Class frmTools2018
 
         pBAR.Value = 0
         con.Conexion(cnn)
+        Try
         dtReader = con.LeerSQL("SELECT FOLIO_DOCTO, ID FROM MINV WHERE TIPO_DOCTO IN ('REM', 'C_REM') ORDER BY ID", cnn)
         ' The maximum equals the row count, so one step per row ends exactly at full. It is reset
         ' before the invoice pass.
@@ -188,7 +189,9 @@ Public Class frmTools2018
         For Each Reader As DataRow In dtReader.Rows
             dtNIF = con.LeerSQL("SELECT VENDEDOR FROM REMISIONES_CAB WHERE FOLIO = " & Reader(0), cnn)
 
-            con.EjecutaSQL("UPDATE MINV SET VENDEDOR='" & TextoSQL(dtNIF(0)(0)) & "' WHERE ID=" & Reader(1), cnn)
+            If dtNIF.Rows.Count > 0 Then
+                con.EjecutaSQL("UPDATE MINV SET VENDEDOR='" & TextoSQL(dtNIF(0)(0)) & "' WHERE ID=" & Reader(1), cnn)
+            End If
             pBAR.Value += 1
             ' The UI thread is busy in this loop, so the bar only repaints when forced here.
             pBAR.Refresh()
@@ -199,11 +202,15 @@ Public Class frmTools2018
         For Each Reader As DataRow In dtReader.Rows
             dtNIF = con.LeerSQL("SELECT VENDEDOR FROM FACTURAS_CAB WHERE FOLIO = " & Reader(0), cnn)
 
-            con.EjecutaSQL("UPDATE MINV SET VENDEDOR='" & TextoSQL(dtNIF(0)(0)) & "' WHERE ID=" & Reader(1), cnn)
+            If dtNIF.Rows.Count > 0 Then
+                con.EjecutaSQL("UPDATE MINV SET VENDEDOR='" & TextoSQL(dtNIF(0)(0)) & "' WHERE ID=" & Reader(1), cnn)
+            End If
             pBAR.Value += 1
             pBAR.Refresh()
         Next
-        cnn.Close()
+        Finally
+            cnn.Close()
+        End Try
 
     End Sub
 
