@@ -168,10 +168,10 @@ CicloSlogan:
                     If Len(Mensaje) > 35 Then
 FormatMensaje:
                         ' Length is only checked when a space is reached, so Mensaje can run past
-                        ' 35. It is cut back to its last space until it fits. For example, 38
-                        ' characters ending in a space are trimmed to 37, then cut at an earlier
-                        ' space at position 30.
-                        If Len(Mensaje) > 35 Then
+                        ' 35. It is cut back to its last space until it fits or holds a single
+                        ' word. For example, 38 characters ending in a space are trimmed to 37,
+                        ' then cut at an earlier space at position 30.
+                        If Len(Mensaje) > 35 AndAlso InStr(Trim(Mensaje), " ") > 0 Then
                             Mensaje = Trim(Mensaje)
                             Mensaje = Mid(Mensaje, 1, InStrRev(Mensaje, " "))
                             GoTo FormatMensaje
