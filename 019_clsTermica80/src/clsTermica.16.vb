@@ -197,16 +197,16 @@ DeNuevo:
                     t = t + 1
 
                     ' Once a space pushes Fila past 35 characters, the trailing space is trimmed
-                    ' and Fila is cut back to its last space. This repeats until Fila fits. For
-                    ' example, 36 characters ending in "…FINAL " drops "FINAL" and keeps the text
-                    ' up to the space before it.
+                    ' and Fila is cut back to its last space. This repeats until Fila fits or
+                    ' holds a single word. For example, 36 characters ending in "…FINAL " drops
+                    ' "FINAL" and keeps the text up to the space before it.
                     If Len(Fila) > 35 Then
                         GoTo Calar
 Hecho:
                         Fila = Trim(Fila)
                         Fila = Mid(Fila, 1, InStrRev(Fila, " "))
 Calar:
-                        If Len(Fila) > 35 Then GoTo Hecho
+                        If Len(Fila) > 35 AndAlso InStr(Trim(Fila), " ") > 0 Then GoTo Hecho
                         Añade(Fila, eTipo.Normal, True, , , , 40)
                         ' Fila ends in the space it was cut at, so the remainder starts on that
                         ' space. LTrim removes it.
