@@ -230,11 +230,11 @@ Full:
 Vuelve1:
                         ' Trims the line, then cuts it after its last space and drops the word
                         ' that overflowed. If that still exceeds 38, it loops back and removes
-                        ' another word.
+                        ' another word, unless a single word is left.
                         Linea = Trim(Linea)
                         Linea = Mid(Linea, 1, InStrRev(Linea, " "))
 salirm:
-                        If Len(Linea) > 38 Then
+                        If Len(Linea) > 38 AndAlso InStr(Trim(Linea), " ") > 0 Then
                             GoTo Vuelve1
                         End If
                         Añade(Linea, eTipo.Normal, True)
