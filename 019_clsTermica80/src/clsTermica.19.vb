@@ -59,11 +59,11 @@ Partial Public Class clsTermica
                     NombreLetra = "Arial Black"
                     TamanoLetra = 8
                 ElseIf Me.txt40(i).Tipo = eTipo.NormalCursiva Then
-                    NombreLetra = "Arial Unicode"
+                    NombreLetra = "Arial"
                     TamanoLetra = 8
                 End If
                 If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
-                FuenteImpresa = New System.Drawing.Font(NombreLetra, TamanoLetra, FontStyle.Regular)
+                FuenteImpresa = New System.Drawing.Font(NombreLetra, TamanoLetra, If(Me.txt40(i).Tipo = eTipo.NormalCursiva, FontStyle.Italic, FontStyle.Regular))
                 SF = e.Graphics.MeasureString(Record, FuenteImpresa)
                 'Conocer el ancho del record
                 y1 = SF.Width
