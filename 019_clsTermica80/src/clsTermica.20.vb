@@ -56,14 +56,14 @@ Partial Public Class clsTermica
                     NombreLetra = "Arial Black"
                     TamanoLetra = 8
                 ElseIf txt40(i).Tipo = eTipo.NormalCursiva Then
-                    NombreLetra = "Arial Unicode"
+                    NombreLetra = "Arial"
                     TamanoLetra = 8
                 End If
 
                 ' Sizes are in points. The line height added to MargenSuperior comes from
                 ' GetHeight, which returns millimetres once PageUnit is set.
                 If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
-                FuenteImpresa = New Font(NombreLetra, CSng(TamanoLetra), System.Drawing.FontStyle.Regular)
+                FuenteImpresa = New Font(NombreLetra, CSng(TamanoLetra), If(txt40(i).Tipo = eTipo.NormalCursiva, System.Drawing.FontStyle.Italic, System.Drawing.FontStyle.Regular))
 
                 Dim myStringSize As SizeF
                 Dim myStringWidth As Double
