@@ -242,7 +242,7 @@ Partial Public Class clsTermica
 
         Dim SQL As String = _
       ("SELECT        TOP (100) PERCENT dbo.PARTIDAS.CODIGO, dbo.PARTIDAS.CANTIDAD, " & _
-      "dbo.PARTIDAS.PRECIO_LISTA AS PRECIO, dbo.PARTIDAS.TOTAL, dbo.INVENTARIO.DESCRIPCION, dbo.PARTIDAS.OBSERVACIONES  " & _
+      "dbo.PARTIDAS.PRECIO_LISTA AS PRECIO, dbo.PARTIDAS.TOTAL, dbo.INVENTARIO.DESCRIPCION, dbo.PARTIDAS.OBSERVACIONES, dbo.PARTIDAS.ID  " & _
       " FROM  dbo.INVENTARIO INNER JOIN dbo.PARTIDAS ON dbo.INVENTARIO.CODIGO = dbo.PARTIDAS.CODIGO INNER JOIN " & _
       " dbo.CABEZAS ON dbo.PARTIDAS.IDVENTA = dbo.CABEZAS.ID " & _
       " WHERE dbo.CABEZAS.ID = " & varID & " AND PARTIDAS.AUX<>'X' ORDER BY dbo.PARTIDAS.ID")
@@ -253,9 +253,14 @@ Partial Public Class clsTermica
 
         Dim Q1 As String = ""
 
-        ' Marks every item of the sale as printed. This happens before the printer is known, so if
-        ' no printer is configured below, these items are not fetched again.
-        BD.EjecutaSQL("UPDATE PARTIDAS SET AUX='X' WHERE IDVENTA=" & varID, Conn)
+        ' Marks as printed only the items read above, and only when a printer is configured below.
+        If ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "IMPRESORAPOS", "") <> "" Then
+            For Each Dr In Dt.Rows
+                Dim Marca As New SqlCommand("UPDATE PARTIDAS SET AUX='X' WHERE ID=@ID", Conn)
+                Marca.Parameters.AddWithValue("@ID", Dr("ID"))
+                Marca.ExecuteNonQuery()
+            Next
+        End If
 
         ' The items are already held in Dt, so the connection can close before the ticket is laid
         ' out.
@@ -263,7 +268,7 @@ Partial Public Class clsTermica
         For Each Dr In Dt.Rows
             ' Observations are cut to 25 characters for the narrow ticket, against 35 on the 80 mm
             ' tickets.
-            AñadePartida(Dr("DESCRIPCION"), Dr("CANTIDAD"), Mid(Dr("OBSERVACIONES"), 1, 25), 0, 0)
+            AñadePartida(Dr("DESCRIPCION"), Dr("CANTIDAD"), Mid(Dr("OBSERVACIONES").ToString(), 1, 25), 0, 0)
         Next
 
 
@@ -279,7 +284,7 @@ Partial Public Class clsTermica
 
 
         Dim IMPRESORAPOS As String = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "IMPRESORAPOS", "")
-        ' An empty IMPRESORAPOS skips printing altogether. The items stay marked as printed.
+        ' An empty IMPRESORAPOS skips printing altogether. The items stay unmarked.
         If Not IMPRESORAPOS = "" Then
             Comanda58.PrinterSettings.PrinterName = IMPRESORAPOS
             Comanda58.Print()
@@ -319,7 +324,7 @@ Partial Public Class clsTermica
 
         Dim SQL As String = _
       ("SELECT        TOP (100) PERCENT dbo.PARTIDAS.CODIGO, dbo.PARTIDAS.CANTIDAD, " & _
-      "dbo.PARTIDAS.PRECIO_LISTA AS PRECIO, dbo.PARTIDAS.TOTAL, dbo.INVENTARIO.DESCRIPCION, dbo.PARTIDAS.OBSERVACIONES  " & _
+      "dbo.PARTIDAS.PRECIO_LISTA AS PRECIO, dbo.PARTIDAS.TOTAL, dbo.INVENTARIO.DESCRIPCION, dbo.PARTIDAS.OBSERVACIONES, dbo.PARTIDAS.ID  " & _
       " FROM  dbo.INVENTARIO INNER JOIN dbo.PARTIDAS ON dbo.INVENTARIO.CODIGO = dbo.PARTIDAS.CODIGO INNER JOIN " & _
       " dbo.CABEZAS ON dbo.PARTIDAS.IDVENTA = dbo.CABEZAS.ID " & _
       " WHERE dbo.CABEZAS.ID = " & varID & " AND PARTIDAS.AUX<>'X' ORDER BY dbo.PARTIDAS.ID")
@@ -328,12 +333,19 @@ Partial Public Class clsTermica
 
         Dim Q1 As String = ""
 
-        BD.EjecutaSQL("UPDATE PARTIDAS SET AUX='X' WHERE IDVENTA=" & varID, Conn)
+        ' Marks as printed only the items read above, and only when a printer is configured below.
+        If ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "IMPRESORAPOS", "") <> "" Then
+            For Each Dr In Dt.Rows
+                Dim Marca As New SqlCommand("UPDATE PARTIDAS SET AUX='X' WHERE ID=@ID", Conn)
+                Marca.Parameters.AddWithValue("@ID", Dr("ID"))
+                Marca.ExecuteNonQuery()
+            Next
+        End If
 
         Conn.Close()
         For Each Dr In Dt.Rows
             ' Observations are cut to 35 characters.
-            AñadePartida(Dr("DESCRIPCION"), Dr("CANTIDAD"), Mid(Dr("OBSERVACIONES"), 1, 35), 0, 0)
+            AñadePartida(Dr("DESCRIPCION"), Dr("CANTIDAD"), Mid(Dr("OBSERVACIONES").ToString(), 1, 35), 0, 0)
 
         Next
 
@@ -433,7 +445,7 @@ Partial Public Class clsTermica
             Añade("--------------------------------------------------", eTipo.NormalNegrita)
 
             For Each Dr In Dt1.Rows
-                AñadePartida(Dr("DESCRIPCION"), Dr("CANTIDAD"), Mid(Dr("OBSERVACIONES"), 1, 35), 0, 0)
+                AñadePartida(Dr("DESCRIPCION"), Dr("CANTIDAD"), Mid(Dr("OBSERVACIONES").ToString(), 1, 35), 0, 0)
             Next
 
 
@@ -472,7 +484,7 @@ Partial Public Class clsTermica
 
 
             For Each Dr In DTS.Rows
-                AñadePartida(Dr("DESCRIPCION"), Dr("CANTIDAD"), Mid(Dr("OBSERVACIONES"), 1, 35), 0, 0)
+                AñadePartida(Dr("DESCRIPCION"), Dr("CANTIDAD"), Mid(Dr("OBSERVACIONES").ToString(), 1, 35), 0, 0)
 
             Next
 
