@@ -93,6 +93,41 @@ Public Class clsTermicaTests
         Assert.Equal(2, CInt(Escalar("SELECT COUNT(*) FROM PARTIDAS WHERE IDVENTA=" & ID & " AND AUX='X'")))
     End Sub
 
+    ' Without IMPRESORAPOS no kitchen order is printed, so its items stay pending for the next one.
+    <Fact>
+    Public Sub ImprimeComanda80_SinImpresoraNoMarcaLasPartidas()
+        Dim ID As Long = Venta(31)
+        Dim Nombre As String = Cola
+        EscribeIni("Conf.ini", "DATOS", "IMPRESORAPOS", "")
+        Try
+            Call New Global.clsTermica80.clsTermica().ImprimeComanda80(ID, "7", "")
+        Finally
+            EscribeIni("Conf.ini", "DATOS", "IMPRESORAPOS", Nombre)
+        End Try
+        Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM PARTIDAS WHERE IDVENTA=" & ID & " AND AUX='X'")))
+    End Sub
+
+    ' An order item without notes (NULL) still prints on the order ticket.
+    <Fact>
+    Public Sub ImprimePedido_PartidaSinObservaciones()
+        Dim ID As Long = Venta(40)
+        Inserta("UPDATE PARTIDAS SET OBSERVACIONES=NULL WHERE IDVENTA=" & ID)
+        Dim Texto As String = TextoImpreso(Sub() Call New Global.clsTermica80.clsTermica().ImprimePedido(ID, ""))
+        Assert.Contains("MARTILLO DE UNA", Texto)
+    End Sub
+
+    ' A slogan (DatosTicket.ini SSLOGAN) holding a word longer than the 35-character line still prints in full.
+    <Fact>
+    Public Sub Imprime_SloganConPalabraLarga()
+        Dim ID As Long = Venta(17)
+        EscribeIni("DatosTicket.ini", "DATOS", "SSLOGAN", "VISITE WWW.FERRETERIALUNAYSOLDELNORTE.COM.MX VUELVA PRONTO")
+        Try
+            Assert.Contains("VUELVA PRONTO", TextoImpreso(Sub() Call New Global.clsTermica80.clsTermica().Imprime(ID)))
+        Finally
+            EscribeIni("DatosTicket.ini", "DATOS", "SSLOGAN", "")
+        End Try
+    End Sub
+
     ' 019.4: a purchase prints its supplier, items and totals on the ticket printer.
     <Fact>
     Public Sub ImprimeCompra_CompraEnTicket()
