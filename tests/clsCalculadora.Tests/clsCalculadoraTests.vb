@@ -32,6 +32,19 @@ Public Class clsCalculadoraTests
         Assert.Equal(15.0, cal.Valor)
     End Sub
 
+    ' Adding 0 keeps the running value: 5 + 0 = gives 5.
+    <Fact>
+    Public Sub Calculadora_SumarCeroConservaElValor()
+        Usar("frmCalculadora", Sub(f)
+                                   For Each b In {"Command5", "Command19", "Command10", "Command12", "btnAceptar"}
+                                       Hijo(Of Button)(f, b).PerformClick()
+                                   Next
+                               End Sub)
+        Dim cal As New Global.clsCalculadora.clsCalculadora
+        cal.MostrarCalculadora()
+        Assert.Equal(5.0, cal.Valor)
+    End Sub
+
     <Fact>
     Public Sub CalculadoraCosto_CargaIEPSYLuegoIVASobreElCosto()
         Dim mostrado As String = Nothing
