@@ -7,7 +7,7 @@ Public Class frmPromedio
     Dim Condicion, strCondiciones As String
     Private WithEvents cellTextBox As DataGridViewTextBoxEditingControl
     ''' <summary>
-    ''' Dias holds the whole days between the dates of the last refresh, and DameVentas divides by
+    ''' Dias holds the days of the last refresh's range, both dates counted, and DameVentas divides by
     ''' it.
     ''' </summary>
     Dim Dias As Integer
@@ -206,9 +206,9 @@ Public Class frmPromedio
         grid.Columns("VENTAS_DIARIAS").DefaultCellStyle.Format = "#,##0.00"
         grid.Columns("VENTAS_DIARIAS").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
         grid.Columns.Add("SOLICITAR", "SOLICITAR")
-        ' Dias is set before the loop below because DameVentas divides by it. The end date is not
-        ' counted as a day, so the 1st to the 31st gives 30.
-        Dias = (txtFechaFin.Fecha - txtFechaIni.Fecha).TotalDays
+        ' Dias is set before the loop below because DameVentas divides by it. The end date is
+        ' counted as a day, so the 1st to the 31st gives 31.
+        Dias = (txtFechaFin.Fecha - txtFechaIni.Fecha).TotalDays + 1
         lblDias.Text = Dias
         Dim a As Integer
         For a = 0 To grid.Rows.Count - 1
@@ -248,7 +248,7 @@ Public Class frmPromedio
             End If
         ElseIf radMedio.Checked Then
             Dim Medio As Double
-            Medio = ((StockMax - Medio)) + Medio
+            Medio = ((StockMax - StockMin) / 2) + StockMin
             If Existencia < Medio Then
                 Cantidad = StockMax - Existencia
             End If
@@ -394,8 +394,10 @@ Public Class frmPromedio
         ElseIf grid.Columns(e.ColumnIndex).Name = "STOCK_MAX" Then
             SQL = SQL & " STOCK_MAX = " & Val(grid.Item(grid.Columns("STOCK_MAX").Index, e.RowIndex).Value)
         End If
-        SQL = SQL & " WHERE CODIGO='" & Replace(Convert.ToString(grid.Item(grid.Columns("CODIGO").Index, e.RowIndex).Value), "'", "''") & "'"
-        cls.EjecutaSQL(SQL, CNN)
+        If SQL <> "UPDATE INVENTARIO SET " Then
+            SQL = SQL & " WHERE CODIGO='" & Replace(Convert.ToString(grid.Item(grid.Columns("CODIGO").Index, e.RowIndex).Value), "'", "''") & "'"
+            cls.EjecutaSQL(SQL, CNN)
+        End If
         CNN.Close()
         ' SOLICITAR is recalculated so the row reflects the limits just saved.
         grid(grid.Columns("SOLICITAR").Index, e.RowIndex).Value = Solicitar(grid(grid.Columns("CODIGO").Index, e.RowIndex).Value, e.RowIndex)
