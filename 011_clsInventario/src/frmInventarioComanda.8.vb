@@ -324,11 +324,14 @@ Partial Public Class frmInventarioComanda
             Cnn = New SqlConnection
             Tabla = New DataTable
             Con.Conexion(Cnn)
-            ' A barcode that already belongs to a product disables Accept until the field is
+            ' A barcode that already belongs to another product disables Accept until the field is
             ' cleared or changed to an unused code.
-            SQL = "SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO='" & Replace(txtCodigo2.Texto, "'", "''") & "' OR CODIGO='" & Replace(txtCodigo2.Texto, "'", "''") & "'"
+            SQL = "SELECT DESCRIPCION, CODIGO FROM INVENTARIO WHERE CODIGO='" & Replace(txtCodigo2.Texto, "'", "''") & "' OR CODIGO2='" & Replace(txtCodigo2.Texto, "'", "''") & "'"
             Tabla = Con.LeerSQL(SQL, Cnn)
             Cnn.Close()
+            For Each Fila As DataRow In Tabla.Select()
+                If CStr(Fila("CODIGO")) = txtCodigo.Texto Then Tabla.Rows.Remove(Fila)
+            Next
 
             If Tabla.Rows.Count > 0 Then
                 Mensaje.Mensaje("El código de barras que intentas capturar ya pertenece al producto", CStr(Tabla.AsEnumerable()(0)(0)), True, False, True)
@@ -437,7 +440,7 @@ Partial Public Class frmInventarioComanda
     Private Sub cboClasificacion_KeyPress(sender As Object, e As KeyPressEventArgs) Handles cboClasificacion.KeyPress
         Dim Tecla As Char
 
-        If Len(cboLinea.Text) = 16 Then
+        If Len(cboClasificacion.Text) = 16 Then
             Tecla = e.KeyChar
             If Tecla = ChrW(8) Then
                 e.Handled = False
@@ -632,7 +635,8 @@ Partial Public Class frmInventarioComanda
         If Dialogo.FileName <> "" Then
             Dim Archivo As String = Dialogo.FileName
             ' The picture is copied, so the file is not kept open. A name that does not exist
-            ' throws here, because the dialog does not check for it.
+            ' is ignored, because the dialog does not check for it.
+            If Not File.Exists(Archivo.Replace("\", IO.Path.DirectorySeparatorChar)) Then Exit Sub
             Dim imgAnterior As Image = Img1.Image
             Using imgArchivo As Image = Image.FromFile(Archivo.Replace("\", IO.Path.DirectorySeparatorChar))
                 Img1.Image = New Bitmap(imgArchivo)
