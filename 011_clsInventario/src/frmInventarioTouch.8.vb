@@ -204,10 +204,13 @@ Partial Public Class frmInventarioTouch
         Dim Cnn As New SqlConnection
         Dim Dt As New DataTable
         Conexión.Conexion(Cnn)
-        Dim SQL As String = "SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO='" & Replace(txtCodigo2.Texto, "'", "''") & "' OR CODIGO='" & Replace(txtCodigo2.Texto, "'", "''") & "'"
+        Dim SQL As String = "SELECT DESCRIPCION, CODIGO FROM INVENTARIO WHERE CODIGO='" & Replace(txtCodigo2.Texto, "'", "''") & "' OR CODIGO2='" & Replace(txtCodigo2.Texto, "'", "''") & "'"
         Dt = Conexión.LeerSQL(SQL, Cnn)
         Cnn.Close()
-        ' Aceptar stays disabled while the typed barcode already belongs to a product.
+        For Each Fila As DataRow In Dt.Select()
+            If CStr(Fila("CODIGO")) = txtCodigo.Texto Then Dt.Rows.Remove(Fila)
+        Next
+        ' Aceptar stays disabled while the typed barcode already belongs to another product.
         If Dt.Rows.Count > 0 Then Mensaje.Mensaje("El código de barras que intentas capturar ya pertenece al producto", Dt(0)(0), True, False, True) : Me.btnAceptar.Enabled = False Else Me.btnAceptar.Enabled = True
 
     End Sub
@@ -482,7 +485,9 @@ Partial Public Class frmInventarioTouch
         buscar.ShowDialog()
         If buscar.FileName <> "" Then
             Dim Archivo As String = buscar.FileName
-            ' The picture is copied, so the file is not kept open.
+            ' The picture is copied, so the file is not kept open. A name that does not exist is
+            ' ignored, because the dialog does not check for it.
+            If Not IO.File.Exists(Archivo.Replace("\", IO.Path.DirectorySeparatorChar)) Then Exit Sub
             Dim imgAnterior As Image = Img1.Image
             Using imgArchivo As Image = Image.FromFile(Archivo.Replace("\", IO.Path.DirectorySeparatorChar))
                 Img1.Image = New Bitmap(imgArchivo)
