@@ -171,7 +171,7 @@ Partial Public Class frmInventario
         Archivo.CheckFileExists = False
         Archivo.Title = "Selección del archivo"
         Archivo.ShowDialog()
-        If Archivo.FileName <> "" Then
+        If Archivo.FileName <> "" AndAlso IO.File.Exists(Archivo.FileName) Then
 
             Dim sNombre As String = Archivo.FileName
             ' Preview and stored value come from the same file. The raw file bytes are saved as
