@@ -73,6 +73,34 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
+    ' 018.12: a description with the expiry marker before the batch marker saves no batch, and the click does not fail.
+    <Fact>
+    Public Sub FichaDelProducto_LoteConCaducidadAntesNoFalla()
+        Using Ficha As New Global.clsReportesInve.frmInventario With {.Editar = True, .Codigo = "BRO-1"}
+            Ficha.Show()
+            C(Of UserControl1)(Ficha, "txtDescripcion").Texto = "BROCA C-03/2026 L-12"
+            Ficha.GetType().GetMethod("btnLote_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ficha, {Nothing, EventArgs.Empty})
+        End Using
+        Assert.Equal(0, CInt(Base.Escalar("SELECT COUNT(*) FROM LOTES WHERE CODIGO='BRO-1'")))
+    End Sub
+
+    ' 018.12: a barcode another product holds as its second code is refused; the product's own one is not.
+    <Fact>
+    Public Sub FichaDelProducto_CodigoDeBarrasDeOtroProducto()
+        Base.Escalar("UPDATE INVENTARIO SET CODIGO2='750001' WHERE CODIGO='MAR-1'")
+        Base.Escalar("UPDATE INVENTARIO SET CODIGO2='750002' WHERE CODIGO='BRO-1'")
+        Using Ficha As New Global.clsReportesInve.frmInventario With {.Editar = True, .Codigo = "BRO-1"}
+            Ficha.Show()
+            Dim Pierde = Function(Codigo As String)
+                             C(Of UserControl1)(Ficha, "txtCodigo2").Texto = Codigo
+                             Return BaseDePrueba.CerrandoMensajes(Sub() Ficha.GetType().GetMethod("txtCodigo2_txtLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ficha, Nothing))
+                         End Function
+            Assert.Equal(0, Pierde("750002"))
+            Assert.True(C(Of Button)(Ficha, "btnAceptar").Enabled)
+            Assert.NotEqual(0, Pierde("750001"))
+        End Using
+    End Sub
+
     ' 018.10: the cost analysis lists the average cost against price 1 and the margin over cost.
     <Fact>
     Public Sub AnalisisDeCostos_CostoPrecioYMargen()
@@ -195,6 +223,22 @@ Public Class ReportesInveTests
     Public Sub PedidoSugerido_ListaLosProductos()
         Using F = Abre("PROMEDIO")
             Assert.Equal(2, Filas(Corre(F, "btnRefresh")).Count)
+        End Using
+    End Sub
+
+    ' 018.5: the daily sales divide by the days of the range, both dates counted (3 sold from yesterday to today: 1.5 a day).
+    <Fact>
+    Public Sub PedidoSugerido_VentasDiariasCuentanAmbasFechas()
+        If CInt(Base.Escalar("SELECT COUNT(*) FROM INVENTARIO WHERE CODIGO='VTA-1'")) = 0 Then
+            Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO, LINEA, MARCA, PROVEEDOR, UMEDIDA, EXISTENCIA, STOCK_MIN, STOCK_MAX, STATUS) VALUES ('VTA-1', 'CLAVO', 'I', 'FERR', 'ACME', 'PRV3', 'PZA', 5, 0, 0, 'A')")
+            Base.Escalar("INSERT INTO MINV (TD, DOCUMENTO, FOLIO_DOCTO, CODIGO, CANTIDAD, COSTO, PRECIO, FECHA, AFECTA_INV) VALUES ('V', 'V', 1, 'VTA-1', -3, 1, 2, '" & Today.AddDays(-1).ToString("yyyy-MM-dd") & "', 1)")
+        End If
+        Using F = Abre("PROMEDIO")
+            C(Of UserControl1)(F, "txtFechaIni").Fecha = Today.AddDays(-1)
+            C(Of UserControl1)(F, "txtFechaFin").Fecha = Today
+            C(Of UserControl1)(F, "txtProveedor").Texto = "PRV3"
+            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnRefresh").PerformClick())
+            Assert.Equal(1.5, CDbl(Filas(C(Of DataGridView)(F, "grid")).Single().Cells("VENTAS_DIARIAS").Value))
         End Using
     End Sub
 
