@@ -42,6 +42,41 @@ Public Class clsTermicaTests
         Assert.Contains("CAMBIO", Texto)
     End Sub
 
+    ' 019.1, layout 23: a second slogan opening with a word longer than a line prints.
+    <Fact>
+    Public Sub Imprime_EsloganConPalabraMasLargaQueElRenglon()
+        Dim ID As Long = Venta(17)
+        EscribeIni("DatosTicket.ini", "DATOS", "TIPO", "23")
+        EscribeIni("DatosTicket.ini", "DATOS", "SSLOGAN", New String("X"c, 40) & " GRACIAS")
+        Try
+            Dim Texto As String = TextoImpreso(Sub() Call New Global.clsTermica80.clsTermica().Imprime(ID))
+            Assert.Contains("GRACIAS", Texto)
+        Finally
+            EscribeIni("DatosTicket.ini", "DATOS", "TIPO", "1")
+            EscribeIni("DatosTicket.ini", "DATOS", "SSLOGAN", "")
+        End Try
+    End Sub
+
+    ' 019.1, layout 8 with COMODINPOS: a sale with a linked return lists the returned item too.
+    <Fact>
+    Public Sub Imprime_VentaConDevolucionEnModoComodin()
+        Dim ID As Long = Venta(18)
+        Dim Dev As Long = Venta(19)
+        Inserta("UPDATE CABEZAS SET REFERENCIA='DEV-18' WHERE ID=" & Dev,
+                "UPDATE PARTIDAS SET CANTIDAD=-1, TOTAL=-250, DESCRIPCION='MARTILLO DEVUELTO' WHERE IDVENTA=" & Dev & " AND CODIGO='M1'",
+                "UPDATE PARTIDAS SET DESCRIPCION='' WHERE DESCRIPCION IS NULL",
+                "INSERT INTO INGRESOS_EGRESOS (IDVENTA, REFERENCIA, OBSERVACIONES, TIPO) VALUES (" & ID & ", 'DEV-18', 'DEVOLUCION', 'E')")
+        EscribeIni("DatosTicket.ini", "DATOS", "TIPO", "8")
+        EscribeIni("Conf.ini", "DATOS", "COMODINPOS", "True")
+        Try
+            Dim Texto As String = TextoImpreso(Sub() Call New Global.clsTermica80.clsTermica().Imprime(ID))
+            Assert.Contains("MARTILLO DEVUELTO", Texto)
+        Finally
+            EscribeIni("DatosTicket.ini", "DATOS", "TIPO", "1")
+            EscribeIni("Conf.ini", "DATOS", "COMODINPOS", "False")
+        End Try
+    End Sub
+
     ' Without IMPRESORAPOS in Conf.ini the sale ticket stops at a message and prints nothing.
     <Fact>
     Public Sub Imprime_SinImpresoraSoloAvisa()
