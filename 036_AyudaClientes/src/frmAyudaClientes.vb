@@ -170,9 +170,9 @@ Public Class frmAyudaClientes
         Dim ancho As Integer
         Cursor = Cursors.WaitCursor
         Grid.VirtualMode = True
+        Dim cn As New SqlClient.SqlConnection
         Try
             dt = New DataTable()
-            Dim cn As New SqlClient.SqlConnection
             Dim cls As New clsConexiones.clsConexiones
             Dim cadsql As String
             If Not cls.Conexion(cn) Then Exit Sub
@@ -257,6 +257,9 @@ Public Class frmAyudaClientes
             Next I
         Catch ex As Exception
 
+        Finally
+            cn.Dispose()
+            Cursor = Cursors.Default
         End Try
     End Sub
     Private Sub txtFiltro_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFiltro.Load
