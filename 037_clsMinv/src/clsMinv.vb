@@ -187,6 +187,8 @@ Public Class clsMinv
 
             End If
 
+            cnl.Close()
+
         End If
 
         ' Every row is priced from the open FIFO layers, whatever Costo was passed, and that price
@@ -412,6 +414,8 @@ Public Class clsMinv
             Else
 
             End If
+
+            cnl.Close()
 
         End If
 
@@ -852,6 +856,7 @@ Public Class clsMinv
                 rd = CMD.ExecuteReader
                 If rd.HasRows = False Then
                     rd.Close()
+                    existencia = 0
                     If existencia > 0 Then
 
                     Else
@@ -1089,8 +1094,12 @@ Public Class clsMinv
         drConv("CANTIDAD") = CantidadEntra
         ' The entered units open a FIFO layer.
         drConv("PENDXCOSTEAR") = CantidadEntra
-        ' Unit cost is the package cost split by its content: 120 / 12 = 10.
-        drConv("COSTO") = Costo / Contenido
+        ' Unit cost is the package cost split by its content, 120 / 12 = 10, stored without the
+        ' IVA that EntradaConversion adds back.
+        Dim cmdIva As New SqlCommand("Select P_IVA FROM INVENTARIO where codigo=@Codigo", cnl)
+        cmdIva.Transaction = Trans
+        cmdIva.Parameters.AddWithValue("@Codigo", TextoSQL(CodigoEntra))
+        drConv("COSTO") = CostoSinImpuestos(Costo / Contenido, 0, cmdIva.ExecuteScalar())
         drConv("PRECIO") = 0
         drConv("USUARIO") = TempUsuario
         drConv("VENDEDOR") = ""
@@ -1790,7 +1799,7 @@ Public Class clsMinv
                                 paraminv = paraminv & "@p" & filas & ","
                                 CMD.Parameters.AddWithValue("@p" & filas, rowse(filas).ToString)
                             ElseIf dt.Columns(filas).DataType = Type.GetType("System.DateTime") Then
-                                Fe = dr(filas)
+                                Fe = rowse(filas)
 
                                 If Len(Fe) > 10 Then
                                 Else
@@ -1798,7 +1807,7 @@ Public Class clsMinv
                                 End If
                                 paraminv = paraminv & "'" & Fe & "',"
                             ElseIf dt.Columns(filas).DataType = Type.GetType("System.Boolean") Then
-                                If dr(filas) = True Then
+                                If rowse(filas) = True Then
                                     paraminv = paraminv & "1 ,"
                                 Else
                                     paraminv = paraminv & "0 ,"
@@ -2083,7 +2092,7 @@ Public Class clsMinv
                                 paraminv = paraminv & "@p" & filas & ","
                                 CMD.Parameters.AddWithValue("@p" & filas, rowse(filas).ToString)
                             ElseIf dtInsumo.Columns(filas).DataType = Type.GetType("System.DateTime") Then
-                                Fe = dr(filas)
+                                Fe = rowse(filas)
 
                                 If Len(Fe) > 10 Then
                                 Else
@@ -2091,7 +2100,7 @@ Public Class clsMinv
                                 End If
                                 paraminv = paraminv & "'" & Fe & "',"
                             ElseIf dtInsumo.Columns(filas).DataType = Type.GetType("System.Boolean") Then
-                                If dr(filas) = True Then
+                                If rowse(filas) = True Then
                                     paraminv = paraminv & "1 ,"
                                 Else
                                     paraminv = paraminv & "0 ,"
