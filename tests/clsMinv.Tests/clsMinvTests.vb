@@ -86,4 +86,38 @@ Public Class clsMinvTests
         Assert.Equal(5.0, CDbl(Valor(cadena, "SELECT EXISTENCIA FROM EXISTENCIAS WHERE CODIGO='P3' AND BODEGA='1'")))
         Assert.Equal(4.0, CDbl(Valor(cadena, "SELECT EXISTENCIA FROM EXISTENCIAS WHERE CODIGO='P3' AND BODEGA='2'")))
     End Sub
+
+    ' Breaking 1 box of 12 that costs 116 with IVA 16 enters the 12 pieces at 116 / 12, IVA
+    ' counted once, as their average cost.
+    <Fact>
+    Public Sub Conversion_PromedioDelComponenteSinIvaDoble()
+        Dim cadena = Empresa("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, EXISTENCIA, COSTO_PROM, P_IVA) VALUES ('CJ', 'CAJA', 2, 116, 16)",
+                             "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, EXISTENCIA, COSTO_PROM, P_IVA) VALUES ('PZ', 'PIEZA', 0, 0, 16)")
+        Using cn As New SqlConnection(cadena)
+            cn.Open()
+            Dim tr = cn.BeginTransaction()
+            Dim m As New Global.clsMinv.clsMinv
+            m.Inicializa(True, True)
+            m.Conversion("PZ", "CJ", 116, 12, 1, 12, cn, tr)
+            tr.Commit()
+        End Using
+        Assert.Equal(116 / 12, CDbl(Valor(cadena, "SELECT COSTO_PROM FROM INVENTARIO WHERE CODIGO='PZ'")), 4)
+    End Sub
+
+    ' An exit of two rows dated 5 and 6 March stores each row with its own date.
+    <Fact>
+    Public Sub Salida_CadaRenglonConSuFecha()
+        Dim cadena = Empresa("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, EXISTENCIA, COSTO_PROM) VALUES ('P4', 'ARANDELA', 9, 1)")
+        Using cn As New SqlConnection(cadena)
+            cn.Open()
+            Dim tr = cn.BeginTransaction()
+            Dim m As New Global.clsMinv.clsMinv
+            m.Inicializa(False, True)
+            m.AddPartida("ES", "P4", 1, 1, 0, #3/5/2024#, "", "", "ADMIN", "", "SAL", 3, False, True, "1")
+            m.AddPartida("ES", "P4", 2, 1, 0, #3/6/2024#, "", "", "ADMIN", "", "SAL", 3, False, True, "1")
+            m.SalidaAtomica(#3/6/2024#, 3, cn, tr, True)
+            tr.Commit()
+        End Using
+        Assert.Equal(#3/5/2024#, CDate(Valor(cadena, "SELECT FECHA FROM MINV WHERE CODIGO='P4' AND CANTIDAD=-1")))
+    End Sub
 End Class
