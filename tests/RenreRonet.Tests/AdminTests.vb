@@ -281,4 +281,35 @@ Public Class AdminTests
         Sesion("1313")
         Assert.Single(Mensajes(Sub() Menu("mnuEtiquetasZebra")))
     End Sub
+
+    ' Aplicar abonos (CxC and its CxP copy) rebuilds each listed charge from its own client's payments: F-1 charged
+    ' twice to C1 and once to C2, paid 30 and 50, ends with ABONO 30 on each C1 charge and 50 on C2's.
+    <Fact>
+    Public Sub AplicarAbonos_CadaCargoConLosAbonosDeSuCliente()
+        For Each f As Form In {New RenreRo.net.frmAplicarAbonosCxC, New RenreRo.net.frmAplicarAbonosCxP}
+            Dim Base As New BaseDePrueba
+            For Each v In {"'C1', 100, 0, 1, 0", "'C1', 100, 0, 1, 0", "'C2', 100, 0, 1, 0", "'C1', 0, -30, 0, 1", "'C2', 0, -50, 0, 1"}
+                Base.Escalar("INSERT INTO CXC (REFERENCIA, STATUS, CLIENTE, CARGO, MOVIMIENTO, CABEZA, DETALLE) VALUES ('F-1', 'A', " & v & ")")
+            Next
+            Base.Escalar("UPDATE CXC SET SALDO=CARGO, TCARGO=CABEZA, TABONO=DETALLE")
+            f.Show()
+            Mensajes(Sub() C(Of Button)(f, "btnMostrar").PerformClick())
+            C(Of Button)(f, "btnAceptar").PerformClick()
+            f.Close()
+            Assert.Equal(60.0, CDbl(Base.Escalar("SELECT SUM(ABONO) FROM CXC WHERE CABEZA=1 AND CLIENTE='C1'")))
+            Assert.Equal(50.0, CDbl(Base.Escalar("SELECT SUM(ABONO) FROM CXC WHERE CABEZA=1 AND CLIENTE='C2'")))
+        Next
+    End Sub
+
+    ' Cuadrar existencias with nothing listed leaves the per-warehouse stock as it was.
+    <Fact>
+    Public Sub Auditor_SinListaNoBorraExistenciasPorBodega()
+        Dim Base As New BaseDePrueba
+        Base.Escalar("INSERT INTO EXISTENCIAS (CODIGO, BODEGA, EXISTENCIA) VALUES ('A1', 'MATRIZ', 7)")
+        Dim f As New RenreRo.net.frmAuditor
+        f.Show()
+        Mensajes(Sub() C(Of Button)(f, "btnAceptar").PerformClick())
+        f.Close()
+        Assert.Equal(7.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM EXISTENCIAS WHERE CODIGO='A1'")))
+    End Sub
 End Class
