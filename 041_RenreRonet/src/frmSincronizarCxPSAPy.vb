@@ -29,6 +29,7 @@ Public Class frmSincronizarCxPSAPy
         Dim strMensaje As String
         Dim dtProcesado As New DataTable("PROCESADOS")
         dtProcesado.Columns.Add("ID")
+        Try
         For Each R As DataRow In ds.Tables(0).Rows
             If R("STATUS") = "C" Then
                 Dim IdCancelacion As Long = cxp.ValidaMovimientoCXPAtomico(R("PROVEEDOR"), cnx, transs, R("REFERENCIA"), R("DOCUMENTO"))
@@ -38,6 +39,12 @@ Public Class frmSincronizarCxPSAPy
             End If
             If strMensaje = "Movimiento creado con éxito" Or strMensaje = "Movimiento cancelado con éxito." Then dtProcesado.Rows.Add(R("ID"))
         Next
+        Catch ex As Exception
+            transs.Rollback()
+            cnx.Close()
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
         Dim dsProcesados As New DataSet
         dsProcesados.Tables.Add(dtProcesado)
         Dim cnnSS As New clsSyncRenreRo.clsSyncRenreRo
