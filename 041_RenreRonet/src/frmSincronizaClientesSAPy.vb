@@ -32,6 +32,7 @@ Public Class frmSincronizaClientesSAPy
     End Sub
 
     Private Sub btnMostrarCargos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMostrarClientes.Click
+        If Val(txtMostrar.Texto) <= 0 Then Exit Sub
         Dim conexiones As New clsConexiones.clsConexiones
         Dim Conn As New SqlConnection
         If Not conexiones.Conexion(Conn) Then Exit Sub
@@ -71,7 +72,12 @@ Public Class frmSincronizaClientesSAPy
             Dim dtPoll As DataTable = ds.Tables(0)
             conexiones = New clsConexiones.clsConexiones
             Dim Conn As New SqlConnection
-            If Not conexiones.Conexion(Conn) Then Exit Sub
+            If Not conexiones.Conexion(Conn) Then
+                Cursor = Cursors.Default
+                btnMostrarClientes.Enabled = True
+                Exit Sub
+            End If
+            Try
             For Each drPoll As DataRow In dtPoll.Rows
 
                 ' Only replies with MENSAJE "1" or "2" mark the local record as sent.
@@ -81,7 +87,9 @@ Public Class frmSincronizaClientesSAPy
                     conexiones.EjecutaSQL("Update CLIENTES set SINCRONIZADO=1 WHERE CLAVE='" & Replace(drPoll("CLAVE") & "", "'", "''") & "'", Conn)
                 End If
             Next
-            Conn.Close()
+            Finally
+                Conn.Close()
+            End Try
 
             Pag = Pag + 1
             lblPag.Text = Pag.ToString
@@ -184,6 +192,7 @@ Public Class frmSincronizaClientesSAPy
         pBar.Maximum = dt.Rows.Count
         pBar.Value = 0
 
+        Try
         For Each rowSel In dt.Rows
             pBar.Value += 1
             pBar.Refresh()
@@ -230,7 +239,9 @@ Public Class frmSincronizaClientesSAPy
 
 
         Next
-        Conn.Close()
+        Finally
+            Conn.Close()
+        End Try
 
         Dim Pedidos As New clsSyncRenreRo.clsSyncRenreRo
         ' This runs only after the loop has written every downloaded row locally.
