@@ -41,6 +41,7 @@ Public Class frmSincronizarProveedoresSAPy
     End Sub
 
     Private Sub btnMostrarCargos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMostrarClientes.Click
+        If Val(txtMostrar.Texto) <= 0 Then Exit Sub
 
         Dim conn As New clsConexiones.clsConexiones
         Dim cnn As New SqlClient.SqlConnection
