@@ -193,6 +193,7 @@ Public Class frmSincronizarCxCSAPy
         Dim cnx As SqlClient.SqlConnection = New SqlClient.SqlConnection
 
         If Not cnn.Conexion(cnx) Then
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
 
@@ -361,11 +362,13 @@ Public Class frmSincronizarCxCSAPy
         Dim bError As Boolean
 
         If Not cnnl.Conexion(cnl) Then
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
         ' bError is set once before the first page and kept across pages, so the closing message
         ' reflects every page sent.
         bError = False
+        Try
         While True
             renglon = 0
             ds = New DataSet
@@ -433,6 +436,9 @@ Public Class frmSincronizarCxCSAPy
                 Exit While
             End If
         End While
+        Finally
+            cnl.Close()
+        End Try
         Me.Cursor = Cursors.Default
         lblHoraFInal.Text = Now.ToString("hh:mm:ss")
         If bError = False Then
@@ -620,9 +626,11 @@ Public Class frmSincronizarCxCSAPy
         Dim cnx As SqlClient.SqlConnection = New SqlClient.SqlConnection
 
         If Not cnn.Conexion(cnx) Then
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
 
+        Try
         For Each R As Object In dt.Rows
             If R("REFERENCIA") = "R-7173" Then
                 Beep()
@@ -650,6 +658,12 @@ Public Class frmSincronizarCxCSAPy
 
             cont = cont + 1
         Next
+        Catch ex As Exception
+            cnx.Close()
+            Me.Cursor = Cursors.Default
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
         dsProcesados.Tables.Add(dtProcesado)
         Dim cnnSS As clsSyncRenreRo.clsSyncRenreRo = New clsSyncRenreRo.clsSyncRenreRo
         cnnSS.SaldaDetallesCxC(dsProcesados)
