@@ -222,6 +222,19 @@ Public Class AdminTests
         Assert.Equal("ADMIN", Rejilla.Rows(0).Cells("LOGIN").Value)
     End Sub
 
+    ' La Loma copies each delivery note's salesperson onto its inventory movements; one without its note is skipped.
+    <Fact>
+    Public Sub Herramientas2018_VendedorDeLaRemisionAunqueFalteOtra()
+        Dim Base As New BaseDePrueba
+        Base.Escalar("INSERT INTO MINV (TIPO_DOCTO, FOLIO_DOCTO, VENDEDOR) VALUES ('REM', 901, '')")
+        Base.Escalar("INSERT INTO MINV (TIPO_DOCTO, FOLIO_DOCTO, VENDEDOR) VALUES ('REM', 902, '')")
+        Base.Escalar("INSERT INTO REMISIONES_CAB (SERIE, FOLIO, VENDEDOR) VALUES ('A', 902, 'V07')")
+        Dim f As New RenreRo.net.frmTools2018
+        f.Show()
+        C(Of Button)(f, "btnLaLoma").PerformClick()
+        Assert.Equal("V07", Base.Escalar("SELECT VENDEDOR FROM MINV WHERE FOLIO_DOCTO=902"))
+    End Sub
+
     <Fact>
     Public Sub EtiquetasZebra_PorCodigosLlenaLaPlantillaConElProducto()
         Dim Base As New BaseDePrueba

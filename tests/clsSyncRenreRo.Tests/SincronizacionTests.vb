@@ -222,6 +222,18 @@ Public Class SincronizacionTests
         Assert.Equal("7|2.5", CDbl(EnLaNube("ENUBE1", "EXISTENCIA")) & "|" & CDbl(EnLaNube("ENUBE2", "EXISTENCIA")))
     End Sub
 
+    ' A page size of 0 shows nothing and lets nothing be sent.
+    <Fact>
+    Public Sub Existencias_ConPaginaDeCeroNoSeMuestraNada()
+        ExistenciaMovida("ENUBE4", 1)
+        Dim Envia As New RenreRo.net.frmSincronizarExistSAPy
+        Envia.Show()
+        C(Of ClassLibrary1.UserControl1)(Envia, "txtMostrar").Texto = "0"
+        C(Of Button)(Envia, "btnMostrarInventario").PerformClick()
+        Assert.False(C(Of Button)(Envia, "btnEnviar").Enabled)
+        Envia.Close()
+    End Sub
+
     ' 031.8: with "cada existencia" on (Cloud.ini CAMBIOEXIST), the sale screens call EnviarExistenciasCloud, which
     ' opens frmAfectaInventario; its timer sends the moved stock by itself and closes the window.
     <Fact>
