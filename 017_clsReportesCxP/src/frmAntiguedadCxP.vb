@@ -264,6 +264,7 @@ Public Class frmAntiguedadCxP
     ''' needs the totals row that a refresh creates.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        If gridTotales.Rows.Count = 0 Then Exit Sub
         Chart1.Series.Clear()
         Chart1.Series.Add("Cobranza")
 
@@ -284,6 +285,7 @@ Public Class frmAntiguedadCxP
     ''' Same data as Button1, drawn as columns instead of a pie.
     ''' </summary>
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        If gridTotales.Rows.Count = 0 Then Exit Sub
         Chart1.Series.Clear()
         Chart1.Series.Add("Cobranza")
 
@@ -330,11 +332,11 @@ Public Class frmAntiguedadCxP
         ' is included.
         Linea = "Select MIN(clave) from PROVEEDORES"
         dt = oConx.LeerSQL(Linea, oCta)
-        txtProveedorINIBis.Texto = dt.Rows(0).Item(0)
+        If Not dt.Rows(0).IsNull(0) Then txtProveedorINIBis.Texto = dt.Rows(0).Item(0)
 
         Linea = "Select MAX(Clave) from PROVEEDORES"
         dt = oConx.LeerSQL(Linea, oCta)
-        txtProveedorFin.Texto = dt.Rows(0).Item(0)
+        If Not dt.Rows(0).IsNull(0) Then txtProveedorFin.Texto = dt.Rows(0).Item(0)
 
         oCta.Close()
 
