@@ -280,11 +280,11 @@ SiExiste:
         ' query covers every supplier.
         Sql = "Select MIN(clave) from PROVEEDORES"
         Dt = C.LeerSQL(Sql, Cn)
-        txtProveedorIni.Texto = CStr(Dt.Rows(0).Item(0))
+        If Not Dt.Rows(0).IsNull(0) Then txtProveedorIni.Texto = CStr(Dt.Rows(0).Item(0))
 
         Sql = "Select MAX(Clave) from PROVEEDORES"
         Dt = C.LeerSQL(Sql, Cn)
-        txtProveedorFin.Texto = CStr(Dt.Rows(0).Item(0))
+        If Not Dt.Rows(0).IsNull(0) Then txtProveedorFin.Texto = CStr(Dt.Rows(0).Item(0))
 
         Cn.Close()
     End Sub
