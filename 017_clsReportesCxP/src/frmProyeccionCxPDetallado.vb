@@ -402,8 +402,9 @@ Public Class frmProyeccionCxPDetallado
         Dim cnn As New clsConexiones.clsConexiones
         Dim con As New SqlClient.SqlConnection
 
-        cnn.Conexion(con)
+        If Not cnn.Conexion(con) Then Exit Sub
         dtPROVEEDOR = cnn.LeerSQL("SELECT * FROM PROVEEDORES WHERE CLAVE='" & Replace(PROVEEDOR, "'", "''") & "'", con)
+        con.Close()
 
         Dim ds As New DataSet
         dtPROVEEDOR.TableName = "PROVEEDOR"
