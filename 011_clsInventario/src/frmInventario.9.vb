@@ -240,51 +240,51 @@ Partial Public Class frmInventario
         p8 = txtPrecio8.Valor
 
         ' This is the markup on cost, the inverse of the price formula in btnCalcular_Click. For
-        ' example, price 150 and cost 100 give (150-100)/100 = 0.5, shown as 50. A cto of 0 with a
-        ' positive price divides by zero and yields an infinite Double.
-        If p1 > 0 Then
+        ' example, price 150 and cost 100 give (150-100)/100 = 0.5, shown as 50. A cto of 0 gives
+        ' a margin of 0, so nothing is divided by zero.
+        If p1 > 0 And cto <> 0 Then
             u1 = (p1 - cto) / cto
         Else
             u1 = 0
         End If
 
-        If p2 > 0 Then
+        If p2 > 0 And cto <> 0 Then
             u2 = (p2 - cto) / cto
         Else
             u2 = 0
         End If
 
-        If p3 > 0 Then
+        If p3 > 0 And cto <> 0 Then
             u3 = (p3 - cto) / cto
         Else
             u3 = 0
         End If
 
-        If p4 > 0 Then
+        If p4 > 0 And cto <> 0 Then
             u4 = (p4 - cto) / cto
         Else
             u4 = 0
         End If
 
-        If p5 > 0 Then
+        If p5 > 0 And cto <> 0 Then
             u5 = (p5 - cto) / cto
         Else
             u5 = 0
         End If
 
-        If p6 > 0 Then
+        If p6 > 0 And cto <> 0 Then
             u6 = (p6 - cto) / cto
         Else
             u6 = 0
         End If
 
-        If p7 > 0 Then
+        If p7 > 0 And cto <> 0 Then
             u7 = (p7 - cto) / cto
         Else
             u7 = 0
         End If
 
-        If p8 > 0 Then
+        If p8 > 0 And cto <> 0 Then
             u8 = (p8 - cto) / cto
         Else
             u8 = 0
