@@ -145,6 +145,7 @@ Public Class frmDiasSinVenta
         Loop
 
         BuscaEnCombo(cboMarca, _MarcaSel)
+        If Len(_MarcaSel) = 0 Then cboMarca.SelectedIndex = -1
 
         _dr.Close()
 
