@@ -112,6 +112,7 @@ Public Class frmExistenciasyCostos
             End If
         Loop
         BuscaEnCombo(cboMarca, Mc)
+        If Len(Mc) = 0 Then cboMarca.SelectedIndex = -1
         Rs.Close()
         Cn.Close()
     End Sub
