@@ -122,6 +122,7 @@ Public Class frmExistenciasyCostosSysalor
             End If
         End While
         BuscaEnCombo(cboMarca, Aux)
+        If Len(Aux) = 0 Then cboMarca.SelectedIndex = -1
 
         rs.Close()
         cnn.Close()
