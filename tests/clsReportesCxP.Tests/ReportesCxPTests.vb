@@ -137,4 +137,34 @@ Public Class ReportesCxPTests
         Assert.Equal(800.0, CDbl(Grid(7, 0).Value))
         F.Close()
     End Sub
+
+    ' 017.4: at interval 15 a document 16 days overdue goes under "Venc 16-30" and one 15 days overdue under
+    ' "Venc 1-15", as the headers say.
+    <Fact>
+    Public Sub Analisis_VencidoBajoElEncabezadoDeSusDias()
+        Call New Global.clsReportesCxP.clsReportesCxP().Reporte("ANAL", "P1")
+        Dim F = Application.OpenForms.Cast(Of Form).Last()
+        Dim Grid = C(Of DataGridView)(F, "grid")
+        For Each Dias In {15, 16}
+            C(Of UserControl1)(F, "txtFecha").Fecha = Date.Today.AddDays(Dias)
+            C(Of Button)(F, "btnRefresh").PerformClick()
+            Assert.Equal(1000.0, CDbl(Grid(If(Dias = 15, "Venc 1-15", "Venc 16-30"), 0).Value))
+        Next
+        F.Close()
+    End Sub
+
+    ' 017.6: a chart before any refresh draws nothing; a document due on a week's first day counts in that week,
+    ' as the printed headers date it.
+    <Fact>
+    Public Sub Proyeccion_VenceElPrimerDiaDeLaSemana()
+        Call New Global.clsReportesCxP.clsReportesCxP().Reporte("PROY")
+        Dim F = Application.OpenForms.Cast(Of Form).Last()
+        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(C(Of Button)(F, "Button1"), {EventArgs.Empty})
+        C(Of UserControl1)(F, "txtProveedorIni").Texto = "P2"
+        C(Of UserControl1)(F, "txtProveedorFin").Texto = "P2"
+        C(Of UserControl1)(F, "txtFecha").Fecha = Date.Today.AddDays(-7)
+        C(Of Button)(F, "btnRefresh").PerformClick()
+        Assert.Equal(800.0, CDbl(C(Of DataGridView)(F, "grid")("SEMANA2", 0).Value))
+        F.Close()
+    End Sub
 End Class
