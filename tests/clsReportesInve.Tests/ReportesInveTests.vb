@@ -9,6 +9,8 @@ Public Class ReportesInveTests
     Public Sub New(ByVal Base As BaseDePrueba)
         Me.Base = Base
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CADENACONEXION", Base.Cadena)
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TORTAVIK", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PROMEDIO", "True")
         If CInt(Base.Escalar("SELECT COUNT(*) FROM INVENTARIO WHERE CODIGO='TAL-1'")) = 0 Then
             ' Two products: 2 drills at an average cost of 116 with IVA 16, 10 bits at 11.6, no IVA.
             Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, TIPO, LINEA, MARCA, PROVEEDOR, UMEDIDA, P_IVA, P_IEPS, EXISTENCIA, COSTO_PROM, ULT_COSTO, CTO_PIVOTE, PRECIO1, PRECIO2, STATUS) VALUES ('TAL-1', 'TALADRO', 'I', 'HERR', 'ACME', 'PRV1', 'PZA', 16, 0, 2, 116, 116, 116, 200, 190, 'A')")
@@ -98,6 +100,33 @@ Public Class ReportesInveTests
             Assert.Equal(0, Pierde("750002"))
             Assert.True(C(Of Button)(Ficha, "btnAceptar").Enabled)
             Assert.NotEqual(0, Pierde("750001"))
+        End Using
+    End Sub
+
+    ' 018.2: refreshing the brand list without choosing a brand leaves every brand in the listing.
+    <Fact>
+    Public Sub ExistenciasYCostos_MarcasRefrescadasSinElegirNoFiltran()
+        Using F = Abre("EXISTENCIAS")
+            C(Of Button)(F, "btnRefreshMarca").PerformClick()
+            C(Of UserControl1)(F, "txtCodigoI").Texto = ""
+            C(Of UserControl1)(F, "txtCodigoF").Texto = ""
+            C(Of UserControl1)(F, "txtProveedor").Texto = "PRV2"
+            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnRefresh").PerformClick())
+            Assert.Equal(2, Filas(C(Of DataGridView)(F, "grid")).Count)
+        End Using
+    End Sub
+
+    ' 018.2: the TORTAVIK stock report with PROMEDIO off lists the costs with no error and can be printed.
+    <Fact>
+    Public Sub ExistenciasSysalor_SinPromedioListaLosCostos()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TORTAVIK", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PROMEDIO", "False")
+        ' Its period starts the day before the last purchase.
+        If CInt(Base.Escalar("SELECT COUNT(*) FROM COMPRAS_CAB")) = 0 Then Base.Escalar("INSERT INTO COMPRAS_CAB (TD, FECHA) VALUES ('C', '" & Today.ToString("yyyy-MM-dd") & "')")
+        Using F = Abre("EXISTENCIAS")
+            Dim Imprimir = C(Of Button)(F, "btnImprimir")
+            Corre(F, "btnRefresh")
+            Assert.True(Imprimir.Enabled)
         End Using
     End Sub
 
