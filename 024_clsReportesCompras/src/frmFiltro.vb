@@ -128,6 +128,7 @@ Public Class frmFiltro
         Da.SelectCommand.Parameters.AddWithValue("@PROVEEDORFIN", txtProveedorFin.Texto & "")
         Da.Fill(Ds)
         Ds.Tables(0).TableName = "COMP"
+        Cnn.Close()
         Cnn = Nothing
         Dim Archivo As String
         Archivo = AppPath()
