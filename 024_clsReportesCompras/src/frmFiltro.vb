@@ -75,7 +75,7 @@ Public Class frmFiltro
         If Len(txtSerie.Texto) > 0 Then
             SQL = SQL & " AND SERIE=@SERIE "
         End If
-        If Len(txtFolioIni.Texto) > 0 Then
+        If Val(txtFolioIni.Texto) > 0 Then
             SQL = SQL & " AND FOLIO BETWEEN @FOLIOINI AND @FOLIOFIN "
         End If
         If Len(txtUsuario.Texto) > 0 Then
