@@ -114,7 +114,10 @@ Public Class frmFiltroDetallado
         CLSCX = New clsConexiones.clsConexiones
         Conx = New SqlConnection
 
-        CLSCX.Conexion(Conx)
+        If Not CLSCX.Conexion(Conx) Then
+            MsgBox("No se pudo establecer conexión")
+            Exit Sub
+        End If
         dr = New DataSet()
 
         ' The yyyyMMdd form, e.g. "20240305", is read by SQL Server the same way under any
