@@ -363,7 +363,8 @@ Public Class clsSyncRenreRo
             DatAux = New clsConexiones.clsConexiones
             ConAux = New SqlClient.SqlConnection
             If Not DatAux.Conexion(ConAux) Then
-                Exit Function
+                frmEnviando.Close()
+                Return Res
             End If
 
             'Rellenar DataTable
@@ -391,6 +392,7 @@ Public Class clsSyncRenreRo
             ws = Nothing
             dtRepl = Nothing
         Catch ex As Exception
+            If ConAux IsNot Nothing Then ConAux.Close()
             Res.Mensaje = ex.Message
             Res.ID = 0
         End Try
@@ -438,7 +440,8 @@ Public Class clsSyncRenreRo
             DatAux = New clsConexiones.clsConexiones
             ConAux = New SqlClient.SqlConnection
             If Not DatAux.Conexion(ConAux) Then
-                Exit Function
+                frmEnviando.Close()
+                Return Res
             End If
 
             'Rellenar DataTable
@@ -464,6 +467,7 @@ Public Class clsSyncRenreRo
             ws = Nothing
             dtRepl = Nothing
         Catch ex As Exception
+            If ConAux IsNot Nothing Then ConAux.Close()
             Res.Mensaje = ex.Message
             Res.ID = 0
         End Try
@@ -510,7 +514,8 @@ Public Class clsSyncRenreRo
             DatAux = New clsConexiones.clsConexiones
             ConAux = New SqlClient.SqlConnection
             If Not DatAux.Conexion(ConAux) Then
-                Exit Function
+                frmEnviando.Close()
+                Return Res
             End If
 
             'Rellenar DataTable
@@ -536,6 +541,7 @@ Public Class clsSyncRenreRo
             ws = Nothing
             dtRepl = Nothing
         Catch ex As Exception
+            If ConAux IsNot Nothing Then ConAux.Close()
             Res.Mensaje = ex.Message
             Res.ID = 0
         End Try
@@ -639,7 +645,8 @@ Public Class clsSyncRenreRo
             DatAux = New clsConexiones.clsConexiones
             ConAux = New SqlClient.SqlConnection
             If Not DatAux.Conexion(ConAux) Then
-                Exit Function
+                frmEnviando.Close()
+                Return Res
             End If
 
             'Rellenar DataTable
@@ -665,6 +672,7 @@ Public Class clsSyncRenreRo
             dtRepl = Nothing
             DatAux2 = Nothing
         Catch ex As Exception
+            If ConAux IsNot Nothing Then ConAux.Close()
             Res.Mensaje = ex.Message
             Res.ID = 0
         End Try
@@ -703,7 +711,8 @@ Public Class clsSyncRenreRo
             DatAux = New clsConexiones.clsConexiones
             ConAux = New SqlClient.SqlConnection
             If Not DatAux.Conexion(ConAux) Then
-                Exit Function
+                frmEnviando.Close()
+                Return Res
             End If
 
             'Rellenar DataTable
@@ -729,6 +738,7 @@ Public Class clsSyncRenreRo
             dtRepl = Nothing
             DatAux2 = Nothing
         Catch ex As Exception
+            If ConAux IsNot Nothing Then ConAux.Close()
             Res.Mensaje = ex.Message
             Res.ID = 0
         End Try
@@ -769,7 +779,8 @@ Public Class clsSyncRenreRo
             DatAux = New clsConexiones.clsConexiones
             ConAux = New SqlClient.SqlConnection
             If Not DatAux.Conexion(ConAux) Then
-                Exit Function
+                frmEnviando.Close()
+                Return Res
             End If
 
             'Rellenar DataTable
@@ -797,6 +808,7 @@ Public Class clsSyncRenreRo
             dtRepl = Nothing
             DatAux2 = Nothing
         Catch ex As Exception
+            If ConAux IsNot Nothing Then ConAux.Close()
             Res.Mensaje = ex.Message
             Res.ID = 0
         End Try
@@ -814,7 +826,8 @@ Public Class clsSyncRenreRo
         Dim DatAux As New clsConexiones.clsConexiones
         Dim ConAux As New SqlClient.SqlConnection
         If Not DatAux.Conexion(ConAux) Then
-            Exit Function
+            frmEnviando.Close()
+            Return New clsMensaje
         End If
         Dim Rs As DataRow
         Dim Res As New clsMensaje
@@ -862,7 +875,8 @@ Public Class clsSyncRenreRo
         Dim DatAux As New clsConexiones.clsConexiones
         Dim ConAux As New SqlClient.SqlConnection
         If Not DatAux.Conexion(ConAux) Then
-            Exit Function
+            frmEnviando.Close()
+            Return New clsMensaje
         End If
         Dim Rs As DataRow
         Dim Res As New clsMensaje
@@ -988,6 +1002,7 @@ Public Class clsSyncRenreRo
             ws = Nothing
             dtRecibe = Nothing
         Catch ex As Exception
+            ConAux.Close()
             Dim dtex As New DataTable("RECIBECXP")
             dtex.Columns.Add("ID")
             dtex.Columns.Add("MENSAJE")
