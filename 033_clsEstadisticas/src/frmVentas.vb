@@ -17,10 +17,13 @@ Public Class frmVentas
         ' for NULL. Each distinct FECHA gives one row.
         sql = "SELECT     FECHA, SUM(TOTAL) AS TOTAL " & _
             " FROM CABEZAS " & _
-            " WHERE STATUS <> 'C' " & _
+            " WHERE STATUS <> 'C' AND FECHA >= @FechaI AND FECHA < @FechaF " & _
             " GROUP BY FECHA"
 
-        rs = objCnx.LeerSQL(sql, cnx)
+        Dim da As New SqlDataAdapter(sql, cnx)
+        da.SelectCommand.Parameters.AddWithValue("@FechaI", txtFechaI.Fecha.Date)
+        da.SelectCommand.Parameters.AddWithValue("@FechaF", txtFechaF.Fecha.Date.AddDays(1))
+        da.Fill(rs)
         cnx.Close()
 
 
