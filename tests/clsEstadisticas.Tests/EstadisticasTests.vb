@@ -51,14 +51,15 @@ Public Class EstadisticasTests
         F.Close()
     End Sub
 
-    ' 033.4: the sales of each day go to the line chart's data.
+    ' 033.4: the sales of each day of the chosen period (yesterday and today) go to the line chart's data.
     <Fact>
     Public Sub Ventas_DatosDeLaLinea()
         Dim F As New Global.clsEstadisticas.frmVentas
         F.Show()
+        C(Of UserControl1)(F, "txtFechaI").Fecha = Date.Today.AddDays(-1)
         C(Of Button)(F, "btnMostrar").PerformClick()
         Dim Xml = IO.File.ReadAllText(Datos)
-        Assert.Equal(3, Text.RegularExpressions.Regex.Matches(Xml, "<set ").Count)
+        Assert.Equal(2, Text.RegularExpressions.Regex.Matches(Xml, "<set ").Count)
         Assert.Contains("value='400'", Xml)
         F.Close()
     End Sub
