@@ -11,15 +11,18 @@ Public Class frmTops
         c1.Conexion(connection1)
         Dim dtDE1 As New DataTable
         Dim s As String
-        ' Ranks products by summed CANTIDAD over movement types V, F, R and D; only the fifty
-        ' largest totals are returned.
+        ' Ranks products by summed CANTIDAD over movement types V, F, R and D of the chosen period;
+        ' only the fifty largest totals are returned.
         s = " SELECT     TOP (50) dbo.INVENTARIO.CODIGO, dbo.INVENTARIO.DESCRIPCION, SUM(dbo.MINV.CANTIDAD) AS VENTAS " & _
             "FROM         dbo.INVENTARIO INNER JOIN " & _
             "  dbo.MINV ON dbo.INVENTARIO.CODIGO = dbo.MINV.CODIGO  " & _
-            "WHERE     (dbo.MINV.TD = 'V')" & _
-            " OR   (dbo.MINV.TD = 'F') OR   (dbo.MINV.TD = 'R') OR   (dbo.MINV.TD = 'D')  GROUP BY dbo.INVENTARIO.CODIGO, dbo.INVENTARIO.DESCRIPCION " & _
+            "WHERE     dbo.MINV.FECHA >= @FechaI AND dbo.MINV.FECHA < @FechaF AND ((dbo.MINV.TD = 'V')" & _
+            " OR   (dbo.MINV.TD = 'F') OR   (dbo.MINV.TD = 'R') OR   (dbo.MINV.TD = 'D'))  GROUP BY dbo.INVENTARIO.CODIGO, dbo.INVENTARIO.DESCRIPCION " & _
             "ORDER BY VENTAS DESC"
-        dtDE1 = c1.LeerSQL(s, connection1)
+        Dim da As New SqlDataAdapter(s, connection1)
+        da.SelectCommand.Parameters.AddWithValue("@FechaI", txtFechaI.Fecha.Date)
+        da.SelectCommand.Parameters.AddWithValue("@FechaF", txtFechaF.Fecha.Date.AddDays(1))
+        da.Fill(dtDE1)
         connection1.Close()
         gridDatos.DataSource = dtDE1
         gridDatos.Refresh()
