@@ -39,11 +39,12 @@ Public Class EstadisticasTests
         Assert.False(C(Of Button)(F, "btnExpExcel").Enabled)
     End Sub
 
-    ' 033.3: the top products by quantity go to the doughnut's data.
+    ' 033.3: the top products by quantity of the chosen period (the last three days) go to the doughnut's data.
     <Fact>
     Public Sub Tops_DatosDeLaDona()
         Dim F As New Global.clsEstadisticas.frmTops
         F.Show()
+        C(Of UserControl1)(F, "txtFechaI").Fecha = Date.Today.AddDays(-2)
         C(Of Button)(F, "btnMostrar").PerformClick()
         Dim Xml = IO.File.ReadAllText(Datos)
         Assert.Equal(3, Text.RegularExpressions.Regex.Matches(Xml, "<set ").Count)
