@@ -375,8 +375,7 @@ Public Class clsCrearTablas
             coFECHAALTA.DataType = System.Type.GetType("System.DateTime")
             ' This default is computed once, when the table is built, and is not re-evaluated per
             ' row. Every row added later gets that same day, even rows added after midnight.
-            ' DameFecha's text becomes a Date through the current culture, so the stored day and
-            ' month follow the machine's date order.
+            ' DameFecha builds the date from its numbers, whatever the machine's date order.
             coFECHAALTA.DefaultValue = DameFecha()
             TablaInventario.Columns.Add(coFECHAALTA)
 
@@ -1707,7 +1706,7 @@ Public Class clsCrearTablas
 
             coDesc3 = New DataColumn("DESCUENTO3")
             coDesc3.DataType = Type.GetType("System.Double")
-            coDesc3.DefaultValue = 3
+            coDesc3.DefaultValue = 0
             ComprasCabeza.Columns.Add(coDesc3)
         End If
 
@@ -2344,7 +2343,7 @@ Public Class clsCrearTablas
 
             CoDesc3 = New DataColumn("DESCUENTO3")
             CoDesc3.DataType = Type.GetType("System.Double")
-            CoDesc3.DefaultValue = 3
+            CoDesc3.DefaultValue = 0
             FacturasCabeza.Columns.Add(CoDesc3)
         End If
 
@@ -2361,12 +2360,12 @@ Public Class clsCrearTablas
 
             coPretISR = New DataColumn("PRET_ISR")
             coPretISR.DataType = System.Type.GetType("System.Double")
-            coPretISR.DefaultValue = 3
+            coPretISR.DefaultValue = 0
             FacturasCabeza.Columns.Add(coPretISR)
 
             coRetIVA = New DataColumn("RETENCIONIVA")
             coRetIVA.DataType = System.Type.GetType("System.Double")
-            coRetIVA.DefaultValue = 3
+            coRetIVA.DefaultValue = 0
             FacturasCabeza.Columns.Add(coRetIVA)
 
             coRetISR = New DataColumn("RETENCIONISR")
