@@ -18,4 +18,20 @@ Public Class clsCrearTablasTests
             IO.File.Delete(ini)
         End Try
     End Sub
+
+    ' With several discounts and retention on, a new purchase or invoice header carries no third
+    ' discount and no withheld VAT until the screen sets them.
+    <Fact>
+    Public Sub Cabezas_NuevaFilaSinTercerDescuentoNiRetencion()
+        Dim ini = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Global.clsCrearTablas.clsCrearTablas).Assembly.Location), "Conf.ini")
+        Try
+            IO.File.WriteAllLines(ini, {"[DATOS]", "CFDI33=False", "LIBRES=False", "RETENCION=True"})
+            Dim Tablas As New Global.clsCrearTablas.clsCrearTablas
+            Dim Compra = Tablas.ComprasCabeza(True).NewRow()
+            Dim Factura = Tablas.FacturasCabeza(True).NewRow()
+            Assert.Equal({0.0, 0.0, 0.0}, {CDbl(Compra("DESCUENTO3")), CDbl(Factura("DESCUENTO3")), CDbl(Factura("RETENCIONIVA"))})
+        Finally
+            IO.File.Delete(ini)
+        End Try
+    End Sub
 End Class
