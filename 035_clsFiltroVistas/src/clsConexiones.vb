@@ -215,7 +215,7 @@ Public Class clsConexiones
 
                 Else
                     If dt.Columns(I).DataType Is System.Type.GetType("System.Boolean") Then
-                        If Dr(I) = True Then
+                        If Not IsDBNull(Dr(I)) AndAlso Dr(I) = True Then
                             Campo = dt.Columns(I).ColumnName & "= 1"
                         Else
                             Campo = dt.Columns(I).ColumnName & "= 0"
@@ -276,7 +276,7 @@ Public Class clsConexiones
                         Comando.Parameters.AddWithValue("@p" & I, If(IsDBNull(Renglon(I)), CObj(Date.Now), Renglon(I)))
                     Else
                         If dt.Columns(I).DataType Is System.Type.GetType("System.Boolean") Then
-                            If Renglon(I) = True Then
+                            If Not IsDBNull(Renglon(I)) AndAlso Renglon(I) = True Then
                                 Valores = Valores + "1 ,"
                             Else
                                 Valores += "0 ,"
