@@ -181,10 +181,10 @@ Public Class frmFiltro
         Str = "Select MIN(clave) from PROVEEDORES"
         Dim Ds As DataTable
         Ds = Con.LeerSQL(Str, Cnn)
-        txtProveedorIni.Texto = Ds.Rows(0).Item(0)
+        txtProveedorIni.Texto = Ds.Rows(0).Item(0).ToString()
         Str = "Select MAX(Clave) from PROVEEDORES"
         Ds = Con.LeerSQL(Str, Cnn)
-        txtProveedorFin.Texto = Ds.Rows(0).Item(0)
+        txtProveedorFin.Texto = Ds.Rows(0).Item(0).ToString()
         Dim X As DataRow
         Dim Iddocto As Integer
         If TipoDocumento = famCompras.Compras Then
