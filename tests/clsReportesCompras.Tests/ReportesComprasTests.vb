@@ -71,6 +71,15 @@ Public Class ReportesComprasTests
         Assert.Equal(5, Tabla("DetComp.xml", "DETALLES").Rows.Cast(Of DataRow).Sum(Function(r) CDbl(r("CANTIDAD"))))
     End Sub
 
+    ' Zero in both folio fields means no folio limit: every header of the period is taken.
+    <Fact>
+    Public Sub Detallado_FoliosEnCeroNoLimitan()
+        Using F = Filtro("DETALLADO", "0", "0")
+            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        End Using
+        Assert.Equal(3, Tabla("DetComp.xml", "CABEZAS").Rows.Count)
+    End Sub
+
     ' A folio range with only its last folio is refused before anything is read.
     <Fact>
     Public Sub Detallado_SinFolioInicialNoCorre()
