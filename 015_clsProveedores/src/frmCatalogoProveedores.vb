@@ -203,7 +203,8 @@ Public Class frmCatalogoProveedores
             Refrescada()
             Mensaje.Mensaje("Proveedor eliminado con éxito.", "", True, False, True)
         Catch ex As Exception
-
+            If cn IsNot Nothing Then cn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -239,8 +240,8 @@ Public Class frmCatalogoProveedores
             dt = New DataTable
             Pagina = cbxPaginas.SelectedIndex
             ' The current row index is kept so the same position is selected after reloading. With
-            ' no current row, the exception ends the whole refresh in the empty Catch.
-            CteActivo = Grid.CurrentRow.Index
+            ' no current row, the first row is used.
+            If Grid.CurrentRow IsNot Nothing Then CteActivo = Grid.CurrentRow.Index
 
             cn = New SqlClient.SqlConnection
             Cnx = New clsConexiones.clsConexiones
@@ -300,12 +301,15 @@ Public Class frmCatalogoProveedores
 
             ' PFiltro is True again here, so this assignment runs cambiar_pagina and paginar for
             ' the page that was shown before the reload.
-            cbxPaginas.SelectedIndex = Pagina
+            If Pagina >= 0 AndAlso Pagina < cbxPaginas.Items.Count Then cbxPaginas.SelectedIndex = Pagina
 
-            Grid.Rows(CteActivo).Selected = True
-            Grid.CurrentCell = Grid.Rows(CteActivo).Cells(0)
+            If CteActivo < Grid.Rows.Count Then
+                Grid.Rows(CteActivo).Selected = True
+                Grid.CurrentCell = Grid.Rows(CteActivo).Cells(0)
+            End If
         Catch ex As Exception
-
+            If cn IsNot Nothing Then cn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -426,6 +430,7 @@ Reporte:
         If Not Cnx.Conexion(cn) Then Exit Sub
 
         dtMenus = Cnx.LeerSQL("Select * from Menus Where Seccion='PROV' order by column2", cn)
+        cn.Close()
 
         Dim myTable As DataTable = dataSetArbol.Tables.Add("TablaArbol")
         'Los tags, no se van a enseñar en el arbol
@@ -554,7 +559,10 @@ Reporte:
         Grid.VirtualMode = True
         dt = New DataTable
 
-        If Not Cnx.Conexion(cn) Then Exit Sub
+        If Not Cnx.Conexion(cn) Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         Condicion = "[" & Replace(cboFiltrarX.Text, "]", "]]") & "]"
         ' With no filter text there is no WHERE clause, so rows with NULL in the chosen column are
@@ -571,16 +579,23 @@ Reporte:
             End If
         End If
 
-        cm = New SqlClient.SqlCommand(cSql, cn)
+        Try
+            cm = New SqlClient.SqlCommand(cSql, cn)
 
-        If Len(txtFiltro.Text) > 0 Then
-            cm.Parameters.Add("@Cod", SqlDbType.VarChar)
-            cm.Parameters("@Cod").Value = txtFiltro.Text
-        End If
+            If Len(txtFiltro.Text) > 0 Then
+                cm.Parameters.Add("@Cod", SqlDbType.VarChar)
+                cm.Parameters("@Cod").Value = txtFiltro.Text
+            End If
 
-        da = New SqlClient.SqlDataAdapter(cm)
-        da.Fill(dt)
-        cn.Close()
+            da = New SqlClient.SqlDataAdapter(cm)
+            da.Fill(dt)
+            cn.Close()
+        Catch ex As Exception
+            cn.Close()
+            Me.Cursor = Cursors.Default
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
 
         RefrescaGrid()
 
