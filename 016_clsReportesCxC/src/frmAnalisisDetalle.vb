@@ -41,14 +41,14 @@ Public Class frmAnalisisDetalle
             Dim NumeroIntervalo As Integer
             Dim FechaLimite_Venc31 As Date
 
-            ' Val gives 0 for non-numeric text, and then every cut-off equals the analysis date.
+            ' Val gives 0 for non-numeric text, and then every cut-off equals the analysis date or the day before.
             ' The interval is read again before each period because NumeroIntervalo is multiplied
             ' in place.
             NumeroIntervalo = Val(txtIntervalo.Texto)
             Dim Titulo As String = "Venc " & ((NumeroIntervalo * 2) + 1)
-            NumeroIntervalo = (NumeroIntervalo * 3)
-            ' The oldest overdue column catches everything due on or before three intervals back,
-            ' e.g. 15 gives 45 days.
+            NumeroIntervalo = (NumeroIntervalo * 2) + 1
+            ' The oldest overdue column catches everything due on or before two intervals and one
+            ' day back, e.g. 15 gives 31 days.
             FechaLimite_Venc31 = DateAdd(DateInterval.Day, -NumeroIntervalo, FechaAnalisis)
             .Columns.Add(Titulo, Titulo)
             .Columns(Titulo).DefaultCellStyle.Format = "#,##0.00"
@@ -61,7 +61,7 @@ Public Class frmAnalisisDetalle
 
             NumeroIntervalo = Val(txtIntervalo.Texto)
             Titulo = "Venc " & NumeroIntervalo + 1 & "-" & NumeroIntervalo * 2
-            NumeroIntervalo = NumeroIntervalo * 2
+            NumeroIntervalo = NumeroIntervalo + 1
             FechaLimite_Venc31 = DateAdd(DateInterval.Day, -NumeroIntervalo, FechaAnalisis)
             .Columns.Add(Titulo, Titulo)
             .Columns(Titulo).DefaultCellStyle.Format = "#,##0.00"
@@ -161,6 +161,8 @@ Public Class frmAnalisisDetalle
             Dim DatosDocumentos As New clsConexiones.clsConexiones
             Dim cn As New SqlClient.SqlConnection
             If Not DatosDocumentos.Conexion(cn) Then
+                Me.Cursor = Cursors.Default
+                btnRefresh.Enabled = True
                 Exit Sub
             Else
                 Dim LeeDocumentos As New DataTable
@@ -201,7 +203,7 @@ Public Class frmAnalisisDetalle
                         Me.grid.Item(10, Fila).Value = 0
                         ' The first true test wins, so the tests run from the oldest cut-off to
                         ' the newest. With an interval of 15 the cut-offs are the analysis date
-                        ' minus 45, minus 30, the date itself, plus 15 and plus 30.
+                        ' minus 31, minus 16, the date itself, plus 15 and plus 30.
                         If Fecha_Venc <= Limite_31 Then
                             Me.grid.Item(3, Fila).Value += Saldo
                         ElseIf Fecha_Venc <= Limite_30 Then
