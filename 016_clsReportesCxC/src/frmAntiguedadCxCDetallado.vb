@@ -144,6 +144,7 @@ Public Class frmAntiguedadCxCDetallado
         ' If there is no connection, the grids keep their new empty columns and no rows are
         ' loaded.
         If Not clase.Conexion(Conn) Then
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
 
@@ -159,9 +160,9 @@ Public Class frmAntiguedadCxCDetallado
 
         For Each OR1 In odata.Rows
             FechaVence = OR1("FECHA_VENC")
-            ' Days are the due date minus the pivot date, so the number is positive when the due
-            ' date is after the pivot.
-            Dias = DameDias(FechaVence, FechaPivote)
+            ' Days are the pivot date minus the due date, so the number is positive when the due
+            ' date is before the pivot.
+            Dias = DameDias(FechaPivote, FechaVence)
             Saldo = OR1("SALDO")
             ' The balance is the document amount plus whatever DameAbonos returns for that
             ' reference up to the cut-off date.
@@ -206,7 +207,7 @@ Public Class frmAntiguedadCxCDetallado
             ' The loop runs from the last row back to the first, so RemoveAt does not shift rows
             ' that are still to be checked.
             For renglon = .RowCount - 1 To 0 Step -1
-                sDato = Me.grid.Item(3, renglon).Value
+                sDato = Me.grid.Item(3, renglon).Value + Me.grid.Item(4, renglon).Value + Me.grid.Item(5, renglon).Value + Me.grid.Item(6, renglon).Value + Me.grid.Item(7, renglon).Value
                 sDato = Math.Round(sDato, 2)
                 If sDato = 0 Then
                     Me.grid.Rows.RemoveAt(renglon)
@@ -410,8 +411,11 @@ Public Class frmAntiguedadCxCDetallado
         Dim DTCliente As New DataTable
         Dim clase As New clsConexiones.clsConexiones
         Dim Conn As New SqlConnection
-        clase.Conexion(Conn)
+        If Not clase.Conexion(Conn) Then
+            Exit Sub
+        End If
         DTCliente = clase.LeerSQL("SELECT * FROM CLIENTES WHERE CLAVE='" & Replace(Cliente, "'", "''") & "'", Conn)
+        Conn.Close()
         Dim dsReporte As New DataSet
         DTCliente.TableName = "CLIENTE"
         dsReporte.Tables.Add(DTCliente)
