@@ -238,6 +238,7 @@ MetePartida:
         Chart1.Series.Clear()
         Chart1.Series.Add("Cobranza")
 
+        If gridTotales.Rows.Count = 0 Then Exit Sub
         ' Only columns 0 to 4, REZAGADO through SEMANA4, are charted. POSTERIORES and TOTAL are
         ' left out, and zero amounts are skipped so they add no empty slices.
         For Cont = 0 To 4
@@ -258,6 +259,7 @@ MetePartida:
         Chart1.Series.Clear()
         Chart1.Series.Add("Cobranza")
 
+        If gridTotales.Rows.Count = 0 Then Exit Sub
         For Cont = 0 To 4
             If gridTotales.Item(Cont, gridTotales.Rows.Count - 1).Value <> 0 Then
                 Chart1.Series.Item("Cobranza").Points.AddXY(gridTotales.Columns.Item(Cont).Name, gridTotales.Item(Cont, gridTotales.Rows.Count - 1).Value)
