@@ -294,6 +294,7 @@ Public Class frmAnalisis
   Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
     Chart1.Series.Clear()
     Chart1.Series.Add("Cobranza")
+    If gridTotales.Rows.Count = 0 Then Exit Sub
     ' Only columns 0 to 6 are plotted, leaving out the SALDO total at index 7, and zero buckets
     ' are skipped so they add no empty slice or bar.
     For i As Integer = 0 To 6
@@ -311,6 +312,7 @@ Public Class frmAnalisis
   Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
     Chart1.Series.Clear()
     Chart1.Series.Add("Cobranza")
+    If gridTotales.Rows.Count = 0 Then Exit Sub
     For i As Integer = 0 To 6
       If gridTotales.Item(i, gridTotales.Rows.Count - 1).Value <> 0 Then
         Chart1.Series("Cobranza").Points.AddXY(gridTotales.Columns(i).Name, _
