@@ -360,6 +360,7 @@ Public Class frmAnalisisDetalle
         Chart1.Series.Clear()
 
         Chart1.Series.Add("Cobranza")
+        If gridTotales.Rows.Count = 0 Then Exit Sub
 
         ' Display the value of each column as a separate data point, 
         ' without specifying the X values.
@@ -390,6 +391,7 @@ Public Class frmAnalisisDetalle
         Chart1.Series.Clear()
 
         Chart1.Series.Add("Cobranza")
+        If gridTotales.Rows.Count = 0 Then Exit Sub
 
         ' Display the value of each column as a separate data point, 
         ' without specifying the X values.
