@@ -273,6 +273,7 @@ Public Class frmAntiguedadCxC
 
         Chart1.Series.Clear()
         Chart1.Series.Add("Cobranza")
+        If gridTotales.Rows.Count = 0 Then Exit Sub
 
         ' Index 0 is SALDO and is left out, so only POR VENCER and the four periods become points;
         ' periods that total zero get no point.
@@ -292,6 +293,7 @@ Public Class frmAntiguedadCxC
     Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
         Chart1.Series.Clear()
         Chart1.Series.Add("Cobranza")
+        If gridTotales.Rows.Count = 0 Then Exit Sub
         For index = 1 To 5
             If gridTotales.Item(index, gridTotales.Rows.Count - 1).Value <> 0 Then
                 Chart1.Series("Cobranza").Points.AddXY(gridTotales.Columns(index).Name, gridTotales.Item(index, gridTotales.Rows.Count - 1).Value)
