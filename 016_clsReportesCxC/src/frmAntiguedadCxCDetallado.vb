@@ -328,6 +328,7 @@ Public Class frmAntiguedadCxCDetallado
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Chart1.Series.Clear()
         Chart1.Series.Add("Cobranza")
+        If gridTotales.Rows.Count = 0 Then Exit Sub
 
         For I = 0 To 4
             ' Zero totals are skipped so the chart has no empty slices or bars. The values are
@@ -345,6 +346,7 @@ Public Class frmAntiguedadCxCDetallado
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Chart1.Series.Clear()
         Chart1.Series.Add("Cobranza")
+        If gridTotales.Rows.Count = 0 Then Exit Sub
 
         For I = 0 To 4
             If gridTotales.Item(I, gridTotales.Rows.Count - 1).Value <> 0 Then
