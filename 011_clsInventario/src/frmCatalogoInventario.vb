@@ -461,7 +461,8 @@ Public Class frmCatalogoInventario
             Grid.VirtualMode = True
             dt = New DataTable
             Dim posicionActual As Integer = cbxPaginas.SelectedIndex
-            Dim Cod As Long = Grid.CurrentRow.Index
+            Dim Cod As Long = 0
+            If Grid.CurrentRow IsNot Nothing Then Cod = Grid.CurrentRow.Index
             Dim ConexionODBC As New SqlConnection
             Dim Objetoconexion As New clsConexiones.clsConexiones
             If Objetoconexion.Conexion(ConexionODBC) = False Then Exit Sub
@@ -508,9 +509,11 @@ Public Class frmCatalogoInventario
             BindingSource1.DataSource = dt
             ConexionODBC.Close()
 
-            cbxPaginas.SelectedIndex = posicionActual
-            Grid.Rows(Cod).Selected = True
-            Grid.CurrentCell = Grid.Rows(Cod).Cells(0)
+            If posicionActual >= 0 AndAlso posicionActual < cbxPaginas.Items.Count Then cbxPaginas.SelectedIndex = posicionActual
+            If Cod < Grid.Rows.Count Then
+                Grid.Rows(Cod).Selected = True
+                Grid.CurrentCell = Grid.Rows(Cod).Cells(0)
+            End If
         Catch ex As Exception
 
         End Try
