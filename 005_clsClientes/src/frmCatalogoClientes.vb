@@ -390,7 +390,8 @@ Public Class frmCatalogoClientes
       ' Captured before the reload, because the rebuild below resets the selection to the first
       ' page.
       Dim paginaAct As Integer = cbxPaginas.SelectedIndex
-      Dim filaActual As Long = Grid.CurrentRow.Index
+      Dim filaActual As Long = 0
+      If Grid.CurrentRow IsNot Nothing Then filaActual = Grid.CurrentRow.Index
 
       cnx = New SqlConnection
       Dim Cn As New clsConexiones.clsConexiones
@@ -449,11 +450,12 @@ Public Class frmCatalogoClientes
       cnx = Nothing
 
       ' PFiltro is True again, so this selection fires SelectedIndexChanged and pages to the saved
-      ' page. If the saved row index is now past the row count, the Catch leaves the grid on that
-      ' page.
-      cbxPaginas.SelectedIndex = paginaAct
-      Grid.Rows(filaActual).Selected = True
-      Grid.CurrentCell = (Grid.Rows(filaActual).Cells(0))
+      ' page, when that page and row still exist.
+      If paginaAct >= 0 AndAlso paginaAct < cbxPaginas.Items.Count Then cbxPaginas.SelectedIndex = paginaAct
+      If filaActual < Grid.Rows.Count Then
+        Grid.Rows(filaActual).Selected = True
+        Grid.CurrentCell = (Grid.Rows(filaActual).Cells(0))
+      End If
 
 
     Catch ex As Exception
