@@ -21,14 +21,18 @@ Public Class ReportesCxCTests
             Crea("CD", "C1", 1500, "R-1")
             Crea("PAG", "C1", 500, "R-1")
             Crea("CD", "C2", 800, "R-2")
+            ' C3: one charge 20 days overdue, one due in 10 days, both issued before the period of the other reports
+            Base.Escalar("INSERT INTO CLIENTES (CLAVE, NOMBRE, STATUS, SALDO) VALUES ('C3', 'PAPELERIA RIO', 'A', 0)")
+            Crea("CD", "C3", 200, "R-3", -40, -20)
+            Crea("CD", "C3", 300, "R-4", -5, 10)
         End If
     End Sub
 
-    Private Sub Crea(ByVal Concepto As String, ByVal Cliente As String, ByVal Monto As Double, ByVal Referencia As String)
+    Private Sub Crea(ByVal Concepto As String, ByVal Cliente As String, ByVal Monto As Double, ByVal Referencia As String, Optional ByVal Emitido As Integer = 0, Optional ByVal Vence As Integer = 0)
         Using Cn As New SqlConnection(Base.Cadena)
             Cn.Open()
             Dim Tr = Cn.BeginTransaction()
-            Call New Global.clsCxC.clsCxC().CreaMovimientoCxCAtomico(Cn, Tr, Concepto, "ADMIN", Cliente, "", Date.Today, Date.Today, False, Monto, Referencia, Concepto & Referencia)
+            Call New Global.clsCxC.clsCxC().CreaMovimientoCxCAtomico(Cn, Tr, Concepto, "ADMIN", Cliente, "", Date.Today.AddDays(Emitido), Date.Today.AddDays(Vence), False, Monto, Referencia, Concepto & Referencia)
             Tr.Commit()
         End Using
     End Sub
@@ -73,6 +77,43 @@ Public Class ReportesCxCTests
         Assert.Equal("C2", Grid(0, 0).Value)
         Assert.Equal(800.0, CDbl(Grid(2, 0).Value))
         Assert.Equal(800.0, CDbl(Grid(4, 0).Value))
+        F.Close()
+    End Sub
+
+    ' 016.5: a charge not yet due is aged POR VENCER, an overdue one in its period; the detail keeps both
+    ' documents; the export writes a book.
+    <Fact>
+    Public Sub Antiguedad_PorVencerYVencidoConSuDetalle()
+        Environment.SetEnvironmentVariable("EXCEL_STANDIN_DIR", IO.Path.GetTempPath())
+        Dim F As New Global.clsReportesCxC.frmAntiguedadCxC
+        F.Show()
+        C(Of UserControl1)(F, "txtClienteIni").Texto = "C3"
+        C(Of UserControl1)(F, "txtClienteFin").Texto = "C3"
+        C(Of Button)(F, "btnRefresh").PerformClick()
+        Dim Grid = C(Of DataGridView)(F, "grid")
+        Assert.Equal({300.0, 200.0}, {CDbl(Grid(3, 0).Value), CDbl(Grid(4, 0).Value)})
+        C(Of Button)(F, "btnExpExcel").PerformClick()
+        F.Close()
+        Dim D As New Global.clsReportesCxC.frmAntiguedadCxCDetallado With {.Cliente = "C3", .Fecha = Date.Today, .Intervalo = 30}
+        D.Show()
+        C(Of Button)(D, "btnRefresh").PerformClick()
+        Dim Totales = C(Of DataGridView)(D, "gridTotales")
+        Assert.Equal(2, C(Of DataGridView)(D, "grid").Rows.Count)
+        Assert.Equal({300.0, 200.0}, {CDbl(Totales(0, 0).Value), CDbl(Totales(1, 0).Value)})
+        D.Close()
+    End Sub
+
+    ' 016.4: with an interval of 15, a charge 20 days overdue is in the "Venc 16-30" column.
+    <Fact>
+    Public Sub Analisis_VeinteDiasVencidoEnSegundoPeriodo()
+        Dim F As New Global.clsReportesCxC.frmAnalisis
+        F.Show()
+        C(Of UserControl1)(F, "txtClienteIni").Texto = "C3"
+        C(Of UserControl1)(F, "txtClienteFin").Texto = "C3"
+        C(Of Button)(F, "btnRefresh").PerformClick()
+        Dim Grid = C(Of DataGridView)(F, "grid")
+        Assert.Equal("Venc 16-30", Grid.Columns(3).HeaderText)
+        Assert.Equal(200.0, CDbl(Grid(3, 0).Value))
         F.Close()
     End Sub
 
