@@ -41,13 +41,14 @@ Public Class ProveedoresTests
     End Sub
 
     ' 015.2: a new supplier is saved from the card; the facade opens it again on its key, the edit
-    ' is saved over the same row.
+    ' is saved over the same row and keeps the interior number.
     <Fact>
     Public Sub Tarjeta_DaDeAltaYEditaUnProveedor()
         Using F As New Global.clsProveedores.frmProveedores
             F.Show()
             C(Of UserControl1)(F, "txtClave").Texto = "N1"
             C(Of UserControl1)(F, "txtNombre").Texto = "NUEVO PROVEEDOR"
+            C(Of UserControl1)(F, "txtNoInt").Texto = "B"
             BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
         End Using
         Assert.Equal("NUEVO PROVEEDOR", Nombre("N1"))
@@ -68,6 +69,7 @@ Public Class ProveedoresTests
         End Using
         Assert.Equal("NUEVO PROVEEDOR", Cargado)
         Assert.Equal("PROVEEDOR EDITADO", Nombre("N1"))
+        Assert.Equal("B", Base.Escalar("SELECT NO_INT FROM PROVEEDORES WHERE CLAVE='N1'"))
     End Sub
 
     ' The card refuses a supplier without a name and saves nothing.
