@@ -422,11 +422,11 @@ Partial Public Class clsTermica
                     NombreLetra = "Arial Black"
                     TamanoLetra = 8
                 ElseIf txt40(Uind).Tipo = eTipo.NormalCursiva Then
-                    NombreLetra = "Arial Unicode"
+                    NombreLetra = "Arial"
                     TamanoLetra = 8
                 End If
                 If FuenteImpresa IsNot Nothing Then FuenteImpresa.Dispose()
-                FuenteImpresa = New Font(NombreLetra, TamanoLetra, FontStyle.Regular)
+                FuenteImpresa = New Font(NombreLetra, TamanoLetra, If(txt40(Uind).Tipo = eTipo.NormalCursiva, FontStyle.Italic, FontStyle.Regular))
 
                 Area = e.Graphics.MeasureString(Txt, FuenteImpresa)
                 PosicionX = Area.Width
