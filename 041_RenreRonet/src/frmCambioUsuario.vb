@@ -28,9 +28,11 @@ Public Class frmCambioUsuario
             cmd.Parameters.AddWithValue("@Login", txtUsuario.Texto)
             cmd.Parameters.AddWithValue("@Password", txtPassword.Texto)
             Dim da As New SqlClient.SqlDataAdapter(cmd)
-            da.Fill(rs)
-
-            Conexion.Close()
+            Try
+                da.Fill(rs)
+            Finally
+                Conexion.Close()
+            End Try
             If rs.Rows.Count = 0 Then
                 Mensaje.Mensaje("Usuario o Password Incorrecto.", "", True, False, True)
                 txtPassword.Enfoca()
