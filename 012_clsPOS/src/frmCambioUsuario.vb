@@ -24,8 +24,11 @@ Public Class frmCambioUsuario
             Dim dtDatos As New DataTable
             Dim iAvatar As Integer
             Dim sAcceso As String
-            dtDatos = cnn.LeerSQL("SELECT Nombre, Accesos, Avatar from Usuarios where LOGIN='" & Replace(txtUsuario.Texto, "'", "''") & "' AND PASSWORD='" & Replace(txtPassword.Texto, "'", "''") & "'", Conn)
-            Conn.Close()
+            Try
+                dtDatos = cnn.LeerSQL("SELECT Nombre, Accesos, Avatar from Usuarios where LOGIN='" & Replace(txtUsuario.Texto, "'", "''") & "' AND PASSWORD='" & Replace(txtPassword.Texto, "'", "''") & "'", Conn)
+            Finally
+                Conn.Close()
+            End Try
 
             If dtDatos.Rows.Count = 0 Then
                 Mensaje.Mensaje("Usuario o Password Incorrecto.", "", True, False, True)
