@@ -325,4 +325,28 @@ Public Class AdminTests
         f.Close()
         Assert.Equal(7.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM EXISTENCIAS WHERE CODIGO='A1'")))
     End Sub
+
+    ' CxP step of the wizard: Aceptar with nothing changed keeps the stored reference (the supplier's invoice number).
+    <Fact>
+    Public Sub ConfCxP_SinCambiosConservaLaReferenciaGuardada()
+        Dim Base As New BaseDePrueba
+        Base.Escalar("UPDATE PARAMETROS SET CXP=1, REFERENCIA=1")
+        Dim f As New RenreRo.net.frmConfCxP
+        f.Show()
+        C(Of Button)(f, "btnAceptar").PerformClick()
+        Abierta("frmGenerales33").Close()
+        Assert.True(CBool(Base.Escalar("SELECT REFERENCIA FROM PARAMETROS")))
+    End Sub
+
+    ' Validar with a typed path to no file: a message, no crash.
+    <Fact>
+    Public Sub Generales_ValidarCertificadoInexistenteAvisa()
+        Dim Base As New BaseDePrueba
+        Dim f As New RenreRo.net.frmGenerales33
+        f.Show()
+        C(Of TabControl)(f, "tabControl1").SelectedTab = C(Of TabPage)(f, "tabPage5")
+        Texto(f, "txtCertificado").Texto = Path.Combine(Path.GetTempPath(), "no" & Guid.NewGuid().ToString("N") & ".cer")
+        Assert.Single(Mensajes(Sub() C(Of Button)(f, "btnValidar").PerformClick()))
+        f.Close()
+    End Sub
 End Class
