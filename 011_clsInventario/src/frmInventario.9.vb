@@ -339,12 +339,16 @@ Partial Public Class frmInventario
 
         Call C.Conexion(CnSQL)
 
-        Sql = "SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO='" & Replace(txtCodigo2.Texto, "'", "''") & "' OR CODIGO='" & Replace(txtCodigo2.Texto, "'", "''") & "'"
+        Sql = "SELECT DESCRIPCION, CODIGO FROM INVENTARIO WHERE CODIGO='" & Replace(txtCodigo2.Texto, "'", "''") & "' OR CODIGO2='" & Replace(txtCodigo2.Texto, "'", "''") & "'"
         Tbl = C.LeerSQL(Sql, CnSQL)
 
         CnSQL.Close()
+        ' The product being edited already carries its own barcode; only other products count.
+        For Each Fila As DataRow In Tbl.Select()
+            If CStr(Fila("CODIGO")) = txtCodigo.Texto Then Tbl.Rows.Remove(Fila)
+        Next
 
-        ' A barcode already on any product disables Accept until the field is changed to an unused
+        ' A barcode already on another product disables Accept until the field is changed to an unused
         ' or empty code.
         If Tbl.Rows.Count > 0 Then
 
@@ -507,8 +511,8 @@ Partial Public Class frmInventario
 
     ' from 018_clsReportesInve/frmInventario.7.vb
     Private Sub cboClasificacion_KeyPress(sender As Object, e As KeyPressEventArgs) Handles cboClasificacion.KeyPress
-        ' The 16-character cap here applies to the length of cboLinea.Text.
-        If Len(cboLinea.Text) = 16 Then
+        ' The 16-character cap here applies to the length of cboClasificacion.Text.
+        If Len(cboClasificacion.Text) = 16 Then
 
             Select Case e.KeyChar
                 Case ControlChars.Back
