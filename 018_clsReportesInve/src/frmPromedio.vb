@@ -96,8 +96,7 @@ Public Class frmPromedio
         dr = Comando.ExecuteReader()
         Marca = cboMarca.Text
         ' The list is rebuilt from the database. The old text is kept so BuscaEnCombo can reselect
-        ' it. Once filled, the combo always has a brand selected, so the brand filter then always
-        ' applies.
+        ' it; with no brand chosen before, none is selected after.
         cboMarca.Items.Clear()
         Do While dr.Read
             If Not dr.Item(0) Is DBNull.Value Then
@@ -106,6 +105,7 @@ Public Class frmPromedio
             End If
         Loop
         BuscaEnCombo(cboMarca, Marca)
+        If Len(Marca) = 0 Then cboMarca.SelectedIndex = -1
         dr.Close()
         cnn.Close()
     End Sub
