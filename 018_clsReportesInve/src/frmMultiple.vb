@@ -143,14 +143,15 @@ Public Class frmMultiple
             Do While dr.Read
                 If dr.Item(0) Is System.DBNull.Value = False Then
                     cboMarca.Items.Add(dr.Item(0))
-                    ' With rows present, the first brand ends up selected; with none, the list
-                    ' stays empty with no selection.
+                    ' The first brand is selected while loading; the selection is cleared again
+                    ' below when no brand was chosen before the reload.
                     cboMarca.SelectedIndex = 0
 
 
                 End If
             Loop
             BuscaEnCombo(cboMarca, Marca)
+            If Len(Marca) = 0 Then cboMarca.SelectedIndex = -1
             dr.Close()
             con.Close()
         End If
