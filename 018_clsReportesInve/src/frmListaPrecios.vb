@@ -107,13 +107,14 @@ Public Class frmListaPrecios
                 If DR.Item(0) Is System.DBNull.Value Then
                 Else
                     Me.cboMarca.Items.Add(DR.Item(0))
-                    ' The first item ends up selected. BuscaEnCombo then receives the brand that
-                    ' was chosen before the reload.
+                    ' The first item is selected while loading. BuscaEnCombo then receives the brand
+                    ' that was chosen before the reload; with none, the selection is cleared.
                     Me.cboMarca.SelectedIndex = 0
                 End If
 
             Loop
             BuscaEnCombo(Me.cboMarca, Actual)
+            If Len(Actual) = 0 Then Me.cboMarca.SelectedIndex = -1
             DR.Close()
             Conn.Close()
         End If
