@@ -124,6 +124,24 @@ Public Class InventarioTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PRESENTACIONES WHERE CODIGO='PR-6'")))
     End Sub
 
+    ' 011.2: a barcode another product holds as its second code is refused; the product's own one is not.
+    <Fact>
+    Public Sub Producto_CodigoDeBarrasDeOtroProducto()
+        If CInt(Valor("SELECT COUNT(*) FROM INVENTARIO WHERE CODIGO='CB-2'")) = 0 Then
+            Alta("CB-1", "BARRA UNO", 10, 9)
+            Alta("CB-2", "BARRA DOS", 10, 9)
+        End If
+        Using F As New frmInventario With {.Editar = True, .Codigo = "CB-2"}
+            F.Show()
+            Dim Pierde = Function(Codigo As String)
+                             C(Of UserControl1)(F, "txtCodigo2").Texto = Codigo
+                             Return BaseDePrueba.CerrandoMensajes(Sub() F.GetType().GetMethod("txtCodigo2_txtLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, Nothing))
+                         End Function
+            Assert.Equal(0, Pierde("750CB-2"))
+            Assert.NotEqual(0, Pierde("750CB-1"))
+        End Using
+    End Sub
+
     ' The card refuses a product without a code and saves nothing.
     <Fact>
     Public Sub Producto_SinCodigoNoGraba()

@@ -271,6 +271,17 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
+    ' 018.3/018.5/018.8: refreshing the brand list without choosing a brand chooses none, so the report covers every brand.
+    <Fact>
+    Public Sub ListasDeMarcas_RefrescadasSinElegirNoEligen()
+        For Each TAG In {"LISTAPRECIOS", "PROMEDIO", "SURTIR"}
+            Using F = Abre(TAG)
+                C(Of Button)(F, "btnRefreshMarca").PerformClick()
+                Assert.Equal("", C(Of ComboBox)(F, "cboMarca").Text)
+            End Using
+        Next
+    End Sub
+
     ' A node whose TAG names no report only tells the user so.
     <Fact>
     Public Sub Reporte_DesconocidoSoloAvisa()
