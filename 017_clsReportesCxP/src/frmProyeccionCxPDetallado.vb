@@ -169,16 +169,16 @@ Public Class frmProyeccionCxPDetallado
 
     ''' <summary>
     ''' Maps a due date to the grid column that gets its balance. 3 is REZAGADO, 4 to 7 are SEMANA1
-    ''' to SEMANA4, and 0 means after Fecha5, so the balance is left out. SEMANA1 includes both
-    ''' Fecha1 and Fecha2, while later weeks exclude their start. With Fecha1 on day 1, SEMANA1
-    ''' covers days 1 to 8, SEMANA2 9 to 15, SEMANA3 16 to 22 and SEMANA4 23 to 29.
+    ''' to SEMANA4, and 0 means on or after Fecha5, so the balance is left out. Each week includes
+    ''' its start and excludes the next one's. With Fecha1 on day 1, SEMANA1
+    ''' covers days 1 to 7, SEMANA2 8 to 14, SEMANA3 15 to 21 and SEMANA4 22 to 28.
     ''' </summary>
     Private Function DameColumna(ByVal Fecha As Date) As Integer
         If Fecha < Fecha1 Then Return 3
-        If (Fecha1 <= Fecha) And (Fecha2 >= Fecha) Then Return 4
-        If (Fecha2 < Fecha) And (Fecha3 >= Fecha) Then Return 5
-        If (Fecha3 < Fecha) And (Fecha4 >= Fecha) Then Return 6
-        If (Fecha4 < Fecha) And (Fecha5 >= Fecha) Then Return 7
+        If (Fecha1 <= Fecha) And (Fecha2 > Fecha) Then Return 4
+        If (Fecha2 <= Fecha) And (Fecha3 > Fecha) Then Return 5
+        If (Fecha3 <= Fecha) And (Fecha4 > Fecha) Then Return 6
+        If (Fecha4 <= Fecha) And (Fecha5 > Fecha) Then Return 7
         Return 0
     End Function
 
