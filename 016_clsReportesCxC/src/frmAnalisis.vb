@@ -328,9 +328,10 @@ Public Class frmAnalisis
     Dim C, N As String
     Dim f As frmAnalisisDetalle
 
-    ' The key and name are read from the current row, not from e.RowIndex.
-    C = grid.Item(grid.Columns("CLAVE").Index, grid.CurrentRow.Index).Value
-    N = grid.Item(grid.Columns("NOMBRE").Index, grid.CurrentRow.Index).Value
+    ' The key and name are read from the clicked row (e.RowIndex).
+    If e.RowIndex < 0 Then Exit Sub
+    C = grid.Item(grid.Columns("CLAVE").Index, e.RowIndex).Value
+    N = grid.Item(grid.Columns("NOMBRE").Index, e.RowIndex).Value
 
     f = New frmAnalisisDetalle
     f.Fecha = txtFecha.Fecha
@@ -369,11 +370,11 @@ Public Class frmAnalisis
     ' covers every customer.
     Consulta = "Select MIN(clave) from clientes"
     tabla = cn.LeerSQL(Consulta, sqlconsulta)
-    txtClienteIni.Texto = tabla.Rows(0)(0)
+    If Not tabla.Rows(0).IsNull(0) Then txtClienteIni.Texto = tabla.Rows(0)(0)
 
     Consulta = "Select MAX(Clave) from clientes"
     tabla = cn.LeerSQL(Consulta, sqlconsulta)
-    txtClienteFin.Texto = tabla.Rows(0)(0)
+    If Not tabla.Rows(0).IsNull(0) Then txtClienteFin.Texto = tabla.Rows(0)(0)
 
     sqlconsulta.Close()
 
