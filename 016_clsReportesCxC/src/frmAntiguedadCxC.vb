@@ -311,11 +311,11 @@ Public Class frmAntiguedadCxC
         Dim Cliente As String
         Dim NombreCliente As String
         Dim Forma As frmAntiguedadCxCDetallado
-        If grid.CurrentRow Is Nothing Then
+        If e.RowIndex < 0 Then
             Exit Sub
         End If
-        Cliente = grid.Item(grid.Columns("CLAVE").Index, grid.CurrentRow.Index).Value
-        NombreCliente = grid.Item(grid.Columns("NOMBRE").Index, grid.CurrentRow.Index).Value
+        Cliente = grid.Item(grid.Columns("CLAVE").Index, e.RowIndex).Value
+        NombreCliente = grid.Item(grid.Columns("NOMBRE").Index, e.RowIndex).Value
         Forma = New frmAntiguedadCxCDetallado
         ' The detail form gets the same cut-off date and interval, so its periods match the ones
         ' shown here.
@@ -343,11 +343,11 @@ Public Class frmAntiguedadCxC
         SQL = "Select MIN(clave) from clientes"
         Tabla = Conn.LeerSQL(SQL, Conexion)
 
-        txtClienteIni.Texto = Tabla.Rows(0)(0)
+        If Not Tabla.Rows(0).IsNull(0) Then txtClienteIni.Texto = Tabla.Rows(0)(0)
 
         SQL = "Select MAX(Clave) from clientes"
         Tabla = Conn.LeerSQL(SQL, Conexion)
-        txtClienteFin.Texto = Tabla.Rows(0)(0)
+        If Not Tabla.Rows(0).IsNull(0) Then txtClienteFin.Texto = Tabla.Rows(0)(0)
         Conexion.Close()
 
 
