@@ -277,8 +277,9 @@ MetePartida:
     ''' run.
     ''' </summary>
     Private Sub grid_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid.CellDoubleClick
-        Dim Cliente As String = grid.Item(grid.Columns("CLAVE").Index, grid.CurrentRow.Index).Value
-        Dim NombreCliente As String = grid.Item(grid.Columns("NOMBRE").Index, grid.CurrentRow.Index).Value
+        If e.RowIndex < 0 Then Exit Sub
+        Dim Cliente As String = grid.Item(grid.Columns("CLAVE").Index, e.RowIndex).Value
+        Dim NombreCliente As String = grid.Item(grid.Columns("NOMBRE").Index, e.RowIndex).Value
 
         With New frmProyeccionCxCDetallado
             .Fecha = Me.txtFecha.Fecha
@@ -311,11 +312,11 @@ MetePartida:
         Dim Sql = "Select MIN(clave) from clientes"
         Dim Dt As DataTable
         Dt = Conx.LeerSQL(Sql, Cx)
-        txtClienteIni.Texto = Dt.Rows(0).Item(0)
+        If Not Dt.Rows(0).IsNull(0) Then txtClienteIni.Texto = Dt.Rows(0).Item(0)
 
         Sql = "Select MAX(Clave) from clientes"
         Dt = Conx.LeerSQL(Sql, Cx)
-        txtClienteFin.Texto = Dt.Rows(0).Item(0)
+        If Not Dt.Rows(0).IsNull(0) Then txtClienteFin.Texto = Dt.Rows(0).Item(0)
         Cx.Close()
 
         ' The Empresa filter is shown only when the LINA entry in Conf.ini is true, with false as
