@@ -59,10 +59,10 @@ Public Class frmFiltroCobranzaGeneralBis
         Strsql = "Select MIN(clave) from CLIENTES"
         dt = clsG.LeerSQL(Strsql, cnl)
         ' By default the range spans every client key, from the lowest to the highest.
-        txtClienteIni.Texto = dt.Rows(0).Item(0)
+        If Not dt.Rows(0).IsNull(0) Then txtClienteIni.Texto = dt.Rows(0).Item(0)
         Strsql = "Select MAX(Clave) from CLIENTES"
         dt = clsG.LeerSQL(Strsql, cnl)
-        txtClienteFin.Texto = dt.Rows(0).Item(0)
+        If Not dt.Rows(0).IsNull(0) Then txtClienteFin.Texto = dt.Rows(0).Item(0)
         cnl.Close()
 
         txtFecha.Fecha = modCxC.DameFecha
