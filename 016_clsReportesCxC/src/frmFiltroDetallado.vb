@@ -38,7 +38,7 @@ Public Class frmFiltroDetallado
         ' If the connection fails, the date and layout defaults are not loaded either.
         If clsE.Conexion(cnnE) = False Then Exit Sub
         dts = clsE.LeerSQL("Select MIN(clave) from CLIENTES", cnnE)
-        txtCliente.Texto = dts.Rows(0)(0)
+        If Not dts.Rows(0).IsNull(0) Then txtCliente.Texto = dts.Rows(0)(0)
         cnnE.Close()
 
         txtFecha.Fecha = DameFecha()
