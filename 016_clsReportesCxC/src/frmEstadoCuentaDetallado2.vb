@@ -47,10 +47,10 @@ Public Class frmEstadoCuentaDetallado2
         ultrec = "Select MIN(clave) from CLIENTES"
         dt = clsG.LeerSQL(ultrec, cnl)
         ' The client range defaults to the lowest and highest keys in CLIENTES.
-        txtClienteIni.Texto = CStr(dt.Rows(0).Item(0))
+        If Not dt.Rows(0).IsNull(0) Then txtClienteIni.Texto = CStr(dt.Rows(0).Item(0))
         ultrec = "Select MAX(clave) from CLIENTES"
         dt = clsG.LeerSQL(ultrec, cnl)
-        txtClienteFin.Texto = CStr(dt.Rows(0).Item(0))
+        If Not dt.Rows(0).IsNull(0) Then txtClienteFin.Texto = CStr(dt.Rows(0).Item(0))
         cnl.Close()
         txtFechaIni.Fecha = DameFecha()
         txtFechaFin.Fecha = DameFecha()
