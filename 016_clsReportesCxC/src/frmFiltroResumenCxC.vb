@@ -37,12 +37,12 @@ Public Class frmFiltroResumenCxC
 
         Rs = clsG.LeerSQL(strSQL, ConeccionSQLCliente)
         ' By default the range covers every customer, from the lowest key to the highest.
-        txtClienteIni.Texto = Rs.Rows(0)(0)
+        If Not Rs.Rows(0).IsNull(0) Then txtClienteIni.Texto = Rs.Rows(0)(0)
 
         strSQL = "Select MAX(Clave) from CLIENTES"
 
         Rs = clsG.LeerSQL(strSQL, ConeccionSQLCliente)
-        txtClienteFin.Texto = Rs.Rows(0)(0)
+        If Not Rs.Rows(0).IsNull(0) Then txtClienteFin.Texto = Rs.Rows(0)(0)
 
         'busca los conceptos del negocio
         strSQL = "Select Concepto, Descripcion from conceptos_cxc order by Descripcion"
