@@ -167,4 +167,16 @@ Public Class ReportesCxPTests
         Assert.Equal(800.0, CDbl(C(Of DataGridView)(F, "grid")("SEMANA2", 0).Value))
         F.Close()
     End Sub
+
+    ' 017.6: the supplier's detail (opened from a projection row) puts that document in the same week as the row.
+    <Fact>
+    Public Sub ProyeccionDetalle_VenceElPrimerDiaDeLaSemana()
+        Dim F As New Global.clsReportesCxP.frmProyeccionCxPDetallado
+        F.PROVEEDOR = "P2"
+        F.Show()
+        C(Of UserControl1)(F, "txtFecha").Fecha = Date.Today.AddDays(-7)
+        C(Of Button)(F, "btnRefresh").PerformClick()
+        Assert.Equal(800.0, CDbl(C(Of DataGridView)(F, "grid")("SEMANA2", 0).Value))
+        F.Close()
+    End Sub
 End Class
