@@ -56,7 +56,7 @@ Partial Public Class clsTermica
         Añade("Total", eTipo.NormalNegrita, False, "Total", dtCab(0)("TOTAL"), True)
         Añade("___________________", eTipo.Extra, True)
         ' Observations and their closing rule print only when the text is not empty.
-        If Len(dtCab(0)("OBSERVACIONES")) > 0 Then
+        If Not dtCab(0)("OBSERVACIONES") Is DBNull.Value AndAlso Len(dtCab(0)("OBSERVACIONES")) > 0 Then
             Añade(dtCab(0)("OBSERVACIONES"), eTipo.Normal, True)
             Añade("___________________", eTipo.Extra, True)
         End If
