@@ -46,7 +46,7 @@ for dll in "${dlls[@]}"; do
   while kill -0 $pid 2>/dev/null; do
     sleep 1; t=$((t + 1))
     [ $fin -lt 0 ] && grep -q "^  Finished: " "$out" && fin=$t
-    if { [ $fin -ge 0 ] && [ $((t - fin)) -ge 30 ]; } || [ $t -ge 600 ]; then kill -9 $pid 2>/dev/null; fi
+    if { [ $fin -ge 0 ] && [ $((t - fin)) -ge 30 ]; } || [ $t -ge 600 ]; then kill -9 $pid 2>/dev/null || true; fi
   done
   wait $pid 2>/dev/null || true
   grep -q "Could not open display" "$out" || break
