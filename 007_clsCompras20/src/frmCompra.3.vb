@@ -535,7 +535,7 @@ Partial Public Class frmCompra
         ' serie are doubled.
         Dim FolioSQL As String = CStr(CLng(Val(txtFolio.Texto)))
         Dim SerieSQL As String = Replace(txtSerie.Texto, "'", "''")
-        Dim DoctoSQL As String = Replace(CStr(Concepto), "'", "''")
+        Dim DoctoSQL As String = Replace(Concepto, "'", "''")
         '   SQL PARA GRID 
         Dim sSQL As String = "SELECT     dbo.COMPRAS_CAB.*, dbo.PROVEEDORES.*  FROM dbo.COMPRAS_CAB INNER JOIN " _
         & " dbo.PROVEEDORES ON dbo.COMPRAS_CAB.PROVEEDOR = dbo.PROVEEDORES.CLAVE " _

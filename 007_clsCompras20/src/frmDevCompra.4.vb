@@ -448,7 +448,7 @@ Partial Public Class frmDevCompra
             ' are placed in the SQL text.
             Dim strFolioSQL As String = Val(txtFolio.Texto)
             Dim strSerieSQL As String = Replace(txtSerie.Texto, "'", "''")
-            Dim strDoctoSQL As String = Replace(CStr(Concepto), "'", "''")
+            Dim strDoctoSQL As String = Replace(Concepto, "'", "''")
             strSQL = "SELECT     dbo.DEVOLUCIONESCMPA_CAB.*, dbo.PROVEEDORES.*  " & _
                      "FROM dbo.DEVOLUCIONESCMPA_CAB INNER JOIN  " & _
                      "dbo.PROVEEDORES ON dbo.DEVOLUCIONESCMPA_CAB.PROVEEDOR = dbo.PROVEEDORES.CLAVE  " & _
