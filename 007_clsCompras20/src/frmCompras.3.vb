@@ -106,9 +106,9 @@ Partial Public Class frmCompra
 
             Movimiento = cxp.ValidaMovimientoCXP(txtProveedor.Texto, Serie, Referencia)
             If Movimiento = 0 Then
-                ' 7 is MsgBoxResult.No. Answering Yes continues with Movimiento still 0, so the
-                ' stock is still reversed but no payable movement is cancelled.
-                If MsgBox("No se encotro el movimiento en CxP del documento." + vbCrLf + "¿Deseas continuar?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2) = 7 Then Exit Sub
+                ' Answering Yes continues with Movimiento still 0, so the stock is still reversed but no
+                ' payable movement is cancelled.
+                If MsgBox("No se encotro el movimiento en CxP del documento." + vbCrLf + "¿Deseas continuar?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2) = MsgBoxResult.No Then Exit Sub
             Else
 
             End If
