@@ -2,7 +2,7 @@ Imports System.Xml
 Imports System.IO.MemoryStream
 Imports ThoughtWorks
 
-' Helpers the Vidrios variant calls but never carried: the same ones frmTimbrado33 (3.3) has.
+' The Vidrios screen's helpers (line SAT keys and descriptions, catalogue combos, colours, amounts): the same ones frmTimbrado33 (3.3) has.
 Partial Public Class frmTimbrado33Vidrios
 
     Private Function DameComplemento(Codigo As String) As tComplemento

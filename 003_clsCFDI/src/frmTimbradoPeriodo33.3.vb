@@ -11,7 +11,7 @@ Imports System.IO.Directory
 Imports System.Xml.Linq ' libreria para el acceso a archivos xml usando xdocument
 Imports FenlaTix
 
-' Helpers the 3.3 period form calls but never carried: the QR (with its total and seal) and combo search of frmTimbrado33, the addenda of frmTimbradoPeriodo40.
+' The 3.3 period form's QR (with its total and seal) and combo search, as frmTimbrado33 has them, and its addenda, as frmTimbradoPeriodo40 has it.
 Partial Public Class frmTimbradoPeriodo33
 
     ''' <summary>
