@@ -18,7 +18,7 @@ Partial Public Class frmClientes40
         Dim ClientesSiguiente As Boolean
         Dim Etiquetas As Boolean
         Dim CFDI33 As Boolean
-        CreditoPOS = CBool(ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "CREDITOPOS", CBool(False)))
+        CreditoPOS = CBool(ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "CREDITOPOS", False))
         'Si no afecta cxc entonces se ocultan tabs
         If gloAfectarCxC Then
             ' With CxC on, CREDITOPOS decides which credit tab shows: the point-of-sale credit tab
@@ -36,7 +36,7 @@ Partial Public Class frmClientes40
             tabControl.HideTabPage(tabEdoCta)
         End If
 
-        Etiquetas = CBool(ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "ETIQUETAS", CBool(False)))
+        Etiquetas = CBool(ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "ETIQUETAS", False))
         btnEtiquetas.Visible = Etiquetas
 
         tabControl.HideTabPage(tabContactos)
@@ -46,11 +46,11 @@ Partial Public Class frmClientes40
         txtFechaI.Fecha = CDate("01/01/" & Year(Date.Now) - 1)
         txtFechaF.Fecha = DameFecha()
 
-        VariosDescuentos = CBool(ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "VARIOSDESC", CBool(False)))
+        VariosDescuentos = CBool(ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "VARIOSDESC", False))
         txtDescto2.Visible = VariosDescuentos
         txtDescto3.Visible = VariosDescuentos
 
-        NoCuentas = CBool(ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "ACUMULA", CBool(False)))
+        NoCuentas = CBool(ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "ACUMULA", False))
         If NoCuentas = False Then
             tabControl.HideTabPage(tabPuntos)
         End If
@@ -72,7 +72,7 @@ Partial Public Class frmClientes40
 
         End If
 
-        CFDI33 = CBool(ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "CFDI33", CBool(False)))
+        CFDI33 = CBool(ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "CFDI33", False))
         If CFDI33 = False Then
             tabControl.HideTabPage(tabCuentas)
         End If
@@ -124,7 +124,7 @@ Partial Public Class frmClientes40
             CancelButton = btnCerrar
             btnHelp.Visible = False
         Else
-            ClientesSiguiente = CBool(ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "CLIENTESIGUIENTE", CBool(False)))
+            ClientesSiguiente = CBool(ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "CLIENTESIGUIENTE", False))
             If ClientesSiguiente Then
                 ' Only new records get an automatic code, and only when CLIENTESIGUIENTE is on.
                 NuevoCodigo()
@@ -374,7 +374,7 @@ Partial Public Class frmClientes40
                 CuentasBancarias()
 
                 Dim NoCuentas As Boolean
-                NoCuentas = CBool(ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "ACUMULA", CBool(False)))
+                NoCuentas = CBool(ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "ACUMULA", False))
                 If NoCuentas Then
                     Puntos()
                 End If
@@ -408,7 +408,7 @@ Partial Public Class frmClientes40
     End Sub
     Private Sub Puntos()
         Dim NoCuentas As Boolean
-        NoCuentas = CBool(ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "ACUMULA", CBool(False)))
+        NoCuentas = CBool(ObtenerDatosIni(AppPath() + "\Conf.ini", "DATOS", "ACUMULA", False))
         ' The ACUMULA check is repeated here, so the method is a no-op whenever the flag is off,
         ' no matter who calls it.
         If NoCuentas = False Then Exit Sub
