@@ -118,7 +118,7 @@ Module modCFDI
 
     Public Function AppPath() As String
         Dim C As String
-        C = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
+        C = System.Reflection.Assembly.GetExecutingAssembly.Location
         Return System.IO.Path.GetDirectoryName(C)
     End Function
     Public Function ObtenerDatosIni(ByVal Archivo As String, ByVal Seccion As String, ByVal Campo As String, Optional ByVal ValorDeft As String = "") As String

@@ -10,7 +10,7 @@ Module modGlobal
 
     Public Function AppPath() As String
         Dim Ubi As String
-        Ubi = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
+        Ubi = System.Reflection.Assembly.GetExecutingAssembly.Location
         ' The assembly's folder, without a trailing separator.
         Return System.IO.Path.GetDirectoryName(Ubi)
     End Function

@@ -37,7 +37,7 @@ Module modClientes
     ''' </summary>
     Public Function AppPath() As String
         Dim s As String
-        s = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
+        s = System.Reflection.Assembly.GetExecutingAssembly.Location
         AppPath = System.IO.Path.GetDirectoryName(s)
     End Function
 
