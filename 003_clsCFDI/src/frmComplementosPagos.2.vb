@@ -475,9 +475,9 @@ Partial Public Class frmComplementosPagos
             Return XmlTexto
         End Try
         ' The root element must carry Serie and Folio attributes. Otherwise this line throws.
-        Dim SerieComprobante As String = CType(objXml.DocumentElement.Attributes("Serie").InnerText, String)
-        Dim FolioComprobante As String = CType(objXml.DocumentElement.Attributes("Folio").InnerText, String)
-        nombreDelArchivoXMLTimbrado = CStr(SerieComprobante) & CStr(FolioComprobante)
+        Dim SerieComprobante As String = objXml.DocumentElement.Attributes("Serie").InnerText
+        Dim FolioComprobante As String = objXml.DocumentElement.Attributes("Folio").InnerText
+        nombreDelArchivoXMLTimbrado = SerieComprobante & FolioComprobante
         Dim sw As New System.IO.StringWriter()
         Dim xw As New Xml.XmlTextWriter(sw)
         objXml.WriteTo(xw)
