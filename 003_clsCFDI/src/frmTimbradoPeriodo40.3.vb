@@ -304,7 +304,7 @@ Partial Public Class frmTimbradoPeriodo40
 
             Dim Comprobante As XmlNodeList
 
-            Comprobante = CType(xmlDoc, XmlDocument).GetElementsByTagName("cfdi:Comprobante")
+            Comprobante = xmlDoc.GetElementsByTagName("cfdi:Comprobante")
 
             Dim Complemento As XmlNodeList
 
