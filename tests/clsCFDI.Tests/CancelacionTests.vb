@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Xml.Linq
 Imports Xunit
 
-''' <summary>003.7: a stamped CFDI cancelled at the SAT (stand-in) through clsTimbrado.Cancelar.</summary>
+''' <summary>A stamped CFDI cancelled at the SAT (stand-in) through clsTimbrado.Cancelar.</summary>
 <Collection("PAC")>
 Public Class CancelacionTests
     Private ReadOnly E As Empresa

@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports System.Xml.Linq
 Imports Xunit
 
-''' <summary>003.8: a payment receipt (CFDI 4.0, Pagos 2.0) for part of a stamped invoice, through clsTimbrado.CreaComplementos.</summary>
+''' <summary>A payment receipt (CFDI 4.0, Pagos 2.0) for part of a stamped invoice, through clsTimbrado.CreaComplementos.</summary>
 <Collection("PAC")>
 Public Class ComplementoPagoTests
     Private ReadOnly E As Empresa
@@ -43,7 +43,7 @@ Public Class ComplementoPagoTests
         Assert.Equal(396.0, CDbl(E.Escalar("SELECT REMANENTE FROM CFDI WHERE SERIE='A' AND FOLIO=301")))
     End Sub
 
-    ''' <summary>003.9: the same receipt from the receivables side (clsTimbrado.CreaComplementosCxC): the amount paid
+    ''' <summary>The same receipt from the receivables side (clsTimbrado.CreaComplementosCxC): the amount paid
     ''' is spread over the customer's open invoices and posted to the receivables.</summary>
     <Fact>
     Public Sub TimbraElPagoDesdeCuentasPorCobrarYLoAbona()
@@ -69,7 +69,7 @@ Public Class ComplementoPagoTests
         Assert.Equal(496.0, CDbl(E.Escalar("SELECT SALDO FROM CXC WHERE REFERENCIA='A-401' AND CABEZA=1")))
     End Sub
 
-    ''' <summary>003.11: the issued receipts list (clsTimbrado.Listado) shows a receipt made from receivables, and the
+    ''' <summary>The issued receipts list (clsTimbrado.Listado) shows a receipt made from receivables, and the
     ''' receipt reopened from it is cancelled at the SAT (stand-in).</summary>
     <Fact>
     Public Sub ElListadoMuestraElReciboYLoCancela()

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Xml.Linq
 Imports Xunit
 
-''' <summary>003.6: the period's global invoice (CFDI 4.0 with InformacionGlobal) through clsTimbrado.MostrarPeriodos.</summary>
+''' <summary>The period's global invoice (CFDI 4.0 with InformacionGlobal) through clsTimbrado.MostrarPeriodos.</summary>
 <Collection("PAC")>
 Public Class PeriodoTests
     Private ReadOnly E As Empresa

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Xml.Linq
 Imports Xunit
 
-''' <summary>003.3: the CFDI 3.3 with withholdings (frmTimbrado33Ret) stamps the amounts of its lines: IEPS in the
+''' <summary>The CFDI 3.3 with withholdings (frmTimbrado33Ret) stamps the amounts of its lines: IEPS in the
 ''' total, an amount discount taken out of the line's own taxes, ISR withheld on the discounted amount.</summary>
 <Collection("PAC")>
 Public Class Timbrado33RetTests

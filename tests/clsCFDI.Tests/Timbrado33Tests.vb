@@ -3,7 +3,7 @@ Imports System.Xml.Linq
 Imports Xunit
 
 ''' <summary>
-''' 003.2-003.5: with Conf.ini CFDI40 off, the CFDI 3.3 stamping screens (invoice, with withholdings, glass trade and
+''' With Conf.ini CFDI40 off, the CFDI 3.3 stamping screens (invoice, with withholdings, glass trade and
 ''' the Fer invoice) stamp at the PAC stand-in through their clsTimbrado entries.
 ''' </summary>
 <Collection("PAC")>

@@ -3,7 +3,7 @@ Imports System.Xml.Linq
 Imports Xunit
 
 ''' <summary>
-''' 003.1: an invoice stamped as CFDI 4.0 through clsTimbrado.Mostrar (the entry 010 and 012 call), the PAC stand-in
+''' An invoice stamped as CFDI 4.0 through clsTimbrado.Mostrar (the entry 010 and 012 call), the PAC stand-in
 ''' and the company's CSD.
 ''' </summary>
 <Collection("PAC")>
