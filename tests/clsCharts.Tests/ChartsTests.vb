@@ -24,7 +24,7 @@ Public Class ChartsTests
         Return F
     End Function
 
-    ' 004.1: the profit of the period, and its pie of cost against profit.
+    ' The profit of the period, and its pie of cost against profit.
     <Fact>
     Public Sub Acumulado_UtilidadDelPeriodoYSuPastel()
         Dim F = Abre(New Global.clsCharts.frmAcumulado)
@@ -35,7 +35,7 @@ Public Class ChartsTests
         F.Close()
     End Sub
 
-    ' 004.1 with neither ACTIVOS nor PAGADOS set: every sale of the period counts.
+    ' The profit of the period with neither ACTIVOS nor PAGADOS set: every sale of the period counts.
     <Fact>
     Public Sub Acumulado_SinFiltroDeStatusCuentaTodas()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "False")
@@ -45,7 +45,7 @@ Public Class ChartsTests
         F.Close()
     End Sub
 
-    ' 004.2: the kardex adds up the purchases and the sales of each product in the period.
+    ' The kardex adds up the purchases and the sales of each product in the period.
     <Fact>
     Public Sub Kardex_ComprasYVentasDelPeriodo()
         Dim F = Abre(New Global.clsCharts.frmKardex)
@@ -55,7 +55,7 @@ Public Class ChartsTests
         F.Close()
     End Sub
 
-    ' 004.3: purchases, sales and adjustments of a supplier's products give each one's final stock.
+    ' Purchases, sales and adjustments of a supplier's products give each one's final stock.
     <Fact>
     Public Sub Relaciones_ExistenciaFinalPorProducto()
         Dim F = Abre(New Global.clsCharts.frmRelaciones)
@@ -67,7 +67,7 @@ Public Class ChartsTests
         F.Close()
     End Sub
 
-    ' 004.4: the two products sold most by pieces, and the profit of those two.
+    ' The two products sold most by pieces, and the profit of those two.
     <Fact>
     Public Sub Tops_LosDosDeMasPiezas()
         Dim F = Abre(New Global.clsCharts.frmTops)
@@ -79,7 +79,7 @@ Public Class ChartsTests
         F.Close()
     End Sub
 
-    ' 004.4 with neither ACTIVOS nor PAGADOS set: the tops of every sale of the period.
+    ' The tops with neither ACTIVOS nor PAGADOS set: the tops of every sale of the period.
     <Fact>
     Public Sub Tops_SinFiltroDeStatus()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "False")
@@ -90,7 +90,7 @@ Public Class ChartsTests
         F.Close()
     End Sub
 
-    ' 004.5 with PAGADOS: only the paid tickets are summed.
+    ' The sales of each day with PAGADOS: only the paid tickets are summed.
     <Fact>
     Public Sub Ventas_ConPagadosSumaSoloLosPagados()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "False")
@@ -106,7 +106,7 @@ Public Class ChartsTests
         End Try
     End Sub
 
-    ' 004.5: the sales of each day, their sum and the day bars.
+    ' The sales of each day, their sum and the day bars.
     <Fact>
     Public Sub Ventas_AcumuladoYBarrasPorDia()
         Dim F = Abre(New Global.clsCharts.frmVentas)
@@ -116,7 +116,7 @@ Public Class ChartsTests
         F.Close()
     End Sub
 
-    ' 004.6: the chart sample draws the population of four states.
+    ' The chart sample draws the population of four states.
     <Fact>
     Public Sub Ejemplo_CuatroSeries()
         Dim Muestra As New Global.clsCharts.GeneralVentas
