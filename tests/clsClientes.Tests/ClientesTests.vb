@@ -88,7 +88,7 @@ Public Class ClientesTests
         GetType(Global.clsClientes.frmCatalogoClientes).GetMethod("ToolBar1_ButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {Barra, New ToolBarButtonClickEventArgs(b)})
     End Sub
 
-    ' 005.1: the catalogue lists VISTA_CLIENTES filtered on the chosen column ("contains").
+    ' The catalogue lists VISTA_CLIENTES filtered on the chosen column ("contains").
     <Fact>
     Public Sub Catalogo_FiltraPorNombre()
         Dim f = Catalogo()
@@ -101,7 +101,7 @@ Public Class ClientesTests
         f.Close()
     End Sub
 
-    ' 005.6: the smart filter (NOMBRE contains SOL) hands its rows back to the catalogue that opened it.
+    ' The smart filter (NOMBRE contains SOL) hands its rows back to the catalogue that opened it.
     <Fact>
     Public Sub FiltroRapido_RegresaLosClientesAlCatalogo()
         Dim f = Catalogo()
@@ -125,7 +125,7 @@ Public Class ClientesTests
         f.Close()
     End Sub
 
-    ' 005.2: a new customer from the card is saved with its type (FRESNOS lists the CC types).
+    ' A new customer from the card is saved with its type (FRESNOS lists the CC types).
     <Fact>
     Public Sub NuevoCliente_SeGrabaConSuTipo()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FRESNOS", "True")
@@ -158,7 +158,7 @@ Public Class ClientesTests
         f.Close()
     End Sub
 
-    ' 005.2 from the other parts: clsClientes.EditarCliente opens the card of the key, and a change
+    ' The customer card from the other parts: clsClientes.EditarCliente opens the card of the key, and a change
     ' of name is saved over the same row.
     <Fact>
     Public Sub EditarCliente_GuardaElCambio()
@@ -191,7 +191,7 @@ Public Class ClientesTests
         Assert.Equal({30.0}, Aplicados.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r("IMPORTE"))).ToArray())
     End Sub
 
-    ' 005.3: ELIMINAR deletes the selected customer once confirmed.
+    ' ELIMINAR deletes the selected customer once confirmed.
     <Fact>
     Public Sub Eliminar_BorraElClienteSeleccionado()
         Dim f = Catalogo()
@@ -218,7 +218,7 @@ Public Class ClientesTests
         f.Close()
     End Sub
 
-    ' 005.4: a customer type is added to CC once; empty and repeated types are refused.
+    ' A customer type is added to CC once; empty and repeated types are refused.
     <Fact>
     Public Sub DetalleTipo_AgregaUnTipoUnaVez()
         For Each Tipo In {"", "MAYORISTA", "MAYORISTA"}
@@ -232,7 +232,7 @@ Public Class ClientesTests
         Assert.Equal(1, Bd.Escalar("SELECT COUNT(*) FROM CC"))
     End Sub
 
-    ' 005.5: the views list offers the customer views; choosing one sets the catalogue's filter
+    ' The views list offers the customer views; choosing one sets the catalogue's filter
     ' columns from it.
     <Fact>
     Public Sub Vistas_EligeLaVistaDelCatalogo()
@@ -248,7 +248,7 @@ Public Class ClientesTests
         v.Close() : f.Close()
     End Sub
 
-    ' 005.7 / 022.1: the GENERAL node opens the general report filter; Aceptar writes the customers
+    ' The GENERAL node opens the general report filter; Aceptar writes the customers
     ' of the key range and zone to \XML\GeneralClientes.xml and shows the report (040's preview).
     <Fact>
     Public Sub ReporteGeneral_EscribeLosClientesDelFiltro()
@@ -305,7 +305,7 @@ Public Class ClientesTests
         Assert.Equal({"No se encontro el archivo especificado en la ruta."}, Mensajes)
     End Sub
 
-    ' 005.8: the sales report of a seller and period takes his invoices and delivery notes of the
+    ' The sales report of a seller and period takes his invoices and delivery notes of the
     ' period that are not cancelled.
     <Fact>
     Public Sub ReporteVentas_SoloDelVendedorYNoCanceladas()
