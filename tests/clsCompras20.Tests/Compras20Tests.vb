@@ -90,7 +90,7 @@ Public Class Compras20Tests
         Return F
     End Function
 
-    ' 007.1: a purchase 2.0 of two products is saved with both lines and raises their stock.
+    ' A purchase 2.0 of two products is saved with both lines and raises their stock.
     <Fact>
     Public Sub Compra_GuardaPartidasYSubeExistencia()
         Dim Antes1 = Inv("T1"), Antes2 = Inv("T2")
@@ -106,7 +106,7 @@ Public Class Compras20Tests
         Assert.Equal(Antes2 + 3, Inv("T2"))
     End Sub
 
-    ' 007.1 on credit: the payable is charged under the purchase's own reference, the one its payments update.
+    ' A purchase 2.0 on credit: the payable is charged under the purchase's own reference, the one its payments update.
     <Fact>
     Public Sub CompraACredito_CargaBajoLaReferenciaDeLaCompra()
         ACredito = True
@@ -118,7 +118,7 @@ Public Class Compras20Tests
         Assert.Equal(Total, CDbl(Base.Escalar("SELECT SALDO FROM CXP WHERE PROVEEDOR = 'P1' AND CABEZA = 1 AND REFERENCIA = '" & Referencia & "'")))
     End Sub
 
-    ' 007.2: a return against a purchase takes the returned quantity back out of stock and marks the purchase line.
+    ' A return against a purchase takes the returned quantity back out of stock and marks the purchase line.
     <Fact>
     Public Sub Devolucion_ContraUnaCompra_BajaExistencia()
         Using C = Compra("T1", 4, 10, "T2", 2, 5)
@@ -139,7 +139,7 @@ Public Class Compras20Tests
         Assert.Equal(Antes1 - 1, Inv("T1"))
     End Sub
 
-    ' 007.3: a purchase order of two products is saved with its lines and leaves the stock alone.
+    ' A purchase order of two products is saved with its lines and leaves the stock alone.
     <Fact>
     Public Sub OrdenDeCompra_GuardaPartidas()
         Dim Antes1 = Inv("T1")
@@ -154,7 +154,7 @@ Public Class Compras20Tests
         Assert.Equal(Antes1, Inv("T1"))
     End Sub
 
-    ' 007.4: the saved purchase prints on the mini printer: supplier, lines and total on the ticket.
+    ' The saved purchase prints on the mini printer: supplier, lines and total on the ticket.
     <Fact>
     Public Sub Compra_ImprimeTicketEnMiniprinter()
         Using F = Compra("T1", 2, 15, "T2", 1, 7)
@@ -165,7 +165,7 @@ Public Class Compras20Tests
         End Using
     End Sub
 
-    ' 007.1 with the line discount box shown: the line keeps the product's VAT as VAT, not as IEPS.
+    ' A purchase 2.0 with the line discount box shown: the line keeps the product's VAT as VAT, not as IEPS.
     <Fact>
     Public Sub CompraConDescuentoPorPartida_GuardaElIVAComoIVA()
         Using F As New Global.clsCompras20.frmCompra
@@ -180,7 +180,7 @@ Public Class Compras20Tests
         Assert.Equal(0.0, CDbl(Base.Escalar("SELECT IEPS_PORC FROM COMPRAS_PART WHERE IDDOCTO = " & Id)))
     End Sub
 
-    ' 007.1 from a purchase order: the order's line comes in with its VAT as VAT and the purchase saves it so.
+    ' A purchase 2.0 from a purchase order: the order's line comes in with its VAT as VAT and the purchase saves it so.
     <Fact>
     Public Sub CompraDesdeOrden_GuardaElIVAComoIVA()
         Base.Escalar("INSERT INTO ORDENES_CAB (DOCUMENTO, SERIE, FOLIO, PROVEEDOR, FECHA, STATUS, TOTAL) VALUES ('OC', '', 900, 'P2', '2026-01-05', 'A', 46.4)")
@@ -198,7 +198,7 @@ Public Class Compras20Tests
         Assert.Equal(Math.Round(4 * 10 * 0.16, 2), Math.Round(CDbl(Base.Escalar("SELECT IVA FROM COMPRAS_CAB WHERE ID = " & Id)), 2))
     End Sub
 
-    ' 007.2: a return of more than was bought on its last line is refused and nothing is written.
+    ' A return of more than was bought on its last line is refused and nothing is written.
     <Fact>
     Public Sub Devolucion_MayorALaCompraEnLaUltimaPartida_NoSeGuarda()
         Using C = Compra("T1", 4, 10, "T2", 2, 5)
@@ -219,7 +219,7 @@ Public Class Compras20Tests
         Assert.Equal(Devs, CInt(Base.Escalar("SELECT COUNT(*) FROM DEVOLUCIONESCMPA_CAB")))
     End Sub
 
-    ' 007.3 for a supplier with a base discount: each order line is saved with its subtotal after the discount.
+    ' A purchase order for a supplier with a base discount: each order line is saved with its subtotal after the discount.
     <Fact>
     Public Sub OrdenConDescuento_GuardaElSubtotalDespuesDelDescuento()
         Proveedor = "P3"
