@@ -1,6 +1,6 @@
 ''' <summary>
-''' A member of the quote form that its print piece calls and no piece holds: leaves or enters the edit mode
-''' (Editando) of a quote that is shown.
+''' A member of the quote form that its print piece calls: leaves or enters the edit mode (Editando) of a
+''' quote that is shown.
 ''' </summary>
 Partial Public Class frmCotizaciones
 

@@ -1,6 +1,6 @@
 ''' <summary>
-''' The save and new-document handlers of the quote form, which no piece holds: the quote is saved through
-''' modDocumentos, as the order is.
+''' The save and new-document handlers of the quote form: the quote is saved through modDocumentos, as the
+''' order is.
 ''' </summary>
 Partial Public Class frmCotizaciones
 
