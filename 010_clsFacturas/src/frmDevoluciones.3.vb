@@ -1,7 +1,6 @@
 ''' <summary>
-''' Members of the return form that its other pieces call and no piece holds: the line calculation and the
-''' look-up of the invoice being returned. Written from their callers, after the same members of the
-''' sibling forms (frmCotizaciones, frmRemisiones).
+''' Members of the return form that its other pieces call: the line calculation and the look-up of the
+''' invoice being returned, as the sibling forms (frmCotizaciones, frmRemisiones) do them.
 ''' </summary>
 Partial Public Class frmDevoluciones
 

@@ -1,9 +1,8 @@
 ''' <summary>
-''' The window handlers of the sales return form that no piece holds: opening a new or a saved return, the
-''' lines (typed, or brought from an invoice or delivery note through frmReferenciasDevs), saving, printing,
-''' stamping and starting anew. Written from their callers and after the same handlers of the delivery note
-''' form (frmRemisiones) and of the purchase return (007 frmDevCompra); the settlement (receivables credit or
-''' cash) is chosen in frmFormaDevolucion.
+''' The window handlers of the sales return form: opening a new or a saved return, the lines (typed, or
+''' brought from an invoice or delivery note through frmReferenciasDevs), saving, printing, stamping and
+''' starting anew, as the delivery note form (frmRemisiones) and the purchase return (007 frmDevCompra) do;
+''' the settlement (receivables credit or cash) is chosen in frmFormaDevolucion.
 ''' </summary>
 Partial Public Class frmDevoluciones
 
