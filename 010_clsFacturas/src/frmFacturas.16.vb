@@ -1,9 +1,10 @@
 Imports System.Data.SqlClient
 
 ''' <summary>
-''' Members of the invoice form that its other pieces call and no piece holds: grid helpers, the links to the
-''' documents the invoice comes from, and the receivables charge. Written from their callers, after the same
-''' members of the sibling forms (frmCotizaciones, frmRemisiones20).
+''' Members and handlers of the invoice form that its other pieces call: grid helpers, the links to the
+''' documents the invoice comes from, the receivables charge, the customer and seller look-up, the document
+''' and price list choice, new, stamping and printing, as the sibling forms (frmCotizaciones, frmRemisiones20)
+''' do them.
 ''' </summary>
 Partial Public Class frmFacturas
 

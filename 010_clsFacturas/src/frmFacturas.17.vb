@@ -1,7 +1,7 @@
 ''' <summary>
-''' The invoice form's handlers that its pieces lost and the customer variant frmFacturasFer keeps whole: cancelling
-''' a saved invoice (stock back, receivables movement or cash cancelled, header marked C), F3 to accept, and the
-''' ticket panel's Mostrar button (the same as Enter in its ID box). Copied from frmFacturasFer.
+''' The invoice form's handlers, the same as the customer variant frmFacturasFer's: cancelling a saved invoice
+''' (stock back, receivables movement or cash cancelled, header marked C), F3 to accept, and the ticket panel's
+''' Mostrar button (the same as Enter in its ID box).
 ''' </summary>
 Partial Public Class frmFacturas
 
