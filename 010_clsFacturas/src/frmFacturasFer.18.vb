@@ -1,10 +1,10 @@
 Imports System.Data.SqlClient
 
 ''' <summary>
-''' Members and handlers of the "Fer" invoice that its other pieces call or its controls raise and no piece holds:
-''' the invoice form's (frmFacturas), of which this form is a copy - grid helpers, links to the source documents,
-''' receivables charge and credit, customer and seller look-up, document choice, new, print and the ticket panel. SaldaMemo
-''' is written from its caller.
+''' Members and handlers of the "Fer" invoice that its other pieces call or its controls raise, the same as the
+''' invoice form's (frmFacturas), of which this form is a copy: grid helpers, links to the source documents,
+''' receivables charge and credit, customer and seller look-up, document choice, new, print, the ticket panel, and
+''' SaldaMemo, which marks the memo note's tickets as invoiced.
 ''' </summary>
 Partial Public Class frmFacturasFer
 

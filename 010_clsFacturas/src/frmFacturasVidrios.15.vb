@@ -1,10 +1,10 @@
 Imports System.Data.SqlClient
 
 ''' <summary>
-''' Members and handlers of the glass-trade invoice that its other pieces call or its controls raise and no piece
-''' holds: the invoice form's (frmFacturas), of which this form is a copy - grid helpers, links to the source
-''' documents, receivables charge and credit, customer and seller look-up, document and price choice, policies
-''' and configuration, line edit, new, stamp, print, cancel, F3 and the ticket panel.
+''' Members and handlers of the glass-trade invoice that its other pieces call or its controls raise, the same as
+''' the invoice form's (frmFacturas), of which this form is a copy: grid helpers, links to the source documents,
+''' receivables charge and credit, customer and seller look-up, document and price choice, policies and
+''' configuration, line edit, new, stamp, print, cancel, F3 and the ticket panel.
 ''' </summary>
 Partial Public Class frmFacturasVidrios
 
