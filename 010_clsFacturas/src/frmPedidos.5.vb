@@ -1,7 +1,7 @@
 ''' <summary>
-''' Members of the order form that its other pieces call and no piece holds: line numbers, the document types
-''' the user may make, line and total calculation, and the seller check. Written from their callers, after
-''' the same members of the sibling forms (frmCotizaciones, frmRemisiones).
+''' Members of the order form that its other pieces call: line numbers, the document types the user may make,
+''' line and total calculation, and the seller check, as the sibling forms (frmCotizaciones, frmRemisiones) do
+''' them.
 ''' </summary>
 Partial Public Class frmPedidos
 

@@ -1,7 +1,7 @@
 ''' <summary>
-''' The window handlers of the order form that no piece holds: the end of a line's edit (product look-up and
-''' amounts), moving the cursor, numbering, saving the order (modDocumentos; clsDocto holds its quantities as pending to deliver), starting anew and closing.
-''' Written from their callers and after the same handlers of the invoice and delivery note forms.
+''' The window handlers of the order form: the end of a line's edit (product look-up and amounts), moving the
+''' cursor, numbering, saving the order (modDocumentos; clsDocto holds its quantities as pending to deliver),
+''' starting anew and closing, as the invoice and delivery note forms do them.
 ''' </summary>
 Partial Public Class frmPedidos
 

@@ -1,7 +1,7 @@
 ''' <summary>
-''' The grid handlers and the print button of the order form that no piece holds. Written after the same
-''' handlers of the quote form (frmCotizaciones); the order prints as invoices and delivery notes do
-''' (modDocumentos.ImprimeDocumento: the format chosen in frmRuta, through 040's preview).
+''' The grid handlers and the print button of the order form, the same as the quote form's (frmCotizaciones);
+''' the order prints as invoices and delivery notes do (modDocumentos.ImprimeDocumento: the format chosen in
+''' frmRuta, through 040's preview).
 ''' </summary>
 Partial Public Class frmPedidos
 
