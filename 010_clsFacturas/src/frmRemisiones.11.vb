@@ -1,9 +1,9 @@
 Imports System.Data.SqlClient
 
 ''' <summary>
-''' Members of the delivery note form that its other pieces call and no piece holds: line and total
-''' calculation, grid layout, links to orders and quotes, and the receivables charge. Written from their
-''' callers, after the same members of the sibling forms (frmCotizaciones, frmPedidos, frmRemisiones20).
+''' Members of the delivery note form that its other pieces call: line and total calculation, grid layout,
+''' links to orders and quotes, and the receivables charge, as the sibling forms (frmCotizaciones, frmPedidos,
+''' frmRemisiones20) do them.
 ''' </summary>
 Partial Public Class frmRemisiones
 

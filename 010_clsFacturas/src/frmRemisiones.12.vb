@@ -1,10 +1,10 @@
 Imports System.Data.SqlClient
 
 ''' <summary>
-''' The window handlers of the delivery note form that no piece holds: opening a new note, the end of a
-''' line's edit (product look-up and amounts), moving the cursor, numbering lines, closing and starting
-''' anew. Written from their callers and after the same handlers of the invoice and 2020 delivery note forms;
-''' ColumnasGrid is the invoice form's, without its second and third line discounts.
+''' The window handlers of the delivery note form: opening a new note, the end of a line's edit (product
+''' look-up and amounts), moving the cursor, numbering lines, closing and starting anew, as the invoice and
+''' 2020 delivery note forms do them; ColumnasGrid is the invoice form's, without its second and third line
+''' discounts.
 ''' </summary>
 Partial Public Class frmRemisiones
 

@@ -1,8 +1,8 @@
 ''' <summary>
-''' The grid and key handlers of the delivery note form that no piece holds: which cells take typing, the
-''' editing box (F2 product search, F4 price lists), dropping a line with F8, F3 to accept, and the linked
-''' elaboration's reference box. Written after the same handlers of the quote form (frmCotizaciones) and of
-''' the invoice form (frmFacturas); CargarPrecios is the order form's.
+''' The grid and key handlers of the delivery note form: which cells take typing, the editing box (F2 product
+''' search, F4 price lists), dropping a line with F8, F3 to accept, and the linked elaboration's reference
+''' box, the same as the quote form's (frmCotizaciones) and the invoice form's (frmFacturas); CargarPrecios is
+''' the order form's.
 ''' </summary>
 Partial Public Class frmRemisiones
 
