@@ -1,6 +1,7 @@
-' Members of frmRemisiones20 that no file of the form holds, written from their callers in the other pieces and from
-' the sibling forms: the customer, quantity and document handlers are those of frmRemisionesTapas (the same screen),
-' the product entry that of 012 frmPOS2024 and 007 frmCompras, Neta that of 012 frmPOS2024.
+' Members of frmRemisiones20 that its other pieces call or its controls raise: the product entry, returns, the
+' customer, quantity and document handlers, the document's behaviour and the price list. The customer, quantity and
+' document handlers are those of frmRemisionesTapas (the same screen), the product entry that of 012 frmPOS2024
+' and 007 frmCompras, Neta that of 012 frmPOS2024.
 Partial Public Class frmRemisiones20
     Inherits System.Windows.Forms.Form
 

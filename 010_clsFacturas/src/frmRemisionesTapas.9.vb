@@ -1,6 +1,6 @@
-' Members of frmRemisionesTapas that no file of the form holds. The line entry (Meter, Mensajito, the focus and
-' message timers, Totales) is the piece frmRemisiones20.4.vb holds for the same screen; the product entry and Neta
-' are those written for frmRemisiones20 (frmRemisiones20.10.vb), with the fields they use.
+' Members of frmRemisionesTapas: the product entry, Neta and the line entry. The line entry (Meter, Mensajito, the
+' focus and message timers, Totales) is the piece frmRemisiones20.4.vb holds for the same screen; the product entry
+' and Neta are those of frmRemisiones20 (frmRemisiones20.10.vb), with the fields they use.
 Partial Public Class frmRemisionesTapas
     Inherits System.Windows.Forms.Form
 
