@@ -1,11 +1,11 @@
 Imports System.Data.SqlClient
 
 ''' <summary>
-''' Members of the glass-trade delivery note that its other pieces call and no piece holds. This form is the
-''' delivery note (frmRemisiones) with the glass columns of the glass-trade invoice (frmFacturasVidrios):
-''' ColumnasGrid, Calculos and Totales are the glass invoice's (without its second and third line discounts
-''' and its cost check, which this form does on saving); the grid layout, recalculation, links to orders and
-''' quotes and the receivables charge are the delivery note's.
+''' Members of the glass-trade delivery note that its other pieces call. This form is the delivery note
+''' (frmRemisiones) with the glass columns of the glass-trade invoice (frmFacturasVidrios): ColumnasGrid,
+''' Calculos and Totales are the glass invoice's (without its second and third line discounts and its cost
+''' check, which this form does on saving); the grid layout, recalculation, links to orders and quotes and the
+''' receivables charge are the delivery note's.
 ''' </summary>
 Partial Public Class frmRemisionesVidrios
 

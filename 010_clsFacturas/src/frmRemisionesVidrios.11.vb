@@ -1,11 +1,11 @@
 Imports System.Data.SqlClient
 
 ''' <summary>
-''' The window, grid and key handlers of the glass-trade delivery note that no piece holds: opening a new
-''' note, the end of a line's edit (a glass line's height and width recalculate it too), moving the cursor,
-''' F2/F4/F8/F3, the linked elaboration and its reference documents, printing and starting anew. The same
-''' routines as the delivery note form's (frmRemisiones); Grid_CellBeginEdit and tmrPosicionar_Tick are the
-''' glass-trade invoice's (frmFacturasVidrios).
+''' The window, grid and key handlers of the glass-trade delivery note: opening a new note, the end of a line's
+''' edit (a glass line's height and width recalculate it too), moving the cursor, F2/F4/F8/F3, the linked
+''' elaboration and its reference documents, printing and starting anew. The same routines as the delivery
+''' note form's (frmRemisiones); Grid_CellBeginEdit and tmrPosicionar_Tick are the glass-trade invoice's
+''' (frmFacturasVidrios).
 ''' </summary>
 Partial Public Class frmRemisionesVidrios
 
