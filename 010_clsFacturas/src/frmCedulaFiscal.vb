@@ -1,8 +1,8 @@
 Imports System.Data.SqlClient
 ''' <summary>
 ''' Sales tax ledger (cédula fiscal de ventas): one grid row per day of the period with the bases
-''' after discount, VAT and IEPS of the invoices not cancelled. Written after its purchases twin,
-''' 006 frmCedulaCompras, reading FACTURAS_CAB and FACTURAS_PART.
+''' after discount, VAT and IEPS of the invoices not cancelled, read from FACTURAS_CAB and
+''' FACTURAS_PART, as its purchases twin 006 frmCedulaCompras does.
 ''' </summary>
 Public Class frmCedulaFiscal
     Dim cls As New clsConexiones.clsConexiones
