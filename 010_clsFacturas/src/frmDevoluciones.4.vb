@@ -114,16 +114,16 @@ Partial Public Class frmDevoluciones
         Dim Partidas As DataTable = frmFacturaRemisiones.LeerSQLParametros("SELECT DEVOLUCIONES_PART.*, INVENTARIO.DESCRIPCION AS NOMBRE FROM DEVOLUCIONES_PART LEFT JOIN INVENTARIO ON DEVOLUCIONES_PART.CODIGO = INVENTARIO.CODIGO WHERE IDDOCTO=@P0 ORDER BY NUM_PARTIDA", Cn, ID)
         Cn.Close()
         For Each P As DataRow In Partidas.Rows
-            Dim n As Integer = Grid.Rows.Add()
-            Grid("CANTIDAD", n).Value = P("CANTIDAD")
-            Grid("CODIGO", n).Value = P("CODIGO")
-            Grid("DESCRIPCION", n).Value = P("NOMBRE").ToString
-            Grid("UMED", n).Value = P("UMEDIDA").ToString
-            Grid("PRECIO", n).Value = P("PRECIO_LISTA")
-            Grid("%DESCTO", n).Value = P("DESCUENTO_PORC")
-            Grid("%IVA", n).Value = P("IVA_PORC")
-            Grid("%IEPS", n).Value = P("IEPS_PORC")
-            Calculos(n)
+            Dim Fila As Integer = Grid.Rows.Add()
+            Grid("CANTIDAD", Fila).Value = P("CANTIDAD")
+            Grid("CODIGO", Fila).Value = P("CODIGO")
+            Grid("DESCRIPCION", Fila).Value = P("NOMBRE").ToString
+            Grid("UMED", Fila).Value = P("UMEDIDA").ToString
+            Grid("PRECIO", Fila).Value = P("PRECIO_LISTA")
+            Grid("%DESCTO", Fila).Value = P("DESCUENTO_PORC")
+            Grid("%IVA", Fila).Value = P("IVA_PORC")
+            Grid("%IEPS", Fila).Value = P("IEPS_PORC")
+            Calculos(Fila)
         Next
         Totales()
         If R("STATUS").ToString = "C" Then lblCancelado.Visible = True
@@ -359,20 +359,20 @@ Partial Public Class frmDevoluciones
 
         Grid.Rows.Clear()
         For Each P As DataRow In Partidas.Rows
-            Dim n As Integer = Grid.Rows.Add()
-            Grid("ID", n).Value = P("ID")
-            Grid("MAXIMO", n).Value = P("RESTA")
-            Grid("CANTIDAD", n).Value = P("RESTA")
-            Grid("CODIGO", n).Value = P("CODIGO")
-            Grid("DESCRIPCION", n).Value = P("DESCRIPCION").ToString
-            Grid("UMED", n).Value = P("UMEDIDA").ToString
-            Grid("PRECIO", n).Value = P("PRECIO_LISTA")
-            Grid("PRECIO_LISTA", n).Value = P("PRECIO_LISTA")
-            Grid("%DESCTO", n).Value = P("DESCUENTO_PORC")
-            Grid("%IVA", n).Value = P("IVA_PORC")
-            Grid("%IEPS", n).Value = P("IEPS_PORC")
-            Grid("TIPO", n).Value = P("TIPO_PROCTO").ToString
-            Calculos(n)
+            Dim Fila As Integer = Grid.Rows.Add()
+            Grid("ID", Fila).Value = P("ID")
+            Grid("MAXIMO", Fila).Value = P("RESTA")
+            Grid("CANTIDAD", Fila).Value = P("RESTA")
+            Grid("CODIGO", Fila).Value = P("CODIGO")
+            Grid("DESCRIPCION", Fila).Value = P("DESCRIPCION").ToString
+            Grid("UMED", Fila).Value = P("UMEDIDA").ToString
+            Grid("PRECIO", Fila).Value = P("PRECIO_LISTA")
+            Grid("PRECIO_LISTA", Fila).Value = P("PRECIO_LISTA")
+            Grid("%DESCTO", Fila).Value = P("DESCUENTO_PORC")
+            Grid("%IVA", Fila).Value = P("IVA_PORC")
+            Grid("%IEPS", Fila).Value = P("IEPS_PORC")
+            Grid("TIPO", Fila).Value = P("TIPO_PROCTO").ToString
+            Calculos(Fila)
         Next
         Grid.AllowUserToAddRows = False
         Totales()
