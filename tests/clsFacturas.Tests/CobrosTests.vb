@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports Xunit
 
-' 010.22 the payment split of a sale (frmFPago) and 010.26 the POS notes settled once invoiced (clsCargarNotas).
+' The payment split of a sale (frmFPago) and the POS notes settled once invoiced (clsCargarNotas).
 Public Class CobrosTests
     Implements IDisposable
 

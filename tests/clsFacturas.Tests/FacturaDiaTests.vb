@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports Xunit
 
 ''' <summary>
-''' 010.16 Factura del día (frmFacturaDia, menu Ventas › Factura del día through clsFacturas.FacturaDia) on a new
+''' Factura del día (frmFacturaDia, menu Ventas › Factura del día through clsFacturas.FacturaDia) on a new
 ''' company database: the active delivery notes of one day invoiced to MOSTR as one line.
 ''' </summary>
 Public Class FacturaDiaTests

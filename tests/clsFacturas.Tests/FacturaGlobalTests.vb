@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports Xunit
 
 ''' <summary>
-''' 010.14 Facturación global (frmFactGlobal, LIST "FACTURAPERIODO") on a new company database: the day's POS
+''' Facturación global (frmFactGlobal, LIST "FACTURAPERIODO") on a new company database: the day's POS
 ''' tickets, active and paid (Conf.ini ACTIVOS and PAGADOS), loaded with Mostrar and saved with Aceptar.
 ''' </summary>
 Public Class FacturaGlobalTests

@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports Xunit
 
-' 010.19 closing a delivery run: what came back on cancelled TRANSITO folio 7 is written off (MERMA).
+' Closing a delivery run: what came back on cancelled TRANSITO folio 7 is written off (MERMA).
 Public Class RepartoTests
     Implements IDisposable
 
@@ -54,7 +54,7 @@ Public Class RepartoTests
         Assert.Equal(1, Mermas)
     End Sub
 
-    ' 010.19: a folio that is no cancelled run, entered after one that is, clears the contents the first one
+    ' A folio that is no cancelled run, entered after one that is, clears the contents the first one
     ' loaded, so nothing is recorded from them under the second folio's reference.
     <Fact>
     Public Sub OtroFolioSinCancelar_VaciaElContenidoDelAnterior()

@@ -30,7 +30,7 @@ Public Class VariantesTests
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "BELMELIA", "False")
     End Sub
 
-    ' 010.8: with VIDRIOS on, a delivery note opens in the glass-trade form and saves its lines and stock.
+    ' With VIDRIOS on, a delivery note opens in the glass-trade form and saves its lines and stock.
     <Fact>
     Public Sub RemisionVidrios_VidrioPorAreaYPieza_GrabaYDescuentaExistencia()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "True")
@@ -56,7 +56,7 @@ Public Class VariantesTests
         Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
     End Sub
 
-    ' 010.3: with VIDRIOS on, an invoice opens in the glass-trade form and saves its lines and stock the same way.
+    ' With VIDRIOS on, an invoice opens in the glass-trade form and saves its lines and stock the same way.
     <Fact>
     Public Sub FacturaVidrios_VidrioPorAreaYPieza_GrabaYDescuentaExistencia()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "True")
@@ -80,7 +80,7 @@ Public Class VariantesTests
         Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
     End Sub
 
-    ' 010.8: Aceptar drops a line with a quantity and no product and saves the rest (the scan reached the new row).
+    ' Aceptar drops a line with a quantity and no product and saves the rest (the scan reached the new row).
     <Fact>
     Public Sub FacturaVidrios_PartidaIncompleta_SeQuitaYGraba()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "True")
@@ -101,7 +101,7 @@ Public Class VariantesTests
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM FACTURAS_PART")))
     End Sub
 
-    ' 010.10: linking a document whose lines are all already linked leaves the grid as it was (adding zero rows threw);
+    ' Linking a document whose lines are all already linked leaves the grid as it was (adding zero rows threw);
     ' a document with pending lines is linked after it.
     <Fact>
     Public Sub FacturaVidrios_EnlazaDocumentoSinPendientes_NoFalla()
@@ -129,7 +129,7 @@ Public Class VariantesTests
         Assert.Equal("C", CStr(Grid("REF", 0).Value))
     End Sub
 
-    ' 010.12: the invoice of the period's delivery notes (BELMELIA on) takes each note's VAT as its total less its
+    ' The invoice of the period's delivery notes (BELMELIA on) takes each note's VAT as its total less its
     ' subtotal after the discount (it took the subtotal before the discount, so a discount lowered the VAT).
     <Fact>
     Public Sub FacturaVidrios_RemisionesDelPeriodoConDescuento_IvaSobreElSubtotalConDescuento()
@@ -155,7 +155,7 @@ Public Class VariantesTests
         Assert.Equal(104.4, CDbl(Grid("TOTAL", 0).Value), 2)
     End Sub
 
-    ' 010.4: with FER on, an invoice opens in the "Fer" form and saves its lines and stock.
+    ' With FER on, an invoice opens in the "Fer" form and saves its lines and stock.
     <Fact>
     Public Sub FacturaFer_DosPartidas_GrabaYDescuentaExistencia()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FER", "True")
@@ -175,7 +175,7 @@ Public Class VariantesTests
         Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
     End Sub
 
-    ' 010.4 cancel: a credit invoice saved while receivables were on is cancelled after the AFECTARCXC flag was turned
+    ' A credit invoice saved while receivables were on is cancelled after the AFECTARCXC flag was turned
     ' off (the receivables object was left unset and every cancel rolled back).
     <Fact>
     Public Sub FacturaFer_CreditoConCxCApagado_SeCancela()
@@ -223,7 +223,7 @@ Public Class VariantesTests
         Assert.Equal(12.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
     End Sub
 
-    ' 010.8: with FACTURARA on, a delivery note opens in frmRemisiones20: code, quantity and price are typed per line.
+    ' With FACTURARA on, a delivery note opens in frmRemisiones20: code, quantity and price are typed per line.
     <Fact>
     Public Sub Remision20_CodigoCantidadYPrecio_GrabaYDescuentaExistencia()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FACTURARA", "True")
@@ -248,7 +248,7 @@ Public Class VariantesTests
         Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
     End Sub
 
-    ' 010.8: a cash note in frmRemisiones20 (REM affects receivables, the customer has no credit) is stored settled.
+    ' A cash note in frmRemisiones20 (REM affects receivables, the customer has no credit) is stored settled.
     <Fact>
     Public Sub Remision20_DeContado_QuedaSaldadaSinSaldo()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FACTURARA", "True")
@@ -272,7 +272,7 @@ Public Class VariantesTests
         Assert.True(CBool(Base.Escalar("SELECT SALDADO FROM REMISIONES_CAB WHERE CLIENTE='1'")))
     End Sub
 
-    ' 010.21: the Tapas delivery note keeps no new row, so the lines linked from a quote go after the typed ones
+    ' The Tapas delivery note keeps no new row, so the lines linked from a quote go after the typed ones
     ' (an empty grid took row -1 and ended the program).
     <Fact>
     Public Sub RemisionTapas_EnlazaCotizacion_AgregaTrasLasPartidas()
@@ -302,7 +302,7 @@ Public Class VariantesTests
         Assert.Equal({"VID-6", "SIL-1", "VID-6"}, Grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("CODIGO").Value)).ToArray())
     End Sub
 
-    ' 010.8: with TAPATIAS on, a delivery note opens in frmRemisionesTapas; a code typed as "qty*code" takes its quantity.
+    ' With TAPATIAS on, a delivery note opens in frmRemisionesTapas; a code typed as "qty*code" takes its quantity.
     <Fact>
     Public Sub RemisionTapas_CantidadPorCodigo_GrabaYDescuentaExistencia()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TAPATIAS", "True")

@@ -94,7 +94,7 @@ Public Class VentasTests
         Assert.Equal(2, CInt(Base.Escalar("SELECT ACTUAL FROM SERIES WHERE SERIE='A'")))
     End Sub
 
-    ' 010.1: a customer key with letters typed in the invoice's (number-typed) customer box is kept on leaving
+    ' A customer key with letters typed in the invoice's (number-typed) customer box is kept on leaving
     ' the box and found.
     <Fact>
     Public Sub Factura_ClienteConLetrasTecleado_SeEncuentra()
@@ -117,7 +117,7 @@ Public Class VentasTests
         Assert.Equal("TLAPALERIA NORTE", Control(Of ClassLibrary1.UserControl1)(f, "txtNombreCliente").Texto)
     End Sub
 
-    ' 010.2 cancel: a saved invoice opened from the list to cancel puts its stock back and is marked C.
+    ' A saved invoice opened from the list to cancel puts its stock back and is marked C.
     <Fact>
     Public Sub Factura_Cancelada_RegresaExistenciaYQuedaC()
         Dim Ventas As New Global.clsFacturas.clsFacturas
@@ -179,7 +179,7 @@ Public Class VentasTests
         Assert.Equal(1, CInt(Base.Escalar("SELECT ACTUAL FROM SERIES WHERE SERIE='A'")))
     End Sub
 
-    ' 010.2: an invoice whose only line is priced 0 totals 0 and is refused, as one without lines.
+    ' An invoice whose only line is priced 0 totals 0 and is refused, as one without lines.
     <Fact>
     Public Sub Factura_PartidaEnCero_NoSeGraba()
         Ejecuta("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, P_IVA, P_IEPS, STATUS, EXISTENCIA, TIPO) VALUES ('MUE-00', 'MUESTRA', 'PZA', 0, 16, 0, 'A', 10, 'P')")
@@ -197,7 +197,7 @@ Public Class VentasTests
         Assert.Equal(1, CInt(Base.Escalar("SELECT ACTUAL FROM SERIES WHERE SERIE='A'")))
     End Sub
 
-    ' 010.2 view: a saved invoice opened by a user without permission 1403 cannot be printed.
+    ' A saved invoice opened by a user without permission 1403 cannot be printed.
     <Fact>
     Public Sub Factura_AbiertaSinPermisoDeImprimir_NoSeImprime()
         Dim Ventas As New Global.clsFacturas.clsFacturas
@@ -240,7 +240,7 @@ Public Class VentasTests
         Dim Lista As DataGridView = f.Controls.Find("Grid", True).OfType(Of DataGridView)().First()
         Assert.Equal("A-7", CStr(Lista("REFERENCIA", 0).Value))
     End Sub
-    ' 010.1 sales tax ledger: a saved invoice shows on its day with its 16% base and VAT.
+    ' Sales tax ledger: a saved invoice shows on its day with its 16% base and VAT.
     <Fact>
     Public Sub CedulaFiscal_FacturaGrabada_MuestraSuBaseEIva()
         Dim Ventas As New Global.clsFacturas.clsFacturas
@@ -269,7 +269,7 @@ Public Class VentasTests
         Assert.Equal(265.09, CDbl(Grid("BASET16", 0).Value), 2)
         Assert.Equal(42.41, CDbl(Grid("IVA16", 0).Value), 2)
     End Sub
-    ' 010.2 with stock posting off (the shipped default): the delivery note is saved, the stock stays, and with
+    ' With stock posting off (the shipped default): the delivery note is saved, the stock stays, and with
     ' FORMAPAGOFACT on its cash is written to the till.
     <Fact>
     Public Sub Remision_SinAfectarInventario_GrabaYRegistraElIngreso()
@@ -311,7 +311,7 @@ Public Class VentasTests
         Assert.Equal(96.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='TOR-01'")))
         Assert.Equal(9.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='MAR-02'")))
     End Sub
-    ' 010.5: a cash note (REM affects receivables, the customer has no credit) is stored settled, with no balance.
+    ' A cash note (REM affects receivables, the customer has no credit) is stored settled, with no balance.
     <Fact>
     Public Sub Remision_DeContado_QuedaSaldadaSinSaldo()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PAGOFACT", "False")
@@ -483,7 +483,7 @@ Public Class VentasTests
         Assert.Equal(2, Impreso.Tables("PARTIDAS").Rows.Count)
     End Sub
 
-    ' 010.13 direct credit note, as 008's NC Directa opens it (Referencia, Monto): it gets the invoice's totals,
+    ' A direct credit note, as 008's NC Directa opens it (Referencia, Monto): it gets the invoice's totals,
     ' takes folio 1 of its concept and lowers the customer's balance.
     <Fact>
     Public Sub NCDirecta_SobreFactura_FolioUnoYBajaElSaldo()
@@ -512,7 +512,7 @@ Public Class VentasTests
         Assert.Equal(2, CInt(Base.Escalar("SELECT FOLIO FROM CONCEPTOS_CXC WHERE CONCEPTO='NC'")))
     End Sub
 
-    ' 010.21 linking an order into an invoice while the grid's new row is being edited: every row, the new
+    ' Linking an order into an invoice while the grid's new row is being edited: every row, the new
     ' one too, gets a cell of the ID and REF columns the link adds (Mono paints the grid from those cells).
     <Fact>
     Public Sub Factura_EnlazaPedidoConRenglonEnEdicion_CadaRenglonTieneSusCeldas()
@@ -543,7 +543,7 @@ Public Class VentasTests
         Assert.Equal(7L, CLng(Grid("ID", 0).Value))
     End Sub
 
-    ' 010.21 linking an order whose lines are all already linked: the query brings no line and the grid stays
+    ' Linking an order whose lines are all already linked: the query brings no line and the grid stays
     ' as it is.
     <Fact>
     Public Sub Factura_EnlazaPedidoYaSurtido_ElGridQuedaIgual()
@@ -570,7 +570,7 @@ Public Class VentasTests
         Assert.Equal("TOR-01", CStr(Grid("CODIGO", 0).Value))
     End Sub
 
-    ' 010.21 linking two delivery notes at once into an invoice: both bring their lines, and the customer and
+    ' Linking two delivery notes at once into an invoice: both bring their lines, and the customer and
     ' the batch choices stay open, as for more than one reference.
     <Fact>
     Public Sub Factura_EnlazaDosRemisiones_NoQuedaAtadaAUna()
@@ -618,8 +618,8 @@ Public Class VentasTests
         Assert.Equal("", Control(Of ClassLibrary1.UserControl1)(f, "txtDoctoReferencia").Texto)
     End Sub
 
-    ' Seed rows the forms ask for by key: 010.15 billing of delivery notes (FACT), 010.18 EDI viewer (FP) and
-    ' 008.3 excess application (a charge concept requiring a previous document).
+    ' Seed rows the forms ask for by key: billing of delivery notes (FACT), EDI viewer (FP) and
+    ' 008's excess application (a charge concept requiring a previous document).
     <Fact>
     Public Sub DocumentosYConceptosSembrados_LosEncuentranSusPantallas()
         Dim r As New Global.clsFacturas.frmFacturaRemisiones
@@ -655,7 +655,7 @@ Public Class VentasTests
         End Try
     End Sub
 
-    ' 010.18: an EDI order file read by the viewer becomes an invoice with its receivable charge (concept FACT).
+    ' An EDI order file read by the viewer becomes an invoice with its receivable charge (concept FACT).
     <Fact>
     Public Sub Visor_ArchivoEDI_GrabaFacturaConSuCargoEnCxC()
         VisorGrabaElPedidoEDI(1)
@@ -663,7 +663,7 @@ Public Class VentasTests
         Assert.Equal(50.0, CDbl(Base.Escalar("SELECT CARGO FROM CXC WHERE CONCEPTO='FACT' AND REFERENCIA='A-1'")), 2)
     End Sub
 
-    ' 010.18: loading the folder twice lists the order once, so it is invoiced once, and the invoice stays open (not
+    ' Loading the folder twice lists the order once, so it is invoiced once, and the invoice stays open (not
     ' settled) as its receivable charge is.
     <Fact>
     Public Sub Visor_CargarDosVeces_UnaFacturaSinSaldar()
@@ -672,7 +672,7 @@ Public Class VentasTests
         Assert.False(CBool(Base.Escalar("SELECT SALDADO FROM FACTURAS_CAB WHERE DOCUMENTO='FACT'")))
     End Sub
 
-    ' 010.15: customers given a billing group on the branch card list it, and their delivery notes of the period
+    ' Customers given a billing group on the branch card list it, and their delivery notes of the period
     ' become one invoice to the customer named after the group.
     <Fact>
     Public Sub FacturaRemisiones_GrupoFacturarA_DosRemisionesUnaFactura()
@@ -707,7 +707,7 @@ Public Class VentasTests
         Assert.Equal(CDbl(Base.Escalar("SELECT SUM(TOTAL) FROM REMISIONES_CAB")), CDbl(Base.Escalar("SELECT TOTAL FROM FACTURAS_CAB WHERE CLIENTE='G1'")), 2)
     End Sub
 
-    ' 010.5 an order opened from the list keeps the document key of its header, and a user without permission
+    ' An order opened from the list keeps the document key of its header, and a user without permission
     ' 1401 cannot print it.
     <Fact>
     Public Sub Pedido_AbiertoSinPermisoDeImprimir_ConservaSuDocumentoYNoSeImprime()
@@ -734,7 +734,7 @@ Public Class VentasTests
         Assert.False(Control(Of Button)(p, "btnImprimir").Enabled)
     End Sub
 
-    ' 010.5 linking quotes whose lines are all linked already brings no lines: the order's grid stays as it was.
+    ' Linking quotes whose lines are all linked already brings no lines: the order's grid stays as it was.
     <Fact>
     Public Sub Pedido_EnlazaSinPartidasPendientes_DejaElGrid()
         Dim Ventas As New Global.clsFacturas.clsFacturas
@@ -749,7 +749,7 @@ Public Class VentasTests
         Assert.Equal(Antes, Grid.Rows.Count)
     End Sub
 
-    ' 010.2 linking with paper invoices on (PAPER): the invoices option lists only the customer's invoices in force.
+    ' Linking with paper invoices on (PAPER): the invoices option lists only the customer's invoices in force.
     <Fact>
     Public Sub Referencias_Facturas_SoloLasVigentesDelCliente()
         Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, STATUS, CREDITO, PRECIO, VENDEDOR) VALUES ('2', 'TLAPALERIA NORTE', 'A', 0, 1, '')")
