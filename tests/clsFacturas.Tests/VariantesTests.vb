@@ -80,7 +80,7 @@ Public Class VariantesTests
         Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
     End Sub
 
-    ' Aceptar drops a line with a quantity and no product and saves the rest (the scan reached the new row).
+    ' Aceptar drops a line with a quantity and no product and saves the rest.
     <Fact>
     Public Sub FacturaVidrios_PartidaIncompleta_SeQuitaYGraba()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "True")
@@ -101,7 +101,7 @@ Public Class VariantesTests
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM FACTURAS_PART")))
     End Sub
 
-    ' Linking a document whose lines are all already linked leaves the grid as it was (adding zero rows threw);
+    ' Linking a document whose lines are all already linked leaves the grid as it was;
     ' a document with pending lines is linked after it.
     <Fact>
     Public Sub FacturaVidrios_EnlazaDocumentoSinPendientes_NoFalla()
@@ -130,7 +130,7 @@ Public Class VariantesTests
     End Sub
 
     ' The invoice of the period's delivery notes (BELMELIA on) takes each note's VAT as its total less its
-    ' subtotal after the discount (it took the subtotal before the discount, so a discount lowered the VAT).
+    ' subtotal after the discount.
     <Fact>
     Public Sub FacturaVidrios_RemisionesDelPeriodoConDescuento_IvaSobreElSubtotalConDescuento()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "True")
@@ -175,8 +175,7 @@ Public Class VariantesTests
         Assert.Equal(10.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
     End Sub
 
-    ' A credit invoice saved while receivables were on is cancelled after the AFECTARCXC flag was turned
-    ' off (the receivables object was left unset and every cancel rolled back).
+    ' A credit invoice saved while receivables were on is cancelled after the AFECTARCXC flag was turned off.
     <Fact>
     Public Sub FacturaFer_CreditoConCxCApagado_SeCancela()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FER", "True")
