@@ -10,7 +10,7 @@ Imports System.Data.SqlClient
 Partial Public Class frmRemisionesVidrios
 
     ''' <summary>
-    ''' Builds the editable grid for a new invoice. Numeric columns are typed Double, and their
+    ''' Builds the editable grid for a new delivery note. Numeric columns are typed Double, and their
     ''' NullValue makes an empty cell display 0 or 0.00 instead of blank. Later code finds columns
     ''' by these names, so renaming one breaks those lookups.
     ''' </summary>
