@@ -329,7 +329,7 @@ Checarfolio:
             Encabezado("DESCUENTO_PORC") = 0
             Encabezado("DESCUENTO_MONTO") = txtDescuento.Valor
             ' Example: subtotal 100 with discount 10 stores 90.
-            Encabezado("SUBTOTAL_DESP_DESC") = CDbl(txtSubTotal.Valor) - CDbl(txtDescuento.Valor)
+            Encabezado("SUBTOTAL_DESP_DESC") = txtSubTotal.Valor - txtDescuento.Valor
             Encabezado("IVA") = txtIVA.Valor
             Encabezado("IEPS") = txtIEPS.Valor
             Encabezado("TOTAL") = txtTotal.Valor
