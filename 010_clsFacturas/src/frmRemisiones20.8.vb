@@ -285,9 +285,9 @@ Partial Public Class frmRemisiones20
                     ' The cost is looked up by product code and the same concept-folio key that
                     ' the CxC search uses.
                     Costo = Devolucion.DameCostoPartida(Grid.Item(Grid.Columns("CODIGO").Index, I).Value, Concepto & "-" & txtFolio.Texto, Conn, Trans)
-                    Devolucion.AddPartida("FC", Grid.Item(Grid.Columns("CODIGO").Index, I).Value, Grid.Item(Grid.Columns("CANTIDAD").Index, I).Value, Costo, Grid.Item(Grid.Columns("PRECIO").Index, I).Value, CDate(txtFecha.Fecha), txtCliente.Texto, "", txtUsuario.Texto, txtVendedor.Texto, "C_" & Concepto, CLng(txtFolio.Texto), True, False, "MATRIZ", "", False, "", 0)
+                    Devolucion.AddPartida("FC", Grid.Item(Grid.Columns("CODIGO").Index, I).Value, Grid.Item(Grid.Columns("CANTIDAD").Index, I).Value, Costo, Grid.Item(Grid.Columns("PRECIO").Index, I).Value, txtFecha.Fecha, txtCliente.Texto, "", txtUsuario.Texto, txtVendedor.Texto, "C_" & Concepto, CLng(txtFolio.Texto), True, False, "MATRIZ", "", False, "", 0)
                 Next
-                Devolucion.EntradaAtomica(CDate(txtFecha.Fecha), txtFolio.Texto, Conn, Trans, False, True)
+                Devolucion.EntradaAtomica(txtFecha.Fecha, txtFolio.Texto, Conn, Trans, False, True)
                 Devolucion = Nothing
             End If
 
