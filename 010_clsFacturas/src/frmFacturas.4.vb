@@ -28,7 +28,7 @@ Partial Public Class frmFacturas
         Dim Tabla, Tabla10 As DataTable
 
         ' The whole pass runs only when PROMOCIONESFACT in Conf.ini reads True.
-        If ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", CStr("PROMOCIONESFACT"), CStr(False)) = False Then
+        If ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "PROMOCIONESFACT", CStr(False)) = False Then
         Else
             ' The promotion arrays are 1-based with element 0 unused, so an upper bound of 0 in
             ' all three means nothing is loaded.
