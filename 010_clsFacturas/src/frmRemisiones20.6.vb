@@ -336,7 +336,7 @@ continua:
 
 
             ' Price lists are numbered from 1, so index 0 is list 1; Limpiar applies the inverse.
-            newrowCab.Item("LISTA_PRECIOS") = CInt(cboPrecio.SelectedIndex) + 1
+            newrowCab.Item("LISTA_PRECIOS") = cboPrecio.SelectedIndex + 1
 
             newrowCab.Item("TXTLIBRE1") = txtNombreCliente.Texto
             newrowCab.Item("TXTLIBRE2") = ""
