@@ -79,7 +79,7 @@ Partial Public Class frmRemisiones
                         If .Item("PRECIO") > 0 Then
                             cboPrecio.SelectedIndex = .Item("PRECIO") - 1
                         Else
-                            cboPrecio.SelectedIndex = CInt(LISTA_PRECIOS) - 1
+                            cboPrecio.SelectedIndex = LISTA_PRECIOS - 1
                         End If
 
                         If txtVendedor.Visible = True Then
