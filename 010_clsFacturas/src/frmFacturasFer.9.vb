@@ -549,7 +549,7 @@ DESCUENTOS:
             Dim Parece As String
             ' Source-note lines are updated only when the grid has an ID column and the source
             ' type is not "F".
-            If ExisteColumna("ID") = True And CStr(strTipo) <> "F" Then
+            If ExisteColumna("ID") = True And strTipo <> "F" Then
 
                 For va As Integer = 0 To A
                     CantGrid = Val(Grid.Item(Grid.Columns.Item("CANTIDAD").Index, va).Value)
