@@ -30,8 +30,8 @@ Partial Public Class frmCotizaciones
         Dim t As SqlClient.SqlTransaction = Cn.BeginTransaction()
         Try
             txtFolio.Texto = FolioDocumento("COTIZACIONES", Concepto, Val(txtFolio.Texto), Cn, t)
-            Dim v As New clsCrearTablas.clsCrearTablas
-            ID = GrabaDocumentoVentas("COTIZACIONES", v.CotizacionesCabeza, v.CotizacionesPart, Grid, Concepto, txtSerie.Texto, CLng(txtFolio.Texto), txtFecha.Fecha, txtCliente.Texto, _
+            Dim Tablas As New clsCrearTablas.clsCrearTablas
+            ID = GrabaDocumentoVentas("COTIZACIONES", Tablas.CotizacionesCabeza, Tablas.CotizacionesPart, Grid, Concepto, txtSerie.Texto, CLng(txtFolio.Texto), txtFecha.Fecha, txtCliente.Texto, _
                                       txtUsuario.Texto, txtSubTotal.Valor, txtDescuento.Valor, txtIVA.Valor, txtIEPS.Valor, txtTotal.Valor, cboPrecio.SelectedIndex + 1, txtObservaciones.Text, Cn, t, txtNombreCliente.Texto)
             t.Commit()
         Catch ex As Exception

@@ -99,8 +99,8 @@ Partial Public Class frmPedidos
         Dim t As SqlClient.SqlTransaction = Cn.BeginTransaction()
         Try
             txtFolio.Texto = FolioDocumento("PEDIDOS", Concepto, Val(txtFolio.Texto), Cn, t)
-            Dim v As New clsCrearTablas.clsCrearTablas
-            ID = GrabaDocumentoVentas("PEDIDOS", v.PedidosCabeza, v.PedidosPart, Grid, Concepto, txtSerie.Texto, CLng(txtFolio.Texto), txtFecha.Fecha, txtCliente.Texto, _
+            Dim Tablas As New clsCrearTablas.clsCrearTablas
+            ID = GrabaDocumentoVentas("PEDIDOS", Tablas.PedidosCabeza, Tablas.PedidosPart, Grid, Concepto, txtSerie.Texto, CLng(txtFolio.Texto), txtFecha.Fecha, txtCliente.Texto, _
                                       txtUsuario.Texto, txtSubTotal.Valor, txtDescuento.Valor, txtIVA.Valor, txtIEPS.Valor, txtTotal.Valor, cboPrecio.SelectedIndex + 1, txtObservaciones.Text, Cn, t)
             t.Commit()
         Catch ex As Exception
