@@ -510,8 +510,8 @@ Partial Public Class frmDevoluciones
         Next
         For Each R As DataGridViewRow In Grid.Rows
             If R.IsNewRow Then Continue For
-            Dim V = Function(Col As String) Val(If(R.Cells(Col).Value, 0).ToString)
-            dtPartidas.Rows.Add(R.Cells("CODIGO").Value, V("CANTIDAD"), R.Cells("UMED").Value, R.Cells("DESCRIPCION").Value, V("PRECIO"), 0, V("SUBTOTAL"), V("DESCUENTO"), V("%DESCTO"), V("IEPS"), V("IVA"), V("TOTAL"), V("%IEPS"), V("%IVA"), V("PREC_DESC"))
+            Dim Valor = Function(Col As String) Val(If(R.Cells(Col).Value, 0).ToString)
+            dtPartidas.Rows.Add(R.Cells("CODIGO").Value, Valor("CANTIDAD"), R.Cells("UMED").Value, R.Cells("DESCRIPCION").Value, Valor("PRECIO"), 0, Valor("SUBTOTAL"), Valor("DESCUENTO"), Valor("%DESCTO"), Valor("IEPS"), Valor("IVA"), Valor("TOTAL"), Valor("%IEPS"), Valor("%IVA"), Valor("PREC_DESC"))
         Next
         With Fact
             .FacturaPeriodo = False
