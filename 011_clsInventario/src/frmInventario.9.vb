@@ -1,11 +1,10 @@
 Imports System.Data.SqlClient
 
-' Handlers the Designer's controls raise. Most are as they stand in the other copies of the product form:
-' 018_clsReportesInve frmInventario, and frmInventarioComanda/frmInventarioTouch here.
+' Handlers the Designer's controls raise. The other copies of the product form (018_clsReportesInve
+' frmInventario, and frmInventarioComanda/frmInventarioTouch here) have the same ones.
 Partial Public Class frmInventario
     Inherits System.Windows.Forms.Form
 
-    ' from 018_clsReportesInve/frmInventario.6.vb
     Private Sub cboLinea_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles cboLinea.KeyPress
         ' At 10 characters, any key except Backspace is swapped for ChrW(0), so the text cannot
         ' grow past 10. Setting Handled back to False still lets the null char through without
@@ -22,7 +21,6 @@ Partial Public Class frmInventario
         End If
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.6.vb
     Private Sub cboMarca_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles cboMarca.KeyPress
         If Len(cboMarca.Text) = 10 Then
             Select Case e.KeyChar
@@ -36,7 +34,6 @@ Partial Public Class frmInventario
         End If
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.6.vb
     Private Sub cboUbicacion_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles cboUbicacion.KeyPress
         If Len(cboUbicacion.Text) = 10 Then
             Select Case e.KeyChar
@@ -50,7 +47,6 @@ Partial Public Class frmInventario
         End If
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.6.vb
     Private Sub cmdAjuste_Click(sender As System.Object, e As System.EventArgs) Handles cmdAjuste.Click
         Dim conn As Object = Tardio("clsProcesosInventario.clsProcesosInventario")
         Dim Ok As Boolean
@@ -65,7 +61,6 @@ Partial Public Class frmInventario
         If Ok Then CargarValores()
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.6.vb
     Private Sub btnCambioCodigo_Click(sender As System.Object, e As System.EventArgs) Handles btnCambioCodigo.Click
 
         Dim Codigo As String
@@ -148,7 +143,6 @@ Partial Public Class frmInventario
         MsgBox("Actualización realizada con éxito.")
     End Sub
 
-    ' from 011_clsInventario/frmInventarioTouch.8.vb (the 018 copy's handler is empty)
     Private Sub btnExist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExist.Click
         If radTallaColor.Checked Then
             Dim NewForm As New frmExistTallaYColor
@@ -170,7 +164,6 @@ Partial Public Class frmInventario
         End If
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.6.vb
     Private Sub btnCostoProm_Click(sender As System.Object, e As System.EventArgs) Handles btnCostoProm.Click
         Dim f As New frmCostoPromedio
         f.Costo = txtCtoProm.Valor
@@ -199,22 +192,18 @@ Partial Public Class frmInventario
         cnn.Close()
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.6.vb
     Private Sub radCtoPromedio_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles radCtoPromedio.CheckedChanged
 
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.6.vb
     Private Sub radUltCto_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles radUltCto.CheckedChanged
 
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.6.vb
     Private Sub radCtoPivote_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles radCtoPivote.CheckedChanged
 
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.6.vb
     Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
         Dim cto As Double, k As Integer
 
@@ -303,7 +292,6 @@ Partial Public Class frmInventario
         If chkUtil8.Checked = True Then txtUtil8.Valor = Math.Round(u8 * 100, k)
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.7.vb
     Private Sub cboUmedida_KeyPress(sender As Object, e As KeyPressEventArgs) Handles cboUmedida.KeyPress
 
         ' Once the text reaches 10 characters, only Backspace passes. Any other key is turned into
@@ -323,7 +311,6 @@ Partial Public Class frmInventario
         End If
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.7.vb
     Private Sub txtCodigo2_txtLostFocus() Handles txtCodigo2.txtLostFocus
 
         ' An empty barcode needs no lookup and re-enables Accept.
@@ -359,7 +346,6 @@ Partial Public Class frmInventario
         End If
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.7.vb
     Private Sub tmrPosicionar_Tick(sender As Object, e As EventArgs) Handles tmrPosicionar.Tick
         Me.KeyPreview = True
         ' Stopped first so each CellEndEdit moves the cell only once.
@@ -375,7 +361,6 @@ Partial Public Class frmInventario
         IniciarEdicion = False
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.7.vb
     Private Sub gridAlternos_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles gridAlternos.EditingControlShowing
         Dim TxtBox As TextBox = CType(e.Control, TextBox)
         Me.cellTextBox = TryCast(e.Control, DataGridViewTextBoxEditingControl)
@@ -389,7 +374,6 @@ Partial Public Class frmInventario
         End With
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.7.vb
     Private Sub validar_Keypress(sender As Object, e As KeyPressEventArgs)
         Dim col As Integer
         col = gridAlternos.CurrentCell.ColumnIndex
@@ -409,7 +393,6 @@ Partial Public Class frmInventario
         End If
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.7.vb
     Private Sub gridAlternos_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles gridAlternos.CellEndEdit
 
         CodAlternoEditado = True
@@ -440,21 +423,18 @@ Partial Public Class frmInventario
 
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.7.vb
     Private Sub txtIdentificacion_txtLostFocus() Handles txtIdentificacion.txtLostFocus
 
         Call DameIdentificacion()
 
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.7.vb
     Private Sub txtClaveUnidad_txtLostFocus() Handles txtClaveUnidad.txtLostFocus
 
         Call DameUnidad()
 
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.7.vb
     Private Sub DameIdentificacion()
 
         ' An empty key clears the label without querying.
@@ -483,7 +463,6 @@ Partial Public Class frmInventario
 
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.7.vb
     Private Sub DameUnidad()
 
         ' Same behavior as DameIdentificacion, but against the UNIDADES table.
@@ -509,7 +488,6 @@ Partial Public Class frmInventario
 
     End Sub
 
-    ' from 018_clsReportesInve/frmInventario.7.vb
     Private Sub cboClasificacion_KeyPress(sender As Object, e As KeyPressEventArgs) Handles cboClasificacion.KeyPress
         ' The 16-character cap here applies to the length of cboClasificacion.Text.
         If Len(cboClasificacion.Text) = 16 Then
@@ -527,7 +505,6 @@ Partial Public Class frmInventario
         End If
     End Sub
 
-    ' from 011_clsInventario/frmInventarioComanda.2.vb
     ''' <summary>
     ''' Loads the brand list from the database the first time the list opens. Once DDM is set, later
     ''' drop-downs reuse the loaded items and run no query, so brands added afterwards do not
@@ -577,7 +554,6 @@ Partial Public Class frmInventario
 
     End Sub
 
-    ' from 011_clsInventario/frmInventarioComanda.2.vb
     ''' <summary>
     ''' Same steps as cboMarca_DropDown, using the UBICACION column and the DDU flag. Both handlers
     ''' must change together to stay in step.
@@ -618,7 +594,6 @@ Partial Public Class frmInventario
 
     End Sub
 
-    ' from 011_clsInventario/frmInventarioComanda.7.vb
   Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
     Dim frm As New frmVerEsquemas
     With frm
@@ -629,19 +604,16 @@ Partial Public Class frmInventario
     End With
   End Sub
 
-    ' from 011_clsInventario/frmInventarioComanda.8.vb
     Private Sub btnEtiquetas_Click(sender As Object, e As EventArgs) Handles btnEtiquetas.Click
         EtiquetasManuel()
     End Sub
 
-    ' from 011_clsInventario/frmInventarioComanda.8.vb
     Private Sub txtIdentificacion_btnClick() Handles txtIdentificacion.btnClick
         Dim frm As New frmAyudaIdentificacion
         frm.ShowDialog()
         If frm.Ok Then txtIdentificacion.Texto = frm.Clave
     End Sub
 
-    ' from 011_clsInventario/frmInventarioComanda.8.vb
     Private Sub txtClaveUnidad_btnClick() Handles txtClaveUnidad.btnClick
         Dim frm As New frmAyudaUnidades
         frm.ShowDialog()
@@ -684,7 +656,6 @@ Partial Public Class frmInventario
 
     End Sub
 
-    ' from 011_clsInventario/frmInventarioTouch.8.vb
     Private Sub EtiquetasManuel()
 
         Dim CuantasEtiquetas As Integer = Val(InputBox("¿Cuantas etiquetas deseas imprimir?"))

@@ -1,11 +1,10 @@
 Imports System.Data.SqlClient
 
-' The code-change handler this variant's Designer names, as it stands in 018_clsReportesInve frmInventario, and the
-' two label helpers EtiquetasManuel calls (as in frmInventario).
+' The code-change handler this variant's Designer names, and the two label helpers EtiquetasManuel
+' calls; frmInventario has the same ones.
 Partial Public Class frmInventarioTouch
     Inherits System.Windows.Forms.Form
 
-    ' from 018_clsReportesInve/frmInventario.6.vb
     Private Sub btnCambioCodigo_Click(sender As System.Object, e As System.EventArgs) Handles btnCambioCodigo.Click
 
         Dim Codigo As String
