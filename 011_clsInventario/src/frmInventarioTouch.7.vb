@@ -444,29 +444,29 @@ Partial Public Class frmInventarioTouch
         ' margin 30 give 65.00. Only levels whose check box is ticked are rewritten; the others
         ' keep their current value.
         If chkUtil1.Checked = True Then
-            txtPrecio1.Valor = Math.Round(CDbl(dblCosto * (1 + p1 / 100)), i2Dec)
+            txtPrecio1.Valor = Math.Round(dblCosto * (1 + p1 / 100), i2Dec)
         End If
 
         If chkUtil2.Checked = True Then
-            txtPrecio2.Valor = Math.Round(CDbl(dblCosto * (1 + p2 / 100)), i2Dec)
+            txtPrecio2.Valor = Math.Round(dblCosto * (1 + p2 / 100), i2Dec)
         End If
         If chkUtil3.Checked = True Then
-            txtPrecio3.Valor = Math.Round(CDbl(dblCosto * (1 + p3 / 100)), i2Dec)
+            txtPrecio3.Valor = Math.Round(dblCosto * (1 + p3 / 100), i2Dec)
         End If
         If chkUtil4.Checked = True Then
-            txtPrecio4.Valor = Math.Round(CDbl(dblCosto * (1 + p4 / 100)), i2Dec)
+            txtPrecio4.Valor = Math.Round(dblCosto * (1 + p4 / 100), i2Dec)
         End If
         If chkUtil5.Checked = True Then
-            txtPrecio5.Valor = Math.Round(CDbl(dblCosto * (1 + p5 / 100)), i2Dec)
+            txtPrecio5.Valor = Math.Round(dblCosto * (1 + p5 / 100), i2Dec)
         End If
         If chkUtil6.Checked = True Then
-            txtPrecio6.Valor = Math.Round(CDbl(dblCosto * (1 + p6 / 100)), i2Dec)
+            txtPrecio6.Valor = Math.Round(dblCosto * (1 + p6 / 100), i2Dec)
         End If
         If chkUtil7.Checked = True Then
-            txtPrecio7.Valor = Math.Round(CDbl(dblCosto * (1 + p7 / 100)), i2Dec)
+            txtPrecio7.Valor = Math.Round(dblCosto * (1 + p7 / 100), i2Dec)
         End If
         If chkUtil8.Checked = True Then
-            txtPrecio8.Valor = Math.Round(CDbl(dblCosto * (1 + p8 / 100)), i2Dec)
+            txtPrecio8.Valor = Math.Round(dblCosto * (1 + p8 / 100), i2Dec)
         End If
 
         ' With GARTEVIK on, price 1 becomes the average cost whatever chkUtil1 says. This runs
