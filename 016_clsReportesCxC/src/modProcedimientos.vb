@@ -22,7 +22,7 @@ Module modProcedimientos
     ''' "C:\Sistema" and callers add "\name.ini".
     ''' </summary>
     Public Function AppPath() As String
-        Dim Ruta As String = GetExecutingAssembly.Location.ToString()
+        Dim Ruta As String = GetExecutingAssembly.Location
         Return System.IO.Path.GetDirectoryName(Ruta)
     End Function
 End Module

@@ -14,7 +14,7 @@ Module modProcedimientos
         Ini = Nothing
     End Sub
     Public Function AppPath() As String
-        Dim Ruta As String = System.Reflection.Assembly.GetExecutingAssembly().Location.ToString()
+        Dim Ruta As String = System.Reflection.Assembly.GetExecutingAssembly().Location
         ' The folder of the library, e.g. "folder\lib.dll" gives "folder", with no trailing
         ' separator; callers add "\" themselves.
         Ruta = System.IO.Path.GetDirectoryName(Ruta)

@@ -8,7 +8,7 @@ Module modGlobal
     ''' </summary>
     Public Function AppPath() As String
         Dim sPath As String
-        sPath = Assembly.GetExecutingAssembly().Location.ToString()
+        sPath = Assembly.GetExecutingAssembly().Location
         Return System.IO.Path.GetDirectoryName(sPath)
     End Function
 

@@ -4,7 +4,7 @@ Module modGlobal
 
     Public Function AppPath() As String
         Dim ruta_exe As String
-        With System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
+        With System.Reflection.Assembly.GetExecutingAssembly.Location
             ' The assembly's folder with no trailing separator, so callers add "\".
             ruta_exe = System.IO.Path.GetDirectoryName(.ToString)
         End With
