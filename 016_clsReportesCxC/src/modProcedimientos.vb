@@ -22,7 +22,6 @@ Module modProcedimientos
     ''' "C:\Sistema" and callers add "\name.ini".
     ''' </summary>
     Public Function AppPath() As String
-        Dim Ruta As String = GetExecutingAssembly.Location
-        Return System.IO.Path.GetDirectoryName(Ruta)
+        Return System.IO.Path.GetDirectoryName(GetExecutingAssembly.Location)
     End Function
 End Module

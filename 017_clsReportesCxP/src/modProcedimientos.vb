@@ -17,7 +17,6 @@ Module modProcedimientos
         Dim Ruta As String = System.Reflection.Assembly.GetExecutingAssembly().Location
         ' The folder of the library, e.g. "folder\lib.dll" gives "folder", with no trailing
         ' separator; callers add "\" themselves.
-        Ruta = System.IO.Path.GetDirectoryName(Ruta)
-        Return Ruta
+        Return System.IO.Path.GetDirectoryName(Ruta)
     End Function
 End Module

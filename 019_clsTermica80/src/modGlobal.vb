@@ -7,9 +7,7 @@ Module modGlobal
     ''' gives C:\App.
     ''' </summary>
     Public Function AppPath() As String
-        Dim sPath As String
-        sPath = Assembly.GetExecutingAssembly().Location
-        Return System.IO.Path.GetDirectoryName(sPath)
+        Return System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location)
     End Function
 
     ''' <summary>
