@@ -81,7 +81,7 @@ Public Class InventarioTests
         End Using
     End Sub
 
-    ' 011.2: a product is added from the card with its prices and bar code, then opened again and
+    ' A product is added from the card with its prices and bar code, then opened again and
     ' edited: a price and an alternate code are saved over the same row.
     <Fact>
     Public Sub Producto_AltaConPreciosYCodigosYEdicion()
@@ -124,7 +124,7 @@ Public Class InventarioTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PRESENTACIONES WHERE CODIGO='PR-6'")))
     End Sub
 
-    ' 011.2: a barcode another product holds as its second code is refused; the product's own one is not.
+    ' A barcode another product holds as its second code is refused; the product's own one is not.
     <Fact>
     Public Sub Producto_CodigoDeBarrasDeOtroProducto()
         If CInt(Valor("SELECT COUNT(*) FROM INVENTARIO WHERE CODIGO='CB-2'")) = 0 Then
@@ -154,7 +154,7 @@ Public Class InventarioTests
         Assert.Equal(Antes, CInt(Valor("SELECT COUNT(*) FROM INVENTARIO")))
     End Sub
 
-    ' 011.1: the catalogue finds the products whose description holds the text, and builds the
+    ' The catalogue finds the products whose description holds the text, and builds the
     ' reports tree from the MENUS rows of section INVE.
     <Fact>
     Public Sub Catalogo_FiltraPorDescripcionYArmaElArbolDeReportes()
@@ -171,7 +171,7 @@ Public Class InventarioTests
             Assert.Equal("M-1", Grid.Rows(0).Cells("CODIGO").Value)
             Dim Reportes = C(Of TreeView)(F, "TreeView1").Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Reportes")
             Assert.Equal(12, Reportes.Nodes.Count)
-            ' 011.14: the expiry node opens the catalogue's own expiry report.
+            ' The expiry node opens the catalogue's own expiry report.
             C(Of TreeView)(F, "TreeView1").SelectedNode = Reportes.Nodes.Cast(Of TreeNode).First(Function(n) CStr(n.Tag) = "CADUCIDAD")
             F.GetType().GetMethod("TreeView1_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {F, EventArgs.Empty})
             Dim Caducidad = Application.OpenForms.OfType(Of frmCaducidad).Single()
@@ -229,7 +229,7 @@ Public Class InventarioTests
         End Using
     End Sub
 
-    ' 011.5: a product without movements is deleted from the catalogue once the user confirms.
+    ' A product without movements is deleted from the catalogue once the user confirms.
     <Fact>
     Public Sub Catalogo_EliminaUnProductoSinMovimientos()
         Alta("Z-1", "ZAPAPICO", 0, 0)
@@ -265,7 +265,7 @@ Public Class InventarioTests
         Assert.True(Inv.OK)
         Assert.Equal("B-7", Inv.Codigo)
     End Sub
-    ' 011.3 and 011.4: the restaurant (comanda) and touch variants of the card save a product too.
+    ' The restaurant (comanda) and touch variants of the card save a product too.
     <Fact>
     Public Sub Variantes_ComandaYTouchDanDeAlta()
         For Each F As Form In {CType(New frmInventarioComanda, Form), New frmInventarioTouch}
@@ -280,7 +280,7 @@ Public Class InventarioTests
         Assert.Equal(85.0, CDbl(Valor("SELECT PRECIO1 FROM INVENTARIO WHERE CODIGO='frmInventarioComanda'")))
         Assert.Equal(85.0, CDbl(Valor("SELECT PRECIO1 FROM INVENTARIO WHERE CODIGO='frmInventarioTouch'")))
     End Sub
-    ' 011.13: a product line is added with its order, and the lines list shows it.
+    ' A product line is added with its order, and the lines list shows it.
     <Fact>
     Public Sub Lineas_AltaYListado()
         Using F As New frmLinea
@@ -296,7 +296,7 @@ Public Class InventarioTests
         End Using
     End Sub
 
-    ' 011.12: a profit-margin scheme is defined with its margins per price, and the schemes list shows it.
+    ' A profit-margin scheme is defined with its margins per price, and the schemes list shows it.
     <Fact>
     Public Sub Esquemas_AltaYListado()
         Using F As New frmDefinirEsquemas

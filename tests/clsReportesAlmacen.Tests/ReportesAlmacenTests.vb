@@ -29,7 +29,7 @@ Public Class ReportesAlmacenTests
         Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
     End Function
 
-    ' 025.1: the general warehouse report takes this period's documents to its data file.
+    ' The general warehouse report takes this period's documents to its data file.
     <Fact>
     Public Sub General_LlevaLosDocumentosDelPeriodo()
         Call New Global.clsReportesAlmacen.clsReportesAlmacen().Reporte("GENERAL")
@@ -43,7 +43,7 @@ Public Class ReportesAlmacenTests
         Assert.Equal({"ENT", "SAL"}, Ds.Tables("ALMACEN").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("DOCUMENTO"))).OrderBy(Function(x) x).ToArray())
     End Sub
 
-    ' 025.2: the detailed warehouse report takes each line of this period's documents, with its product.
+    ' The detailed warehouse report takes each line of this period's documents, with its product.
     <Fact>
     Public Sub Detallado_LlevaLasPartidasConSuProducto()
         Call New Global.clsReportesAlmacen.clsReportesAlmacen().Reporte("DETALLADO")

@@ -47,7 +47,7 @@ Public Class ReportesComprasTests
         Return Ds.Tables(Nombre)
     End Function
 
-    ' 024.1: the general purchases report takes this month's purchases, with their supplier, to
+    ' The general purchases report takes this month's purchases, with their supplier, to
     ' its data file.
     <Fact>
     Public Sub General_LlevaLasComprasDelPeriodo()
@@ -60,7 +60,7 @@ Public Class ReportesComprasTests
         Assert.Equal("ACEROS", Comp.Rows(0)("NOMBRE"))
     End Sub
 
-    ' 024.2: the detailed report of a folio range takes those headers and their lines.
+    ' The detailed report of a folio range takes those headers and their lines.
     <Fact>
     Public Sub Detallado_LlevaCabezasYPartidasDelRangoDeFolios()
         Using F = Filtro("DETALLADO", "2", "3")

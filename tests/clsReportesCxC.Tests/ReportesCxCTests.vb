@@ -47,7 +47,7 @@ Public Class ReportesCxCTests
         Return Ds
     End Function
 
-    ' 016.2: the customer's statement takes its movements of the period and its closing balance.
+    ' The customer's statement takes its movements of the period and its closing balance.
     <Fact>
     Public Sub EstadoDeCuenta_LlevaMovimientosYSaldoFinal()
         IO.File.Delete(IO.Path.Combine(Carpeta, "EdoCta.xml"))
@@ -65,7 +65,7 @@ Public Class ReportesCxCTests
         Assert.Equal(1000.0, CDbl(Ds.Tables("SALDOFIN").Rows(0)("SALDOFINAL")))
     End Sub
 
-    ' 016.5: the aging puts a customer's open charge in the first period of days overdue.
+    ' The aging puts a customer's open charge in the first period of days overdue.
     <Fact>
     Public Sub Antiguedad_CargoDelDiaEnElPrimerPeriodo()
         Call New Global.clsReportesCxC.clsReportesCxC().Reporte("ANT")
@@ -80,7 +80,7 @@ Public Class ReportesCxCTests
         F.Close()
     End Sub
 
-    ' 016.5: a charge not yet due is aged POR VENCER, an overdue one in its period; the detail keeps both
+    ' A charge not yet due is aged POR VENCER, an overdue one in its period; the detail keeps both
     ' documents; the export writes a book.
     <Fact>
     Public Sub Antiguedad_PorVencerYVencidoConSuDetalle()
@@ -103,7 +103,7 @@ Public Class ReportesCxCTests
         D.Close()
     End Sub
 
-    ' 016.4: with an interval of 15, a charge 20 days overdue is in the "Venc 16-30" column.
+    ' With an interval of 15, a charge 20 days overdue is in the "Venc 16-30" column.
     <Fact>
     Public Sub Analisis_VeinteDiasVencidoEnSegundoPeriodo()
         Dim F As New Global.clsReportesCxC.frmAnalisis
@@ -117,7 +117,7 @@ Public Class ReportesCxCTests
         F.Close()
     End Sub
 
-    ' 016.8: the movements summary adds up each concept of the period (charges and payments apart).
+    ' The movements summary adds up each concept of the period (charges and payments apart).
     <Fact>
     Public Sub Resumen_SumaCadaConcepto()
         Dim F As New Global.clsReportesCxC.frmFiltroResumenCxC
@@ -131,7 +131,7 @@ Public Class ReportesCxCTests
         Assert.Equal(-500.0, CDbl(Resumen.Select("CONCEPTO='PAG'")(0)("SUMA")))
     End Sub
 
-    ' 016.8: the movements list takes one row per movement of the customers and period; without a format it
+    ' The movements list takes one row per movement of the customers and period; without a format it
     ' writes nothing.
     <Fact>
     Public Sub Listado_UnRenglonPorMovimiento()
@@ -158,7 +158,7 @@ Public Class ReportesCxCTests
         Assert.Equal("FERRETERIA LUNA", Movs.Rows(0)("NOMBRE"))
     End Sub
 
-    ' 016.1: the general collection filter, shown modally, hides itself for the preview and closes from its
+    ' The general collection filter, shown modally, hides itself for the preview and closes from its
     ' timer; once the preview is closed the windows behind it are usable again.
     <Fact>
     Public Sub CobranzaGeneral_AlCerrarLaVista_LiberaLasDemasVentanas()

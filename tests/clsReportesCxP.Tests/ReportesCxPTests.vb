@@ -43,7 +43,7 @@ Public Class ReportesCxPTests
         Ds.ReadXml(IO.Path.Combine(Carpeta, Archivo))
         Return Ds
     End Function
-    ' 017.1: the supplier's statement takes its movements of the period and its closing balance; an unknown
+    ' The supplier's statement takes its movements of the period and its closing balance; an unknown
     ' supplier writes nothing.
     <Fact>
     Public Sub EstadoDeCuenta_LlevaMovimientosYSaldoFinal()
@@ -67,7 +67,7 @@ Public Class ReportesCxPTests
         Assert.Equal(1000.0, CDbl(Ds.Tables("SALDOFIN").Rows(0)("SALDOFINAL")))
     End Sub
 
-    ' 017.2: the general payments report takes the suppliers of the range and their documents.
+    ' The general payments report takes the suppliers of the range and their documents.
     <Fact>
     Public Sub PagosGeneral_LlevaProveedoresYDocumentos()
         Dim F As New Global.clsReportesCxP.frmFiltroPagosGeneral
@@ -82,7 +82,7 @@ Public Class ReportesCxPTests
         Assert.Equal(2, Ds.Tables("CXP").Rows.Count)
     End Sub
 
-    ' 017.3: the movements summary adds up each concept of the period (charges and payments apart).
+    ' The movements summary adds up each concept of the period (charges and payments apart).
     <Fact>
     Public Sub Resumen_SumaCadaConcepto()
         Dim F As New Global.clsReportesCxP.frmFiltroResumenCxP
@@ -96,7 +96,7 @@ Public Class ReportesCxPTests
         Assert.Equal(-500.0, CDbl(Resumen.Select("CONCEPTO='PAG'")(0)("SUMA")))
     End Sub
 
-    ' 017.4: the payments analysis of a supplier, opened from the tree with the selected supplier, shows its
+    ' The payments analysis of a supplier, opened from the tree with the selected supplier, shows its
     ' open document with its balance.
     <Fact>
     Public Sub Analisis_DocumentoDelProveedorConSaldo()
@@ -110,7 +110,7 @@ Public Class ReportesCxPTests
         F.Close()
     End Sub
 
-    ' 017.5: the aging puts a supplier's open charge of today in the first period.
+    ' The aging puts a supplier's open charge of today in the first period.
     <Fact>
     Public Sub Antiguedad_CargoDelDiaEnElPrimerPeriodo()
         Call New Global.clsReportesCxP.clsReportesCxP().Reporte("ANT")
@@ -124,7 +124,7 @@ Public Class ReportesCxPTests
         F.Close()
     End Sub
 
-    ' 017.6: the projection lists a supplier with its balance to pay in its total column.
+    ' The projection lists a supplier with its balance to pay in its total column.
     <Fact>
     Public Sub Proyeccion_ProveedorConSaldo()
         Call New Global.clsReportesCxP.clsReportesCxP().Reporte("PROY")
@@ -138,7 +138,7 @@ Public Class ReportesCxPTests
         F.Close()
     End Sub
 
-    ' 017.4: at interval 15 a document 16 days overdue goes under "Venc 16-30" and one 15 days overdue under
+    ' At interval 15 a document 16 days overdue goes under "Venc 16-30" and one 15 days overdue under
     ' "Venc 1-15", as the headers say.
     <Fact>
     Public Sub Analisis_VencidoBajoElEncabezadoDeSusDias()
@@ -153,7 +153,7 @@ Public Class ReportesCxPTests
         F.Close()
     End Sub
 
-    ' 017.6: a chart before any refresh draws nothing; a document due on a week's first day counts in that week,
+    ' A chart before any refresh draws nothing; a document due on a week's first day counts in that week,
     ' as the printed headers date it.
     <Fact>
     Public Sub Proyeccion_VenceElPrimerDiaDeLaSemana()
@@ -168,7 +168,7 @@ Public Class ReportesCxPTests
         F.Close()
     End Sub
 
-    ' 017.6: the supplier's detail (opened from a projection row) puts that document in the same week as the row.
+    ' The supplier's detail (opened from a projection row) puts that document in the same week as the row.
     <Fact>
     Public Sub ProyeccionDetalle_VenceElPrimerDiaDeLaSemana()
         Dim F As New Global.clsReportesCxP.frmProyeccionCxPDetallado

@@ -49,7 +49,7 @@ Public Class ReportesInveTests
         Return Grid.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList()
     End Function
 
-    ' 018.2: stock and costs, the cost shown without IVA and the value of the stock with it.
+    ' Stock and costs, the cost shown without IVA and the value of the stock with it.
     <Fact>
     Public Sub ExistenciasYCostos_CostoSinIvaYValorDelInventario()
         Using F = Abre("EXISTENCIAS")
@@ -61,7 +61,7 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
-    ' 018.12: a double-click on a row of the stock report opens that product's card.
+    ' A double-click on a row of the stock report opens that product's card.
     <Fact>
     Public Sub ExistenciasYCostos_DobleClicAbreLaFichaDelProducto()
         Using F = Abre("EXISTENCIAS")
@@ -75,7 +75,7 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
-    ' 018.12: a description with the expiry marker before the batch marker saves no batch, and the click does not fail.
+    ' A description with the expiry marker before the batch marker saves no batch, and the click does not fail.
     <Fact>
     Public Sub FichaDelProducto_LoteConCaducidadAntesNoFalla()
         Using Ficha As New Global.clsReportesInve.frmInventario With {.Editar = True, .Codigo = "BRO-1"}
@@ -86,7 +86,7 @@ Public Class ReportesInveTests
         Assert.Equal(0, CInt(Base.Escalar("SELECT COUNT(*) FROM LOTES WHERE CODIGO='BRO-1'")))
     End Sub
 
-    ' 018.12: a barcode another product holds as its second code is refused; the product's own one is not.
+    ' A barcode another product holds as its second code is refused; the product's own one is not.
     <Fact>
     Public Sub FichaDelProducto_CodigoDeBarrasDeOtroProducto()
         Base.Escalar("UPDATE INVENTARIO SET CODIGO2='750001' WHERE CODIGO='MAR-1'")
@@ -103,7 +103,7 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
-    ' 018.2: refreshing the brand list without choosing a brand leaves every brand in the listing.
+    ' Refreshing the brand list without choosing a brand leaves every brand in the listing.
     <Fact>
     Public Sub ExistenciasYCostos_MarcasRefrescadasSinElegirNoFiltran()
         Using F = Abre("EXISTENCIAS")
@@ -116,7 +116,7 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
-    ' 018.2: the TORTAVIK stock report with PROMEDIO off lists the costs with no error and can be printed.
+    ' The TORTAVIK stock report with PROMEDIO off lists the costs with no error and can be printed.
     <Fact>
     Public Sub ExistenciasSysalor_SinPromedioListaLosCostos()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TORTAVIK", "True")
@@ -130,7 +130,7 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
-    ' 018.10: the cost analysis lists the average cost against price 1 and the margin over cost.
+    ' The cost analysis lists the average cost against price 1 and the margin over cost.
     <Fact>
     Public Sub AnalisisDeCostos_CostoPrecioYMargen()
         Using F = Abre("ANALISISCOSTOS")
@@ -143,7 +143,7 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
-    ' 018.10: the line picked, the brand picked after the refresh and PRECIO2 filter and price the listing.
+    ' The line picked, the brand picked after the refresh and PRECIO2 filter and price the listing.
     <Fact>
     Public Sub AnalisisDeCostos_LineaMarcaYPrecioElegidos()
         Using F = Abre("ANALISISCOSTOS")
@@ -158,7 +158,7 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
-    ' 018.10: Exp Excel writes the listed rows to a book, and Cerrar closes the window.
+    ' Exp Excel writes the listed rows to a book, and Cerrar closes the window.
     <Fact>
     Public Sub AnalisisDeCostos_ExportaLasFilasYCierra()
         Dim Carpeta = IO.Path.Combine(IO.Path.GetTempPath(), "anal" & Guid.NewGuid().ToString("N").Substring(0, 6))
@@ -177,7 +177,7 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
-    ' 018.6: the kardex of one product, as the catalogue's Kardex button opens it.
+    ' The kardex of one product, as the catalogue's Kardex button opens it.
     <Fact>
     Public Sub Kardex_ListaLosMovimientosDelProducto()
         Dim Antes = Application.OpenForms.Cast(Of Form).ToList()
@@ -191,7 +191,7 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
-    ' 018.3: the price list shows each product's prices.
+    ' The price list shows each product's prices.
     <Fact>
     Public Sub ListaDePrecios_MuestraLosPrecios()
         Using F = Abre("LISTAPRECIOS")
@@ -200,7 +200,7 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
-    ' 018.9: profit per product between cost and price.
+    ' Profit per product between cost and price.
     <Fact>
     Public Sub Utilidades_ListaLosProductos()
         Using F = Abre("UTILIDADES")
@@ -208,7 +208,7 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
-    ' 018.9: Imp Reporte hands the listed products, with their margin, to the layout chosen.
+    ' Imp Reporte hands the listed products, with their margin, to the layout chosen.
     <Fact>
     Public Sub Utilidades_ImprimeLosProductosListados()
         BaseDePrueba.EscribeIni("Formatos.ini", "FORMATOS", "UTILIDADES", IO.Path.GetTempFileName())
@@ -238,7 +238,7 @@ Public Class ReportesInveTests
         Assert.Equal({"TITULO", "PERIODO", "EMPRESA"}, Parametros)
     End Sub
 
-    ' 018.7: products with no sale in the days asked.
+    ' Products with no sale in the days asked.
     <Fact>
     Public Sub DiasSinVenta_ListaLosProductosSinVenta()
         Using F = Abre("SINVENTA")
@@ -247,7 +247,7 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
-    ' 018.5: the suggested order lists the products with their daily sales and stock limits.
+    ' The suggested order lists the products with their daily sales and stock limits.
     <Fact>
     Public Sub PedidoSugerido_ListaLosProductos()
         Using F = Abre("PROMEDIO")
@@ -255,7 +255,7 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
-    ' 018.5: the daily sales divide by the days of the range, both dates counted (3 sold from yesterday to today: 1.5 a day).
+    ' The daily sales divide by the days of the range, both dates counted (3 sold from yesterday to today: 1.5 a day).
     <Fact>
     Public Sub PedidoSugerido_VentasDiariasCuentanAmbasFechas()
         If CInt(Base.Escalar("SELECT COUNT(*) FROM INVENTARIO WHERE CODIGO='VTA-1'")) = 0 Then
@@ -271,7 +271,7 @@ Public Class ReportesInveTests
         End Using
     End Sub
 
-    ' 018.3/018.5/018.8: refreshing the brand list without choosing a brand chooses none, so the report covers every brand.
+    ' Refreshing the brand list without choosing a brand chooses none, so the report covers every brand.
     <Fact>
     Public Sub ListasDeMarcas_RefrescadasSinElegirNoEligen()
         For Each TAG In {"LISTAPRECIOS", "PROMEDIO", "SURTIR"}
@@ -289,7 +289,7 @@ Public Class ReportesInveTests
         Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() Call New Global.clsReportesInve.clsReportesInve().Reporte("NOEXISTE")))
         Assert.Equal(Antes, Application.OpenForms.Count)
     End Sub
-    ' 018.1: Aceptar writes the products to <root>\XML\Inventario.xml (the root of the program's drive) for the preview.
+    ' Aceptar writes the products to <root>\XML\Inventario.xml (the root of the program's drive) for the preview.
     <Fact>
     Public Sub InventarioGeneral_EscribeElXmlEnLaRaiz()
         Dim Raiz = IO.Path.Combine(IO.Path.GetPathRoot(BaseDePrueba.Carpeta), "XML")
@@ -305,7 +305,7 @@ Public Class ReportesInveTests
         ds.ReadXml(Xml)
         Assert.Equal({"BRO-1", "TAL-1"}, ds.Tables("INVENTARIO").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("CODIGO"))).OrderBy(Function(x) x).ToArray())
     End Sub
-    ' 018.1: the general inventory report goes to an Excel book with one row per product.
+    ' The general inventory report goes to an Excel book with one row per product.
     <Fact>
     Public Sub InventarioGeneral_ExportaAExcel()
         Dim Carpeta = IO.Path.Combine(IO.Path.GetTempPath(), "inve" & Guid.NewGuid().ToString("N").Substring(0, 6))

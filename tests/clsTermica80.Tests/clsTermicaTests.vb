@@ -28,7 +28,7 @@ Public Class clsTermicaTests
         Return ID
     End Function
 
-    ' 019.1: the 80 mm sale ticket lists the time, both items, the cashier, the total in words, payment and change.
+    ' The 80 mm sale ticket lists the time, both items, the cashier, the total in words, payment and change.
     <Fact>
     Public Sub Imprime_TicketDeVenta()
         Dim ID As Long = Venta(15)
@@ -42,7 +42,7 @@ Public Class clsTermicaTests
         Assert.Contains("CAMBIO", Texto)
     End Sub
 
-    ' 019.1, layout 23: a second slogan opening with a word longer than a line prints.
+    ' Layout 23: a second slogan opening with a word longer than a line prints.
     <Fact>
     Public Sub Imprime_EsloganConPalabraMasLargaQueElRenglon()
         Dim ID As Long = Venta(17)
@@ -57,7 +57,7 @@ Public Class clsTermicaTests
         End Try
     End Sub
 
-    ' 019.1, layout 8 with COMODINPOS: a sale with a linked return lists the returned item too.
+    ' Layout 8 with COMODINPOS: a sale with a linked return lists the returned item too.
     <Fact>
     Public Sub Imprime_VentaConDevolucionEnModoComodin()
         Dim ID As Long = Venta(18)
@@ -90,7 +90,7 @@ Public Class clsTermicaTests
         End Try
     End Sub
 
-    ' 019.6: the test page reprints the latest ticket (highest ID), here the second of two sales.
+    ' The test page reprints the latest ticket (highest ID), here the second of two sales.
     <Fact>
     Public Sub PruebaImpresion_ReimprimeElUltimoTicket()
         Venta(21)
@@ -100,7 +100,7 @@ Public Class clsTermicaTests
         Assert.DoesNotContain("FOLIO: 21 ", Texto)
     End Sub
 
-    ' 019.2: a payment receipt for a customer with two open tickets prints the payment and the new balance.
+    ' A payment receipt for a customer with two open tickets prints the payment and the new balance.
     <Fact>
     Public Sub ImprimeAbono_ReciboConSaldoActual()
         Dim dt As New DataTable
@@ -116,7 +116,7 @@ Public Class clsTermicaTests
         Assert.Contains("actual: 500.00", Texto)
     End Sub
 
-    ' 019.3: a kitchen order lists the table and the items not yet sent, then marks them sent (a second order is empty).
+    ' A kitchen order lists the table and the items not yet sent, then marks them sent (a second order is empty).
     <Fact>
     Public Sub ImprimeComanda80_ComandaDeLaMesa()
         Dim ID As Long = Venta(30)
@@ -163,7 +163,7 @@ Public Class clsTermicaTests
         End Try
     End Sub
 
-    ' 019.4: a purchase prints its supplier, items and totals on the ticket printer.
+    ' A purchase prints its supplier, items and totals on the ticket printer.
     <Fact>
     Public Sub ImprimeCompra_CompraEnTicket()
         Inserta("INSERT INTO PROVEEDORES (CLAVE, NOMBRE) VALUES ('P9', 'ACEROS DEL NORTE')",
@@ -178,7 +178,7 @@ Public Class clsTermicaTests
         Assert.Contains("1,160.00", Texto)
     End Sub
 
-    ' 019.5: the sales concentrate of a period lists each product with its quantity (the amounts are not printed).
+    ' The sales concentrate of a period lists each product with its quantity (the amounts are not printed).
     <Fact>
     Public Sub ImprimeConcentrado_ConcentradoDelPeriodo()
         Dim dt As New DataTable
