@@ -37,7 +37,7 @@ Partial Public Class clsTermica
         End If
 
         Dim R As Integer
-        ' MsgBox returns 6 for Yes (gift receipt) and 7 for No. DefaultButton2 makes No the
+        ' MsgBox returns Yes for a gift receipt and No for a normal one. DefaultButton2 makes No the
         ' default, so pressing Enter prints a normal receipt with prices. Any other value prints
         ' neither item lines nor a total.
         R = MsgBox("¿Es ticket de regalo?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2)
@@ -130,28 +130,28 @@ Partial Public Class clsTermica
         For Each dr In Detalle.Rows
             ' On a normal receipt (No) the real price and line total are printed. On a gift
             ' receipt (Yes) the same lines are printed with both amounts as 0.
-            If R = 7 Then
+            If R = MsgBoxResult.No Then
                 ' Descriptions are cut to 23 characters so each item line fits the 40-column
                 ' layout of the header.
                 AñadePartida(dr("CODIGO"), dr("CANTIDAD"), Mid(dr("DESCRIPCION"), 1, 23), dr("PRECIO"), dr("TOTAL"), eTipo.Normal, "", "")
-            ElseIf R = 6 Then
+            ElseIf R = MsgBoxResult.Yes Then
                 AñadePartida(dr("CODIGO"), dr("CANTIDAD"), Mid(dr("DESCRIPCION"), 1, 23), 0, 0, eTipo.Normal, "", "")
             End If
         Next dr
         Añade("------------------------------------------------------------------------------", eTipo.NormalNegrita, True, "", 0, False)
 
-        If R = 7 Then
+        If R = MsgBoxResult.No Then
             ' The final argument of 40 matches the 40-column ticket width.
             Añade("TOTAL", eTipo.Extra, True, "TOTAL", Cabezas(0)("TOTAL"), False, 40)
             Añade(EnLetras(Cabezas(0)("TOTAL")), eTipo.Pequeña, False, "", 0, False)
-        ElseIf R = 6 Then
+        ElseIf R = MsgBoxResult.Yes Then
             Añade("TOTAL", eTipo.Extra, True, "TOTAL", 0, False, 40)
             Añade(EnLetras(0), eTipo.Pequeña, False, "", 0, False)
         End If
 
         ' Payment lines, payment, and change appear only on a normal receipt, so a gift receipt
         ' reveals no amounts.
-        If R = 7 Then
+        If R = MsgBoxResult.No Then
             For Each dr In Ingresos.Rows
                 Añade(dr("CONCEPTO"), eTipo.NormalCursiva, False, dr("CONCEPTO"), dr("IMPORTE"), False, 40)
             Next
