@@ -254,7 +254,7 @@ SiExiste:
 
     Private Sub grid_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid.CellDoubleClick
         Dim Cliente, Nombre As String
-        ' The row is taken from the event arguments.
+        ' The double-clicked row, from the event arguments; a header double-click (row -1) opens nothing.
         If e.RowIndex < 0 Then Exit Sub
         Cliente = CStr(grid.Item(grid.Columns("CLAVE").Index, e.RowIndex).Value)
         Nombre = CStr(grid.Item(grid.Columns("NOMBRE").Index, e.RowIndex).Value)
