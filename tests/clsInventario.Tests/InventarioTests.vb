@@ -107,8 +107,8 @@ Public Class InventarioTests
         Assert.Equal("PC-1", Valor("SELECT CODALTERNO FROM ALTERNOS WHERE CODIGO='P-100'"))
     End Sub
 
-    ' A product's presentation is removed by clearing its code and quantity and saving (the empty quantity
-    ' boxes, compared with the loaded quantities, ended the save).
+    ' A product's presentation is removed by clearing its code and quantity and saving; the empty quantity
+    ' boxes, compared with the loaded quantities, do not end the save.
     <Fact>
     Public Sub Presentaciones_QuitarLaUnicaPresentacion()
         Valor("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA) VALUES ('PR-1', 'REFRESCO', 'PZA')")
