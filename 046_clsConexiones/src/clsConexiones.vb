@@ -65,8 +65,8 @@ Public Class clsConexiones
         Return Conectar(Cnl, "CADENACONEXION2")
     End Function
 
-    ' The other store's database of one customer variant; the code names no key for it, so it
-    ' reads CADENACONEXIONPONCHO beside the other two.
+    ' The other store's database of one customer variant, named by Conf.ini [DATOS]
+    ' CADENACONEXIONPONCHO.
     Public Function ConexionPoncho(ByRef Cnl As SqlConnection) As Boolean
         Return Conectar(Cnl, "CADENACONEXIONPONCHO")
     End Function
@@ -285,8 +285,8 @@ Public Class clsConexiones
         Return Folio
     End Function
 
-    ' Cost of the product: COSTO_PROM, or CTO_PIVOTE when Conf.ini USARCOSTO=CAPTURADO. Every caller
-    ' passes Tipo as 0; it changes nothing.
+    ' Cost of the product: COSTO_PROM, or CTO_PIVOTE when Conf.ini USARCOSTO=CAPTURADO. Tipo is
+    ' not read.
     Public Function DameCosto(ByVal Codigo As String, ByVal Cnl As SqlConnection, ByVal Trans As SqlTransaction, Optional ByVal Tipo As Integer = 0) As Double
         Dim Campo As String = If(LeeConf("USARCOSTO") = "CAPTURADO", "CTO_PIVOTE", "COSTO_PROM")
         Dim Comando As New SqlCommand("Select " & Campo & " from Inventario where Codigo=@Codigo", Cnl)
@@ -300,7 +300,7 @@ Public Class clsConexiones
         Return DameCosto(Codigo, Cnl, Nothing)
     End Function
 
-    ' Stock of the product in INVENTARIO; the only caller passes Bodega as "" (all warehouses).
+    ' Stock of the product in INVENTARIO, over all warehouses; Bodega is not read.
     Public Function Existencia(ByVal Codigo As String, ByVal Bodega As String) As Double
         Dim Cnl As New SqlConnection
         If Not Conexion(Cnl) Then Return 0
