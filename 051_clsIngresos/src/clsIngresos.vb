@@ -14,7 +14,7 @@ Public Class clsIngresos
         Egreso = 1
     End Enum
 
-    ' Marca is passed as False by every caller and changes nothing.
+    ' Marca changes nothing.
     Public Function GrabaIngreso(ByVal IDVenta As Long, ByVal Concepto As String, ByVal Monto As Double, ByVal Observaciones As String, ByVal Fecha As Date, Optional ByVal Tipo As rIngEg = rIngEg.Ingreso, Optional ByVal Marca As Boolean = False, Optional ByVal Cnl As SqlConnection = Nothing, Optional ByVal Trans As SqlTransaction = Nothing) As Integer
         Return GrabaIngreso(IDVenta, Concepto, Monto, "", Observaciones, Fecha, Tipo, Marca, Cnl, Trans)
     End Function
