@@ -1,8 +1,7 @@
 ''' <summary>
 ''' Reports of the sales documents' list (010 frmListadoFacturas): TipoDocumento is the list's
-''' famVentas value, Reporte the TAG of the MENUS node chosen. The report screens of this assembly
-''' are not in the repository and the seeded MENUS rows of the sales sections carry no report
-''' TAG, so every TAG is answered as unavailable.
+''' famVentas value, Reporte the TAG of the MENUS node chosen. Every TAG is answered as
+''' unavailable (the seeded MENUS rows of the sales sections carry no report TAG).
 ''' </summary>
 Public Class clsReporte
     Public TipoDocumento As Integer
