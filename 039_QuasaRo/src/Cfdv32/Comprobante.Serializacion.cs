@@ -8,8 +8,8 @@ namespace QuasaRo.Cfdv32
 {
     // Serialisation members of the generated CFDI 3.2 classes (the rest is in Cfdv32.cs). The
     // string the library passes to Serialize/SerializeBytes/SaveToFile ("UTF-8", "cfdv32_7", the
-    // XMLSchema URI, or in 003 a key-like literal) belongs to the missing generated code and is
-    // not read here.
+    // XMLSchema URI, or in 003 a key-like literal) is not read: the XML is always UTF-8 without
+    // a byte order mark.
     public partial class Comprobante
     {
         public Comprobante()

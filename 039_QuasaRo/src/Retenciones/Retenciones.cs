@@ -13,8 +13,7 @@ namespace QuasaRo.Retenciones
     public class Retenciones
     {
         /// <summary>
-        /// The string the library passes (the XMLSchema URI) belongs to the missing generated code
-        /// and is not read here.
+        /// The string the library passes (the XMLSchema URI) is not read.
         /// </summary>
         public string Serialize(string clave)
         {
