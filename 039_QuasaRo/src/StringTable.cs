@@ -3,9 +3,8 @@ namespace QuasaRo
     using System;
 
     /// <summary>
-    /// The obfuscator's string table that the decompiled readers call (StringTable.bpr(id)). Its
-    /// encrypted data is not in the repo and is not rebuilt here (hidden strings stay hidden), so
-    /// every lookup throws.
+    /// The obfuscator's string table that the readers call (StringTable.bpr(id)). Hidden strings
+    /// stay hidden: every lookup throws.
     /// </summary>
     internal static class StringTable
     {
