@@ -182,8 +182,7 @@ namespace FenlaTix.Complementos.Comprobante.Pagos20
 
 			_fachadaCfdiV4.P08GenerarCadenaOriginal();
 			_fachadaCfdiV4.P09GenearSelloDigital();
-			var xmlGenerado = _fachadaCfdiV4.P10GenerarCfdi(pathSaveXml);
-			return xmlGenerado;
+			return _fachadaCfdiV4.P10GenerarCfdi(pathSaveXml);
 		}
 	}
 }
