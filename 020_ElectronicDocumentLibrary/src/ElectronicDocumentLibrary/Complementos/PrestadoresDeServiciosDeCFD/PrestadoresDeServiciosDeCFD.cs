@@ -21,8 +21,6 @@ namespace ElectronicDocumentLibrary.Complementos.PrestadoresDeServiciosDeCFD
          {
          int version = 0;
 
-         // The version is checked against this supplement's own
-         // type.
          if(!SaveVersion(ComplementoType.PrestadoresDeServiciosDeCFD,
                          data.Version.Value,
                          ref version,
