@@ -15,7 +15,7 @@ using Xunit;
 
 public class ElectronicDocumentLibraryTests
 {
-    // 020.1: a document is made only after the library sets its licence key; the placeholder key the
+    // A document is made only after the library sets its licence key; the placeholder key the
     // library gives is refused by the library's own key check, so no document is made.
     [Fact]
     public void NuevoDocumento_SinLicenciaDelToolkit_SeRechaza()
@@ -24,7 +24,7 @@ public class ElectronicDocumentLibraryTests
         Assert.Equal("Invalid ZalreNo registration key", error.Message);
     }
 
-    // 020.2: the monthly report of two folios: file 1<RFC><MM><YYYY>.txt, one line a folio with the
+    // The monthly report of two folios: file 1<RFC><MM><YYYY>.txt, one line a folio with the
     // amounts at two decimals, status 1 (active) and nature I (income).
     [Fact]
     public void ReporteMensual_DeDosFolios_EscribeUnaLineaPorFolio()
@@ -63,7 +63,7 @@ public class ElectronicDocumentLibraryTests
         }
     }
 
-    // 020.1: an amount read from a document ("1160.50") keeps its value and is written back with a
+    // An amount read from a document ("1160.50") keeps its value and is written back with a
     // point, also where the machine's culture writes decimals with a comma.
     [Fact]
     public void Importe_ConCulturaDeComaDecimal_SeLeeYEscribeConPunto()
@@ -83,7 +83,7 @@ public class ElectronicDocumentLibraryTests
         }
     }
 
-    // 020.1: a bank statement with a normal and a fiscal movement writes both movements, and its
+    // A bank statement with a normal and a fiscal movement writes both movements, and its
     // original string (what the seal covers) carries the fiscal one.
     private static Ecb.Data EstadoDeCuentaConMovimientoNormalYFiscal()
     {
@@ -123,7 +123,7 @@ public class ElectronicDocumentLibraryTests
             Ecb.FingerPrint10.NewEntity().Get(EstadoDeCuentaConMovimientoNormalYFiscal()));
     }
 
-    // 020.1: a fuel statement written to a document carries its version and reads back with it.
+    // A fuel statement written to a document carries its version and reads back with it.
     [Fact]
     public void EstadoDeCuentaCombustible_GuardadoYLeido_ConservaLaVersion()
     {
@@ -143,7 +143,7 @@ public class ElectronicDocumentLibraryTests
         Assert.Equal(116, leido.Total.Value);
     }
 
-    // 020.1: the CFD service provider add-on written to a document is read back.
+    // The CFD service provider add-on written to a document is read back.
     [Fact]
     public void PrestadoresDeServiciosDeCFD_GuardadoYLeido_ConservaLosDatos()
     {
@@ -161,7 +161,7 @@ public class ElectronicDocumentLibraryTests
         Assert.Equal("AAA010101AAA", leido.RFC.Value);
     }
 
-    // 020.1: the retail (detallista) add-on written to a document is read back.
+    // The retail (detallista) add-on written to a document is read back.
     [Fact]
     public void Detallista_GuardadoYLeido_ConservaLosDatos()
     {
@@ -179,7 +179,7 @@ public class ElectronicDocumentLibraryTests
         Assert.Equal("1.3.1", leido.ContentVersion.Value);
     }
 
-    // 020.1: the list of issuers' certificates saved to a file keeps every issuer.
+    // The list of issuers' certificates saved to a file keeps every issuer.
     [Fact]
     public void ListaDeCertificados_GuardadaYLeida_ConservaLosEmisores()
     {
