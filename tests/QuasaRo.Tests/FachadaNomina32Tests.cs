@@ -107,7 +107,7 @@ namespace QuasaRo.Tests
             recibo.P09NominaPercepcionesAgregar("001", "001", "Sueldo", 1000m, 0m);
             recibo.P12NominaDeduccionesAgregarDeduccion("002", "002", "ISR", 100m);
             recibo.P12NominaDeduccionesAgregarDeduccion("001", "001", "IMSS", 50m);
-            // P21 sets the totals, then stops at the complement's prefix, a hidden string whose table is not here.
+            // P21 sets the totals, then stops at the complement's prefix, a hidden string that StringTable does not give.
             recibo.P21GenerarCadenaOriginal();
 
             Assert.Equal(1000m, recibo.Cfd.SubTotal);

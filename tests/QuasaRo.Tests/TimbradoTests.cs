@@ -64,7 +64,7 @@ namespace QuasaRo.Tests
         }
 
         // P09 sends the sealed CFDI to the PAC and gets it back with its stamp; reading the
-        // stamped file then stops at the readers' hidden string table (not in the repo).
+        // stamped file then stops at the readers' hidden string table (every lookup throws).
         [Fact]
         public void ElPacTimbraElCfdiSellado()
         {
