@@ -15,13 +15,13 @@ Namespace Global
             If String.IsNullOrEmpty(FileName) OrElse Not File.Exists(FileName) Then Return ValorDeft
             Dim enSeccion As Boolean = False
             For Each linea As String In File.ReadAllLines(FileName, Encoding.Default)
-                Dim l As String = linea.Trim()
-                If l.StartsWith("[") AndAlso l.EndsWith("]") Then
-                    enSeccion = String.Equals(l.Substring(1, l.Length - 2).Trim(), Seccion, StringComparison.OrdinalIgnoreCase)
-                ElseIf enSeccion AndAlso l.Contains("=") Then
-                    Dim p As Integer = l.IndexOf("="c)
-                    If String.Equals(l.Substring(0, p).Trim(), Clave, StringComparison.OrdinalIgnoreCase) Then
-                        Return l.Substring(p + 1).Trim()
+                Dim texto As String = linea.Trim()
+                If texto.StartsWith("[") AndAlso texto.EndsWith("]") Then
+                    enSeccion = String.Equals(texto.Substring(1, texto.Length - 2).Trim(), Seccion, StringComparison.OrdinalIgnoreCase)
+                ElseIf enSeccion AndAlso texto.Contains("=") Then
+                    Dim posIgual As Integer = texto.IndexOf("="c)
+                    If String.Equals(texto.Substring(0, posIgual).Trim(), Clave, StringComparison.OrdinalIgnoreCase) Then
+                        Return texto.Substring(posIgual + 1).Trim()
                     End If
                 End If
             Next
@@ -33,12 +33,12 @@ Namespace Global
             If File.Exists(FileName) Then lineas.AddRange(File.ReadAllLines(FileName, Encoding.Default))
             Dim inicio As Integer = -1, fin As Integer = lineas.Count
             For i As Integer = 0 To lineas.Count - 1
-                Dim l As String = lineas(i).Trim()
-                If l.StartsWith("[") AndAlso l.EndsWith("]") Then
+                Dim texto As String = lineas(i).Trim()
+                If texto.StartsWith("[") AndAlso texto.EndsWith("]") Then
                     If inicio >= 0 Then fin = i : Exit For
-                    If String.Equals(l.Substring(1, l.Length - 2).Trim(), Seccion, StringComparison.OrdinalIgnoreCase) Then inicio = i
-                ElseIf inicio >= 0 AndAlso l.Contains("=") AndAlso
-                        String.Equals(l.Substring(0, l.IndexOf("="c)).Trim(), Clave, StringComparison.OrdinalIgnoreCase) Then
+                    If String.Equals(texto.Substring(1, texto.Length - 2).Trim(), Seccion, StringComparison.OrdinalIgnoreCase) Then inicio = i
+                ElseIf inicio >= 0 AndAlso texto.Contains("=") AndAlso
+                        String.Equals(texto.Substring(0, texto.IndexOf("="c)).Trim(), Clave, StringComparison.OrdinalIgnoreCase) Then
                     lineas(i) = Clave & "=" & Valor
                     File.WriteAllLines(FileName, lineas, SinBOM())
                     Return
