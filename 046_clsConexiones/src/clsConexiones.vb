@@ -218,9 +218,9 @@ Public Class clsConexiones
         End Select
         Dim Cnl As New SqlConnection
         If Not Conexion(Cnl) Then Return ""
-        Dim Mayor As Long = 0, n As Long
+        Dim Mayor As Long = 0, Numero As Long
         For Each R As DataRow In LeerSQL(Consulta, Cnl).Rows
-            If Long.TryParse(R(0).ToString.Trim, n) AndAlso n > Mayor Then Mayor = n
+            If Long.TryParse(R(0).ToString.Trim, Numero) AndAlso Numero > Mayor Then Mayor = Numero
         Next
         Cnl.Close()
         Return (Mayor + 1).ToString
