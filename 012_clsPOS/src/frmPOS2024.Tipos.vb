@@ -1,6 +1,5 @@
-' Nested types of frmPOS2024, as frmPOS (frmPOS.16.vb) holds them, whose pieces frmPOS2024 repeats, with the
-' fields frmPOS2024 reads besides; plus the tax split of frmComanda, the catalogue entry of frmPosTouch and the
-' alignment of frmPosTouch.
+' Nested types of frmPOS2024: the tax split of a price, a product button's catalogue entry, text alignment, the
+' promotion records (header, discount, kit, per-line, price list) its pricing reads, a filled line and a note type.
 Partial Class frmPOS2024
 
     Private Structure DetalleImpuestos

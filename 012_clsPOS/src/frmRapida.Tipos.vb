@@ -1,5 +1,4 @@
-' Nested types of frmRapida: the concept and document entries as frmAbonoTickets and frmPoliticas2015 hold them,
-' and the tax split of frmComanda.
+' Nested types of frmRapida: a payment concept entry, a document entry and the tax split of a price.
 Partial Class frmRapida
 
     Private Structure SConceptos

@@ -1,5 +1,4 @@
-' Nested types of frmRapida20: the concept and document entries as frmAbonoTickets and frmPoliticas2015 hold them,
-' and the tax split of frmComanda.
+' Nested types of frmRapida20: a payment concept entry, a document entry and the tax split of a price.
 Partial Class frmRapida20
 
     Private Structure SConceptos
