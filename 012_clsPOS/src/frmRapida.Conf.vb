@@ -12,10 +12,10 @@ Partial Class frmRapida
         Dim Cmd As New System.Data.SqlClient.SqlCommand("SELECT CLAVE, CONCEPTO FROM DEF_DOCTOS WHERE TIPO=@TIPO AND FAMILIA=@FAMILIA ORDER BY CLAVE", cnn)
         Cmd.Parameters.AddWithValue("@TIPO", Tipo)
         Cmd.Parameters.AddWithValue("@FAMILIA", Familia)
-        Dim d As New DataTable
-        d.Load(Cmd.ExecuteReader())
+        Dim Datos As New DataTable
+        Datos.Load(Cmd.ExecuteReader())
         cboDocumento.Items.Clear()
-        For Each dr As DataRow In d.Rows
+        For Each dr As DataRow In Datos.Rows
             If cboDocumento.Items.Count > UBound(Doctos) Then Exit For
             Doctos(cboDocumento.Items.Count).Clave = dr(0)
             Doctos(cboDocumento.Items.Count).Descripcion = dr(1)

@@ -11,12 +11,12 @@ Partial Class frmRapida
         If Not cn.Conexion(cnn) Then Exit Sub
         Dim Cmd As New System.Data.SqlClient.SqlCommand("SELECT SERIE, FOLIO FROM DEF_DOCTOS WHERE CLAVE=@CLAVE", cnn)
         Cmd.Parameters.AddWithValue("@CLAVE", Concepto)
-        Dim d As New DataTable
-        d.Load(Cmd.ExecuteReader())
+        Dim Datos As New DataTable
+        Datos.Load(Cmd.ExecuteReader())
         cnn.Close()
         txtUsuario.Texto = GlobalUsuario
-        txtSerie.Texto = d.Rows(0)("SERIE")
-        txtFolio.Texto = d.Rows(0)("FOLIO")
+        txtSerie.Texto = Datos.Rows(0)("SERIE")
+        txtFolio.Texto = Datos.Rows(0)("FOLIO")
         CargarConceptos()
     End Sub
 
@@ -46,15 +46,15 @@ Partial Class frmRapida
         If Not cn.Conexion(cnn) Then Exit Sub
         Dim Cmd As New System.Data.SqlClient.SqlCommand("SELECT NOMBRE, DIAS_CREDITO FROM PROVEEDORES WHERE CLAVE=@CLAVE", cnn)
         Cmd.Parameters.AddWithValue("@CLAVE", txtProveedor.Texto)
-        Dim d As New DataTable
-        d.Load(Cmd.ExecuteReader())
+        Dim Datos As New DataTable
+        Datos.Load(Cmd.ExecuteReader())
         cnn.Close()
-        If d.Rows.Count = 0 Then
+        If Datos.Rows.Count = 0 Then
             ErrorProvider1.SetError(txtProveedor, "El Proveedor con la clave " & txtProveedor.Texto & " no se encontró.")
         Else
             ErrorProvider1.Clear()
-            txtNombreProveedor.Texto = d.Rows(0)("NOMBRE")
-            DiasCredito = d.Rows(0)("DIAS_CREDITO")
+            txtNombreProveedor.Texto = Datos.Rows(0)("NOMBRE")
+            DiasCredito = Datos.Rows(0)("DIAS_CREDITO")
             FechaV = txtFecha.Fecha.AddDays(DiasCredito)
         End If
     End Sub
