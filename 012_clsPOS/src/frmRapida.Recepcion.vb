@@ -17,8 +17,7 @@ Partial Class frmRapida
     End Sub
 
     Private Sub btnNuevoP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNuevoP.Click
-        Dim I As New clsInventario.clsInventario
-        I.NuevoCodigo(True)
+        Call New clsInventario.clsInventario().NuevoCodigo(True)
         txtCodigo.Enfoca()
     End Sub
 

@@ -16,8 +16,7 @@ Partial Class frmRapida20
     End Sub
 
     Private Sub btnNuevoP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNuevoP.Click
-        Dim I As New clsInventario.clsInventario
-        I.NuevoCodigo(True)
+        Call New clsInventario.clsInventario().NuevoCodigo(True)
         txtCodigo.Enfoca()
     End Sub
 
