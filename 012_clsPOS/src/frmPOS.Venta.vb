@@ -135,8 +135,7 @@ Partial Public Class frmPOS
 
     ''' <summary>The ticket of the saved note on the ticket printer (Conf.ini IMPRESORAPOS).</summary>
     Private Sub Imprimir()
-        Dim Imp As New clsTermica80.clsTermica
-        Imp.Imprime(ID)
+        Call New clsTermica80.clsTermica().Imprime(ID)
     End Sub
 
     ''' <summary>An empty note, the counter customer and the grid open again.</summary>

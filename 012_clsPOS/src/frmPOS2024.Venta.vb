@@ -212,8 +212,7 @@ Partial Public Class frmPOS2024
 
     ''' <summary>The ticket of the saved note on the ticket printer (Conf.ini IMPRESORAPOS).</summary>
     Private Sub Imprimir()
-        Dim Imp As New clsTermica80.clsTermica
-        Imp.Imprime(ID)
+        Call New clsTermica80.clsTermica().Imprime(ID)
     End Sub
 
     Private Sub NuevaNota()
