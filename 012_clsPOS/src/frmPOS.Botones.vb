@@ -18,8 +18,7 @@ Partial Public Class frmPOS
 
     Private Sub btnRetiros_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRetiros.Click
         If TIPOCAJA = "VENTAS" Then Exit Sub
-        Dim Retiro As New frmAutoretiro
-        Retiro.Show()
+        Call New frmAutoretiro().Show()
     End Sub
 
     Private Sub picTema_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picTema.Click

@@ -40,14 +40,12 @@ Partial Public Class frmPOS2024
 
     Private Sub btnRutas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRutas.Click
         If Not Acceso.Acceso(681, True, "") Then Exit Sub
-        Dim Forma As New frmRutas
-        Forma.Show()
+        Call New frmRutas().Show()
     End Sub
 
     Private Sub btnSelectivo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelectivo.Click
         If Not Acceso.Acceso(680, True, "") Then Exit Sub
-        Dim Forma As New frmSelectivos
-        Forma.Show()
+        Call New frmSelectivos().Show()
     End Sub
 
     Private Sub cboPrecio_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboPrecio.SelectedIndexChanged

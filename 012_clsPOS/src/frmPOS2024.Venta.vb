@@ -290,8 +290,7 @@ Partial Public Class frmPOS2024
 
     ''' <summary>Credit customers (frmCreditos), as the touch POS opens them.</summary>
     Private Sub btnCreditos_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCreditos.Click
-        Dim f As New frmCreditos
-        f.Show()
+        Call New frmCreditos().Show()
     End Sub
 
 End Class
