@@ -435,7 +435,7 @@ Public Class frmAbonoTickets
 
     Private Sub btnCliente_Click(sender As Object, e As EventArgs) Handles btnCliente.Click
         ' The access right is checked before the client record can be edited.
-        If Acceso.Acceso(1102, True, "") = False Then
+        If Acceso.Acceso(Modulos.actualizacionCliente, True, "") = False Then
             Exit Sub
 
         End If

@@ -92,7 +92,7 @@ Public Class frmClienteCFDI
 
     Private Sub btnCliente_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCliente.Click
         ' The access check runs before the key is validated.
-        If Not Acceso.Acceso(1102, True, "") Then Exit Sub
+        If Not Acceso.Acceso(Modulos.actualizacionCliente, True, "") Then Exit Sub
         If Len(txtCliente.Texto) = 0 Then
             txtCliente.Enfoca()
             Exit Sub

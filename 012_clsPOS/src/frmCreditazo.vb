@@ -102,7 +102,7 @@ Public Class frmCreditazo
     End Sub
 
     Private Sub btnCliente_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCliente.Click
-        If Not Acceso.Acceso(1102, True, "") Then Exit Sub
+        If Not Acceso.Acceso(Modulos.actualizacionCliente, True, "") Then Exit Sub
         If Len(txtCliente.Texto) = 0 Then
             txtCliente.Enfoca()
             Exit Sub
