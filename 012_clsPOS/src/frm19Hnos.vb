@@ -885,7 +885,7 @@ Public Class frm19Hnos
 
     Private Sub btnCorte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCorte.Click
 
-        If Acceso.Acceso(662, True, "") = False Then Exit Sub
+        If Acceso.Acceso(IDAcceso.CorteY, True, "") = False Then Exit Sub
 
         ' A cash cut is refused while the open ticket has a total.
         If Val(txtTotal.Tag) > 0 Then

@@ -954,7 +954,7 @@ Public Class frmAlmacenTouch
     End Sub
 
     Private Sub btnCorte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If Not Acceso.Acceso(662, True, "") Then
+        If Not Acceso.Acceso(IDAcceso.CorteY, True, "") Then
             Exit Sub
         End If
 

@@ -1131,7 +1131,7 @@ Public Class frmPOSSelrolin
 
     Private Sub btnCorte_Click(sender As Object, e As EventArgs)
 
-        If Acceso.Acceso(662, True, "") = False Then Exit Sub
+        If Acceso.Acceso(IDAcceso.CorteY, True, "") = False Then Exit Sub
         If Val(txtTotal.Tag) > 0 Then
             Mensaje.Mensaje("No puedes realizar el corte Y mientras estes elaborando una venta", "", True, False, True)
             Exit Sub

@@ -186,7 +186,7 @@ Public Class frmPosTouch
     Private Sub frmTouch_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' These buttons are enabled by permission numbers checked through Acceso.
         Me.btnAltaInventario.Enabled = Acceso.Acceso(481, False, "")
-        btnCorteY.Enabled = Acceso.Acceso(662, False, "")
+        btnCorteY.Enabled = Acceso.Acceso(IDAcceso.CorteY, False, "")
         btnRecepcion.Enabled = Acceso.Acceso(951, False, "")
         With grid
             .SelectionMode = DataGridViewSelectionMode.FullRowSelect
@@ -982,7 +982,7 @@ Public Class frmPosTouch
         txtCodigo.Enfoca()
     End Sub
     Private Sub btnCorte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If Acceso.Acceso(662, True, "") = False Then Exit Sub
+        If Acceso.Acceso(IDAcceso.CorteY, True, "") = False Then Exit Sub
         If Val(txtTotal.Tag) > 0 Then
             Mensaje.Mensaje("No puedes realizar el corte Y mientras estes elaborando una venta", "", True, False, True)
         Else
@@ -1293,7 +1293,7 @@ Public Class frmPosTouch
     End Sub
 
     Private Sub btnCorteY_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCorteY.Click
-        If Acceso.Acceso(662, True, "") = False Then Exit Sub
+        If Acceso.Acceso(IDAcceso.CorteY, True, "") = False Then Exit Sub
         ' The cut is refused while a sale with a total above 0 is open.
         If Total > 0 Then
             Mensaje.Mensaje("No puedes realizar el corte Y mientras estes elaborando una venta", "", True, False, True)

@@ -159,7 +159,7 @@ Final:
 
         ' Each button follows the current user's access for its numbered right.
         btnAltaInventario.Enabled = Acceso.Acceso(481, False, "")
-        btnCorteY.Enabled = Acceso.Acceso(662, False, "")
+        btnCorteY.Enabled = Acceso.Acceso(IDAcceso.CorteY, False, "")
         btnRecepcion.Enabled = Acceso.Acceso(951, False, "")
         With grid
 
@@ -953,7 +953,7 @@ Final:
     Private Sub btnCorte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Requires right 662 and no sale in progress. After a completed cut, a user change is
         ' asked for.
-        If Acceso.Acceso(662, True, "") = False Then Exit Sub
+        If Acceso.Acceso(IDAcceso.CorteY, True, "") = False Then Exit Sub
         If Val(txtTotal.Tag) > 0 Then
             Mensaje.Mensaje("No puedes realizar el corte Y mientras estes elaborando una venta", "", True, False, True)
             Exit Sub
@@ -1261,7 +1261,7 @@ Final:
 
     Private Sub btnCorteY_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCorteY.Click
         ' Requires right 662 and no sale in progress.
-        If Acceso.Acceso(662, True, "") = False Then Exit Sub
+        If Acceso.Acceso(IDAcceso.CorteY, True, "") = False Then Exit Sub
         If Total > 0 Then
             Mensaje.Mensaje("No puedes realizar el corte Y mientras estes elaborando una venta", "", True, False, True)
             Exit Sub

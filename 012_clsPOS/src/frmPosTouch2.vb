@@ -210,7 +210,7 @@ Public Class frmPosTouch2
     ''' </summary>
     Private Sub frmTouch_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         btnAltaInventario.Enabled = Acceso.Acceso(481, False, "")
-        btnCorteY.Enabled = Acceso.Acceso(662, False, "")
+        btnCorteY.Enabled = Acceso.Acceso(IDAcceso.CorteY, False, "")
         btnRecepcion.Enabled = Acceso.Acceso(951, False, "")
         lblFecha.Text = Format(DameFechaPOS(), "dd/MMM/yy")
         With grid
@@ -1013,7 +1013,7 @@ resolver:
     Private Sub btnCorte_Click(sender As Object, e As EventArgs)
 
 
-        If Not Acceso.Acceso(662, True, "") Then Exit Sub
+        If Not Acceso.Acceso(IDAcceso.CorteY, True, "") Then Exit Sub
         If Val(txtTotal.Tag) > 0 Then
             Mensaje.Mensaje("No puedes realizar el corte Y mientras estes elaborando una venta", "", True, False, True)
             Exit Sub
@@ -1340,7 +1340,7 @@ resolver:
 
 
     Private Sub btnCorteY_Click(sender As Object, e As EventArgs) Handles btnCorteY.Click
-        If Not Acceso.Acceso(662, True, "") Then Exit Sub
+        If Not Acceso.Acceso(IDAcceso.CorteY, True, "") Then Exit Sub
         ' Blocked while the sale has a total.
         If Total > 0 Then
             Mensaje.Mensaje("No puedes realizar el corte Y mientras estes elaborando una venta", "", True, False, True)

@@ -121,7 +121,7 @@ Public Class frmSysalor2
     ''' </summary>
     Private Sub frmTouch_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         btnAltaInventario.Enabled = Acceso.Acceso(481, False, "")
-        btnCorteY.Enabled = Acceso.Acceso(662, False, "")
+        btnCorteY.Enabled = Acceso.Acceso(IDAcceso.CorteY, False, "")
         btnRecepcion.Enabled = Acceso.Acceso(668, False, "")
         txtFecha.Fecha = DameFechaPOS()
         ' The counter customer, as the stock movement of the sale names it; the order sheet prints its name.
@@ -993,7 +993,7 @@ Public Class frmSysalor2
     End Sub
 
     Private Sub btnCorte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If Not Acceso.Acceso(662, True, "") Then Exit Sub
+        If Not Acceso.Acceso(IDAcceso.CorteY, True, "") Then Exit Sub
 
         If Val(txtTotal.Tag) > 0 Then
             Mensaje.Mensaje("No puedes realizar el corte Y mientras estes elaborando una venta", "", True, False, True)
@@ -1348,7 +1348,7 @@ Public Class frmSysalor2
     End Sub
 
     Private Sub btnCorteY_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCorteY.Click
-        If Not Acceso.Acceso(662, True, "") Then Exit Sub
+        If Not Acceso.Acceso(IDAcceso.CorteY, True, "") Then Exit Sub
 
         ' A cut is not allowed while a ticket is in progress.
         If Total > 0 Then
