@@ -1173,7 +1173,7 @@ Public Class frmComanda
     End Sub
 
     Private Sub btnCorte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If Not Acceso.Acceso(662, True, "") Then Exit Sub
+        If Not Acceso.Acceso(IDAcceso.CorteY, True, "") Then Exit Sub
 
         ' The cut is refused while a sale is in progress, that is, while the total is above 0.
         If Val(txtTotal.Tag) > 0 Then

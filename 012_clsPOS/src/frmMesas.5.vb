@@ -464,7 +464,7 @@ Partial Public Class frmMesas
     Private Sub btnCorteY_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCorteY.Click
         ' The access check runs before the form is created, so a refused user never sees it. The
         ' window is modal, and this screen waits until it closes.
-        If Not modPOS.Acceso.Acceso(662, True, "") Then Exit Sub
+        If Not modPOS.Acceso.Acceso(IDAcceso.CorteY, True, "") Then Exit Sub
         Dim Cor As New frmCorteY2020
         Cor.ShowDialog()
     End Sub

@@ -547,7 +547,7 @@ Partial Public Class frmMesas2
 
         ' The report opens only when the access check returns True. ShowDialog then blocks this
         ' screen until the report closes.
-        If modPOS.Acceso.Acceso(662, True, "") = False Then Exit Sub
+        If modPOS.Acceso.Acceso(IDAcceso.CorteY, True, "") = False Then Exit Sub
 
         Dim f As New frmCorteY2020
         f.ShowDialog()

@@ -75,7 +75,7 @@ Public Class frmPedidos2
         Dim Linea As String
         Dim Imagen As String
         btnAltaInventario.Enabled = Acceso.Acceso(481) 'ALTA DE PRODUCTOS
-        btnCorteY.Enabled = Acceso.Acceso(662) 'REALIZAR CORTE Y
+        btnCorteY.Enabled = Acceso.Acceso(IDAcceso.CorteY) 'REALIZAR CORTE Y
         btnRecepcion.Enabled = Acceso.Acceso(668) 'RECEPCION
         txtFecha.Fecha = DameFechaPOS()
         With grid
@@ -922,7 +922,7 @@ Public Class frmPedidos2
     End Sub
 
     Private Sub btnCorte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If Not Acceso.Acceso(662, True) Then Exit Sub
+        If Not Acceso.Acceso(IDAcceso.CorteY, True) Then Exit Sub
         ' Tag holds the running total, so the Y cut is refused while a sale has any amount.
         If Val(txtTotal.Tag) > 0 Then
             modPOS.Mensaje.Mensaje("No puedes realizar el corte Y mientras estes elaborando una venta", "", True)
