@@ -256,7 +256,7 @@ Partial Public Class frmPOS
     Private Sub btnCorteY_Click(sender As System.Object, e As System.EventArgs) Handles btnCorteY.Click
 
 
-        If Acceso.Acceso(662, True, "") = False Then Exit Sub
+        If Acceso.Acceso(IDAcceso.CorteY, True, "") = False Then Exit Sub
 
 
         Dim Rob2018 As Boolean

@@ -454,7 +454,7 @@ Partial Public Class frmPOS2024
 
     Private Sub btnCorteY_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCorteY.Click
         ' Access right 662 is required for the Y closing, and right 657 for the Z closing.
-        If Not Acceso.Acceso(662, True, "") Then Exit Sub
+        If Not Acceso.Acceso(IDAcceso.CorteY, True, "") Then Exit Sub
 
         ' A closing is refused while the current ticket has a total, so an unsaved sale is never
         ' left out of the count.

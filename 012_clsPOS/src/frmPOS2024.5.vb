@@ -63,7 +63,7 @@ Partial Public Class frmPOS2024
         lblVendedor.Visible = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "VENDEDOR", False)
         cboVendedor.Visible = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "VENDEDOR", False)
 
-        btnCorteY.Enabled = Acceso.Acceso(662)
+        btnCorteY.Enabled = Acceso.Acceso(IDAcceso.CorteY)
         btnCorteZ.Enabled = Acceso.Acceso(657)
         btnAltaInventario.Enabled = Acceso.Acceso(481)
         btnAltaCliente.Enabled = Acceso.Acceso(1101)
