@@ -1,6 +1,6 @@
 ''' <summary>
-''' Names the POS forms use for access ids and settings: the numbers are the ones the
-''' sibling forms pass to Acceso.Acceso for the same action (655 orders look-up, 662 Y cut, 1102 customer edit).
+''' Names the POS forms use for access ids and settings: the access ids they pass to Acceso.Acceso
+''' (655 orders look-up, 662 Y cut, 1102 customer edit) and a Conf.ini default.
 ''' </summary>
 Public Module modAccesosPOS
 
