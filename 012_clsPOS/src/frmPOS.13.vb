@@ -531,7 +531,7 @@ ReGenera:
     Private Sub RecalcularTodo()
         Dim n As Integer
         For n = 0 To Grid.Rows.Count - 1
-            Grid.Item(Grid.Columns("%DESCTO").Index, n).Value = CDbl(txtDescuentoGeneral.Valor)
+            Grid.Item(Grid.Columns("%DESCTO").Index, n).Value = txtDescuentoGeneral.Valor
             Calculos(n)
         Next
     End Sub
@@ -550,7 +550,7 @@ ReGenera:
             If Grid.Item(Grid.Columns("CANTIDAD").Index, n).Value Is DBNull.Value Then Exit For
 
             With Grid
-                .Item(.Columns("%DESCTO").Index, n).Value = CDbl(txtDescuentoGeneral.Valor)
+                .Item(.Columns("%DESCTO").Index, n).Value = txtDescuentoGeneral.Valor
             End With
 
 
