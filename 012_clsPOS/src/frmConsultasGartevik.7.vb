@@ -95,9 +95,9 @@ Partial Public Class frmConsultasGartevik
         ' The reference joins series and folio, for example "A-15".
         Rencab("REFERENCIA") = Serie_OC & "-" & FolioOc
         Rencab("AFECTA_CXC") = False
-        Rencab("CARGOS") = CDbl(txtTotal.Valor)
+        Rencab("CARGOS") = txtTotal.Valor
         Rencab("ABONOS") = 0
-        Rencab("SALDO") = CDbl(txtTotal.Valor)
+        Rencab("SALDO") = txtTotal.Valor
         Rencab("SALDADO") = True
         Rencab("CLIENTE") = Cliente
         Rencab("SUBTOTAL_ANTES_DESC") = txtSubtotal.Valor
@@ -107,7 +107,7 @@ Partial Public Class frmConsultasGartevik
         Rencab("SUBTOTAL_DESP_DESC") = txtSubtotal.Valor - txtDescuento.Valor
         Rencab("IVA") = txtIVA.Valor
         Rencab("IEPS") = txtIEPS.Valor
-        Rencab("TOTAL") = CDbl(Me.txtTotal.Valor)
+        Rencab("TOTAL") = Me.txtTotal.Valor
         Rencab("VENDEDOR") = GlobalUsuario
         ' The ticket ID is written into the invoice so the invoice can be traced back to its
         ' ticket.
