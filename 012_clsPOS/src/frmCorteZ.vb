@@ -39,12 +39,12 @@ Public Class frmCorteZ
         Dim Ingresos As Object = Comando("SELECT SUM(IMPORTE) FROM INGRESOS_EGRESOS WHERE TIPO='I' AND CONCEPTO<>'EFECT' AND STATUS<>'C' AND" & Condicion(), Cnn).ExecuteScalar()
         Dim Egresos As Object = Comando("SELECT SUM(IMPORTE) FROM INGRESOS_EGRESOS WHERE TIPO='E' AND STATUS<>'C' AND" & Condicion(), Cnn).ExecuteScalar()
         Cnn.Close()
-        Dim I As Double = If(IsDBNull(Ingresos), 0, CDbl(Ingresos))
-        Dim E As Double = If(IsDBNull(Egresos), 0, Math.Abs(CDbl(Egresos)))
-        Total = Ventas + I - E
+        Dim TotalIngresos As Double = If(IsDBNull(Ingresos), 0, CDbl(Ingresos))
+        Dim TotalEgresos As Double = If(IsDBNull(Egresos), 0, Math.Abs(CDbl(Egresos)))
+        Total = Ventas + TotalIngresos - TotalEgresos
         lblVentas.Text = Format(Ventas, "#,##0.00")
-        lblIngresos.Text = Format(I, "#,##0.00")
-        lblEgresos.Text = Format(E, "#,##0.00")
+        lblIngresos.Text = Format(TotalIngresos, "#,##0.00")
+        lblEgresos.Text = Format(TotalEgresos, "#,##0.00")
         lblTotal.Text = Format(Total, "#,##0.00")
     End Sub
 
