@@ -36,16 +36,16 @@ Public Class frmFiltroVarios
     Private Sub btnAceptar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
         Grid.EndEdit()
         Dim Archivo As String = AppPath() & "\Bajar.ini"
-        Dim N As Integer = 0
+        Dim Cuantos As Integer = 0
         For Each R As DataGridViewRow In Grid.Rows
             If Val(R.Cells("CANTIDAD").Value) > 0 Then
-                EscribirDatosIni(Archivo, "DATOS", "CODIGO" & N, R.Cells("CODIGO").Value.ToString)
-                EscribirDatosIni(Archivo, "DATOS", "CANTIDAD" & N, CStr(Val(R.Cells("CANTIDAD").Value)))
-                N += 1
+                EscribirDatosIni(Archivo, "DATOS", "CODIGO" & Cuantos, R.Cells("CODIGO").Value.ToString)
+                EscribirDatosIni(Archivo, "DATOS", "CANTIDAD" & Cuantos, CStr(Val(R.Cells("CANTIDAD").Value)))
+                Cuantos += 1
             End If
         Next
-        EscribirDatosIni(Archivo, "DATOS", "CUANTOS", CStr(N))
-        Ok = N > 0
+        EscribirDatosIni(Archivo, "DATOS", "CUANTOS", CStr(Cuantos))
+        Ok = Cuantos > 0
         Me.Close()
     End Sub
 
