@@ -210,9 +210,9 @@ Public Class frmPedidos19Hnos
         Next
         panelP.Controls.Clear()
         For Each c As Control In lista
-            Dim f As Font = c.Font
+            Dim fnt As Font = c.Font
             c.Dispose()
-            If TypeOf c Is btnPedidos19.UserControl1 Then f.Dispose()
+            If TypeOf c Is btnPedidos19.UserControl1 Then fnt.Dispose()
         Next
     End Sub
 
