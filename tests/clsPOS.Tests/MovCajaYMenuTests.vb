@@ -23,7 +23,7 @@ Public Class MovCajaYMenuTests
         Return DirectCast(f.Controls.Find(nombre, True)(0), T)
     End Function
 
-    ' 019.4: a withdrawal is saved negative and its slip (ImprimeMovCaja) prints its concept and amount.
+    ' A withdrawal is saved negative and its slip (ImprimeMovCaja) prints its concept and amount.
     <Fact>
     Public Sub Retiro_GrabaElMovimientoEImprimeSuComprobante()
         Dim f As New Global.clsPOS.frmIngresosEgresos
@@ -58,8 +58,8 @@ Public Class MovCajaYMenuTests
         Call New Global.clsPOS.clsPOS().Bridaza()
         Assert.Single(Application.OpenForms.OfType(Of Global.clsPOS.frm19Hnos)())
     End Sub
-    ' 48.4: a 19 Hnos sale of 195 paid with 200 cash books EFECT 200 and the change EFECT -5, so its income rows net
-    ' to the sale (the cash path saved the sale total as the cash and the rows came to 190).
+    ' A 19 Hnos sale of 195 paid with 200 cash books EFECT 200 and the change EFECT -5, so its income rows net
+    ' to the sale.
     <Fact>
     Public Sub Bridaza_ElEfectivoConCambioSumaLaVenta()
         Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('CARNES', 1, '', 'CARNES')")
@@ -79,8 +79,8 @@ Public Class MovCajaYMenuTests
         End Using
         Assert.Equal(195.0, CDbl(Base.Escalar("SELECT SUM(IMPORTE) FROM INGRESOS_EGRESOS")), 2)
     End Sub
-    ' 012: a touched 19 Hnos product opens the price window (frmPreciosUniversal) at the product's price, which its line
-    ' takes (the window showed Precio, which no caller sets, so it opened at 0).
+    ' A touched 19 Hnos product opens the price window (frmPreciosUniversal) at the product's price, which its line
+    ' takes.
     <Fact>
     Public Sub Bridaza_ElProductoTocadoLlevaSuPrecio()
         Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('CARNES', 1, '', 'CARNES')")
@@ -108,8 +108,8 @@ Public Class MovCajaYMenuTests
         Assert.Equal("195", Precio)
         Assert.Equal(390.0, CDbl(Control(Of TextBox)(f, "txtTotal").Tag), 2)
     End Sub
-    ' 012.8: a Zalnovik order (Punto de Venta › Venta Zalnovik) saves each line with its description, which the order
-    ' sheet it prints reads from PARTIDAS (a line saved without it ended the print).
+    ' A Zalnovik order (Punto de Venta › Venta Zalnovik) saves each line with its description, which the order
+    ' sheet it prints reads from PARTIDAS.
     <Fact>
     Public Sub Zalnovik_GrabaLasPartidasConSuDescripcionEImprimeLaHoja()
         Using Cn As New SqlClient.SqlConnection(Base.Cadena)
@@ -137,8 +137,8 @@ Public Class MovCajaYMenuTests
         Assert.Equal("AZUCAR ESTANDAR 1KG", CStr(Base.Escalar("SELECT DESCRIPCION FROM PARTIDAS WHERE CODIGO='AZUC02'")))
         Assert.Equal(0, Control(Of DataGridView)(f, "grid").Rows.Count)
     End Sub
-    ' 012.6: Pedidos (Punto de Venta › Pedidos, clsPOS.Pedidos) saves the order on Grabar and prints its sheet with each
-    ' line's quantity right-aligned beside its description (Mono's printer pages left them out).
+    ' Pedidos (Punto de Venta › Pedidos, clsPOS.Pedidos) saves the order on Grabar and prints its sheet with each
+    ' line's quantity right-aligned beside its description.
     <Fact>
     Public Sub Pedidos_LaHojaDelPedidoImprimeLasCantidades()
         Using Cn As New SqlClient.SqlConnection(Base.Cadena)
@@ -176,7 +176,7 @@ Public Class MovCajaYMenuTests
         Assert.Contains("24.00", Texto)
     End Sub
     ' Pedidos takes the typed code of a product that is not weighed (BOOLLIBRE1 off) as a line with its first unit
-    ' (TXTLIBRE2); the look-up read PRECIO1, which it does not select, so the product never went in.
+    ' (TXTLIBRE2).
     <Fact>
     Public Sub Pedidos_ElCodigoDeUnProductoNoPesadoEntraConSuUnidad()
         Using Cn As New SqlClient.SqlConnection(Base.Cadena)
@@ -198,7 +198,7 @@ Public Class MovCajaYMenuTests
         Assert.Equal("CJ", CStr(Linea.Cells("UMED").Value))
         Assert.Equal(1.0, CDbl(Linea.Cells("CANTIDAD").Value))
     End Sub
-    ' A line coded SALIR shows salir.png beside the program on Pedidos' line bar (its path with "\" ended the Load).
+    ' A line coded SALIR shows salir.png beside the program on Pedidos' line bar.
     <Fact>
     Public Sub Pedidos_LaLineaSalirMuestraSuImagen()
         Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION, IMAGENSTR) VALUES ('BEBIDAS', 1, '', 'BEBIDAS', 'bebidas')")
@@ -210,7 +210,7 @@ Public Class MovCajaYMenuTests
         Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmPedidos2)().Single()
         Assert.NotNull(Control(Of Panel)(f, "panelTop").Controls.OfType(Of Button)().Single(Function(b) CStr(b.Tag) = "SALIR").Image)
     End Sub
-    ' A line's picture Imagen/Lineas/<IMAGENSTR>bn.png shows on Pedidos' line bar (its path with "\" ended the Load).
+    ' A line's picture Imagen/Lineas/<IMAGENSTR>bn.png shows on Pedidos' line bar.
     <Fact>
     Public Sub Pedidos_LaLineaMuestraSuImagen()
         Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION, IMAGENSTR) VALUES ('BEBIDAS', 1, '', 'BEBIDAS', 'bebidas')")
@@ -222,7 +222,7 @@ Public Class MovCajaYMenuTests
         Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmPedidos2)().Single()
         Assert.NotNull(Control(Of Panel)(f, "panelTop").Controls.OfType(Of Button)().Single(Function(b) CStr(b.Tag) = "BEBIDAS").Image)
     End Sub
-    ' 012.5: Gartevik (Punto de Venta › Gartevik, clsPOS.Gartevik) shows an area's active sellers with their pictures
+    ' Gartevik (Punto de Venta › Gartevik, clsPOS.Gartevik) shows an area's active sellers with their pictures
     ' (VENDEDORES.IMAGEN, else Galeria\none.png beside the program).
     <Fact>
     Public Sub Gartevik_ElAreaMuestraSusVendedores()
@@ -241,7 +241,7 @@ Public Class MovCajaYMenuTests
         Assert.Equal("V01", CStr(Vendedor.Tag))
         Assert.NotNull(Vendedor.Image)
     End Sub
-    ' 012.4: a table's comanda (Conf.ini COMANDA, frmMesas › frmComanda) is kept open on the table (STATUS M) and its
+    ' A table's comanda (Conf.ini COMANDA, frmMesas › frmComanda) is kept open on the table (STATUS M) and its
     ' lines with their notes go to the kitchen printer on Grabar.
     <Fact>
     Public Sub Comanda_GrabaLaMesaAbiertaEImprimeLaComanda()
@@ -264,8 +264,8 @@ Public Class MovCajaYMenuTests
         Assert.Contains("CAFE", Texto)
         Assert.Contains("SIN AZUCAR", Texto)
     End Sub
-    ' 012.4: the tables screen (frmMesas) marks the tables and bar seats with an open order, also those opened without
-    ' notes (a NULL OBSERVACIONES stopped the load, so no bar seat was marked).
+    ' The tables screen (frmMesas) marks the tables and bar seats with an open order, also those opened without
+    ' notes (OBSERVACIONES NULL).
     <Fact>
     Public Sub Mesas_MarcaLaBarraAbiertaTrasUnaMesaSinNotas()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "COMANDAPAGAR", "False")
@@ -275,8 +275,8 @@ Public Class MovCajaYMenuTests
         f.Show()
         Assert.Same(Control(Of PictureBox)(f, "picBarraOcupada").Image, Control(Of Button)(f, "btnBarra2").Image)
     End Sub
-    ' 012.4: paying a table's ticket reopened after later folios were issued leaves Folios.fol ahead, and the paid
-    ' sale keeps its lines' total in TOTALPRECIO1 (the file went back to the old folio plus one; TOTALPRECIO1 was 0).
+    ' Paying a table's ticket reopened after later folios were issued leaves Folios.fol ahead, and the paid
+    ' sale keeps its lines' total in TOTALPRECIO1.
     <Fact>
     Public Sub Comanda_PagarUnaMesaReabiertaNoRegresaElFolio()
         BaseDePrueba.EscribeIni("Folios.fol", "DATOS", "FOLIO", "3")
@@ -309,7 +309,7 @@ Public Class MovCajaYMenuTests
         Assert.Equal("3", Ini.GetString("DATOS", "FOLIO", ""))
         Assert.Equal(70.0, CDbl(Base.Escalar("SELECT TOTALPRECIO1 FROM CABEZAS WHERE STATUS='A'")), 2)
     End Sub
-    ' 012.4: with COMANDA2, the lines chosen for the first printer in the printer setup (frmConfImpresoras, from the POS
+    ' With COMANDA2, the lines chosen for the first printer in the printer setup (frmConfImpresoras, from the POS
     ' parameters) are the ones frmComanda2's Grabar prints on it.
     <Fact>
     Public Sub Comanda2_LasLineasDeLaConfiguracionSeImprimenEnSuImpresora()
@@ -341,7 +341,7 @@ Public Class MovCajaYMenuTests
         Assert.Contains("CAFE", Texto)
         Assert.Contains("TACOS", Texto)
     End Sub
-    ' 012.38: Soldelin's Consultas/Abonar (frmConsultarAbonar) lists a route's open charges with up to three payments
+    ' Soldelin's Consultas/Abonar (frmConsultarAbonar) lists a route's open charges with up to three payments
     ' beside each and the balance left.
     <Fact>
     Public Sub ConsultarAbonar_MuestraCargosYAbonosDeLaRuta()
@@ -363,8 +363,7 @@ Public Class MovCajaYMenuTests
         Assert.Equal(200.0, CDbl(Grid.Item("ABONO1", 0).Value), 2)
         Assert.Equal(300.0, CDbl(Grid.Item("SALDO", 0).Value), 2)
     End Sub
-    ' Two Selrolin sales saved in a row get folios 1 and 2, and the screen then shows 3 (the folio shown
-    ' never moved, so both were saved as 1).
+    ' Two Selrolin sales saved in a row get folios 1 and 2, and the screen then shows 3.
     <Fact>
     Public Sub Selrolin_DosVentasTomanDosFolios()
         BaseDePrueba.EscribeIni("Folios.fol", "DATOS", "FOLIO", "1")
@@ -389,8 +388,8 @@ Public Class MovCajaYMenuTests
         Assert.Equal(2, CInt(Base.Escalar("SELECT FOLIO FROM CABEZAS WHERE ID=(SELECT MAX(ID) FROM CABEZAS)")))
         Assert.Equal("3", Control(Of ClassLibrary1.UserControl1)(f, "txtFolio").Texto)
     End Sub
-    ' 012.38: the detail of a saved collection (frmVerDetalle, from the payments history) prints its lines also when a
-    ' line has no second or third payment stored (a NULL amount ended the print in an error).
+    ' The detail of a saved collection (frmVerDetalle, from the payments history) prints its lines also when a
+    ' line has no second or third payment stored.
     <Fact>
     Public Sub VerDetalle_ImprimeUnaLineaSinSegundoAbono()
         Base.Escalar("INSERT INTO ABONOS_DET (IDABONO, CLAVE, CLIENTE, FECHA, REF, CARGO, ABONO1, ABONO2, ABONO3, SALDO, ABONO) VALUES (1, 'C001', 'JUAN PEREZ', '20260301', 'T-7', 500, 200, NULL, NULL, 300, 200)")
