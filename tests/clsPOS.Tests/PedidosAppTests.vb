@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Reflection
 Imports Xunit
 
-' Orders from the order app (012.42): the order-app service stand-in (stubs/PedidosOff) on a free port, the proxy's URL
+' Orders from the order app: the order-app service stand-in (stubs/PedidosOff) on a free port, the proxy's URL
 ' (setting) pointed at it in memory; POS 2024's sync image (Conf.ini NUBE) lists the app's agents and open orders
 ' (frmBajaPedido) and the chosen order's lines come into the sale at the app's prices, its reference onto the note.
 Public Class PedidosAppTests
