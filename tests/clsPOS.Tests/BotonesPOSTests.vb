@@ -190,7 +190,7 @@ Public Class BotonesPOSTests
     End Function
 
     ' A return on a fully paid credit ticket (Gartevik's return, clsDevolucionesGartevik) is paid back in cash only:
-    ' the customer's balance and the ticket's payment are left as they were (they were lowered and raised as well).
+    ' the customer's balance and the ticket's payment are left as they were.
     <Fact>
     Public Sub DevolucionDeCreditoPagado_SoloDevuelveEfectivo()
         Dim Lineas As DataTable = TicketDeCreditoDevuelto("C002", 0, 116)
@@ -203,7 +203,7 @@ Public Class BotonesPOSTests
     End Sub
 
     ' A return on a credit ticket still owing cents (clsDevoluciones) goes to the customer's credit, not out of the
-    ' till: the balance was floored to whole units, so 0.50 owing counted as paid and the 116 was paid back in cash.
+    ' till: with 0.50 still owing, the 116 lowers the customer's balance to -115.50.
     <Fact>
     Public Sub DevolucionDeCreditoQueDebeCentavos_VaAlSaldo()
         Dim Lineas As DataTable = TicketDeCreditoDevuelto("C003", 0.5, 115.5)
