@@ -60,7 +60,7 @@ Public Class PoliticasRutasTests
         Assert.Equal("P2021", CStr(Grid("CLAVE", 0).Value))
     End Sub
 
-    ' A line-item policy with no linked products opens for editing (adding zero rows to its grid threw in Load).
+    ' A line-item policy with no linked products opens for editing.
     <Fact>
     Public Sub Politicas2015_LaPoliticaSinProductosSeAbreParaEditar()
         Base.Escalar("INSERT INTO POLITICAS (CLAVE, DESCRIPCION, STATUS, TIPOPOLITICA, TIPOOFERTA, SEAPLICA, PORC_DESCTO, CANTIDAD, VIGENCIA, ACUMULATIVA, SUSTITUTIVA, FECHAI, FECHAF) VALUES ('POL1', 'DESCUENTO FRUTA', 'A', 'PARTIDAS', 'DESCUENTO', 'SIEMPRE', 10, 1, 0, 1, 0, '20260301', '20260301')")
@@ -71,7 +71,7 @@ Public Class PoliticasRutasTests
     End Sub
 
     ' Soldelin's collection assignment (frmAsignarCobranzaSoldelin): a note taken off the list with Supr before saving
-    ' is not charged to the route (the total kept its amount).
+    ' is not charged to the route.
     <Fact>
     Public Sub AsignarCobranza_LaNotaQuitadaNoSeCarga()
         For Each Sql As String In {"INSERT INTO ZONA (ZONA) VALUES ('RUTA NORTE')",
@@ -95,8 +95,7 @@ Public Class PoliticasRutasTests
         Assert.Equal(300.0, CDbl(Base.Escalar("SELECT CARGO FROM ASIGNACIONES")), 2)
     End Sub
 
-    ' Soldelin's routes (frmRutasSoldelin): a ticket taken off the assigned list before saving is not charged to the route
-    ' (TOTAL, SALDO and the assignment's CARGO came from the checked rows, not from the assigned tickets).
+    ' Soldelin's routes (frmRutasSoldelin): a ticket taken off the assigned list before saving is not charged to the route.
     <Fact>
     Public Sub RutasSoldelin_LaNotaQuitadaNoSeCargaALaRuta()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FECHA", CStr(Date.Today))
@@ -127,8 +126,7 @@ Public Class PoliticasRutasTests
     End Sub
 
     ' Soldelin's route detail (frmVerRutaSoldelin, from the open routes' tiles): a settled route whose ticket had a
-    ' return shows the balance it was saved with, the ticket total less payments and returns (the saved balance,
-    ' already net of them, was reduced by them again).
+    ' return shows the balance it was saved with, the ticket total less payments and returns.
     <Fact>
     Public Sub VerRuta_RutaLiquidadaConDevolucion_MuestraSuSaldo()
         For Each Sql As String In {"INSERT INTO CLIENTES (CLAVE, NOMBRE) VALUES ('C001', 'JUAN PEREZ')",
