@@ -60,7 +60,7 @@ Public Class VentaPOS2024Tests
         Assert.Equal(151.0, CDbl(Base.Escalar("SELECT TOTAL FROM CABEZAS WHERE STATUS='A'")), 2)
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM PARTIDAS")))
         Assert.Equal(0.0, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor)
-        ' The cleared screen offers no Imprimir (it printed note 0 and ended the program).
+        ' The cleared screen offers no Imprimir.
         Assert.False(Control(Of Button)(f, "btnImprimir").Visible)
     End Sub
 
@@ -96,7 +96,7 @@ Public Class VentaPOS2024Tests
         Assert.Equal("POS-" & CStr(Base.Escalar("SELECT FOLIO FROM CABEZAS")), CStr(Base.Escalar("SELECT REFERENCIA FROM INGRESOS_EGRESOS WHERE CONCEPTO='EFECT'")))
     End Sub
 
-    ' 012.46: a customer's sale earns the points of its lines (INVENTARIO.NUMLIBRE1 per cent of the price) with
+    ' A customer's sale earns the points of its lines (INVENTARIO.NUMLIBRE1 per cent of the price) with
     ' Conf.ini ACUMULA, on the customer and on the note; a walk-in sale (MOSTR) earns none.
     <Fact>
     Public Sub VentaAClienteConAcumula_SumaPuntosAlClienteYALaNota()
@@ -137,7 +137,7 @@ Public Class VentaPOS2024Tests
     End Sub
 
     ' With lines grouped (AGRUPAR), a code scanned again joins its line: ten CAFE01 at 116 less 3.3% (net 112.172 each)
-    ' come to 1,121.72, as when added at once; the joined line took its net price rounded to 2 decimals (1,121.70).
+    ' come to 1,121.72, as when added at once.
     <Fact>
     Public Sub CodigoRepetidoConDescuento_TotalComoUnaSolaPartida()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AGRUPAR", "True")
@@ -165,7 +165,7 @@ Public Class VentaPOS2024Tests
     End Sub
 
     ' A price increase window within one day (PromosInc.ini INICIAL to FINAL) that leaves out the current hour raises
-    ' no price: CAFE01 goes in at its 116, not 10% more (the hours before or after the window counted as inside).
+    ' no price: CAFE01 goes in at its 116, not 10% more.
     <Fact>
     Public Sub IncrementoFueraDeSuHorario_NoSubeElPrecio()
         Dim Hora As Integer = Date.Now.Hour
@@ -193,7 +193,7 @@ Public Class VentaPOS2024Tests
         End Try
     End Sub
 
-    ' The last-ticket button for a user with no ticket yet (MAX(ID) is NULL) crashed; the screen goes back to a new
+    ' The last-ticket button for a user with no ticket yet (MAX(ID) is NULL) sends the screen back to a new
     ' sale, where a code goes in as usual.
     <Fact>
     Public Sub UltimoTicket_SinNotasDelUsuario_VuelveAVentaNueva()
@@ -216,7 +216,7 @@ Public Class VentaPOS2024Tests
     End Sub
 
     ' A kit (KITTS policy, one CAFE01 at 100 instead of 116) entered twice at once ("2*CAFE01") gets a discount line
-    ' of 2 x 16; its total was one kit's 16, so the sale came to 216 instead of 200.
+    ' of 2 x 16, so the sale comes to 200.
     <Fact>
     Public Sub KitEntradoDosVeces_DescuentaLosDosKits()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PROMOCIONES", "1")
