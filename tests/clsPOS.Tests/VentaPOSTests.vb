@@ -112,7 +112,7 @@ Public Class VentaPOSTests
     End Sub
 
     ' Shift+F9: frmCreditazo takes the credit customer and a down payment; the note is saved on credit, the unpaid
-    ' part goes to the customer's balance and to the CREDITO income row.; with ACUMULA it earns no points yet (they come when
+    ' part goes to the customer's balance and to the CREDITO income row; with ACUMULA it earns no points yet (they come when
     ' it is paid off in frmAbonoTickets, so the note counts them once).
     <Fact>
     Public Sub VentaACredito_ConAnticipo_CargaElRestoAlSaldoDelCliente()
@@ -330,8 +330,7 @@ Public Class VentaPOSTests
         End Try
     End Sub
 
-    ' 3.5 weighed units of a one-product kit make 3 complete kits: the discount is 3 x (116 - 100), not the
-    ' 4 kits that rounding 3.5 gave.
+    ' 3.5 weighed units of a one-product kit make 3 complete kits: the discount is 3 x (116 - 100).
     <Fact>
     Public Sub KitConCantidadFraccionaria_CuentaSoloKitsCompletos()
         Ejecuta("INSERT INTO POLITICAS (CLAVE, DESCRIPCION, STATUS, TIPOPOLITICA, VIGENCIA, FECHAI, FECHAF, PRECIO_OFERTA) VALUES ('K1', 'KIT CAFE', 'A', 'KITTS', 0, '20000101', '20991231', 100)")
