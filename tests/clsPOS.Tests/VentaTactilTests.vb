@@ -29,8 +29,7 @@ Public Class VentaTactilTests
     End Function
 
     ' With TOUCH1366 a touched product opens frmPrecioSimple, whose price button runs Mete with the
-    ' product's picture Imagen\<TXTLIBRE1>.png and 8x8.png beside the program (Mete read them through "\" and
-    ' c:\RenreRo.net, and the sale could not go on); the sale is saved with its change.
+    ' product's picture Imagen\<TXTLIBRE1>.png and 8x8.png beside the program; the sale is saved with its change.
     <Fact>
     Public Sub Touch1366_ElProductoTocadoSeVendeConSuCambio()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TOUCH1366", "True")
@@ -66,8 +65,7 @@ Public Class VentaTactilTests
     End Sub
 
     ' With TOUCH1366 a product whose own picture (Imagen\<TXTLIBRE1>.png) is missing shows Imagen\none.png and is
-    ' sold with its line's picture Imagen\Lineas\<IMAGEN>.png (Mete read Imagen\<IMAGEN>.png, which is not there, and the sale could
-    ' not go on); the sale saves its total at price 1 in TOTALPRECIO1 (was 0).
+    ' sold with its line's picture Imagen\Lineas\<IMAGEN>.png; the sale saves its total at price 1 in TOTALPRECIO1.
     <Fact>
     Public Sub Touch1366_ElProductoSinSuImagenSeVendeConLaDeSuLinea()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TOUCH1366", "True")
@@ -102,7 +100,7 @@ Public Class VentaTactilTests
     End Sub
 
     ' With no touch flag (frmPosTouch), a paused note saves the sum of its lines as TOTALANTESDESC and a charged
-    ' sale saves it as TOTALPRECIO1 (both were saved as 0).
+    ' sale saves it as TOTALPRECIO1.
     <Fact>
     Public Sub Touch_LaNotaPausadaYLaVentaGrabanSusTotales()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TIPOCAJA", "VENTASCOBRO")
@@ -130,8 +128,7 @@ Public Class VentaTactilTests
         Assert.Equal(50.0, CDbl(Base.Escalar("SELECT TOTALPRECIO1 FROM CABEZAS WHERE STATUS='A'")), 2)
     End Sub
 
-    ' With TOUCH2018 the payment window (frmPagoTouch2) gives the change, which the sale saves (it
-    ' never set Cambio, so a sale of 135 paid with 150 saved 0).
+    ' With TOUCH2018 the payment window (frmPagoTouch2) gives the change, which the sale saves.
     <Fact>
     Public Sub Touch2018_GrabaElCambioDelPago()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TOUCH2018", "True")
@@ -156,8 +153,7 @@ Public Class VentaTactilTests
         Assert.Equal(15.0, CDbl(Base.Escalar("SELECT CAMBIO FROM CABEZAS")), 2)
     End Sub
 
-    ' With SYSALOR2, Envíos saves the order with its address and one income row of its total (the order
-    ' dialog handed Grabar no payment table, and the save ended the program).
+    ' With SYSALOR2, Envíos saves the order with its address and one income row of its total.
     <Fact>
     Public Sub Sysalor2_ElEnvioGrabaLaNotaConSuIngreso()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "SYSALOR2", "True")
@@ -215,7 +211,7 @@ Public Class VentaTactilTests
         Assert.Equal(0.0, CDbl(Base.Escalar("SELECT PAGO FROM CABEZAS")), 2)
     End Sub
 
-    ' On a payments till (TIPOCAJA COBROS) a paused note goes to CABEZAS_PAGOS: Play lists it (the list read CABEZAS),
+    ' On a payments till (TIPOCAJA COBROS) a paused note goes to CABEZAS_PAGOS: Play lists it,
     ' and the sale that resumes it deletes it there, not the sale of CABEZAS that has the same ID.
     <Fact>
     Public Sub Touch2018_EnCajaDeCobrosLaNotaPausadaSeRetoma()
