@@ -172,7 +172,7 @@ Partial Public Class frmPOS
     ''' C:\App.
     ''' </summary>
     Public Function AppPath() As String
-        Dim Ruta As String = System.Reflection.Assembly.GetExecutingAssembly().Location.ToString()
+        Dim Ruta As String = System.Reflection.Assembly.GetExecutingAssembly().Location
         Return System.IO.Path.GetDirectoryName(Ruta)
     End Function
 
