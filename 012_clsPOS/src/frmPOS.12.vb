@@ -180,7 +180,6 @@ Partial Public Class frmPOS
     ''' IVA is a percentage and only IVA is taken out, e.g. 116 with IVA 16 gives 116 / 1.16 = 100.
     ''' </summary>
     Private Function PrecioSINIVA(ByVal Precio As Double, ByVal IEPS As Double, ByVal IVA As Double) As Double
-        Dim Resultado As Double = Precio / (1 + IVA / 100)
-        Return Resultado
+        Return Precio / (1 + IVA / 100)
     End Function
 End Class
