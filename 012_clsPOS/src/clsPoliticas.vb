@@ -18,8 +18,7 @@ Public Class clsPoliticas
         Dim Sustitutiva As Boolean
     End Structure
     Public Function PoliticasPartida(ByVal Codigo As String, ByVal Cantidad As Double, ByVal Precio As Double, ByVal Documento As String) As Politicas
-        Dim TPolitica As New Politicas
-        Return TPolitica
+        Return New Politicas
     End Function
 
     Private Function DamePrecio(ByVal Codigo As String, ByVal Precio As String) As Double
