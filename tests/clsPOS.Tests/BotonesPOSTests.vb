@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports System.Reflection
 Imports Xunit
 
-' The buttons of frmPOS and frmPOS2024 joined to their siblings' routines: cancelling and invoicing the ticket on
+' The buttons of frmPOS and frmPOS2024 and the routines they run: cancelling and invoicing the ticket on
 ' screen through the ticket look-up, and paging POS 2024's product panel. Every dialog is answered or closed by a timer.
 Public Class BotonesPOSTests
     Implements IDisposable
