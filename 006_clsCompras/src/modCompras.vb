@@ -83,7 +83,7 @@ Module modCompras
         ' Returns the folder of the running assembly without a trailing backslash. For example,
         ' "...\Bin\App.exe" gives "...\Bin", so callers append "\File.ini".
         Dim s As String
-        s = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
+        s = System.Reflection.Assembly.GetExecutingAssembly.Location
         Return System.IO.Path.GetDirectoryName(s)
     End Function
     '--------------------------------OBTENER DATOS DEL ARCHIVO INI-----------------------------------------------------
