@@ -174,7 +174,7 @@ Public Class clsNotas
 
     Public Function AppPath() As String
         Dim Ejecutable As String
-        Ejecutable = System.Reflection.Assembly.GetExecutingAssembly().Location.ToString
+        Ejecutable = System.Reflection.Assembly.GetExecutingAssembly().Location
         ' Strips the file name from the assembly path: "X\Y\app.exe" becomes "X\Y", with no
         ' trailing backslash.
         Return System.IO.Path.GetDirectoryName(Ejecutable)

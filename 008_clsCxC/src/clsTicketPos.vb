@@ -1781,7 +1781,7 @@ ErrHandler:
     Private Function AppPath() As String
 
         Dim s As String
-        s = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString()  ' Determine binary location...
+        s = System.Reflection.Assembly.GetExecutingAssembly.Location  ' Determine binary location...
         Return System.IO.Path.GetDirectoryName(s)       ' ... extract just the path
 
     End Function

@@ -79,7 +79,7 @@ Module modCxC
     ''' </summary>
     Public Function AppPath() As String
         Dim Pth As String ' creamos la variable
-        Pth = System.Reflection.Assembly.GetExecutingAssembly().Location.ToString()
+        Pth = System.Reflection.Assembly.GetExecutingAssembly().Location
         ' Drops everything from the last backslash onward. For example, C:\App\clsCxC.dll becomes
         ' C:\App.
         Return System.IO.Path.GetDirectoryName(Pth)
