@@ -39,7 +39,7 @@ Module modProcesosAlmacen
 
     Function AppPath() As String
         Dim AppPth As String
-        AppPth = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
+        AppPth = System.Reflection.Assembly.GetExecutingAssembly.Location
         ' Keeps the folder of the library, e.g. C:\App\x.dll becomes C:\App, so callers
         ' add the "\" themselves.
         AppPth = System.IO.Path.GetDirectoryName(AppPth)
