@@ -234,7 +234,7 @@ Public Class frmAyudaProveedores
     End Sub
     Public Function AppPath() As String
         'obtiene la ruta del ejecutable
-        Dim tmp As String = Reflection.Assembly.GetExecutingAssembly().Location.ToString
+        Dim tmp As String = Reflection.Assembly.GetExecutingAssembly().Location
         ' The folder of the file, so "dir\app.exe" becomes "dir".
         Return System.IO.Path.GetDirectoryName(tmp)
     End Function
