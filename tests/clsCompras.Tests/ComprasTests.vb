@@ -106,7 +106,7 @@ Public Class ComprasTests
         Return CDbl(Base.Escalar("SELECT " & Campo & " FROM INVENTARIO WHERE CODIGO = '" & Codigo & "'"))
     End Function
 
-    ' 006.2: a cash purchase of two products is saved with its lines, raises the stock and the average
+    ' A cash purchase of two products is saved with its lines, raises the stock and the average
     ' cost, and, paid in cash, leaves nothing owed.
     <Fact>
     Public Sub CompraDeContado_GuardaDocumentoYMueveExistenciaYCosto()
@@ -127,7 +127,7 @@ Public Class ComprasTests
         Assert.Equal(Cargos, CInt(Base.Escalar("SELECT COUNT(*) FROM CXP WHERE PROVEEDOR = 'P1'")))
     End Sub
 
-    ' 006.2/006.6: on credit the purchase stays open and its total is charged to the supplier in payables
+    ' On credit the purchase stays open and its total is charged to the supplier in payables
     ' (009), under the purchase's serie-folio.
     <Fact>
     Public Sub CompraACredito_CargaElTotalEnCxP()
@@ -150,7 +150,7 @@ Public Class ComprasTests
         Assert.Equal(Folios, CInt(Base.Escalar("SELECT COUNT(*) FROM COMPRAS_CAB")))
     End Sub
 
-    ' 006.2 cancel: a saved purchase opened to cancel takes its stock out again and is marked C.
+    ' A saved purchase opened to cancel takes its stock out again and is marked C.
     <Fact>
     Public Sub CancelarCompra_RegresaExistenciaYMarcaC()
         Using F = Compra(False, "T2", 4, 5)
@@ -165,7 +165,7 @@ Public Class ComprasTests
         Assert.Equal(Antes - 4, Inv("T2", "EXISTENCIA"))
     End Sub
 
-    ' 006.1: the purchases list shows the purchases of the period from its view.
+    ' The purchases list shows the purchases of the period from its view.
     <Fact>
     Public Sub ListadoCompras_MuestraLasComprasDelPeriodo()
         Using F = Compra(False, "T1", 1, 20)
@@ -177,7 +177,7 @@ Public Class ComprasTests
         End Using
     End Sub
 
-    ' 006.9: the purchases tax ledger of the day shows the 16% base and VAT of the day's purchase lines.
+    ' The purchases tax ledger of the day shows the 16% base and VAT of the day's purchase lines.
     <Fact>
     Public Sub CedulaCompras_MuestraBaseEIvaDeLasComprasDelDia()
         Using F = Compra(False, "T1", 2, 20)
@@ -192,7 +192,7 @@ Public Class ComprasTests
         End Using
     End Sub
 
-    ' 006.9: the ledger's Exp Excel writes the days shown to a book, and Cerrar closes it.
+    ' The ledger's Exp Excel writes the days shown to a book, and Cerrar closes it.
     <Fact>
     Public Sub CedulaCompras_ExportaLosDiasYCierra()
         Using F = Compra(False, "T1", 2, 20)
@@ -214,7 +214,7 @@ Public Class ComprasTests
         End Using
     End Sub
 
-    ' 006.3: with Conf.ini VIDRIOS the entry opens the glass-trade screen, which saves and moves stock the
+    ' With Conf.ini VIDRIOS the entry opens the glass-trade screen, which saves and moves stock the
     ' same way.
     <Fact>
     Public Sub CompraVidrios_GuardaYMueveExistencia()
@@ -231,7 +231,7 @@ Public Class ComprasTests
         Assert.Equal(Antes + 2, Inv("T1", "EXISTENCIA"))
     End Sub
 
-    ' 006.7: with sizes and colours on, a product kept by size and colour asks for the split after saving
+    ' With sizes and colours on, a product kept by size and colour asks for the split after saving
     ' and its stock by size and colour grows by it.
     <Fact>
     Public Sub TallaYColor_ElDetalleEntraAlInventarioPorTallaYColor()
@@ -261,13 +261,13 @@ Public Class ComprasTests
         Return CDbl(Base.Escalar("SELECT SUBTOTAL_DESP_DESC FROM COMPRAS_PART WHERE IDDOCTO = (SELECT MAX(ID) FROM COMPRAS_CAB)"))
     End Function
 
-    ' 006.2: a line's discount is taken off the subtotal the line is saved with (the purchases ledger's base).
+    ' A line's discount is taken off the subtotal the line is saved with (the purchases ledger's base).
     <Fact>
     Public Sub CompraConDescuento_GuardaElSubtotalDespuesDelDescuento()
         Assert.Equal(36.0, SubtotalConDescuento(), 2)
     End Sub
 
-    ' 006.3: the glass-trade screen saves the line's subtotal after its discount the same way.
+    ' The glass-trade screen saves the line's subtotal after its discount the same way.
     <Fact>
     Public Sub CompraVidriosConDescuento_GuardaElSubtotalDespuesDelDescuento()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "True")
@@ -290,13 +290,13 @@ Public Class ComprasTests
         End Using
     End Function
 
-    ' 006.2: F8 on the empty new row removes nothing and the capture goes on.
+    ' F8 on the empty new row removes nothing and the capture goes on.
     <Fact>
     Public Sub F8EnElRenglonNuevo_NoBorraNada()
         Assert.Equal(2, F8EnRenglonNuevo())
     End Sub
 
-    ' 006.3: the same on the glass-trade screen.
+    ' The same on the glass-trade screen.
     <Fact>
     Public Sub F8EnElRenglonNuevoDeVidrios_NoBorraNada()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "True")
@@ -307,7 +307,7 @@ Public Class ComprasTests
         End Try
     End Sub
 
-    ' 006.2: a new purchase is dated today whatever the culture's date order (the invariant culture reads
+    ' A new purchase is dated today whatever the culture's date order (the invariant culture reads
     ' month first).
     <Fact>
     Public Sub DameFecha_EsHoyEnCualquierCultura()
@@ -321,7 +321,7 @@ Public Class ComprasTests
         End Try
     End Sub
 
-    ' 006.1: the list's Excel writes the purchases shown to a book.
+    ' The list's Excel writes the purchases shown to a book.
     <Fact>
     Public Sub ListadoCompras_ExportaLasComprasAExcel()
         Using F = Compra(False, "T1", 1, 20)
@@ -338,7 +338,7 @@ Public Class ComprasTests
         End Using
     End Sub
 
-    ' 006.11: the layout chosen for purchases is kept in Formatos.ini for the next print.
+    ' The layout chosen for purchases is kept in Formatos.ini for the next print.
     <Fact>
     Public Sub Ruta_GuardaElFormatoDeCompras()
         Dim R As New Global.clsCompras.frmRuta With {.TDocto = Global.clsCompras.frmRuta.tipoDocumento.Compras}
