@@ -33,7 +33,7 @@ Public Class CxCTests
         End Using
     End Function
 
-    ' 008.2: a charge without reference typed in the capture screen is saved as a head with its balance, and the
+    ' A charge without reference typed in the capture screen is saved as a head with its balance, and the
     ' customer's balance follows.
     <Fact>
     Public Sub Captura_CargoSinReferenciaQuedaComoCabezaConSaldo()
@@ -56,7 +56,7 @@ Public Class CxCTests
         Assert.Equal(800.0, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='C3'")))
     End Sub
 
-    ' 008.7: a payment to an existing charge lowers the head's balance; a payment of another customer to that
+    ' A payment to an existing charge lowers the head's balance; a payment of another customer to that
     ' charge is refused and writes nothing.
     <Fact>
     Public Sub Abono_BajaElSaldoYElMayorAlSaldoSeRechaza()
@@ -70,7 +70,7 @@ Public Class CxCTests
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM CXC WHERE REFERENCIA='R-1'")))
     End Sub
 
-    ' 008.5: a payment modified in its screen moves the head's balance by the difference and keeps the payment
+    ' A payment modified in its screen moves the head's balance by the difference and keeps the payment
     ' negative in MOVIMIENTO; an empty amount is refused.
     <Fact>
     Public Sub Modificar_AbonoMueveElSaldoPorLaDiferencia()
@@ -90,7 +90,7 @@ Public Class CxCTests
         Assert.Equal(-400.0, CDbl(Base.Escalar("SELECT MOVIMIENTO FROM CXC WHERE ID=" & ID)))
     End Sub
 
-    ' 008.1: the receivables list shows each customer with movements and its balance, and a totals row.
+    ' The receivables list shows each customer with movements and its balance, and a totals row.
     <Fact>
     Public Sub Listado_MuestraClientesConSaldoYTotal()
         Crea("CD", "C1", 250, "R-3")
@@ -104,7 +104,7 @@ Public Class CxCTests
         F.Close()
     End Sub
 
-    ' 003.9 from receivables: the Procesos branch of the list's tree offers the payment receipt (the REP node the
+    ' From receivables, the Procesos branch of the list's tree offers the payment receipt (the REP node the
     ' tree's handler opens 003's receipt screen for).
     <Fact>
     Public Sub Arbol_ProcesosOfreceElReciboElectronicoDePago()
@@ -117,7 +117,7 @@ Public Class CxCTests
         F.Close()
     End Sub
 
-    ' 008.4: the batch load records each line of the file and reports a line whose reference already exists.
+    ' The batch load records each line of the file and reports a line whose reference already exists.
     <Fact>
     Public Sub CargaBatch_GrabaCadaLineaYMarcaLaRepetida()
         Dim Archivo = IO.Path.Combine(BaseDePrueba.Carpeta, "lote.csv")
@@ -132,7 +132,7 @@ Public Class CxCTests
         Assert.Equal("Ya existe ese número de referencia.", Grid(Grid.Columns("MENSAJE").Index, 1).Value)
     End Sub
 
-    ' 008.2: a payment on the "one payment to several charges" tab under a concept that does not exist is undone
+    ' A payment on the "one payment to several charges" tab under a concept that does not exist is undone
     ' as a whole, and Aceptar can be pressed again.
     <Fact>
     Public Sub AbonoVarios_ConceptoInexistenteSeDeshaceYAceptarSigueActivo()

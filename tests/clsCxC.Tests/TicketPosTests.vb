@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Xunit
 
-' 008.8: the ticket laid out by an INI layout (clsTicketPos), printed on the stand-in queue (stubs/impresora).
+' The ticket laid out by an INI layout (clsTicketPos), printed on the stand-in queue (stubs/impresora).
 Public Class TicketPosTests
     Implements IClassFixture(Of BaseDePrueba), IDisposable
 
