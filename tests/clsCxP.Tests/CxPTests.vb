@@ -33,7 +33,7 @@ Public Class CxPTests
         End Using
     End Function
 
-    ' 009.2: a purchase charge typed in the capture screen is saved as a head with its balance and the
+    ' A purchase charge typed in the capture screen is saved as a head with its balance and the
     ' supplier's balance follows; without a reference nothing is saved.
     <Fact>
     Public Sub Captura_CargoQuedaComoCabezaConSaldo()
@@ -54,7 +54,7 @@ Public Class CxPTests
         Assert.Equal(800.0, CDbl(Base.Escalar("SELECT SALDO FROM PROVEEDORES WHERE CLAVE='P2'")))
     End Sub
 
-    ' 009.6: a payment lowers the charge's balance and settles it when it covers it; a payment to a
+    ' A payment lowers the charge's balance and settles it when it covers it; a payment to a
     ' reference the supplier does not have is refused and writes nothing.
     <Fact>
     Public Sub Abono_BajaElSaldoYSinCargoSeRechaza()
@@ -65,7 +65,7 @@ Public Class CxPTests
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM CXP WHERE REFERENCIA='R-1'")))
     End Sub
 
-    ' 009.4: the reference pick lists only the supplier's pending charges; a payment modified in its screen
+    ' The reference pick lists only the supplier's pending charges; a payment modified in its screen
     ' moves the head's balance by the difference, and cancelling it gives the balance back.
     <Fact>
     Public Sub Referencia_YModificarYCancelarAbono()
@@ -89,7 +89,7 @@ Public Class CxPTests
         Assert.Equal("C", Base.Escalar("SELECT STATUS FROM CXP WHERE ID=" & ID))
     End Sub
 
-    ' 009.1 and 009.3: the payables list shows each supplier and a totals row; a supplier's documents and
+    ' The payables list shows each supplier and a totals row; a supplier's documents and
     ' the movements of one document follow.
     <Fact>
     Public Sub Listado_TotalDocumentosYMovimientos()
@@ -108,7 +108,7 @@ Public Class CxPTests
         F.Close()
     End Sub
 
-    ' 009.4: the batch load records each line of the file and reports a line whose reference already exists.
+    ' The batch load records each line of the file and reports a line whose reference already exists.
     <Fact>
     Public Sub CargaBatch_GrabaCadaLineaYMarcaLaRepetida()
         Dim Archivo = IO.Path.Combine(BaseDePrueba.Carpeta, "lotecxp.csv")
@@ -123,7 +123,7 @@ Public Class CxPTests
         Assert.Equal("Ya existe ese número de referencia.", Grid(Grid.Columns("MENSAJE").Index, 1).Value)
     End Sub
 
-    ' 009.5: the supplier analysis, opened from the tree's Procesos with the selected supplier, shows its open
+    ' The supplier analysis, opened from the tree's Procesos with the selected supplier, shows its open
     ' charge with its balance.
     <Fact>
     Public Sub Analisis_CargoAbiertoDelProveedor()
@@ -137,7 +137,7 @@ Public Class CxPTests
         F.Close()
     End Sub
 
-    ' 009.6: a payment edited in the library stays negative in MOVIMIENTO, and cancelling a payment as large as
+    ' A payment edited in the library stays negative in MOVIMIENTO, and cancelling a payment as large as
     ' the head's balance gives the balance back and leaves the head pending.
     <Fact>
     Public Sub Abono_EditadoSigueNegativoYCanceladoDejaLaCabezaPendiente()
@@ -162,7 +162,7 @@ Public Class CxPTests
         Assert.False(CBool(Base.Escalar("SELECT SALDADO FROM CXP WHERE REFERENCIA='R-7' AND CABEZA=1")))
     End Sub
 
-    ' 009.6: a pending payment made active again goes to its own supplier's head, even when another supplier has
+    ' A pending payment made active again goes to its own supplier's head, even when another supplier has
     ' a head with the same reference.
     <Fact>
     Public Sub Abono_ReactivadoVaALaCabezaDeSuProveedor()
@@ -180,7 +180,7 @@ Public Class CxPTests
         Assert.Equal(0.0, CDbl(Base.Escalar("SELECT SALDO FROM CXP WHERE REFERENCIA='R-8' AND CABEZA=1 AND PROVEEDOR='P4'")))
     End Sub
 
-    ' 009.5: the analysis puts each open charge under the ageing column of its due date (interval 15): due in 30
+    ' The analysis puts each open charge under the ageing column of its due date (interval 15): due in 30
     ' days under "Pos 16-30", 20 days overdue under "Ant 16-30".
     <Fact>
     Public Sub Analisis_CadaCargoEnSuColumnaDeAntiguedad()
