@@ -39,7 +39,7 @@ Public Class AlmacenTests
         End Using
     End Sub
 
-    ' 013.2: a new entry (ENT) from the documents list's Nuevo, with two lines, raises the stock of both.
+    ' A new entry (ENT) from the documents list's Nuevo, with two lines, raises the stock of both.
     <Fact>
     Public Sub Entrada_DosPartidas_SubeExistencias()
         Dim Antes1 As Double = Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")
@@ -60,7 +60,7 @@ Public Class AlmacenTests
         f.Close()
     End Sub
 
-    ' 013.2: an exit (SAL) with two lines lowers the stock of both; one for more than the stock is refused whole.
+    ' An exit (SAL) with two lines lowers the stock of both; one for more than the stock is refused whole.
     <Fact>
     Public Sub Salida_DosPartidas_BajaExistencias_YRehusaSinExistencia()
         Dim Antes1 As Double = Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")
@@ -81,7 +81,7 @@ Public Class AlmacenTests
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM DOCTOS_CAB WHERE DOCUMENTO='SAL'")))
     End Sub
 
-    ' 013.3: a warehouse document whose concept moves no stock (AFECTA_INV 0) opens the neutral screen,
+    ' A warehouse document whose concept moves no stock (AFECTA_INV 0) opens the neutral screen,
     ' which saves it, with its user and lines, and leaves the stock as it was.
     <Fact>
     Public Sub DocumentoNeutro_DosPartidas_GrabaSinMoverExistencias()
@@ -105,7 +105,7 @@ Public Class AlmacenTests
         Assert.Equal(0, CInt(Base.Escalar("SELECT COUNT(*) FROM MINV WHERE DOCUMENTO='MUE'")))
     End Sub
 
-    ' 013.5: a transfer of two lines moves their stock from one warehouse to the other and saves a TRASP document.
+    ' A transfer of two lines moves their stock from one warehouse to the other and saves a TRASP document.
     <Fact>
     Public Sub Traspaso_DosPartidas_MueveEntreBodegas()
         Base.Escalar("INSERT INTO BODEGAS (BODEGA, PRIORIDAD) VALUES ('SUCURSAL', 2)")
@@ -132,7 +132,7 @@ Public Class AlmacenTests
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM DOCTOS_CAB WHERE DOCUMENTO='TRASP'")))
     End Sub
 
-    ' 013.1: the documents list opens from the entry class with its tree of reports and processes from MENUS (ALM).
+    ' The documents list opens from the entry class with its tree of reports and processes from MENUS (ALM).
     <Fact>
     Public Sub Listado_MuestraReportesYProcesos()
         Dim Antes = Application.OpenForms.Cast(Of Form).ToList()
@@ -144,7 +144,7 @@ Public Class AlmacenTests
         f.Close()
     End Sub
 
-    ' 013.7: the physical count sheet of one line lists that line's products with their stock.
+    ' The physical count sheet of one line lists that line's products with their stock.
     <Fact>
     Public Sub InventarioFisico_HojaDeUnaLinea()
         Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, LINEA, EXISTENCIA) VALUES ('P1', 'PINTURA', 'PINTURAS', 3)")
@@ -166,7 +166,7 @@ Public Class AlmacenTests
         Assert.Equal({"P1=3", "P2=8"}, Hoja.ToArray())
     End Sub
 
-    ' 013.7: on the count sheet a count above the stock goes to AJUSTE POS, one below it to AJUSTE NEG.
+    ' On the count sheet a count above the stock goes to AJUSTE POS, one below it to AJUSTE NEG.
     <Fact>
     Public Sub InventarioFisico_ConteoDaAjustePositivoONegativo()
         Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, LINEA, EXISTENCIA) VALUES ('F1', 'FOCO', 'FOCOS', 10)")
@@ -182,7 +182,7 @@ Public Class AlmacenTests
         f.Close()
     End Sub
 
-    ' 013.3: lines imported from a sheet into a neutral document are added after the lines it already has.
+    ' Lines imported from a sheet into a neutral document are added after the lines it already has.
     <Fact>
     Public Sub ImportarExcel_AgregaTrasLasPartidasExistentes()
         Base.Escalar("INSERT INTO DEF_DOCTOS (CLAVE, CONCEPTO, TIPO, FAMILIA, [DEFAULT], SERIE, FOLIO, AFECTA_INVENTARIO, COSTO_PROMEDIO, ULTIMO_COSTO, AFECTA_INV, CANCELABLE) VALUES ('MUX', 'MUESTRAS X', 'ALMACEN', 'ALMACEN', 0, '', 1, 0, 0, 0, 0, 1)")
@@ -211,7 +211,7 @@ Public Class AlmacenTests
         f.Close()
     End Sub
 
-    ' 013.6: a conversion of 2 packages of T1 holding 12 each takes 2 T1 out and puts 24 T2 in; an empty field is refused.
+    ' A conversion of 2 packages of T1 holding 12 each takes 2 T1 out and puts 24 T2 in; an empty field is refused.
     <Fact>
     Public Sub Conversion_SacaPaquetesYMeteUnidades()
         Dim Antes1 As Double = Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")
@@ -271,7 +271,7 @@ Public Class AlmacenTests
         Return Archivo
     End Function
 
-    ' 013.2: a line captured by its code (code box, quantity, cost) is saved with the product's unit (the unit was
+    ' A line captured by its code (code box, quantity, cost) is saved with the product's unit (the unit was
     ' never taken from the lookup, so the line was saved without it).
     <Fact>
     Public Sub Entrada_PartidaPorCodigo_GrabaSuUnidad()
@@ -287,7 +287,7 @@ Public Class AlmacenTests
         Assert.Equal("PZA", CStr(Base.Escalar("SELECT P.UMEDIDA FROM DOCTOS_PART P INNER JOIN DOCTOS_CAB C ON P.IDDOCTO=C.ID WHERE C.DOCUMENTO='EUM'")))
     End Sub
 
-    ' 013.2: "+" with the code box empty adds one to the last line, which is saved with it (Calculos looked up price
+    ' "+" with the code box empty adds one to the last line, which is saved with it (Calculos looked up price
     ' columns the capture grid does not have and the key ended in an error).
     <Fact>
     Public Sub Entrada_MasSumaUnoALaUltimaPartida()
@@ -302,7 +302,7 @@ Public Class AlmacenTests
         Assert.Equal(Antes1 + 6, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")))
     End Sub
 
-    ' 013.2: a model imported after a line was captured is added after it, and the document saves both (the import
+    ' A model imported after a line was captured is added after it, and the document saves both (the import
     ' wrote over the captured line and left the appended row empty).
     <Fact>
     Public Sub Entrada_ModeloTrasUnaPartida_GrabaAmbas()
@@ -321,7 +321,7 @@ Public Class AlmacenTests
         Assert.Equal(3.0, CDbl(Base.Escalar(Sql & "'T2'")))
     End Sub
 
-    ' 013.3: a model of two lines imported on the neutral screen saves both lines (with no new-row placeholder after
+    ' A model of two lines imported on the neutral screen saves both lines (with no new-row placeholder after
     ' the import, the last line was left out).
     <Fact>
     Public Sub DocumentoNeutro_ModeloImportado_GrabaTodasLasPartidas()
