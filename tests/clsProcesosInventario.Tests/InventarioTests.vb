@@ -42,7 +42,7 @@ Public Class InventarioTests
         Return C.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Todos(x)))
     End Function
 
-    ' 014.3 (and 014.2): an adjustment to a counted stock of 7 posts an exit of 3 of the chosen exit type.
+    ' An adjustment to a counted stock of 7 posts an exit of 3 of the chosen exit type.
     <Fact>
     Public Sub Ajuste_ExistenciaContada_QuedaComoNuevaExistencia()
         Dim Nueva As Double
@@ -56,7 +56,7 @@ Public Class InventarioTests
         Assert.Equal(2, CInt(Base.Escalar("SELECT FOLIO FROM DEF_DOCTOS WHERE CLAVE='SAL'")))
     End Sub
 
-    ' 014.1: the load template with data is an Excel book with the chosen columns and the products.
+    ' The load template with data is an Excel book with the chosen columns and the products.
     <Fact>
     Public Sub Plantilla_LibroConColumnasYProductos()
         Dim Carpeta = IO.Path.Combine(IO.Path.GetTempPath(), "plantilla" & Guid.NewGuid().ToString("N"))
