@@ -21,7 +21,7 @@ Public Class ProveedoresTests
         Return Base.Escalar("SELECT NOMBRE FROM PROVEEDORES WHERE CLAVE='" & Clave & "'")
     End Function
 
-    ' 015.1: the catalogue lists VISTA_PROVEEDORES filtered on the chosen column and builds the
+    ' The catalogue lists VISTA_PROVEEDORES filtered on the chosen column and builds the
     ' reports tree from the MENUS rows of section PROV.
     <Fact>
     Public Sub Catalogo_FiltraPorNombreYMuestraElArbolDeReportes()
@@ -40,7 +40,7 @@ Public Class ProveedoresTests
         End Using
     End Sub
 
-    ' 015.2: a new supplier is saved from the card; the facade opens it again on its key, the edit
+    ' A new supplier is saved from the card; the facade opens it again on its key, the edit
     ' is saved over the same row and keeps the interior number.
     <Fact>
     Public Sub Tarjeta_DaDeAltaYEditaUnProveedor()
@@ -83,7 +83,7 @@ Public Class ProveedoresTests
         Assert.Null(Nombre("SN1"))
     End Sub
 
-    ' 015.3: a supplier with purchases stays; one without is deleted.
+    ' A supplier with purchases stays; one without is deleted.
     <Fact>
     Public Sub Eliminar_RechazaAlProveedorConComprasYBorraAlOtro()
         Base.Escalar("INSERT INTO PROVEEDORES (CLAVE, NOMBRE) VALUES ('E1', 'CON COMPRAS')")
@@ -105,7 +105,7 @@ Public Class ProveedoresTests
         Assert.Null(Nombre("E2"))
     End Sub
 
-    ' 015.4: the lookup other parts open (AyudaProveedores) filters the suppliers and hands back
+    ' The lookup other parts open (AyudaProveedores) filters the suppliers and hands back
     ' the key of the chosen one.
     <Fact>
     Public Sub Ayuda_DevuelveLaClaveElegida()
@@ -131,7 +131,7 @@ Public Class ProveedoresTests
         End Using
     End Sub
 
-    ' 015.4: Enter in the lookup's grid after a search that found nothing leaves it open, with no key.
+    ' Enter in the lookup's grid after a search that found nothing leaves it open, with no key.
     <Fact>
     Public Sub Ayuda_EnterSinResultadosNoTruena()
         Using F As New Global.clsProveedores.frmAyudaProveedores
