@@ -14,9 +14,7 @@ Module modCxP
     ''' allowed from the list.
     ''' </summary>
     Public Function PeriodoCargado() As Boolean
-        Dim p As Boolean
-        p = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "RESPALDO", False)
-        Return p
+        Return ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "RESPALDO", False)
     End Function
 
     ''' <summary>
