@@ -160,7 +160,7 @@ Public Class frmListadoCompras
         ' The workbook is left open and visible for the user to save; nothing is written to disk
         ' here.
         oExcel.Visible = True
-        ' Only a COM object is released: the managed stand-in Excel has no COM reference to release.
+        ' The sheet, book and Excel are released only when Excel is a COM object.
         If IsComObject(oExcel) Then ReleaseComObject(oSheet) : ReleaseComObject(oBook) : ReleaseComObject(oExcel)
         GC.Collect()
         GC.WaitForPendingFinalizers()
