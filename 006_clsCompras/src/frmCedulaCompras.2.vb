@@ -1,5 +1,5 @@
 ''' <summary>
-''' Row types the ledger declares arrays of (totalesr, mArticulos); no code fills them yet.
+''' Row types the ledger declares arrays of (totalesr, mArticulos); no code fills them.
 ''' </summary>
 Partial Public Class frmCedulaCompras
     Private Structure eDevoluciones
