@@ -162,14 +162,14 @@ Module modCompras
         ' fallback passed for each flag is the text "False".
         GlobalUsuario = ObtenerDatosIni(AppPath() & "\Sesion.ini", "SESION", "USUARIO", "")
         strRespaldo = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "STRRESPALDO", "")
-        gloAfectarInventario = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "AFECTA_INV", CBool(False)))
-        gloPermitirNegativos = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "PERMITIR_NEGATIVOS", CBool(False)))
-        gloAfectarCxP = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "AFECTARCXP", CBool(False)))
-        gloREFERENCIACxP = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "REFERENCIACXP", CBool(False)))
+        gloAfectarInventario = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "AFECTA_INV", False))
+        gloPermitirNegativos = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "PERMITIR_NEGATIVOS", False))
+        gloAfectarCxP = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "AFECTARCXP", False))
+        gloREFERENCIACxP = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "REFERENCIACXP", False))
 
-        gloCLOUDCxP = CBool(ObtenerDatosIni(AppPath() & "\Cloud.ini", "DATOS", "SINCRONIZARCXP", CBool(False)))
-        gloCLOUDRegistroCxP = CBool(ObtenerDatosIni(AppPath() & "\Cloud.ini", "DATOS", "REGISTROCXP", CBool(False)))
-        gloCLOUDCambioExistencias = CBool(ObtenerDatosIni(AppPath() & "\Cloud.ini", "DATOS", "CAMBIOEXISTENCIAS", CBool(False)))
+        gloCLOUDCxP = CBool(ObtenerDatosIni(AppPath() & "\Cloud.ini", "DATOS", "SINCRONIZARCXP", False))
+        gloCLOUDRegistroCxP = CBool(ObtenerDatosIni(AppPath() & "\Cloud.ini", "DATOS", "REGISTROCXP", False))
+        gloCLOUDCambioExistencias = CBool(ObtenerDatosIni(AppPath() & "\Cloud.ini", "DATOS", "CAMBIOEXISTENCIAS", False))
 
         EMPRESA = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "EMPRESA", "")
         SUCURSAL = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "SUCURSAL", "")
