@@ -190,13 +190,13 @@ Public Class Form1
 
 
         drG = dtG.NewRow()
-        drG("FECHA") = CDate(txtFecha2.Fecha)
+        drG("FECHA") = txtFecha2.Fecha
         ' The due date only shows for charge concepts without a reference. Otherwise it equals the
         ' movement date.
         If txtFechaV2.Visible Then
-            drG("FECHA_VENC") = CDate(txtFechaV2.Fecha)
+            drG("FECHA_VENC") = txtFechaV2.Fecha
         Else
-            drG("FECHA_VENC") = CDate(txtFecha2.Fecha)
+            drG("FECHA_VENC") = txtFecha2.Fecha
         End If
 
         drG("REFERENCIA") = txtReferencia2.Texto
