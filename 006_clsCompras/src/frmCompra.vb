@@ -348,7 +348,7 @@ Posicionar:
                 If Not UsarCalCosto Then
                     CalCosto.MostrarCalculadora()
                 Else
-                    CalCosto.CalculadoraCosto(CDbl(Val(cellTextBox.Text)))
+                    CalCosto.CalculadoraCosto(Val(cellTextBox.Text))
                 End If
 
                 Dim Decimales As Integer = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "DECIMALES", 1)
