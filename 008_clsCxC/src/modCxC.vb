@@ -21,10 +21,7 @@ Module modCxC
     ''' InvalidCastException on conversion.
     ''' </summary>
     Public Function PeriodoCargado() As Boolean
-        Dim p As Boolean
-        p = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "RESPALDO", False)
-
-        Return p
+        Return ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "RESPALDO", False)
     End Function
 
     ''' <summary>
