@@ -72,11 +72,7 @@ Module modCompras
     Public Function PeriodoCargado() As Boolean
         ' A missing RESPALDO key yields "False". Text that is neither True/False nor a number
         ' makes CBool throw.
-        Dim Llave As Boolean
-
-        Llave = CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "RESPALDO", False))
-
-        Return Llave
+        Return CBool(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "RESPALDO", False))
     End Function
     '-------------------------RUTA DE LA APLICACION--------------------
     Public Function AppPath() As String
@@ -134,9 +130,7 @@ Module modCompras
     Public Function IncrementaFecha(ByVal Fecha As Date, ByVal Incremento As Double) As Date
         ' A negative Incremento moves back in time, and a fraction adds hours. For example, 1.5
         ' adds 36 hours.
-        Dim N As Date = Fecha
-        N = Fecha.AddDays(Incremento)
-        Return N
+        Return Fecha.AddDays(Incremento)
 
     End Function
     '-------------------------------------FUNCION PARA CONVERTIR UN COLOR HEXADECIMAL A RGB-------------------------------------------------
