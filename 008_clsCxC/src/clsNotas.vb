@@ -164,11 +164,9 @@ Public Class clsNotas
     ''' </summary>
     Public Function EjecutaSQLAtomico(ByVal Query As String, ByVal cnl As SqlConnection, ByVal Trans As SqlTransaction) As Long
 
-        Dim registros As Long = 0
         Dim Cmd As New SqlCommand(Query, cnl)
         Cmd.Transaction = Trans
-        registros = Cmd.ExecuteNonQuery
-        Return registros
+        Return Cmd.ExecuteNonQuery
 
     End Function
 
