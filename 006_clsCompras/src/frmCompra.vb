@@ -230,7 +230,7 @@ Posicionar:
     End Sub
 
     Private Function BuscaDatos(ByVal Codigo As String, ByVal Renglon As String) As DataRow
-        Dim Dt As DataTable, dr As DataRow
+        Dim Dt As DataTable
         Dim C As New clsConexiones.clsConexiones
         Dim cn As New SqlClient.SqlConnection
         ' Returns Nothing when the connection fails. When the code is not found it returns a new,
@@ -241,8 +241,7 @@ Posicionar:
         If Dt.Rows.Count > 0 Then
             Return Dt.Rows.Item(0)
         Else
-            dr = Dt.NewRow
-            Return dr
+            Return Dt.NewRow
         End If
     End Function
     Private Sub Grid_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles Grid.CellBeginEdit
