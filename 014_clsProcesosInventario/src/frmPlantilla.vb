@@ -134,66 +134,66 @@ Public Class frmPlantilla
     ''' Maps a 1-based column position to its sheet letter, with 1 giving A and 26 giving Z.
     ''' </summary>
     Private Function DameColumna(ByVal Columna As Integer) As String
-        Dim Let_Renamed As String
+        Dim Letra As String
 
         Select Case Columna
             Case 1
-                Let_Renamed = "A"
+                Letra = "A"
             Case 2
-                Let_Renamed = "B"
+                Letra = "B"
             Case 3
-                Let_Renamed = "C"
+                Letra = "C"
             Case 4
-                Let_Renamed = "D"
+                Letra = "D"
             Case 5
-                Let_Renamed = "E"
+                Letra = "E"
             Case 6
-                Let_Renamed = "F"
+                Letra = "F"
             Case 7
-                Let_Renamed = "G"
+                Letra = "G"
             Case 8
-                Let_Renamed = "H"
+                Letra = "H"
             Case 9
-                Let_Renamed = "I"
+                Letra = "I"
             Case 10
-                Let_Renamed = "J"
+                Letra = "J"
             Case 11
-                Let_Renamed = "K"
+                Letra = "K"
             Case 12
-                Let_Renamed = "L"
+                Letra = "L"
             Case 13
-                Let_Renamed = "M"
+                Letra = "M"
             Case 14
-                Let_Renamed = "N"
+                Letra = "N"
             Case 15
-                Let_Renamed = "O"
+                Letra = "O"
             Case 16
-                Let_Renamed = "P"
+                Letra = "P"
             Case 17
-                Let_Renamed = "Q"
+                Letra = "Q"
             Case 18
-                Let_Renamed = "R"
+                Letra = "R"
             Case 19
-                Let_Renamed = "S"
+                Letra = "S"
             Case 20
-                Let_Renamed = "T"
+                Letra = "T"
             Case 21
-                Let_Renamed = "U"
+                Letra = "U"
             Case 22
-                Let_Renamed = "V"
+                Letra = "V"
             Case 23
-                Let_Renamed = "W"
+                Letra = "W"
             Case 24
-                Let_Renamed = "X"
+                Letra = "X"
             Case 25
-                Let_Renamed = "Y"
+                Letra = "Y"
             Case 26
-                Let_Renamed = "Z"
+                Letra = "Z"
             Case Is > 26
-                Let_Renamed = DameColumna((Columna - 1) \ 26) & Chr(65 + (Columna - 1) Mod 26)
+                Letra = DameColumna((Columna - 1) \ 26) & Chr(65 + (Columna - 1) Mod 26)
         End Select
 
-        Return Let_Renamed
+        Return Letra
     End Function
 
 
