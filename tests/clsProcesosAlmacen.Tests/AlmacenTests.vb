@@ -271,8 +271,7 @@ Public Class AlmacenTests
         Return Archivo
     End Function
 
-    ' A line captured by its code (code box, quantity, cost) is saved with the product's unit (the unit was
-    ' never taken from the lookup, so the line was saved without it).
+    ' A line captured by its code (code box, quantity, cost) is saved with the product's unit.
     <Fact>
     Public Sub Entrada_PartidaPorCodigo_GrabaSuUnidad()
         Dim f = AbreDocumento("EUM", 1)
@@ -287,8 +286,7 @@ Public Class AlmacenTests
         Assert.Equal("PZA", CStr(Base.Escalar("SELECT P.UMEDIDA FROM DOCTOS_PART P INNER JOIN DOCTOS_CAB C ON P.IDDOCTO=C.ID WHERE C.DOCUMENTO='EUM'")))
     End Sub
 
-    ' "+" with the code box empty adds one to the last line, which is saved with it (Calculos looked up price
-    ' columns the capture grid does not have and the key ended in an error).
+    ' "+" with the code box empty adds one to the last line, which is saved with it.
     <Fact>
     Public Sub Entrada_MasSumaUnoALaUltimaPartida()
         Dim Antes1 As Double = Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")
@@ -302,8 +300,7 @@ Public Class AlmacenTests
         Assert.Equal(Antes1 + 6, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='T1'")))
     End Sub
 
-    ' A model imported after a line was captured is added after it, and the document saves both (the import
-    ' wrote over the captured line and left the appended row empty).
+    ' A model imported after a line was captured is added after it, and the document saves both.
     <Fact>
     Public Sub Entrada_ModeloTrasUnaPartida_GrabaAmbas()
         Dim f = AbreDocumento("EMO", 1)
@@ -321,8 +318,7 @@ Public Class AlmacenTests
         Assert.Equal(3.0, CDbl(Base.Escalar(Sql & "'T2'")))
     End Sub
 
-    ' A model of two lines imported on the neutral screen saves both lines (with no new-row placeholder after
-    ' the import, the last line was left out).
+    ' A model of two lines imported on the neutral screen saves both lines.
     <Fact>
     Public Sub DocumentoNeutro_ModeloImportado_GrabaTodasLasPartidas()
         Base.Escalar("INSERT INTO DEF_DOCTOS (CLAVE, CONCEPTO, TIPO, FAMILIA, [DEFAULT], SERIE, FOLIO, AFECTA_INVENTARIO, COSTO_PROMEDIO, ULTIMO_COSTO, AFECTA_INV, CANCELABLE) VALUES ('MUI', 'MUESTRAS IMPORTADAS', 'ALMACEN', 'ALMACEN', 0, '', 1, 0, 0, 0, 0, 1)")
