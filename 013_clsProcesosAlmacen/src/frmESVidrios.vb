@@ -1,7 +1,7 @@
 ''' <summary>
-''' Warehouse entry/exit screen of the glass trade. modProcesosAlmacen.FormaESVidrios is its only
-''' caller and uses no member of it; clsProcesos opens frmESAlmacen20, or frmDoctoNeutro for a document
-''' that moves no stock.
+''' Warehouse entry/exit screen of the glass trade, the type of modProcesosAlmacen.FormaESVidrios. It holds
+''' nothing of its own: clsProcesos opens frmESAlmacen20, or frmDoctoNeutro for a document that moves no
+''' stock.
 ''' </summary>
 Public Class frmESVidrios
     Inherits System.Windows.Forms.Form
