@@ -1,5 +1,5 @@
 ''' <summary>
-''' Selective count grid. modGlobal.gs is its only caller and uses no member of it.
+''' Selective count grid, the type of modGlobal.gs. It holds nothing of its own.
 ''' </summary>
 Public Class frmGridSelectivo
     Inherits System.Windows.Forms.Form
