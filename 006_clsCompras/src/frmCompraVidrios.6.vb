@@ -148,18 +148,18 @@ Partial Public Class frmCompraVidrios
 
         If Grid.Columns("ID") Is Nothing Then Grid.Columns.Add("ID", "ID")
         For Each Rn As DataRow In dtDatos.Rows
-            Dim r As Integer = NuevoRenglon()
-            Grid(Grid.Columns("TIPO").Index, r).Value = "P"
-            Grid(Grid.Columns("CODIGO").Index, r).Value = Rn("CODIGO")
-            Grid(Grid.Columns("CANTIDAD").Index, r).Value = Rn("CANTIDAD")
-            Grid(Grid.Columns("UMED").Index, r).Value = Rn("UMEDIDA")
-            Grid(Grid.Columns("DESCRIPCION").Index, r).Value = Rn("DESCRIPCION")
-            Grid(Grid.Columns("COSTO").Index, r).Value = Rn("COSTO")
-            Grid(Grid.Columns("%DESCTO").Index, r).Value = Rn("DESCUENTO_PORC")
-            Grid(Grid.Columns("%IVA").Index, r).Value = Rn("IVA_PORC")
-            Grid(Grid.Columns("%IEPS").Index, r).Value = Rn("IEPS_PORC")
-            Grid(Grid.Columns("ID").Index, r).Value = Rn("ID")
-            Calculos(r)
+            Dim Fila As Integer = NuevoRenglon()
+            Grid(Grid.Columns("TIPO").Index, Fila).Value = "P"
+            Grid(Grid.Columns("CODIGO").Index, Fila).Value = Rn("CODIGO")
+            Grid(Grid.Columns("CANTIDAD").Index, Fila).Value = Rn("CANTIDAD")
+            Grid(Grid.Columns("UMED").Index, Fila).Value = Rn("UMEDIDA")
+            Grid(Grid.Columns("DESCRIPCION").Index, Fila).Value = Rn("DESCRIPCION")
+            Grid(Grid.Columns("COSTO").Index, Fila).Value = Rn("COSTO")
+            Grid(Grid.Columns("%DESCTO").Index, Fila).Value = Rn("DESCUENTO_PORC")
+            Grid(Grid.Columns("%IVA").Index, Fila).Value = Rn("IVA_PORC")
+            Grid(Grid.Columns("%IEPS").Index, Fila).Value = Rn("IEPS_PORC")
+            Grid(Grid.Columns("ID").Index, Fila).Value = Rn("ID")
+            Calculos(Fila)
         Next
         Totales()
     End Sub
@@ -181,17 +181,17 @@ Partial Public Class frmCompraVidrios
         For Each dRow As DataRow In dts.Tables(0).Rows
             Dim Datos As DataRow = BuscaDatos(dRow("CODIGO") & "", 0)
             If Datos Is Nothing OrElse Datos("DESCRIPCION") Is DBNull.Value Then Continue For
-            Dim r As Integer = NuevoRenglon()
-            Grid(Grid.Columns("TIPO").Index, r).Value = "P"
-            Grid(Grid.Columns("CODIGO").Index, r).Value = dRow("CODIGO")
-            Grid(Grid.Columns("CANTIDAD").Index, r).Value = dRow("CANTIDAD")
-            Grid(Grid.Columns("UMED").Index, r).Value = Datos("UMEDIDA")
-            Grid(Grid.Columns("DESCRIPCION").Index, r).Value = Datos("DESCRIPCION")
-            Grid(Grid.Columns("COSTO").Index, r).Value = Val(dRow("COSTO_PRECIO")) / (1 + Val(Datos("P_IVA")) / 100)
-            Grid(Grid.Columns("%DESCTO").Index, r).Value = 0
-            Grid(Grid.Columns("%IVA").Index, r).Value = Datos("P_IVA")
-            Grid(Grid.Columns("%IEPS").Index, r).Value = Datos("P_IEPS")
-            Calculos(r)
+            Dim Fila As Integer = NuevoRenglon()
+            Grid(Grid.Columns("TIPO").Index, Fila).Value = "P"
+            Grid(Grid.Columns("CODIGO").Index, Fila).Value = dRow("CODIGO")
+            Grid(Grid.Columns("CANTIDAD").Index, Fila).Value = dRow("CANTIDAD")
+            Grid(Grid.Columns("UMED").Index, Fila).Value = Datos("UMEDIDA")
+            Grid(Grid.Columns("DESCRIPCION").Index, Fila).Value = Datos("DESCRIPCION")
+            Grid(Grid.Columns("COSTO").Index, Fila).Value = Val(dRow("COSTO_PRECIO")) / (1 + Val(Datos("P_IVA")) / 100)
+            Grid(Grid.Columns("%DESCTO").Index, Fila).Value = 0
+            Grid(Grid.Columns("%IVA").Index, Fila).Value = Datos("P_IVA")
+            Grid(Grid.Columns("%IEPS").Index, Fila).Value = Datos("P_IEPS")
+            Calculos(Fila)
         Next
         Totales()
     End Sub
@@ -201,15 +201,15 @@ Partial Public Class frmCompraVidrios
     ''' measures (the save stores ALTO, ANCHO and MTS as they are).
     ''' </summary>
     Private Function NuevoRenglon() As Integer
-        Dim r As Integer = -1
+        Dim Fila As Integer = -1
         For i As Integer = 0 To Grid.Rows.Count - 1
-            If Not Grid.Rows(i).IsNewRow AndAlso Len(Grid(Grid.Columns("CODIGO").Index, i).Value & "") = 0 Then r = i : Exit For
+            If Not Grid.Rows(i).IsNewRow AndAlso Len(Grid(Grid.Columns("CODIGO").Index, i).Value & "") = 0 Then Fila = i : Exit For
         Next
-        If r < 0 Then r = Grid.Rows.Add()
-        Grid(Grid.Columns("ALTO").Index, r).Value = 0
-        Grid(Grid.Columns("ANCHO").Index, r).Value = 0
-        Grid(Grid.Columns("MTS").Index, r).Value = 0
-        Return r
+        If Fila < 0 Then Fila = Grid.Rows.Add()
+        Grid(Grid.Columns("ALTO").Index, Fila).Value = 0
+        Grid(Grid.Columns("ANCHO").Index, Fila).Value = 0
+        Grid(Grid.Columns("MTS").Index, Fila).Value = 0
+        Return Fila
     End Function
 
 #End Region
