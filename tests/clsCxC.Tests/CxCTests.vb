@@ -17,7 +17,7 @@ Public Class CxCTests
         End If
     End Sub
 
-    Private Shared Function C(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
+    Private Shared Function Ctl(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
         Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
     End Function
 
@@ -39,19 +39,19 @@ Public Class CxCTests
     Public Sub Captura_CargoSinReferenciaQuedaComoCabezaConSaldo()
         Dim F As New Global.clsCxC.frmMovimientosCxC
         F.Show()
-        C(Of RadioButton)(F, "optSIN").Checked = True
-        C(Of UserControl1)(F, "txtCliente").Texto = "C3"
-        C(Of UserControl1)(F, "txtNombreCliente").Texto = "TIENDA ROJA"
-        C(Of UserControl1)(F, "txtReferencia").Texto = "CAP-1"
-        C(Of UserControl1)(F, "txtConcepto").Texto = "CD"
+        Ctl(Of RadioButton)(F, "optSIN").Checked = True
+        Ctl(Of UserControl1)(F, "txtCliente").Texto = "C3"
+        Ctl(Of UserControl1)(F, "txtNombreCliente").Texto = "TIENDA ROJA"
+        Ctl(Of UserControl1)(F, "txtReferencia").Texto = "CAP-1"
+        Ctl(Of UserControl1)(F, "txtConcepto").Texto = "CD"
         ' what leaving the concept box does: look the concept up and open the amount fields
         F.GetType().GetMethod("DatosConcepto", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {"CD"})
-        Assert.Equal("CARGO DIVERSO", C(Of Label)(F, "lblNombreConcepto").Text)
-        C(Of UserControl1)(F, "txtDocumento").Texto = "NOTA 7"
-        C(Of UserControl1)(F, "txtMonto").Valor = 800
-        C(Of TextBox)(F, "txtObservaciones").Text = "Venta de mostrador"
-        C(Of Button)(F, "btnAñadir").PerformClick()
-        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Assert.Equal("CARGO DIVERSO", Ctl(Of Label)(F, "lblNombreConcepto").Text)
+        Ctl(Of UserControl1)(F, "txtDocumento").Texto = "NOTA 7"
+        Ctl(Of UserControl1)(F, "txtMonto").Valor = 800
+        Ctl(Of TextBox)(F, "txtObservaciones").Text = "Venta de mostrador"
+        Ctl(Of Button)(F, "btnAñadir").PerformClick()
+        BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         Assert.Equal(800.0, CDbl(Base.Escalar("SELECT SALDO FROM CXC WHERE REFERENCIA='CAP-1' AND CABEZA=1")))
         Assert.Equal(800.0, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='C3'")))
     End Sub
@@ -79,13 +79,13 @@ Public Class CxCTests
         Dim ID As Long = Base.Escalar("SELECT ID FROM CXC WHERE REFERENCIA='R-2' AND DETALLE=1")
         Dim F As New Global.clsCxC.frmModificarCxC With {.ID = ID}
         F.Show()
-        C(Of UserControl1)(F, "txtMonto").Valor = 0
-        Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick()))
+        Ctl(Of UserControl1)(F, "txtMonto").Valor = 0
+        Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick()))
         Assert.Equal(700.0, CDbl(Base.Escalar("SELECT SALDO FROM CXC WHERE REFERENCIA='R-2' AND CABEZA=1")))
         F = New Global.clsCxC.frmModificarCxC With {.ID = ID}
         F.Show()
-        C(Of UserControl1)(F, "txtMonto").Valor = 400
-        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Ctl(Of UserControl1)(F, "txtMonto").Valor = 400
+        BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         Assert.Equal(600.0, CDbl(Base.Escalar("SELECT SALDO FROM CXC WHERE REFERENCIA='R-2' AND CABEZA=1")))
         Assert.Equal(-400.0, CDbl(Base.Escalar("SELECT MOVIMIENTO FROM CXC WHERE ID=" & ID)))
     End Sub
@@ -97,8 +97,8 @@ Public Class CxCTests
         Dim CxC As New Global.clsCxC.clsCxC
         CxC.ListadoCxC()
         Dim F = Application.OpenForms.Cast(Of Form).Last()
-        C(Of Button)(F, "Button2").PerformClick()
-        Dim Grid = C(Of DataGridView)(F, "gridCxC")
+        Ctl(Of Button)(F, "Button2").PerformClick()
+        Dim Grid = Ctl(Of DataGridView)(F, "gridCxC")
         Dim Total As Double = Base.Escalar("SELECT SUM(SALDO) FROM CLIENTES")
         Assert.Equal(Total, CDbl(Grid(Grid.Columns("SALDO").Index, Grid.Rows.Count - 1).Value))
         F.Close()
@@ -111,7 +111,7 @@ Public Class CxCTests
         Dim CxC As New Global.clsCxC.clsCxC
         CxC.ListadoCxC()
         Dim F = Application.OpenForms.Cast(Of Form).Last()
-        Dim Arbol = C(Of TreeView)(F, "TreeView1")
+        Dim Arbol = Ctl(Of TreeView)(F, "TreeView1")
         Dim Procesos = Arbol.Nodes.Cast(Of TreeNode).Single(Function(N) N.Text = "Procesos")
         Assert.Contains(Procesos.Nodes.Cast(Of TreeNode), Function(N) CStr(N.Tag) = "REP")
         F.Close()
@@ -124,11 +124,11 @@ Public Class CxCTests
         IO.File.WriteAllLines(Archivo, {"C2,CD,B-1,F1,01/12/2026,31/12/2026,100,lote", "C2,CD,B-1,F2,01/12/2026,,50,repetida"})
         Dim F As New Global.clsCxC.frmCargaBatch
         F.Show()
-        C(Of TextBox)(F, "txtArchivo").Text = Archivo
-        C(Of Button)(F, "btnCargar").PerformClick()
-        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Ctl(Of TextBox)(F, "txtArchivo").Text = Archivo
+        Ctl(Of Button)(F, "btnCargar").PerformClick()
+        BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM CXC WHERE REFERENCIA='B-1'")))
-        Dim Grid = C(Of DataGridView)(F, "grid")
+        Dim Grid = Ctl(Of DataGridView)(F, "grid")
         Assert.Equal("Ya existe ese número de referencia.", Grid(Grid.Columns("MENSAJE").Index, 1).Value)
     End Sub
 
@@ -139,18 +139,18 @@ Public Class CxCTests
         Crea("CD", "C2", 700, "R-11")
         Dim F As New Global.clsCxC.frmMovimientosCxC
         F.Show()
-        C(Of TabControl)(F, "TabControl1").SelectedIndex = 1
-        C(Of UserControl1)(F, "txtCliente2").Texto = "C2"
-        C(Of UserControl1)(F, "txtNombreCliente2").Texto = "ABARROTES SOL"
+        Ctl(Of TabControl)(F, "TabControl1").SelectedIndex = 1
+        Ctl(Of UserControl1)(F, "txtCliente2").Texto = "C2"
+        Ctl(Of UserControl1)(F, "txtNombreCliente2").Texto = "ABARROTES SOL"
         ' what leaving the client box does: list the customer's open charges
         F.GetType().GetMethod("Refrescada", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, Nothing)
-        Dim Grid = C(Of DataGridView)(F, "grid2")
+        Dim Grid = Ctl(Of DataGridView)(F, "grid2")
         Dim Fila = Grid.Rows.Cast(Of DataGridViewRow).First(Function(x) CStr(x.Cells("REFERENCIA").Value) = "R-11")
         Fila.Cells("SEL").Value = True
         F.Sumas2()
-        C(Of UserControl1)(F, "txtConcepto2").Texto = "PAGX"
-        C(Of UserControl1)(F, "txtDocumento2").Texto = "REC 11"
-        Dim Aceptar = C(Of Button)(F, "btnAceptar")
+        Ctl(Of UserControl1)(F, "txtConcepto2").Texto = "PAGX"
+        Ctl(Of UserControl1)(F, "txtDocumento2").Texto = "REC 11"
+        Dim Aceptar = Ctl(Of Button)(F, "btnAceptar")
         BaseDePrueba.CerrandoMensajes(Sub() Aceptar.PerformClick())
         Assert.True(Aceptar.Enabled)
         Assert.Equal(700.0, CDbl(Base.Escalar("SELECT SALDO FROM CXC WHERE REFERENCIA='R-11' AND CABEZA=1")))
