@@ -18,7 +18,7 @@ Public Class CxPTests
         End If
     End Sub
 
-    Private Shared Function C(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
+    Private Shared Function Ctl(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
         Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
     End Function
 
@@ -39,17 +39,17 @@ Public Class CxPTests
     Public Sub Captura_CargoQuedaComoCabezaConSaldo()
         Dim F As New Global.clsCxP.frmMovimientosCxP With {.Proveedor = "P2"}
         F.Show()
-        C(Of UserControl1)(F, "txtConcepto").Texto = "COM"
-        C(Of UserControl1)(F, "txtMonto").Valor = 800
-        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Ctl(Of UserControl1)(F, "txtConcepto").Texto = "COM"
+        Ctl(Of UserControl1)(F, "txtMonto").Valor = 800
+        BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         Assert.Equal(0, CInt(Base.Escalar("SELECT COUNT(*) FROM CXP WHERE PROVEEDOR='P2'")))
         F = New Global.clsCxP.frmMovimientosCxP With {.Proveedor = "P2"}
         F.Show()
-        C(Of UserControl1)(F, "txtConcepto").Texto = "COM"
-        C(Of UserControl1)(F, "txtMonto").Valor = 800
-        C(Of UserControl1)(F, "txtReferencia").Texto = "F-100"
-        C(Of UserControl1)(F, "txtDocumento").Texto = "FACT 100"
-        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Ctl(Of UserControl1)(F, "txtConcepto").Texto = "COM"
+        Ctl(Of UserControl1)(F, "txtMonto").Valor = 800
+        Ctl(Of UserControl1)(F, "txtReferencia").Texto = "F-100"
+        Ctl(Of UserControl1)(F, "txtDocumento").Texto = "FACT 100"
+        BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         Assert.Equal(800.0, CDbl(Base.Escalar("SELECT SALDO FROM CXP WHERE REFERENCIA='F-100' AND CABEZA=1")))
         Assert.Equal(800.0, CDbl(Base.Escalar("SELECT SALDO FROM PROVEEDORES WHERE CLAVE='P2'")))
     End Sub
@@ -73,18 +73,18 @@ Public Class CxPTests
         Crea("PAG", "P1", 300, "R-2")
         Dim R As New Global.clsCxP.frmReferenciasCxP With {.PROVEEDOR = "P1"}
         R.Show()
-        Dim Grid = C(Of DataGridView)(R, "Grid")
+        Dim Grid = Ctl(Of DataGridView)(R, "Grid")
         Assert.Contains("R-2", Grid.Rows.Cast(Of DataGridViewRow).Select(Function(x) CStr(x.Cells("REFERENCIA").Value)))
         R.Close()
         Dim ID As Long = Base.Escalar("SELECT ID FROM CXP WHERE REFERENCIA='R-2' AND DETALLE=1")
         Dim F As New Global.clsCxP.frmModificarCxP With {.ID = ID}
         F.Show()
-        C(Of UserControl1)(F, "txtMonto").Valor = 400
-        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Ctl(Of UserControl1)(F, "txtMonto").Valor = 400
+        BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         Assert.Equal(600.0, CDbl(Base.Escalar("SELECT SALDO FROM CXP WHERE REFERENCIA='R-2' AND CABEZA=1")))
         F = New Global.clsCxP.frmModificarCxP With {.ID = ID, .Cancelar = True}
         F.Show()
-        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         Assert.Equal(1000.0, CDbl(Base.Escalar("SELECT SALDO FROM CXP WHERE REFERENCIA='R-2' AND CABEZA=1")))
         Assert.Equal("C", Base.Escalar("SELECT STATUS FROM CXP WHERE ID=" & ID))
     End Sub
@@ -97,13 +97,13 @@ Public Class CxPTests
         Crea("PAG", "P1", 50, "R-3")
         Call New Global.clsCxP.clsCxP().ListadoCxP()
         Dim F = Application.OpenForms.Cast(Of Form).Last()
-        C(Of Button)(F, "btnRefresh").PerformClick()
-        Dim Grid = C(Of DataGridView)(F, "gridCxP")
+        Ctl(Of Button)(F, "btnRefresh").PerformClick()
+        Dim Grid = Ctl(Of DataGridView)(F, "gridCxP")
         Dim Total As Double = Base.Escalar("SELECT SUM(SALDO) FROM PROVEEDORES")
         Assert.Equal(Total, CDbl(Grid(Grid.Columns("SALDO").Index, Grid.Rows.Count - 1).Value))
         Dim D As New Global.clsCxP.frmDetalleMovs With {.Proveedor = "P1", .Referencia = "R-3"}
         D.Show()
-        Assert.Equal(2, C(Of DataGridView)(D, "grid").Rows.Cast(Of DataGridViewRow).Count(Function(x) Not x.IsNewRow))
+        Assert.Equal(2, Ctl(Of DataGridView)(D, "grid").Rows.Cast(Of DataGridViewRow).Count(Function(x) Not x.IsNewRow))
         D.Close()
         F.Close()
     End Sub
@@ -115,11 +115,11 @@ Public Class CxPTests
         IO.File.WriteAllLines(Archivo, {"P2,COM,B-1,F1,01/12/2026,31/12/2026,100,lote", "P2,COM,B-1,F2,01/12/2026,,50,repetida"})
         Dim F As New Global.clsCxP.frmCargaBatch
         F.Show()
-        C(Of TextBox)(F, "txtArchivo").Text = Archivo
-        C(Of Button)(F, "btnCargar").PerformClick()
-        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Ctl(Of TextBox)(F, "txtArchivo").Text = Archivo
+        Ctl(Of Button)(F, "btnCargar").PerformClick()
+        BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM CXP WHERE REFERENCIA='B-1'")))
-        Dim Grid = C(Of DataGridView)(F, "grid")
+        Dim Grid = Ctl(Of DataGridView)(F, "grid")
         Assert.Equal("Ya existe ese número de referencia.", Grid(Grid.Columns("MENSAJE").Index, 1).Value)
     End Sub
 
@@ -130,8 +130,8 @@ Public Class CxPTests
         Crea("COM", "P2", 640, "R-5")
         Call New Global.clsCxP.clsCxP().Procesos("ANALISIS", "P2")
         Dim F = Application.OpenForms.Cast(Of Form).Last()
-        C(Of Button)(F, "btnRefresh").PerformClick()
-        Dim Grid = C(Of DataGridView)(F, "grid")
+        Ctl(Of Button)(F, "btnRefresh").PerformClick()
+        Dim Grid = Ctl(Of DataGridView)(F, "grid")
         Dim Fila = Grid.Rows.Cast(Of DataGridViewRow).First(Function(x) CStr(x.Cells("REFERENCIA").Value) = "R-5")
         Assert.Equal(640.0, CDbl(Fila.Cells("SALDO").Value))
         F.Close()
@@ -189,9 +189,9 @@ Public Class CxPTests
         Base.Escalar("UPDATE CXP SET FECHA_VENC='" & Date.Today.AddDays(-20).ToString("yyyyMMdd") & "' WHERE REFERENCIA='R-10'")
         Call New Global.clsCxP.clsCxP().Procesos("ANALISIS", "P3")
         Dim F = Application.OpenForms.Cast(Of Form).Last()
-        C(Of UserControl1)(F, "txtIntervalo").Texto = "15"
-        C(Of Button)(F, "btnRefresh").PerformClick()
-        Dim Grid = C(Of DataGridView)(F, "grid")
+        Ctl(Of UserControl1)(F, "txtIntervalo").Texto = "15"
+        Ctl(Of Button)(F, "btnRefresh").PerformClick()
+        Dim Grid = Ctl(Of DataGridView)(F, "grid")
         Dim Fila = Function(Ref As String) Grid.Rows.Cast(Of DataGridViewRow).First(Function(x) CStr(x.Cells("REFERENCIA").Value) = Ref)
         Assert.Equal(120.0, CDbl(Fila("R-9").Cells("Pos 16-30").Value))
         Assert.Equal(80.0, CDbl(Fila("R-10").Cells("Ant 16-30").Value))
