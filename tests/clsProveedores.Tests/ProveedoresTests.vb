@@ -13,7 +13,7 @@ Public Class ProveedoresTests
         BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", "1211,1212,1213,1214,1215,1216,1217,1218,1219")
     End Sub
 
-    Private Shared Function C(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
+    Private Shared Function Ctl(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
         Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
     End Function
 
@@ -29,13 +29,13 @@ Public Class ProveedoresTests
         Base.Escalar("INSERT INTO PROVEEDORES (CLAVE, NOMBRE) VALUES ('B1', 'BOLSAS DEL SUR')")
         Using F As New Global.clsProveedores.frmCatalogoProveedores
             F.Show()
-            C(Of ComboBox)(F, "cboFiltrarX").SelectedItem = "NOMBRE"
-            C(Of TextBox)(F, "txtFiltro").Text = "NORTE"
-            C(Of Button)(F, "btnMostrar").PerformClick()
-            Dim Grid = C(Of DataGridView)(F, "Grid")
+            Ctl(Of ComboBox)(F, "cboFiltrarX").SelectedItem = "NOMBRE"
+            Ctl(Of TextBox)(F, "txtFiltro").Text = "NORTE"
+            Ctl(Of Button)(F, "btnMostrar").PerformClick()
+            Dim Grid = Ctl(Of DataGridView)(F, "Grid")
             Assert.Equal(1, Grid.Rows.Count)
             Assert.Equal("A1", Grid.Rows(0).Cells("CLAVE").Value)
-            Dim Reportes = C(Of TreeView)(F, "TreeView1").Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Reportes")
+            Dim Reportes = Ctl(Of TreeView)(F, "TreeView1").Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Reportes")
             Assert.Equal("GENERAL", Reportes.Nodes.Cast(Of TreeNode).Single().Tag)
         End Using
     End Sub
@@ -46,10 +46,10 @@ Public Class ProveedoresTests
     Public Sub Tarjeta_DaDeAltaYEditaUnProveedor()
         Using F As New Global.clsProveedores.frmProveedores
             F.Show()
-            C(Of UserControl1)(F, "txtClave").Texto = "N1"
-            C(Of UserControl1)(F, "txtNombre").Texto = "NUEVO PROVEEDOR"
-            C(Of UserControl1)(F, "txtNoInt").Texto = "B"
-            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+            Ctl(Of UserControl1)(F, "txtClave").Texto = "N1"
+            Ctl(Of UserControl1)(F, "txtNombre").Texto = "NUEVO PROVEEDOR"
+            Ctl(Of UserControl1)(F, "txtNoInt").Texto = "B"
+            BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         End Using
         Assert.Equal("NUEVO PROVEEDOR", Nombre("N1"))
 
@@ -59,9 +59,9 @@ Public Class ProveedoresTests
                                        Dim F = Application.OpenForms.OfType(Of Global.clsProveedores.frmProveedores).FirstOrDefault()
                                        If F Is Nothing OrElse Not F.Visible Then Exit Sub
                                        Reloj.Stop()
-                                       Cargado = C(Of UserControl1)(F, "txtNombre").Texto
-                                       C(Of UserControl1)(F, "txtNombre").Texto = "PROVEEDOR EDITADO"
-                                       BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+                                       Cargado = Ctl(Of UserControl1)(F, "txtNombre").Texto
+                                       Ctl(Of UserControl1)(F, "txtNombre").Texto = "PROVEEDOR EDITADO"
+                                       BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
                                        F.Close()
                                    End Sub
             Reloj.Start()
@@ -77,8 +77,8 @@ Public Class ProveedoresTests
     Public Sub Tarjeta_SinNombreNoGraba()
         Using F As New Global.clsProveedores.frmProveedores
             F.Show()
-            C(Of UserControl1)(F, "txtClave").Texto = "SN1"
-            Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick()))
+            Ctl(Of UserControl1)(F, "txtClave").Texto = "SN1"
+            Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick()))
         End Using
         Assert.Null(Nombre("SN1"))
     End Sub
@@ -93,10 +93,10 @@ Public Class ProveedoresTests
         For Each Clave In {"E1", "E2"}
             Using F As New Global.clsProveedores.frmCatalogoProveedores
                 F.Show()
-                C(Of ComboBox)(F, "cboFiltrarX").SelectedItem = "CLAVE"
-                C(Of TextBox)(F, "txtFiltro").Text = Clave
-                C(Of Button)(F, "btnMostrar").PerformClick()
-                Dim Grid = C(Of DataGridView)(F, "Grid")
+                Ctl(Of ComboBox)(F, "cboFiltrarX").SelectedItem = "CLAVE"
+                Ctl(Of TextBox)(F, "txtFiltro").Text = Clave
+                Ctl(Of Button)(F, "btnMostrar").PerformClick()
+                Dim Grid = Ctl(Of DataGridView)(F, "Grid")
                 Grid.CurrentCell = Grid.Rows(0).Cells(0)
                 BaseDePrueba.CerrandoMensajes(Sub() Eliminar.Invoke(F, Nothing))
             End Using
@@ -116,12 +116,12 @@ Public Class ProveedoresTests
                                        Dim F = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Name = "frmAyudaProveedores" AndAlso x.Visible)
                                        If F Is Nothing Then Exit Sub
                                        Reloj.Stop()
-                                       C(Of ComboBox)(F, "cboFiltrarX").SelectedItem = "NOMBRE"
-                                       C(Of UserControl1)(F, "txtFiltro").Texto = "HULES"
-                                       C(Of Button)(F, "btnMostrar").PerformClick()
-                                       Dim Grid = C(Of DataGridView)(F, "Grid")
+                                       Ctl(Of ComboBox)(F, "cboFiltrarX").SelectedItem = "NOMBRE"
+                                       Ctl(Of UserControl1)(F, "txtFiltro").Texto = "HULES"
+                                       Ctl(Of Button)(F, "btnMostrar").PerformClick()
+                                       Dim Grid = Ctl(Of DataGridView)(F, "Grid")
                                        Grid.CurrentCell = Grid.Rows(0).Cells(0)
-                                       C(Of Button)(F, "btnAceptar").PerformClick()
+                                       Ctl(Of Button)(F, "btnAceptar").PerformClick()
                                    End Sub
             Reloj.Start()
             Dim Ayuda As New AyudaProveedores.clsAyudaProveedores
@@ -136,10 +136,10 @@ Public Class ProveedoresTests
     Public Sub Ayuda_EnterSinResultadosNoTruena()
         Using F As New Global.clsProveedores.frmAyudaProveedores
             F.Show()
-            C(Of ComboBox)(F, "cboFiltrarX").SelectedItem = "NOMBRE"
-            C(Of UserControl1)(F, "txtFiltro").Texto = "NINGUNO"
-            C(Of Button)(F, "btnMostrar").PerformClick()
-            Dim Grid = C(Of DataGridView)(F, "Grid")
+            Ctl(Of ComboBox)(F, "cboFiltrarX").SelectedItem = "NOMBRE"
+            Ctl(Of UserControl1)(F, "txtFiltro").Texto = "NINGUNO"
+            Ctl(Of Button)(F, "btnMostrar").PerformClick()
+            Dim Grid = Ctl(Of DataGridView)(F, "Grid")
             Assert.Equal(0, Grid.Rows.Count)
             F.GetType().GetMethod("Grid_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {Grid, New KeyEventArgs(Keys.Enter)})
             Assert.False(F.Ok)
