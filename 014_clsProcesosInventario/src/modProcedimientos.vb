@@ -34,8 +34,7 @@ Module modProcedimientos
 
     Public Function AppPath() As String
         Dim path As String = System.Reflection.Assembly.GetExecutingAssembly().Location
-        ' Keeps the assembly's folder with no trailing
-        ' backslash; dir\lib.dll gives dir.
+        ' Keeps the assembly's folder with no trailing backslash; dir\lib.dll gives dir.
         Return System.IO.Path.GetDirectoryName(path)
     End Function
 
