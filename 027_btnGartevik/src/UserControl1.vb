@@ -37,7 +37,7 @@ Public Class UserControl1
         End Set
     End Property
 
-    Private Sub btnPedidos2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub UserControl1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         lbl.Font = New Font("Microsoft Sans Serif", 8, FontStyle.Bold)
         btn.ImageAlign = ContentAlignment.TopCenter
     End Sub
