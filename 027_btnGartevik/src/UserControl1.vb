@@ -44,7 +44,7 @@ Public Class UserControl1
 
     Public Function AppPath() As String
         Dim aux As String
-        aux = System.Reflection.Assembly.GetExecutingAssembly().Location.ToString
+        aux = System.Reflection.Assembly.GetExecutingAssembly().Location
         ' The folder that holds this assembly, so "C:\App\x.exe" gives "C:\App".
         Return System.IO.Path.GetDirectoryName(aux)
     End Function
