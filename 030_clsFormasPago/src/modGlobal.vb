@@ -5,7 +5,7 @@ Module modGlobal
 
     Public Function AppPath() As String
         Dim Path As String
-        Path = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
+        Path = System.Reflection.Assembly.GetExecutingAssembly.Location
         ' This drops the last separator and the file name, e.g. C:\Pos\app.dll becomes C:\Pos.
         Return System.IO.Path.GetDirectoryName(Path)
     End Function
