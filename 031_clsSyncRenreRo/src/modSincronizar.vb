@@ -26,7 +26,7 @@ Module modSincronizar
         Dim iI As Integer
 
         Dim vsFile As String
-        vsFile = System.Reflection.Assembly.GetExecutingAssembly().Location.ToString()
+        vsFile = System.Reflection.Assembly.GetExecutingAssembly().Location
 
         iI = vsFile.LastIndexOf("\")
 
