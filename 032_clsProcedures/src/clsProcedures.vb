@@ -29,7 +29,7 @@ Public Class clsProcedures
 
         Dim ruta As String
 
-        ruta = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString()
+        ruta = System.Reflection.Assembly.GetExecutingAssembly.Location
         AppPath = System.IO.Path.GetDirectoryName(ruta)
 
     End Function
