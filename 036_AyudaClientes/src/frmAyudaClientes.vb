@@ -141,7 +141,7 @@ Public Class frmAyudaClientes
     End Sub
     Public Function AppPath() As String
         Dim Ruta As String = ""
-        Ruta = System.Reflection.Assembly.GetExecutingAssembly().Location.ToString()
+        Ruta = System.Reflection.Assembly.GetExecutingAssembly().Location
         ' The file name is dropped, so "...\bin\app.exe" becomes "...\bin".
         AppPath = System.IO.Path.GetDirectoryName(Ruta)
     End Function
