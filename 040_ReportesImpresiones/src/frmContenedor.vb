@@ -387,7 +387,7 @@ Public Class frmContenedor
     End Sub
 
     Public Function AppPath() As String
-        AppPath = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
+        AppPath = System.Reflection.Assembly.GetExecutingAssembly.Location
         ' Drops the file name from the assembly location, so "C:\App\Prog.exe" gives "C:\App".
         AppPath = System.IO.Path.GetDirectoryName(AppPath)
     End Function

@@ -109,7 +109,7 @@ Public Class frmEnvio
     ''' C:\App.
     ''' </summary>
     Public Function AppPath() As String
-        Dim x As String = System.Reflection.Assembly.GetExecutingAssembly().Location.ToString
+        Dim x As String = System.Reflection.Assembly.GetExecutingAssembly().Location
         Return System.IO.Path.GetDirectoryName(x)
     End Function
 
