@@ -17,7 +17,7 @@ Module modText
     End Sub
 
     Public Function AppPath() As String
-        Dim X As String = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
+        Dim X As String = System.Reflection.Assembly.GetExecutingAssembly.Location
         ' The folder comes back without a trailing separator, e.g. "C:\App\tool.exe" gives "C:\App".
         AppPath = System.IO.Path.GetDirectoryName(X)
     End Function
