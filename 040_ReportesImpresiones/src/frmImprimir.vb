@@ -16,7 +16,7 @@ Public Class frmImprimir
         imageCodigos = DirectCast(clsCodigo.Codigo128(strCodigo, False, intUnidades), Bitmap)
 
         If Not IsNothing(imageCodigos) Then
-            pbCodigos.Image = CType(imageCodigos, Image)
+            pbCodigos.Image = imageCodigos
         End If
 
         If File.Exists(System.IO.Path.Combine(AppPath(), "Codigobarras.jpg")) Then
