@@ -61,7 +61,7 @@ Public Class frmTops
 
     End Sub
 
-    Private Sub frmVentas_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmTops_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         txtFechaI.Fecha = Now
         txtFechaF.Fecha = Now
     End Sub
