@@ -5,13 +5,7 @@ Module modGlobal
     ''' </summary>
     Public Function DameFecha() As Date
         Dim d As Date = Date.Today
-        Dim DiaN As String = CStr(d.Day)
-        Dim MesN As String = CStr(d.Month)
-        Dim AnioN As String = CStr(d.Year)
-        AnioN = AnioN.Substring(2, 2)
-        If DiaN.Length = 1 Then DiaN = "0" + DiaN
-        If MesN.Length = 1 Then MesN = "0" + MesN
-        Return New Date(d.Year, CInt(MesN), CInt(DiaN))
+        Return New Date(d.Year, d.Month, d.Day)
     End Function
 
     ''' <summary>
