@@ -460,16 +460,11 @@ Public Class clsCrearTablas
 
         Dim Fecha As Date
         Dim Mes As String
-        Dim Ano As String
         Dim Dia As String
 
         Fecha = Today
         Dia = Fecha.Day.ToString
         Mes = Fecha.Month.ToString
-        Ano = Fecha.Year.ToString
-        ' Today's year is always four digits, so Substring(2, 2) keeps its last two. A year ending
-        ' in 24 gives "24".
-        Ano = Ano.Substring(2, 2)
 
         ' Single-digit parts get a leading zero so every part is two characters wide: day 5
         ' becomes "05", and day 12 stays "12".
