@@ -1026,11 +1026,8 @@ Public Class clsMinv
     Public Function DameFechaPOS() As Date
 
         Dim Fecha As Date = CDate(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "FECHA", CStr(Date.Now)))
-        Dim Anio As String
         Dim Dia As String = Fecha.Day.ToString
         Dim Mes As String = Fecha.Month.ToString
-        Anio = Fecha.Year.ToString
-        Anio = Anio.Substring(2, 2)
 
         If Dia.Length = 1 Then
             Dia = "0" & Dia
