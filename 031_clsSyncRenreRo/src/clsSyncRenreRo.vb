@@ -64,7 +64,6 @@ Public Class clsSyncRenreRo
     Public Function RecibeProveedores(ByVal Sucursal As String, ByVal ds As DataSet) As DataSet
         Dim ws As New wsProveedores.wsProveedores
         Dim res As DataSet
-        Dim Resp As String
         Dim StrJson As String
 
         StrJson = JsonConvert.SerializeObject(ds, Newtonsoft.Json.Formatting.Indented)
@@ -98,7 +97,6 @@ Public Class clsSyncRenreRo
     Public Function RecibeClientes(ByVal Sucursal As String, ByVal ds As DataSet) As DataSet
         Dim ws As New wsClientes.wsClientes
         Dim res As DataSet
-        Dim Resp As String
         Dim StrJson As String
 
         StrJson = JsonConvert.SerializeObject(ds, Newtonsoft.Json.Formatting.Indented)
