@@ -1,8 +1,8 @@
 Option Strict Off
 Option Explicit On
 
-' Typed layout class of the RemisionBelmelia.rpt delivery note, written as its siblings RemisionNordera,
-' RemisionAltalix ... are (the cached wrapper CachedRemisionBelmelia builds it).
+' Typed layout class of the RemisionBelmelia.rpt delivery note, in the shape of its siblings RemisionNordera,
+' RemisionAltalix ... (the cached wrapper CachedRemisionBelmelia builds it).
 
 Public Class RemisionBelmelia
     Inherits CrystalDecisions.CrystalReports.Engine.ReportClass
