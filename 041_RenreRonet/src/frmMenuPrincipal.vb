@@ -569,7 +569,7 @@ Public Class frmMenuPrincipal
         Forma.Show()
     End Sub
 
-    ' 041 Zebra labels (its button in frmHerramientas is hidden in the given layout).
+    ' 041 Zebra labels (its button in frmHerramientas is hidden).
     Private Sub mnuEtiquetasZebra_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEtiquetasZebra.Click
         If Not Acceso.Acceso(1315, True, "") Then Exit Sub
         Dim Forma As New frmEtiquetasZebra
