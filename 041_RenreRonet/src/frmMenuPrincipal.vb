@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Main window. Each menu entry asks clsAccesos for its permission number before it opens its
-''' form, as the parts guard their own buttons. The 041 administration entries use 1301-1314.
+''' form, as the parts guard their own buttons. The 041 administration entries use 1301-1315.
 ''' A part that joins the program adds its item in the Designer under its menu (Catálogos,
 ''' Ventas, Compras, Cuentas, Punto de Venta, Reportes) and its handler in the section for
 ''' parts below, calling the part's entry point.
