@@ -281,7 +281,7 @@ Public Class clsProcedures
         Return Camp
 
     End Function
-    Public Function BuscaEmail(ByVal Proveedor As String) As String
+    Public Function BuscaEmail(ByVal Cliente As String) As String
 
         BuscaEmail = ""
         Dim Acceso As New clsConexiones.clsConexiones
@@ -291,9 +291,9 @@ Public Class clsProcedures
 
         If Not Acceso.Conexion(CnTemp) Then Exit Function
 
-        ' The lookup always runs against Clientes, whatever the parameter name says. Both a
-        ' missing client and a failed connection return "".
-        Datos = Acceso.LeerSQL("Select EMAIL from Clientes where clave='" & Replace(Proveedor, "'", "''") & "'", CnTemp)
+        ' The lookup runs against Clientes. Both a missing client and a failed connection
+        ' return "".
+        Datos = Acceso.LeerSQL("Select EMAIL from Clientes where clave='" & Replace(Cliente, "'", "''") & "'", CnTemp)
 
         If Datos.Rows.Count > 0 Then
             DatosV = Datos.Rows(0)
