@@ -20,7 +20,7 @@ Public Class frmFormasPago
     Private Sub btnCerrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCerrar.Click
         Me.Close()
     End Sub
-    Private Sub frmFPago_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
+    Private Sub frmFormasPago_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         If e.KeyChar = Chr(13) Then
             e.Handled = True
             btnAceptar.Focus()
@@ -28,7 +28,7 @@ Public Class frmFormasPago
 
     End Sub
 
-    Private Sub frmFormas_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmFormasPago_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         TamFuente = CInt(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "TFUENTE", 15))
         AltoRenglon = CInt(ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "ALTORENGLON", 30))
         ' A font size of 15 keeps the designer font, and then ALTORENGLON is ignored as well.
