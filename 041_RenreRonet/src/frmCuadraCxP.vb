@@ -17,7 +17,7 @@ Public Class frmCuadraCxP
         MsgBox("Actualización de CxP realizada con éxito.")
     End Sub
 
-    Private Sub frmCuadraCxC_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmCuadraCxP_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         txtFecha.Fecha = DameFecha()
     End Sub
 
