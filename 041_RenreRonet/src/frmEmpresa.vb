@@ -64,14 +64,14 @@ Public Class frmEmpresa
         Me.btnAceptar.Enabled = False
     End Sub
 
-    Private Sub txtRuta_btnClick() Handles txtNombre.btnClick
+    Private Sub txtNombre_btnClick() Handles txtNombre.btnClick
         Dim frm As New FolderBrowserDialog
         frm.ShowDialog()
         If frm.SelectedPath = "" Then Exit Sub
         Me.txtNombre.Texto = frm.SelectedPath
     End Sub
 
-    Private Sub txtRutaXML_btnClick() Handles txtBaseDatos.btnClick
+    Private Sub txtBaseDatos_btnClick() Handles txtBaseDatos.btnClick
         Dim frm As New FolderBrowserDialog
         frm.ShowDialog()
         If frm.SelectedPath = "" Then Exit Sub
