@@ -31,7 +31,7 @@ Public Class frmSincronizaClientesSAPy
         End If
     End Sub
 
-    Private Sub btnMostrarCargos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMostrarClientes.Click
+    Private Sub btnMostrarClientes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMostrarClientes.Click
         If Val(txtMostrar.Texto) <= 0 Then Exit Sub
         Dim conexiones As New clsConexiones.clsConexiones
         Dim Conn As New SqlConnection

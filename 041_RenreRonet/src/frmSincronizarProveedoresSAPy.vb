@@ -40,7 +40,7 @@ Public Class frmSincronizarProveedoresSAPy
         Me.Close()
     End Sub
 
-    Private Sub btnMostrarCargos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMostrarClientes.Click
+    Private Sub btnMostrarClientes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMostrarClientes.Click
         If Val(txtMostrar.Texto) <= 0 Then Exit Sub
 
         Dim conn As New clsConexiones.clsConexiones
@@ -206,7 +206,7 @@ Public Class frmSincronizarProveedoresSAPy
 
     End Sub
 
-    Private Sub btnActualizaClientes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnActualizaProveedores.Click
+    Private Sub btnActualizaProveedores_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnActualizaProveedores.Click
 
         Dim conn As New clsConexiones.clsConexiones
         Dim cnn As New SqlClient.SqlConnection
