@@ -1,9 +1,8 @@
 ''' <summary>
 ''' Main window. Each menu entry asks clsAccesos for its permission number before it opens its
 ''' form, as the parts guard their own buttons. The 041 administration entries use 1301-1315.
-''' A part that joins the program adds its item in the Designer under its menu (Catálogos,
-''' Ventas, Compras, Cuentas, Punto de Venta, Reportes) and its handler in the section for
-''' parts below, calling the part's entry point.
+''' The parts' entries sit under their menus (Catálogos, Ventas, Compras, Cuentas, Punto de
+''' Venta, Reportes), each calling the part's entry point.
 ''' </summary>
 Public Class frmMenuPrincipal
 
@@ -36,12 +35,7 @@ Public Class frmMenuPrincipal
     End Sub
 
     '-------------------------PARTES-------------------------
-    ' Entries of the parts (each part's entry point) go here, e.g.:
-    '   Private Sub mnuClientes_Click(...) Handles mnuClientes.Click
-    '       If Not Acceso.Acceso(1100, True, "") Then Exit Sub
-    '       Dim Forma As New clsClientes.frmCatalogoClientes
-    '       Forma.Show()
-    '   End Sub
+    ' The entries of the parts, each calling the part's entry point.
 
     ' 012 point of sale: the keyboard POS (clsPOS.Mostrar, frmPOS) and POS 2024 (clsPOS.Mostrar2018, frmPOS2024).
     Private Sub mnuPOSVenta_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuPOSVenta.Click
