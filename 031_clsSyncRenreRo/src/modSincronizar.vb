@@ -23,12 +23,8 @@ Module modSincronizar
     REM ruta de la aplicacion
 
     Public Function AppPath() As String
-        Dim iI As Integer
-
         Dim vsFile As String
         vsFile = System.Reflection.Assembly.GetExecutingAssembly().Location
-
-        iI = vsFile.LastIndexOf("\")
 
         ' Keeps the folder, so "C:\Apps\Sync.exe" gives "C:\Apps" with no trailing separator.
         ' Callers add "\Cloud.ini" themselves.
