@@ -47,8 +47,6 @@ Public Class frmAuditor
             CataTemp.Tables(0).Rows.Add(dr)
         Next
 
-        Dim g As System.Guid
-        g = New System.Guid("00024500-0000-0000-C000-000000000046")
         Dim xlApp As Microsoft.Office.Interop.Excel.Application
         xlApp = CreateObject("Excel.Application")
 
