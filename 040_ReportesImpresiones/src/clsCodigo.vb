@@ -36,7 +36,6 @@ Public Class clsCodigo
             miFormato.FormatFlags = StringFormatFlags.NoWrap
 
             grafico.DrawImage(bm, 0, 0)
-            Dim Lectura As String = If(Codigo.Length >= 2, Codigo.Substring(1, Codigo.Length - 2), "")
             grafico.DrawString(Codigo, memFont, miBrocha, sngX, sngY, miFormato)
             miFormato.Dispose()
             miBrocha.Dispose()
