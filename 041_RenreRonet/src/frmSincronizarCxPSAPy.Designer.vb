@@ -35,7 +35,9 @@ Partial Class frmSincronizarCxPSAPy
         Me.btnCerrar.Location = New System.Drawing.Point(332, 10)
         Me.btnCerrar.Size = New System.Drawing.Size(90, 24)
         Me.btnCerrar.Text = "Cerrar"
-        Me.grid.Anchor = CType(15, System.Windows.Forms.AnchorStyles)
+        Me.grid.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.grid.Name = "grid"
         Me.grid.Location = New System.Drawing.Point(12, 42)
         Me.grid.ReadOnly = True
