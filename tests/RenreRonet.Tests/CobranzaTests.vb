@@ -1,8 +1,8 @@
 Imports Xunit
 
 ' The collection payments opened from the main menu (Punto de Venta › Rutas y cobranza), on a fresh company database
-' holding two remissions on credit of JUAN PEREZ (500 and 300) of seller/route 1. A new company had none of the
-' receivable concepts EFE, CH and TRANS that these screens post, and refused every payment.
+' holding two remissions on credit of JUAN PEREZ (500 and 300) of seller/route 1. A new company holds the
+' receivable concepts EFE, CH and TRANS that these screens post.
 Public Class CobranzaTests
     Implements IDisposable
 
@@ -95,7 +95,7 @@ Public Class CobranzaTests
         Assert.Equal(300.0, CDbl(Base.Escalar("SELECT CARGO FROM ASIGNACIONES")), 2)
     End Sub
 
-    ' 012.37: Cobranza por vendedor posts the payments typed on the seller's charges as cash (EFE); the second, with
+    ' Cobranza por vendedor posts the payments typed on the seller's charges as cash (EFE); the second, with
     ' cents, is typed after the first has set its cell to 0.
     <Fact>
     Public Sub CobranzaPorVendedor_AbonaEnEfectivo()
@@ -112,7 +112,7 @@ Public Class CobranzaTests
         Assert.Equal(500.5, CDbl(Base.Escalar("SELECT SALDO FROM CLIENTES WHERE CLAVE='C001'")), 2)
     End Sub
 
-    ' 012.37: the posting's detail (ABONOS_DET) keeps the charge and balance of every charge listed, also of the
+    ' The posting's detail (ABONOS_DET) keeps the charge and balance of every charge listed, also of the
     ' customer's second charge, whose name cell is blank (800 = 500 + 300).
     <Fact>
     Public Sub CobranzaPorVendedor_ElDetalleGuardaElCargoDeCadaNota()
@@ -126,7 +126,7 @@ Public Class CobranzaTests
         Assert.Equal(800.0, CDbl(Base.Escalar("SELECT SUM(SALDO) FROM ABONOS_DET")), 2)
     End Sub
 
-    ' 012.38: Soldelin's Consultas/Abonar posts each payment under the form chosen in its row, here a transfer (TRANS)
+    ' Soldelin's Consultas/Abonar posts each payment under the form chosen in its row, here a transfer (TRANS)
     ' and cash (EFE), books each as income, and both under the signed-in user.
     <Fact>
     Public Sub Soldelin_ConsultarAbonarPorFormaDePago()
@@ -146,7 +146,7 @@ Public Class CobranzaTests
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM CXC WHERE TABONO=1 AND USUARIO='COBRADOR1'")))
     End Sub
 
-    ' 012.38: the same detail of Soldelin's Consultas/Abonar keeps the charge and balance of every charge listed.
+    ' The same detail of Soldelin's Consultas/Abonar keeps the charge and balance of every charge listed.
     <Fact>
     Public Sub Soldelin_ConsultarAbonar_ElDetalleGuardaElCargoDeCadaNota()
         C(Of Button)(DelMenu("mnuPOSSoldelin", "frmMenuSoldelin"), "Button1").PerformClick()
