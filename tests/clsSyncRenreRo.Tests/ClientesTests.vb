@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports Xunit
 
-''' <summary>031.3: a customer of one branch goes up to the cloud (the sync stand-in) and another branch downloads it once.</summary>
+''' <summary>A customer of one branch goes up to the cloud (the sync stand-in) and another branch downloads it once.</summary>
 Public Class ClientesTests
     Inherits Nube
 

@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports Xunit
 
-''' <summary>031.5 / 031.6: a receivable or payable charge goes up to the cloud and another branch downloads it (payables: into a second company, through the CxP sync screen).</summary>
+''' <summary>A receivable or payable charge goes up to the cloud and another branch downloads it (payables: into a second company, through the CxP sync screen).</summary>
 Public Class MovimientosTests
     Inherits Nube
 

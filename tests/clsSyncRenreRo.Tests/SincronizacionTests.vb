@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports Xunit
 
-' 041.20 through the program's forms: Configuración › Sincronización opens the sync centre; the customers' screen
+' Through the program's forms: Configuración › Sincronización opens the sync centre; the customers' screen
 ' sends the pending customers of one company to the cloud (the sync stand-in) and a second company gets them.
 Public Class SincronizacionTests
     Inherits Nube
@@ -65,7 +65,7 @@ Public Class SincronizacionTests
         Assert.Equal("Abarrotes Ñuñoa|Papelería Oaxaca", String.Join("|", {"NUBE1", "NUBE2"}.Select(Function(k) Otra.Escalar("SELECT NOMBRE FROM CLIENTES WHERE CLAVE='" & k & "' AND SINCRONIZADO=1"))))
     End Sub
 
-    ' 031.1: the sync centre signs the branch in; the branch, once registered under its company, is refused under
+    ' The sync centre signs the branch in; the branch, once registered under its company, is refused under
     ' another one, and then the centre says so and leaves every sync button off.
     <Fact>
     Public Sub Centro_LaSucursalSeAutenticaSoloConSuEmpresa()
@@ -86,7 +86,7 @@ Public Class SincronizacionTests
         Centro.Close()
     End Sub
 
-    ' 041.20: receivables downloaded from a cloud nothing was sent to: an empty list, no error.
+    ' Receivables downloaded from a cloud nothing was sent to: an empty list, no error.
     <Fact>
     Public Sub CxC_ObtenerDeUnaNubeVaciaMuestraLaListaVacia()
         Dim Recibe As New RenreRo.net.frmSincronizarCxCSAPy
@@ -234,7 +234,7 @@ Public Class SincronizacionTests
         Envia.Close()
     End Sub
 
-    ' 031.8: with "cada existencia" on (Cloud.ini CAMBIOEXIST), the sale screens call EnviarExistenciasCloud, which
+    ' With "cada existencia" on (Cloud.ini CAMBIOEXIST), the sale screens call EnviarExistenciasCloud, which
     ' opens frmAfectaInventario; its timer sends the moved stock by itself and closes the window.
     <Fact>
     Public Sub Existencias_SeEnvianSolasTrasUnMovimiento()
