@@ -13,7 +13,7 @@ Public Class EstadisticasTests
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(Datos))
     End Sub
 
-    ' 033.1: the ABC classification of point-of-sale movements accumulates each product's share up to 100%.
+    ' The ABC classification of point-of-sale movements accumulates each product's share up to 100%.
     <Fact>
     Public Sub ABC_AcumulaHastaCien()
         Dim F As New Global.clsEstadisticas.frmABC
@@ -28,7 +28,7 @@ Public Class EstadisticasTests
         F.Close()
     End Sub
 
-    ' 033.1: without a kind of sales document it says so and shows nothing.
+    ' Without a kind of sales document it says so and shows nothing.
     <Fact>
     Public Sub ABC_SinDocumentoAvisa()
         Dim F As New Global.clsEstadisticas.frmABC
@@ -39,7 +39,7 @@ Public Class EstadisticasTests
         Assert.False(C(Of Button)(F, "btnExpExcel").Enabled)
     End Sub
 
-    ' 033.3: the top products by quantity of the chosen period (the last three days) go to the doughnut's data.
+    ' The top products by quantity of the chosen period (the last three days) go to the doughnut's data.
     <Fact>
     Public Sub Tops_DatosDeLaDona()
         Dim F As New Global.clsEstadisticas.frmTops
@@ -52,7 +52,7 @@ Public Class EstadisticasTests
         F.Close()
     End Sub
 
-    ' 033.4: the sales of each day of the chosen period (yesterday and today) go to the line chart's data.
+    ' The sales of each day of the chosen period (yesterday and today) go to the line chart's data.
     <Fact>
     Public Sub Ventas_DatosDeLaLinea()
         Dim F As New Global.clsEstadisticas.frmVentas
@@ -64,7 +64,7 @@ Public Class EstadisticasTests
         Assert.Contains("value='400'", Xml)
         F.Close()
     End Sub
-    ' 033.2: the invoiced lines of the period, grouped by line with each group's profit and share of the sales; the
+    ' The invoiced lines of the period, grouped by line with each group's profit and share of the sales; the
     ' salesperson filter keeps only that salesperson's invoices.
     <Fact>
     Public Sub EstadisticasFact_PorLineaYPorVendedor()
