@@ -51,7 +51,7 @@ Public Class ReportesProveedoresTests
         If Fallo IsNot Nothing Then Fallo.Throw()
     End Sub
 
-    ' 038.1: the general suppliers report takes the suppliers of the key range to its data file
+    ' The general suppliers report takes the suppliers of the key range to its data file
     ' and opens the report on it.
     <Fact>
     Public Sub General_LlevaLosProveedoresDelRangoAlReporte()
