@@ -79,7 +79,7 @@ Public Class CobranzaTests
         Assert.Equal("V02", CStr(Base.Escalar("SELECT VENDEDOR FROM CXC WHERE REFERENCIA='R-8'")))
     End Sub
 
-    ' A note listed and then taken off with the Delete key leaves the assignment's charge (the total box kept its amount).
+    ' A note listed and then taken off with the Delete key leaves the assignment's charge.
     <Fact>
     Public Sub Asignacion_LaNotaQuitadaNoSeCarga()
         Dim f = DelMenu("mnuPOSAsignacion", "frmAsignación")
