@@ -71,7 +71,7 @@ Module modFacturas
     End Function
 
     Public Function AppPath() As String
-        Dim Ruta As String = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
+        Dim Ruta As String = System.Reflection.Assembly.GetExecutingAssembly.Location
         ' The assembly's folder, without a trailing separator.
         Ruta = System.IO.Path.GetDirectoryName(Ruta)
         AppPath = Ruta

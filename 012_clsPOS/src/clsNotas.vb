@@ -586,7 +586,7 @@ Public Class clsNotas
     ''' </summary>
     Function AppPath() As String
         Dim Cad As String
-        Cad = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
+        Cad = System.Reflection.Assembly.GetExecutingAssembly.Location
         Return System.IO.Path.GetDirectoryName(Cad)
     End Function
     ''' <summary>

@@ -251,7 +251,7 @@ Module modPOS
 
 
         ' Location is the full path of the executing assembly file.
-        DirApp = System.Reflection.Assembly.GetExecutingAssembly.Location.ToString
+        DirApp = System.Reflection.Assembly.GetExecutingAssembly.Location
         Return System.IO.Path.GetDirectoryName(DirApp)
 
     End Function
