@@ -271,8 +271,7 @@ Public Class VariantesTests
         Assert.True(CBool(Base.Escalar("SELECT SALDADO FROM REMISIONES_CAB WHERE CLIENTE='1'")))
     End Sub
 
-    ' The Tapas delivery note keeps no new row, so the lines linked from a quote go after the typed ones
-    ' (an empty grid took row -1 and ended the program).
+    ' The Tapas delivery note keeps no new row, so the lines linked from a quote go after the typed ones.
     <Fact>
     Public Sub RemisionTapas_EnlazaCotizacion_AgregaTrasLasPartidas()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TAPATIAS", "True")
