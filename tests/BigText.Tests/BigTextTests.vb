@@ -19,7 +19,7 @@ Public Class BigTextTests
         Assert.False(Teclea(t, "a"c))
 
         Dim precio As New Global.BigText.UserControl1
-        precio.TipoCaja = CType(2, Global.BigText.UserControl1.TipoDato)
+        precio.TipoCaja = Global.BigText.UserControl1.TipoDato.Numero
         Assert.Equal(ClassLibrary1.UserControl1.TipoDato.Numero, DirectCast(precio, ClassLibrary1.UserControl1).TipoCaja)
         precio.Texto = "12.50"
         Assert.Equal(12.5, precio.Valor)
