@@ -13,12 +13,12 @@ Public Class CancelacionTests
 
     <Fact>
     Public Sub CancelaUnCFDITimbradoYLoMarcaCancelado()
-        Dim T = TimbradoTests.Factura("201")
-        Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
+        Dim Timbrado = TimbradoTests.Factura("201")
+        Manejar(Of clsCFDI.frmTimbrado40)(AddressOf Timbrado.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
         Dim UUID As String = E.Escalar("SELECT UUID FROM CFDI WHERE SERIE='A' AND FOLIO=201")
 
         Dim Estatus As String = ""
-        Dim Mensajes = Manejar(Of clsCFDI.frmCancelarSAT40)(Sub() T.Cancelar(UUID),
+        Dim Mensajes = Manejar(Of clsCFDI.frmCancelarSAT40)(Sub() Timbrado.Cancelar(UUID),
             Sub(F)
                 Control(Of ComboBox)(F, "cboMotivoCancelacion").SelectedIndex = 1
                 Control(Of Button)(F, "btnCancelar").PerformClick()
@@ -32,8 +32,8 @@ Public Class CancelacionTests
     ''' <summary>The same from the stamped invoice's own screen (viewed again): its "Cancelar SAT" button.</summary>
     <Fact>
     Public Sub CancelaDesdeLaPantallaDeLaFacturaTimbrada()
-        Dim T = TimbradoTests.Factura("202")
-        Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
+        Dim Timbrado = TimbradoTests.Factura("202")
+        Manejar(Of clsCFDI.frmTimbrado40)(AddressOf Timbrado.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
         Dim UUID As String = E.Escalar("SELECT UUID FROM CFDI WHERE SERIE='A' AND FOLIO=202")
         Dim Ver As New clsCFDI.clsTimbrado With {.TipoComprobante = clsCFDI.clsTimbrado.tipoTimbrado.ingreso, .Serie = "A", .Folio = "202", .Cliente = "C1", .Ver = True}
 

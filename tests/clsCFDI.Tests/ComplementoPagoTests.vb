@@ -14,12 +14,12 @@ Public Class ComplementoPagoTests
 
     <Fact>
     Public Sub TimbraElPagoDeUnaFacturaYRebajaSuSaldo()
-        Dim T = TimbradoTests.Factura("301")
-        Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
+        Dim Timbrado = TimbradoTests.Factura("301")
+        Manejar(Of clsCFDI.frmTimbrado40)(AddressOf Timbrado.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
         Dim Serie As String = E.Escalar("SELECT SERIE FROM DEF_DOCTOS WHERE CLAVE='PAGOS'")
         Dim Folio As String = E.Escalar("SELECT FOLIO FROM DEF_DOCTOS WHERE CLAVE='PAGOS'").ToString()
 
-        Dim Mensajes = Manejar(Of clsCFDI.frmComplementosPagos)(AddressOf T.CreaComplementos,
+        Dim Mensajes = Manejar(Of clsCFDI.frmComplementosPagos)(AddressOf Timbrado.CreaComplementos,
             Sub(F)
                 ' the customer typed in and left, as the user does
                 Control(Of ClassLibrary1.UserControl1)(F, "txtCliente").Texto = "C1"
@@ -47,12 +47,12 @@ Public Class ComplementoPagoTests
     ''' is spread over the customer's open invoices and posted to the receivables.</summary>
     <Fact>
     Public Sub TimbraElPagoDesdeCuentasPorCobrarYLoAbona()
-        Dim T = TimbradoTests.Factura("401")
-        Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
+        Dim Timbrado = TimbradoTests.Factura("401")
+        Manejar(Of clsCFDI.frmTimbrado40)(AddressOf Timbrado.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
         E.Ejecuta("INSERT INTO CXC (FECHA, FECHA_VENC, CONCEPTO, CLIENTE, VENDEDOR, REFERENCIA, CARGO, SALDO, STATUS, CABEZA, TD) VALUES (GETDATE(), GETDATE(), 'FAC', 'C1', '', 'A-401', 696, 696, 'A', 1, 'FAC')")
         Dim Archivo As String = Path.Combine(E.Xml, E.Escalar("SELECT SERIE FROM DEF_DOCTOS WHERE CLAVE='PAGOS'") & E.Escalar("SELECT FOLIO FROM DEF_DOCTOS WHERE CLAVE='PAGOS'").ToString() & ".xml")
 
-        Dim Mensajes = Manejar(Of clsCFDI.frmComplementosPagosCxC)(AddressOf T.CreaComplementosCxC,
+        Dim Mensajes = Manejar(Of clsCFDI.frmComplementosPagosCxC)(AddressOf Timbrado.CreaComplementosCxC,
             Sub(F)
                 Control(Of ClassLibrary1.UserControl1)(F, "txtCliente").Texto = "C1"
                 F.GetType().GetMethod("txtCliente_txtLostFocus", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F, Nothing)
@@ -73,11 +73,11 @@ Public Class ComplementoPagoTests
     ''' receipt reopened from it is cancelled at the SAT (stand-in).</summary>
     <Fact>
     Public Sub ElListadoMuestraElReciboYLoCancela()
-        Dim T = TimbradoTests.Factura("402")
-        Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
+        Dim Timbrado = TimbradoTests.Factura("402")
+        Manejar(Of clsCFDI.frmTimbrado40)(AddressOf Timbrado.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
         E.Ejecuta("INSERT INTO CXC (FECHA, FECHA_VENC, CONCEPTO, CLIENTE, VENDEDOR, REFERENCIA, CARGO, SALDO, STATUS, CABEZA, TD) VALUES (GETDATE(), GETDATE(), 'FAC', 'C1', '', 'A-402', 696, 696, 'A', 1, 'FAC')")
         Dim Folio As String = E.Escalar("SELECT FOLIO FROM DEF_DOCTOS WHERE CLAVE='PAGOS'").ToString()
-        Manejar(Of clsCFDI.frmComplementosPagosCxC)(AddressOf T.CreaComplementosCxC,
+        Manejar(Of clsCFDI.frmComplementosPagosCxC)(AddressOf Timbrado.CreaComplementosCxC,
             Sub(F)
                 Control(Of ClassLibrary1.UserControl1)(F, "txtCliente").Texto = "C1"
                 F.GetType().GetMethod("txtCliente_txtLostFocus", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F, Nothing)
@@ -90,7 +90,7 @@ Public Class ComplementoPagoTests
         Dim UUID As String = E.Escalar("SELECT UUID FROM CFDI WHERE FOLIO=" & Folio & " AND TIPOCOMPROBANTE='pagos'")
 
         Dim Listados As Integer = 0, Estatus As String = ""
-        Dim Mensajes = Manejar(Of clsCFDI.frmListadoPagos)(AddressOf T.Listado,
+        Dim Mensajes = Manejar(Of clsCFDI.frmListadoPagos)(AddressOf Timbrado.Listado,
             Sub(F)
                 Dim Grid = Control(Of DataGridView)(F, "Grid")
                 Listados = Grid.Rows.Count

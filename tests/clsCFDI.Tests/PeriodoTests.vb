@@ -14,16 +14,16 @@ Public Class PeriodoTests
     <Fact>
     Public Sub TimbraLaFacturaGlobalDelMes()
         ' one line per ticket, as 010 frmFactGlobal hands them over
-        Dim D As New DataTable
+        Dim Partidas As New DataTable
         For Each C As String In {"CODIGO", "CANTIDAD", "UMEDIDA", "DESCRIPCION", "T0", "T16", "DESCTOT0", "DESCTOT16", "IEPS", "IVA", "TOTAL", "%IEPS", "%IVA", "CLAVEPRODSERV", "CLAVEUNIDAD", "BASE8", "BASE6", "IEPS8", "IEPS6", "002", "003"}
-            D.Columns.Add(C)
+            Partidas.Columns.Add(C)
         Next
-        D.Rows.Add("T-1", 1, "ACT", "TICKET 1", 0, 100, 0, 0, 0, 16, 116, 0, 16, "01010101", "ACT", 0, 0, 0, 0, "", "")
-        D.Rows.Add("T-2", 1, "ACT", "TICKET 2", 50, 0, 0, 0, 0, 0, 50, 0, 0, "01010101", "ACT", 0, 0, 0, 0, "", "")
-        Dim T As New clsCFDI.clsTimbrado With {.FacturaPeriodo = True, .TipoComprobante = clsCFDI.clsTimbrado.tipoTimbrado.ingreso, .Cliente = "MOSTR",
-            .Serie = "G", .Folio = "1", .Vendedor = "", .FechaVenc = "", .ListaPrecio = "1", .Subtotal = "150", .Descuento = "0", .IVA = "16", .IEPS = "0", .Total = "166", .dtPartidas = D}
+        Partidas.Rows.Add("T-1", 1, "ACT", "TICKET 1", 0, 100, 0, 0, 0, 16, 116, 0, 16, "01010101", "ACT", 0, 0, 0, 0, "", "")
+        Partidas.Rows.Add("T-2", 1, "ACT", "TICKET 2", 50, 0, 0, 0, 0, 0, 50, 0, 0, "01010101", "ACT", 0, 0, 0, 0, "", "")
+        Dim Timbrado As New clsCFDI.clsTimbrado With {.FacturaPeriodo = True, .TipoComprobante = clsCFDI.clsTimbrado.tipoTimbrado.ingreso, .Cliente = "MOSTR",
+            .Serie = "G", .Folio = "1", .Vendedor = "", .FechaVenc = "", .ListaPrecio = "1", .Subtotal = "150", .Descuento = "0", .IVA = "16", .IEPS = "0", .Total = "166", .dtPartidas = Partidas}
 
-        Dim Mensajes = Manejar(Of clsCFDI.frmTimbradoPeriodo40)(AddressOf T.MostrarPeriodos,
+        Dim Mensajes = Manejar(Of clsCFDI.frmTimbradoPeriodo40)(AddressOf Timbrado.MostrarPeriodos,
             Sub(F)
                 Control(Of ComboBox)(F, "cboPeriodicidad").SelectedIndex = 4
                 Control(Of ComboBox)(F, "cboForma").SelectedIndex = 0
@@ -50,16 +50,16 @@ Public Class PeriodoTests
         E.EscribeIni("Conf.ini", "EMPRESA" & Empresa.Rfc, "RUTACER", Csd33.Cer)
         E.EscribeIni("Conf.ini", "EMPRESA" & Empresa.Rfc, "RUTAKEY", Csd33.Key)
         Try
-            Dim D As New DataTable
+            Dim Partidas As New DataTable
             For Each C As String In {"CODIGO", "CANTIDAD", "UMEDIDA", "DESCRIPCION", "T0", "T16", "DESCTOT0", "DESCTOT16", "IEPS", "IVA", "TOTAL", "CLAVEPRODSERV", "CLAVEUNIDAD", "BASE8", "BASE6", "IEPS8", "IEPS6"}
-                D.Columns.Add(C)
+                Partidas.Columns.Add(C)
             Next
-            D.Rows.Add("T-3", 1, "ACT", "TICKET 3", 0, 200, 0, 0, 0, 32, 232, "01010101", "ACT", 0, 0, 0, 0)
-            D.Rows.Add("T-4", 1, "ACT", "TICKET 4", 30, 0, 0, 0, 0, 0, 30, "01010101", "ACT", 0, 0, 0, 0)
-            Dim T As New clsCFDI.clsTimbrado With {.FacturaPeriodo = True, .TipoComprobante = clsCFDI.clsTimbrado.tipoTimbrado.ingreso, .Cliente = "MOSTR",
-                .Serie = "H", .Folio = "1", .Vendedor = "", .FechaVenc = "", .ListaPrecio = "1", .Subtotal = "230", .Descuento = "0", .IVA = "32", .IEPS = "0", .Total = "262", .dtPartidas = D}
+            Partidas.Rows.Add("T-3", 1, "ACT", "TICKET 3", 0, 200, 0, 0, 0, 32, 232, "01010101", "ACT", 0, 0, 0, 0)
+            Partidas.Rows.Add("T-4", 1, "ACT", "TICKET 4", 30, 0, 0, 0, 0, 0, 30, "01010101", "ACT", 0, 0, 0, 0)
+            Dim Timbrado As New clsCFDI.clsTimbrado With {.FacturaPeriodo = True, .TipoComprobante = clsCFDI.clsTimbrado.tipoTimbrado.ingreso, .Cliente = "MOSTR",
+                .Serie = "H", .Folio = "1", .Vendedor = "", .FechaVenc = "", .ListaPrecio = "1", .Subtotal = "230", .Descuento = "0", .IVA = "32", .IEPS = "0", .Total = "262", .dtPartidas = Partidas}
 
-            Dim Mensajes = Manejar(Of clsCFDI.frmTimbradoPeriodo33)(AddressOf T.MostrarPeriodos,
+            Dim Mensajes = Manejar(Of clsCFDI.frmTimbradoPeriodo33)(AddressOf Timbrado.MostrarPeriodos,
                 Sub(F)
                     Control(Of ComboBox)(F, "cboForma").SelectedIndex = 0
                     Control(Of Button)(F, "btnAceptar").PerformClick()

@@ -15,19 +15,19 @@ Public Class Timbrado40Tests
 
     ''' <summary>The invoice of serie HV with the one line given (CODIGO, PRECIONETO, %IVA, DESCTO).</summary>
     Public Shared Function Factura(ByVal Folio As String, ByVal Codigo As String, ByVal Precio As Double, ByVal Iva As Double, ByVal Descuento As Double) As clsCFDI.clsTimbrado
-        Dim T = TimbradoTests.Factura(Folio)
-        T.Serie = "HV"
-        T.dtPartidas.Rows.Clear()
-        T.dtPartidas.Rows.Add(Codigo, "ARTICULO", "PZA", 1, Precio, 0, Descuento, Iva, 0, 0, 0, 0, 0, 0, 0)
-        Return T
+        Dim Timbrado = TimbradoTests.Factura(Folio)
+        Timbrado.Serie = "HV"
+        Timbrado.dtPartidas.Rows.Clear()
+        Timbrado.dtPartidas.Rows.Add(Codigo, "ARTICULO", "PZA", 1, Precio, 0, Descuento, Iva, 0, 0, 0, 0, 0, 0, 0)
+        Return Timbrado
     End Function
 
     <Fact>
     Public Sub LineaSinArticuloEnInventario_AbreYNoDejaTimbrar()
-        Dim T = Factura("1", "X9", 116, 16, 0)
+        Dim Timbrado = Factura("1", "X9", 116, 16, 0)
         Dim Pantalla As Form = Nothing
         ' the load's warning comes up while the screen is already shown, so it is looked at once closed
-        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) Pantalla = F)
+        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf Timbrado.Mostrar, Sub(F) Pantalla = F)
 
         Assert.False(Control(Of Button)(Pantalla, "btnAceptar").Enabled, String.Join(" | ", Mensajes))
         Assert.False(File.Exists(Path.Combine(E.Xml, "HV1.xml")))
@@ -39,8 +39,8 @@ Public Class Timbrado40Tests
         Dim Url As String = Ajustes("clsCFDI_mx_facturacfdi_v33_WSForcogsaService")
         Ajustes("clsCFDI_mx_facturacfdi_v33_WSForcogsaService") = "http://127.0.0.1:1/WSForcogsaService"
         Try
-            Dim T = Factura("2", "P1", 116, 16, 0)
-            Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
+            Dim Timbrado = Factura("2", "P1", 116, 16, 0)
+            Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf Timbrado.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
 
             Assert.Contains(Mensajes, Function(M) M.Contains("Error al timbrar"))
             Assert.False(File.Exists(Path.Combine(E.Xml, "HV2.xml")))
@@ -52,8 +52,8 @@ Public Class Timbrado40Tests
     <Fact>
     Public Sub DescuentoDeUnaLineaSinIVA_NoSeLeQuitaIVA()
         ' a 0% VAT line of 100 with a discount of 10: the invoice carries the 10 as it is
-        Dim T = Factura("3", "P2", 100, 0, 10)
-        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
+        Dim Timbrado = Factura("3", "P2", 100, 0, 10)
+        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf Timbrado.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
 
         Dim Archivo As String = Path.Combine(E.Xml, "HV3.xml")
         Assert.True(File.Exists(Archivo), String.Join(" | ", Mensajes))

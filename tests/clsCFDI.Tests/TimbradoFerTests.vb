@@ -17,9 +17,9 @@ Public Class TimbradoFerTests
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "BAUL", "False")
         Try
             ' a 0% VAT line of 100 with a discount of 10: the invoice carries the 10 as it is
-            Dim T = Timbrado40Tests.Factura("11", "P2", 100, 0, 10)
-            T.RetencionISR = "0" : T.RetencionIVA = "0" : T.PRetencionISR = "0" : T.PRetencionIVA = "0"
-            Dim Mensajes = Manejar(Of clsCFDI.frmTimbradoFer)(AddressOf T.MostrarFer,
+            Dim Timbrado = Timbrado40Tests.Factura("11", "P2", 100, 0, 10)
+            Timbrado.RetencionISR = "0" : Timbrado.RetencionIVA = "0" : Timbrado.PRetencionISR = "0" : Timbrado.PRetencionIVA = "0"
+            Dim Mensajes = Manejar(Of clsCFDI.frmTimbradoFer)(AddressOf Timbrado.MostrarFer,
                 Sub(F)
                     Control(Of RadioButton)(F, "optParcialidades").Checked = True
                     Control(Of RadioButton)(F, "optUnaSola").Checked = True

@@ -17,21 +17,21 @@ Public Class TimbradoTests
 
     ''' <summary>The invoice 010 hands over: two lines with their prices including 16% VAT.</summary>
     Public Shared Function Factura(ByVal Folio As String) As clsCFDI.clsTimbrado
-        Dim T As New clsCFDI.clsTimbrado
-        T.TipoComprobante = clsCFDI.clsTimbrado.tipoTimbrado.ingreso
-        T.Serie = "A" : T.Folio = Folio : T.Cliente = "C1"
-        T.Vendedor = "" : T.FechaVenc = "" : T.ListaPrecio = "1"
-        T.Subtotal = "600" : T.Descuento = "0" : T.IVA = "96" : T.IEPS = "0" : T.Total = "696"
-        Dim D As DataTable = T.dtPartidas
+        Dim Timbrado As New clsCFDI.clsTimbrado
+        Timbrado.TipoComprobante = clsCFDI.clsTimbrado.tipoTimbrado.ingreso
+        Timbrado.Serie = "A" : Timbrado.Folio = Folio : Timbrado.Cliente = "C1"
+        Timbrado.Vendedor = "" : Timbrado.FechaVenc = "" : Timbrado.ListaPrecio = "1"
+        Timbrado.Subtotal = "600" : Timbrado.Descuento = "0" : Timbrado.IVA = "96" : Timbrado.IEPS = "0" : Timbrado.Total = "696"
+        Dim Partidas As DataTable = Timbrado.dtPartidas
         For Each C As String In {"CODIGO", "DESCRIPCION", "UMEDIDA"}
-            D.Columns.Add(C)
+            Partidas.Columns.Add(C)
         Next
         For Each C As String In {"CANTIDAD", "PRECIONETO", "%DESCTO", "DESCTO", "%IVA", "%IEPS", "PRECIOSINIMP", "PRECIOCONDESC", "SUBTOTAL", "IEPS", "IVA", "TOTAL"}
-            D.Columns.Add(C, GetType(Double))
+            Partidas.Columns.Add(C, GetType(Double))
         Next
-        D.Rows.Add("P1", "TORNILLO", "PZA", 10, 11.6, 0, 0, 16, 0, 0, 0, 0, 0, 0, 0)
-        D.Rows.Add("P2", "SERVICIO DE INSTALACION", "SERV", 1, 580, 0, 0, 16, 0, 0, 0, 0, 0, 0, 0)
-        Return T
+        Partidas.Rows.Add("P1", "TORNILLO", "PZA", 10, 11.6, 0, 0, 16, 0, 0, 0, 0, 0, 0, 0)
+        Partidas.Rows.Add("P2", "SERVICIO DE INSTALACION", "SERV", 1, 580, 0, 0, 16, 0, 0, 0, 0, 0, 0, 0)
+        Return Timbrado
     End Function
 
     Public Shared Sub Aceptar(ByVal F As Form, ByVal Forma As Integer)
@@ -42,8 +42,8 @@ Public Class TimbradoTests
 
     <Fact>
     Public Sub TimbraLaFacturaYGuardaSuXmlConElUUID()
-        Dim T = Factura("101")
-        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) Aceptar(F, 0))
+        Dim Timbrado = Factura("101")
+        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf Timbrado.Mostrar, Sub(F) Aceptar(F, 0))
 
         Dim Archivo As String = Path.Combine(E.Xml, "A101.xml")
         Assert.True(File.Exists(Archivo), String.Join(" | ", Mensajes))
@@ -51,7 +51,7 @@ Public Class TimbradoTests
         Dim Tfd = Xml.Descendants(XName.Get("TimbreFiscalDigital", "http://www.sat.gob.mx/TimbreFiscalDigital")).Single()
         Assert.Equal(Tfd.Attribute("UUID").Value, E.Escalar("SELECT UUID FROM CFDI WHERE SERIE='A' AND FOLIO=101"))
         Assert.Equal("UNIVERSIDAD ROBOTICA ESPAÑOLA", Xml.Descendants(XName.Get("Receptor", "http://www.sat.gob.mx/cfd/4")).Single().Attribute("Nombre").Value)
-        Assert.True(CBool(T.Ok))
+        Assert.True(CBool(Timbrado.Ok))
     End Sub
 
     <Fact>
@@ -63,8 +63,8 @@ Public Class TimbradoTests
         Directory.CreateDirectory(Path.GetPathRoot(BaseDePrueba.Carpeta) & "XML")
         Dim Pdf As String = Path.Combine(E.Xml, "A103.pdf")
         Dim Limite As Date = Now.AddSeconds(20)
-        Dim T = Factura("103")
-        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar,
+        Dim Timbrado = Factura("103")
+        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf Timbrado.Mostrar,
             Sub(F)
                 Aceptar(F, 0)
                 Control(Of Button)(F, "btnImprimir").PerformClick()
@@ -85,8 +85,8 @@ Public Class TimbradoTests
 
     <Fact>
     Public Sub SinFormaDePagoNoTimbra()
-        Dim T = Factura("102")
-        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf T.Mostrar, Sub(F) Aceptar(F, -1))
+        Dim Timbrado = Factura("102")
+        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf Timbrado.Mostrar, Sub(F) Aceptar(F, -1))
 
         Assert.Contains(Mensajes, Function(M) M.Contains("Debe seleccionar el método de pago."))
         Assert.False(File.Exists(Path.Combine(E.Xml, "A102.xml")))
