@@ -6,12 +6,12 @@ Imports Xunit
 ' clsConexiones tests) with the session of a signed-in user in Sesion.ini beside the program.
 Public Class AdminTests
 
-    Private Shared Function C(Of T As Control)(f As Form, nombre As String) As T
+    Private Shared Function Ctl(Of T As Control)(f As Form, nombre As String) As T
         Return DirectCast(f.Controls.Find(nombre, True)(0), T)
     End Function
 
     Private Shared Function Texto(f As Form, nombre As String) As ClassLibrary1.UserControl1
-        Return C(Of ClassLibrary1.UserControl1)(f, nombre)
+        Return Ctl(Of ClassLibrary1.UserControl1)(f, nombre)
     End Function
 
     Private Shared Function Abierta(nombre As String) As Form
@@ -53,18 +53,18 @@ Public Class AdminTests
         Sesion("1301,1308,1314")
         Dim f As New RenreRo.net.frmAccesos
         f.Show()
-        C(Of TextBox)(f, "txtLogin").Text = "CAJERO"
-        C(Of TextBox)(f, "txtNombre").Text = "Cajero Uno"
-        C(Of TextBox)(f, "txtPassword").Text = "c4j3r0"
-        Dim Lista = C(Of CheckedListBox)(f, "lstAccesos")
+        Ctl(Of TextBox)(f, "txtLogin").Text = "CAJERO"
+        Ctl(Of TextBox)(f, "txtNombre").Text = "Cajero Uno"
+        Ctl(Of TextBox)(f, "txtPassword").Text = "c4j3r0"
+        Dim Lista = Ctl(Of CheckedListBox)(f, "lstAccesos")
         Lista.SetItemChecked(Lista.Items.IndexOf("1308"), True)
-        Mensajes(Sub() C(Of Button)(f, "btnAceptar").PerformClick())
+        Mensajes(Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick())
 
         Dim Entrada As New RenreRo.net.frmCambioUsuario
         Entrada.Show()
         Texto(Entrada, "txtUsuario").Texto = "CAJERO"
         Texto(Entrada, "txtPassword").Texto = "c4j3r0"
-        C(Of Button)(Entrada, "btnAceptar").PerformClick()
+        Ctl(Of Button)(Entrada, "btnAceptar").PerformClick()
         Dim Acceso As New clsAccesos.clsAcceso
         Assert.True(Acceso.Acceso(1308))
         Assert.False(Acceso.Acceso(1301))
@@ -76,9 +76,9 @@ Public Class AdminTests
         Sesion("1301")
         Dim f As New RenreRo.net.frmAccesos
         f.Show()
-        C(Of TextBox)(f, "txtLogin").Text = "ADMIN"
-        C(Of TextBox)(f, "txtPassword").Text = "otra"
-        Dim Vistos = Mensajes(Sub() C(Of Button)(f, "btnAceptar").PerformClick())
+        Ctl(Of TextBox)(f, "txtLogin").Text = "ADMIN"
+        Ctl(Of TextBox)(f, "txtPassword").Text = "otra"
+        Dim Vistos = Mensajes(Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick())
         Assert.Single(Vistos)
         Assert.Equal("ADMIN", Base.Escalar("SELECT PASSWORD FROM USUARIOS WHERE LOGIN='ADMIN'"))
     End Sub
@@ -89,29 +89,29 @@ Public Class AdminTests
         Sesion("1304")
         Menu("mnuAsistente")
         Dim f = Abierta("frmConfInve")
-        C(Of RadioButton)(f, "optNo").Checked = True
-        C(Of Button)(f, "btnAceptar").PerformClick()
+        Ctl(Of RadioButton)(f, "optNo").Checked = True
+        Ctl(Of Button)(f, "btnAceptar").PerformClick()
         f = Abierta("frmConfCosto")
-        C(Of RadioButton)(f, "optPromedio").Checked = True
-        C(Of Button)(f, "btnAceptar").PerformClick()
+        Ctl(Of RadioButton)(f, "optPromedio").Checked = True
+        Ctl(Of Button)(f, "btnAceptar").PerformClick()
         f = Abierta("frmConfPOS")
-        C(Of RadioButton)(f, "optCadaVenta").Checked = True
-        C(Of Button)(f, "btnAceptar").PerformClick()
-        C(Of Button)(Abierta("frmConfCxC"), "btnContinuar").PerformClick()
+        Ctl(Of RadioButton)(f, "optCadaVenta").Checked = True
+        Ctl(Of Button)(f, "btnAceptar").PerformClick()
+        Ctl(Of Button)(Abierta("frmConfCxC"), "btnContinuar").PerformClick()
         f = Abierta("frmConfCxP")
-        C(Of RadioButton)(f, "radProveedor").Checked = True
-        C(Of Button)(f, "btnAceptar").PerformClick()
-        Mensajes(Sub() C(Of Button)(Abierta("frmGenerales33"), "btnSiguiente").PerformClick())
+        Ctl(Of RadioButton)(f, "radProveedor").Checked = True
+        Ctl(Of Button)(f, "btnAceptar").PerformClick()
+        Mensajes(Sub() Ctl(Of Button)(Abierta("frmGenerales33"), "btnSiguiente").PerformClick())
         f = Abierta("frmConfTicket")
-        C(Of TextBox)(f, "txtTitulo").Text = "ABARROTES DE PRUEBA"
-        C(Of Button)(f, "btnAceptar").PerformClick()
+        Ctl(Of TextBox)(f, "txtTitulo").Text = "ABARROTES DE PRUEBA"
+        Ctl(Of Button)(f, "btnAceptar").PerformClick()
         f = Abierta("frmConfCaja")
-        C(Of TextBox)(f, "txtCaja").Text = "2"
-        C(Of Button)(f, "btnAceptar").PerformClick()
+        Ctl(Of TextBox)(f, "txtCaja").Text = "2"
+        Ctl(Of Button)(f, "btnAceptar").PerformClick()
         f = Abierta("frmConfCloud")
-        C(Of RadioButton)(f, "radSi").Checked = True
-        C(Of CheckBox)(f, "chkSincronizarClientes").Checked = True
-        C(Of Button)(f, "btnAceptar").PerformClick()
+        Ctl(Of RadioButton)(f, "radSi").Checked = True
+        Ctl(Of CheckBox)(f, "chkSincronizarClientes").Checked = True
+        Ctl(Of Button)(f, "btnAceptar").PerformClick()
 
         Assert.Equal("False|True|True|True|True|True|False", String.Join("|", {"AFECTA_INV", "CADAVENTA", "CXC", "CXP", "REFERENCIA", "SINCRONIZARCLIE", "SINCRONIZARCXC"}.Select(Function(k) CBool(Base.Escalar("SELECT " & k & " FROM PARAMETROS")))))
         Assert.Equal("ABARROTES DE PRUEBA", New ClsIni With {.FileName = Path.Combine(BaseDePrueba.Carpeta, "DatosTicket.ini")}.GetString("DATOS", "TITULO", ""))
@@ -124,18 +124,18 @@ Public Class AdminTests
         Dim Base As New BaseDePrueba
         Dim f As New RenreRo.net.frmIE
         f.Show()
-        C(Of TextBox)(f, "txtClave").Text = "GASTO"
-        C(Of TextBox)(f, "txtDescripcion").Text = "Gastos menores"
-        C(Of RadioButton)(f, "radEgreso").Checked = True
-        C(Of Button)(f, "btnAceptar").PerformClick()
+        Ctl(Of TextBox)(f, "txtClave").Text = "GASTO"
+        Ctl(Of TextBox)(f, "txtDescripcion").Text = "Gastos menores"
+        Ctl(Of RadioButton)(f, "radEgreso").Checked = True
+        Ctl(Of Button)(f, "btnAceptar").PerformClick()
         Assert.True(f.Ok)
         Assert.Equal("E", Base.Escalar("SELECT TIPO FROM FORMAS_PAGO WHERE CLAVE='GASTO'"))
 
         Dim Otra As New RenreRo.net.frmIE
         Otra.Show()
-        C(Of TextBox)(Otra, "txtClave").Text = "GASTO"
-        C(Of TextBox)(Otra, "txtDescripcion").Text = "Otra"
-        Mensajes(Sub() C(Of Button)(Otra, "btnAceptar").PerformClick())
+        Ctl(Of TextBox)(Otra, "txtClave").Text = "GASTO"
+        Ctl(Of TextBox)(Otra, "txtDescripcion").Text = "Otra"
+        Mensajes(Sub() Ctl(Of Button)(Otra, "btnAceptar").PerformClick())
         Assert.False(Otra.Ok)
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM FORMAS_PAGO WHERE CLAVE='GASTO'")))
     End Sub
@@ -150,14 +150,14 @@ Public Class AdminTests
 
         Dim r As New RenreRo.net.frmRespaldos
         r.Show()
-        C(Of ComboBox)(r, "cmbserver").Text = Cadena.DataSource
-        C(Of RadioButton)(r, "radUsuario").Checked = True
+        Ctl(Of ComboBox)(r, "cmbserver").Text = Cadena.DataSource
+        Ctl(Of RadioButton)(r, "radUsuario").Checked = True
         Texto(r, "txtUsuario").Texto = "sa"
         Texto(r, "txtPassword").Texto = "x"
-        Mensajes(Sub() C(Of Button)(r, "btnProbar").PerformClick())
-        C(Of ComboBox)(r, "cmbdatabase").SelectedItem = Cadena.InitialCatalog
+        Mensajes(Sub() Ctl(Of Button)(r, "btnProbar").PerformClick())
+        Ctl(Of ComboBox)(r, "cmbdatabase").SelectedItem = Cadena.InitialCatalog
         Texto(r, "TxtRespaldo").Texto = Bak
-        Mensajes(Sub() C(Of Button)(r, "btnAceptar").PerformClick())
+        Mensajes(Sub() Ctl(Of Button)(r, "btnAceptar").PerformClick())
         Assert.True(File.Exists(Path.Combine(Carpeta, "Empresa.zip")))
 
         Base.Escalar("DELETE FROM FORMAS_PAGO")
@@ -173,7 +173,7 @@ Public Class AdminTests
         Texto(s, "txtDB1").Texto = Cadena.InitialCatalog
         Texto(s, "txtLogico1").Texto = Cadena.InitialCatalog
         Texto(s, "txtArchivo1").Texto = Bak
-        C(Of Button)(s, "Restaurar").PerformClick()
+        Ctl(Of Button)(s, "Restaurar").PerformClick()
         Assert.True(CInt(Base.Escalar("SELECT COUNT(*) FROM FORMAS_PAGO")) > 0)
     End Sub
 
@@ -203,10 +203,10 @@ Public Class AdminTests
         Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, LINEA, PRECIO2) VALUES ('B1', 'Cuaderno', 'PAPE', 100)")
         Dim f As New RenreRo.net.frmEspecial
         f.Show()
-        C(Of TextBox)(f, "txtLinea").Text = "HERR"
-        C(Of TextBox)(f, "txtPrecio").Text = "2"
-        C(Of TextBox)(f, "txtPorcentaje").Text = "10"
-        Mensajes(Sub() C(Of Button)(f, "btnAceptar").PerformClick())
+        Ctl(Of TextBox)(f, "txtLinea").Text = "HERR"
+        Ctl(Of TextBox)(f, "txtPrecio").Text = "2"
+        Ctl(Of TextBox)(f, "txtPorcentaje").Text = "10"
+        Mensajes(Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick())
         Assert.Equal(110.0, CDbl(Base.Escalar("SELECT PRECIO2 FROM INVENTARIO WHERE CODIGO='A1'")), 6)
         Assert.Equal(100.0, CDbl(Base.Escalar("SELECT PRECIO2 FROM INVENTARIO WHERE CODIGO='B1'")), 6)
     End Sub
@@ -216,9 +216,9 @@ Public Class AdminTests
         Dim Base As New BaseDePrueba
         Dim f As New RenreRo.net.frmConsultasSQL
         f.Show()
-        C(Of TextBox)(f, "txtSQL").Text = "SELECT LOGIN, NOMBRE FROM USUARIOS"
-        C(Of Button)(f, "btnAceptar").PerformClick()
-        Dim Rejilla = C(Of DataGridView)(f, "Grid")
+        Ctl(Of TextBox)(f, "txtSQL").Text = "SELECT LOGIN, NOMBRE FROM USUARIOS"
+        Ctl(Of Button)(f, "btnAceptar").PerformClick()
+        Dim Rejilla = Ctl(Of DataGridView)(f, "Grid")
         Assert.Equal("ADMIN", Rejilla.Rows(0).Cells("LOGIN").Value)
     End Sub
 
@@ -231,7 +231,7 @@ Public Class AdminTests
         Base.Escalar("INSERT INTO REMISIONES_CAB (SERIE, FOLIO, VENDEDOR) VALUES ('A', 902, 'V07')")
         Dim f As New RenreRo.net.frmTools2018
         f.Show()
-        C(Of Button)(f, "btnLaLoma").PerformClick()
+        Ctl(Of Button)(f, "btnLaLoma").PerformClick()
         Assert.Equal("V07", Base.Escalar("SELECT VENDEDOR FROM MINV WHERE FOLIO_DOCTO=902"))
     End Sub
 
@@ -243,11 +243,11 @@ Public Class AdminTests
         File.WriteAllText(Plantilla, "^XA^FD[DESCRIPCION]^FS^FD[PRECIO1]^FS^XZ")
         Dim f As New RenreRo.net.frmEtiquetasZebra
         f.Show()
-        C(Of RadioButton)(f, "radCodigos").Checked = True
+        Ctl(Of RadioButton)(f, "radCodigos").Checked = True
         Texto(f, "txtCodigoI").Texto = "HER-001"
         Texto(f, "txtCodigoF").Texto = "HER-001"
         Texto(f, "txtFormato").Texto = Plantilla
-        Mensajes(Sub() C(Of Button)(f, "btnImprimir").PerformClick())
+        Mensajes(Sub() Ctl(Of Button)(f, "btnImprimir").PerformClick())
         Assert.Equal("^XA^FDMartillo^FS^FD1,234.50^FS^XZ", File.ReadAllText(Path.Combine(BaseDePrueba.Carpeta, "Label.txt")).Trim().TrimStart(ChrW(&HFEFF)))
     End Sub
 
@@ -258,8 +258,8 @@ Public Class AdminTests
         f.Show()
         Texto(f, "txtClave").Texto = "FM"
         Texto(f, "txtDescripcion").Texto = "Factura de mostrador"
-        C(Of ComboBox)(f, "cboSerie").SelectedIndex = 0
-        Mensajes(Sub() C(Of Button)(f, "btnAceptar").PerformClick())
+        Ctl(Of ComboBox)(f, "cboSerie").SelectedIndex = 0
+        Mensajes(Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick())
         Assert.Equal("FACTURAS", Base.Escalar("SELECT FAMILIA FROM DEF_DOCTOS WHERE CLAVE='FM'"))
     End Sub
     ' The start (modGlobal.Main, after sign-in) loads the globals Parámetros keeps in PARAMETROS; a sync switch written in
@@ -306,8 +306,8 @@ Public Class AdminTests
             Next
             Base.Escalar("UPDATE CXC SET SALDO=CARGO, TCARGO=CABEZA, TABONO=DETALLE")
             f.Show()
-            Mensajes(Sub() C(Of Button)(f, "btnMostrar").PerformClick())
-            C(Of Button)(f, "btnAceptar").PerformClick()
+            Mensajes(Sub() Ctl(Of Button)(f, "btnMostrar").PerformClick())
+            Ctl(Of Button)(f, "btnAceptar").PerformClick()
             f.Close()
             Assert.Equal(60.0, CDbl(Base.Escalar("SELECT SUM(ABONO) FROM CXC WHERE CABEZA=1 AND CLIENTE='C1'")))
             Assert.Equal(50.0, CDbl(Base.Escalar("SELECT SUM(ABONO) FROM CXC WHERE CABEZA=1 AND CLIENTE='C2'")))
@@ -321,7 +321,7 @@ Public Class AdminTests
         Base.Escalar("INSERT INTO EXISTENCIAS (CODIGO, BODEGA, EXISTENCIA) VALUES ('A1', 'MATRIZ', 7)")
         Dim f As New RenreRo.net.frmAuditor
         f.Show()
-        Mensajes(Sub() C(Of Button)(f, "btnAceptar").PerformClick())
+        Mensajes(Sub() Ctl(Of Button)(f, "btnAceptar").PerformClick())
         f.Close()
         Assert.Equal(7.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM EXISTENCIAS WHERE CODIGO='A1'")))
     End Sub
@@ -333,7 +333,7 @@ Public Class AdminTests
         Base.Escalar("UPDATE PARAMETROS SET CXP=1, REFERENCIA=1")
         Dim f As New RenreRo.net.frmConfCxP
         f.Show()
-        C(Of Button)(f, "btnAceptar").PerformClick()
+        Ctl(Of Button)(f, "btnAceptar").PerformClick()
         Abierta("frmGenerales33").Close()
         Assert.True(CBool(Base.Escalar("SELECT REFERENCIA FROM PARAMETROS")))
     End Sub
@@ -344,9 +344,9 @@ Public Class AdminTests
         Dim Base As New BaseDePrueba
         Dim f As New RenreRo.net.frmGenerales33
         f.Show()
-        C(Of TabControl)(f, "tabControl1").SelectedTab = C(Of TabPage)(f, "tabPage5")
+        Ctl(Of TabControl)(f, "tabControl1").SelectedTab = Ctl(Of TabPage)(f, "tabPage5")
         Texto(f, "txtCertificado").Texto = Path.Combine(Path.GetTempPath(), "no" & Guid.NewGuid().ToString("N") & ".cer")
-        Assert.Single(Mensajes(Sub() C(Of Button)(f, "btnValidar").PerformClick()))
+        Assert.Single(Mensajes(Sub() Ctl(Of Button)(f, "btnValidar").PerformClick()))
         f.Close()
     End Sub
 End Class

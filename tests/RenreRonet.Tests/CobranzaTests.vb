@@ -26,7 +26,7 @@ Public Class CobranzaTests
         Next
     End Sub
 
-    Private Shared Function C(Of T As Control)(f As Form, nombre As String) As T
+    Private Shared Function Ctl(Of T As Control)(f As Form, nombre As String) As T
         Return DirectCast(f.Controls.Find(nombre, True)(0), T)
     End Function
 
@@ -56,12 +56,12 @@ Public Class CobranzaTests
         Using Reloj As New Timer With {.Interval = 200}
             AddHandler Reloj.Tick, Sub()
                                        For Each M As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                           If M.Name = "frmMensaje" Then C(Of Button)(M, "btnSi").PerformClick()
+                                           If M.Name = "frmMensaje" Then Ctl(Of Button)(M, "btnSi").PerformClick()
                                            If M.Modal AndAlso M.Visible Then M.Close()
                                        Next
                                    End Sub
             Reloj.Start()
-            C(Of Button)(f, "btnAceptar").PerformClick()
+            Ctl(Of Button)(f, "btnAceptar").PerformClick()
         End Using
     End Sub
 
@@ -70,9 +70,9 @@ Public Class CobranzaTests
     Public Sub Asignacion_AsignaLaNotaAlVendedor()
         Base.Escalar("INSERT INTO VENDEDORES (CLAVE, NOMBRE) VALUES ('V02', 'RAUL DIAZ')")
         Dim f = DelMenu("mnuPOSAsignacion", "frmAsignación")
-        Dim Cobrador = C(Of ComboBox)(f, "cboCobrador")
+        Dim Cobrador = Ctl(Of ComboBox)(f, "cboCobrador")
         Cobrador.SelectedIndex = Cobrador.Items.IndexOf("RAUL DIAZ")
-        C(Of ClassLibrary1.UserControl1)(f, "txtID").Texto = "R-8"
+        Ctl(Of ClassLibrary1.UserControl1)(f, "txtID").Texto = "R-8"
         f.GetType().GetMethod("txtID_Avanza", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
         Acepta(f)
         Assert.Equal("V02", CStr(Base.Escalar("SELECT COBRADOR FROM ASIGNACIONES")))
@@ -83,12 +83,12 @@ Public Class CobranzaTests
     <Fact>
     Public Sub Asignacion_LaNotaQuitadaNoSeCarga()
         Dim f = DelMenu("mnuPOSAsignacion", "frmAsignación")
-        C(Of ComboBox)(f, "cboCobrador").SelectedIndex = 1
+        Ctl(Of ComboBox)(f, "cboCobrador").SelectedIndex = 1
         For Each Ref As String In {"R-7", "R-8"}
-            C(Of ClassLibrary1.UserControl1)(f, "txtID").Texto = Ref
+            Ctl(Of ClassLibrary1.UserControl1)(f, "txtID").Texto = Ref
             f.GetType().GetMethod("txtID_Avanza", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
         Next
-        Dim Grid = C(Of DataGridView)(f, "Grid")
+        Dim Grid = Ctl(Of DataGridView)(f, "Grid")
         Grid.CurrentCell = Grid.Item("REFERENCIA", 0)
         f.GetType().GetMethod("Grid_KeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {Grid, New KeyEventArgs(Keys.Delete)})
         Acepta(f)
@@ -100,10 +100,10 @@ Public Class CobranzaTests
     <Fact>
     Public Sub CobranzaPorVendedor_AbonaEnEfectivo()
         Dim f = DelMenu("mnuPOSReporteVendedor", "frmReporteVendedor")
-        C(Of ComboBox)(f, "cboCobrador").SelectedIndex = 1
-        C(Of Button)(f, "btnMostrar").PerformClick()
-        C(Of Button)(f, "btnAbonar").PerformClick()
-        Dim Grid = C(Of DataGridView)(f, "Grid")
+        Ctl(Of ComboBox)(f, "cboCobrador").SelectedIndex = 1
+        Ctl(Of Button)(f, "btnMostrar").PerformClick()
+        Ctl(Of Button)(f, "btnAbonar").PerformClick()
+        Dim Grid = Ctl(Of DataGridView)(f, "Grid")
         TecleaAbono(Grid, "R-7", "200")
         TecleaAbono(Grid, "R-8", "99.50")
         Acepta(f)
@@ -117,10 +117,10 @@ Public Class CobranzaTests
     <Fact>
     Public Sub CobranzaPorVendedor_ElDetalleGuardaElCargoDeCadaNota()
         Dim f = DelMenu("mnuPOSReporteVendedor", "frmReporteVendedor")
-        C(Of ComboBox)(f, "cboCobrador").SelectedIndex = 1
-        C(Of Button)(f, "btnMostrar").PerformClick()
-        C(Of Button)(f, "btnAbonar").PerformClick()
-        TecleaAbono(C(Of DataGridView)(f, "Grid"), "R-7", "200")
+        Ctl(Of ComboBox)(f, "cboCobrador").SelectedIndex = 1
+        Ctl(Of Button)(f, "btnMostrar").PerformClick()
+        Ctl(Of Button)(f, "btnAbonar").PerformClick()
+        TecleaAbono(Ctl(Of DataGridView)(f, "Grid"), "R-7", "200")
         Acepta(f)
         Assert.Equal(800.0, CDbl(Base.Escalar("SELECT SUM(CARGO) FROM ABONOS_DET")), 2)
         Assert.Equal(800.0, CDbl(Base.Escalar("SELECT SUM(SALDO) FROM ABONOS_DET")), 2)
@@ -130,12 +130,12 @@ Public Class CobranzaTests
     ' and cash (EFE), books each as income, and both under the signed-in user.
     <Fact>
     Public Sub Soldelin_ConsultarAbonarPorFormaDePago()
-        C(Of Button)(DelMenu("mnuPOSSoldelin", "frmMenuSoldelin"), "Button1").PerformClick()
+        Ctl(Of Button)(DelMenu("mnuPOSSoldelin", "frmMenuSoldelin"), "Button1").PerformClick()
         Dim f = Application.OpenForms.Cast(Of Form).Last(Function(x) x.Name = "frmConsultarAbonar")
-        C(Of ComboBox)(f, "cboRuta").SelectedIndex = 1
-        C(Of Button)(f, "btnMostrar").PerformClick()
-        C(Of Button)(f, "btnAbonar").PerformClick()
-        Dim Grid = C(Of DataGridView)(f, "Grid")
+        Ctl(Of ComboBox)(f, "cboRuta").SelectedIndex = 1
+        Ctl(Of Button)(f, "btnMostrar").PerformClick()
+        Ctl(Of Button)(f, "btnAbonar").PerformClick()
+        Dim Grid = Ctl(Of DataGridView)(f, "Grid")
         TecleaAbono(Grid, "R-7", "150")
         TecleaAbono(Grid, "R-8", "50.25")
         Grid.Item("FORMA", Fila(Grid, "R-7")).Value = "TRANS"
@@ -149,12 +149,12 @@ Public Class CobranzaTests
     ' The same detail of Soldelin's Consultas/Abonar keeps the charge and balance of every charge listed.
     <Fact>
     Public Sub Soldelin_ConsultarAbonar_ElDetalleGuardaElCargoDeCadaNota()
-        C(Of Button)(DelMenu("mnuPOSSoldelin", "frmMenuSoldelin"), "Button1").PerformClick()
+        Ctl(Of Button)(DelMenu("mnuPOSSoldelin", "frmMenuSoldelin"), "Button1").PerformClick()
         Dim f = Application.OpenForms.Cast(Of Form).Last(Function(x) x.Name = "frmConsultarAbonar")
-        C(Of ComboBox)(f, "cboRuta").SelectedIndex = 1
-        C(Of Button)(f, "btnMostrar").PerformClick()
-        C(Of Button)(f, "btnAbonar").PerformClick()
-        TecleaAbono(C(Of DataGridView)(f, "Grid"), "R-7", "150")
+        Ctl(Of ComboBox)(f, "cboRuta").SelectedIndex = 1
+        Ctl(Of Button)(f, "btnMostrar").PerformClick()
+        Ctl(Of Button)(f, "btnAbonar").PerformClick()
+        TecleaAbono(Ctl(Of DataGridView)(f, "Grid"), "R-7", "150")
         Acepta(f)
         Assert.Equal(800.0, CDbl(Base.Escalar("SELECT SUM(CARGO) FROM ABONOS_DET")), 2)
         Assert.Equal(800.0, CDbl(Base.Escalar("SELECT SUM(SALDO) FROM ABONOS_DET")), 2)

@@ -19,8 +19,8 @@ Public Class ChartsTests
 
     Private Shared Function Abre(ByVal F As Form) As Form
         F.Show()
-        C(Of UserControl1)(F, "txtFechaIni").Fecha = Date.Today.AddDays(-3)
-        C(Of UserControl1)(F, "txtFechaFin").Fecha = Date.Today
+        Ctl(Of UserControl1)(F, "txtFechaIni").Fecha = Date.Today.AddDays(-3)
+        Ctl(Of UserControl1)(F, "txtFechaFin").Fecha = Date.Today
         Return F
     End Function
 
@@ -28,10 +28,10 @@ Public Class ChartsTests
     <Fact>
     Public Sub Acumulado_UtilidadDelPeriodoYSuPastel()
         Dim F = Abre(New Global.clsCharts.frmAcumulado)
-        C(Of Button)(F, "btnMostrar").PerformClick()
-        Assert.Equal(1395.0, CDbl(C(Of UserControl1)(F, "txtPrecio").Texto))
-        Assert.Equal(470.0, CDbl(C(Of UserControl1)(F, "txtUtilidad").Texto))
-        Assert.Equal(2, C(Of AxChartControl)(F, "ChartControl").Content.Series(0).Points.Count)
+        Ctl(Of Button)(F, "btnMostrar").PerformClick()
+        Assert.Equal(1395.0, CDbl(Ctl(Of UserControl1)(F, "txtPrecio").Texto))
+        Assert.Equal(470.0, CDbl(Ctl(Of UserControl1)(F, "txtUtilidad").Texto))
+        Assert.Equal(2, Ctl(Of AxChartControl)(F, "ChartControl").Content.Series(0).Points.Count)
         F.Close()
     End Sub
 
@@ -40,8 +40,8 @@ Public Class ChartsTests
     Public Sub Acumulado_SinFiltroDeStatusCuentaTodas()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "False")
         Dim F = Abre(New Global.clsCharts.frmAcumulado)
-        C(Of Button)(F, "btnMostrar").PerformClick()
-        Assert.Equal(1395.0, CDbl(C(Of UserControl1)(F, "txtPrecio").Texto))
+        Ctl(Of Button)(F, "btnMostrar").PerformClick()
+        Assert.Equal(1395.0, CDbl(Ctl(Of UserControl1)(F, "txtPrecio").Texto))
         F.Close()
     End Sub
 
@@ -49,9 +49,9 @@ Public Class ChartsTests
     <Fact>
     Public Sub Kardex_ComprasYVentasDelPeriodo()
         Dim F = Abre(New Global.clsCharts.frmKardex)
-        C(Of Button)(F, "btnMostrar").PerformClick()
-        Assert.Equal(1600.0, CDbl(C(Of UserControl1)(F, "txtCompras").Texto))
-        Assert.Equal(925.0, CDbl(C(Of UserControl1)(F, "txtVentas").Texto))
+        Ctl(Of Button)(F, "btnMostrar").PerformClick()
+        Assert.Equal(1600.0, CDbl(Ctl(Of UserControl1)(F, "txtCompras").Texto))
+        Assert.Equal(925.0, CDbl(Ctl(Of UserControl1)(F, "txtVentas").Texto))
         F.Close()
     End Sub
 
@@ -59,9 +59,9 @@ Public Class ChartsTests
     <Fact>
     Public Sub Relaciones_ExistenciaFinalPorProducto()
         Dim F = Abre(New Global.clsCharts.frmRelaciones)
-        C(Of UserControl1)(F, "txtProveedor").Texto = "1"
-        C(Of Button)(F, "btnMostrar").PerformClick()
-        Dim Filas = C(Of DataGridView)(F, "grid").Rows.Cast(Of DataGridViewRow)().ToDictionary(Function(r) CStr(r.Cells("CODIGO").Value), Function(r) CDbl(r.Cells("FINAL").Value))
+        Ctl(Of UserControl1)(F, "txtProveedor").Texto = "1"
+        Ctl(Of Button)(F, "btnMostrar").PerformClick()
+        Dim Filas = Ctl(Of DataGridView)(F, "grid").Rows.Cast(Of DataGridViewRow)().ToDictionary(Function(r) CStr(r.Cells("CODIGO").Value), Function(r) CDbl(r.Cells("FINAL").Value))
         Assert.Equal(17.0, Filas("AZU01"))
         Assert.Equal(14.0, Filas("CAF01"))
         F.Close()
@@ -71,11 +71,11 @@ Public Class ChartsTests
     <Fact>
     Public Sub Tops_LosDosDeMasPiezas()
         Dim F = Abre(New Global.clsCharts.frmTops)
-        C(Of UserControl1)(F, "txtTops").Texto = "2"
-        C(Of Button)(F, "btnMostrar").PerformClick()
-        Dim Grid = C(Of DataGridView)(F, "grid")
+        Ctl(Of UserControl1)(F, "txtTops").Texto = "2"
+        Ctl(Of Button)(F, "btnMostrar").PerformClick()
+        Dim Grid = Ctl(Of DataGridView)(F, "grid")
         Assert.Equal({"AZU01", "JAB01"}, Grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells("CODIGO").Value)))
-        Assert.Equal(230.0, CDbl(C(Of UserControl1)(F, "txtUtilidad").Texto))
+        Assert.Equal(230.0, CDbl(Ctl(Of UserControl1)(F, "txtUtilidad").Texto))
         F.Close()
     End Sub
 
@@ -84,9 +84,9 @@ Public Class ChartsTests
     Public Sub Tops_SinFiltroDeStatus()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ACTIVOS", "False")
         Dim F = Abre(New Global.clsCharts.frmTops)
-        C(Of UserControl1)(F, "txtTops").Texto = "2"
-        C(Of Button)(F, "btnMostrar").PerformClick()
-        Assert.Equal(230.0, CDbl(C(Of UserControl1)(F, "txtUtilidad").Texto))
+        Ctl(Of UserControl1)(F, "txtTops").Texto = "2"
+        Ctl(Of Button)(F, "btnMostrar").PerformClick()
+        Assert.Equal(230.0, CDbl(Ctl(Of UserControl1)(F, "txtUtilidad").Texto))
         F.Close()
     End Sub
 
@@ -98,8 +98,8 @@ Public Class ChartsTests
         Base.Escalar("INSERT INTO CABEZAS (TIPO, FECHA, USUARIO, STATUS, TOTAL) VALUES ('V', '" & Format(Date.Today, "yyyyMMdd") & "', 'ADMIN', 'P', 50)")
         Try
             Dim F = Abre(New Global.clsCharts.frmVentas)
-            C(Of Button)(F, "btnMostrar").PerformClick()
-            Assert.Equal(50.0, CDbl(C(Of Label)(F, "lblAcumulado").Text))
+            Ctl(Of Button)(F, "btnMostrar").PerformClick()
+            Assert.Equal(50.0, CDbl(Ctl(Of Label)(F, "lblAcumulado").Text))
             F.Close()
         Finally
             Base.Escalar("DELETE FROM CABEZAS WHERE STATUS='P'")
@@ -110,9 +110,9 @@ Public Class ChartsTests
     <Fact>
     Public Sub Ventas_AcumuladoYBarrasPorDia()
         Dim F = Abre(New Global.clsCharts.frmVentas)
-        C(Of Button)(F, "btnMostrar").PerformClick()
-        Assert.Equal(1395.0, CDbl(C(Of Label)(F, "lblAcumulado").Text))
-        Assert.Equal(3, C(Of AxChartControl)(F, "ChartControl").Content.Series(0).Points.Count)
+        Ctl(Of Button)(F, "btnMostrar").PerformClick()
+        Assert.Equal(1395.0, CDbl(Ctl(Of Label)(F, "lblAcumulado").Text))
+        Assert.Equal(3, Ctl(Of AxChartControl)(F, "ChartControl").Content.Series(0).Points.Count)
         F.Close()
     End Sub
 
@@ -123,7 +123,7 @@ Public Class ChartsTests
         Dim F As New Form
         F.Controls.Add(Muestra)
         F.Show()
-        Assert.Equal(4, C(Of AxChartControl)(F, "ChartControl").Content.Series.Count)
+        Assert.Equal(4, Ctl(Of AxChartControl)(F, "ChartControl").Content.Series.Count)
         F.Close()
     End Sub
 End Class

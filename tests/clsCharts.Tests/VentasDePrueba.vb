@@ -20,7 +20,7 @@ Public Module VentasDePrueba
         Base.Escalar("INSERT INTO MINV (TD, FECHA, CODIGO, CANTIDAD, COSTO) VALUES ('ES', '" & Antes & "', 'AZU01', 30, 25)")
     End Sub
 
-    Public Function C(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
+    Public Function Ctl(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
         Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
     End Function
 End Module

@@ -18,13 +18,13 @@ Public Class EstadisticasTests
     Public Sub ABC_AcumulaHastaCien()
         Dim F As New Global.clsEstadisticas.frmABC
         F.Show()
-        C(Of UserControl1)(F, "txtFechaIni").Fecha = Date.Today.AddDays(-3)
-        C(Of CheckBox)(F, "chkPos").Checked = True
-        C(Of Button)(F, "btnRefresh").PerformClick()
-        Dim Grid = C(Of DataGridView)(F, "grid")
+        Ctl(Of UserControl1)(F, "txtFechaIni").Fecha = Date.Today.AddDays(-3)
+        Ctl(Of CheckBox)(F, "chkPos").Checked = True
+        Ctl(Of Button)(F, "btnRefresh").PerformClick()
+        Dim Grid = Ctl(Of DataGridView)(F, "grid")
         Assert.Equal(3, Grid.Rows.Count)
         Assert.Equal(100.0, CDbl(Grid.Rows(2).Cells("%CANTIDAD").Value), 6)
-        Assert.True(C(Of Button)(F, "btnExpExcel").Enabled And C(Of Button)(F, "btnImprimir").Enabled)
+        Assert.True(Ctl(Of Button)(F, "btnExpExcel").Enabled And Ctl(Of Button)(F, "btnImprimir").Enabled)
         F.Close()
     End Sub
 
@@ -34,9 +34,9 @@ Public Class EstadisticasTests
         Dim F As New Global.clsEstadisticas.frmABC
         F.Show()
         ' the closer shuts the message and then the screen itself
-        Assert.Equal(2, BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnRefresh").PerformClick()))
-        Assert.Equal(0, C(Of DataGridView)(F, "grid").Rows.Count)
-        Assert.False(C(Of Button)(F, "btnExpExcel").Enabled)
+        Assert.Equal(2, BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnRefresh").PerformClick()))
+        Assert.Equal(0, Ctl(Of DataGridView)(F, "grid").Rows.Count)
+        Assert.False(Ctl(Of Button)(F, "btnExpExcel").Enabled)
     End Sub
 
     ' The top products by quantity of the chosen period (the last three days) go to the doughnut's data.
@@ -44,8 +44,8 @@ Public Class EstadisticasTests
     Public Sub Tops_DatosDeLaDona()
         Dim F As New Global.clsEstadisticas.frmTops
         F.Show()
-        C(Of UserControl1)(F, "txtFechaI").Fecha = Date.Today.AddDays(-2)
-        C(Of Button)(F, "btnMostrar").PerformClick()
+        Ctl(Of UserControl1)(F, "txtFechaI").Fecha = Date.Today.AddDays(-2)
+        Ctl(Of Button)(F, "btnMostrar").PerformClick()
         Dim Xml = IO.File.ReadAllText(Datos)
         Assert.Equal(3, Text.RegularExpressions.Regex.Matches(Xml, "<set ").Count)
         Assert.Contains("label='AZU01' value='-13'", Xml)
@@ -57,8 +57,8 @@ Public Class EstadisticasTests
     Public Sub Ventas_DatosDeLaLinea()
         Dim F As New Global.clsEstadisticas.frmVentas
         F.Show()
-        C(Of UserControl1)(F, "txtFechaI").Fecha = Date.Today.AddDays(-1)
-        C(Of Button)(F, "btnMostrar").PerformClick()
+        Ctl(Of UserControl1)(F, "txtFechaI").Fecha = Date.Today.AddDays(-1)
+        Ctl(Of Button)(F, "btnMostrar").PerformClick()
         Dim Xml = IO.File.ReadAllText(Datos)
         Assert.Equal(2, Text.RegularExpressions.Regex.Matches(Xml, "<set ").Count)
         Assert.Contains("value='400'", Xml)
@@ -74,13 +74,13 @@ Public Class EstadisticasTests
         Base.Escalar("INSERT INTO MINV (TD, FECHA, CODIGO, CANTIDAD, COSTO, PRECIO, CLIENTE, VENDEDOR) VALUES ('F', '20200116', 'JAB01', -4, 12, 22, 'C2', 'V2')")
         Dim F As New Global.clsEstadisticas.frmEstadisticasFact
         F.Show()
-        C(Of UserControl1)(F, "txtFecha").Fecha = New Date(2020, 1, 1)
-        C(Of UserControl1)(F, "UserControl11").Fecha = New Date(2020, 1, 16)
-        C(Of Button)(F, "btnRefresh").PerformClick()
-        Dim Grid = C(Of DataGridView)(F, "grid")
+        Ctl(Of UserControl1)(F, "txtFecha").Fecha = New Date(2020, 1, 1)
+        Ctl(Of UserControl1)(F, "UserControl11").Fecha = New Date(2020, 1, 16)
+        Ctl(Of Button)(F, "btnRefresh").PerformClick()
+        Dim Grid = Ctl(Of DataGridView)(F, "grid")
         Assert.Equal("ABARROTES|240|80|73.17;LIMPIEZA|88|40|26.83", String.Join(";", Grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("LINEA").Value & "|" & r.Cells("VENTAS").Value & "|" & r.Cells("UTILIDAD").Value & "|" & Format(r.Cells("%VENTAS").Value, "0.00"))))
-        C(Of UserControl1)(F, "txtVendedor").Texto = "V2"
-        C(Of Button)(F, "btnRefresh").PerformClick()
+        Ctl(Of UserControl1)(F, "txtVendedor").Texto = "V2"
+        Ctl(Of Button)(F, "btnRefresh").PerformClick()
         Assert.Equal("LIMPIEZA", String.Join(";", Grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("LINEA").Value)))
         F.Close()
     End Sub

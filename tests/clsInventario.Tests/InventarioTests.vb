@@ -17,7 +17,7 @@ Public Class InventarioTests
         BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", "480,481,482,483,484,485,486,487,488,489,490,491,492,1711,1716,1723")
     End Sub
 
-    Private Shared Function C(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
+    Private Shared Function Ctl(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
         Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
     End Function
 
@@ -59,7 +59,7 @@ Public Class InventarioTests
 
     ' Clicks a button of the card that sits on a tab page, once its page is the one shown.
     Private Shared Sub Pulsa(ByVal F As Form, ByVal Nombre As String)
-        Dim Boton = C(Of Button)(F, Nombre)
+        Dim Boton = Ctl(Of Button)(F, Nombre)
         Dim Pagina As Control = Boton.Parent
         Do Until TypeOf Pagina Is TabPage
             Pagina = Pagina.Parent
@@ -72,12 +72,12 @@ Public Class InventarioTests
     Private Shared Sub Alta(ByVal Codigo As String, ByVal Descripcion As String, ByVal Precio1 As Double, ByVal Precio2 As Double)
         Using F As New frmInventario
             F.Show()
-            C(Of UserControl1)(F, "txtCodigo").Texto = Codigo
-            C(Of UserControl1)(F, "txtDescripcion").Texto = Descripcion
-            C(Of UserControl1)(F, "txtPrecio1").Valor = Precio1
-            C(Of UserControl1)(F, "txtPrecio2").Valor = Precio2
-            C(Of UserControl1)(F, "txtCodigo2").Texto = "750" & Codigo
-            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+            Ctl(Of UserControl1)(F, "txtCodigo").Texto = Codigo
+            Ctl(Of UserControl1)(F, "txtDescripcion").Texto = Descripcion
+            Ctl(Of UserControl1)(F, "txtPrecio1").Valor = Precio1
+            Ctl(Of UserControl1)(F, "txtPrecio2").Valor = Precio2
+            Ctl(Of UserControl1)(F, "txtCodigo2").Texto = "750" & Codigo
+            BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         End Using
     End Sub
 
@@ -94,14 +94,14 @@ Public Class InventarioTests
             F.Editar = True
             F.Codigo = "P-100"
             F.Show()
-            Assert.Equal("PINZA DE CORTE", C(Of UserControl1)(F, "txtDescripcion").Texto)
-            C(Of UserControl1)(F, "txtPrecio1").Valor = 155
-            Dim Alternos = C(Of DataGridView)(F, "gridAlternos")
+            Assert.Equal("PINZA DE CORTE", Ctl(Of UserControl1)(F, "txtDescripcion").Texto)
+            Ctl(Of UserControl1)(F, "txtPrecio1").Valor = 155
+            Dim Alternos = Ctl(Of DataGridView)(F, "gridAlternos")
             Alternos.Rows.Add("PC-1", 1)
             Alternos.CurrentCell = Alternos.Rows(0).Cells("CODALTERNO")
             Alternos.BeginEdit(False)
             Alternos.EndEdit()
-            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+            BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         End Using
         Assert.Equal(155.0, CDbl(Valor("SELECT PRECIO1 FROM INVENTARIO WHERE CODIGO='P-100'")))
         Assert.Equal("PC-1", Valor("SELECT CODALTERNO FROM ALTERNOS WHERE CODIGO='P-100'"))
@@ -116,9 +116,9 @@ Public Class InventarioTests
         Valor("INSERT INTO PRESENTACIONES (CODIGO, UMEDIDA, CODIGOCOMP, CONTENIDO) VALUES ('PR-6', 'PZA', 'PR-1', 6)")
         Using F As New frmPresentaciones With {.Codigo = "PR-6", .Descripcion = "REFRESCO SIX"}
             F.Show()
-            C(Of UserControl1)(F, "txtCodigoAlt1").Texto = ""
-            C(Of UserControl1)(F, "txtCantidad1").Texto = ""
-            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+            Ctl(Of UserControl1)(F, "txtCodigoAlt1").Texto = ""
+            Ctl(Of UserControl1)(F, "txtCantidad1").Texto = ""
+            BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
             Assert.True(F.Ok)
         End Using
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PRESENTACIONES WHERE CODIGO='PR-6'")))
@@ -134,7 +134,7 @@ Public Class InventarioTests
         Using F As New frmInventario With {.Editar = True, .Codigo = "CB-2"}
             F.Show()
             Dim Pierde = Function(Codigo As String)
-                             C(Of UserControl1)(F, "txtCodigo2").Texto = Codigo
+                             Ctl(Of UserControl1)(F, "txtCodigo2").Texto = Codigo
                              Return BaseDePrueba.CerrandoMensajes(Sub() F.GetType().GetMethod("txtCodigo2_txtLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, Nothing))
                          End Function
             Assert.Equal(0, Pierde("750CB-2"))
@@ -148,8 +148,8 @@ Public Class InventarioTests
         Dim Antes = CInt(Valor("SELECT COUNT(*) FROM INVENTARIO"))
         Using F As New frmInventario
             F.Show()
-            C(Of UserControl1)(F, "txtDescripcion").Texto = "SIN CODIGO"
-            Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick()))
+            Ctl(Of UserControl1)(F, "txtDescripcion").Texto = "SIN CODIGO"
+            Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick()))
         End Using
         Assert.Equal(Antes, CInt(Valor("SELECT COUNT(*) FROM INVENTARIO")))
     End Sub
@@ -163,16 +163,16 @@ Public Class InventarioTests
         Using F As New frmCatalogoInventario
             modInventario.frmCatInventario = F
             F.Show()
-            C(Of ComboBox)(F, "cboFiltrarX").SelectedItem = "DESCRIPCION"
-            C(Of TextBox)(F, "txtFiltro").Text = "MARTILLO"
-            C(Of Button)(F, "btnMostrar").PerformClick()
-            Dim Grid = C(Of DataGridView)(F, "Grid")
+            Ctl(Of ComboBox)(F, "cboFiltrarX").SelectedItem = "DESCRIPCION"
+            Ctl(Of TextBox)(F, "txtFiltro").Text = "MARTILLO"
+            Ctl(Of Button)(F, "btnMostrar").PerformClick()
+            Dim Grid = Ctl(Of DataGridView)(F, "Grid")
             Assert.Equal(1, Grid.Rows.Count)
             Assert.Equal("M-1", Grid.Rows(0).Cells("CODIGO").Value)
-            Dim Reportes = C(Of TreeView)(F, "TreeView1").Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Reportes")
+            Dim Reportes = Ctl(Of TreeView)(F, "TreeView1").Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Reportes")
             Assert.Equal(12, Reportes.Nodes.Count)
             ' The expiry node opens the catalogue's own expiry report.
-            C(Of TreeView)(F, "TreeView1").SelectedNode = Reportes.Nodes.Cast(Of TreeNode).First(Function(n) CStr(n.Tag) = "CADUCIDAD")
+            Ctl(Of TreeView)(F, "TreeView1").SelectedNode = Reportes.Nodes.Cast(Of TreeNode).First(Function(n) CStr(n.Tag) = "CADUCIDAD")
             F.GetType().GetMethod("TreeView1_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {F, EventArgs.Empty})
             Dim Caducidad = Application.OpenForms.OfType(Of frmCaducidad).Single()
             Caducidad.Close()
@@ -190,7 +190,7 @@ Public Class InventarioTests
             F.Codigo = "V-1"
             F.Show()
             Contestando("V-2", Sub() Pulsa(F, "btnCambioCodigo"))
-            Assert.Equal("V-2", C(Of UserControl1)(F, "txtCodigo").Texto)
+            Assert.Equal("V-2", Ctl(Of UserControl1)(F, "txtCodigo").Texto)
         End Using
         Assert.Equal("VALVULA", Valor("SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO='V-2'"))
         Assert.Equal("V-2", Valor("SELECT CODIGO FROM ALTERNOS WHERE CODALTERNO='VAL'"))
@@ -223,8 +223,8 @@ Public Class InventarioTests
             F.Editar = True
             F.Codigo = "T-9"
             F.Show()
-            Assert.Equal(70.0, C(Of UserControl1)(F, "txtExistencia").Valor)
-            Dim Kardex = C(Of DataGridView)(F, "gridKardex")
+            Assert.Equal(70.0, Ctl(Of UserControl1)(F, "txtExistencia").Valor)
+            Dim Kardex = Ctl(Of DataGridView)(F, "gridKardex")
             Assert.Equal(2, Kardex.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
         End Using
     End Sub
@@ -236,10 +236,10 @@ Public Class InventarioTests
         Using F As New frmCatalogoInventario
             modInventario.frmCatInventario = F
             F.Show()
-            C(Of ComboBox)(F, "cboFiltrarX").SelectedItem = "CODIGO"
-            C(Of TextBox)(F, "txtFiltro").Text = "Z-1"
-            C(Of Button)(F, "btnMostrar").PerformClick()
-            Dim Barra = C(Of ToolBar)(F, "ToolBar1")
+            Ctl(Of ComboBox)(F, "cboFiltrarX").SelectedItem = "CODIGO"
+            Ctl(Of TextBox)(F, "txtFiltro").Text = "Z-1"
+            Ctl(Of Button)(F, "btnMostrar").PerformClick()
+            Dim Barra = Ctl(Of ToolBar)(F, "ToolBar1")
             Contestando("", Sub() F.GetType().GetMethod("ToolBar1_ButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
                                   .Invoke(F, {Barra, New ToolBarButtonClickEventArgs(Barra.Buttons.Cast(Of ToolBarButton).First(Function(b) CStr(b.Tag) = "ELIMINAR"))}))
         End Using
@@ -257,7 +257,7 @@ Public Class InventarioTests
                                        Dim F = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Name = "frmAyudaInventario" AndAlso x.Visible)
                                        If F Is Nothing Then Exit Sub
                                        Reloj.Stop()
-                                       C(Of Button)(F, "btnAceptar").PerformClick()
+                                       Ctl(Of Button)(F, "btnAceptar").PerformClick()
                                    End Sub
             Reloj.Start()
             Inv.Mostrar("BROCA")
@@ -271,10 +271,10 @@ Public Class InventarioTests
         For Each F As Form In {CType(New frmInventarioComanda, Form), New frmInventarioTouch}
             Using F
                 F.Show()
-                C(Of UserControl1)(F, "txtCodigo").Texto = F.Name
-                C(Of UserControl1)(F, "txtDescripcion").Texto = "PLATILLO " & F.Name
-                C(Of UserControl1)(F, "txtPrecio1").Valor = 85
-                BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+                Ctl(Of UserControl1)(F, "txtCodigo").Texto = F.Name
+                Ctl(Of UserControl1)(F, "txtDescripcion").Texto = "PLATILLO " & F.Name
+                Ctl(Of UserControl1)(F, "txtPrecio1").Valor = 85
+                BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
             End Using
         Next
         Assert.Equal(85.0, CDbl(Valor("SELECT PRECIO1 FROM INVENTARIO WHERE CODIGO='frmInventarioComanda'")))
@@ -285,14 +285,14 @@ Public Class InventarioTests
     Public Sub Lineas_AltaYListado()
         Using F As New frmLinea
             F.Show()
-            C(Of UserControl1)(F, "txtLinea").Texto = "PLOMERIA"
-            C(Of UserControl1)(F, "txtOrden").Valor = 3
-            C(Of UserControl1)(F, "txtImagen").Texto = "plomeria.png"
-            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+            Ctl(Of UserControl1)(F, "txtLinea").Texto = "PLOMERIA"
+            Ctl(Of UserControl1)(F, "txtOrden").Valor = 3
+            Ctl(Of UserControl1)(F, "txtImagen").Texto = "plomeria.png"
+            BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         End Using
         Using L As New frmLineas
             L.Show()
-            Assert.Contains("PLOMERIA", C(Of DataGridView)(L, "Grid").Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("LINEA").Value)))
+            Assert.Contains("PLOMERIA", Ctl(Of DataGridView)(L, "Grid").Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("LINEA").Value)))
         End Using
     End Sub
 
@@ -301,15 +301,15 @@ Public Class InventarioTests
     Public Sub Esquemas_AltaYListado()
         Using F As New frmDefinirEsquemas
             F.Show()
-            C(Of UserControl1)(F, "txtEsquema").Texto = "MAYOREO"
-            C(Of UserControl1)(F, "txtUtil1").Valor = 30
-            C(Of UserControl1)(F, "txtUtil2").Valor = 20
-            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+            Ctl(Of UserControl1)(F, "txtEsquema").Texto = "MAYOREO"
+            Ctl(Of UserControl1)(F, "txtUtil1").Valor = 30
+            Ctl(Of UserControl1)(F, "txtUtil2").Valor = 20
+            BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         End Using
         Assert.Equal(20.0, CDbl(Valor("SELECT PRECIO2 FROM ESQ_UTILIDADES WHERE ESQUEMA='MAYOREO'")))
         Using L As New frmVerEsquemas
             L.Show()
-            Assert.Contains("MAYOREO", C(Of DataGridView)(L, "Grid").Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("ESQUEMA").Value)))
+            Assert.Contains("MAYOREO", Ctl(Of DataGridView)(L, "Grid").Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("ESQUEMA").Value)))
         End Using
     End Sub
 
@@ -322,11 +322,11 @@ Public Class InventarioTests
         Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION) VALUES ('AI-2', 'DOS')")
         Using F As New frmActualizaInve
             F.Show()
-            C(Of Button)(F, "btnCargar").PerformClick()
-            Dim Tabla = DirectCast(C(Of DataGridView)(F, "grid").DataSource, DataTable)
+            Ctl(Of Button)(F, "btnCargar").PerformClick()
+            Dim Tabla = DirectCast(Ctl(Of DataGridView)(F, "grid").DataSource, DataTable)
             Tabla.Select("CODIGO='AI-1'")(0)("NUMLIBRE1") = DBNull.Value
             Tabla.Select("CODIGO='AI-2'")(0)("PRECIO1") = 25
-            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+            BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         End Using
         Assert.Equal(25.0, CDbl(Valor("SELECT PRECIO1 FROM INVENTARIO WHERE CODIGO='AI-2'")))
     End Sub
@@ -341,9 +341,9 @@ Public Class InventarioTests
         Next
         Using F As New frmPeps
             F.Show()
-            C(Of RadioButton)(F, "rad1").Checked = True
-            C(Of TextBox)(F, "txtCodigo").Text = "PE-1"
-            Contestando("", Sub() C(Of Button)(F, "Button1").PerformClick())
+            Ctl(Of RadioButton)(F, "rad1").Checked = True
+            Ctl(Of TextBox)(F, "txtCodigo").Text = "PE-1"
+            Contestando("", Sub() Ctl(Of Button)(F, "Button1").PerformClick())
         End Using
         Assert.Equal(10.48, CDbl(Valor("SELECT COSTO FROM MINV WHERE CODIGO='PE-1' AND TIPO_DOCTO='PUBLICO'")))
         Assert.Equal(9.5, CDbl(Valor("SELECT PENDXCOSTEAR FROM MINV WHERE CODIGO='PE-1' AND COSTO=20")))

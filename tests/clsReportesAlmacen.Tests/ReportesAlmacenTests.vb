@@ -25,7 +25,7 @@ Public Class ReportesAlmacenTests
         End If
     End Sub
 
-    Private Shared Function C(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
+    Private Shared Function Ctl(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
         Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
     End Function
 
@@ -35,8 +35,8 @@ Public Class ReportesAlmacenTests
         Call New Global.clsReportesAlmacen.clsReportesAlmacen().Reporte("GENERAL")
         Using F = Application.OpenForms.Cast(Of Form).Last()
             Assert.Equal("frmFiltroAlmacen", F.Name)
-            C(Of UserControl1)(F, "txtFormato").Texto = Formato
-            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+            Ctl(Of UserControl1)(F, "txtFormato").Texto = Formato
+            BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         End Using
         Dim Ds As New DataSet
         Ds.ReadXml(IO.Path.Combine(Carpeta, "Almacen.xml"))
@@ -49,8 +49,8 @@ Public Class ReportesAlmacenTests
         Call New Global.clsReportesAlmacen.clsReportesAlmacen().Reporte("DETALLADO")
         Using F = Application.OpenForms.Cast(Of Form).Last()
             Assert.Equal("frmFiltroDetallado", F.Name)
-            C(Of UserControl1)(F, "txtFormato").Texto = Formato
-            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+            Ctl(Of UserControl1)(F, "txtFormato").Texto = Formato
+            BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         End Using
         Dim Ds As New DataSet
         Ds.ReadXml(IO.Path.Combine(Carpeta, "DetAlmacen.xml"))

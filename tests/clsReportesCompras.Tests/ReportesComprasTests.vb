@@ -27,7 +27,7 @@ Public Class ReportesComprasTests
         End If
     End Sub
 
-    Private Shared Function C(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
+    Private Shared Function Ctl(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
         Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
     End Function
 
@@ -35,9 +35,9 @@ Public Class ReportesComprasTests
     Private Shared Function Filtro(ByVal TAG As String, ByVal FolioIni As String, ByVal FolioFin As String) As Form
         Call New Global.clsReportesCompras.clsReporte With {.TipoDocumento = 2}.Reporte(TAG)
         Dim F = Application.OpenForms.Cast(Of Form).Last()
-        C(Of UserControl1)(F, "txtFormato").Texto = Formato
-        C(Of UserControl1)(F, "txtFolioIni").Texto = FolioIni
-        C(Of UserControl1)(F, "txtFolioFin").Texto = FolioFin
+        Ctl(Of UserControl1)(F, "txtFormato").Texto = Formato
+        Ctl(Of UserControl1)(F, "txtFolioIni").Texto = FolioIni
+        Ctl(Of UserControl1)(F, "txtFolioFin").Texto = FolioFin
         Return F
     End Function
 
@@ -53,7 +53,7 @@ Public Class ReportesComprasTests
     Public Sub General_LlevaLasComprasDelPeriodo()
         Using F = Filtro("GENERAL", "", "")
             Assert.Equal("frmFiltro", F.Name)
-            Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick()))
+            Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick()))
         End Using
         Dim Comp = Tabla("GenComp.xml", "COMP")
         Assert.Equal(3, Comp.Rows.Count)
@@ -65,7 +65,7 @@ Public Class ReportesComprasTests
     Public Sub Detallado_LlevaCabezasYPartidasDelRangoDeFolios()
         Using F = Filtro("DETALLADO", "2", "3")
             Assert.Equal("frmDetallado", F.Name)
-            Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick()))
+            Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick()))
         End Using
         Assert.Equal(2, Tabla("DetComp.xml", "CABEZAS").Rows.Count)
         Assert.Equal(5, Tabla("DetComp.xml", "DETALLES").Rows.Cast(Of DataRow).Sum(Function(r) CDbl(r("CANTIDAD"))))
@@ -75,7 +75,7 @@ Public Class ReportesComprasTests
     <Fact>
     Public Sub Detallado_FoliosEnCeroNoLimitan()
         Using F = Filtro("DETALLADO", "0", "0")
-            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+            BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         End Using
         Assert.Equal(3, Tabla("DetComp.xml", "CABEZAS").Rows.Count)
     End Sub
@@ -84,7 +84,7 @@ Public Class ReportesComprasTests
     <Fact>
     Public Sub Detallado_SinFolioInicialNoCorre()
         Using F = Filtro("DETALLADO", "", "3")
-            Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick()))
+            Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick()))
         End Using
         Assert.False(IO.File.Exists(IO.Path.Combine(Carpeta, "DetComp.xml")))
     End Sub

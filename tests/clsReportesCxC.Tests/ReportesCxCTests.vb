@@ -37,7 +37,7 @@ Public Class ReportesCxCTests
         End Using
     End Sub
 
-    Private Shared Function C(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
+    Private Shared Function Ctl(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
         Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
     End Function
 
@@ -55,11 +55,11 @@ Public Class ReportesCxCTests
         F.Show()
         ' what leaving the customer box does: look the customer up
         F.GetType().GetMethod("DatosCliente", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, Nothing)
-        Assert.Equal("FERRETERIA LUNA", C(Of Label)(F, "lblNombre").Text)
-        C(Of UserControl1)(F, "txtDesde").Fecha = Date.Today.AddDays(-1)
-        C(Of UserControl1)(F, "txtHasta").Fecha = Date.Today.AddDays(1)
-        C(Of UserControl1)(F, "txtFormato").Texto = Formato
-        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Assert.Equal("FERRETERIA LUNA", Ctl(Of Label)(F, "lblNombre").Text)
+        Ctl(Of UserControl1)(F, "txtDesde").Fecha = Date.Today.AddDays(-1)
+        Ctl(Of UserControl1)(F, "txtHasta").Fecha = Date.Today.AddDays(1)
+        Ctl(Of UserControl1)(F, "txtFormato").Texto = Formato
+        BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         Dim Ds = Datos("EdoCta.xml")
         Assert.Equal(2, Ds.Tables("CXC").Rows.Count)
         Assert.Equal(1000.0, CDbl(Ds.Tables("SALDOFIN").Rows(0)("SALDOFINAL")))
@@ -70,10 +70,10 @@ Public Class ReportesCxCTests
     Public Sub Antiguedad_CargoDelDiaEnElPrimerPeriodo()
         Call New Global.clsReportesCxC.clsReportesCxC().Reporte("ANT")
         Dim F = Application.OpenForms.Cast(Of Form).Last()
-        C(Of UserControl1)(F, "txtClienteIni").Texto = "C2"
-        C(Of UserControl1)(F, "txtClienteFin").Texto = "C2"
-        C(Of Button)(F, "btnRefresh").PerformClick()
-        Dim Grid = C(Of DataGridView)(F, "grid")
+        Ctl(Of UserControl1)(F, "txtClienteIni").Texto = "C2"
+        Ctl(Of UserControl1)(F, "txtClienteFin").Texto = "C2"
+        Ctl(Of Button)(F, "btnRefresh").PerformClick()
+        Dim Grid = Ctl(Of DataGridView)(F, "grid")
         Assert.Equal("C2", Grid(0, 0).Value)
         Assert.Equal(800.0, CDbl(Grid(2, 0).Value))
         Assert.Equal(800.0, CDbl(Grid(4, 0).Value))
@@ -87,18 +87,18 @@ Public Class ReportesCxCTests
         Environment.SetEnvironmentVariable("EXCEL_STANDIN_DIR", IO.Path.GetTempPath())
         Dim F As New Global.clsReportesCxC.frmAntiguedadCxC
         F.Show()
-        C(Of UserControl1)(F, "txtClienteIni").Texto = "C3"
-        C(Of UserControl1)(F, "txtClienteFin").Texto = "C3"
-        C(Of Button)(F, "btnRefresh").PerformClick()
-        Dim Grid = C(Of DataGridView)(F, "grid")
+        Ctl(Of UserControl1)(F, "txtClienteIni").Texto = "C3"
+        Ctl(Of UserControl1)(F, "txtClienteFin").Texto = "C3"
+        Ctl(Of Button)(F, "btnRefresh").PerformClick()
+        Dim Grid = Ctl(Of DataGridView)(F, "grid")
         Assert.Equal({300.0, 200.0}, {CDbl(Grid(3, 0).Value), CDbl(Grid(4, 0).Value)})
-        C(Of Button)(F, "btnExpExcel").PerformClick()
+        Ctl(Of Button)(F, "btnExpExcel").PerformClick()
         F.Close()
         Dim D As New Global.clsReportesCxC.frmAntiguedadCxCDetallado With {.Cliente = "C3", .Fecha = Date.Today, .Intervalo = 30}
         D.Show()
-        C(Of Button)(D, "btnRefresh").PerformClick()
-        Dim Totales = C(Of DataGridView)(D, "gridTotales")
-        Assert.Equal(2, C(Of DataGridView)(D, "grid").Rows.Count)
+        Ctl(Of Button)(D, "btnRefresh").PerformClick()
+        Dim Totales = Ctl(Of DataGridView)(D, "gridTotales")
+        Assert.Equal(2, Ctl(Of DataGridView)(D, "grid").Rows.Count)
         Assert.Equal({300.0, 200.0}, {CDbl(Totales(0, 0).Value), CDbl(Totales(1, 0).Value)})
         D.Close()
     End Sub
@@ -108,10 +108,10 @@ Public Class ReportesCxCTests
     Public Sub Analisis_VeinteDiasVencidoEnSegundoPeriodo()
         Dim F As New Global.clsReportesCxC.frmAnalisis
         F.Show()
-        C(Of UserControl1)(F, "txtClienteIni").Texto = "C3"
-        C(Of UserControl1)(F, "txtClienteFin").Texto = "C3"
-        C(Of Button)(F, "btnRefresh").PerformClick()
-        Dim Grid = C(Of DataGridView)(F, "grid")
+        Ctl(Of UserControl1)(F, "txtClienteIni").Texto = "C3"
+        Ctl(Of UserControl1)(F, "txtClienteFin").Texto = "C3"
+        Ctl(Of Button)(F, "btnRefresh").PerformClick()
+        Dim Grid = Ctl(Of DataGridView)(F, "grid")
         Assert.Equal("Venc 16-30", Grid.Columns(3).HeaderText)
         Assert.Equal(200.0, CDbl(Grid(3, 0).Value))
         F.Close()
@@ -122,10 +122,10 @@ Public Class ReportesCxCTests
     Public Sub Resumen_SumaCadaConcepto()
         Dim F As New Global.clsReportesCxC.frmFiltroResumenCxC
         F.Show()
-        C(Of UserControl1)(F, "txtFechaI").Fecha = Date.Today.AddDays(-1)
-        C(Of UserControl1)(F, "txtFechaF").Fecha = Date.Today.AddDays(1)
-        C(Of UserControl1)(F, "txtFormato").Texto = Formato
-        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Ctl(Of UserControl1)(F, "txtFechaI").Fecha = Date.Today.AddDays(-1)
+        Ctl(Of UserControl1)(F, "txtFechaF").Fecha = Date.Today.AddDays(1)
+        Ctl(Of UserControl1)(F, "txtFormato").Texto = Formato
+        BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         Dim Resumen = Datos("ResumenMovsCxC.xml").Tables("RESUMEN")
         Assert.Equal(2300.0, CDbl(Resumen.Select("CONCEPTO='CD'")(0)("SUMA")))
         Assert.Equal(-500.0, CDbl(Resumen.Select("CONCEPTO='PAG'")(0)("SUMA")))
@@ -138,21 +138,21 @@ Public Class ReportesCxCTests
         IO.File.Delete(IO.Path.Combine(Carpeta, "ListadoMovsCxC.xml"))
         Dim F As New Global.clsReportesCxC.frmFiltroMovimientosCxP
         F.Show()
-        C(Of UserControl1)(F, "txtFechaI").Fecha = Date.Today.AddDays(-1)
-        C(Of UserControl1)(F, "txtFechaF").Fecha = Date.Today.AddDays(1)
-        C(Of UserControl1)(F, "txtClienteIni").Texto = "C1"
-        C(Of UserControl1)(F, "txtClienteFin").Texto = "C1"
-        C(Of UserControl1)(F, "txtFormato").Texto = ""
-        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Ctl(Of UserControl1)(F, "txtFechaI").Fecha = Date.Today.AddDays(-1)
+        Ctl(Of UserControl1)(F, "txtFechaF").Fecha = Date.Today.AddDays(1)
+        Ctl(Of UserControl1)(F, "txtClienteIni").Texto = "C1"
+        Ctl(Of UserControl1)(F, "txtClienteFin").Texto = "C1"
+        Ctl(Of UserControl1)(F, "txtFormato").Texto = ""
+        BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         Assert.False(IO.File.Exists(IO.Path.Combine(Carpeta, "ListadoMovsCxC.xml")))
         F = New Global.clsReportesCxC.frmFiltroMovimientosCxP
         F.Show()
-        C(Of UserControl1)(F, "txtFechaI").Fecha = Date.Today.AddDays(-1)
-        C(Of UserControl1)(F, "txtFechaF").Fecha = Date.Today.AddDays(1)
-        C(Of UserControl1)(F, "txtClienteIni").Texto = "C1"
-        C(Of UserControl1)(F, "txtClienteFin").Texto = "C1"
-        C(Of UserControl1)(F, "txtFormato").Texto = Formato
-        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Ctl(Of UserControl1)(F, "txtFechaI").Fecha = Date.Today.AddDays(-1)
+        Ctl(Of UserControl1)(F, "txtFechaF").Fecha = Date.Today.AddDays(1)
+        Ctl(Of UserControl1)(F, "txtClienteIni").Texto = "C1"
+        Ctl(Of UserControl1)(F, "txtClienteFin").Texto = "C1"
+        Ctl(Of UserControl1)(F, "txtFormato").Texto = Formato
+        BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         Dim Movs = Datos("ListadoMovsCxC.xml").Tables("MOVIMIENTOS")
         Assert.Equal(2, Movs.Rows.Count)
         Assert.Equal("FERRETERIA LUNA", Movs.Rows(0)("NOMBRE"))
@@ -170,9 +170,9 @@ Public Class ReportesCxCTests
                                        For Each Otra As Form In Application.OpenForms.Cast(Of Form).ToList()
                                            If TypeOf Otra Is Global.clsReportesCxC.frmFiltroCobranzaGeneralBis AndAlso Not Aceptado Then
                                                Aceptado = True
-                                               C(Of UserControl1)(Otra, "txtFormato").Texto = Formato
+                                               Ctl(Of UserControl1)(Otra, "txtFormato").Texto = Formato
                                                ' clicked from the filter's own loop, so this timer goes on ticking under the preview
-                                               Otra.BeginInvoke(New MethodInvoker(AddressOf C(Of Button)(Otra, "btnAceptar").PerformClick))
+                                               Otra.BeginInvoke(New MethodInvoker(AddressOf Ctl(Of Button)(Otra, "btnAceptar").PerformClick))
                                            ElseIf Otra.GetType().Name = "frmContenedor" Then
                                                Otra.Close()
                                            End If

@@ -34,7 +34,7 @@ Public Class ReportesCxPTests
         End Using
     End Sub
 
-    Private Shared Function C(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
+    Private Shared Function Ctl(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
         Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
     End Function
 
@@ -50,18 +50,18 @@ Public Class ReportesCxPTests
         IO.File.Delete(IO.Path.Combine(Carpeta, "EdoCta.xml"))
         Dim F As New Global.clsReportesCxP.frmFiltroEstadoCuenta
         F.Show()
-        C(Of UserControl1)(F, "txtProveedor").Texto = "P9"
-        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Ctl(Of UserControl1)(F, "txtProveedor").Texto = "P9"
+        BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         Assert.False(IO.File.Exists(IO.Path.Combine(Carpeta, "EdoCta.xml")))
         F = New Global.clsReportesCxP.frmFiltroEstadoCuenta
         F.Show()
-        C(Of UserControl1)(F, "txtProveedor").Texto = "P1"
+        Ctl(Of UserControl1)(F, "txtProveedor").Texto = "P1"
         ' what leaving the supplier box does: look the supplier up
         F.GetType().GetMethod("DatosProveedor", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, Nothing)
-        C(Of UserControl1)(F, "txtDesde").Fecha = Date.Today.AddDays(-1)
-        C(Of UserControl1)(F, "txtHasta").Fecha = Date.Today.AddDays(1)
-        C(Of UserControl1)(F, "txtFormato").Texto = Formato
-        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Ctl(Of UserControl1)(F, "txtDesde").Fecha = Date.Today.AddDays(-1)
+        Ctl(Of UserControl1)(F, "txtHasta").Fecha = Date.Today.AddDays(1)
+        Ctl(Of UserControl1)(F, "txtFormato").Texto = Formato
+        BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         Dim Ds = Datos("EdoCta.xml")
         Assert.Equal(2, Ds.Tables("CXP").Rows.Count)
         Assert.Equal(1000.0, CDbl(Ds.Tables("SALDOFIN").Rows(0)("SALDOFINAL")))
@@ -72,11 +72,11 @@ Public Class ReportesCxPTests
     Public Sub PagosGeneral_LlevaProveedoresYDocumentos()
         Dim F As New Global.clsReportesCxP.frmFiltroPagosGeneral
         F.Show()
-        C(Of UserControl1)(F, "txtProveedorIni").Texto = "P1"
-        C(Of UserControl1)(F, "txtProveedorFin").Texto = "P2"
-        C(Of UserControl1)(F, "txtFecha").Fecha = Date.Today.AddDays(1)
-        C(Of UserControl1)(F, "txtFormato").Texto = Formato
-        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Ctl(Of UserControl1)(F, "txtProveedorIni").Texto = "P1"
+        Ctl(Of UserControl1)(F, "txtProveedorFin").Texto = "P2"
+        Ctl(Of UserControl1)(F, "txtFecha").Fecha = Date.Today.AddDays(1)
+        Ctl(Of UserControl1)(F, "txtFormato").Texto = Formato
+        BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         Dim Ds = Datos("General.xml")
         Assert.Equal(2, Ds.Tables("PROVEEDORES").Rows.Count)
         Assert.Equal(2, Ds.Tables("CXP").Rows.Count)
@@ -87,10 +87,10 @@ Public Class ReportesCxPTests
     Public Sub Resumen_SumaCadaConcepto()
         Dim F As New Global.clsReportesCxP.frmFiltroResumenCxP
         F.Show()
-        C(Of UserControl1)(F, "txtFechaI").Fecha = Date.Today.AddDays(-1)
-        C(Of UserControl1)(F, "txtFechaF").Fecha = Date.Today.AddDays(1)
-        C(Of UserControl1)(F, "txtFormato").Texto = Formato
-        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())
+        Ctl(Of UserControl1)(F, "txtFechaI").Fecha = Date.Today.AddDays(-1)
+        Ctl(Of UserControl1)(F, "txtFechaF").Fecha = Date.Today.AddDays(1)
+        Ctl(Of UserControl1)(F, "txtFormato").Texto = Formato
+        BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         Dim Resumen = Datos("ResumenMovsCxP.xml").Tables("RESUMEN")
         Assert.Equal(2300.0, CDbl(Resumen.Select("CONCEPTO='COM'")(0)("SUMA")))
         Assert.Equal(-500.0, CDbl(Resumen.Select("CONCEPTO='PAG'")(0)("SUMA")))
@@ -102,9 +102,9 @@ Public Class ReportesCxPTests
     Public Sub Analisis_DocumentoDelProveedorConSaldo()
         Call New Global.clsReportesCxP.clsReportesCxP().Reporte("ANAL", "P1")
         Dim F = Application.OpenForms.Cast(Of Form).Last()
-        C(Of UserControl1)(F, "txtFecha").Fecha = Date.Today.AddDays(1)
-        C(Of Button)(F, "btnRefresh").PerformClick()
-        Dim Grid = C(Of DataGridView)(F, "grid")
+        Ctl(Of UserControl1)(F, "txtFecha").Fecha = Date.Today.AddDays(1)
+        Ctl(Of Button)(F, "btnRefresh").PerformClick()
+        Dim Grid = Ctl(Of DataGridView)(F, "grid")
         Assert.Equal("R-1", Grid(0, 0).Value)
         Assert.Equal(1000.0, CDbl(Grid(Grid.Columns.Count - 1, 0).Value))
         F.Close()
@@ -115,10 +115,10 @@ Public Class ReportesCxPTests
     Public Sub Antiguedad_CargoDelDiaEnElPrimerPeriodo()
         Call New Global.clsReportesCxP.clsReportesCxP().Reporte("ANT")
         Dim F = Application.OpenForms.Cast(Of Form).Last()
-        C(Of UserControl1)(F, "txtProveedorINIBis").Texto = "P2"
-        C(Of UserControl1)(F, "txtProveedorFin").Texto = "P2"
-        C(Of Button)(F, "btnRefresh").PerformClick()
-        Dim Grid = C(Of DataGridView)(F, "grid")
+        Ctl(Of UserControl1)(F, "txtProveedorINIBis").Texto = "P2"
+        Ctl(Of UserControl1)(F, "txtProveedorFin").Texto = "P2"
+        Ctl(Of Button)(F, "btnRefresh").PerformClick()
+        Dim Grid = Ctl(Of DataGridView)(F, "grid")
         Assert.Equal("P2", Grid(0, 0).Value)
         Assert.Equal(800.0, CDbl(Grid(2, 0).Value))
         F.Close()
@@ -129,10 +129,10 @@ Public Class ReportesCxPTests
     Public Sub Proyeccion_ProveedorConSaldo()
         Call New Global.clsReportesCxP.clsReportesCxP().Reporte("PROY")
         Dim F = Application.OpenForms.Cast(Of Form).Last()
-        C(Of UserControl1)(F, "txtProveedorIni").Texto = "P2"
-        C(Of UserControl1)(F, "txtProveedorFin").Texto = "P2"
-        C(Of Button)(F, "btnRefresh").PerformClick()
-        Dim Grid = C(Of DataGridView)(F, "grid")
+        Ctl(Of UserControl1)(F, "txtProveedorIni").Texto = "P2"
+        Ctl(Of UserControl1)(F, "txtProveedorFin").Texto = "P2"
+        Ctl(Of Button)(F, "btnRefresh").PerformClick()
+        Dim Grid = Ctl(Of DataGridView)(F, "grid")
         Assert.Equal("P2", Grid(0, 0).Value)
         Assert.Equal(800.0, CDbl(Grid(7, 0).Value))
         F.Close()
@@ -144,10 +144,10 @@ Public Class ReportesCxPTests
     Public Sub Analisis_VencidoBajoElEncabezadoDeSusDias()
         Call New Global.clsReportesCxP.clsReportesCxP().Reporte("ANAL", "P1")
         Dim F = Application.OpenForms.Cast(Of Form).Last()
-        Dim Grid = C(Of DataGridView)(F, "grid")
+        Dim Grid = Ctl(Of DataGridView)(F, "grid")
         For Each Dias In {15, 16}
-            C(Of UserControl1)(F, "txtFecha").Fecha = Date.Today.AddDays(Dias)
-            C(Of Button)(F, "btnRefresh").PerformClick()
+            Ctl(Of UserControl1)(F, "txtFecha").Fecha = Date.Today.AddDays(Dias)
+            Ctl(Of Button)(F, "btnRefresh").PerformClick()
             Assert.Equal(1000.0, CDbl(Grid(If(Dias = 15, "Venc 1-15", "Venc 16-30"), 0).Value))
         Next
         F.Close()
@@ -159,12 +159,12 @@ Public Class ReportesCxPTests
     Public Sub Proyeccion_VenceElPrimerDiaDeLaSemana()
         Call New Global.clsReportesCxP.clsReportesCxP().Reporte("PROY")
         Dim F = Application.OpenForms.Cast(Of Form).Last()
-        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(C(Of Button)(F, "Button1"), {EventArgs.Empty})
-        C(Of UserControl1)(F, "txtProveedorIni").Texto = "P2"
-        C(Of UserControl1)(F, "txtProveedorFin").Texto = "P2"
-        C(Of UserControl1)(F, "txtFecha").Fecha = Date.Today.AddDays(-7)
-        C(Of Button)(F, "btnRefresh").PerformClick()
-        Assert.Equal(800.0, CDbl(C(Of DataGridView)(F, "grid")("SEMANA2", 0).Value))
+        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ctl(Of Button)(F, "Button1"), {EventArgs.Empty})
+        Ctl(Of UserControl1)(F, "txtProveedorIni").Texto = "P2"
+        Ctl(Of UserControl1)(F, "txtProveedorFin").Texto = "P2"
+        Ctl(Of UserControl1)(F, "txtFecha").Fecha = Date.Today.AddDays(-7)
+        Ctl(Of Button)(F, "btnRefresh").PerformClick()
+        Assert.Equal(800.0, CDbl(Ctl(Of DataGridView)(F, "grid")("SEMANA2", 0).Value))
         F.Close()
     End Sub
 
@@ -174,9 +174,9 @@ Public Class ReportesCxPTests
         Dim F As New Global.clsReportesCxP.frmProyeccionCxPDetallado
         F.PROVEEDOR = "P2"
         F.Show()
-        C(Of UserControl1)(F, "txtFecha").Fecha = Date.Today.AddDays(-7)
-        C(Of Button)(F, "btnRefresh").PerformClick()
-        Assert.Equal(800.0, CDbl(C(Of DataGridView)(F, "grid")("SEMANA2", 0).Value))
+        Ctl(Of UserControl1)(F, "txtFecha").Fecha = Date.Today.AddDays(-7)
+        Ctl(Of Button)(F, "btnRefresh").PerformClick()
+        Assert.Equal(800.0, CDbl(Ctl(Of DataGridView)(F, "grid")("SEMANA2", 0).Value))
         F.Close()
     End Sub
 End Class

@@ -23,7 +23,7 @@ Public Class ReportesInveTests
         End If
     End Sub
 
-    Private Shared Function C(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
+    Private Shared Function Ctl(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
         Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
     End Function
 
@@ -41,7 +41,7 @@ Public Class ReportesInveTests
             Dim Hallado = F.Controls.Find(Caja, True)
             If Hallado.Length > 0 Then DirectCast(Hallado(0), UserControl1).Texto = If(Caja = "txtProveedor", "PRV1", "")
         Next
-        BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, Boton).PerformClick())
+        BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, Boton).PerformClick())
         Return F.Controls.Find("grid", True).Concat(F.Controls.Find("Grid", True)).OfType(Of DataGridView).First()
     End Function
 
@@ -69,8 +69,8 @@ Public Class ReportesInveTests
             Grid.CurrentCell = Filas(Grid).First(Function(r) CStr(r.Cells("CODIGO").Value) = "BRO-1").Cells("CODIGO")
             GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Grid, {New DataGridViewCellEventArgs(Grid.CurrentCell.ColumnIndex, Grid.CurrentCell.RowIndex)})
             Using Ficha = Application.OpenForms.OfType(Of Global.clsReportesInve.frmInventario).Single()
-                Assert.Equal("BRO-1", C(Of UserControl1)(Ficha, "txtCodigo").Texto)
-                Assert.Equal("BROCA", C(Of UserControl1)(Ficha, "txtDescripcion").Texto)
+                Assert.Equal("BRO-1", Ctl(Of UserControl1)(Ficha, "txtCodigo").Texto)
+                Assert.Equal("BROCA", Ctl(Of UserControl1)(Ficha, "txtDescripcion").Texto)
             End Using
         End Using
     End Sub
@@ -80,7 +80,7 @@ Public Class ReportesInveTests
     Public Sub FichaDelProducto_LoteConCaducidadAntesNoFalla()
         Using Ficha As New Global.clsReportesInve.frmInventario With {.Editar = True, .Codigo = "BRO-1"}
             Ficha.Show()
-            C(Of UserControl1)(Ficha, "txtDescripcion").Texto = "BROCA C-03/2026 L-12"
+            Ctl(Of UserControl1)(Ficha, "txtDescripcion").Texto = "BROCA C-03/2026 L-12"
             Ficha.GetType().GetMethod("btnLote_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ficha, {Nothing, EventArgs.Empty})
         End Using
         Assert.Equal(0, CInt(Base.Escalar("SELECT COUNT(*) FROM LOTES WHERE CODIGO='BRO-1'")))
@@ -94,11 +94,11 @@ Public Class ReportesInveTests
         Using Ficha As New Global.clsReportesInve.frmInventario With {.Editar = True, .Codigo = "BRO-1"}
             Ficha.Show()
             Dim Pierde = Function(Codigo As String)
-                             C(Of UserControl1)(Ficha, "txtCodigo2").Texto = Codigo
+                             Ctl(Of UserControl1)(Ficha, "txtCodigo2").Texto = Codigo
                              Return BaseDePrueba.CerrandoMensajes(Sub() Ficha.GetType().GetMethod("txtCodigo2_txtLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ficha, Nothing))
                          End Function
             Assert.Equal(0, Pierde("750002"))
-            Assert.True(C(Of Button)(Ficha, "btnAceptar").Enabled)
+            Assert.True(Ctl(Of Button)(Ficha, "btnAceptar").Enabled)
             Assert.NotEqual(0, Pierde("750001"))
         End Using
     End Sub
@@ -107,12 +107,12 @@ Public Class ReportesInveTests
     <Fact>
     Public Sub ExistenciasYCostos_MarcasRefrescadasSinElegirNoFiltran()
         Using F = Abre("EXISTENCIAS")
-            C(Of Button)(F, "btnRefreshMarca").PerformClick()
-            C(Of UserControl1)(F, "txtCodigoI").Texto = ""
-            C(Of UserControl1)(F, "txtCodigoF").Texto = ""
-            C(Of UserControl1)(F, "txtProveedor").Texto = "PRV2"
-            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnRefresh").PerformClick())
-            Assert.Equal(2, Filas(C(Of DataGridView)(F, "grid")).Count)
+            Ctl(Of Button)(F, "btnRefreshMarca").PerformClick()
+            Ctl(Of UserControl1)(F, "txtCodigoI").Texto = ""
+            Ctl(Of UserControl1)(F, "txtCodigoF").Texto = ""
+            Ctl(Of UserControl1)(F, "txtProveedor").Texto = "PRV2"
+            BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnRefresh").PerformClick())
+            Assert.Equal(2, Filas(Ctl(Of DataGridView)(F, "grid")).Count)
         End Using
     End Sub
 
@@ -124,7 +124,7 @@ Public Class ReportesInveTests
         ' Its period starts the day before the last purchase.
         If CInt(Base.Escalar("SELECT COUNT(*) FROM COMPRAS_CAB")) = 0 Then Base.Escalar("INSERT INTO COMPRAS_CAB (TD, FECHA) VALUES ('C', '" & Today.ToString("yyyy-MM-dd") & "')")
         Using F = Abre("EXISTENCIAS")
-            Dim Imprimir = C(Of Button)(F, "btnImprimir")
+            Dim Imprimir = Ctl(Of Button)(F, "btnImprimir")
             Corre(F, "btnRefresh")
             Assert.True(Imprimir.Enabled)
         End Using
@@ -147,12 +147,12 @@ Public Class ReportesInveTests
     <Fact>
     Public Sub AnalisisDeCostos_LineaMarcaYPrecioElegidos()
         Using F = Abre("ANALISISCOSTOS")
-            C(Of ListBox)(F, "lstLineas").SelectedItem = "HERR"
-            C(Of Button)(F, "btnRefreshMarca").PerformClick()
-            C(Of ComboBox)(F, "cboMarca").SelectedItem = "ACME"
-            C(Of ComboBox)(F, "ComboBox1").SelectedItem = "PRECIO2"
-            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnRefresh").PerformClick())
-            Dim Grid = C(Of DataGridView)(F, "grid")
+            Ctl(Of ListBox)(F, "lstLineas").SelectedItem = "HERR"
+            Ctl(Of Button)(F, "btnRefreshMarca").PerformClick()
+            Ctl(Of ComboBox)(F, "cboMarca").SelectedItem = "ACME"
+            Ctl(Of ComboBox)(F, "ComboBox1").SelectedItem = "PRECIO2"
+            BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnRefresh").PerformClick())
+            Dim Grid = Ctl(Of DataGridView)(F, "grid")
             Assert.Equal({"BRO-1", "TAL-1"}, Filas(Grid).Select(Function(r) CStr(r.Cells("CODIGO").Value)).ToArray())
             Assert.Equal({18.0, 190.0}, Filas(Grid).Select(Function(r) CDbl(r.Cells("PRECIO").Value)).ToArray())
         End Using
@@ -166,8 +166,8 @@ Public Class ReportesInveTests
         Environment.SetEnvironmentVariable("EXCEL_STANDIN_DIR", Carpeta)
         Dim F = Abre("ANALISISCOSTOS")
         Corre(F, "btnRefresh")
-        C(Of Button)(F, "btnExpExcel").PerformClick()
-        C(Of Button)(F, "btnCerrar").PerformClick()
+        Ctl(Of Button)(F, "btnExpExcel").PerformClick()
+        Ctl(Of Button)(F, "btnCerrar").PerformClick()
         Assert.True(F.IsDisposed)
         Using Wb As New ClosedXML.Excel.XLWorkbook(IO.Directory.GetFiles(Carpeta, "*.xlsx").Single())
             Dim Hoja = Wb.Worksheet(1)
@@ -184,10 +184,10 @@ Public Class ReportesInveTests
         Call New Global.clsReportesInve.clsReportesInve().Kardex("TAL-1")
         Using F = Application.OpenForms.Cast(Of Form).First(Function(x) Not Antes.Contains(x))
             ' The toolbar's first button (Tag "0") lists every kind of movement of the period.
-            Dim Barra = C(Of ToolBar)(F, "ToolBar1")
+            Dim Barra = Ctl(Of ToolBar)(F, "ToolBar1")
             Dim Todos = Barra.Buttons.Cast(Of ToolBarButton).First(Function(b) CStr(b.Tag) = "0")
             F.GetType().GetMethod("ToolBar1_ButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {Barra, New ToolBarButtonClickEventArgs(Todos)})
-            Assert.Equal(2, Filas(C(Of DataGridView)(F, "gridKardex")).Count)
+            Assert.Equal(2, Filas(Ctl(Of DataGridView)(F, "gridKardex")).Count)
         End Using
     End Sub
 
@@ -220,12 +220,12 @@ Public Class ReportesInveTests
             Corre(F, "btnRefresh")
             AddHandler Reloj.Tick, Sub()
                                        For Each Otra In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
-                                           If Otra.Name = "frmContenedor" Then Parametros = DirectCast(C(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(Otra, "CrystalReportViewer1").ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataDefinition.ParameterFields.Select(Function(p) p.Name).ToArray()
-                                           If Otra.Name = "frmRuta" Then C(Of Button)(Otra, "btnAceptar").PerformClick() Else Otra.Close()
+                                           If Otra.Name = "frmContenedor" Then Parametros = DirectCast(Ctl(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(Otra, "CrystalReportViewer1").ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataDefinition.ParameterFields.Select(Function(p) p.Name).ToArray()
+                                           If Otra.Name = "frmRuta" Then Ctl(Of Button)(Otra, "btnAceptar").PerformClick() Else Otra.Close()
                                        Next
                                    End Sub
             Reloj.Start()
-            C(Of Button)(F, "btnImprimir").PerformClick()
+            Ctl(Of Button)(F, "btnImprimir").PerformClick()
         End Using
         Dim Ds As New DataSet
         Ds.ReadXml(Xml)
@@ -263,11 +263,11 @@ Public Class ReportesInveTests
             Base.Escalar("INSERT INTO MINV (TD, DOCUMENTO, FOLIO_DOCTO, CODIGO, CANTIDAD, COSTO, PRECIO, FECHA, AFECTA_INV) VALUES ('V', 'V', 1, 'VTA-1', -3, 1, 2, '" & Today.AddDays(-1).ToString("yyyy-MM-dd") & "', 1)")
         End If
         Using F = Abre("PROMEDIO")
-            C(Of UserControl1)(F, "txtFechaIni").Fecha = Today.AddDays(-1)
-            C(Of UserControl1)(F, "txtFechaFin").Fecha = Today
-            C(Of UserControl1)(F, "txtProveedor").Texto = "PRV3"
-            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnRefresh").PerformClick())
-            Assert.Equal(1.5, CDbl(Filas(C(Of DataGridView)(F, "grid")).Single().Cells("VENTAS_DIARIAS").Value))
+            Ctl(Of UserControl1)(F, "txtFechaIni").Fecha = Today.AddDays(-1)
+            Ctl(Of UserControl1)(F, "txtFechaFin").Fecha = Today
+            Ctl(Of UserControl1)(F, "txtProveedor").Texto = "PRV3"
+            BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnRefresh").PerformClick())
+            Assert.Equal(1.5, CDbl(Filas(Ctl(Of DataGridView)(F, "grid")).Single().Cells("VENTAS_DIARIAS").Value))
         End Using
     End Sub
 
@@ -276,8 +276,8 @@ Public Class ReportesInveTests
     Public Sub ListasDeMarcas_RefrescadasSinElegirNoEligen()
         For Each TAG In {"LISTAPRECIOS", "PROMEDIO", "SURTIR"}
             Using F = Abre(TAG)
-                C(Of Button)(F, "btnRefreshMarca").PerformClick()
-                Assert.Equal("", C(Of ComboBox)(F, "cboMarca").Text)
+                Ctl(Of Button)(F, "btnRefreshMarca").PerformClick()
+                Assert.Equal("", Ctl(Of ComboBox)(F, "cboMarca").Text)
             End Using
         Next
     End Sub
@@ -297,9 +297,9 @@ Public Class ReportesInveTests
         Dim Xml = IO.Path.Combine(Raiz, "Inventario.xml")
         IO.File.Delete(Xml)
         Using F = Abre("INVENTARIO")
-            C(Of UserControl1)(F, "txtFormato").Texto = IO.Path.GetTempFileName()
-            C(Of UserControl1)(F, "txtProveedor").Texto = "PRV1"
-            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAcepar").PerformClick())
+            Ctl(Of UserControl1)(F, "txtFormato").Texto = IO.Path.GetTempFileName()
+            Ctl(Of UserControl1)(F, "txtProveedor").Texto = "PRV1"
+            BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAcepar").PerformClick())
         End Using
         Dim ds As New DataSet
         ds.ReadXml(Xml)
@@ -312,7 +312,7 @@ Public Class ReportesInveTests
         IO.Directory.CreateDirectory(Carpeta)
         Environment.SetEnvironmentVariable("EXCEL_STANDIN_DIR", Carpeta)
         Using F = Abre("INVENTARIO")
-            BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnExpExcel").PerformClick())
+            BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnExpExcel").PerformClick())
         End Using
         Dim Libro = IO.Directory.GetFiles(Carpeta, "*.xlsx").Single()
         Using Wb As New ClosedXML.Excel.XLWorkbook(Libro)

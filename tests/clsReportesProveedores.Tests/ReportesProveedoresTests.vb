@@ -22,7 +22,7 @@ Public Class ReportesProveedoresTests
         End If
     End Sub
 
-    Private Shared Function C(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
+    Private Shared Function Ctl(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
         Return DirectCast(F.Controls.Find(Nombre, True)(0), T)
     End Function
 
@@ -36,9 +36,9 @@ Public Class ReportesProveedoresTests
                                        If F Is Nothing Then Exit Sub
                                        Reloj.Stop()
                                        Try
-                                           C(Of UserControl1)(F, "txtProveedorIni").Texto = Ini
-                                           C(Of UserControl1)(F, "txtProveedorFin").Texto = Fin
-                                           C(Of UserControl1)(F, "txtFormato").Texto = Formato
+                                           Ctl(Of UserControl1)(F, "txtProveedorIni").Texto = Ini
+                                           Ctl(Of UserControl1)(F, "txtProveedorFin").Texto = Fin
+                                           Ctl(Of UserControl1)(F, "txtFormato").Texto = Formato
                                            Accion(F)
                                        Catch ex As Exception
                                            Fallo = Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex)
@@ -55,7 +55,7 @@ Public Class ReportesProveedoresTests
     ' and opens the report on it.
     <Fact>
     Public Sub General_LlevaLosProveedoresDelRangoAlReporte()
-        Filtro("R1", "R2", Sub(F) Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())))
+        Filtro("R1", "R2", Sub(F) Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())))
         Dim Ds As New DataSet
         Ds.ReadXml(Datos)
         Assert.Equal({"R1", "R2"}, Ds.Tables("PROVEEDORES").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("CLAVE"))).OrderBy(Function(c) c).ToArray())
@@ -64,7 +64,7 @@ Public Class ReportesProveedoresTests
     ' A range with only its first key is refused before anything is read.
     <Fact>
     Public Sub General_SinClaveFinalNoCorre()
-        Filtro("R1", "", Sub(F) Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() C(Of Button)(F, "btnAceptar").PerformClick())))
+        Filtro("R1", "", Sub(F) Assert.NotEqual(0, BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())))
         Assert.False(IO.File.Exists(Datos))
     End Sub
 End Class

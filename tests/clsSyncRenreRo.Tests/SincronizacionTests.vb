@@ -6,7 +6,7 @@ Imports Xunit
 Public Class SincronizacionTests
     Inherits Nube
 
-    Private Shared Function C(Of T As Control)(f As Form, nombre As String) As T
+    Private Shared Function Ctl(Of T As Control)(f As Form, nombre As String) As T
         Return DirectCast(f.Controls.Find(nombre, True)(0), T)
     End Function
 
@@ -46,22 +46,22 @@ Public Class SincronizacionTests
         Dim Principal As New RenreRo.net.frmMenuPrincipal
         Principal.Controls.OfType(Of MenuStrip).First().Items.OfType(Of ToolStripMenuItem).SelectMany(Function(m) m.DropDownItems.Cast(Of ToolStripItem)).First(Function(i) i.Name = "mnuSincronizacion").PerformClick()
         Dim Centro As Form = Application.OpenForms.Cast(Of Form).Last(Function(f) f.Name = "frmMenuSincronizacionSAPy")
-        Assert.True(C(Of Button)(Centro, "btnClientes").Enabled)
+        Assert.True(Ctl(Of Button)(Centro, "btnClientes").Enabled)
 
         Dim Envia As New RenreRo.net.frmSincronizaClientesSAPy
         Envia.Show()
-        C(Of TextBox)(Envia, "txtSucursal").Text = "MATRIZ"
-        C(Of ClassLibrary1.UserControl1)(Envia, "txtMostrar").Texto = "1"
-        C(Of Button)(Envia, "btnMostrarClientes").PerformClick()
-        Assert.Equal(1, Mensajes(Sub() C(Of Button)(Envia, "btnEnviar").PerformClick()))
+        Ctl(Of TextBox)(Envia, "txtSucursal").Text = "MATRIZ"
+        Ctl(Of ClassLibrary1.UserControl1)(Envia, "txtMostrar").Texto = "1"
+        Ctl(Of Button)(Envia, "btnMostrarClientes").PerformClick()
+        Assert.Equal(1, Mensajes(Sub() Ctl(Of Button)(Envia, "btnEnviar").PerformClick()))
         Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM CLIENTES WHERE CLAVE LIKE 'NUBE%' AND SINCRONIZADO=0")))
 
         Dim Otra As New BaseDePrueba
         Dim Recibe As New RenreRo.net.frmSincronizaClientesSAPy
         Recibe.Show()
-        C(Of TextBox)(Recibe, "txtSucursal").Text = "SUCURSAL2"
-        C(Of Button)(Recibe, "btnObtener").PerformClick()
-        Mensajes(Sub() C(Of Button)(Recibe, "btnActualizaClientes").PerformClick())
+        Ctl(Of TextBox)(Recibe, "txtSucursal").Text = "SUCURSAL2"
+        Ctl(Of Button)(Recibe, "btnObtener").PerformClick()
+        Mensajes(Sub() Ctl(Of Button)(Recibe, "btnActualizaClientes").PerformClick())
         Assert.Equal("Abarrotes Ñuñoa|Papelería Oaxaca", String.Join("|", {"NUBE1", "NUBE2"}.Select(Function(k) Otra.Escalar("SELECT NOMBRE FROM CLIENTES WHERE CLAVE='" & k & "' AND SINCRONIZADO=1"))))
     End Sub
 
@@ -79,10 +79,10 @@ Public Class SincronizacionTests
                        Return Application.OpenForms.Cast(Of Form).Last(Function(f) f.Name = "frmMenuSincronizacionSAPy")
                    End Function
         Dim Centro As Form = Abre("MI EMPRESA")
-        Assert.True(C(Of Button)(Centro, "btnClientes").Enabled)
+        Assert.True(Ctl(Of Button)(Centro, "btnClientes").Enabled)
         Centro.Close()
         Centro = Abre("OTRA EMPRESA")
-        Assert.False(C(Of Button)(Centro, "btnClientes").Enabled)
+        Assert.False(Ctl(Of Button)(Centro, "btnClientes").Enabled)
         Centro.Close()
     End Sub
 
@@ -91,10 +91,10 @@ Public Class SincronizacionTests
     Public Sub CxC_ObtenerDeUnaNubeVaciaMuestraLaListaVacia()
         Dim Recibe As New RenreRo.net.frmSincronizarCxCSAPy
         Recibe.Show()
-        C(Of TextBox)(Recibe, "txtSucursal").Text = "SUCURSAL2"
-        Assert.Equal(0, Mensajes(Sub() C(Of Button)(Recibe, "btnObtener").PerformClick()))
-        Assert.Equal(0, C(Of DataGridView)(Recibe, "grid").Rows.Count)
-        Assert.False(C(Of Button)(Recibe, "btnProcesar").Enabled)
+        Ctl(Of TextBox)(Recibe, "txtSucursal").Text = "SUCURSAL2"
+        Assert.Equal(0, Mensajes(Sub() Ctl(Of Button)(Recibe, "btnObtener").PerformClick()))
+        Assert.Equal(0, Ctl(Of DataGridView)(Recibe, "grid").Rows.Count)
+        Assert.False(Ctl(Of Button)(Recibe, "btnProcesar").Enabled)
         Recibe.Close()
     End Sub
 
@@ -112,18 +112,18 @@ Public Class SincronizacionTests
         Next
         Dim Envia As New RenreRo.net.frmSincronizarProveedoresSAPy
         Envia.Show()
-        C(Of TextBox)(Envia, "txtSucursal").Text = "MATRIZ"
-        C(Of ClassLibrary1.UserControl1)(Envia, "txtMostrar").Texto = "1"
-        C(Of Button)(Envia, "btnMostrarClientes").PerformClick()
-        Mensajes(Sub() C(Of Button)(Envia, "btnEnviar").PerformClick())
+        Ctl(Of TextBox)(Envia, "txtSucursal").Text = "MATRIZ"
+        Ctl(Of ClassLibrary1.UserControl1)(Envia, "txtMostrar").Texto = "1"
+        Ctl(Of Button)(Envia, "btnMostrarClientes").PerformClick()
+        Mensajes(Sub() Ctl(Of Button)(Envia, "btnEnviar").PerformClick())
         Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM PROVEEDORES WHERE CLAVE LIKE 'PNUBE%' AND SINCRONIZADO=0")))
 
         Dim Otra As New BaseDePrueba
         Dim Recibe As New RenreRo.net.frmSincronizarProveedoresSAPy
         Recibe.Show()
-        C(Of TextBox)(Recibe, "txtSucursal").Text = "SUCURSAL2"
-        C(Of Button)(Recibe, "btnObtener").PerformClick()
-        Mensajes(Sub() C(Of Button)(Recibe, "btnActualizaProveedores").PerformClick())
+        Ctl(Of TextBox)(Recibe, "txtSucursal").Text = "SUCURSAL2"
+        Ctl(Of Button)(Recibe, "btnObtener").PerformClick()
+        Mensajes(Sub() Ctl(Of Button)(Recibe, "btnActualizaProveedores").PerformClick())
         Assert.Equal("Aceros del Bajío|Cartón Peñasco", String.Join("|", {"PNUBE1", "PNUBE2"}.Select(Function(k) Otra.Escalar("SELECT NOMBRE FROM PROVEEDORES WHERE CLAVE='" & k & "'"))))
     End Sub
 
@@ -141,18 +141,18 @@ Public Class SincronizacionTests
         Next
         Dim Envia As New RenreRo.net.frmSincronizarInveSAPy
         Envia.Show()
-        C(Of TextBox)(Envia, "txtSucursal").Text = "MATRIZ"
-        C(Of ClassLibrary1.UserControl1)(Envia, "txtMostrar").Texto = "50"
-        C(Of Button)(Envia, "btnMostrarInventario").PerformClick()
-        Mensajes(Sub() C(Of Button)(Envia, "btnEnviar").PerformClick())
+        Ctl(Of TextBox)(Envia, "txtSucursal").Text = "MATRIZ"
+        Ctl(Of ClassLibrary1.UserControl1)(Envia, "txtMostrar").Texto = "50"
+        Ctl(Of Button)(Envia, "btnMostrarInventario").PerformClick()
+        Mensajes(Sub() Ctl(Of Button)(Envia, "btnEnviar").PerformClick())
         Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM INVENTARIO WHERE CODIGO LIKE 'INUBE%' AND SINCRONIZADO=0")))
 
         Dim Otra As New BaseDePrueba
         Dim Recibe As New RenreRo.net.frmSincronizarInveSAPy
         Recibe.Show()
-        C(Of TextBox)(Recibe, "txtSucursal").Text = "SUCURSAL2"
-        C(Of Button)(Recibe, "btnObtener").PerformClick()
-        Mensajes(Sub() C(Of Button)(Recibe, "btnActualizarInventario").PerformClick())
+        Ctl(Of TextBox)(Recibe, "txtSucursal").Text = "SUCURSAL2"
+        Ctl(Of Button)(Recibe, "btnObtener").PerformClick()
+        Mensajes(Sub() Ctl(Of Button)(Recibe, "btnActualizarInventario").PerformClick())
         Assert.Equal("Tornillo 1/4 galvanizado|Pintura vinílica 19 L", String.Join("|", {"INUBE1", "INUBE2"}.Select(Function(k) Otra.Escalar("SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO='" & k & "' AND SINCRONIZADO=1"))))
     End Sub
 
@@ -173,18 +173,18 @@ Public Class SincronizacionTests
         EscribeIni("Conf.ini", "DATOS", "SUCURSAL", "MATRIZ")
         Dim Envia As New RenreRo.net.frmSincronizarCxCSAPy
         Envia.Show()
-        C(Of Button)(Envia, "btnMostrarCxC").PerformClick()
-        Mensajes(Sub() C(Of Button)(Envia, "btnEnviar").PerformClick())
-        Assert.Equal("[01] Movimiento creado con éxito", C(Of DataGridView)(Envia, "grid").Rows(0).Cells("MENSAJE").Value)
+        Ctl(Of Button)(Envia, "btnMostrarCxC").PerformClick()
+        Mensajes(Sub() Ctl(Of Button)(Envia, "btnEnviar").PerformClick())
+        Assert.Equal("[01] Movimiento creado con éxito", Ctl(Of DataGridView)(Envia, "grid").Rows(0).Cells("MENSAJE").Value)
         Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM CXC WHERE REFERENCIA LIKE 'CNUBE%' AND SINCRONIZADO=0")))
         Envia.Close()
 
         Dim Otra As New BaseDePrueba
         Dim Recibe As New RenreRo.net.frmSincronizarCxCSAPy
         Recibe.Show()
-        C(Of TextBox)(Recibe, "txtSucursal").Text = "SUCURSAL2"
-        Assert.Equal(0, Mensajes(Sub() C(Of Button)(Recibe, "btnObtener").PerformClick()))
-        Mensajes(Sub() C(Of Button)(Recibe, "btnProcesar").PerformClick())
+        Ctl(Of TextBox)(Recibe, "txtSucursal").Text = "SUCURSAL2"
+        Assert.Equal(0, Mensajes(Sub() Ctl(Of Button)(Recibe, "btnObtener").PerformClick()))
+        Mensajes(Sub() Ctl(Of Button)(Recibe, "btnProcesar").PerformClick())
         Recibe.Close()
         Assert.Equal(200.0, CDbl(Otra.Escalar("SELECT SUM(CARGO) FROM CXC WHERE REFERENCIA LIKE 'CNUBE%' AND CLIENTE='MOSTR'")))
     End Sub
@@ -212,11 +212,11 @@ Public Class SincronizacionTests
         ExistenciaMovida("ENUBE2", 2.5)
         Dim Envia As New RenreRo.net.frmSincronizarExistSAPy
         Envia.Show()
-        C(Of TextBox)(Envia, "txtSucursal").Text = "MATRIZ"
-        C(Of ClassLibrary1.UserControl1)(Envia, "txtMostrar").Texto = "1"
-        C(Of Button)(Envia, "btnMostrarInventario").PerformClick()
-        Assert.Equal("2", C(Of TextBox)(Envia, "txtPaginas").Text)
-        Assert.Equal(1, Mensajes(Sub() C(Of Button)(Envia, "btnEnviar").PerformClick()))
+        Ctl(Of TextBox)(Envia, "txtSucursal").Text = "MATRIZ"
+        Ctl(Of ClassLibrary1.UserControl1)(Envia, "txtMostrar").Texto = "1"
+        Ctl(Of Button)(Envia, "btnMostrarInventario").PerformClick()
+        Assert.Equal("2", Ctl(Of TextBox)(Envia, "txtPaginas").Text)
+        Assert.Equal(1, Mensajes(Sub() Ctl(Of Button)(Envia, "btnEnviar").PerformClick()))
         Envia.Close()
         Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM INVENTARIO WHERE SINCRONIZAREXIST=1")))
         Assert.Equal("7|2.5", CDbl(EnLaNube("ENUBE1", "EXISTENCIA")) & "|" & CDbl(EnLaNube("ENUBE2", "EXISTENCIA")))
@@ -228,9 +228,9 @@ Public Class SincronizacionTests
         ExistenciaMovida("ENUBE4", 1)
         Dim Envia As New RenreRo.net.frmSincronizarExistSAPy
         Envia.Show()
-        C(Of ClassLibrary1.UserControl1)(Envia, "txtMostrar").Texto = "0"
-        C(Of Button)(Envia, "btnMostrarInventario").PerformClick()
-        Assert.False(C(Of Button)(Envia, "btnEnviar").Enabled)
+        Ctl(Of ClassLibrary1.UserControl1)(Envia, "txtMostrar").Texto = "0"
+        Ctl(Of Button)(Envia, "btnMostrarInventario").PerformClick()
+        Assert.False(Ctl(Of Button)(Envia, "btnEnviar").Enabled)
         Envia.Close()
     End Sub
 
