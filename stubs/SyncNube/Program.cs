@@ -88,8 +88,8 @@ public static class Program
         {
             var t = nube.Tables[TablaDe(nombre)];
             int n = 0;
-            foreach (DataTable e in LeerDataSet(dsArg).Tables)
-                foreach (DataRow r in e.Rows)
+            foreach (DataTable tabla in LeerDataSet(dsArg).Tables)
+                foreach (DataRow r in tabla.Rows)
                     foreach (var fila in t?.Rows.Cast<DataRow>().Where(x => x["ID"].ToString() == r["ID"].ToString()) ?? [])
                     { fila["_CONFIRMADO"] = "*;"; n++; }
             nube.WriteXml(archivo, XmlWriteMode.WriteSchema);
@@ -139,11 +139,11 @@ public static class Program
             // registered under another company, or one without a name or company, is refused
             string empresa = Arg("Empresa") ?? "";
             if (sucursal.Trim() == "" || empresa.Trim() == "") return 0;
-            var s = nube.Tables["SUCURSALES"] ?? nube.Tables.Add("SUCURSALES");
-            if (s.Columns.Count == 0) { s.Columns.Add("SUCURSAL"); s.Columns.Add("EMPRESA"); }
-            var fila = s.Rows.Cast<DataRow>().FirstOrDefault(r => r["SUCURSAL"].ToString() == sucursal);
+            var sucursales = nube.Tables["SUCURSALES"] ?? nube.Tables.Add("SUCURSALES");
+            if (sucursales.Columns.Count == 0) { sucursales.Columns.Add("SUCURSAL"); sucursales.Columns.Add("EMPRESA"); }
+            var fila = sucursales.Rows.Cast<DataRow>().FirstOrDefault(r => r["SUCURSAL"].ToString() == sucursal);
             if (fila != null) return fila["EMPRESA"].ToString() == empresa ? 1 : 0;
-            s.Rows.Add(sucursal, empresa);
+            sucursales.Rows.Add(sucursal, empresa);
             nube.WriteXml(archivo, XmlWriteMode.WriteSchema);
             return 1;
         }
