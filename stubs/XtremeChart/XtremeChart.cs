@@ -202,8 +202,7 @@ namespace AxXtremeChartControl
 
         public ChartElement HitTest(int x, int y)
         {
-            var z = zonas.FirstOrDefault(t => t.Item1.Contains(x, y));
-            return z == null ? null : z.Item2;
+            return zonas.FirstOrDefault(t => t.Item1.Contains(x, y))?.Item2;
         }
 
         protected override void OnMouseMove(MouseEventArgs e)
