@@ -61,8 +61,8 @@ Public Class ClientesTests
                                                F.Close()
                                            ElseIf F.Name = Dialogo AndAlso Paso IsNot Nothing AndAlso F.Controls.Find("btnCerrar", True).All(Function(b) b.CanSelect) AndAlso Vistos.Add(F) Then
                                                ' Posted, so this tick ends and the timer can answer the dialog's own messages.
-                                               Dim P = Paso, D = F : Paso = Nothing
-                                               F.BeginInvoke(Sub() P(D))
+                                               Dim Responde = Paso, Pantalla = F : Paso = Nothing
+                                               F.BeginInvoke(Sub() Responde(Pantalla))
                                            End If
                                        Next
                                    End Sub
