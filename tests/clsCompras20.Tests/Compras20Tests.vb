@@ -210,9 +210,9 @@ Public Class Compras20Tests
             Llama(F, "DatosProveedor")
             Contestando(Sub() Llama(F, "txtDoctoReferencia_btnClick"))
             Dim G = Ctl(Of DataGridView)(F, "Grid")
-            Dim U = G.Rows.Count - 1
-            G.Item("DEVOLUCION", U).Value = Val(G.Item("CANTIDAD", U).Value) + 1
-            Llama(F, "Grid_CellEndEdit", G, New DataGridViewCellEventArgs(G.Columns("DEVOLUCION").Index, U))
+            Dim Ultima = G.Rows.Count - 1
+            G.Item("DEVOLUCION", Ultima).Value = Val(G.Item("CANTIDAD", Ultima).Value) + 1
+            Llama(F, "Grid_CellEndEdit", G, New DataGridViewCellEventArgs(G.Columns("DEVOLUCION").Index, Ultima))
             Contestando(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
         End Using
         Assert.Contains("La devolución no puede ser mayor que la cantidad de la compra.", Mensajes)
