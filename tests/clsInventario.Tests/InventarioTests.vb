@@ -174,8 +174,7 @@ Public Class InventarioTests
             ' The expiry node opens the catalogue's own expiry report.
             Ctl(Of TreeView)(F, "TreeView1").SelectedNode = Reportes.Nodes.Cast(Of TreeNode).First(Function(n) CStr(n.Tag) = "CADUCIDAD")
             F.GetType().GetMethod("TreeView1_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {F, EventArgs.Empty})
-            Dim Caducidad = Application.OpenForms.OfType(Of frmCaducidad).Single()
-            Caducidad.Close()
+            Application.OpenForms.OfType(Of frmCaducidad).Single().Close()
         End Using
     End Sub
 
