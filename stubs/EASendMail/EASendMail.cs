@@ -44,11 +44,11 @@ namespace EASendMail
                 m.IsBodyHtml = !string.IsNullOrEmpty(mail.HtmlBody);
                 m.Body = m.IsBodyHtml ? mail.HtmlBody : mail.TextBody;
                 var local = System.Environment.GetEnvironmentVariable("EASENDMAIL_SERVIDOR");
-                var hp = string.IsNullOrEmpty(local) ? null : local.Split(':');
-                using (var c = hp == null ? new System.Net.Mail.SmtpClient(server.Server, server.Port) : new System.Net.Mail.SmtpClient(hp[0], hp.Length > 1 ? int.Parse(hp[1]) : 25))
+                var hostPort = string.IsNullOrEmpty(local) ? null : local.Split(':');
+                using (var c = hostPort == null ? new System.Net.Mail.SmtpClient(server.Server, server.Port) : new System.Net.Mail.SmtpClient(hostPort[0], hostPort.Length > 1 ? int.Parse(hostPort[1]) : 25))
                 {
-                    c.EnableSsl = hp == null && server.ConnectType != SmtpConnectType.ConnectNormal;
-                    if (hp == null && !string.IsNullOrEmpty(server.User)) c.Credentials = new NetworkCredential(server.User, server.Password);
+                    c.EnableSsl = hostPort == null && server.ConnectType != SmtpConnectType.ConnectNormal;
+                    if (hostPort == null && !string.IsNullOrEmpty(server.User)) c.Credentials = new NetworkCredential(server.User, server.Password);
                     c.Send(m);
                 }
             }
