@@ -57,7 +57,7 @@ Namespace My
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("http://v33.facturacfdi.mx:80/WSForcogsaService")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://v33.facturacfdi.mx:443/WSForcogsaService")>  _
         Public ReadOnly Property clsCFDI_mx_facturacfdi_v33_WSForcogsaService() As String
             Get
                 Return CType(Me("clsCFDI_mx_facturacfdi_v33_WSForcogsaService"),String)
@@ -67,7 +67,7 @@ Namespace My
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("http://v33.facturacfdi.mx:80/WSCancelacion40Service")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://v33.facturacfdi.mx:443/WSCancelacion40Service")>  _
         Public ReadOnly Property clsCFDI_Cancelacion_WSTimbradoCFDIService() As String
             Get
                 Return CType(Me("clsCFDI_Cancelacion_WSTimbradoCFDIService"),String)
