@@ -428,9 +428,9 @@ Partial Public Class frmTimbrado40
             txtIVA.Valor = totalIVA
             txtTotal.Valor = Total
 
-            ' The general data always declares MXN with an exchange rate of 1, whatever currency
-            ' is selected.
-            factura.P01DatosGenerales(txtSerie.Texto, txtFolio.Texto, CDate(txtFecha.Texto), FormaPago, NumCtaPago, SubTotal, Descto, "MXN", 1, Total, strTipoComprobante, "01", MetodoPago, txtCP.Texto, "")
+            ' The general data declares the currency selected in cboMoneda with the rate of
+            ' txtTipoCambio (the facade leaves the rate out for MXN).
+            factura.P01DatosGenerales(txtSerie.Texto, txtFolio.Texto, CDate(txtFecha.Texto), FormaPago, NumCtaPago, SubTotal, Descto, Moneda, TipoCambio, Total, strTipoComprobante, "01", MetodoPago, txtCP.Texto, "")
 
 
             ' The original string must be generated before the seal, because the seal is computed
