@@ -61,4 +61,22 @@ Public Class Timbrado40Tests
         Assert.Equal(10D, CDec(Xml.Descendants(Cfdi + "Concepto").Single().Attribute("Descuento").Value))
         Assert.Equal(90D, CDec(Xml.Root.Attribute("Total").Value))
     End Sub
+
+    <Fact>
+    Public Sub FacturaEnDolares_DeclaraLaMonedaYElTipoDeCambio()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "MONEDA", "True")
+        Dim Timbrado = Factura("4", "P1", 116, 16, 0)
+        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf Timbrado.Mostrar,
+                                                         Sub(F)
+                                                             Control(Of ComboBox)(F, "cboMoneda").SelectedIndex = 1
+                                                             Control(Of ClassLibrary1.UserControl1)(F, "txtTipoCambio").Valor = 17.5
+                                                             TimbradoTests.Aceptar(F, 0)
+                                                         End Sub)
+
+        Dim Archivo As String = Path.Combine(E.Xml, "HV4.xml")
+        Assert.True(File.Exists(Archivo), String.Join(" | ", Mensajes))
+        Dim Xml = XDocument.Load(Archivo)
+        Assert.Equal("USD", Xml.Root.Attribute("Moneda").Value)
+        Assert.Equal(17.5D, CDec(Xml.Root.Attribute("TipoCambio").Value))
+    End Sub
 End Class
