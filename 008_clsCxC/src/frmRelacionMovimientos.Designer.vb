@@ -188,7 +188,7 @@ Partial Class frmRelacionMovimientos
         Me.txtCliente.Size = New System.Drawing.Size(87, 20)
         Me.txtCliente.TabIndex = 53
         Me.txtCliente.Texto = "TODOS"
-        Me.txtCliente.TipoCaja = ClassLibrary1.UserControl1.TipoDato.FechaLarga
+        Me.txtCliente.TipoCaja = ClassLibrary1.UserControl1.TipoDato.Texto
         Me.txtCliente.Valor = 0R
         '
         'txtFechaFin
