@@ -156,4 +156,20 @@ Public Class CxCTests
         Assert.Equal(700.0, CDbl(Base.Escalar("SELECT SALDO FROM CXC WHERE REFERENCIA='R-11' AND CABEZA=1")))
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM CXC WHERE REFERENCIA='R-11'")))
     End Sub
+
+    ' The movements relation's client box keeps its default "TODOS" and a typed client code when the box is
+    ' left, instead of turning them into a date.
+    <Fact>
+    Public Sub RelacionMovimientos_ClienteSeQuedaComoSeEscribe()
+        Dim F As New Global.clsCxC.frmRelacionMovimientos
+        F.Show()
+        Dim Cliente = Ctl(Of UserControl1)(F, "txtCliente")
+        ' what leaving the box does
+        Cliente.ActualizaDato()
+        Assert.Equal("TODOS", Cliente.Texto)
+        Cliente.Texto = "C1"
+        Cliente.ActualizaDato()
+        Assert.Equal("C1", Cliente.Texto)
+        F.Close()
+    End Sub
 End Class
