@@ -349,4 +349,30 @@ Public Class ComprasTests
         Dim Ini As New ClsIni With {.FileName = IO.Path.Combine(BaseDePrueba.Carpeta, "Formatos.ini")}
         Assert.Equal("/formatos/Compra.rpt", Ini.GetString("FORMATOS", "COMPRAS", ""))
     End Sub
+
+    ' A size's labels running out mid-page: the next size's label on that page carries its own barcode,
+    ' not the barcode of the size before.
+    <Fact>
+    Public Sub EtiquetasPorTalla_LaTallaSiguienteLlevaSuCodigoDeBarras()
+        If Base.Escalar("SELECT COUNT(*) FROM DETALLE_TALLAS WHERE CODIGO = 'PL'") = 0 Then
+            Base.Escalar("INSERT INTO DETALLE_TALLAS (CODIGO, TALLA, EXISTENCIA) VALUES ('PL', 'CH', 2)")
+            Base.Escalar("INSERT INTO DETALLE_TALLAS (CODIGO, TALLA, EXISTENCIA) VALUES ('PL', 'G', 1)")
+        End If
+        Using F As New Global.clsCompras.frmImprimeTallaColor With {.Talla = True, .Codigo = "PL", .Descripcion = "PLAYERA", .Precio = 99}
+            F.Show()
+            ' what Etiquetas sets before the print: the first size and its count
+            Dim G = Ctl(Of DataGridView)(F, "grid")
+            F.GetType().GetField("ID", Privado).SetValue(F, "PL/" & G.Item("TALLA", 0).Value)
+            F.GetType().GetField("Cuantas", Privado).SetValue(F, CLng(G.Item("EXISTENCIA", 0).Value))
+            Using Hoja As New Bitmap(850, 1100), Gr = Graphics.FromImage(Hoja)
+                Gr.Clear(Color.White)
+                Llama(F, "PrintDocument1_PrintPage", F, New Printing.PrintPageEventArgs(Gr, New Rectangle(0, 0, 850, 1100), New Rectangle(0, 0, 850, 1100), Nothing))
+                ' a line across each label's barcode, left of its text: two labels of the first size, then one of the second
+                Dim Barras = Function(Y As Integer) String.Concat(Enumerable.Range(200, 200).Select(Function(X) If(Hoja.GetPixel(X, Y + 25).R < 128, "1", "0")))
+                Assert.Equal(Barras(20), Barras(170))
+                Assert.Contains("1", Barras(320))
+                Assert.NotEqual(Barras(20), Barras(320))
+            End Using
+        End Using
+    End Sub
 End Class
