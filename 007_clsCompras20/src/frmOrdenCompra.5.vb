@@ -58,15 +58,15 @@ Partial Public Class frmOrdenCompra
             End If
         End If
 
-        If Grid.Item(Grid.Columns("PRECIO").Index, Renglon).Value Is Nothing Then
-            Grid.Item(Grid.Columns("PRECIO").Index, Renglon).Value = 0
+        If Grid.Item(Grid.Columns("COSTO").Index, Renglon).Value Is Nothing Then
+            Grid.Item(Grid.Columns("COSTO").Index, Renglon).Value = 0
             Precio = 0
         Else
-            If Grid.Item(Grid.Columns("PRECIO").Index, Renglon).Value Is DBNull.Value Then
-                Grid.Item(Grid.Columns("PRECIO").Index, Renglon).Value = 0
+            If Grid.Item(Grid.Columns("COSTO").Index, Renglon).Value Is DBNull.Value Then
+                Grid.Item(Grid.Columns("COSTO").Index, Renglon).Value = 0
                 Precio = 0
             Else
-                Precio = Val(Grid.Item(Grid.Columns("PRECIO").Index, Renglon).Value)
+                Precio = Val(Grid.Item(Grid.Columns("COSTO").Index, Renglon).Value)
 
             End If
         End If
@@ -175,7 +175,7 @@ Partial Public Class frmOrdenCompra
         ' Example: price 80 with 12.5% gives 0.875 * 80 = 70.00.
         Neto = ((100 - PDescto) / 100) * Precio
         Neto = Math.Round(Neto, 2)
-        Grid.Item(Grid.Columns("PRECIO_NETO").Index, Renglon).Value = Math.Round(Neto, 2)
+        If ExisteColumna("PRECIO_NETO") Then Grid.Item(Grid.Columns("PRECIO_NETO").Index, Renglon).Value = Math.Round(Neto, 2)
         ' The line total comes from clsCalculos, not from Neto, so the two are not derived from
         ' each other.
         Grid.Item(Grid.Columns("TOTAL").Index, Renglon).Value = Resultado.Total
