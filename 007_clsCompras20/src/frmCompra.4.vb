@@ -84,14 +84,14 @@ Partial Public Class frmCompra
             Cantidad = Val(Grid.Item(Grid.Columns("CANTIDAD").Index, Renglon).Value)
         End If
 
-        If Grid.Item(Grid.Columns("PRECIO").Index, Renglon).Value Is Nothing Then
-            Grid.Item(Grid.Columns("PRECIO").Index, Renglon).Value = 0
+        If Grid.Item(Grid.Columns("COSTO").Index, Renglon).Value Is Nothing Then
+            Grid.Item(Grid.Columns("COSTO").Index, Renglon).Value = 0
             Precio = 0.0
-        ElseIf Grid.Item(Grid.Columns("PRECIO").Index, Renglon).Value Is DBNull.Value Then
-            Grid.Item(Grid.Columns("PRECIO").Index, Renglon).Value = 0
+        ElseIf Grid.Item(Grid.Columns("COSTO").Index, Renglon).Value Is DBNull.Value Then
+            Grid.Item(Grid.Columns("COSTO").Index, Renglon).Value = 0
             Precio = 0.0
         Else
-            Precio = Val(Grid.Item(Grid.Columns("PRECIO").Index, Renglon).Value)
+            Precio = Val(Grid.Item(Grid.Columns("COSTO").Index, Renglon).Value)
         End If
 
         If Grid.Item(Grid.Columns("%DESCTO").Index, Renglon).Value Is Nothing Then
@@ -196,7 +196,7 @@ Partial Public Class frmCompra
 
         '************************************************************************
 
-        Grid.Item(Grid.Columns("PRECIO_NETO").Index, Renglon).Value = Math.Round(PrecioNet, 2)
+        If ExisteColumna("PRECIO_NETO") Then Grid.Item(Grid.Columns("PRECIO_NETO").Index, Renglon).Value = Math.Round(PrecioNet, 2)
         ' Calculado already holds the results for this row, so its Total is written to the grid
         ' directly.
         Grid.Item(Grid.Columns("TOTAL").Index, Renglon).Value = Calculado.Total
