@@ -243,4 +243,51 @@ Public Class Compras20Tests
         Assert.Contains("Debes especificar un proveedor valido.", Mensajes)
         Assert.Equal(Ordenes, CInt(Base.Escalar("SELECT COUNT(*) FROM ORDENES_CAB")))
     End Sub
+
+    ' A purchase order line whose quantity is raised with the plus key: the line and the order total follow it.
+    <Fact>
+    Public Sub OrdenConTeclaMas_SubeLaCantidadYElTotal()
+        Using F As New Global.clsCompras20.frmOrdenCompra
+            F.Show()
+            Captura(F, "T1", 5, 20)
+            Dim G = Ctl(Of DataGridView)(F, "Grid")
+            G.CurrentCell = G.Item("CODIGO", 0)
+            Llama(F, "Grid_KeyDown", G, New KeyEventArgs(Keys.Add))
+            Assert.Equal(6.0, Val(G.Item("CANTIDAD", 0).Value))
+            Assert.Equal(Math.Round(6 * 20 * 1.16, 2), Math.Round(CDbl(Ctl(Of UserControl1)(F, "txtTotal").Valor), 2))
+        End Using
+    End Sub
+
+    ' A purchase 2.0 whose last line is raised with the plus key in the empty code box is saved with the new quantity.
+    <Fact>
+    Public Sub CompraConTeclaMas_GuardaLaNuevaCantidad()
+        Dim Antes1 = Inv("T1")
+        Using F As New Global.clsCompras20.frmCompra
+            F.Show()
+            Captura(F, "T1", 5, 20)
+            Llama(F, "txtCodigo_KeyPush", New KeyEventArgs(Keys.Add))
+            Ctl(Of UserControl1)(F, "txtReferencia").Texto = "FAC-92"
+            Contestando(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
+        End Using
+        Assert.Equal(Antes1 + 6, Inv("T1"))
+    End Sub
+
+    ' A purchase order filled from an earlier order of its supplier: the line keeps its VAT as VAT and its IEPS as IEPS.
+    <Fact>
+    Public Sub OrdenDesdeOtraOrden_CargaElIVAComoIVA()
+        If Base.Escalar("SELECT COUNT(*) FROM PROVEEDORES WHERE CLAVE = 'P4'") = 0 Then
+            Base.Escalar("INSERT INTO PROVEEDORES (CLAVE, NOMBRE, DIAS_CREDITO, DESCTO_BASE) VALUES ('P4', 'VIDRIOS DEL BAJIO', 0, 0)")
+        End If
+        Base.Escalar("INSERT INTO ORDENES_CAB (DOCUMENTO, SERIE, FOLIO, PROVEEDOR, FECHA, STATUS, TOTAL) VALUES ('OC', '', 901, 'P4', '2026-01-06', 'A', 50.4)")
+        Base.Escalar("INSERT INTO ORDENES_PART (IDDOCTO, NUM_PARTIDA, CODIGO, CANTIDAD, COSTO, IVA_PORC, IEPS_PORC, DESCUENTO_PORC, ENLAZADOS) VALUES (" & Base.Escalar("SELECT MAX(ID) FROM ORDENES_CAB") & ", 1, 'T1', 4, 10, 16, 8, 0, 0)")
+        Proveedor = "P4"
+        Using F As New Global.clsCompras20.frmOrdenCompra
+            F.Show()
+            Captura(F)
+            Contestando(Sub() Llama(F, "txtDoctoReferencia_btnClick"))
+            Dim G = Ctl(Of DataGridView)(F, "Grid")
+            Assert.Equal(16.0, CDbl(G.Item("%IVA", 0).Value))
+            Assert.Equal(8.0, CDbl(G.Item("%IEPS", 0).Value))
+        End Using
+    End Sub
 End Class
