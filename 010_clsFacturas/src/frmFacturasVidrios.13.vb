@@ -23,11 +23,12 @@ Partial Public Class frmFacturasVidrios
         Dim UM0 As Double, UM16 As Double, Strsql2 As String, DrD As DataRow, Pr0 As Double, Pr16 As Double, Total2 As Double, Impo As Double
         Dim DtV As DataTable
 
-        ' In VENTAS mode the rebates are keyed by the payment header whose REFERENCIA contains the
-        ' sale ID, so that header's ID is looked up first. The first match is taken.
+        ' In VENTAS mode the rebates are keyed by the payment header whose REFERENCIA lists the
+        ' sale ID among its comma-separated IDs, so that header's ID is looked up first. The first
+        ' match is taken.
         If TIPOCAJA = "VENTAS" Then
             DtV = New DataTable
-            DtV = cls.LeerSQL("SELECT ID FROM CABEZAS_PAGOS WHERE REFERENCIA LIKE '%" & ID & "%'", cnx)
+            DtV = frmFacturaRemisiones.LeerSQLParametros("SELECT ID FROM CABEZAS_PAGOS WHERE ',' + REFERENCIA + ',' LIKE @P0", cnx, "%," & ID & ",%")
             If DtV.Rows.Count = 0 Then Exit Function
             IDT = DtV(0)("ID")
         Else
