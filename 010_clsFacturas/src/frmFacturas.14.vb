@@ -25,9 +25,9 @@ Partial Public Class frmFacturas
         Dim IDPago As Long
         If TIPOCAJA = "VENTAS" Then
             Dim dtr As DataTable = New DataTable
-            ' Matches any REFERENCIA that contains the ID's digits; only the first row returned is
-            ' used.
-            dtr = cls.LeerSQL("SELECT ID FROM CABEZAS_PAGOS WHERE REFERENCIA LIKE '%" & ID & "%'", cnx)
+            ' Matches a REFERENCIA that lists the ID among its comma-separated IDs; only the first
+            ' row returned is used.
+            dtr = frmFacturaRemisiones.LeerSQLParametros("SELECT ID FROM CABEZAS_PAGOS WHERE ',' + REFERENCIA + ',' LIKE @P0", cnx, "%," & ID & ",%")
             If dtr.Rows.Count = 0 Then
                 Return Ant
             End If
