@@ -290,7 +290,7 @@ Partial Public Class frmFacturasFer
         '' *******************SE AGREGO ESTE FIX PUES GRIDTOT NO ESTA REPORTANDO ***LOS HISTORICOS EN COBROS. 23-Ene-2017
         If TIPOCAJA = "VENTAS" Then
             dtBoni = New DataTable
-            dtBoni = cls.LeerSQL("SELECT ID FROM CABEZAS_PAGOS WHERE REFERENCIA LIKE '%" & ID & "%'", cnx)
+            dtBoni = frmFacturaRemisiones.LeerSQLParametros("SELECT ID FROM CABEZAS_PAGOS WHERE ',' + REFERENCIA + ',' LIKE @P0", cnx, "%," & ID & ",%")
             If dtBoni.Rows.Count = 0 Then
                 Return T
             Else
