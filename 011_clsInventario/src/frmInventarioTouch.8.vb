@@ -334,8 +334,8 @@ Partial Public Class frmInventarioTouch
 
     Private Sub cboClasificacion_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cboClasificacion.KeyPress
 
-        ' The 16-character limit is measured on cboLinea's text.
-        If Len(cboLinea.Text) = 16 Then
+        ' The 16-character limit is measured on the classification's own text.
+        If Len(cboClasificacion.Text) = 16 Then
             Select Case e.KeyChar
                 Case ChrW(8)
                     e.Handled = False
