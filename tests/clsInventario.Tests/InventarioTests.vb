@@ -279,6 +279,42 @@ Public Class InventarioTests
         Assert.Equal(85.0, CDbl(Valor("SELECT PRECIO1 FROM INVENTARIO WHERE CODIGO='frmInventarioComanda'")))
         Assert.Equal(85.0, CDbl(Valor("SELECT PRECIO1 FROM INVENTARIO WHERE CODIGO='frmInventarioTouch'")))
     End Sub
+
+    ' The classification combo of the comanda and touch cards stops taking keys at 16 characters of
+    ' its own text, whatever the line combo holds.
+    <Fact>
+    Public Sub Variantes_ClasificacionTopaEnSuPropioLargo()
+        For Each F As Form In {CType(New frmInventarioComanda, Form), New frmInventarioTouch}
+            Using F
+                F.Show()
+                Dim Clasificacion = Ctl(Of ComboBox)(F, "cboClasificacion")
+                Dim Tecla = Function(Linea As String, Texto As String)
+                                Ctl(Of ComboBox)(F, "cboLinea").Text = Linea
+                                Clasificacion.Text = Texto
+                                Dim e As New KeyPressEventArgs("A"c)
+                                GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Clasificacion, {e})
+                                Return e.KeyChar
+                            End Function
+                Assert.Equal("A"c, Tecla(New String("L"c, 16), "CLAS"))
+                Assert.Equal(ChrW(0), Tecla("", New String("C"c, 16)))
+            End Using
+        Next
+    End Sub
+
+    ' A lot button press on the touch card whose description has a lot but no expiry records nothing
+    ' and does not end the click.
+    <Fact>
+    Public Sub Touch_LoteSinCaducidadNoGraba()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "LOTES", "1")
+        Using F As New frmInventarioTouch
+            F.Show()
+            Ctl(Of UserControl1)(F, "txtCodigo").Texto = "LT-1"
+            Ctl(Of UserControl1)(F, "txtDescripcion").Texto = "JARABE L-A12"
+            Ctl(Of Button)(F, "btnLote").PerformClick()
+        End Using
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM LOTES WHERE CODIGO='LT-1'")))
+    End Sub
+
     ' A product line is added with its order, and the lines list shows it.
     <Fact>
     Public Sub Lineas_AltaYListado()
