@@ -176,9 +176,9 @@ SiguientePaso:
             ' into the SQL text.
             CONN.EjecutaSQLAtomico("UPDATE REMISIONES_CAB SET STATUS='C' WHERE SERIE='" & Replace(txtSerie.Texto, "'", "''") & "' AND FOLIO=" & CLng(Val(txtFolio.Texto)), cn, POSTrans)
 
-            ' This runs whenever AfectaCxC is set, including when the lookup above was skipped or
-            ' not found. In those cases it receives an ID of 0.
-            If AfectaCxC Then
+            ' With receivables on globally, this runs whenever AfectaCxC is set, including when the
+            ' lookup above was skipped or not found. In those cases it receives an ID of 0.
+            If AfectaCxC AndAlso gloAfectarCxC Then
                 strMensaje = Cuentas.CancelaMovimientoCxCAtomico(CXCCteID, cn, POSTrans, "R")
             End If
 
