@@ -256,7 +256,7 @@ Partial Public Class frmRemisiones
             ' not numeric throws, and the catch then rolls everything back.
             loConexion.EjecutaSQLAtomico("UPDATE REMISIONES_CAB SET STATUS='C' WHERE SERIE='" & Replace(txtSerie.Texto, "'", "''") & "' AND FOLIO=" & CLng(txtFolio.Texto), cnn, cmdTransaccion)
 
-            If AfectaCxC = True Then
+            If AfectaCxC = True AndAlso gloAfectarCxC = True Then
                 strResultCap = Cxc.CancelaMovimientoCxCAtomico(lonMovto, cnn, cmdTransaccion, "R") 'Cancelar CxC
             End If
 
