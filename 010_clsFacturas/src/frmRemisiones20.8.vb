@@ -294,7 +294,7 @@ Partial Public Class frmRemisiones20
             ' Quotes in the series are doubled. CLng throws on a folio that is not numeric, which
             ' lands in the Catch and rolls back everything done so far.
             CnSQL.EjecutaSQLAtomico("UPDATE REMISIONES_CAB SET STATUS='C' WHERE SERIE='" & txtSerie.Texto.Replace("'", "''") & "' AND FOLIO=" & CLng(txtFolio.Texto), Conn, Trans)
-            If AfectaCxC Then
+            If AfectaCxC AndAlso gloAfectarCxC Then
                 Msj_Cobrado = CLib.CancelaMovimientoCxCAtomico(folio, Conn, Trans, "R")
             End If
             ' The cash reversal only happens when PAGOFACT in Conf.ini is true, and only for cash
