@@ -222,6 +222,35 @@ Public Class VariantesTests
         Assert.Equal(12.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
     End Sub
 
+    ' A glass-trade credit note saved while receivables were on is cancelled after AFECTARCXC was turned off,
+    ' from the same form (whose Cancelar is never shown: its handler is raised).
+    <Fact>
+    Public Sub RemisionVidrios_CreditoConCxCApagado_SeCancela()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VIDRIOS", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AFECTARCXC", "True")
+        Using Cn As New SqlConnection(Base.Cadena)
+            Cn.Open()
+            Call New SqlCommand("UPDATE CLIENTES SET CREDITO=1, LIM_CREDITO=10000, DIAS_CREDITO=30 WHERE CLAVE='1'", Cn).ExecuteNonQuery()
+        End Using
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Remisiones
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmRemisionesVidrios = VentasTests.Abierta(Of Global.clsFacturas.frmRemisionesVidrios)()
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        VentasTests.Dispara(f, "txtCliente_txtLostFocus")
+        VentasTests.Partida(f, 0, 2, "SIL-1")
+        VentasTests.Acepta(f, True)
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AFECTARCXC", "False")
+        ' A new clsFacturas reads the settings again, as each opening of a sales screen does.
+        Ventas = New Global.clsFacturas.clsFacturas
+
+        VentasTests.Contesta(Sub() VentasTests.Dispara(f, "btnCancelar_Click", VentasTests.Control(Of Button)(f, "btnCancelar"), EventArgs.Empty))
+
+        Assert.Equal("CREDITO", CStr(Base.Escalar("SELECT FORMA_PAGO FROM REMISIONES_CAB")))
+        Assert.Equal("C", CStr(Base.Escalar("SELECT STATUS FROM REMISIONES_CAB")))
+        Assert.Equal(12.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
+    End Sub
+
     ' With FACTURARA on, a delivery note opens in frmRemisiones20: code, quantity and price are typed per line.
     <Fact>
     Public Sub Remision20_CodigoCantidadYPrecio_GrabaYDescuentaExistencia()
@@ -269,6 +298,45 @@ Public Class VariantesTests
         Assert.Equal("CONTADO", CStr(Base.Escalar("SELECT FORMA_PAGO FROM REMISIONES_CAB WHERE CLIENTE='1'")))
         Assert.Equal(0.0, CDbl(Base.Escalar("SELECT SALDO FROM REMISIONES_CAB WHERE CLIENTE='1'")), 2)
         Assert.True(CBool(Base.Escalar("SELECT SALDADO FROM REMISIONES_CAB WHERE CLIENTE='1'")))
+    End Sub
+
+    ' A frmRemisiones20 credit note saved while receivables were on is cancelled after AFECTARCXC was turned off.
+    <Fact>
+    Public Sub Remision20_ConCxCApagado_SeCancela()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FACTURARA", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AFECTARCXC", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PAGOFACT", "False")
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Remisiones
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmRemisiones20 = VentasTests.Abierta(Of Global.clsFacturas.frmRemisiones20)()
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        VentasTests.Dispara(f, "txtCliente_txtLostFocus")
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCodigo").Texto = "SIL-1"
+        VentasTests.Dispara(f, "txtCodigo_Avanza")
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCantidad").Texto = "2"
+        VentasTests.Dispara(f, "txtCantidad_Avanza")
+        VentasTests.Dispara(f, "txtPrecio_Avanza")
+        VentasTests.Acepta(f)
+        f.Close()
+        Using Cn As New SqlConnection(Base.Cadena)
+            Cn.Open()
+            Call New SqlCommand("UPDATE REMISIONES_CAB SET AFECTA_CXC=1, FORMA_PAGO='CREDITO'", Cn).ExecuteNonQuery()
+        End Using
+
+        Ventas.Editar = True
+        Ventas.Cancelar = True
+        Ventas.Serie = CStr(Base.Escalar("SELECT SERIE FROM REMISIONES_CAB"))
+        Ventas.Folio = CStr(Base.Escalar("SELECT FOLIO FROM REMISIONES_CAB"))
+        Ventas.Mostrar()
+        ' Editar and Cancelar are kept module-wide by clsFacturas: set back for the other tests.
+        Ventas.Editar = False
+        Ventas.Cancelar = False
+        Dim c As Global.clsFacturas.frmRemisiones20 = VentasTests.Abierta(Of Global.clsFacturas.frmRemisiones20)()
+        VentasTests.Contesta(Sub() VentasTests.Control(Of Button)(c, "btnCancelar").PerformClick())
+
+        Assert.Equal("C", CStr(Base.Escalar("SELECT STATUS FROM REMISIONES_CAB")))
+        Assert.Equal(12.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))
     End Sub
 
     ' The Tapas delivery note keeps no new row, so the lines linked from a quote go after the typed ones.

@@ -57,12 +57,13 @@ Public Class VentasTests
         Dispara(f, "Grid_CellEndEdit", Grid, New DataGridViewCellEventArgs(Grid.Columns("CODIGO").Index, Renglon))
     End Sub
 
-    ' Accepts the document, answering the payment dialog with its default (cash) and closing the messages.
-    Friend Shared Sub Acepta(ByVal f As Form)
+    ' Accepts the document, answering the payment dialog with its default (cash) or credit and closing the messages.
+    Friend Shared Sub Acepta(ByVal f As Form, Optional ByVal Credito As Boolean = False)
         Using Reloj As New Timer With {.Interval = 200}
             AddHandler Reloj.Tick, Sub()
                                        For Each Otra As Form In Application.OpenForms.Cast(Of Form).ToList()
                                            If TypeOf Otra Is Global.clsFacturas.frmFormaPago Then
+                                               If Credito Then Control(Of RadioButton)(Otra, "optAfectaCxC").Checked = True
                                                Control(Of Button)(Otra, "btnAceptar").PerformClick()
                                            ElseIf Otra.Modal Then
                                                Otra.Close()
@@ -158,6 +159,24 @@ Public Class VentasTests
 
         Assert.Equal("C", CStr(Base.Escalar("SELECT STATUS FROM FACTURAS_CAB WHERE SERIE='A'")))
         Assert.Equal(100.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='TOR-01'")))
+    End Sub
+
+    ' Runs Accion (a press of Cancelar) answering Yes to the question and closing the messages.
+    Friend Shared Sub Contesta(ByVal Accion As Action)
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each Otra As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If Otra.GetType().Name = "MessageBoxForm" Then
+                                               Dim Si = Todos(Otra).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "Sí")
+                                               If Si IsNot Nothing Then Si.PerformClick() Else Otra.Close()
+                                           ElseIf Otra.Modal Then
+                                               Otra.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Accion()
+        End Using
     End Sub
 
     Friend Shared Function Todos(ByVal c As Windows.Forms.Control) As IEnumerable(Of Windows.Forms.Control)
@@ -328,6 +347,27 @@ Public Class VentasTests
         Assert.Equal("CONTADO", CStr(Base.Escalar("SELECT FORMA_PAGO FROM REMISIONES_CAB WHERE CLIENTE='1'")))
         Assert.Equal(0.0, CDbl(Base.Escalar("SELECT SALDO FROM REMISIONES_CAB WHERE CLIENTE='1'")), 2)
         Assert.True(CBool(Base.Escalar("SELECT SALDADO FROM REMISIONES_CAB WHERE CLIENTE='1'")))
+    End Sub
+
+    ' With receivables off in Conf.ini (the shipped default) while REM affects them, the note just saved is
+    ' cancelled from the same form (whose Cancelar is never shown: its handler is raised).
+    <Fact>
+    Public Sub Remision_ConCxCApagado_SeCancela()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AFECTARCXC", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PAGOFACT", "False")
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Remisiones
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmRemisiones = Abierta(Of Global.clsFacturas.frmRemisiones)()
+        Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        Dispara(f, "txtCliente_txtLostFocus")
+        Partida(f, 0, 4, "TOR-01")
+        Acepta(f)
+
+        Contesta(Sub() Dispara(f, "btnCancelar_Click", Control(Of Button)(f, "btnCancelar"), EventArgs.Empty))
+
+        Assert.Equal("C", CStr(Base.Escalar("SELECT STATUS FROM REMISIONES_CAB")))
+        Assert.Equal(100.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='TOR-01'")))
     End Sub
 
     <Fact>
