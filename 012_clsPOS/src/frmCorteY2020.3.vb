@@ -261,8 +261,8 @@ Partial Public Class frmCorteY2020
             Dim oMail As SmtpMail = New SmtpMail(SMTPServer)
 
             Dim USUARIOMAIL, PASSMAIL, NOMBRECORREO As String
-            USUARIOMAIL = "cortedecaja@correo.example"
-            PASSMAIL = "<SMTP_PASSWORD>"
+            USUARIOMAIL = ObtenerDatosIni(AppPath() & "\Conf.ini", "CORREOCORTE", "USUARIO", "") & "@" & ObtenerDatosIni(AppPath() & "\Conf.ini", "CORREOCORTE", "CUENTA", "gmail.com")
+            PASSMAIL = ObtenerDatosIni(AppPath() & "\Conf.ini", "CORREOCORTE", "CONTRASEÑA", "")
             NOMBRECORREO = "Corte de caja Tienda"
 
 
