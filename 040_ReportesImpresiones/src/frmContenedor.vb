@@ -182,8 +182,8 @@ Public Class frmContenedor
             Dim i_from_name As String
             Dim i_body As String
 
-            from_email = "facturas@correo.example"
-            from_password = "CONTRASENA_SMTP"
+            from_email = ObtenerDatosIni(AppPath() & "\Conf.ini", "GMAIL", "CUENTA", "")
+            from_password = ObtenerDatosIni(AppPath() & "\Conf.ini", "GMAIL", "PASSWORD", "")
             i_from_name = Empresa & " TE ENVIA UN CFDI 4.0"
             Asunto = Module1.Asunto
             i_body = Module1.Body
