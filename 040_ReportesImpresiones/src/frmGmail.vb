@@ -27,7 +27,7 @@ Public Class frmGmail
             .Port = 587 ' Indicamos el puerto que utiliza Gmail para sus servicios
             .EnableSsl = True ' Indicamos si utiliza SSL, Gmail/Hotmail si lo utiliza
             .UseDefaultCredentials = False
-            .Credentials = New Net.NetworkCredential("<USUARIO_SMTP>", "<CONTRASENA_SMTP>") 'Aqui es donde se debe de introducir el correo y contraseña que enviara el mensaje
+            .Credentials = New Net.NetworkCredential(ObtenerDatosIni(AppPath() & "\Conf.ini", "GMAIL", "CUENTA", ""), ObtenerDatosIni(AppPath() & "\Conf.ini", "GMAIL", "PASSWORD", ""))
             ' Sends synchronously; exceptions are not caught here and reach the caller.
             .Send(envio)
         End With
