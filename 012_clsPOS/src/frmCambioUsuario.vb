@@ -25,7 +25,11 @@ Public Class frmCambioUsuario
             Dim iAvatar As Integer
             Dim sAcceso As String
             Try
-                dtDatos = cnn.LeerSQL("SELECT Nombre, Accesos, Avatar from Usuarios where LOGIN='" & Replace(txtUsuario.Texto, "'", "''") & "' AND PASSWORD='" & Replace(txtPassword.Texto, "'", "''") & "'", Conn)
+                Dim cmd As New SqlCommand("SELECT Nombre, Accesos, Avatar from Usuarios where LOGIN=@Login AND PASSWORD=@Password", Conn)
+                cmd.Parameters.AddWithValue("@Login", txtUsuario.Texto)
+                cmd.Parameters.AddWithValue("@Password", txtPassword.Texto)
+                Dim da As New SqlDataAdapter(cmd)
+                da.Fill(dtDatos)
             Finally
                 Conn.Close()
             End Try
