@@ -166,6 +166,35 @@ Public Class CortesTests
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM CABEZAS WHERE IDCORTEZ=(SELECT ID FROM CORTEZ WHERE TIPO='Y')")))
     End Sub
 
+    ' Y cut 2020 with [CORREOCORTE] ENVIARA: Imprimir, answered Si, mails the cut from the account saved in [CORREOCORTE]
+    ' (USUARIO @ CUENTA, as frmCorreo writes it), through the EASendMail stand-in to the mail stand-in.
+    <Fact>
+    Public Sub CorteY2020_EnviaElCorteDesdeLaCuentaGuardada()
+        Dim Puerto As String = Environment.GetEnvironmentVariable("STANDIN_SMTP_PORT")
+        Dim Buzon As String = Environment.GetEnvironmentVariable("STANDIN_SMTP_DIR")
+        If String.IsNullOrEmpty(Puerto) OrElse String.IsNullOrEmpty(Buzon) Then Throw New InvalidOperationException("STANDIN_SMTP_PORT/STANDIN_SMTP_DIR no están definidos: inicie el servidor de correo de prueba")
+        Dim Para As String = "cajas." & Guid.NewGuid().ToString("N").Substring(0, 6) & "@correo.example"
+        For Each Clave In {"Conf.ini|DATOS|ACTIVOS|True", "Conf.ini|DATOS|PAGADOS|False", "Conf.ini|DATOS|CORTECIEGO|False", "Conf.ini|DATOS|PRIMO|False", "Conf.ini|CORREOCORTE|ENVIARA|" & Para,
+                           "Conf.ini|CORREOCORTE|CUENTA|gmail.com", "Conf.ini|CORREOCORTE|USUARIO|tienda", "Conf.ini|CORREOCORTE|CONTRASEÑA|x", "Sesion.ini|SESION|ACCESO|"}
+            Dim v = Clave.Split("|"c)
+            BaseDePrueba.EscribeIni(v(0), v(1), v(2), v(3))
+        Next
+        Base.Escalar("INSERT INTO CABEZAS (FOLIO, FECHA, CAJA, STATUS, TOTAL, IDCORTEZ, TIPO, USUARIO, CLIENTE, FORMA_PAGO) VALUES (7, '" & Hoy & "', 1, 'A', 300, 0, 'POS', 'ADMIN', 'MOSTR', 'EFECT')")
+        Environment.SetEnvironmentVariable("EASENDMAIL_SERVIDOR", "127.0.0.1:" & Puerto)
+        Try
+            Dim POS As New Global.clsPOS.clsPOS
+            Dim f As New Global.clsPOS.frmCorteY2020
+            f.Show()
+            Control(Of Button)(f, "btnMostrar").PerformClick()
+            Contestando(Sub() Control(Of Button)(f, "btnImprimir").PerformClick())
+        Finally
+            Environment.SetEnvironmentVariable("EASENDMAIL_SERVIDOR", Nothing)
+            BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", CStr(Base.Escalar("SELECT ACCESOS FROM USUARIOS WHERE LOGIN='ADMIN'")))
+        End Try
+        Dim Correo As String = IO.Directory.GetFiles(IO.Path.Combine(Buzon, "new")).Select(Function(x) IO.File.ReadAllText(x)).Single(Function(x) x.Contains("To: " & Para))
+        Assert.Contains("From: tienda@gmail.com", Correo)
+    End Sub
+
     ' Y cut 2021 (frmPOS2024's Corte Y with Conf.ini CORTE2021): the cut shows as the form loads and its mail button
     ' sends the lines to [CORREOCORTE] ENVIARA through the SMTP server of [DATOS] SMTP/SMTPPUERTO (the mail stand-in
     ' tests/run.sh starts).
