@@ -173,7 +173,7 @@ Public Class frmVistas
 
                 ElseIf tipoDoctos = famVentas.Remisiones Then
                     EscribirDatosIni(AppPath() + "\Vistas.ini", "DATOS", "REMISIONES", lstNotas.SelectedItems(0).SubItems(0).Text)
-                    frmLstFacturas.strVistaDevoluciones = lstNotas.SelectedItems(0).SubItems(0).Text
+                    frmLstFacturas.strVistaRemisiones = lstNotas.SelectedItems(0).SubItems(0).Text
 
                 ElseIf tipoDoctos = famVentas.Pedidos Then
                     EscribirDatosIni(AppPath() + "\Vistas.ini", "DATOS", "PEDIDOS", lstNotas.SelectedItems(0).SubItems(0).Text)
