@@ -151,10 +151,10 @@ Public Class frmVistas
                     modCompras.EscribirDatosIni(modCompras.AppPath & "\Vistas.ini", "DATOS", "COMPRAS", lstNotas.SelectedItems(0).SubItems(0).Text)
                     frmLstCompras.strVistaCompras = lstNotas.SelectedItems(0).SubItems(0).Text
                 ElseIf tipoDoctos = famCompras.DevCompra Then
-                    modCompras.EscribirDatosIni(modCompras.AppPath & "\Vistas.ini", "DATOS", "ORDENCOMPRAS", lstNotas.SelectedItems(0).SubItems(0).Text)
+                    modCompras.EscribirDatosIni(modCompras.AppPath & "\Vistas.ini", "DATOS", "DEVOLUCIONESCOMPRA", lstNotas.SelectedItems(0).SubItems(0).Text)
                     frmLstCompras.strVistaDevoluciones = lstNotas.SelectedItems(0).SubItems(0).Text
                 ElseIf tipoDoctos = famCompras.OrdenesCompra Then
-                    modCompras.EscribirDatosIni(modCompras.AppPath & "\Vistas.ini", "DATOS", "DEVOLUCIONESCOMPRA", lstNotas.SelectedItems(0).SubItems(0).Text)
+                    modCompras.EscribirDatosIni(modCompras.AppPath & "\Vistas.ini", "DATOS", "ORDENCOMPRAS", lstNotas.SelectedItems(0).SubItems(0).Text)
                     frmLstCompras.strVistaOrdenes = lstNotas.SelectedItems(0).SubItems(0).Text
                 End If
 
