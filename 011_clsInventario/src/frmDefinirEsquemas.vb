@@ -85,9 +85,9 @@ Public Class frmDefinirEsquemas
             If Editar = False Then
                 cnn.Grabar("ESQ_UTILIDADES", dt, CN)
             Else
-                ' The existing record is matched by the ESQUEMA column against the name currently
-                ' typed, not by IDEsquema.
-                cnn.Modificar(dt, "ESQ_UTILIDADES", "ESQUEMA", txtEsquema.Texto, CN, True, True)
+                ' The existing record is matched by IDEsquema, the row Load read, so a changed name
+                ' is saved on it too.
+                cnn.Modificar(dt, "ESQ_UTILIDADES", "ID", IDEsquema, CN, True, False)
             End If
 
             If Editar = True Then
