@@ -375,4 +375,27 @@ Public Class ComprasTests
             End Using
         End Using
     End Sub
+
+    ' The default view set for purchase returns is kept for the returns list, and the orders list keeps its own.
+    <Fact>
+    Public Sub Vistas_DefaultDeDevoluciones_NoCambiaElDeOrdenes()
+        Base.Escalar("CREATE VIEW VISTA_DEVCMPA_CORTA AS SELECT ID, SERIE, FOLIO, FECHA, PROVEEDOR, TOTAL, USUARIO FROM DEVOLUCIONESCMPA_CAB")
+        BaseDePrueba.EscribeIni("Vistas.ini", "DATOS", "ORDENCOMPRAS", "VISTA_ORDENES")
+        BaseDePrueba.EscribeIni("Vistas.ini", "DATOS", "DEVOLUCIONESCOMPRA", "VISTA_DEVCOMPRA")
+        Dim Lista = Function(Tipo As Global.clsCompras.clsCompras.tipoDocumento) DirectCast(Abre(Sub() Call New Global.clsCompras.clsCompras With {.TDocto = Tipo}.VerCompras()), Global.clsCompras.frmListadoCompras)
+        Dim Pulsa = Sub(F As Form, Tag As String)
+                        Dim Barra = Ctl(Of ToolBar)(F, "ToolBar1")
+                        Llama(F, "ToolBar1_ButtonClick", Barra, New ToolBarButtonClickEventArgs(Barra.Buttons.Cast(Of ToolBarButton).First(Function(b) CStr(b.Tag) = Tag)))
+                    End Sub
+        Using L = Lista(Global.clsCompras.clsCompras.tipoDocumento.DevCompra)
+            Using V = Abre(Sub() Pulsa(L, "VISTAS"))
+                Ctl(Of ListView)(V, "lstNotas").Items.Cast(Of ListViewItem).First(Function(i) i.Text = "VISTA_DEVCMPA_CORTA").Selected = True
+                Contestando(False, Sub() Pulsa(V, "ESTABLECER"))
+            End Using
+        End Using
+        Using D = Lista(Global.clsCompras.clsCompras.tipoDocumento.DevCompra), O = Lista(Global.clsCompras.clsCompras.tipoDocumento.OrdenesCompra)
+            Assert.Equal("VISTA_DEVCMPA_CORTA", D.strVistaDevoluciones)
+            Assert.Equal("VISTA_ORDENES", O.strVistaOrdenes)
+        End Using
+    End Sub
 End Class

@@ -812,4 +812,38 @@ Public Class VentasTests
 
         Assert.Equal({1L}, Folios)
     End Sub
+
+    ' The default view set from the delivery notes list is the one that list shows next, and the returns' stays.
+    <Fact>
+    Public Sub Vistas_DefaultDeRemisiones_LoMuestraLaLista()
+        Ejecuta("CREATE VIEW VISTA_REM_CORTA AS SELECT ID, SERIE, FOLIO, FECHA, TOTAL FROM REMISIONES_CAB")
+        BaseDePrueba.EscribeIni("Vistas.ini", "DATOS", "REMISIONES", "VISTA_REMISIONES")
+        BaseDePrueba.EscribeIni("Vistas.ini", "DATOS", "DEVOLUCIONES", "VISTA_DEVFACT")
+        Dim Pulsa = Sub(Forma As Form, Tag As String)
+                        Dim Barra = Control(Of ToolBar)(Forma, "ToolBar1")
+                        Dispara(Forma, "ToolBar1_ButtonClick", Barra, New ToolBarButtonClickEventArgs(Barra.Buttons.Cast(Of ToolBarButton).First(Function(b) CStr(b.Tag) = Tag)))
+                    End Sub
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Remisiones
+        Ventas.VerFacturas()
+        Dim f As Global.clsFacturas.frmListadoFacturas = Abierta(Of Global.clsFacturas.frmListadoFacturas)()
+        Pulsa(f, "VISTAS")
+        Dim v As Global.clsFacturas.frmVistas = Abierta(Of Global.clsFacturas.frmVistas)()
+        Control(Of ListView)(v, "lstNotas").Items.Cast(Of ListViewItem).First(Function(i) i.Text = "VISTA_REM_CORTA").Selected = True
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each Otra As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
+                                           Otra.Close()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Pulsa(v, "ESTABLECER")
+        End Using
+
+        Control(Of Button)(f, "btnMostrar").PerformClick()
+
+        Dim Lista As DataGridView = f.Controls.Find("Grid", True).OfType(Of DataGridView)().First()
+        Assert.False(Lista.Columns.Contains("REFERENCIA"))
+        Assert.Equal("VISTA_DEVFACT", f.strVistaDevoluciones)
+    End Sub
 End Class

@@ -348,6 +348,23 @@ Public Class InventarioTests
         End Using
     End Sub
 
+    ' A scheme opened to edit and renamed keeps its row: the new name and margin land on it, the others stay.
+    <Fact>
+    Public Sub Esquemas_EditarConOtroNombre_ActualizaSuRenglon()
+        Base.Escalar("INSERT INTO ESQ_UTILIDADES (ESQUEMA, PRECIO1) VALUES ('CAJA', 10)")
+        Base.Escalar("INSERT INTO ESQ_UTILIDADES (ESQUEMA, PRECIO1) VALUES ('PIEZA', 50)")
+        Dim Id = CLng(Valor("SELECT ID FROM ESQ_UTILIDADES WHERE ESQUEMA='CAJA'"))
+        Using F As New frmDefinirEsquemas With {.Editar = True, .IDEsquema = Id}
+            F.Show()
+            Ctl(Of UserControl1)(F, "txtEsquema").Texto = "BULTO"
+            Ctl(Of UserControl1)(F, "txtUtil1").Valor = 15
+            BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
+        End Using
+        Assert.Equal("BULTO", CStr(Valor("SELECT ESQUEMA FROM ESQ_UTILIDADES WHERE ID=" & Id)))
+        Assert.Equal(15.0, CDbl(Valor("SELECT PRECIO1 FROM ESQ_UTILIDADES WHERE ID=" & Id)))
+        Assert.Equal(50.0, CDbl(Valor("SELECT PRECIO1 FROM ESQ_UTILIDADES WHERE ESQUEMA='PIEZA'")))
+    End Sub
+
     ' Catalogue update from the second database (here the same one): a product whose numeric cell
     ' is emptied in the grid does not stop the rows after it from being updated.
     <Fact>
