@@ -1195,11 +1195,11 @@ Public Class clsCxC
             cSQL = "UPDATE CLIENTES SET SALDO = SALDO + " & Monto & " WHERE CLAVE=@Cliente"
             EjecutaSQLParametros(cSQL, cnl, Trans, ParametroTexto("@Cliente", Cliente))
             If TD = "F" Then
-                cSQL = "Update FACTURAS_CAB set SALDO=SALDO + " & Monto & ", Cargos = Cargos + " & Monto & cSaldado & " where REFERENCIA=@Referencia"
+                cSQL = "Update FACTURAS_CAB set SALDO=" & Monto & ", Cargos = " & Monto & cSaldado & " where REFERENCIA=@Referencia"
 
                 EjecutaSQLParametros(cSQL, cnl, Trans, ParametroTexto("@Referencia", Referencia))
             ElseIf TD = "R" Then
-                cSQL = "Update REMISIONES_CAB set SALDO=SALDO + " & Monto & ", Cargos = Cargos + " & Monto & cSaldado & ", SALDADO=0 where REFERENCIA=@Referencia"
+                cSQL = "Update REMISIONES_CAB set SALDO=" & Monto & ", Cargos = " & Monto & cSaldado & ", SALDADO=0 where REFERENCIA=@Referencia"
 
                 EjecutaSQLParametros(cSQL, cnl, Trans, ParametroTexto("@Referencia", Referencia))
 
@@ -1541,11 +1541,11 @@ Mensajes:
             cSQL = "UPDATE CLIENTES SET SALDO = SALDO + " & Monto & " WHERE CLAVE=@Cliente"
             EjecutaSQLParametros(cSQL, cnl, Nothing, ParametroTexto("@Cliente", Cliente))
             If TD = "F" Then
-                cSQL = "Update FACTURAS_CAB set SALDO=SALDO + " & Monto & ", Cargos = Cargos + " & Monto & cSaldado & " where REFERENCIA=@Referencia"
+                cSQL = "Update FACTURAS_CAB set SALDO=" & Monto & ", Cargos = " & Monto & cSaldado & " where REFERENCIA=@Referencia"
 
                 EjecutaSQLParametros(cSQL, cnl, Nothing, ParametroTexto("@Referencia", Referencia))
             ElseIf TD = "R" Then
-                cSQL = "Update REMISIONES_CAB set SALDO=SALDO + " & Monto & ", Cargos = Cargos + " & Monto & cSaldado & ", SALDADO=0 where REFERENCIA=@Referencia"
+                cSQL = "Update REMISIONES_CAB set SALDO=" & Monto & ", Cargos = " & Monto & cSaldado & ", SALDADO=0 where REFERENCIA=@Referencia"
 
                 EjecutaSQLParametros(cSQL, cnl, Nothing, ParametroTexto("@Referencia", Referencia))
 
