@@ -300,6 +300,35 @@ Public Class VariantesTests
         Assert.True(CBool(Base.Escalar("SELECT SALDADO FROM REMISIONES_CAB WHERE CLIENTE='1'")))
     End Sub
 
+    ' A frmRemisiones20 credit note with receivables on owes its total once, on the note and on its charge.
+    <Fact>
+    Public Sub Remision20_ACredito_DebeSuTotalUnaVez()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "FACTURARA", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AFECTARCXC", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PAGOFACT", "False")
+        Using Cn As New SqlConnection(Base.Cadena)
+            Cn.Open()
+            Call New SqlCommand("UPDATE CLIENTES SET CREDITO=1, LIM_CREDITO=10000, DIAS_CREDITO=30 WHERE CLAVE='1'", Cn).ExecuteNonQuery()
+        End Using
+        Dim Ventas As New Global.clsFacturas.clsFacturas
+        Ventas.TDocto = Global.clsFacturas.clsFacturas.tipoDocumento.Remisiones
+        Ventas.Mostrar()
+        Dim f As Global.clsFacturas.frmRemisiones20 = VentasTests.Abierta(Of Global.clsFacturas.frmRemisiones20)()
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCliente").Texto = "1"
+        VentasTests.Dispara(f, "txtCliente_txtLostFocus")
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCodigo").Texto = "SIL-1"
+        VentasTests.Dispara(f, "txtCodigo_Avanza")
+        VentasTests.Control(Of ClassLibrary1.UserControl1)(f, "txtCantidad").Texto = "2"
+        VentasTests.Dispara(f, "txtCantidad_Avanza")
+        VentasTests.Dispara(f, "txtPrecio_Avanza")
+
+        VentasTests.Acepta(f, True)
+
+        Assert.Equal(170.0, CDbl(Base.Escalar("SELECT SALDO FROM REMISIONES_CAB WHERE FORMA_PAGO='CREDITO'")), 2)
+        Assert.Equal(170.0, CDbl(Base.Escalar("SELECT CARGOS FROM REMISIONES_CAB")), 2)
+        Assert.Equal(170.0, CDbl(Base.Escalar("SELECT SALDO FROM CXC WHERE CABEZA=1")), 2)
+    End Sub
+
     ' A frmRemisiones20 credit note saved while receivables were on is cancelled after AFECTARCXC was turned off.
     <Fact>
     Public Sub Remision20_ConCxCApagado_SeCancela()
