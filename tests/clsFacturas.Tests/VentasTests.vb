@@ -829,6 +829,8 @@ Public Class VentasTests
         Dim f As Global.clsFacturas.frmListadoFacturas = Abierta(Of Global.clsFacturas.frmListadoFacturas)()
         Pulsa(f, "VISTAS")
         Dim v As Global.clsFacturas.frmVistas = Abierta(Of Global.clsFacturas.frmVistas)()
+        ' a click on the new view: the list may already hold the current default selected
+        Control(Of ListView)(v, "lstNotas").SelectedItems.Clear()
         Control(Of ListView)(v, "lstNotas").Items.Cast(Of ListViewItem).First(Function(i) i.Text = "VISTA_REM_CORTA").Selected = True
         Using Reloj As New Timer With {.Interval = 200}
             AddHandler Reloj.Tick, Sub()
