@@ -203,20 +203,7 @@ Public Class VariantesTests
         Ventas.Editar = False
         Ventas.Cancelar = False
         Dim c As Global.clsFacturas.frmFacturasFer = VentasTests.Abierta(Of Global.clsFacturas.frmFacturasFer)()
-        Using Reloj As New Timer With {.Interval = 200}
-            AddHandler Reloj.Tick, Sub()
-                                       For Each Otra As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                           If Otra.GetType().Name = "MessageBoxForm" Then
-                                               Dim Si = VentasTests.Todos(Otra).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "Sí")
-                                               If Si IsNot Nothing Then Si.PerformClick() Else Otra.Close()
-                                           ElseIf Otra.Modal Then
-                                               Otra.Close()
-                                           End If
-                                       Next
-                                   End Sub
-            Reloj.Start()
-            VentasTests.Control(Of Button)(c, "btnCancelar").PerformClick()
-        End Using
+        VentasTests.Contesta(Sub() VentasTests.Control(Of Button)(c, "btnCancelar").PerformClick())
 
         Assert.Equal("C", CStr(Base.Escalar("SELECT STATUS FROM FACTURAS_CAB")))
         Assert.Equal(12.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='SIL-1'")))

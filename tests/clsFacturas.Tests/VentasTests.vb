@@ -161,7 +161,7 @@ Public Class VentasTests
         Assert.Equal(100.0, CDbl(Base.Escalar("SELECT EXISTENCIA FROM INVENTARIO WHERE CODIGO='TOR-01'")))
     End Sub
 
-    ' Runs Accion (a press of Cancelar) answering Yes to the question and closing the messages.
+    ' Runs Accion answering Yes to a question and closing the other messages.
     Friend Shared Sub Contesta(ByVal Accion As Action)
         Using Reloj As New Timer With {.Interval = 200}
             AddHandler Reloj.Tick, Sub()
@@ -832,15 +832,7 @@ Public Class VentasTests
         ' a click on the new view: the list may already hold the current default selected
         Control(Of ListView)(v, "lstNotas").SelectedItems.Clear()
         Control(Of ListView)(v, "lstNotas").Items.Cast(Of ListViewItem).First(Function(i) i.Text = "VISTA_REM_CORTA").Selected = True
-        Using Reloj As New Timer With {.Interval = 200}
-            AddHandler Reloj.Tick, Sub()
-                                       For Each Otra As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
-                                           Otra.Close()
-                                       Next
-                                   End Sub
-            Reloj.Start()
-            Pulsa(v, "ESTABLECER")
-        End Using
+        Contesta(Sub() Pulsa(v, "ESTABLECER"))
 
         Control(Of Button)(f, "btnMostrar").PerformClick()
 
