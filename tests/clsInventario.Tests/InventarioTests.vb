@@ -13,8 +13,13 @@ Public Class InventarioTests
         ' Not the touch screens: the catalogue opens frmInventario.
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TOUCH", "0")
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "POSTOUCH", "0")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "LOTES", "0")
         ' The signed-in user holds the catalogue, product card and report permissions.
         BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", "480,481,482,483,484,485,486,487,488,489,490,491,492,1711,1716,1723")
+        ' What earlier tests left to the finalizer is finalized now, while no form is being laid out: a form
+        ' finalized on Mono's finalizer thread during a layout here makes GDI+ fail.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
     End Sub
 
     Private Shared Function Ctl(Of T As Control)(ByVal F As Control, ByVal Nombre As String) As T
