@@ -47,7 +47,7 @@ namespace SBJKS
             int result;
             byte[] Buffer = new byte[4];
             int Count = 2;
-            if (LoadFromStreamViaSha(Stream, ref Buffer, 2) != 2)
+            if (Stream.Read(Buffer, 0, 2) != 2)
             {
                 result = SB_JKS_READ_ERROR;
                 return result;
@@ -56,7 +56,7 @@ namespace SBJKS
             int length = (int)__Global.BEData2Int(Buffer, 2);
             SBUtils.__Global.SetLength(ref Buffer, Count + length);
             byte[] chunk = new byte[length];
-            if (LoadFromStreamViaSha(Stream, ref chunk, length) != length)
+            if (Stream.Read(chunk, 0, length) != length)
             {
                 result = SB_JKS_READ_ERROR;
                 return result;
@@ -66,7 +66,7 @@ namespace SBJKS
             certType = SBUtils.__Global.StringOfBytes(chunk);
             SBUtils.__Global.SetLength(ref Buffer, Count + 4);
             SBUtils.__Global.SetLength(ref chunk, 4);
-            if (LoadFromStreamViaSha(Stream, ref chunk, 4) != 4)
+            if (Stream.Read(chunk, 0, 4) != 4)
             {
                 result = SB_JKS_READ_ERROR;
                 return result;
@@ -83,7 +83,7 @@ namespace SBJKS
                 }
                 SBUtils.__Global.SetLength(ref Buffer, Count + length);
                 SBUtils.__Global.SetLength(ref chunk, length);
-                int readCount = LoadFromStreamViaSha(Stream, ref chunk, length);
+                int readCount = Stream.Read(chunk, 0, length);
                 SBUtils.__Global.Move(chunk, 0, Buffer, Count, readCount);
                 Count += length;
 
