@@ -42,7 +42,7 @@ namespace SBJKS
 		internal static int MilliSecondOfTheDay(DateTime ADate)
 		{
 			int Result = 0;
-			Result = ADate.Millisecond;
+			Result = (int)(ADate.TimeOfDay.Ticks / TimeSpan.TicksPerMillisecond);
 			return Result;
 		}
 		
