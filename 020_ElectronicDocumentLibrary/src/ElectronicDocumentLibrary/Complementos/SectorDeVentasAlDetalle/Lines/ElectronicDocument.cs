@@ -689,6 +689,7 @@ namespace ElectronicDocumentLibrary.Manage {
     protected readonly System.IO.MemoryStream StreamToSign;
     protected readonly System.IO.MemoryStream StreamSigned;
     public bool Execute(string textToSign, ref string textSigned, SBPublicKeyCrypto.TElPublicKeyMaterial keyMaterial, ref string errorText) {
+      CleanCryptoBase();
       SBPublicKeyCrypto.TElRSAPublicKeyCrypto crypto = CreateCryptoBase(System.Text.Encoding.UTF8.GetBytes(textToSign), string.Empty, keyMaterial);
       try {
         try {
@@ -707,6 +708,7 @@ namespace ElectronicDocumentLibrary.Manage {
       return true;
     }
     public bool Validate(string textToValidate, string textSigned, SBPublicKeyCrypto.TElPublicKeyMaterial keyMaterial, ref string errorText) {
+      CleanCryptoBase();
       errorText = string.Empty;
       byte[] textByte = new byte[0];
       int size = 0;
