@@ -255,14 +255,18 @@ namespace ElectronicDocumentLibrary.Document
           return false;
 
         // With no embedded certificate, the certificate is looked up by issuer RFC and certificate
-        // number. When the lookup fails, the certificate already set on Manage.Load is kept.
+        // number. When the lookup fails, the load fails; no earlier certificate is checked instead.
         if (IsOptionOnLoad(Base.LoadOptions.ValidateSignature) || IsOptionOnLoad(Base.LoadOptions.ValidateCertificateWithCA))
         {
           if (Shared.StringManage.IsEmpty(internalData.Certificado.Value))
           {            
             Certificate.ElectronicCertificate certificate;
-            if (this.Manage.ElectronicCertificateList.GetCertificate(internalData.Emisor.RFC.Value, internalData.NumeroCertificado.Value, out certificate))                         
-              this.Manage.Load.Certificate = certificate;            
+            if (!this.Manage.ElectronicCertificateList.GetCertificate(internalData.Emisor.RFC.Value, internalData.NumeroCertificado.Value, out certificate))                         
+            {
+              internalErrorText = "El certificado del proveedor no se encuentra en la lista de certificados";
+              return false;
+            }
+            this.Manage.Load.Certificate = certificate;            
           }
           else
           {
