@@ -179,6 +179,38 @@ public class ElectronicDocumentLibraryTests
         Assert.Equal("1.3.1", leido.ContentVersion.Value);
     }
 
+    // The document reuses one signer for every document it seals. The signer as the library
+    // builds it; only the text it hands to the crypto object is read back.
+    private class FirmanteQueMuestraLoFirmado : ElectronicDocumentLibrary.Manage.Sign10
+    {
+        public string TextoAFirmar;
+
+        protected override SBPublicKeyCrypto.TElRSAPublicKeyCrypto CreateCryptoBase(byte[] textToSign, string textSigned, SBPublicKeyCrypto.TElPublicKeyMaterial keyMaterial)
+        {
+            try
+            {
+                return base.CreateCryptoBase(textToSign, textSigned, keyMaterial);
+            }
+            finally
+            {
+                TextoAFirmar = System.Text.Encoding.UTF8.GetString(StreamToSign.ToArray());
+            }
+        }
+    }
+
+    // A seal that throws (the unlicensed toolkit refuses the crypto object) leaves nothing
+    // behind: the next document's seal covers only that document's original string.
+    [Fact]
+    public void Firmado_TrasUnFirmadoFallido_FirmaSoloElSiguienteTexto()
+    {
+        var firmante = new FirmanteQueMuestraLoFirmado();
+        string sello = null, error = null;
+        Assert.Throws<SBUtils.EZalreNoError>(() => firmante.Execute("||1.0|A|1|XAXX010101000|PUBLICO EN GENERAL||", ref sello, new SBPublicKeyCrypto.TElRSAKeyMaterial(), ref error));
+
+        Assert.Throws<SBUtils.EZalreNoError>(() => firmante.Execute("||1.0|A|2||", ref sello, new SBPublicKeyCrypto.TElRSAKeyMaterial(), ref error));
+        Assert.Equal("||1.0|A|2||", firmante.TextoAFirmar);
+    }
+
     // The list of issuers' certificates saved to a file keeps every issuer.
     [Fact]
     public void ListaDeCertificados_GuardadaYLeida_ConservaLosEmisores()
