@@ -111,13 +111,20 @@ namespace ElectronicDocumentLibrary.Document
         }
 
         /// <summary>
-        /// For each part only its customs entries go into the string. The part's own fields are
-        /// left out.
+        /// For each part its own fields go into the string, followed by its customs entries.
         /// </summary>
         protected override void BuildPartes(Partes partes)
         {
             for (int i = 0; i < partes.Count; i++)
+            {
+                FieldList.Add(partes[i].Cantidad);
+                FieldList.Add(partes[i].Unidad);
+                FieldList.Add(partes[i].NumeroIdentificacion);
+                FieldList.Add(partes[i].Descripcion);
+                FieldList.Add(partes[i].ValorUnitario);
+                FieldList.Add(partes[i].Importe);
                 BuildInformacionAduanera(partes[i].InformacionAduanera);
+            }
         }
 
         protected virtual string CalculateComplementos(ComplementoList complementos)
