@@ -33,8 +33,8 @@ namespace ElectronicDocumentLibrary.Complementos.Conceptos.EmisionPorCuentaDeTer
         }
 
 		/// <summary>
-		/// The order of the calls sets the field order in the pipe-delimited string. Unlike the XML
-		/// writer, Partes are not walked here.
+		/// The order of the calls sets the field order in the pipe-delimited string. As in the XML
+		/// writer, each Parte comes with its own customs entries.
 		/// </summary>
 		protected override void Calculate()
 		{
@@ -42,6 +42,20 @@ namespace ElectronicDocumentLibrary.Complementos.Conceptos.EmisionPorCuentaDeTer
 
 			Domicilio(internalData.InformacionFiscalTercero);
 			InformacionAduanera(internalData.InformacionFiscalTercero.InformacionAduanera);
+
+			for (int i = 0; i < internalData.InformacionFiscalTercero.Partes.Count; i++)
+			{
+				var parte = internalData.InformacionFiscalTercero.Partes[i];
+				FieldList.Add(parte.Cantidad);
+				FieldList.Add(parte.Unidad);
+				FieldList.Add(parte.NumeroIdentificacion);
+				FieldList.Add(parte.Descripcion);
+				FieldList.Add(parte.ValorUnitario);
+				FieldList.Add(parte.Importe);
+
+				for (int j = 0; j < parte.InformacionAduanera.Count; j++)
+					InformacionAduanera(parte.InformacionAduanera[j]);
+			}
 
             CuentaPredial(internalData.InformacionFiscalTercero.CuentaPredial);
 		}
