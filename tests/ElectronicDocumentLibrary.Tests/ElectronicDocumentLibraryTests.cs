@@ -11,6 +11,7 @@ using Ecb = ElectronicDocumentLibrary.Complementos.EstadoDeCuentaBancario;
 using Ecc = ElectronicDocumentLibrary.Complementos.EstadoDeCuentaDeCombustible;
 using Psgecfd = ElectronicDocumentLibrary.Complementos.PrestadoresDeServiciosDeCFD;
 using Detallista = ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle;
+using Terceros = ElectronicDocumentLibrary.Complementos.Conceptos.EmisionPorCuentaDeTerceros;
 using Xunit;
 
 public class ElectronicDocumentLibraryTests
@@ -121,6 +122,72 @@ public class ElectronicDocumentLibraryTests
     {
         Assert.Equal("1.0|123|CLIENTE|2011-01-03T00:00:00|AAA010101AAA|20.00|",
             Ecb.FingerPrint10.NewEntity().Get(EstadoDeCuentaConMovimientoNormalYFiscal()));
+    }
+
+    // A part (Parte) of a concept, with its customs entry, goes into the original string as SAT
+    // orders it: cantidad, unidad, noIdentificacion, descripcion, valorUnitario, importe, then the
+    // customs entry's numero, fecha and aduana.
+    private static void LlenarParte(Partida parte)
+    {
+        parte.Cantidad.Value = 2;
+        parte.Unidad.Value = "PIEZA";
+        parte.NumeroIdentificacion.Value = "P1";
+        parte.Descripcion.Value = "TORNILLO";
+        parte.ValorUnitario.Value = 5;
+        parte.Importe.Value = 10;
+        var aduana = parte.InformacionAduanera.Add();
+        aduana.Numero.Value = "123";
+        aduana.Fecha.Value = new DateTime(2011, 1, 1);
+        aduana.Aduana.Value = "TIJUANA";
+    }
+
+    private const string CadenaDeLaParte = "2.00|PIEZA|P1|TORNILLO|5.00|10.00|123|2011-01-01|TIJUANA|";
+
+    [Fact]
+    public void Comprobante20_ConceptoConParte_LaCadenaOriginalLlevaLaParte()
+    {
+        var data = ElectronicDocumentLibrary.Document.Data.NewEntity("Comprobante", "");
+        data.Version.Value = "2.0";
+        data.Serie.Value = "A";
+        data.Folio.Value = 1;
+        data.Fecha.Value = new DateTime(2011, 1, 2, 10, 0, 0);
+        data.NumeroAprobacion.Value = 1;
+        data.AnioAprobacion.Value = 2011;
+        data.TipoComprobante.Value = "ingreso";
+        data.FormaPago.Value = "UNA EXHIBICION";
+        data.SubTotal.Value = 100;
+        data.Total.Value = 100;
+        data.Emisor.RFC.Value = "AAA010101AAA";
+        data.Receptor.RFC.Value = "XAXX010101000";
+        var concepto = data.Conceptos.Add();
+        concepto.Cantidad.Value = 1;
+        concepto.Unidad.Value = "PIEZA";
+        concepto.Descripcion.Value = "EQUIPO";
+        concepto.ValorUnitario.Value = 100;
+        concepto.Importe.Value = 100;
+        LlenarParte(concepto.Partes.Add());
+
+        Assert.Equal("||2.0|A|1|2011-01-02T10:00:00|1|2011|ingreso|UNA EXHIBICION|100.00|100.00|" +
+                     "AAA010101AAA|XAXX010101000|1.00|PIEZA|EQUIPO|100.00|100.00|" + CadenaDeLaParte + "|",
+            FingerPrint20.NewEntity().Get(data, ElectronicDocumentLibrary.Complementos.ComplementoBussines.NewEntity()));
+    }
+
+    [Fact]
+    public void PorCuentaDeTerceros_ConParte_LaCadenaOriginalLlevaLaParte()
+    {
+        var data = Terceros.Data.NewEntity("PorCuentadeTerceros", "terceros:");
+        data.Version.Value = "1.1";
+        data.RFC.Value = "AAA010101AAA";
+        data.InformacionFiscalTercero.Calle.Value = "REFORMA";
+        data.InformacionFiscalTercero.Municipio.Value = "CUAUHTEMOC";
+        data.InformacionFiscalTercero.Estado.Value = "DF";
+        data.InformacionFiscalTercero.Pais.Value = "MEXICO";
+        data.InformacionFiscalTercero.CodigoPostal.Value = "06600";
+        LlenarParte(data.InformacionFiscalTercero.Partes.Add());
+        data.InformacionFiscalTercero.CuentaPredial.Numero.Value = "999";
+
+        Assert.Equal("1.1|AAA010101AAA|REFORMA|CUAUHTEMOC|DF|MEXICO|06600|" + CadenaDeLaParte + "999|",
+            Terceros.FingerPrintComplemento.NewEntity().Get(ref data));
     }
 
     // A fuel statement written to a document carries its version and reads back with it.
