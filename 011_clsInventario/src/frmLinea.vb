@@ -52,7 +52,7 @@ Public Class frmLinea
         If Len(Me.txtImagen.Texto) = 0 Then
             Mensaje.Mensaje("Debes especificar la imagen para la línea.", , True, False, True)
             Me.txtImagen.Enfoca()
-
+            Exit Sub
         End If
 
         Dim Conexion As New clsConexiones.clsConexiones()
