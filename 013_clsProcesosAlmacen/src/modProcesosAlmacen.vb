@@ -88,7 +88,7 @@ Module modProcesosAlmacen
     End Sub
     ''' <summary>
     ''' Percentages come as whole numbers. With Costo 100, PDescto 10, PIEPS 8 and PIVA 16:
-    ''' Descuento 10, IEPS 90 × 0.08 = 7.2, IVA (100 + 7.2) × 0.16 = 17.152.
+    ''' Descuento 10, IEPS 90 × 0.08 = 7.2, IVA (100 - 10 + 7.2) × 0.16 = 15.552.
     ''' </summary>
     Public Function DameCostito(ByVal Costo As Double, ByVal PIVA As Double, ByVal PIEPS As Double, ByVal PDescto As Double, ByVal IVAIncluido As Boolean) As sCosto
         Dim Costito As sCosto
@@ -96,7 +96,7 @@ Module modProcesosAlmacen
         Costito.Costo = Costo
         Costito.IEPS = (Costo - Costito.Descuento) * (PIEPS / 100)
 
-        Costito.IVA = (Costito.Costo + Costito.IEPS) * (PIVA / 100)
+        Costito.IVA = (Costito.Costo - Costito.Descuento + Costito.IEPS) * (PIVA / 100)
 
         Return Costito
     End Function
