@@ -63,14 +63,14 @@ Module modCompras
 
     ''' <summary>
     ''' The twin of 013's modProcesosAlmacen.DameCostito (a Friend module there). Percentages come as whole
-    ''' numbers: Costo 100, PDescto 10, PIEPS 8, PIVA 16 give Descuento 10, IEPS 7.2, IVA 17.152.
+    ''' numbers: Costo 100, PDescto 10, PIEPS 8, PIVA 16 give Descuento 10, IEPS 7.2, IVA 15.552.
     ''' </summary>
     Public Function DameCostito(ByVal Costo As Double, ByVal PIVA As Double, ByVal PIEPS As Double, ByVal PDescto As Double, ByVal IVAIncluido As Boolean) As sCosto
         Dim Costito As sCosto
         Costito.Descuento = Costo * (PDescto / 100)
         Costito.Costo = Costo
         Costito.IEPS = (Costo - Costito.Descuento) * (PIEPS / 100)
-        Costito.IVA = (Costito.Costo + Costito.IEPS) * (PIVA / 100)
+        Costito.IVA = (Costito.Costo - Costito.Descuento + Costito.IEPS) * (PIVA / 100)
         Return Costito
     End Function
 End Module
