@@ -296,7 +296,7 @@ Public Class frmFiltroCobranzaGeneralBis
     Private Sub radFechaVenc_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radFechaVenc.CheckedChanged
         If radFechaVenc.Checked = True Then
             txtFecha.Top = radFechaVenc.Top
-            CualFecha = "FECHA"
+            CualFecha = "FECHA_VENC"
         End If
     End Sub
 
