@@ -336,6 +336,19 @@ Public Class InventarioTests
         End Using
     End Sub
 
+    ' A product line without its image is refused: the warning is shown and nothing is written.
+    <Fact>
+    Public Sub Lineas_SinImagenNoSeGraba()
+        Using F As New frmLinea
+            F.Show()
+            Ctl(Of UserControl1)(F, "txtLinea").Texto = "JARDINERIA"
+            Ctl(Of UserControl1)(F, "txtOrden").Valor = 4
+            BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
+            Assert.False(F.Ok)
+        End Using
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM LINEAS WHERE LINEA='JARDINERIA'")))
+    End Sub
+
     ' A profit-margin scheme is defined with its margins per price, and the schemes list shows it.
     <Fact>
     Public Sub Esquemas_AltaYListado()
