@@ -180,6 +180,17 @@ Public Class Compras20Tests
         Assert.Equal(0.0, CDbl(Base.Escalar("SELECT IEPS_PORC FROM COMPRAS_PART WHERE IDDOCTO = " & Id)))
     End Sub
 
+    ' A purchase 2.0 from a supplier with a 10% base discount: the VAT is charged on the cost after the discount.
+    <Fact>
+    Public Sub CompraConDescuentoBase_GuardaElIVASobreElCostoConDescuento()
+        Proveedor = "P3"
+        Using F = Compra("T1", 5, 20)
+        End Using
+        Dim Id = Base.Escalar("SELECT MAX(ID) FROM COMPRAS_CAB")
+        Assert.Equal(Math.Round(90 * 0.16, 2), Math.Round(CDbl(Base.Escalar("SELECT IVA FROM COMPRAS_CAB WHERE ID = " & Id)), 2))
+        Assert.Equal(Math.Round(90 * 1.16, 2), Math.Round(CDbl(Base.Escalar("SELECT TOTAL FROM COMPRAS_CAB WHERE ID = " & Id)), 2))
+    End Sub
+
     ' A purchase 2.0 from a purchase order: the order's line comes in with its VAT as VAT and the purchase saves it so.
     <Fact>
     Public Sub CompraDesdeOrden_GuardaElIVAComoIVA()
