@@ -158,6 +158,25 @@ Public Class ReportesCxCTests
         Assert.Equal("FERRETERIA LUNA", Movs.Rows(0)("NOMBRE"))
     End Sub
 
+    ' The general collection report cut off by due date: of C3's charges, the one issued before today but due
+    ' in 10 days is left out; the one already due stays.
+    <Fact>
+    Public Sub CobranzaGeneral_PorFechaDeVencimiento_DejaFueraLoQueVenceDespues()
+        IO.File.Delete(IO.Path.Combine(Carpeta, "General.xml"))
+        Dim F As New Global.clsReportesCxC.frmFiltroCobranzaGeneralBis
+        F.Show()
+        Ctl(Of RadioButton)(F, "radFechaVenc").Checked = True
+        Ctl(Of UserControl1)(F, "txtFecha").Fecha = Date.Today
+        Ctl(Of UserControl1)(F, "txtClienteIni").Texto = "C3"
+        Ctl(Of UserControl1)(F, "txtClienteFin").Texto = "C3"
+        Ctl(Of UserControl1)(F, "txtFormato").Texto = Formato
+        BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
+        Dim Refs = Datos("General.xml").Tables("CXC").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("REFERENCIA"))).ToList()
+        Assert.Contains("R-3", Refs)
+        Assert.DoesNotContain("R-4", Refs)
+        F.Close()
+    End Sub
+
     ' The general collection filter, shown modally, hides itself for the preview and closes from its
     ' timer; once the preview is closed the windows behind it are usable again.
     <Fact>
