@@ -251,4 +251,44 @@ Public Class VentaTactilTests
             Dim POS As New Global.clsPOS.clsPOS ' its New reads the till kind back from Conf.ini
         End Try
     End Sub
+
+    ' With SYSALOR2, a charge whose save cannot reach the database (Grabar returns 0) keeps the ticket and its folio:
+    ' once the database answers again, the same charge saves the sale's lines under that folio.
+    <Fact>
+    Public Sub Sysalor2_CobroSinBaseConservaLaNotaYSuFolio()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "SYSALOR2", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "VENDERCONPRECIO0", "False")
+        BaseDePrueba.EscribeIni("Folios.fol", "DATOS", "FOLIO", "7")
+        Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('TACOS', 1, 'tacos', 'TACOS')")
+        Call New Global.clsPOS.clsPOS().PosTouch()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmSysalor2)().Single()
+        f.Mete("TACO01", "TACO PASTOR", 3, 20)
+        f.Mete("QUES01", "QUESADILLA", 2, 25)
+        ' The payment window (its boxes unnamed: payment first): 200, Aceptar; the connection's notice is closed.
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each P As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If TypeOf P Is Global.clsPOS.frmPagoSysalor Then
+                                               P.Controls.OfType(Of TextBox)().First().Text = "200"
+                                               DirectCast(P.AcceptButton, Button).PerformClick()
+                                           ElseIf P.Modal Then
+                                               P.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Dim Libre As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            Libre.Start()
+            Dim Puerto As Integer = CType(Libre.LocalEndpoint, Net.IPEndPoint).Port
+            Libre.Stop()
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CADENACONEXION", "SERVER=127.0.0.1," & Puerto & ";database=X; User ID=sa; Password=x; Connect Timeout=3")
+            Control(Of Button)(f, "btnCobrar").PerformClick()
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CADENACONEXION", Base.Cadena)
+            Control(Of Button)(f, "btnCobrar").PerformClick()
+        End Using
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM CABEZAS")))
+        Assert.Equal(110.0, CDbl(Base.Escalar("SELECT TOTAL FROM CABEZAS")), 2)
+        Assert.Equal(7, CInt(Base.Escalar("SELECT FOLIO FROM CABEZAS")))
+        Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM PARTIDAS")))
+    End Sub
 End Class
