@@ -530,8 +530,9 @@ Public Class frmSysalor2
             dtFPago.Rows.Add(rwFPago)
 
             ' Grabar must run before printing, because PrintPage reads CABEZAS and PARTIDAS by the
-            ' ID it returns.
+            ' ID it returns. A return of 0 means nothing was saved: the ticket and its folio stay.
             Me.ID = Grabar(dtFPago, "CONT")
+            If Me.ID = 0 Then Cursor = Cursors.Default : Exit Sub
 
             If o.Grande Then
                 Referencia = o.Referencia
