@@ -839,7 +839,7 @@ Public Class frm19Hnos
 
         Else
 
-            DTS = Conx.LeerSQL("SELECT CODIGO, EQUIVALENCIA FROM ALTERNOS WHERE CODALTERNO='" & CodigoSQL & "'", SQLConn)
+            DTS = Conx.LeerSQL("SELECT INVENTARIO.DESCRIPCION, INVENTARIO.PRECIO1, INVENTARIO.PRECIO2 FROM ALTERNOS INNER JOIN INVENTARIO ON INVENTARIO.CODIGO=ALTERNOS.CODIGO WHERE ALTERNOS.CODALTERNO='" & CodigoSQL & "'", SQLConn)
             If DTS.Rows.Count > 0 Then
                 Dim F As New frmCantTouch
                 F.Descripcion = DTS(0)("DESCRIPCION")
