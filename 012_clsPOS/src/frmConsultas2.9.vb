@@ -243,9 +243,12 @@ Partial Public Class frmConsultas2
 
     End Sub
 
+    ' Order lines already printed on the earlier pages of the sheet being printed.
+    Private RenglonesSysalor As Integer
+
     ''' <summary>
-    ''' Prints an order picking sheet in two columns with a signature line per item. The whole sheet
-    ''' is a single page, because HasMorePages is never set.
+    ''' Prints an order picking sheet in two columns with a signature line per item. Lines that do
+    ''' not fit in the two columns go on to further pages.
     ''' </summary>
     Private Sub PrintSysalor_PrintPage(sender As Object, e As PrintPageEventArgs) Handles PrintSysalor.PrintPage
 
@@ -282,6 +285,10 @@ Partial Public Class frmConsultas2
         dtDetalle = Conexion.LeerSQL(sSQL, ConnSQL)
 
         ConnSQL.Close()
+        ' Lines already printed on earlier pages are left off this one.
+        For i As Integer = 1 To RenglonesSysalor
+            dtDetalle.Rows.RemoveAt(0)
+        Next
 
         Dim altocodigo As Integer = 25
         Dim CodigoBarras As Bitmap
@@ -320,14 +327,20 @@ Partial Public Class frmConsultas2
             YInicio = YInicio + 20
             cuenta = cuenta + 1
             ' Once a column is full, Y resets to 150 and printing moves to X=400 for the second
-            ' column.
+            ' column. Once the second is full too, the lines left go on a new page.
             If cuenta = numRenglonesPedido Then
                 cuenta = 0
                 YInicio = 150
+                If Posicion = 400 AndAlso row IsNot dtDetalle.Rows(dtDetalle.Rows.Count - 1) Then
+                    RenglonesSysalor += numRenglonesPedido * 2
+                    e.HasMorePages = True
+                    Exit Sub
+                End If
                 Posicion = 400
             End If
 
         Next
+        RenglonesSysalor = 0
 
     End Sub
 
