@@ -221,6 +221,9 @@ Partial Public Class frmConsultasGartevik
         End Try
     End Sub
 
+    ' Order lines already printed on the earlier pages of the sheet being printed.
+    Private RenglonesSysalor As Integer
+
     Private Sub PrintSysalor_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintSysalor.PrintPage
         Dim sFont As New Font("Arial", 12)
         Dim yPosition As Double = e.MarginBounds.Top
@@ -258,6 +261,10 @@ Partial Public Class frmConsultasGartevik
         Q = "SELECT        TOP (100) PERCENT dbo.DETALLE_PEDIDOS.CANTIDAD, dbo.INVENTARIO.DESCRIPCION FROM dbo.INVENTARIO INNER JOIN  dbo.DETALLE_PEDIDOS ON dbo.INVENTARIO.CODIGO = dbo.DETALLE_PEDIDOS.CODIGO WHERE dbo.DETALLE_PEDIDOS.IDPEDIDO = " & IDNota & "ORDER BY dbo.DETALLE_PEDIDOS.IDPEDIDO"
         dP2 = Cli.LeerSQL(Q, cn2)
         cn2.Close()
+        ' Lines already printed on earlier pages are left off this one.
+        For i As Integer = 1 To RenglonesSysalor
+            dP2.Rows.RemoveAt(0)
+        Next
 
         Dim Alto As Integer = 25
         Dim bCDB As Bitmap
@@ -316,14 +323,21 @@ Partial Public Class frmConsultasGartevik
             cont = cont + 1
 
             ' After ImpreRenglones rows the list moves to a second column at x 400, starting again
-            ' at y 150. With 20 rows the first column runs from y 150 to 530.
+            ' at y 150. With 20 rows the first column runs from y 150 to 530. Once the second
+            ' column is full too, the lines left go on a new page.
             If CBool(cont = ImpreRenglones) Then
                 cont = 0
                 yTemp = 150
+                If xRefcli = 400 AndAlso dr IsNot dP2.Rows(dP2.Rows.Count - 1) Then
+                    RenglonesSysalor += ImpreRenglones * 2
+                    e.HasMorePages = True
+                    Exit Sub
+                End If
                 xRefcli = 400
             End If
 
         Next
+        RenglonesSysalor = 0
         Exit Sub
     End Sub
 
