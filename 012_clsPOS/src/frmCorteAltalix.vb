@@ -1489,7 +1489,8 @@ IMP:
         Dim Detalle2 As DataTable = objcn.LeerSQL(StrCadena, cnn)
 
         Dim IMPORTE As Double = 0
-        Dim TotalGeneral As Double
+        ' The VENTA TOTAL of the Y cuts that RelacionCortez listed, before TotalVentas is reset.
+        Dim TotalGeneral As Double = TotalVentas
 
         Añade("************************", True)
         Añade("***CORTES PENDIENTES ***", True)
@@ -1538,9 +1539,9 @@ IMP:
         Añade("TOTAL CORTES PENDIENTES: " & TotalVentas.ToString("#,##0.00"), False)
         Añade(" - - - - - - - - - - - ", True)
 
-        ' Example: pending sales of 2,000.00 with TOTAL EN CAJA at 5,000.00 give GRAN TOTAL
-        ' 7,000.00.
-        TotalGeneral = TotalVentas + DineroVentas
+        ' Example: pending sales of 2,000.00 with VENTA TOTAL at 5,000.00 give GRAN TOTAL
+        ' 7,000.00. TOTAL EN CAJA already holds the pending sales paid, so it is not added.
+        TotalGeneral += TotalVentas
         Añade(" - - - - - - - - - - - ", True)
         Añade("GRAN TOTAL VENTAS: " & TotalGeneral.ToString("#,##0.00"), False)
         Añade(" - - - - - - - - - - - ", True)
