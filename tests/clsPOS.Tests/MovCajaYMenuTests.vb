@@ -399,4 +399,78 @@ Public Class MovCajaYMenuTests
         Assert.Contains("JUAN PEREZ", Texto)
         Assert.Contains("200.00", Texto)
     End Sub
+    ' A code scanned on the 19 Hnos POS that only the alternates table (ALTERNOS) knows opens the quantity window with
+    ' its product's description and prices, and the line goes on the ticket at the product's price.
+    <Fact>
+    Public Sub Bridaza_ElCodigoAlternoSeVendeComoSuProducto()
+        Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('CARNES', 1, '', 'CARNES')")
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, PRECIO2, STATUS, TIPO, LINEA, TXTLIBRE1) VALUES ('POLLO1', 'POLLO ENTERO', 'KG', 195, 180, 'A', 'P', 'CARNES', '')")
+        Base.Escalar("INSERT INTO ALTERNOS (CODIGO, CODALTERNO, EQUIVALENCIA) VALUES ('POLLO1', '7501234', 1)")
+        IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen"))
+        Using Bmp As New Bitmap(8, 8)
+            Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", "none.png"), Imaging.ImageFormat.Png)
+        End Using
+        Call New Global.clsPOS.clsPOS().Bridaza()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frm19Hnos)().Single()
+        Dim Descripcion As String = ""
+        ' The quantity window: note the description it shows, 2, Aceptar (price 1).
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each C As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmCantTouch)().ToList()
+                                           Descripcion = Control(Of Label)(C, "lblDescripcion").Text
+                                           Control(Of TextBox)(C, "txtCantidad").Text = "2"
+                                           Control(Of Button)(C, "btnAceptar").PerformClick()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Control(Of ClassLibrary1.UserControl1)(f, "txtCodigo").Texto = "7501234"
+            f.GetType().GetMethod("txtCodigo_Avanza", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+        End Using
+        Assert.Equal("POLLO ENTERO", Descripcion)
+        Assert.Equal(390.0, CDbl(Control(Of TextBox)(f, "txtTotal").Tag), 2)
+    End Sub
+    ' The order sheet that Imprimir prints from the sales look-up (frmConsultas2 with SYSALOR2) holds 20 lines in each
+    ' of its two columns: an order of 45 lines goes on to a second page with lines 41 to 45.
+    <Fact>
+    Public Sub Consultas_LaHojaDelPedidoDe45LineasSigueEnOtraPagina()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "JALVIRO", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CXCPOS", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "IMPRIME2020", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "RENGLONESPEDIDO", "20")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "SYSALOR2", "True")
+        Try
+            Base.Escalar("INSERT INTO PEDIDOS (OBSERVACIONES, REFERENCIA, USUARIO, STATUS, TOTAL, FECHA, FOLIO) VALUES ('', 'HOTEL SOL', 'ADMIN', 'A', 450, '" & Format(Date.Today, "yyyyMMdd") & "', 1)")
+            Base.Escalar("INSERT INTO CABEZAS (TIPO, FOLIO, FECHA, CAJA, USUARIO, CLIENTE, STATUS, TOTAL, FORMA_PAGO, OBSERVACIONES) VALUES ('PUBLICO', 1, '" & Format(Date.Today, "yyyyMMdd") & "', 1, 'ADMIN', 'MOSTR', 'A', 450, 'CONT', '')")
+            For i As Integer = 1 To 45
+                Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO) VALUES ('P" & i & "', 'PRODUCTO" & i & "', 'PZA', 10, 'A', 'P')")
+                Base.Escalar("INSERT INTO DETALLE_PEDIDOS (IDPEDIDO, CODIGO, CANTIDAD, UMED) VALUES (1, 'P" & i & "', 1, 'PZA')")
+            Next
+            Dim f As New Global.clsPOS.frmConsultas2
+            f.Show()
+            Control(Of ClassLibrary1.UserControl1)(f, "txtCaja").Texto = ""
+            Control(Of ClassLibrary1.UserControl1)(f, "txtUsuario").Texto = ""
+            Control(Of Button)(f, "btnMostrar").PerformClick()
+            Dim Hoja = DirectCast(f.GetType().GetProperty("PrintSysalor", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), Printing.PrintDocument)
+            Hoja.PrinterSettings.PrinterName = Impresora.Cola
+            Dim Pdfs As List(Of String) = NuevosTrabajos(Sub() Control(Of Button)(f, "btnImprimir").PerformClick(), ".pdf")
+            Dim Pagina = Function(Pdf As String, n As Integer)
+                             Dim p As New Process
+                             p.StartInfo = New ProcessStartInfo("pdftotext", "-raw -f " & n & " -l " & n & " """ & Pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+                             p.Start()
+                             Dim Texto As String = p.StandardOutput.ReadToEnd()
+                             p.WaitForExit()
+                             Return Texto
+                         End Function
+            ' The sheet goes out in two copies; the first is read.
+            Dim Hoja1 As String = Pdfs.First(Function(d) Pagina(d, 1).Contains("HOTEL SOL"))
+            Dim Pagina1 As String = Pagina(Hoja1, 1), Pagina2 As String = Pagina(Hoja1, 2)
+            Assert.Contains("PRODUCTO20", Pagina1)
+            For i As Integer = 41 To 45
+                Assert.DoesNotContain("PRODUCTO" & i, Pagina1)
+                Assert.Contains("PRODUCTO" & i, Pagina2)
+            Next
+        Finally
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "SYSALOR2", "False")
+        End Try
+    End Sub
 End Class
