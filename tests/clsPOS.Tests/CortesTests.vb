@@ -328,4 +328,47 @@ Public Class CortesTests
         End Using
     End Sub
 
+    ' The Altalix Z cut (ALTALIX, with TABERNA) shown with a user's shift still uncut: GRAN TOTAL VENTAS is the Y cuts'
+    ' VENTA TOTAL plus the pending sales, each sale counted once.
+    <Fact>
+    Public Sub CorteZAltalix_ConTurnoPendienteSumaCadaVentaUnaVez()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ALTALIX", "1")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TABERNA", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TOTALESXLINEA", "False")
+        Try
+            Base.Escalar("INSERT INTO CORTEZ (FECHA, HORA, USUARIO, CAJA, FOLIOINI, FOLIOFIN, MONTO, TIPO) VALUES ('" & Hoy & "', '" & Hoy & "', 'ADMIN', 1, 7, 7, 300, 'Y')")
+            Base.Escalar("INSERT INTO CABEZAS (TIPO, FOLIO, FECHA, CAJA, USUARIO, CLIENTE, STATUS, TOTAL, IDCORTEZ) VALUES ('PUBLICO', 7, '" & Hoy & "', 1, 'ADMIN', 'MOSTR', 'A', 300, 1)")
+            Base.Escalar("INSERT INTO INGRESOS_EGRESOS (TIPO, CONCEPTO, IMPORTE, IDVENTA, REFERENCIA, FECHA, USUARIO, CAJA, STATUS, IDCORTEZ) VALUES ('I', 'EFECT', 300, 1, 'PUBLICO-7', '" & Hoy & "', 'ADMIN', 1, 'A', 1)")
+            ' CAJERO2's sale of 200, paid in cash, has no Y cut yet.
+            Base.Escalar("INSERT INTO CABEZAS (TIPO, FOLIO, FECHA, CAJA, USUARIO, CLIENTE, STATUS, TOTAL, IDCORTEZ) VALUES ('PUBLICO', 8, '" & Hoy & "', 1, 'CAJERO2', 'MOSTR', 'A', 200, 0)")
+            Base.Escalar("INSERT INTO INGRESOS_EGRESOS (TIPO, CONCEPTO, IMPORTE, IDVENTA, REFERENCIA, FECHA, USUARIO, CAJA, STATUS, IDCORTEZ) VALUES ('I', 'EFECT', 200, 2, 'PUBLICO-8', '" & Hoy & "', 'CAJERO2', 1, 'A', 0)")
+
+            Call New Global.clsPOS.clsPOS().CorteZ(True)
+            Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmCorteAltalix)().Last()
+            ' Mostrar asks whether to show the pending shifts: Yes.
+            Using Reloj As New Timer With {.Interval = 200}
+                AddHandler Reloj.Tick, Sub()
+                                           For Each M As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                               If M.GetType().Name = "MessageBoxForm" Then
+                                                   Dim Si = Todos(M).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "Sí")
+                                                   If Si IsNot Nothing Then Si.PerformClick() Else M.Close()
+                                               ElseIf M.Modal Then
+                                                   M.Close()
+                                               End If
+                                           Next
+                                       End Sub
+                Reloj.Start()
+                Control(Of Button)(f, "btnRefresh").PerformClick()
+            End Using
+            Dim Lineas = Control(Of ListBox)(f, "lstImprimir").Items.Cast(Of Object).Select(Function(l) CStr(l)).ToList()
+            Assert.Equal("GRAN TOTAL VENTAS: " & Format(500.0, "#,##0.00"), Lineas.Single(Function(l) l.StartsWith("GRAN TOTAL VENTAS")))
+        Finally
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "ALTALIX", "0")
+            BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TABERNA", "False")
+        End Try
+    End Sub
+
+    Private Shared Function Todos(ByVal c As Windows.Forms.Control) As IEnumerable(Of Windows.Forms.Control)
+        Return c.Controls.Cast(Of Windows.Forms.Control).SelectMany(Function(h) {h}.Concat(Todos(h)))
+    End Function
 End Class
