@@ -145,7 +145,7 @@ Public Class frmPOSSelrolin
             ' The flag is set before the recursive call, and the call passes "---" as the
             ' description, so the recursion inserts exactly one separator and stops.
             HayMovimiento = True
-            Mete("---", "---", 1, "", 0, "A")
+            Mete("---", "---", 1, "", 0, 0)
         Else
             HayMovimiento = True
         End If
@@ -1070,7 +1070,7 @@ Public Class frmPOSSelrolin
             RowPartida("PRECIO_LISTA") = grid(grid.Columns("PRECIO").Index, I).Value
             RowPartida("PIEZAS") = grid("PIEZAS", I).Value
             RowPartida("PRECIO_SIVA") = PrecioSIVA.Precio
-            ' Separator rows have an empty CANTIDAD, and they, like any non-positive quantity, are
+            ' Separator rows have an empty or zero CANTIDAD, and they, like any non-positive quantity, are
             ' stored as 0.
             If Val(grid("CANTIDAD", I).Value) > 0 Then
                 RowPartida("CANTIDAD") = grid(grid.Columns("CANTIDAD").Index, I).Value
@@ -1482,7 +1482,7 @@ Public Class frmPOSSelrolin
 
         Columnas = grid.Rows.Count - 1
         If grid("CODIGO", Columnas).Value = "---" Then Exit Sub
-        Mete("---", "---", 1, "", 0, "A")
+        Mete("---", "---", 1, "", 0, 0)
     End Sub
 
     ''' <summary>
