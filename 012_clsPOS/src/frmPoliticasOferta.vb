@@ -69,14 +69,21 @@ Public Class frmPoliticasOferta
 
             ' All three tables are emptied before any insert, so the file replaces the whole set
             ' rather than merging into it.
+            ' One transaction: a file that fails to load leaves the saved policies as they were.
+            Dim Trans As SqlTransaction = cnn.BeginTransaction()
             Try
-                Con.EjecutaSQL("Delete from Politicas", cnn)
-                Con.EjecutaSQL("Delete from Pol_Inventario", cnn)
-                Con.EjecutaSQL("Delete from Pol_Doctos", cnn)
+                Con.EjecutaSQLAtomico("Delete from Politicas", cnn, Trans)
+                Con.EjecutaSQLAtomico("Delete from Pol_Inventario", cnn, Trans)
+                Con.EjecutaSQLAtomico("Delete from Pol_Doctos", cnn, Trans)
 
-                Con.GrabarVarios("POLITICAS", dtDocumento, cnn)
-                Con.GrabarVarios("POL_INVENTARIO", dtTraspasos, cnn)
-                Con.GrabarVarios("POL_DOCTOS", dtDoctos, cnn)
+                Con.GrabarVariosAtomico("POLITICAS", dtDocumento, cnn, Trans)
+                Con.GrabarVariosAtomico("POL_INVENTARIO", dtTraspasos, cnn, Trans)
+                Con.GrabarVariosAtomico("POL_DOCTOS", dtDoctos, cnn, Trans)
+                Trans.Commit()
+            Catch ex As Exception
+                Trans.Rollback()
+                modPOS.Mensaje.Mensaje(ex.Message, "", True, False, True)
+                Exit Sub
             Finally
                 cnn.Close()
             End Try
