@@ -71,15 +71,22 @@ Public Class frmPoliticasOferta2021
             Exit Sub
         Else
             ' Importing replaces every policy in this database rather than merging.
+            ' One transaction: a file that fails to load leaves the saved policies as they were.
+            Dim Trans As SqlTransaction = Conexion.BeginTransaction()
             Try
-                Cnn.EjecutaSQL("Delete from Politicas", Conexion)
-                Cnn.EjecutaSQL("Delete from Pol_Inventario", Conexion)
-                Cnn.EjecutaSQL("Delete from Pol_Doctos", Conexion)
+                Cnn.EjecutaSQLAtomico("Delete from Politicas", Conexion, Trans)
+                Cnn.EjecutaSQLAtomico("Delete from Pol_Inventario", Conexion, Trans)
+                Cnn.EjecutaSQLAtomico("Delete from Pol_Doctos", Conexion, Trans)
 
 
-                Cnn.GrabarVarios("POLITICAS", dtPolitica, Conexion)
-                Cnn.GrabarVarios("POL_INVENTARIO", dtInventario, Conexion)
-                Cnn.GrabarVarios("POL_DOCTOS", dtDoctos, Conexion)
+                Cnn.GrabarVariosAtomico("POLITICAS", dtPolitica, Conexion, Trans)
+                Cnn.GrabarVariosAtomico("POL_INVENTARIO", dtInventario, Conexion, Trans)
+                Cnn.GrabarVariosAtomico("POL_DOCTOS", dtDoctos, Conexion, Trans)
+                Trans.Commit()
+            Catch ex As Exception
+                Trans.Rollback()
+                Mensaje.Mensaje(ex.Message, "", True, False, True)
+                Exit Sub
             Finally
                 Conexion.Close()
             End Try
