@@ -10,7 +10,7 @@ Public Class frmPrecioSimple
     ''' </summary>
     Dim Pres As Boolean = False
     ''' <summary>
-    ''' A key pressed again right after itself is ignored. Only a different key changes this; delete
+    ''' A key pressed again right after itself is ignored until tmrColor_Tick clears this; delete
     ''' leaves it as it is.
     ''' </summary>
     Dim Ultimo As String
@@ -64,6 +64,16 @@ Public Class frmPrecioSimple
         Boton.Height += 4
         Boton.BackColor = Color.LightGreen
         Me.tmrColor.Enabled = True
+    End Sub
+    Private Sub tmrColor_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrColor.Tick
+        ' Undoes Colorea's grow and colour; clearing Ultimo lets the same key be pressed again.
+        Boton.Left += 2
+        Boton.Top += 2
+        Boton.Width -= 4
+        Boton.Height -= 4
+        Boton.BackColor = Button.DefaultBackColor
+        Me.tmrColor.Enabled = False
+        Ultimo = ""
     End Sub
     Private Sub btn1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn1.Click
         If Ultimo = "1" Then Exit Sub
