@@ -473,4 +473,29 @@ Public Class MovCajaYMenuTests
             BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "SYSALOR2", "False")
         End Try
     End Sub
+    ' Selrolin's separator button (btnAñadir) puts a "---" line between two products; the note saves the three lines
+    ' with the separator at quantity 0 and the total of the two products.
+    <Fact>
+    Public Sub Selrolin_ElSeparadorSeGrabaEntreDosProductos()
+        BaseDePrueba.EscribeIni("Folios.fol", "DATOS", "FOLIO", "1")
+        Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('BEBIDAS', 1, '', 'BEBIDAS')")
+        Call New Global.clsPOS.clsPOS().Selrolin()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmPOSSelrolin)().Single()
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each T As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmTecladoComanda)().ToList()
+                                           T.Controls.OfType(Of TextBox)().Single().Text = "MESA 4"
+                                           T.AcceptButton.PerformClick()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            f.Mete("CAFE01", "CAFE01", 1, "", 20, 1)
+            Control(Of Button)(f, "btnAñadir").PerformClick()
+            f.Mete("TE01", "TE01", 2, "", 15, 1)
+            Control(Of Button)(f, "btnGrabar").PerformClick()
+        End Using
+        Assert.Equal(3, CInt(Base.Escalar("SELECT COUNT(*) FROM PARTIDAS")))
+        Assert.Equal(0.0, CDbl(Base.Escalar("SELECT CANTIDAD FROM PARTIDAS WHERE CODIGO='---'")), 2)
+        Assert.Equal(50.0, CDbl(Base.Escalar("SELECT TOTAL FROM CABEZAS")), 2)
+    End Sub
 End Class
