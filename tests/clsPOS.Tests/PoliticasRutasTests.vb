@@ -142,4 +142,60 @@ Public Class PoliticasRutasTests
         Dim Grid As DataGridView = DirectCast(f.Controls.Find("Grid", True)(0), DataGridView)
         Assert.Equal(350.0, CDbl(Grid("SALDO", 0).Value), 2)
     End Sub
+
+    ' Cargar of both policy lists (frmPoliticasOferta, frmPoliticasOferta2021) replaces every policy with the file's.
+    ' A file whose policies this database can't take (here the ID column another installation's POLITICAS carries)
+    ' fails to load with its message, and the policies already saved stay with their documents and products.
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub Politicas_ElArchivoQueNoSeCargaNoBorraLasPoliticas(ByVal De2021 As Boolean)
+        Base.Escalar("INSERT INTO POLITICAS (CLAVE, DESCRIPCION, STATUS, TIPOPOLITICA, TIPOOFERTA, SEAPLICA, PORC_DESCTO, CANTIDAD, VIGENCIA, ACUMULATIVA, SUSTITUTIVA, FECHAI, FECHAF) VALUES ('POL1', 'DESCUENTO FRUTA', 'A', 'PARTIDAS', 'DESCUENTO', 'SIEMPRE', 10, 1, 0, 1, 0, '20260301', '20260301')")
+        Base.Escalar("INSERT INTO POL_DOCTOS (CLAVE_POL, CLAVE_DOCTO) VALUES ('POL1', 'NOTA')")
+        Base.Escalar("INSERT INTO POL_INVENTARIO (CODIGO, CLAVE, CANTIDAD, PRECIO) VALUES ('MANZ01', 'POL1', 1, 0)")
+        Dim Archivo As String = IO.Path.Combine(BaseDePrueba.Carpeta, "Otra.Pol")
+        Using ds As New DataSet
+            Dim Cabeza As DataTable = ds.Tables.Add("CABEZA")
+            For Each Columna As String In {"ID", "CLAVE", "DESCRIPCION", "STATUS", "TIPOPOLITICA", "TIPOOFERTA"}
+                Cabeza.Columns.Add(Columna)
+            Next
+            Cabeza.Rows.Add("7", "POL9", "2X1 EN CAFE", "A", "PARTIDAS", "PRECIO")
+            ds.Tables.Add("DOCUMENTOS").Columns.AddRange({New DataColumn("ID"), New DataColumn("CLAVE_POL"), New DataColumn("CLAVE_DOCTO")})
+            ds.Tables("DOCUMENTOS").Rows.Add("3", "POL9", "NOTA")
+            ds.Tables.Add("INVENTARIO").Columns.AddRange({New DataColumn("ID"), New DataColumn("CODIGO"), New DataColumn("CLAVE")})
+            ds.Tables("INVENTARIO").Rows.Add("4", "CAFE01", "POL9")
+            ds.WriteXml(Archivo, XmlWriteMode.WriteSchema)
+        End Using
+        Dim Lista As Form
+        If De2021 Then
+            Call New Global.clsPOS.clsPOS().Politicas2021()
+            Lista = Application.OpenForms.OfType(Of Global.clsPOS.frmPoliticasOferta2021)().Last()
+        Else
+            Call New Global.clsPOS.clsPOS().Politicas()
+            Lista = Application.OpenForms.OfType(Of Global.clsPOS.frmPoliticasOferta)().Last()
+        End If
+        ' The open dialog: the file's path in its name box, then Abrir.
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If d.Text = "Selección del archivo" Then
+                                               Dim Cajas As New List(Of Control)({d})
+                                               For n As Integer = 0 To Integer.MaxValue
+                                                   If n >= Cajas.Count Then Exit For
+                                                   Cajas.AddRange(Cajas(n).Controls.Cast(Of Control))
+                                               Next
+                                               Cajas.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Archivo
+                                               d.BeginInvoke(New Action(AddressOf DirectCast(d.AcceptButton, Button).PerformClick))
+                                           ElseIf d IsNot Lista AndAlso d.Modal Then
+                                               d.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Lista.GetType().GetMethod("ToolBar1_ButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Lista, {Nothing, New ToolBarButtonClickEventArgs(New ToolBarButton With {.Tag = "6"})})
+        End Using
+        Assert.Equal("DESCUENTO FRUTA", CStr(Base.Escalar("SELECT DESCRIPCION FROM POLITICAS WHERE CLAVE='POL1'")))
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM POL_DOCTOS WHERE CLAVE_POL='POL1'")))
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM POL_INVENTARIO WHERE CLAVE='POL1'")))
+    End Sub
 End Class
