@@ -291,4 +291,38 @@ Public Class VentaTactilTests
         Assert.Equal(7, CInt(Base.Escalar("SELECT FOLIO FROM CABEZAS")))
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM PARTIDAS")))
     End Sub
+    ' With TOUCH1366 the price window's keypad takes a quantity with a repeated digit: 1, then 1 again a moment
+    ' later, gives 11 pieces.
+    <Fact>
+    Public Sub Touch1366_ElTecladoTomaUnDigitoRepetido()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "TOUCH1366", "True")
+        Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN) VALUES ('FRUTAS', 1, 'frutas')")
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO, LINEA, NUMLIBRE1, TXTLIBRE1) VALUES ('MANZ01', 'MANZANA ROJA', 'PZA', 18, 'A', 'P', 'FRUTAS', 1, 'manzana')")
+        IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", "Lineas"))
+        For Each Nombre As String In {"manzana", "Lineas/frutas", "Lineas/frutasbn"}
+            Using Bmp As New Bitmap(8, 8)
+                Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen", Nombre & ".png"), Imaging.ImageFormat.Png)
+            End Using
+        Next
+        Call New Global.clsPOS.clsPOS().PosTouch()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmPosTouch1366)().Single()
+        ' The price window, one key each tick: 1, 1, then its first price; then the payment window: 200, Aceptar.
+        Dim Teclas As New Queue(Of String)({"btn1", "btn1", "btnPrecio1"})
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each P As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmPrecioSimple)().ToList()
+                                           If Teclas.Count > 0 Then Control(Of Button)(P, Teclas.Dequeue()).PerformClick()
+                                       Next
+                                       For Each P As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmPagoSysalor)().ToList()
+                                           P.Controls.OfType(Of TextBox)().First().Text = "200"
+                                           DirectCast(P.AcceptButton, Button).PerformClick()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Dim Producto = Control(Of Panel)(f, "PanelTodos").Controls.OfType(Of Global.btnPedidos2.btnPedidos2)().Single()
+            Producto.Controls.OfType(Of Button)().Single().PerformClick()
+            Control(Of Button)(f, "btnCobrar").PerformClick()
+        End Using
+        Assert.Equal(198.0, CDbl(Base.Escalar("SELECT TOTAL FROM CABEZAS")), 2)
+    End Sub
 End Class
