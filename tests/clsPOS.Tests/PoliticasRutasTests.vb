@@ -166,6 +166,15 @@ Public Class PoliticasRutasTests
             ds.Tables("INVENTARIO").Rows.Add("4", "CAFE01", "POL9")
             ds.WriteXml(Archivo, XmlWriteMode.WriteSchema)
         End Using
+        PorElDialogo(De2021, Archivo, "6")
+        Assert.Equal("DESCUENTO FRUTA", CStr(Base.Escalar("SELECT DESCRIPCION FROM POLITICAS WHERE CLAVE='POL1'")))
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM POL_DOCTOS WHERE CLAVE_POL='POL1'")))
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM POL_INVENTARIO WHERE CLAVE='POL1'")))
+    End Sub
+
+    ' Opens the policy list (2015 or 2021) and presses its toolbar button Boton (5 Exportar, 6 Cargar), answering the
+    ' file dialog with Archivo.
+    Private Sub PorElDialogo(ByVal De2021 As Boolean, ByVal Archivo As String, ByVal Boton As String)
         Dim Lista As Form
         If De2021 Then
             Call New Global.clsPOS.clsPOS().Politicas2021()
@@ -174,7 +183,7 @@ Public Class PoliticasRutasTests
             Call New Global.clsPOS.clsPOS().Politicas()
             Lista = Application.OpenForms.OfType(Of Global.clsPOS.frmPoliticasOferta)().Last()
         End If
-        ' The open dialog: the file's path in its name box, then Abrir.
+        ' The file dialog: the file's path in its name box, then its accept button.
         Using Reloj As New Timer With {.Interval = 200}
             AddHandler Reloj.Tick, Sub()
                                        For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -192,10 +201,25 @@ Public Class PoliticasRutasTests
                                        Next
                                    End Sub
             Reloj.Start()
-            Lista.GetType().GetMethod("ToolBar1_ButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Lista, {Nothing, New ToolBarButtonClickEventArgs(New ToolBarButton With {.Tag = "6"})})
+            Lista.GetType().GetMethod("ToolBar1_ButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Lista, {Nothing, New ToolBarButtonClickEventArgs(New ToolBarButton With {.Tag = Boton})})
         End Using
-        Assert.Equal("DESCUENTO FRUTA", CStr(Base.Escalar("SELECT DESCRIPCION FROM POLITICAS WHERE CLAVE='POL1'")))
-        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM POL_DOCTOS WHERE CLAVE_POL='POL1'")))
-        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM POL_INVENTARIO WHERE CLAVE='POL1'")))
+    End Sub
+
+    ' A file that the list exported (its documents and products come with the ID that Cargar drops) loads back:
+    ' the policy keeps its document and its product.
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub Politicas_LoExportadoSeVuelveACargar(ByVal De2021 As Boolean)
+        Base.Escalar("INSERT INTO POLITICAS (CLAVE, DESCRIPCION, STATUS, TIPOPOLITICA, TIPOOFERTA, SEAPLICA, PORC_DESCTO, CANTIDAD, VIGENCIA, ACUMULATIVA, SUSTITUTIVA, FECHAI, FECHAF) VALUES ('POL1', 'DESCUENTO FRUTA', 'A', 'PARTIDAS', 'DESCUENTO', 'SIEMPRE', 10, 1, 0, 1, 0, '20260301', '20260301')")
+        Base.Escalar("INSERT INTO POL_DOCTOS (CLAVE_POL, CLAVE_DOCTO) VALUES ('POL1', 'NOTA')")
+        Base.Escalar("INSERT INTO POL_INVENTARIO (CODIGO, CLAVE, CANTIDAD, PRECIO) VALUES ('MANZ01', 'POL1', 1, 0)")
+        Dim Archivo As String = IO.Path.Combine(BaseDePrueba.Carpeta, "Exportado.Pol")
+        IO.File.Delete(Archivo)
+        PorElDialogo(De2021, Archivo, "5")
+        PorElDialogo(De2021, Archivo, "6")
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM POLITICAS WHERE CLAVE='POL1'")))
+        Assert.Equal("NOTA", CStr(Base.Escalar("SELECT CLAVE_DOCTO FROM POL_DOCTOS WHERE CLAVE_POL='POL1'")))
+        Assert.Equal("MANZ01", CStr(Base.Escalar("SELECT CODIGO FROM POL_INVENTARIO WHERE CLAVE='POL1'")))
     End Sub
 End Class
