@@ -1441,7 +1441,8 @@ Public Class frmPOSSelrolin
         End If
 
         IDNota = Grabar(dt)
-
+        ' A return of 0 means nothing was saved: the note and its folio stay.
+        If IDNota = 0 Then Me.Cursor = Cursors.Default : Exit Sub
 
         Dim Ticket As New LibPrintTicketMatriz.Class1.CreaTicket
         Dim TXTImpresora = ObtenerDatosIni(AppPath() & "\Conf.ini", "DATOS", "IMPRESORAPOS", "")
