@@ -453,14 +453,7 @@ Public Class MovCajaYMenuTests
             Dim Hoja = DirectCast(f.GetType().GetProperty("PrintSysalor", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), Printing.PrintDocument)
             Hoja.PrinterSettings.PrinterName = Impresora.Cola
             Dim Pdfs As List(Of String) = NuevosTrabajos(Sub() Control(Of Button)(f, "btnImprimir").PerformClick(), ".pdf")
-            Dim Pagina = Function(Pdf As String, n As Integer)
-                             Dim p As New Process
-                             p.StartInfo = New ProcessStartInfo("pdftotext", "-raw -f " & n & " -l " & n & " """ & Pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-                             p.Start()
-                             Dim Texto As String = p.StandardOutput.ReadToEnd()
-                             p.WaitForExit()
-                             Return Texto
-                         End Function
+            Dim Pagina = Function(Pdf As String, n As Integer) Ejecuta("pdftotext", "-raw -f " & n & " -l " & n & " """ & Pdf & """ -")
             ' The sheet goes out in two copies; the first is read.
             Dim Hoja1 As String = Pdfs.First(Function(d) Pagina(d, 1).Contains("HOTEL SOL"))
             Dim Pagina1 As String = Pagina(Hoja1, 1), Pagina2 As String = Pagina(Hoja1, 2)

@@ -36,7 +36,7 @@ Public Module Impresora
         Return Ejecuta("pdftotext", "-raw """ & Pdfs(0) & """ -")
     End Function
 
-    Private Function Ejecuta(ByVal Programa As String, ByVal Argumentos As String) As String
+    Friend Function Ejecuta(ByVal Programa As String, ByVal Argumentos As String) As String
         Dim p As New Process
         p.StartInfo = New ProcessStartInfo(Programa, Argumentos) With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8}
         p.Start()
