@@ -400,15 +400,10 @@ namespace SBCryptoProvManager
 		public static TElCustomCryptoProvider GetPublicKeyCryptoProvider(TElCryptoProviderManager Manager)
 		{
 			TElCustomCryptoProvider Result = null;
-			// The default provider is substituted only when a manager is given but has no
-			// public-key provider. A null manager returns null here.
 			if (Manager != null)
-			{
 				Result = Manager.PublicKeyCryptoProvider;
-				if (Result == null)
-					Result = SBCryptoProvDefault.__Global.DefaultCryptoProvider();
-			}
-
+			if (Result == null)
+				Result = SBCryptoProvDefault.__Global.DefaultCryptoProvider();
 			return Result;
 		}
 
@@ -417,8 +412,6 @@ namespace SBCryptoProvManager
 			TElCustomCryptoProvider Result = null;
 			if (Manager != null)
 				Result = Manager.SymmetricKeyCryptoProvider;
-			// Unlike the public-key getter, this falls back to the default provider even when
-			// Manager is null.
 			if (Result == null)
 				Result = SBCryptoProvDefault.__Global.DefaultCryptoProvider();
 			return Result;
