@@ -1,10 +1,11 @@
 namespace SBWinCrypt
 {
+    using System;
     using System.Runtime.CompilerServices;
 
     /// <summary>
-    /// Mirrors the CryptoAPI CRL_INFO layout. rgCRLEntry and rgExtension are declared here as
-    /// single inline structs, not as pointers.
+    /// Mirrors the CryptoAPI CRL_INFO layout. rgCRLEntry and rgExtension are pointers to the
+    /// entry and extension arrays.
     /// </summary>
     public struct CRL_INFO
     {
@@ -14,8 +15,8 @@ namespace SBWinCrypt
         public _FILETIME ThisUpdate;
         public _FILETIME NextUpdate;
         public uint cCRLEntry;
-        public CRL_ENTRY rgCRLEntry;
+        public IntPtr rgCRLEntry;
         public uint cExtension;
-        public CERT_EXTENSION rgExtension;
+        public IntPtr rgExtension;
     }
 }
