@@ -1,6 +1,7 @@
 using System;
 using System.Globalization;
 using System.IO;
+using System.Runtime.InteropServices;
 using System.Threading;
 using System.Xml;
 using ElectronicDocumentLibrary.Base;
@@ -302,4 +303,36 @@ public class ElectronicDocumentLibraryTests
             Directory.Delete(dir, true);
         }
     }
+
+    // A CRL record as the system hands it over holds, after the entry count, a pointer to the
+    // entries, the extension count and a pointer to the extensions. Read into CRL_INFO, it
+    // keeps both counts.
+    [Fact]
+    public void RegistroNativoDeCRL_LeidoEnCRL_INFO_ConservaLaCuentaDeExtensiones()
+    {
+        int p = IntPtr.Size;
+        int cuentaEntradas = Marshal.OffsetOf(typeof(SBWinCrypt.CRL_INFO), "cCRLEntry").ToInt32();
+        int entradas = (cuentaEntradas + 4 + p - 1) / p * p;
+        int cuentaExtensiones = entradas + p;
+        int extensiones = (cuentaExtensiones + 4 + p - 1) / p * p;
+        var registro = Marshal.AllocHGlobal(extensiones + p);
+        try
+        {
+            for (int i = 0; i < extensiones + p; i++)
+                Marshal.WriteByte(registro, i, 0);
+            Marshal.WriteInt32(registro, cuentaEntradas, 2);
+            Marshal.WriteIntPtr(registro, entradas, new IntPtr(0x1000));
+            Marshal.WriteInt32(registro, cuentaExtensiones, 3);
+            Marshal.WriteIntPtr(registro, extensiones, new IntPtr(0x2000));
+
+            var info = Marshal.PtrToStructure<SBWinCrypt.CRL_INFO>(registro);
+            Assert.Equal(2u, info.cCRLEntry);
+            Assert.Equal(3u, info.cExtension);
+        }
+        finally
+        {
+            Marshal.FreeHGlobal(registro);
+        }
+    }
+
 }
