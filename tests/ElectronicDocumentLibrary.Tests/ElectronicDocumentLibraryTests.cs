@@ -335,4 +335,13 @@ public class ElectronicDocumentLibraryTests
         }
     }
 
+    // A certificate disposed of twice (a Dispose inside a using block) frees its parts once;
+    // the second call does nothing.
+    [Fact]
+    public void Certificado_DesechadoDosVeces_NoFalla()
+    {
+        var certificado = new SBX509.TElX509Certificate();
+        certificado.Dispose();
+        Assert.Null(Record.Exception(() => certificado.Dispose()));
+    }
 }
