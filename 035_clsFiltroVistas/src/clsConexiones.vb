@@ -344,6 +344,20 @@ Public Class clsConexiones
 
                 Case TipoDoctos.dCompras
                     Consulta = "Select Folio from COMPRAS_CAB where DOCUMENTO=@Documento and Folio =@Folio"
+                Case TipoDoctos.dDevCompras
+                    Consulta = "Select Folio from DEVOLUCIONESCMPA_CAB where DOCUMENTO=@Documento and Folio =@Folio"
+                Case TipoDoctos.dOrdenCompra
+                    Consulta = "Select Folio from ORDENES_CAB where DOCUMENTO=@Documento and Folio =@Folio"
+                Case TipoDoctos.dFacturas
+                    Consulta = "Select Folio from FACTURAS_CAB where DOCUMENTO=@Documento and Folio =@Folio"
+                Case TipoDoctos.dRemisiones
+                    Consulta = "Select Folio from REMISIONES_CAB where DOCUMENTO=@Documento and Folio =@Folio"
+                Case TipoDoctos.dPedidos
+                    Consulta = "Select Folio from PEDIDOS_CAB where DOCUMENTO=@Documento and Folio =@Folio"
+                Case TipoDoctos.dCotizaciones
+                    Consulta = "Select Folio from COTIZACIONES_CAB where DOCUMENTO=@Documento and Folio =@Folio"
+                Case TipoDoctos.dDevoluciones
+                    Consulta = "Select Folio from DEVOLUCIONES_CAB where DOCUMENTO=@Documento and Folio =@Folio"
             End Select
             Cmd = New SqlCommand(Consulta, Cnl)
             Cmd.Parameters.AddWithValue("@Documento", If(Documento, ""))
