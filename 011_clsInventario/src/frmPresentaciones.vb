@@ -390,9 +390,20 @@ Public Class frmPresentaciones
         ' The product's whole set of presentations is deleted before the new rows are written. Any
         ' slot left out of dtWork is therefore removed from the table, not kept. Writing first
         ' would let the delete wipe out the new rows.
-        Res = Cn.EjecutaSQL("Delete from Presentaciones where codigo='" & Replace(Codigo, "'", "''") & "'", cnxLocal)
-        Res = Cn.GrabarVarios("PRESENTACIONES", dtWork, cnxLocal)
-        cnxLocal.Close()
+        ' One transaction: a write that fails leaves the saved presentations as they were.
+        Dim Trans As SqlTransaction = cnxLocal.BeginTransaction()
+        Try
+            Res = Cn.EjecutaSQLAtomico("Delete from Presentaciones where codigo='" & Replace(Codigo, "'", "''") & "'", cnxLocal, Trans)
+            Res = Cn.GrabarVariosAtomico("PRESENTACIONES", dtWork, cnxLocal, Trans)
+            Trans.Commit()
+        Catch ex As Exception
+            Trans.Rollback()
+            Ok = False
+            modInventario.Mensaje.Mensaje(ex.Message, "", True, False, True)
+            Exit Sub
+        Finally
+            cnxLocal.Close()
+        End Try
         modInventario.Mensaje.Mensaje("Configuración almacenada", "", True, False, True)
 
         Me.Close()
