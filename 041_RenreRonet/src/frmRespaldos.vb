@@ -31,11 +31,14 @@ Partial Public Class frmRespaldos
         connection()
     End Sub
     Sub query(ByVal que As String)
-        On Error Resume Next
-        cmd = New SqlCommand(que, con)
-        cmd.ExecuteNonQuery()
-        Comprimir(TxtRespaldo.Texto)
-        MsgBox("Respaldo realizado con éxito.")
+        Try
+            cmd = New SqlCommand(que, con)
+            cmd.ExecuteNonQuery()
+            Comprimir(TxtRespaldo.Texto)
+            MsgBox("Respaldo realizado con éxito.")
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+        End Try
     End Sub
     Private Sub Comprimir(ByVal Archivo As String)
         Dim Ar As String
