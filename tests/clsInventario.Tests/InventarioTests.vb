@@ -129,6 +129,24 @@ Public Class InventarioTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PRESENTACIONES WHERE CODIGO='PR-6'")))
     End Sub
 
+    ' A save whose rows the table refuses (here another installation's PRESENTACIONES, with a branch column the
+    ' program doesn't fill) keeps the product's saved presentation instead of leaving it with none.
+    <Fact>
+    Public Sub Presentaciones_LaQueNoSeGrabaConservaLasGuardadas()
+        Dim Otra As New BaseDePrueba
+        Otra.Escalar("DROP TABLE PRESENTACIONES")
+        Otra.Escalar("CREATE TABLE PRESENTACIONES (ID INT IDENTITY(1,1) PRIMARY KEY, CODIGO VARCHAR(255), UMEDIDA VARCHAR(255), CODIGOCOMP VARCHAR(255), CONTENIDO FLOAT DEFAULT 0, SUCURSAL VARCHAR(10) NOT NULL)")
+        Otra.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA) VALUES ('PR-1', 'REFRESCO', 'PZA')")
+        Otra.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA) VALUES ('PR-6', 'REFRESCO SIX', 'PAQ')")
+        Otra.Escalar("INSERT INTO PRESENTACIONES (CODIGO, UMEDIDA, CODIGOCOMP, CONTENIDO, SUCURSAL) VALUES ('PR-6', 'PZA', 'PR-1', 6, '01')")
+        Using F As New frmPresentaciones With {.Codigo = "PR-6", .Descripcion = "REFRESCO SIX"}
+            F.Show()
+            Ctl(Of UserControl1)(F, "txtCantidad1").Texto = "12"
+            BaseDePrueba.CerrandoMensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
+        End Using
+        Assert.Equal(6.0, CDbl(Otra.Escalar("SELECT CONTENIDO FROM PRESENTACIONES WHERE CODIGO='PR-6'")))
+    End Sub
+
     ' A barcode another product holds as its second code is refused; the product's own one is not.
     <Fact>
     Public Sub Producto_CodigoDeBarrasDeOtroProducto()
