@@ -25,7 +25,7 @@ Public Class AdminTests
             AddHandler Reloj.Tick, Sub()
                                        For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
                                            If F.GetType().Name = "MessageBoxForm" OrElse F.Name = "frmMensaje" Then
-                                               Vistos.Add(String.Join(" ", F.Controls.Cast(Of Control).Select(Function(x) x.Text)) & F.Text)
+                                               Vistos.Add(String.Join(" ", F.Controls.Cast(Of Control).Select(Function(x) x.Text)) & F.Text & CStr(F.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(F)))
                                                F.Close()
                                            End If
                                        Next
@@ -175,6 +175,27 @@ Public Class AdminTests
         Texto(s, "txtArchivo1").Texto = Bak
         Ctl(Of Button)(s, "Restaurar").PerformClick()
         Assert.True(CInt(Base.Escalar("SELECT COUNT(*) FROM FORMAS_PAGO")) > 0)
+    End Sub
+
+    ' A backup the server can't write (its folder doesn't exist) shows the server's error, not the success message.
+    <Fact>
+    Public Sub Respaldo_QueElServidorNoEscribeAvisaElError()
+        Dim Base As New BaseDePrueba
+        Dim Cadena As New SqlConnectionStringBuilder(Base.Cadena)
+        Dim Bak As String = Path.Combine(Path.GetTempPath(), "resp" & Guid.NewGuid().ToString("N").Substring(0, 6), "Empresa.bak")
+
+        Dim r As New RenreRo.net.frmRespaldos
+        r.Show()
+        Ctl(Of ComboBox)(r, "cmbserver").Text = Cadena.DataSource
+        Ctl(Of RadioButton)(r, "radUsuario").Checked = True
+        Texto(r, "txtUsuario").Texto = "sa"
+        Texto(r, "txtPassword").Texto = "x"
+        Mensajes(Sub() Ctl(Of Button)(r, "btnProbar").PerformClick())
+        Ctl(Of ComboBox)(r, "cmbdatabase").SelectedItem = Cadena.InitialCatalog
+        Texto(r, "TxtRespaldo").Texto = Bak
+        Dim Vistos = Mensajes(Sub() Ctl(Of Button)(r, "btnAceptar").PerformClick())
+        Assert.DoesNotContain(Vistos, Function(m) m.Contains("con éxito"))
+        Assert.Contains(Vistos, Function(m) m.Contains("Empresa.bak"))
     End Sub
 
     <Fact>
