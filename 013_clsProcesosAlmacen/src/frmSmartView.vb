@@ -176,8 +176,14 @@ Public Class frmSmartView
                         If sTextoCriterio3 = "Igual a" Then
                             StrCampos = StrCampos & StrSeparador & Otro(indice).Campo & " = @A" & LCase(Otro(indice).Campo)
                             StrSeparador = " AND "
+                        ElseIf sTextoCriterio3 = "Mayor a" Then
+                            StrCampos = StrCampos & StrSeparador & Otro(indice).Campo & " > @A" & LCase(Otro(indice).Campo)
+                            StrSeparador = " AND "
                         ElseIf sTextoCriterio3 = "Mayor o Igual a" Then
                             StrCampos = StrCampos & StrSeparador & Otro(indice).Campo & " >= @A" & LCase(Otro(indice).Campo)
+                            StrSeparador = " AND "
+                        ElseIf sTextoCriterio3 = "Menor a" Then
+                            StrCampos = StrCampos & StrSeparador & Otro(indice).Campo & " < @A" & LCase(Otro(indice).Campo)
                             StrSeparador = " AND "
                         ElseIf sTextoCriterio3 = "Menor o Igual a" Then
                             StrCampos = StrCampos & StrSeparador & Otro(indice).Campo & " <= @A" & LCase(Otro(indice).Campo)
