@@ -333,4 +333,25 @@ Public Class AlmacenTests
         f.Close()
         Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM DOCTOS_PART P INNER JOIN DOCTOS_CAB C ON P.IDDOCTO=C.ID WHERE C.DOCUMENTO='MUI'")))
     End Sub
+
+    ' The week's list, then the smart filter's "Mayor a" on TOTAL, leaves only the documents above the amount.
+    <Fact>
+    Public Sub FiltroInteligente_MayorAListaSoloLosDocumentosArriba()
+        For Each Total In {50, 500}
+            Base.Escalar("INSERT INTO DOCTOS_CAB (DOCUMENTO, FOLIO, FECHA, TOTAL, OBSERVACIONES) VALUES ('FIL', 1, '" & Format(Date.Today, "yyyy-MM-dd") & "', " & Total & ", 'FILTRO')")
+        Next
+        Dim Antes = Application.OpenForms.Cast(Of Form).ToList()
+        Contestando(Sub() Call New Global.clsProcesosAlmacen.clsProcesos().VerListado())
+        Dim f = Application.OpenForms.OfType(Of Global.clsProcesosAlmacen.frmListadoAlmacen).First(Function(x) Not Antes.Contains(x))
+        Ctl(Of Button)(f, "btnMostrar").PerformClick()
+        Invoca(f, "SmartFiltro")
+        Dim s = Application.OpenForms.OfType(Of Global.clsProcesosAlmacen.frmSmartView).First(Function(x) Not Antes.Contains(x))
+        Dim Caja = s.Controls.OfType(Of Global.clsFiltroVistas.UserControl1).First(Function(x) x.Campo = "TOTAL")
+        Ctl(Of ClassLibrary1.UserControl1)(Caja, "txtInicial").Texto = "100"
+        Ctl(Of ComboBox)(Caja, "cboFiltro").SelectedItem = "Mayor a"
+        Ctl(Of Button)(s, "btnAceptar").PerformClick()
+        Assert.Equal({500.0}, f.dt.Select("OBSERVACIONES = 'FILTRO'").Select(Function(r) CDbl(r("TOTAL"))).ToArray())
+        s.Close()
+        f.Close()
+    End Sub
 End Class
