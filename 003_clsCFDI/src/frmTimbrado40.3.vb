@@ -316,7 +316,7 @@ Partial Public Class frmTimbrado40
                 SubTotal = SubTotal + CDbl(Importe)
 
                 PRet_IEPS = Trunca(gridPartidas(gridPartidas.Columns("IEPS").Index, i).Value, 2)
-                PRet_IEPS = Trunca(Importe * (gridPartidas("%IEPS", i).Value / 100), 2)
+                PRet_IEPS = Trunca((Importe - Trunca(gridPartidas(gridPartidas.Columns("DESCTO").Index, i).Value, 2)) * (gridPartidas("%IEPS", i).Value / 100), 2)
 
                 iva = Trunca(gridPartidas(gridPartidas.Columns("IVA").Index, i).Value, 2)
                 ' IEPS is added before applying %IVA. For example, (100 + 8) × 16% gives 17.28.
@@ -362,7 +362,7 @@ Partial Public Class frmTimbrado40
                 If iva > 0 Then
                     RetIVA = True
                     ' The IVA base is the line net of discount plus its IEPS. For an import of
-                    ' 100, a discount of 10 and IEPS of 8 the base is 98, and IVA at 16% is 15.68.
+                    ' 100, a discount of 10 and IEPS of 7.20 the base is 97.20, and IVA at 16% is 15.55.
                     BaseDescIEPS = CDbl(BaseDescIEPS) + PRet_IEPS
                     ' The grid's %IVA only decides whether IVA applies to the line. The amount
                     ' sent is always the base times 16%.
@@ -419,11 +419,11 @@ Partial Public Class frmTimbrado40
             factura.P07ImpuestosCrearResumenPorConceptos()
 
             Descto = Trunca(Descto, 2)
-            ' For a subtotal of 100, a discount of 10, IVA of 15.68, IEPS of 8 and no
-            ' withholdings, the total is 113.68.
+            ' For a subtotal of 100, a discount of 10, IVA of 15.55, IEPS of 7.20 and no
+            ' withholdings, the total is 112.75.
             Total = Trunca(SubTotal - Descto + totalIVA + TPRet_IEPS - totalretIVA - totalretISR, 2)
 
-            txtSubtotal.Valor = SubTotal + Descto
+            txtSubtotal.Valor = SubTotal - Descto
             txtDescuento.Valor = Descto
             txtIVA.Valor = totalIVA
             txtTotal.Valor = Total
