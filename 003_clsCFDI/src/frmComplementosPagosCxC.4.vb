@@ -394,7 +394,12 @@ Partial Public Class frmComplementosPagosCxC
             Dim doc As XElement
 
             ' Attributes are read from the root element. A missing attribute becomes Nothing.
-            doc = XElement.Load(ArchivoSPEI)
+            Try
+                doc = XElement.Load(ArchivoSPEI)
+            Catch ex As Exception
+                Mensaje.Mensaje("El archivo que leíste no es del tipo SPEI", "", True, False, True)
+                Exit Sub
+            End Try
             ' These values are assigned before the check below, so a rejected file still leaves
             ' them and ArchivoSPEI set.
             TipoCadPago = "01"
