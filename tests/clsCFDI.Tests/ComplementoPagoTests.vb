@@ -69,6 +69,37 @@ Public Class ComplementoPagoTests
         Assert.Equal(496.0, CDbl(E.Escalar("SELECT SALDO FROM CXC WHERE REFERENCIA='A-401' AND CABEZA=1")))
     End Sub
 
+    ''' <summary>A transfer proof (CEP) named in the receipt's file dialog that is not there is refused with the
+    ''' screen's message, and the receipt stays open.</summary>
+    <Fact>
+    Public Sub CepQueNoExiste_AvisaQueNoEsSPEI()
+        Dim Timbrado As New clsCFDI.clsTimbrado
+        Dim Archivo As String = Path.Combine(E.Xml, "NoExiste.xml")
+        File.Delete(Archivo)
+        Dim Mensajes = Manejar(Of clsCFDI.frmComplementosPagosCxC)(AddressOf Timbrado.CreaComplementosCxC,
+            Sub(F)
+                Control(Of CheckBox)(F, "chkCargarCEP").Checked = True
+                Control(Of Button)(F, "btnCEP").PerformClick()
+            End Sub,
+            Function(D)
+                If D.Text <> "Selección del archivo" Then Return False
+                ' the file's path in the dialog's name box, then its accept button, once
+                If D.Tag Is Nothing Then
+                    D.Tag = "escrito"
+                    Dim Cajas As New List(Of Control)({D})
+                    For n As Integer = 0 To Integer.MaxValue
+                        If n >= Cajas.Count Then Exit For
+                        Cajas.AddRange(Cajas(n).Controls.Cast(Of Control))
+                    Next
+                    Cajas.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Archivo
+                    D.BeginInvoke(New Action(AddressOf DirectCast(D.AcceptButton, Button).PerformClick))
+                End If
+                Return True
+            End Function)
+
+        Assert.Contains(Mensajes, Function(M) M.Contains("no es del tipo SPEI"))
+    End Sub
+
     ''' <summary>The issued receipts list (clsTimbrado.Listado) shows a receipt made from receivables, and the
     ''' receipt reopened from it is cancelled at the SAT (stand-in).</summary>
     <Fact>
