@@ -104,16 +104,15 @@ Partial Public Class frmPOS2024
                         CuantosKitts = 0
                         For J = 1 To UBound(PromoKitt)
                             CuantosKitts = 0
-                            ' The number of complete kits is the smallest summed quantity among
-                            ' the components. Component quantities 3 and 2 give 2 kits.
-                            ' CuantosKitts is an Integer, so a fractional quantity is rounded when
-                            ' assigned.
+                            ' The number of complete kits is the smallest number of times a
+                            ' component's summed quantity holds its Meta. Quantities 3 and 2 with
+                            ' Metas 1 and 2 give 1 kit. Int drops a partial kit.
                             For g = 1 To UBound(PromoKitt(J).Contenido)
                                 If g = 1 Then
-                                    CuantosKitts = PromoKitt(J).Contenido(g).Cantidad
+                                    CuantosKitts = Int(PromoKitt(J).Contenido(g).Cantidad / PromoKitt(J).Contenido(g).Meta)
                                 Else
-                                    If CuantosKitts > PromoKitt(J).Contenido(g).Cantidad Then CuantosKitts =
-                                        PromoKitt(J).Contenido(g).Cantidad
+                                    If CuantosKitts > Int(PromoKitt(J).Contenido(g).Cantidad / PromoKitt(J).Contenido(g).Meta) Then CuantosKitts =
+                                        Int(PromoKitt(J).Contenido(g).Cantidad / PromoKitt(J).Contenido(g).Meta)
                                 End If
                             Next
                             PromoKitt(J).CantidadKitts = CuantosKitts
@@ -142,20 +141,21 @@ Partial Public Class frmPOS2024
                             PromoKitt(I).PrecioReal = 0
 
                             For g = 1 To UBound(PromoKitt(I).Contenido)
-                                PromoKitt(I).PrecioReal = PromoKitt(I).PrecioReal + PromoKitt(I).Contenido(g).PrecioSINPromo
+                                PromoKitt(I).PrecioReal = PromoKitt(I).PrecioReal + PromoKitt(I).Contenido(g).PrecioSINPromo * PromoKitt(I).Contenido(g).Meta
                             Next
 
-                            ' The discount is the number of kits times the gap between one unit of
-                            ' each component and the offer price. With component prices 30 and 20,
-                            ' an offer of 40 and 2 kits, PrecioReal is 50 and the discount is 20.
+                            ' The discount is the number of kits times the gap between the Meta
+                            ' units of each component and the offer price. With component prices 30
+                            ' and 20, Metas of 1, an offer of 40 and 2 kits, PrecioReal is 50 and
+                            ' the discount is 20.
                             ElDsctoKitts = CuantosKitts * PromoKitt(I).PrecioReal - CuantosKitts * PromoKitt(I).PrecioOferta
 
                             ' From here each component's Cantidad is reused as the count of units
-                            ' still to mark, starting at the number of kits.
+                            ' still to mark, starting at the number of kits times its Meta.
                             For J = 1 To UBound(PromoKitt)
                                 If PromoKitt(J).HayPromocion Then
                                     For g = 1 To UBound(PromoKitt(J).Contenido)
-                                        PromoKitt(J).Contenido(g).Cantidad = PromoKitt(J).CantidadKitts
+                                        PromoKitt(J).Contenido(g).Cantidad = PromoKitt(J).CantidadKitts * PromoKitt(J).Contenido(g).Meta
                                     Next
                                 End If
                             Next
