@@ -366,7 +366,7 @@ Public Class frmPago19Hnos
 
         If Val(Format(txtEfectivo.Text, "###0.00")) >= 0 Then
             Ok = True
-            Cambio = Val(Format(txtCambio.Text))
+            Cambio = Val(Replace(Format(txtCambio.Text), ",", ""))
             ' Efectivo keeps the amount typed in the cash box; the sale books the change apart.
             Efectivo = Val(Format(txtEfectivo.Text))
             Imprimir = True
@@ -385,7 +385,7 @@ Public Class frmPago19Hnos
         If Val(Format(txtEfectivo.Text, "###0.00")) >= 0 Then
             Ok = True
             Grande = True
-            Cambio = Val(Format(txtCambio.Text))
+            Cambio = Val(Replace(Format(txtCambio.Text), ",", ""))
             ' The client key goes into shared module state, and the displayed name becomes
             ' Referencia.
             modPOS.ClienteCredito = Clave(lstClientes.SelectedIndex)
@@ -405,7 +405,7 @@ Public Class frmPago19Hnos
         If Val(Format(txtEfectivo.Text, "###0.00")) >= 0 Then
             Ok = True
             Grande = True
-            Cambio = Val(Format(txtCambio.Text))
+            Cambio = Val(Replace(Format(txtCambio.Text), ",", ""))
             ' As on the cash path, Efectivo keeps the amount typed in the cash box.
             Efectivo = Val(Format(txtEfectivo.Text))
             Direccion = txtEnvio.Text
