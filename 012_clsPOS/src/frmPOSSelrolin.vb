@@ -1068,7 +1068,7 @@ Public Class frmPOSSelrolin
             RowPartida("NUM_PARTIDA") = I + 1
             RowPartida("CODIGO") = grid(grid.Columns("CODIGO").Index, I).Value
             RowPartida("PRECIO_LISTA") = grid(grid.Columns("PRECIO").Index, I).Value
-            RowPartida("PIEZAS") = grid("PIEZAS", I).Value
+            RowPartida("PIEZAS") = Val(grid("PIEZAS", I).Value)
             RowPartida("PRECIO_SIVA") = PrecioSIVA.Precio
             ' Separator rows have an empty or zero CANTIDAD, and they, like any non-positive quantity, are
             ' stored as 0.
