@@ -1,7 +1,7 @@
 ''' <summary>
-''' Settings form for the receipt. Texts and options load from and save to DatosTicket.ini in the
-''' application folder, the paper width shown on load comes from Conf.ini, and the logo is kept beside
-''' the program as Logo.jpg, where the tickets read it.
+''' Settings form for the receipt. Texts, options and the paper type load from and save to
+''' DatosTicket.ini in the application folder, and the logo is kept beside the program as Logo.jpg,
+''' where the tickets read it.
 ''' </summary>
 Public Class frmTicket
 
@@ -39,14 +39,14 @@ Public Class frmTicket
 
         Dim mypapeliniFile As String
         mypapeliniFile = AppPath()
-        mypapeliniFile = AppPath() & "\" & "Conf.ini"
-        ' A missing key falls back to "40", which selects 80mm. Any other stored value selects
-        ' 58mm.
-        Select Case ObtenerDatosIni(mypapeliniFile, "DATOS", "CARACTERES", "40")
-            Case "40"
-                cboTipo.SelectedIndex = 0
-            Case Else
+        mypapeliniFile = AppPath() & "\" & "DatosTicket.ini"
+        ' TIPO is the ticket type the printing reads. "4" is the 58mm ticket; a missing key falls
+        ' back to "1", and it and any other type select 80mm.
+        Select Case ObtenerDatosIni(mypapeliniFile, "DATOS", "TIPO", "1")
+            Case "4"
                 cboTipo.SelectedIndex = 1
+            Case Else
+                cboTipo.SelectedIndex = 0
         End Select
 
 
@@ -88,8 +88,7 @@ Public Class frmTicket
         EscribirDatosIni(mypath, "DATOS", "ID", chkID.Checked)
         EscribirDatosIni(mypath, "DATOS", "COPIAS", txtCopias.Texto)
 
-        ' This writes TIPO to DatosTicket.ini, while the load step sets the combo from CARACTERES
-        ' in Conf.ini. Saving does not change what the combo shows next time.
+        ' TIPO in DatosTicket.ini is what the load step reads back into the combo.
         If cboTipo.SelectedIndex = 0 Then
             EscribirDatosIni(mypath, "DATOS", "TIPO", "1")
 
