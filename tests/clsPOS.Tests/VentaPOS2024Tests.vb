@@ -241,4 +241,33 @@ Public Class VentaPOS2024Tests
             f.GetType().GetMethod("btnNuevo_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {Nothing, EventArgs.Empty})
         End Try
     End Sub
+
+    ' A kit that takes two CAFE01 (KITTS policy, quantity 2, 200 for the pair instead of 232): three entered at once
+    ' ("3*CAFE01") hold one kit, so the discount line is 232 - 200 and the sale comes to 316, with two of the three
+    ' units marked as the kit's.
+    <Fact>
+    Public Sub KitDeDosPiezas_TresPiezasDanUnSoloKit()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PROMOCIONES", "1")
+        BaseDePrueba.EscribeIni("Promos.ini", "DATOS", "INICIAL", "-1")
+        BaseDePrueba.EscribeIni("Promos.ini", "DATOS", "FINAL", "25")
+        Base.Escalar("INSERT INTO POLITICAS (CLAVE, DESCRIPCION, STATUS, TIPOPOLITICA, VIGENCIA, FECHAI, FECHAF, PRECIO_OFERTA) VALUES ('KIT2', 'KIT DOS CAFES', 'A', 'KITTS', 0, '20260101', '20261231', 200)")
+        Base.Escalar("INSERT INTO POL_DOCTOS (CLAVE_POL, CLAVE_DOCTO) VALUES ('KIT2', 'POS')")
+        Base.Escalar("INSERT INTO POL_INVENTARIO (CODIGO, CLAVE, CANTIDAD, PRECIO) VALUES ('CAFE01', 'KIT2', 2, 100)")
+        Dim POS As New Global.clsPOS.clsPOS
+        BaseDePrueba.CerrandoMensajes(Sub() POS.Mostrar2018())
+        Application.DoEvents()
+        Dim f As Form = Application.OpenForms.OfType(Of Global.clsPOS.frmPOS2024)().Last()
+        Try
+            Control(Of BigText.UserControl1)(f, "txtCodigo").Texto = "3*CAFE01"
+            f.GetType().GetMethod("txtCodigo_Avanza", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)
+
+            Assert.Equal(316.0, Control(Of ClassLibrary1.UserControl1)(f, "txtTotal").Valor, 2)
+            Dim Grid As DataGridView = Control(Of DataGridView)(f, "Grid")
+            Assert.Equal("KIT2", CStr(Grid("CODIGO", 1).Value))
+            Assert.Equal(-32.0, CDbl(Grid("TOTAL", 1).Value), 2)
+            Assert.Equal(2.0, CDbl(Grid("CUANTOS", 0).Value), 2)
+        Finally
+            f.GetType().GetMethod("btnNuevo_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {Nothing, EventArgs.Empty})
+        End Try
+    End Sub
 End Class
