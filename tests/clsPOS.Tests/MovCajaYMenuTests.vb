@@ -79,6 +79,27 @@ Public Class MovCajaYMenuTests
         End Using
         Assert.Equal(195.0, CDbl(Base.Escalar("SELECT SUM(IMPORTE) FROM INGRESOS_EGRESOS")), 2)
     End Sub
+    ' Paid with 1200 cash, the same sale's change of 1,005.00 (shown with a thousands separator) is booked whole:
+    ' EFECT -1005, so the income rows still net to the sale.
+    <Fact>
+    Public Sub Bridaza_UnCambioDeMilOMasSeRegistraCompleto()
+        Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('CARNES', 1, '', 'CARNES')")
+        Call New Global.clsPOS.clsPOS().Bridaza()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frm19Hnos)().Single()
+        f.Mete("POLLO1", "POLLO ENTERO", 1, 195)
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each P As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmPago19Hnos)().ToList()
+                                           Control(Of TextBox)(P, "txtEfectivo").Text = "1200"
+                                           Control(Of Button)(P, "btnOkisPrint").PerformClick()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Control(Of Button)(f, "btnCobrar").PerformClick()
+        End Using
+        Assert.Equal(-1005.0, CDbl(Base.Escalar("SELECT IMPORTE FROM INGRESOS_EGRESOS WHERE IMPORTE < 0")), 2)
+        Assert.Equal(195.0, CDbl(Base.Escalar("SELECT SUM(IMPORTE) FROM INGRESOS_EGRESOS")), 2)
+    End Sub
     ' A touched 19 Hnos product opens the price window (frmPreciosUniversal) at the product's price, which its line
     ' takes.
     <Fact>
@@ -490,5 +511,36 @@ Public Class MovCajaYMenuTests
         Assert.Equal(3, CInt(Base.Escalar("SELECT COUNT(*) FROM PARTIDAS")))
         Assert.Equal(0.0, CDbl(Base.Escalar("SELECT CANTIDAD FROM PARTIDAS WHERE CODIGO='---'")), 2)
         Assert.Equal(50.0, CDbl(Base.Escalar("SELECT TOTAL FROM CABEZAS")), 2)
+    End Sub
+    ' A saved Selrolin order opened again (Editar with its IDNota, as the form's callers set them) and saved with one
+    ' more product replaces its note, though the reloaded line brings no pieces: one note with the reloaded line, the
+    ' separator and the new line with its 2 pieces.
+    <Fact>
+    Public Sub Selrolin_LaOrdenCargadaSeGrabaConSuNuevaLinea()
+        BaseDePrueba.EscribeIni("Folios.fol", "DATOS", "FOLIO", "1")
+        Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('BEBIDAS', 1, '', 'BEBIDAS')")
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO) VALUES ('CAFE01', 'CAFE AMERICANO', 'PZA', 20, 'A', 'P')")
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO) VALUES ('TE01', 'TE VERDE', 'PZA', 15, 'A', 'P')")
+        Using Reloj As New Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each T As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmTecladoComanda)().ToList()
+                                           T.Controls.OfType(Of TextBox)().Single().Text = "MESA 4"
+                                           T.AcceptButton.PerformClick()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Call New Global.clsPOS.clsPOS().Selrolin()
+            Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmPOSSelrolin)().Single()
+            f.Mete("CAFE01", "CAFE AMERICANO", 1, "", 20, 1)
+            Control(Of Button)(f, "btnGrabar").PerformClick()
+            f.Close()
+            Dim g As New Global.clsPOS.frmPOSSelrolin With {.Editar = True, .IDNota = CLng(Base.Escalar("SELECT ID FROM CABEZAS"))}
+            g.Show()
+            g.Mete("TE01", "TE VERDE", 2, "", 15, 1)
+            Control(Of Button)(g, "btnGrabar").PerformClick()
+        End Using
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM CABEZAS")))
+        Assert.Equal(3, CInt(Base.Escalar("SELECT COUNT(*) FROM PARTIDAS")))
+        Assert.Equal(2.0, CDbl(Base.Escalar("SELECT PIEZAS FROM PARTIDAS WHERE CODIGO='TE01'")), 2)
     End Sub
 End Class
