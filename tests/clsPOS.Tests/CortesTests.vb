@@ -310,6 +310,27 @@ Public Class CortesTests
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "PAGADOS", "False")
     End Sub
 
+    ' The ticket settings (frmTicket, the 2020 POS parameters' Conf ticket): the 58mm ticket chosen and saved is the one
+    ' the settings show when opened again.
+    <Fact>
+    Public Sub ConfTicket_ElPapelGrabadoSeMuestraAlAbrirDeNuevo()
+        BaseDePrueba.EscribeIni("DatosTicket.ini", "DATOS", "TIPO", "1")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CARACTERES", "40")
+        Try
+            Dim f As New Global.clsPOS.frmTicket
+            f.Show()
+            Control(Of ComboBox)(f, "cboTipo").SelectedIndex = 1
+            Control(Of Button)(f, "btnAceptar").PerformClick()
+            f.Close()
+            Dim g As New Global.clsPOS.frmTicket
+            g.Show()
+            Assert.Equal(1, Control(Of ComboBox)(g, "cboTipo").SelectedIndex)
+        Finally
+            ' The other tickets of these tests print with DatosTicket.ini's defaults.
+            IO.File.Delete(IO.Path.Combine(BaseDePrueba.Carpeta, "DatosTicket.ini"))
+        End Try
+    End Sub
+
     ' Answers Si to every question the action asks (clsMensaje's frmMensaje) and closes any other dialog.
     Friend Shared Sub Contestando(ByVal Accion As Action)
         Using Reloj As New Timer With {.Interval = 200}
