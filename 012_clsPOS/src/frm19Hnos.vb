@@ -770,11 +770,12 @@ Public Class frm19Hnos
             dr.Item("PRECIO_POLITICA") = Partidas(I).Precio
 
             dtPartidas.Rows.Add(dr)
+            Total += Partidas(I).Precio * Cantidad
 
         Next
 
         ' TOTALPRECIO1 is first filled from txtTotal.Text above. This overwrites it with the local
-        ' Total declared in this function, not the form-level running total.
+        ' Total of the saved items at their price, not the form-level running total.
         dt(0).Item("TOTALPRECIO1") = Total
 
         Dim Nota As New clsNotas
