@@ -768,6 +768,7 @@ Public Class frmAlmacenTouch
             drPart("OBSERVACIONES") = grid.Item("OBSERVACIONES", p).Value
             drPart("PRECIO_POLITICA") = grid.Item("PRECIO", p).Value
             dtPart.Rows.Add(drPart)
+            TotalSIVA += grid.Item("PRECIO", p).Value * Cantidad
 
 
         Next
@@ -1285,6 +1286,7 @@ Public Class frmAlmacenTouch
         For r = 0 To grid.Rows.Count - 1
             T += (grid.Item("PRECIO", r).Value) * Val(grid.Item("CANTIDAD", r).Value)
         Next
+        Total = T
         txtTotal.Text = Format(T, "#,##0.00")
         txtTotal.Tag = T
     End Sub
