@@ -201,7 +201,7 @@ Partial Public Class frmConsultas2
 
                 Dim nuevoPrecio As Double = GridDetalle.Item(GridDetalle.Columns("PRECIO").Index, X).Value
                 drMov("APLICO_POLITICA") = False
-                nuevoPrecio = PrecioMENOSIVA(nuevoPrecio, GridDetalle.Item(GridDetalle.Columns("%IEPS").Index, X).Value, GridDetalle.Item(GridDetalle.Columns("%IVA").Index, X).Value)
+                nuevoPrecio = PrecioMENOSIVA(nuevoPrecio, drMov("IEPS_PORC"), drMov("IVA_PORC"))
 
                 drMov("PRECIO_POLITICA") = nuevoPrecio
 
