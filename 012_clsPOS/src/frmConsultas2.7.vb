@@ -222,7 +222,7 @@ Partial Public Class frmConsultas2
                 'APLICO POLITICA DE DESCUENTO NO ?
                 fila3("APLICO_POLITICA") = False
                 ' PRECIO_POLITICA is the absolute grid price with IEPS and IVA removed.
-                CosteoLote = PrecioMENOSIVA(CosteoLote, GridDetalle.Item(GridDetalle.Columns("%IEPS").Index, i).Value, GridDetalle.Item(GridDetalle.Columns("%IVA").Index, i).Value)
+                CosteoLote = PrecioMENOSIVA(CosteoLote, fila3("IEPS_PORC"), fila3("IVA_PORC"))
                 fila3("PRECIO_POLITICA") = CosteoLote
                 DtPartidas.Rows.Add(fila3)
 
