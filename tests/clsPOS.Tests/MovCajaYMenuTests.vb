@@ -58,35 +58,15 @@ Public Class MovCajaYMenuTests
         Call New Global.clsPOS.clsPOS().Bridaza()
         Assert.Single(Application.OpenForms.OfType(Of Global.clsPOS.frm19Hnos)())
     End Sub
-    ' A 19 Hnos sale of 195 paid with 200 cash books EFECT 200 and the change EFECT -5, so its income rows net
-    ' to the sale.
+    ' A 19 Hnos sale of 195 paid with 1200 cash books EFECT 1200 and the change, shown as 1,005.00, whole as EFECT
+    ' -1005, so its income rows net to the sale; the sale keeps its lines' total, 195, in TOTALPRECIO1.
     <Fact>
     Public Sub Bridaza_ElEfectivoConCambioSumaLaVenta()
         Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('CARNES', 1, '', 'CARNES')")
         Call New Global.clsPOS.clsPOS().Bridaza()
         Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frm19Hnos)().Single()
         f.Mete("POLLO1", "POLLO ENTERO", 1, 195)
-        ' The payment window: 200 in the cash box, then OK.
-        Using Reloj As New Timer With {.Interval = 200}
-            AddHandler Reloj.Tick, Sub()
-                                       For Each P As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmPago19Hnos)().ToList()
-                                           Control(Of TextBox)(P, "txtEfectivo").Text = "200"
-                                           Control(Of Button)(P, "btnOkisPrint").PerformClick()
-                                       Next
-                                   End Sub
-            Reloj.Start()
-            Control(Of Button)(f, "btnCobrar").PerformClick()
-        End Using
-        Assert.Equal(195.0, CDbl(Base.Escalar("SELECT SUM(IMPORTE) FROM INGRESOS_EGRESOS")), 2)
-    End Sub
-    ' Paid with 1200 cash, the same sale's change of 1,005.00 (shown with a thousands separator) is booked whole:
-    ' EFECT -1005, so the income rows still net to the sale.
-    <Fact>
-    Public Sub Bridaza_UnCambioDeMilOMasSeRegistraCompleto()
-        Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('CARNES', 1, '', 'CARNES')")
-        Call New Global.clsPOS.clsPOS().Bridaza()
-        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frm19Hnos)().Single()
-        f.Mete("POLLO1", "POLLO ENTERO", 1, 195)
+        ' The payment window: 1200 in the cash box, then OK.
         Using Reloj As New Timer With {.Interval = 200}
             AddHandler Reloj.Tick, Sub()
                                        For Each P As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmPago19Hnos)().ToList()
@@ -99,6 +79,7 @@ Public Class MovCajaYMenuTests
         End Using
         Assert.Equal(-1005.0, CDbl(Base.Escalar("SELECT IMPORTE FROM INGRESOS_EGRESOS WHERE IMPORTE < 0")), 2)
         Assert.Equal(195.0, CDbl(Base.Escalar("SELECT SUM(IMPORTE) FROM INGRESOS_EGRESOS")), 2)
+        Assert.Equal(195.0, CDbl(Base.Escalar("SELECT TOTALPRECIO1 FROM CABEZAS")), 2)
     End Sub
     ' A touched 19 Hnos product opens the price window (frmPreciosUniversal) at the product's price, which its line
     ' takes.
