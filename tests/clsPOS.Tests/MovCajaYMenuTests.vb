@@ -243,6 +243,58 @@ Public Class MovCajaYMenuTests
         Assert.Equal("V01", CStr(Vendedor.Tag))
         Assert.NotNull(Vendedor.Image)
     End Sub
+    ' Gartevik's delivery screen (frmAlmacenTouch, from an area's seller and then the customer's event): with lines of
+    ' 195 and 120 and the 120 deleted, Entregar saves 195 as the note's total, payment and TOTALPRECIO1.
+    <Fact>
+    Public Sub Gartevik_LaEntregaGrabaElTotalSinLaPartidaBorrada()
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "IMPRIME2020", "False")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CADAVENTA", "False")
+        For Each Sql As String In {"INSERT INTO VENDEDORES (CLAVE, NOMBRE, EMPRESA, STATUS, IMAGEN) VALUES ('V01', 'ANA RUIZ', 'MESAS', 'A', '')",
+                                   "INSERT INTO CLIENTES (CLAVE, NOMBRE, STATUS, IMAGEN) VALUES ('E01', 'BODA PEREZ', 'A', '')",
+                                   "INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('CARNES', 1, '', 'CARNES')",
+                                   "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO, LINEA, TXTLIBRE1) VALUES ('POLLO1', 'POLLO ENTERO', 'KG', 195, 'A', 'P', 'CARNES', '')",
+                                   "INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, STATUS, TIPO, LINEA, TXTLIBRE1) VALUES ('RES1', 'BISTEC RES', 'KG', 120, 'A', 'P', 'CARNES', '')"}
+            Base.Escalar(Sql)
+        Next
+        For Each Carpeta As String In {"Galeria", "Imagen"}
+            IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, Carpeta))
+            Using Bmp As New Bitmap(8, 8)
+                Bmp.Save(IO.Path.Combine(BaseDePrueba.Carpeta, Carpeta, "none.png"), Imaging.ImageFormat.Png)
+            End Using
+        Next
+        Call New Global.clsPOS.clsPOS().Gartevik()
+        Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmEmpresa)().Single()
+        Control(Of Button)(f, "btnEmpresa1").PerformClick()
+        ' The seller's events window is modal: its first event opens the delivery screen, where the two lines go in,
+        ' the last is deleted (Sí to the question, from a second timer) and Entregar saves and closes both windows.
+        Dim Paso As Integer = 0
+        Using Reloj As New Timer With {.Interval = 200}, Respuestas As New Timer With {.Interval = 200}
+            AddHandler Respuestas.Tick, Sub()
+                                            For Each M As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                                If M.GetType().Name = "frmMensaje" AndAlso CObj(M).YesNO Then Control(Of Button)(M, "btnSi").PerformClick()
+                                            Next
+                                        End Sub
+            AddHandler Reloj.Tick, Sub()
+                                       If Paso = 0 AndAlso Application.OpenForms.OfType(Of Global.clsPOS.frmEvento)().Any() Then
+                                           Paso = 1
+                                           Control(Of Button)(Application.OpenForms.OfType(Of Global.clsPOS.frmEvento)().Single(), "btnE1").PerformClick()
+                                       ElseIf Paso = 1 AndAlso Application.OpenForms.OfType(Of Global.clsPOS.frmAlmacenTouch)().Any() Then
+                                           Paso = 2
+                                           Dim a = Application.OpenForms.OfType(Of Global.clsPOS.frmAlmacenTouch)().Single()
+                                           a.Mete("POLLO1", "POLLO ENTERO", 1, "", 195)
+                                           a.Mete("RES1", "BISTEC RES", 1, "", 120)
+                                           Control(Of Button)(a, "btnDelPartida").PerformClick()
+                                           Control(Of Button)(a, "btnPagar").PerformClick()
+                                       End If
+                                   End Sub
+            Reloj.Start()
+            Respuestas.Start()
+            Control(Of Button)(f, "btnUsr1").PerformClick()
+        End Using
+        Assert.Equal(195.0, CDbl(Base.Escalar("SELECT TOTAL FROM CABEZAS WHERE CLIENTE='E01'")), 2)
+        Assert.Equal(195.0, CDbl(Base.Escalar("SELECT PAGO FROM CABEZAS WHERE CLIENTE='E01'")), 2)
+        Assert.Equal(195.0, CDbl(Base.Escalar("SELECT TOTALPRECIO1 FROM CABEZAS WHERE CLIENTE='E01'")), 2)
+    End Sub
     ' A table's comanda (Conf.ini COMANDA, frmMesas › frmComanda) is kept open on the table (STATUS M) and its
     ' lines with their notes go to the kitchen printer on Grabar.
     <Fact>
