@@ -124,6 +124,35 @@ Public Class BotonesPOSTests
         Assert.Equal("DOCUMENTO FACTURADO", Control(Of Label)(f, "lblStatus").Text)
     End Sub
 
+    ' CFDI on a loaded ticket whose line was saved without its IEPS percentage (NULL): the line is invoiced at 0% IEPS.
+    <Fact>
+    Public Sub CFDITicketEnPantalla_FacturaUnaLineaSinPorcentajeDeIEPS()
+        Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, RFC, CREDITO, SALDO) VALUES ('C001', 'ABARROTES LUPITA', 'AAL010101AAA', 0, 0)")
+        Dim f = TicketCargado()
+        Ejecuta("UPDATE PARTIDAS SET IEPS_PORC=NULL WHERE CODIGO='AZUC02'")
+
+        Respondiendo(Sub() Dispara(f, "btnCFDI_Click", Nothing, EventArgs.Empty), "C001")
+
+        Assert.Equal(337.0, CDbl(Base.Escalar("SELECT TOTAL FROM FACTURAS_CAB WHERE CLIENTE='C001'")), 2)
+        Assert.Equal(0.0, CDbl(Base.Escalar("SELECT IEPS_PORC FROM FACTURAS_PART WHERE CODIGO='AZUC02'")))
+    End Sub
+
+    ' CFDI on a loaded return ticket (negative total) makes the credit note, also when a line was saved without its
+    ' IEPS percentage (NULL): the line goes on the note at 0% IEPS.
+    <Fact>
+    Public Sub CFDITicketDevueltoEnPantalla_HaceLaNotaDeCreditoDeUnaLineaSinPorcentajeDeIEPS()
+        Ejecuta("INSERT INTO CLIENTES (CLAVE, NOMBRE, RFC, CREDITO, SALDO) VALUES ('C001', 'ABARROTES LUPITA', 'AAL010101AAA', 0, 0)")
+        Dim f = TicketCargado()
+        Ejecuta("UPDATE PARTIDAS SET CANTIDAD=-CANTIDAD, SUBTOTAL_ANTES_DESC=-SUBTOTAL_ANTES_DESC, SUBTOTAL_DESP_DESC=-SUBTOTAL_DESP_DESC, IVA=-IVA, TOTAL=-TOTAL")
+        Ejecuta("UPDATE PARTIDAS SET IEPS_PORC=NULL WHERE CODIGO='AZUC02'")
+        Ejecuta("UPDATE CABEZAS SET SUBTOTAL_ANTES_DESC=-SUBTOTAL_ANTES_DESC, SUBTOTAL_DESP_DESC=-SUBTOTAL_DESP_DESC, IVA=-IVA, TOTAL=-TOTAL")
+
+        Respondiendo(Sub() Dispara(f, "btnCFDI_Click", Nothing, EventArgs.Empty), "C001")
+
+        Assert.Equal(0.0, CDbl(Base.Escalar("SELECT IEPS_PORC FROM DEVOLUCIONES_PART WHERE CODIGO='AZUC02'")))
+        Assert.Equal("F", CStr(Base.Escalar("SELECT STATUS FROM CABEZAS")))
+    End Sub
+
     ' POS 2024's product panel shows 24 products a page: Siguiente shows the rest of the line, Anterior the first page.
     <Fact>
     Public Sub PanelDeProductos_SePaginaDe24En24()
