@@ -82,11 +82,17 @@ Public Class Timbrado40Tests
 
     <Fact>
     Public Sub IEPSConDescuento_SeCobraSobreLaBaseConDescuento()
-        ' a line of 100 before 8% IEPS and 16% VAT, with 10% off: the IEPS is 8% of the 90 it declares as base
+        ' a line of 100 before 8% IEPS and 16% VAT, with 10% off: the IEPS is 8% of the 90 it declares as base, and
+        ' once stamped the subtotal box still shows the 90 left
         Dim Timbrado = Factura("5", "P1", 125.28, 16, 0)
         Timbrado.dtPartidas.Rows(0)("%DESCTO") = 10
         Timbrado.dtPartidas.Rows(0)("%IEPS") = 8
-        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf Timbrado.Mostrar, Sub(F) TimbradoTests.Aceptar(F, 0))
+        Dim Subtotal As Double
+        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf Timbrado.Mostrar,
+                                                         Sub(F)
+                                                             TimbradoTests.Aceptar(F, 0)
+                                                             Subtotal = Control(Of ClassLibrary1.UserControl1)(F, "txtSubtotal").Valor
+                                                         End Sub)
 
         Dim Archivo As String = Path.Combine(E.Xml, "HV5.xml")
         Assert.True(File.Exists(Archivo), String.Join(" | ", Mensajes))
@@ -95,21 +101,6 @@ Public Class Timbrado40Tests
         Assert.Equal(90D, CDec(Ieps.Attribute("Base").Value))
         Assert.Equal(7.2D, CDec(Ieps.Attribute("Importe").Value))
         Assert.Equal(112.75D, CDec(Xml.Root.Attribute("Total").Value))
-    End Sub
-
-    <Fact>
-    Public Sub DescuentoDeUnaLinea_ElSubtotalMuestraLoQueQuedaTrasElDescuento()
-        ' a line of 100 before 16% VAT, with 10% off: once stamped the subtotal box still shows the 90 left
-        Dim Timbrado = Factura("6", "P1", 116, 16, 0)
-        Timbrado.dtPartidas.Rows(0)("%DESCTO") = 10
-        Dim Subtotal As Double
-        Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf Timbrado.Mostrar,
-                                                         Sub(F)
-                                                             TimbradoTests.Aceptar(F, 0)
-                                                             Subtotal = Control(Of ClassLibrary1.UserControl1)(F, "txtSubtotal").Valor
-                                                         End Sub)
-
-        Assert.True(File.Exists(Path.Combine(E.Xml, "HV6.xml")), String.Join(" | ", Mensajes))
         Assert.Equal(90.0, Subtotal)
     End Sub
 End Class
