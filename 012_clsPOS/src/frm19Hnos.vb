@@ -737,9 +737,9 @@ Public Class frm19Hnos
             Observaciones = Partidas(I).Descripcion
             Codigo = Partidas(I).Codigo
             CodigoAlterno = Codigo
-            ' The first item with zero quantity or an empty description ends the detail, so the
-            ' blank slot left by NuevaNota is never written.
-            If Cantidad = 0 Or Observaciones = "" Then Exit For
+            ' An item with zero quantity or an empty description is skipped, so the blank slot left
+            ' by NuevaNota is never written.
+            If Cantidad = 0 Or Observaciones = "" Then Continue For
             Dim dr As DataRow = dtPartidas.NewRow()
             dr.Item("TIPO_PROCTO") = "I"
             ' Item numbers are 1-based.
