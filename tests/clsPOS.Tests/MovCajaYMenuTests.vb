@@ -59,12 +59,14 @@ Public Class MovCajaYMenuTests
         Assert.Single(Application.OpenForms.OfType(Of Global.clsPOS.frm19Hnos)())
     End Sub
     ' A 19 Hnos sale of 195 paid with 1200 cash books EFECT 1200 and the change, shown as 1,005.00, whole as EFECT
-    ' -1005, so its income rows net to the sale; the sale keeps its lines' total, 195, in TOTALPRECIO1.
+    ' -1005, so its income rows net to the sale; the sale keeps its lines' total, 195, in TOTALPRECIO1. A line
+    ' of 0 kg taken before it (the price window's weight left at 0) is skipped, not the end of the sale.
     <Fact>
     Public Sub Bridaza_ElEfectivoConCambioSumaLaVenta()
         Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('CARNES', 1, '', 'CARNES')")
         Call New Global.clsPOS.clsPOS().Bridaza()
         Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frm19Hnos)().Single()
+        f.Mete("POLLO1", "POLLO ENTERO", 0, 195)
         f.Mete("POLLO1", "POLLO ENTERO", 1, 195)
         ' The payment window: 1200 in the cash box, then OK.
         Using Reloj As New Timer With {.Interval = 200}
@@ -80,6 +82,7 @@ Public Class MovCajaYMenuTests
         Assert.Equal(-1005.0, CDbl(Base.Escalar("SELECT IMPORTE FROM INGRESOS_EGRESOS WHERE IMPORTE < 0")), 2)
         Assert.Equal(195.0, CDbl(Base.Escalar("SELECT SUM(IMPORTE) FROM INGRESOS_EGRESOS")), 2)
         Assert.Equal(195.0, CDbl(Base.Escalar("SELECT TOTALPRECIO1 FROM CABEZAS")), 2)
+        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM PARTIDAS")))
     End Sub
     ' A touched 19 Hnos product opens the price window (frmPreciosUniversal) at the product's price, which its line
     ' takes.
