@@ -295,8 +295,8 @@ Partial Public Class frmFacturasFer
     End Sub
     Private Sub CambiaPrecios(Optional ByVal CambiarDescto As Boolean = False)
         If NoCambiarPrecios Then Exit Sub
-        ' Any failure while repricing is dropped without a message, and rows already processed
-        ' keep their new prices.
+        ' Any failure while repricing ends it with a message, and rows already processed keep
+        ' their new prices.
         Dim Conx As SqlClient.SqlConnection = New SqlClient.SqlConnection
         Try
             Dim Clase As New clsConexiones.clsConexiones
