@@ -35,7 +35,7 @@ namespace ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle
 
             switch(version)
             {
-                // 131 stands for version 1.3.1; any other value throws instead of returning false.
+                // 131 stands for version 1.3.1, the only one ValidateVersion lets through.
                 case 131: //1.3.1
                     {
                         if(save10 == null)
@@ -106,6 +106,14 @@ namespace ElectronicDocumentLibrary.Complementos.SectorDeVentasAlDetalle
             }
 
             return string.Empty;
+        }
+
+        /// <summary>
+        /// Save takes the content version 1.3.1, the one LoadVersion reads.
+        /// </summary>
+        protected override bool ValidateVersion(string versionText)
+        {
+            return Internal.GetVersion(versionText) == 131;
         }
 
         /// <summary>
