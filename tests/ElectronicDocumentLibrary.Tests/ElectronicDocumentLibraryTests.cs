@@ -247,6 +247,23 @@ public class ElectronicDocumentLibraryTests
         Assert.Equal("1.3.1", leido.ContentVersion.Value);
     }
 
+    // A document with a retail (detallista) add-on of content version 1.3.1 is written with it.
+    [Fact]
+    public void Comprobante20_ConDetallista_LoEscribe()
+    {
+        var data = ElectronicDocumentLibrary.Document.Data.NewEntity("Comprobante", "");
+        data.Version.Value = "2.0";
+        data.Emisor.RFC.Value = "AAA010101AAA";
+        data.Receptor.RFC.Value = "XAXX010101000";
+        var detallista = (Detallista.Data)data.Complementos.Data(data.Complementos.Add(ComplementoType.SectorDeVentasAlDetalle));
+        detallista.Type.Value = "SimpleInvoiceType";
+        detallista.ContentVersion.Value = "1.3.1";
+        detallista.DocumentStatus.Value = "ORIGINAL";
+
+        var xml = Save20.NewEntity().SaveToString(data, ElectronicDocumentLibrary.Complementos.ComplementoBussines.NewEntity());
+        Assert.Contains("contentVersion=\"1.3.1\"", xml);
+    }
+
     // The document reuses one signer for every document it seals. The signer as the library
     // builds it; only the text it hands to the crypto object is read back.
     private class FirmanteQueMuestraLoFirmado : ElectronicDocumentLibrary.Manage.Sign10
