@@ -72,7 +72,7 @@ namespace SBCMS
         {
             FIssuer = new SBRDN.TElRelativeDistinguishedName();
             FTime = System.DateTime.FromOADate(0);
-            FNumber = 0;
+            FNumber = -1;
         }
         
         /// <summary>
@@ -82,7 +82,7 @@ namespace SBCMS
         {
             FIssuer.Clear();
             FTime = System.DateTime.FromOADate(0);
-            FNumber = 0;
+            FNumber = -1;
         }
 
         /// <summary>
