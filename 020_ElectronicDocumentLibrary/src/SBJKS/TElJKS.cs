@@ -721,7 +721,7 @@ namespace SBJKS
                     TElPKCS8EncryptedPrivateKeyInfo info = new TElPKCS8EncryptedPrivateKeyInfo();
                     info.EncryptionAlgorithm = SBUtils.__Global.BytesOfString("");
                     info.EncryptionAlgorithmParams = SBUtils.__Global.BytesOfString("\x0005\0");
-                    SBUtils.__Global.Move(FEntries[(int)(i - 1)].EncodedKey, 0, info.EncryptedData, 0, FEntries[(int)(i - 1)].EncodedKey.Length);
+                    info.EncryptedData = FEntries[(int)(i - 1)].EncodedKey;
                     int encodedSize = FEntries[(int)(i - 1)].EncodedKey.Length * 2;
                     SBUtils.__Global.SetLength(ref encoded, encodedSize);
                     info.SaveToBuffer(encoded, 0, ref encodedSize);
@@ -965,7 +965,7 @@ namespace SBJKS
                     TElPKCS8EncryptedPrivateKeyInfo info = new TElPKCS8EncryptedPrivateKeyInfo();
                     info.EncryptionAlgorithm = SBUtils.__Global.BytesOfString("");
                     info.EncryptionAlgorithmParams = SBUtils.__Global.BytesOfString("\x0005\0");
-                    SBUtils.__Global.Move(FEntries[(int)(i - 1)].EncodedKey, 0, info.EncryptedData, 0, FEntries[(int)(i - 1)].EncodedKey.Length);
+                    info.EncryptedData = FEntries[(int)(i - 1)].EncodedKey;
                     int encodedSize = FEntries[(int)(i - 1)].EncodedKey.Length * 2;
                     SBUtils.__Global.SetLength(ref data, encodedSize);
                     info.SaveToBuffer(data, 0, ref encodedSize);
