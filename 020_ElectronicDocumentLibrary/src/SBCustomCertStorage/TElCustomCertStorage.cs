@@ -579,6 +579,7 @@ namespace SBCustomCertStorage
                     }
                   }
                 }
+                if (cert != null) cert.LoadKeyFromBuffer(key);
               }
               if (cert != null) Add(cert, true);
               i++;
