@@ -390,7 +390,7 @@ Partial Public Class frmTimbrado40
                     PImporte = (Importe - descuento) * Pretenidos
                     Resultado = Math.Round(PImporte, 2)
 
-                    factura.P06ConceptoImpuestoRetencion(Importe, "002", "Tasa", Pretenidos, Resultado, strForcConcepto)
+                    factura.P06ConceptoImpuestoRetencion(Importe - descuento, "002", "Tasa", Pretenidos, Resultado, strForcConcepto)
                     totalretIVA = totalretIVA + Val(Resultado)
 
                 End If
@@ -404,7 +404,7 @@ Partial Public Class frmTimbrado40
                     Dim BASEISR As Double = ((Importe - descuento) * STR_ISR)
                     retISR = Math.Round(BASEISR, 2)
 
-                    factura.P06ConceptoImpuestoRetencion(BaseDescIEPS, "001", "Tasa", STR_ISR, retISR, strForcConcepto)
+                    factura.P06ConceptoImpuestoRetencion(Importe - descuento, "001", "Tasa", STR_ISR, retISR, strForcConcepto)
                     totalretISR = totalretISR + Val(retISR)
                 End If
             Next
