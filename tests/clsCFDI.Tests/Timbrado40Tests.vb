@@ -82,11 +82,13 @@ Public Class Timbrado40Tests
 
     <Fact>
     Public Sub IEPSConDescuento_SeCobraSobreLaBaseConDescuento()
-        ' a line of 100 before 8% IEPS and 16% VAT, with 10% off: the IEPS is 8% of the 90 it declares as base, and
-        ' once stamped the subtotal box still shows the 90 left
+        ' a line of 100 before 8% IEPS and 16% VAT, with 10% off and 4% VAT and 10% ISR withheld: the IEPS and both
+        ' withholdings are taken on the 90 each declares as base, and once stamped the subtotal box still shows the 90 left
         Dim Timbrado = Factura("5", "P1", 125.28, 16, 0)
         Timbrado.dtPartidas.Rows(0)("%DESCTO") = 10
         Timbrado.dtPartidas.Rows(0)("%IEPS") = 8
+        Timbrado.PRetencionIVA = "4"
+        Timbrado.PRetencionISR = "10"
         Dim Subtotal As Double
         Dim Mensajes = Manejar(Of clsCFDI.frmTimbrado40)(AddressOf Timbrado.Mostrar,
                                                          Sub(F)
@@ -100,7 +102,10 @@ Public Class Timbrado40Tests
         Dim Ieps = Xml.Descendants(Cfdi + "Concepto").Single().Descendants(Cfdi + "Traslado").Single(Function(T) T.Attribute("Impuesto").Value = "003")
         Assert.Equal(90D, CDec(Ieps.Attribute("Base").Value))
         Assert.Equal(7.2D, CDec(Ieps.Attribute("Importe").Value))
-        Assert.Equal(112.75D, CDec(Xml.Root.Attribute("Total").Value))
+        Dim Retenciones = Xml.Descendants(Cfdi + "Concepto").Single().Descendants(Cfdi + "Retencion")
+        Assert.Equal({90D, 90D}, Retenciones.Select(Function(R) CDec(R.Attribute("Base").Value)))
+        Assert.Equal({3.6D, 9D}, Retenciones.Select(Function(R) CDec(R.Attribute("Importe").Value)))
+        Assert.Equal(100.15D, CDec(Xml.Root.Attribute("Total").Value))
         Assert.Equal(90.0, Subtotal)
     End Sub
 End Class
