@@ -267,8 +267,13 @@ Quito:
         Dim Fecha As String
         Fecha = Format(txtFechaVencimiento.Fecha, "yyyyMMdd")
 
-        ' The payable is matched only by reference, while the header is matched by ID.
-        consql.EjecutaSQL("UPDATE CXP SET FECHA_VENC ='" + Fecha + "' WHERE REFERENCIA='" + Replace(txtReferencia.Texto, "'", "''") + "'", cnn)
+        ' The payable is matched by its supplier and the reference it was charged under (the
+        ' supplier's reference or serie-folio, as gloREFERENCIACxP says), while the header is matched by ID.
+        Dim cmd As New SqlClient.SqlCommand("UPDATE CXP SET FECHA_VENC=@FECHA WHERE PROVEEDOR=@PROVEEDOR AND REFERENCIA=@REFERENCIA", cnn)
+        cmd.Parameters.AddWithValue("@FECHA", Fecha)
+        cmd.Parameters.AddWithValue("@PROVEEDOR", txtProveedor.Texto)
+        cmd.Parameters.AddWithValue("@REFERENCIA", If(modCompras.gloREFERENCIACxP, txtReferencia.Texto, txtSerie.Texto & "-" & txtFolio.Texto))
+        cmd.ExecuteNonQuery()
         consql.EjecutaSQL("UPDATE COMPRAS_CAB SET   FECHAV ='" & Fecha & "' WHERE ID=" & ID, cnn)
         cnn.Close()
         ' The field is locked again after each edit; clicking its label unlocks it.
