@@ -15,6 +15,7 @@ Public Class Compras20Tests
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "CADENACONEXION", Base.Cadena)
         BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "USUARIO", "ADMIN")
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "AFECTARCXP", "True")
+        BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "REFERENCIACXP", "False")
         BaseDePrueba.EscribeIni("Sesion.ini", "SESION", "ACCESO", CStr(Base.Escalar("SELECT ACCESOS FROM USUARIOS WHERE LOGIN = 'ADMIN'")))
         If Base.Escalar("SELECT COUNT(*) FROM PROVEEDORES") = 0 Then
             Base.Escalar("INSERT INTO PROVEEDORES (CLAVE, NOMBRE, DIAS_CREDITO, DESCTO_BASE) VALUES ('P1', 'ACEROS DEL NORTE', 30, 0)")
@@ -116,6 +117,18 @@ Public Class Compras20Tests
         Dim Total = CDbl(Base.Escalar("SELECT TOTAL FROM COMPRAS_CAB WHERE ID = " & Id))
         Dim Referencia = CStr(Base.Escalar("SELECT REFERENCIA FROM COMPRAS_CAB WHERE ID = " & Id))
         Assert.Equal(Total, CDbl(Base.Escalar("SELECT SALDO FROM CXP WHERE PROVEEDOR = 'P1' AND CABEZA = 1 AND REFERENCIA = '" & Referencia & "'")))
+    End Sub
+
+    ' A purchase 2.0 on credit whose due date is changed once saved: its payable takes the new date.
+    <Fact>
+    Public Sub CompraACredito_CambioDeVencimiento_PasaASuCuentaPorPagar()
+        ACredito = True
+        Using F = Compra("T1", 2, 20)
+            Ctl(Of UserControl1)(F, "txtFechaVencimiento").Fecha = #3/15/2027#
+            Llama(F, "txtFechaVencimiento_Avanza")
+        End Using
+        Dim Referencia = CStr(Base.Escalar("SELECT REFERENCIA FROM COMPRAS_CAB WHERE ID = " & Base.Escalar("SELECT MAX(ID) FROM COMPRAS_CAB")))
+        Assert.Equal(#3/15/2027#, CDate(Base.Escalar("SELECT FECHA_VENC FROM CXP WHERE PROVEEDOR = 'P1' AND CABEZA = 1 AND REFERENCIA = '" & Referencia & "'")))
     End Sub
 
     ' A return against a purchase takes the returned quantity back out of stock and marks the purchase line.
