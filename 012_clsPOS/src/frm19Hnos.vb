@@ -824,7 +824,7 @@ Public Class frm19Hnos
 
         ' Single quotes are doubled because the code is concatenated into the SQL text.
         Dim CodigoSQL As String = Replace(txtCodigo.Texto, "'", "''")
-        DTS = Conx.LeerSQL("SELECT DESCRIPCION, PRECIO1, PRECIO2 FROM INVENTARIO WHERE CODIGO='" & CodigoSQL & "' OR CODIGO2='" & CodigoSQL & "'", SQLConn)
+        DTS = Conx.LeerSQL("SELECT CODIGO, DESCRIPCION, PRECIO1, PRECIO2 FROM INVENTARIO WHERE CODIGO='" & CodigoSQL & "' OR CODIGO2='" & CodigoSQL & "'", SQLConn)
         SQLConn.Close()
         If DTS.Rows.Count > 0 Then
             Dim F As New frmCantTouch
@@ -834,13 +834,13 @@ Public Class frm19Hnos
 
             F.ShowDialog()
             If F.Ok Then
-                ' Stores the code exactly as typed or scanned, not the matched CODIGO.
-                Mete(txtCodigo.Texto, DTS(0)("DESCRIPCION"), F.Cantidad, F.Precio)
+                ' Stores the matched CODIGO, also when the code typed or scanned was its CODIGO2.
+                Mete(DTS(0)("CODIGO"), DTS(0)("DESCRIPCION"), F.Cantidad, F.Precio)
             End If
 
         Else
 
-            DTS = Conx.LeerSQL("SELECT INVENTARIO.DESCRIPCION, INVENTARIO.PRECIO1, INVENTARIO.PRECIO2 FROM ALTERNOS INNER JOIN INVENTARIO ON INVENTARIO.CODIGO=ALTERNOS.CODIGO WHERE ALTERNOS.CODALTERNO='" & CodigoSQL & "'", SQLConn)
+            DTS = Conx.LeerSQL("SELECT INVENTARIO.CODIGO, INVENTARIO.DESCRIPCION, INVENTARIO.PRECIO1, INVENTARIO.PRECIO2 FROM ALTERNOS INNER JOIN INVENTARIO ON INVENTARIO.CODIGO=ALTERNOS.CODIGO WHERE ALTERNOS.CODALTERNO='" & CodigoSQL & "'", SQLConn)
             If DTS.Rows.Count > 0 Then
                 Dim F As New frmCantTouch
                 F.Descripcion = DTS(0)("DESCRIPCION")
@@ -849,7 +849,7 @@ Public Class frm19Hnos
 
                 F.ShowDialog()
                 If F.Ok Then
-                    Mete(txtCodigo.Texto, DTS(0)("DESCRIPCION"), F.Cantidad, F.Precio)
+                    Mete(DTS(0)("CODIGO"), DTS(0)("DESCRIPCION"), F.Cantidad, F.Precio)
                 End If
             Else
                 FMensajeRetiro = New frmMensaje
