@@ -457,11 +457,12 @@ Public Class MovCajaYMenuTests
         Assert.Contains("200.00", Texto)
     End Sub
     ' A code scanned on the 19 Hnos POS that only the alternates table (ALTERNOS) knows opens the quantity window with
-    ' its product's description and prices, and the line goes on the ticket at the product's price.
+    ' its product's description and prices, and the line goes on the ticket at the product's price. Paid, the sale
+    ' saves that line, and one scanned by the product's second code (CODIGO2), under the product's own code.
     <Fact>
     Public Sub Bridaza_ElCodigoAlternoSeVendeComoSuProducto()
         Base.Escalar("INSERT INTO LINEAS (LINEA, ORDEN, IMAGEN, DESCRIPCION) VALUES ('CARNES', 1, '', 'CARNES')")
-        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, DESCRIPCION, UMEDIDA, PRECIO1, PRECIO2, STATUS, TIPO, LINEA, TXTLIBRE1) VALUES ('POLLO1', 'POLLO ENTERO', 'KG', 195, 180, 'A', 'P', 'CARNES', '')")
+        Base.Escalar("INSERT INTO INVENTARIO (CODIGO, CODIGO2, DESCRIPCION, UMEDIDA, PRECIO1, PRECIO2, STATUS, TIPO, LINEA, TXTLIBRE1) VALUES ('POLLO1', 'P1', 'POLLO ENTERO', 'KG', 195, 180, 'A', 'P', 'CARNES', '')")
         Base.Escalar("INSERT INTO ALTERNOS (CODIGO, CODALTERNO, EQUIVALENCIA) VALUES ('POLLO1', '7501234', 1)")
         IO.Directory.CreateDirectory(IO.Path.Combine(BaseDePrueba.Carpeta, "Imagen"))
         Using Bmp As New Bitmap(8, 8)
@@ -470,7 +471,11 @@ Public Class MovCajaYMenuTests
         Call New Global.clsPOS.clsPOS().Bridaza()
         Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frm19Hnos)().Single()
         Dim Descripcion As String = ""
-        ' The quantity window: note the description it shows, 2, Aceptar (price 1).
+        Dim Escanea = Sub(Codigo As String)
+                          Control(Of ClassLibrary1.UserControl1)(f, "txtCodigo").Texto = Codigo
+                          f.GetType().GetMethod("txtCodigo_Avanza", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+                      End Sub
+        ' The quantity window: note the description it shows, 2, Aceptar (price 1); the payment window: 1000 cash, OK.
         Using Reloj As New Timer With {.Interval = 200}
             AddHandler Reloj.Tick, Sub()
                                        For Each C As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmCantTouch)().ToList()
@@ -478,13 +483,19 @@ Public Class MovCajaYMenuTests
                                            Control(Of TextBox)(C, "txtCantidad").Text = "2"
                                            Control(Of Button)(C, "btnAceptar").PerformClick()
                                        Next
+                                       For Each P As Form In Application.OpenForms.OfType(Of Global.clsPOS.frmPago19Hnos)().ToList()
+                                           Control(Of TextBox)(P, "txtEfectivo").Text = "1000"
+                                           Control(Of Button)(P, "btnOkisPrint").PerformClick()
+                                       Next
                                    End Sub
             Reloj.Start()
-            Control(Of ClassLibrary1.UserControl1)(f, "txtCodigo").Texto = "7501234"
-            f.GetType().GetMethod("txtCodigo_Avanza", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+            Escanea("7501234")
+            Assert.Equal("POLLO ENTERO", Descripcion)
+            Assert.Equal(390.0, CDbl(Control(Of TextBox)(f, "txtTotal").Tag), 2)
+            Escanea("P1")
+            Control(Of Button)(f, "btnCobrar").PerformClick()
         End Using
-        Assert.Equal("POLLO ENTERO", Descripcion)
-        Assert.Equal(390.0, CDbl(Control(Of TextBox)(f, "txtTotal").Tag), 2)
+        Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM PARTIDAS WHERE CODIGO='POLLO1'")))
     End Sub
     ' The order sheet that Imprimir prints from the sales look-up (frmConsultas2 with SYSALOR2) holds 20 lines in each
     ' of its two columns: an order of 45 lines goes on to a second page with lines 41 to 45.
