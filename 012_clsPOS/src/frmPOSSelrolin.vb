@@ -709,6 +709,7 @@ Public Class frmPOSSelrolin
         Me.txtTotal.Text = "0"
         Me.txtTotal.Tag = 0
         Total = 0
+        AbiertaCargada = False
         Me.Cursor = Cursors.Default
     End Sub
 
