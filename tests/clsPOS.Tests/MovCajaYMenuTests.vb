@@ -561,7 +561,7 @@ Public Class MovCajaYMenuTests
     End Sub
     ' A saved Selrolin order opened again (Editar with its IDNota, as the form's callers set them) and saved with one
     ' more product replaces its note, though the reloaded line brings no pieces: one note with the reloaded line, the
-    ' separator and the new line with its 2 pieces.
+    ' separator and the new line with its 2 pieces. A new order saved next on the same screen adds a note of its own.
     <Fact>
     Public Sub Selrolin_LaOrdenCargadaSeGrabaConSuNuevaLinea()
         BaseDePrueba.EscribeIni("Folios.fol", "DATOS", "FOLIO", "1")
@@ -585,9 +585,11 @@ Public Class MovCajaYMenuTests
             g.Show()
             g.Mete("TE01", "TE VERDE", 2, "", 15, 1)
             Control(Of Button)(g, "btnGrabar").PerformClick()
+            g.Mete("CAFE01", "CAFE AMERICANO", 1, "", 20, 1)
+            Control(Of Button)(g, "btnGrabar").PerformClick()
         End Using
-        Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM CABEZAS")))
-        Assert.Equal(3, CInt(Base.Escalar("SELECT COUNT(*) FROM PARTIDAS")))
+        Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM CABEZAS")))
+        Assert.Equal(4, CInt(Base.Escalar("SELECT COUNT(*) FROM PARTIDAS")))
         Assert.Equal(2.0, CDbl(Base.Escalar("SELECT PIEZAS FROM PARTIDAS WHERE CODIGO='TE01'")), 2)
     End Sub
 End Class
