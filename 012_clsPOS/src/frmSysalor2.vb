@@ -802,9 +802,9 @@ Public Class frmSysalor2
             Descripcion = Partidas(k).Descripcion
             Codigo = Partidas(k).Codigo : XCodigo = Codigo
             Precio = Partidas(k).Precio
-            ' The first slot with zero quantity or an empty description ends the list. Slots after
-            ' it are not saved.
-            If Cantidad = 0 Or Descripcion = "" Then Exit For
+            ' A slot with zero quantity or an empty description is skipped; the slots after it are
+            ' still saved.
+            If Cantidad = 0 Or Descripcion = "" Then Continue For
 
             rwPartida = dtPartidas.NewRow
             rwPartida.Item("TIPO_PROCTO") = "I"
@@ -832,6 +832,7 @@ Public Class frmSysalor2
             rwPartida.Item("COSTO") = Costo
             rwPartida.Item("PRECIO_POLITICA") = Partidas(k).Precio
             dtPartidas.Rows.Add(rwPartida)
+            PrecioArecalc += Partidas(k).Precio * Cantidad
         Next
 
         dtCabeza(0).Item("TOTALPRECIO1") = PrecioArecalc
