@@ -153,7 +153,9 @@ Public Class VentaTactilTests
         Assert.Equal(15.0, CDbl(Base.Escalar("SELECT CAMBIO FROM CABEZAS")), 2)
     End Sub
 
-    ' With SYSALOR2, Envíos saves the order with its address and one income row of its total.
+    ' With SYSALOR2, Envíos saves the order with its address, one income row of its total and its lines' total in
+    ' TOTALPRECIO1. A line of 0 pieces taken before them (the price window's quantity left at 0) is skipped, not the end
+    ' of the order.
     <Fact>
     Public Sub Sysalor2_ElEnvioGrabaLaNotaConSuIngreso()
         BaseDePrueba.EscribeIni("Conf.ini", "DATOS", "SYSALOR2", "True")
@@ -164,6 +166,7 @@ Public Class VentaTactilTests
         Call New Global.clsPOS.clsPOS().PosTouch()
         Dim f = Application.OpenForms.OfType(Of Global.clsPOS.frmSysalor2)().Single()
         CType(f.GetType().GetProperty("PrintSysalor", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), Printing.PrintDocument).PrinterSettings.PrinterName = Cola
+        f.Mete("TACO01", "TACO PASTOR", 0, 20)
         f.Mete("TACO01", "TACO PASTOR", 3, 20)
         f.Mete("QUES01", "QUESADILLA", 2, 25)
         Dim Texto As String
@@ -184,6 +187,8 @@ Public Class VentaTactilTests
         Assert.Contains("3.00 TACO PASTOR 20.00", Texto)
         Assert.Equal("CALLE 5 NUM 10", CStr(Base.Escalar("SELECT DIRECCION FROM CABEZAS WHERE TOTAL=110")))
         Assert.Equal(1, CInt(Base.Escalar("SELECT COUNT(*) FROM INGRESOS_EGRESOS WHERE IDVENTA=(SELECT ID FROM CABEZAS) AND CONCEPTO='EFECT' AND IMPORTE=110")))
+        Assert.Equal(110.0, CDbl(Base.Escalar("SELECT TOTALPRECIO1 FROM CABEZAS")), 2)
+        Assert.Equal(2, CInt(Base.Escalar("SELECT COUNT(*) FROM PARTIDAS")))
     End Sub
 
     ' Sysalor2's Pedidos (frmPedidos) opens an order's note (frmInfoNota): a payment lowers the customer's balance, and
