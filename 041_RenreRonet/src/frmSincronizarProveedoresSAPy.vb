@@ -9,6 +9,7 @@ Public Class frmSincronizarProveedoresSAPy
     Dim TotalRegs As Integer
     Dim Pag As Integer
     Dim Pags As Double
+    Dim UltimaClave As String
 
     Private Sub MostrarProveedores()
 
@@ -22,10 +23,13 @@ Public Class frmSincronizarProveedoresSAPy
         Dim Sql As String
 
         Sql = "SELECT  TOP " & CInt(Val(txtMostrar.Texto)) & " CLAVE, NOMBRE, RFC, CALLE, COLONIA, CP, NO_EXT, NO_INT, LOCALIDAD, MUNICIPIO, ESTADO, PAIS, REFERENCIA, EMAIL, TELEFONO1,  LIM_CREDITO, DIAS_CREDITO " & _
-              "FROM dbo.PROVEEDORES WHERE SINCRONIZADO=0 ORDER BY CLAVE"
+              "FROM dbo.PROVEEDORES WHERE SINCRONIZADO=0 AND CLAVE > @CLAVE ORDER BY CLAVE"
 
 
-        dt = conn.LeerSQL(Sql, cnn)
+        Dim da As New SqlDataAdapter(Sql, cnn)
+        da.SelectCommand.Parameters.AddWithValue("@CLAVE", UltimaClave)
+        dt = New DataTable
+        da.Fill(dt)
         cnn.Close()
 
         grid.DataSource = dt
@@ -62,6 +66,7 @@ Public Class frmSincronizarProveedoresSAPy
         txtRegs.Text = dt(0)(0)
 
         Pag = 1
+        UltimaClave = ""
 
         Pags = dt(0)(0) / Val(txtMostrar.Texto)
 
@@ -112,8 +117,8 @@ Public Class frmSincronizarProveedoresSAPy
         Do
             ds = New DataSet
             ' Each page is the current dt, which MostrarProveedores reloads as the next TOP batch
-            ' still at SINCRONIZADO=0. Rows marked below drop out of that query, so no offset is
-            ' needed, and rows not marked come back in the next batch.
+            ' still at SINCRONIZADO=0 after the last CLAVE sent, so rows not marked below wait
+            ' for the next send instead of coming back in the next batch.
             ds.Tables.Add(dt)
 
             ds = Sync.RecibeProveedores(txtSucursal.Text, ds)
@@ -154,6 +159,7 @@ Public Class frmSincronizarProveedoresSAPy
                 Exit Do
             End If
 
+            UltimaClave = dt.Rows(dt.Rows.Count - 1)("CLAVE")
             MostrarProveedores()
 
         Loop
