@@ -25,6 +25,45 @@ Public Class SincronizacionTests
         Return Vistos
     End Function
 
+    ' Runs the action with the service Ws behind a relay that answers MENSAJE 0 (not accepted) for the key Clave, as
+    ' a cloud refusing that record would; every other request and answer goes to and from the stand-in as it is.
+    Private Shared Sub Rechazando(ByVal Ws As String, ByVal Clave As String, ByVal Accion As Action)
+        Dim Ajustes As Configuration.SettingsBase = GetType(Global.clsSyncRenreRo.clsSyncRenreRo).Assembly.GetType("clsSyncRenreRo.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        Dim Nombre As String = "clsSyncRenreRo_" & Ws & "_" & Ws
+        Dim Servicio As String = Ajustes(Nombre)
+        Dim Libre As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        Libre.Start()
+        Dim Url As String = "http://127.0.0.1:" & CType(Libre.LocalEndpoint, Net.IPEndPoint).Port & "/"
+        Libre.Stop()
+        Using Relevo As New Net.HttpListener
+            Relevo.Prefixes.Add(Url)
+            Relevo.Start()
+            Threading.Tasks.Task.Run(Sub()
+                                         Try
+                                             Do
+                                                 Dim C = Relevo.GetContext()
+                                                 Using W As New Net.WebClient With {.Encoding = Text.Encoding.UTF8}
+                                                     W.Headers("Content-Type") = C.Request.ContentType
+                                                     W.Headers("SOAPAction") = C.Request.Headers("SOAPAction")
+                                                     Dim Respuesta As String = W.UploadString(Servicio, New IO.StreamReader(C.Request.InputStream, C.Request.ContentEncoding).ReadToEnd())
+                                                     Dim Bytes = Text.Encoding.UTF8.GetBytes(Text.RegularExpressions.Regex.Replace(Respuesta, "(>" & Clave & "</CLAVE><MENSAJE>|""" & Clave & """,""MENSAJE"":"")[12]", "${1}0"))
+                                                     C.Response.ContentType = "text/xml; charset=utf-8"
+                                                     C.Response.OutputStream.Write(Bytes, 0, Bytes.Length)
+                                                     C.Response.Close()
+                                                 End Using
+                                             Loop
+                                         Catch
+                                         End Try
+                                     End Sub)
+            Ajustes(Nombre) = Url & Ws & ".asmx"
+            Try
+                Accion()
+            Finally
+                Ajustes(Nombre) = Servicio
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Clientes_DeUnaEmpresaALaNubeYALaOtra()
         For Each Cliente In {"NUBE1|Abarrotes Ñuñoa", "NUBE2|Papelería Oaxaca"}
@@ -125,6 +164,23 @@ Public Class SincronizacionTests
         Ctl(Of Button)(Recibe, "btnObtener").PerformClick()
         Mensajes(Sub() Ctl(Of Button)(Recibe, "btnActualizaProveedores").PerformClick())
         Assert.Equal("Aceros del Bajío|Cartón Peñasco", String.Join("|", {"PNUBE1", "PNUBE2"}.Select(Function(k) Otra.Escalar("SELECT NOMBRE FROM PROVEEDORES WHERE CLAVE='" & k & "'"))))
+    End Sub
+
+    ' A supplier the cloud does not accept stays unsent, and the pages after it still send the suppliers that follow.
+    <Fact>
+    Public Sub Proveedores_UnoNoAceptadoNoDetieneALosSiguientes()
+        For Each Clave In {"PREC1", "PREC2", "PREC3"}
+            Escalar("INSERT INTO PROVEEDORES (CLAVE, NOMBRE, RFC, SINCRONIZADO) VALUES ('" & Clave & "', 'Proveedor " & Clave & "', 'XAXX010101000', 0)")
+        Next
+        Dim Envia As New RenreRo.net.frmSincronizarProveedoresSAPy
+        Envia.Show()
+        Ctl(Of TextBox)(Envia, "txtSucursal").Text = "MATRIZ"
+        Ctl(Of ClassLibrary1.UserControl1)(Envia, "txtMostrar").Texto = "1"
+        Ctl(Of Button)(Envia, "btnMostrarClientes").PerformClick()
+        Rechazando("wsProveedores", "PREC1", Sub() Mensajes(Sub() Ctl(Of Button)(Envia, "btnEnviar").PerformClick()))
+        Envia.Close()
+        Assert.False(CBool(Escalar("SELECT SINCRONIZADO FROM PROVEEDORES WHERE CLAVE='PREC1'")))
+        Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM PROVEEDORES WHERE SINCRONIZADO=0 AND CLAVE<>'PREC1'")))
     End Sub
 
     <Fact>
