@@ -7,6 +7,7 @@ Public Class frmSincronizaClientesSAPy
     Dim TotalRegs As Integer
     Dim Pag As Integer
     Dim Pags As Double
+    Dim UltimaClave As String
     Private Sub MostrarClientes()
         Dim conexiones As New clsConexiones.clsConexiones
         Dim Conn As New SqlConnection
@@ -15,8 +16,11 @@ Public Class frmSincronizaClientesSAPy
         ' sent.
         Dim sSQL As String = "SELECT  TOP " & CInt(Val(txtMostrar.Texto)).ToString & " CLAVE, NOMBRE, RFC, CALLE, COLONIA, CP, NO_EXT, NO_INT, LOCALIDAD, MUNICIPIO, ESTADO, PAIS, REFERENCIA, EMAIL, TELEFONO1, "
         sSQL &= " CREDITO, VENDEDOR, LIM_CREDITO, DIAS_CREDITO, ZONA, DIA_COBRO, PRECIO, STATUS, DESCTO_CONTADO, DESCTO_CREDITO "
-        sSQL &= " FROM dbo.CLIENTES WHERE SINCRONIZADO=0 AND NOT CLAVE IN('MOSTR','EVENT') ORDER BY CLAVE"
-        dt = conexiones.LeerSQL(sSQL, Conn)
+        sSQL &= " FROM dbo.CLIENTES WHERE SINCRONIZADO=0 AND NOT CLAVE IN('MOSTR','EVENT') AND CLAVE > @CLAVE ORDER BY CLAVE"
+        Dim da As New SqlDataAdapter(sSQL, Conn)
+        da.SelectCommand.Parameters.AddWithValue("@CLAVE", UltimaClave)
+        dt = New DataTable
+        da.Fill(dt)
         Conn.Close()
         grid.DataSource = dt
         grid.Refresh()
@@ -43,6 +47,7 @@ Public Class frmSincronizaClientesSAPy
         Conn.Close()
         txtRegs.Text = dt(0)(0)
         Pag = 1
+        UltimaClave = ""
         ' Page count is rounded up. For example, 250 pending records at 100 per page gives 2.5,
         ' which becomes 3 pages.
         Pags = (dt(0)(0) / Val(txtMostrar.Texto))
@@ -101,10 +106,10 @@ Public Class frmSincronizaClientesSAPy
                 pBar.Refresh()
             End If
 
-            ' Paging works because sent rows are marked SINCRONIZADO=1 and drop out of the TOP
-            ' query, not by offset. A row the service does not accept stays unsynchronised and
-            ' comes back on the next page.
+            ' Each page starts after the last CLAVE sent. A row the service does not accept stays
+            ' unsynchronised and waits for the next send instead of coming back on the next page.
             If Pag <= Pags Then
+                UltimaClave = dt.Rows(dt.Rows.Count - 1)("CLAVE")
                 MostrarClientes()
             Else
                 Exit Do
