@@ -104,6 +104,23 @@ Public Class SincronizacionTests
         Assert.Equal("Abarrotes Ñuñoa|Papelería Oaxaca", String.Join("|", {"NUBE1", "NUBE2"}.Select(Function(k) Otra.Escalar("SELECT NOMBRE FROM CLIENTES WHERE CLAVE='" & k & "' AND SINCRONIZADO=1"))))
     End Sub
 
+    ' A customer the cloud does not accept stays unsent, and the pages after it still send the customers that follow.
+    <Fact>
+    Public Sub Clientes_UnoNoAceptadoNoDetieneALosSiguientes()
+        For Each Clave In {"CREC1", "CREC2", "CREC3"}
+            Escalar("INSERT INTO CLIENTES (CLAVE, NOMBRE, RFC, SINCRONIZADO) VALUES ('" & Clave & "', 'Cliente " & Clave & "', 'XAXX010101000', 0)")
+        Next
+        Dim Envia As New RenreRo.net.frmSincronizaClientesSAPy
+        Envia.Show()
+        Ctl(Of TextBox)(Envia, "txtSucursal").Text = "MATRIZ"
+        Ctl(Of ClassLibrary1.UserControl1)(Envia, "txtMostrar").Texto = "1"
+        Ctl(Of Button)(Envia, "btnMostrarClientes").PerformClick()
+        Rechazando("wsClientes", "CREC1", Sub() Mensajes(Sub() Ctl(Of Button)(Envia, "btnEnviar").PerformClick()))
+        Envia.Close()
+        Assert.False(CBool(Escalar("SELECT SINCRONIZADO FROM CLIENTES WHERE CLAVE='CREC1'")))
+        Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM CLIENTES WHERE SINCRONIZADO=0 AND CLAVE LIKE 'CREC%' AND CLAVE<>'CREC1'")))
+    End Sub
+
     ' The sync centre signs the branch in; the branch, once registered under its company, is refused under
     ' another one, and then the centre says so and leaves every sync button off.
     <Fact>
