@@ -11,6 +11,7 @@ Public Class frmSincronizarInveSAPy
     ''' </summary>
     Dim TotalRegs, Pag As Integer
     Dim Pags As Double
+    Dim UltimoCodigo As String
     Private Sub btnEnviar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEnviar.Click
         txtRegs.Enabled = False
         btnMostrarInventario.Enabled = False
@@ -59,8 +60,9 @@ Public Class frmSincronizarInveSAPy
             ' Pag starts at 1, so the loop sends exactly Pags rounds. With Pags=3 it exits after
             ' the third send, when Pag is 4.
             If Pag > Pags Then Exit Do
-            ' Paging comes from asking again for TOP n rows still at SINCRONIZADO=0, since rows
-            ' marked above drop out of that query.
+            ' Paging asks again for TOP n rows still at SINCRONIZADO=0 after the last CODIGO sent,
+            ' so a row not marked above waits for the next send instead of filling later pages.
+            UltimoCodigo = dt.Rows(dt.Rows.Count - 1)("CODIGO")
             MostrarInventario()
         Loop
         Catch
@@ -223,8 +225,11 @@ Public Class frmSincronizarInveSAPy
             Exit Sub
         End If
         ' Page size comes from txtMostrar, truncated to a whole number, so "12.7" gives TOP 12.
-        Dim sel As String = " SELECT   TOP " & Fix(Val(txtMostrar.Texto)) & " TIPO, CODIGO, CODIGO2, DESCRIPCION, UMEDIDA, P_IVA, P_IEPS, LINEA, MARCA, PROVEEDOR, PRECIO1, PRECIO2, PRECIO3, PRECIO4, PRECIO5, PRECIO6, PRECIO7, PRECIO8, CTO_PIVOTE, STATUS  FROM  dbo.INVENTARIO  WHERE SINCRONIZADO = 0"
-        dt = El_Control.LeerSQL(sel, Conexion)
+        Dim sel As String = " SELECT   TOP " & Fix(Val(txtMostrar.Texto)) & " TIPO, CODIGO, CODIGO2, DESCRIPCION, UMEDIDA, P_IVA, P_IEPS, LINEA, MARCA, PROVEEDOR, PRECIO1, PRECIO2, PRECIO3, PRECIO4, PRECIO5, PRECIO6, PRECIO7, PRECIO8, CTO_PIVOTE, STATUS  FROM  dbo.INVENTARIO  WHERE SINCRONIZADO = 0 AND CODIGO > @CODIGO ORDER BY CODIGO"
+        Dim da As New SqlDataAdapter(sel, Conexion)
+        da.SelectCommand.Parameters.AddWithValue("@CODIGO", UltimoCodigo)
+        dt = New DataTable
+        da.Fill(dt)
         Conexion.Close()
         grid.DataSource = dt
         grid.Refresh()
@@ -251,6 +256,7 @@ Public Class frmSincronizarInveSAPy
         Conexion.Close()
         txtRegs.Text = dt(0)(0)
         Pag = 1
+        UltimoCodigo = ""
         ' Rounds the page count up, so 450 pending rows at 200 per page gives 2.25, which becomes
         ' 3 pages.
         Pags = dt(0)(0) / Fix(Val(txtMostrar.Texto))
