@@ -229,6 +229,23 @@ Public Class SincronizacionTests
         Assert.Equal("Tornillo 1/4 galvanizado|Pintura vinílica 19 L", String.Join("|", {"INUBE1", "INUBE2"}.Select(Function(k) Otra.Escalar("SELECT DESCRIPCION FROM INVENTARIO WHERE CODIGO='" & k & "' AND SINCRONIZADO=1"))))
     End Sub
 
+    ' A product the cloud does not accept stays unsent, and the pages after it still send the products that follow.
+    <Fact>
+    Public Sub Inventario_UnoNoAceptadoNoDetieneALosSiguientes()
+        For Each Codigo In {"AREC1", "AREC2"}
+            Escalar("INSERT INTO INVENTARIO (TIPO, CODIGO, DESCRIPCION, PRECIO1, SINCRONIZADO) VALUES ('P', '" & Codigo & "', 'Producto " & Codigo & "', 10, 0)")
+        Next
+        Dim Envia As New RenreRo.net.frmSincronizarInveSAPy
+        Envia.Show()
+        Ctl(Of TextBox)(Envia, "txtSucursal").Text = "MATRIZ"
+        Ctl(Of ClassLibrary1.UserControl1)(Envia, "txtMostrar").Texto = "1"
+        Ctl(Of Button)(Envia, "btnMostrarInventario").PerformClick()
+        Rechazando("wsInventario", "AREC1", Sub() Mensajes(Sub() Ctl(Of Button)(Envia, "btnEnviar").PerformClick()))
+        Envia.Close()
+        Assert.False(CBool(Escalar("SELECT SINCRONIZADO FROM INVENTARIO WHERE CODIGO='AREC1'")))
+        Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM INVENTARIO WHERE SINCRONIZADO=0 AND CODIGO<>'AREC1'")))
+    End Sub
+
     <Fact>
     Public Sub CxC_DeLaPantallaALaNubeYALaOtraEmpresa()
         For Each Cargo In {"CNUBE1|120", "CNUBE2|80"}
