@@ -477,7 +477,7 @@ Public Class frmProveedores
 
         Me.Cursor = Cursors.WaitCursor
         Dim fachada As New clsSyncRenreRo.clsSyncRenreRo
-        resp = fachada.ExisteCliente(txtClave.Texto)
+        resp = fachada.ExisteProveedor(txtClave.Texto)
         fachada = Nothing
         Me.Cursor = Cursors.Default
 
