@@ -200,6 +200,31 @@ Public Class SincronizacionTests
         Assert.Equal(0, CInt(Escalar("SELECT COUNT(*) FROM PROVEEDORES WHERE SINCRONIZADO=0 AND CLAVE<>'PREC1'")))
     End Sub
 
+    ' With the suppliers' cloud switches on, the supplier card refuses a new supplier whose key the cloud already
+    ' holds as a supplier (sent by another branch).
+    <Fact>
+    Public Sub Proveedores_LaTarjetaRechazaUnaClaveQueYaEstaEnLaNube()
+        Dim Nube As New DataTable("PROVEEDORES")
+        Nube.Columns.Add("CLAVE")
+        Nube.Columns.Add("NOMBRE")
+        Nube.Rows.Add("PDUP1", "Aceros de otra sucursal")
+        Dim Ds As New DataSet
+        Ds.Tables.Add(Nube)
+        Call New Global.clsSyncRenreRo.clsSyncRenreRo().RecibeProveedores("SUCURSAL2", Ds)
+        Dim Modulo As Type = GetType(Global.clsProveedores.frmProveedores).Assembly.GetType("clsProveedores.modProveedores")
+        Modulo.GetField("gloCLOUDProveedores").SetValue(Nothing, True)
+        Modulo.GetField("gloCLOUDCambioProveedor").SetValue(Nothing, True)
+        Using F As New Global.clsProveedores.frmProveedores
+            F.Show()
+            Ctl(Of ClassLibrary1.UserControl1)(F, "txtClave").Texto = "PDUP1"
+            Ctl(Of ClassLibrary1.UserControl1)(F, "txtNombre").Texto = "ACEROS LOCALES"
+            Mensajes(Sub() Ctl(Of Button)(F, "btnAceptar").PerformClick())
+        End Using
+        Modulo.GetField("gloCLOUDProveedores").SetValue(Nothing, False)
+        Modulo.GetField("gloCLOUDCambioProveedor").SetValue(Nothing, False)
+        Assert.Null(Escalar("SELECT NOMBRE FROM PROVEEDORES WHERE CLAVE='PDUP1'"))
+    End Sub
+
     <Fact>
     Public Sub Inventario_DeUnaEmpresaALaNubeYALaOtra()
         For Each Prod In {"INUBE1|Tornillo 1/4 galvanizado", "INUBE2|Pintura vinílica 19 L"}
