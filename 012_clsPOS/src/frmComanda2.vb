@@ -1287,14 +1287,15 @@ Public Class frmComanda2
             Direccion = FPP.Direccion
             Observaciones = FPP.Observaciones
 
-            ' An edited open order is deleted first, so Grabar writes it again as a new record.
+            ' An edited open order is deleted first, so Grabar writes it again as a new record. It was
+            ' loaded from CABEZAS (CargaAnterior) whatever TIPOCAJA says, so COBROS deletes it there too.
             If AbiertaCargada Then
                 Dim clsC As New clsConexiones.clsConexiones
                 Dim ConN = New SqlClient.SqlConnection
                 clsC.Conexion(ConN)
                 If TIPOCAJA = "COBROS" Then
-                    clsC.EjecutaSQL("DELETE FROM CABEZAS_PAGOS WHERE ID=" & IDNota, ConN)
-                    clsC.EjecutaSQL("DELETE FROM PARTIDAS_PAGOS WHERE IDVENTA=" & IDNota, ConN)
+                    clsC.EjecutaSQL("DELETE FROM CABEZAS WHERE ID=" & IDNota, ConN)
+                    clsC.EjecutaSQL("DELETE FROM PARTIDAS WHERE IDVENTA=" & IDNota, ConN)
                 Else
                     clsC.EjecutaSQL("DELETE FROM CABEZAS WHERE ID=" & IDNota, ConN)
                     clsC.EjecutaSQL("DELETE FROM PARTIDAS WHERE IDVENTA=" & IDNota, ConN)
