@@ -7,7 +7,8 @@ Imports clsReportesCxP.modCxP
 Imports clsReportesCxP.Imprimir
 ''' <summary>
 ''' Aging screen for one supplier. Proveedor, NombreProveedor and Intervalo are set by the caller
-''' before the form is shown. The listing always queries by the Proveedor field.
+''' before the form is shown. Each refresh takes the supplier key from its box into Proveedor, which
+''' the listing and the print query by.
 ''' </summary>
 Public Class frmAnalisisDetalleCxP
     Public Intervalo As Integer = 15
@@ -133,6 +134,7 @@ Public Class frmAnalisisDetalleCxP
 
             .Refresh()
 
+            Proveedor = txtProveedor.Texto
             ' Single quotes in the supplier key are doubled so the key stays inside the SQL string
             ' literal. The query has no date filter, so the report date only moves the bucket
             ' cutoffs and the DameAbonos date.
