@@ -97,7 +97,7 @@ Public Class ReportesCxPTests
     End Sub
 
     ' The payments analysis of a supplier, opened from the tree with the selected supplier, shows its
-    ' open document with its balance.
+    ' open document with its balance; another supplier put in its box (as its help does) is shown next.
     <Fact>
     Public Sub Analisis_DocumentoDelProveedorConSaldo()
         Call New Global.clsReportesCxP.clsReportesCxP().Reporte("ANAL", "P1")
@@ -107,6 +107,9 @@ Public Class ReportesCxPTests
         Dim Grid = Ctl(Of DataGridView)(F, "grid")
         Assert.Equal("R-1", Grid(0, 0).Value)
         Assert.Equal(1000.0, CDbl(Grid(Grid.Columns.Count - 1, 0).Value))
+        Ctl(Of UserControl1)(F, "txtProveedor").Texto = "P2"
+        Ctl(Of Button)(F, "btnRefresh").PerformClick()
+        Assert.Equal("R-2", Grid(0, 0).Value)
         F.Close()
     End Sub
 
